@@ -1,0 +1,52 @@
+Partial Class fmEditAnagrafica
+    Inherits ClassiInterfaccia.frmBase
+
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents grpLocalita As System.Windows.Forms.GroupBox
+    Friend WithEvents btnSearchIndirizzo As ClassiInterfaccia.clsBoxButton
+    Private WithEvents dgvIndirizzo As System.Windows.Forms.DataGridView
+    Private WithEvents dgvNazione As System.Windows.Forms.DataGridView
+    Private WithEvents dgvLocalita As System.Windows.Forms.DataGridView
+    Friend WithEvents txtNazione As System.Windows.Forms.TextBox
+    Private WithEvents dgvCAP As System.Windows.Forms.DataGridView
+    Friend WithEvents txtCap As System.Windows.Forms.TextBox
+    Friend WithEvents txtLocalita As System.Windows.Forms.TextBox
+    Friend WithEvents txtProvincia As System.Windows.Forms.TextBox
+    Private WithEvents dgvPROVINCIA As System.Windows.Forms.DataGridView
+    Friend WithEvents txtIndirizzo As System.Windows.Forms.TextBox
+    Friend WithEvents lblPIazienda As System.Windows.Forms.Label
+    Friend WithEvents lblCFazienda As System.Windows.Forms.Label
+    Friend WithEvents txtCivico As System.Windows.Forms.TextBox
+    Friend WithEvents lblCivico As System.Windows.Forms.Label
+    Friend WithEvents txtCFazienda As System.Windows.Forms.TextBox
+    Friend WithEvents txtPIazienda As System.Windows.Forms.TextBox
+    Friend WithEvents lblindirizzo As System.Windows.Forms.Label
+    Friend WithEvents lblLocalita As System.Windows.Forms.Label
+    Friend WithEvents lblProvincia As System.Windows.Forms.Label
+    Friend WithEvents lblCap As System.Windows.Forms.Label
+    Friend WithEvents lblNazione As System.Windows.Forms.Label
+    Friend WithEvents chkPrivato As ClassiInterfaccia.clsBoxCheckBox
+    Friend WithEvents chkAzienda As ClassiInterfaccia.clsBoxCheckBox
+    Friend WithEvents btnSaveAzienda As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents txtNome As System.Windows.Forms.TextBox
+    Friend WithEvents txtRagSoc As System.Windows.Forms.TextBox
+    Friend WithEvents txtCognome As System.Windows.Forms.TextBox
+    Friend WithEvents lblNome As System.Windows.Forms.Label
+    Friend WithEvents lblRagSoc As System.Windows.Forms.Label
+    Friend WithEvents lblCognome As System.Windows.Forms.Label
+    Friend WithEvents grpDenominazione As System.Windows.Forms.GroupBox
+    Friend WithEvents cmbCategoria As System.Windows.Forms.ComboBox
+    Friend WithEvents grpDATI As System.Windows.Forms.GroupBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents chkFiliale As ClassiInterfaccia.clsCheckBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents cmbAnagraficaSuperiore As System.Windows.Forms.ComboBox
+    Friend WithEvents grpPAG As System.Windows.Forms.GroupBox
+    Friend WithEvents grpLISTINO As System.Windows.Forms.GroupBox
+    Friend WithEvents Label6 As ClassiInterfaccia.clsLabel
+    Friend WithEvents ClsLabel1 As ClassiInterfaccia.clsLabel
+    Friend WithEvents cmbIVA As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbTipoListino As System.Windows.Forms.ComboBox
+    Friend WithEvents Label8 As ClassiInterfaccia.clsLabel
+    Friend WithEvents cmbValuta As System.Windows.Forms.ComboBox
+End Class

@@ -1,0 +1,54 @@
+Partial Class frmAnagraficaFatturazione
+    Inherits ClassiInterfaccia.frmBase
+
+    Friend WithEvents lblCognome As System.Windows.Forms.Label
+    Friend WithEvents lblNome As System.Windows.Forms.Label
+    Friend WithEvents txtNome As System.Windows.Forms.TextBox
+    Friend WithEvents txtCognome As System.Windows.Forms.TextBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents txtPIazienda As System.Windows.Forms.TextBox
+    Friend WithEvents txtRagSoc As System.Windows.Forms.TextBox
+    Friend WithEvents txtCFazienda As System.Windows.Forms.TextBox
+    Friend WithEvents lblCFazienda As System.Windows.Forms.Label
+    Friend WithEvents lblPIazienda As System.Windows.Forms.Label
+    Friend WithEvents lblRagSoc As System.Windows.Forms.Label
+    Friend WithEvents pnlEditAnagrafica As System.Windows.Forms.Panel
+    Friend WithEvents pnlRICERCA As System.Windows.Forms.Panel
+    Friend WithEvents btnSaveAzienda As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents btnCancel As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents btnOKRicerca As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents UsrStandardKeyboard As ClassiInterfaccia.usrStandardKeyboard
+    Friend WithEvents btnNew As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents chkPrivato As ClassiInterfaccia.clsBoxCheckBox
+    Friend WithEvents chkAzienda As ClassiInterfaccia.clsBoxCheckBox
+    Private WithEvents colID As System.Windows.Forms.ColumnHeader
+    Private WithEvents colDescr As System.Windows.Forms.ColumnHeader
+    Private WithEvents colPI As System.Windows.Forms.ColumnHeader
+    Private WithEvents colCF As System.Windows.Forms.ColumnHeader
+    Private WithEvents lstAnagrafica As System.Windows.Forms.ListView
+    Friend WithEvents pnlEditEditor As System.Windows.Forms.Panel
+    Friend WithEvents pnlExitEditor As System.Windows.Forms.Panel
+    Friend WithEvents btnCloseEditor As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents btnUP As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents btnDN As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents txtSearch As ClassiAnagrafica.clsTxtSearchAnagraficaTextBox
+    Friend WithEvents txtCivico As System.Windows.Forms.TextBox
+    Friend WithEvents lblNazione As System.Windows.Forms.Label
+    Friend WithEvents lblCap As System.Windows.Forms.Label
+    Friend WithEvents lblProvincia As System.Windows.Forms.Label
+    Friend WithEvents lblLocalita As System.Windows.Forms.Label
+    Friend WithEvents lblCivico As System.Windows.Forms.Label
+    Friend WithEvents lblindirizzo As System.Windows.Forms.Label
+    Friend WithEvents grpLocalita As System.Windows.Forms.GroupBox
+    Friend WithEvents txtIndirizzo As System.Windows.Forms.TextBox
+    Private WithEvents dgvPROVINCIA As System.Windows.Forms.DataGridView
+    Friend WithEvents txtProvincia As System.Windows.Forms.TextBox
+    Friend WithEvents txtCap As System.Windows.Forms.TextBox
+    Friend WithEvents txtLocalita As System.Windows.Forms.TextBox
+    Private WithEvents dgvIndirizzo As System.Windows.Forms.DataGridView
+    Private WithEvents dgvNazione As System.Windows.Forms.DataGridView
+    Private WithEvents dgvLocalita As System.Windows.Forms.DataGridView
+    Friend WithEvents txtNazione As System.Windows.Forms.TextBox
+    Private WithEvents dgvCAP As System.Windows.Forms.DataGridView
+    Friend WithEvents btnSearchIndirizzo As ClassiInterfaccia.clsBoxButton
+End Class

@@ -1,0 +1,49 @@
+Partial Class usrListaArticoli
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents pnlBodyArticoli As System.Windows.Forms.Panel
+    Friend WithEvents pnlMainArticoli As System.Windows.Forms.Panel
+    Friend WithEvents pnlListaArticoli As System.Windows.Forms.Panel
+    Friend WithEvents pnlTopArticoli As System.Windows.Forms.Panel
+    Friend WithEvents splitterCategorie As ClassiInterfaccia.SplitterFrame
+    Friend WithEvents pnlMainCategorie As System.Windows.Forms.Panel
+    Friend WithEvents pnlListaCategorie As System.Windows.Forms.Panel
+    Friend WithEvents pnlTopCategorie As System.Windows.Forms.Panel
+    Friend WithEvents pnlHeaderArticoli As System.Windows.Forms.Panel
+    Friend WithEvents lblHeaderArticoli As ClassiInterfaccia.clsLabel
+    Friend WithEvents ToolStripMenuCategorie As mdlBaseClasses.clsToolStripMenu
+    Friend WithEvents btnTreeCategorie As ClassiInterfaccia.clsToolStripButton
+    Friend WithEvents ListViewCategorie As mdlBaseClasses.clsListViewNodes
+    Friend WithEvents TreeViewCategorie As mdlBaseClasses.clsTreeViewNodes
+    Friend WithEvents btnListCategorie As ClassiInterfaccia.clsToolStripButton
+    Friend WithEvents btnIconCategorie As ClassiInterfaccia.clsToolStripButton
+    Friend WithEvents ImageListCategorie As System.Windows.Forms.ImageList
+    Friend WithEvents btnExpandCategorie As ClassiInterfaccia.clsToolStripButton
+    Friend WithEvents btnReduceCategorie As ClassiInterfaccia.clsToolStripButton
+    Friend WithEvents ImageListArticoli As System.Windows.Forms.ImageList
+    Friend WithEvents ListViewArticoli As mdlBaseClasses.clsListViewNodes
+    Friend WithEvents ToolStripMenuArticoli As mdlBaseClasses.clsToolStripMenu
+    Friend WithEvents btnListArticoli As ClassiInterfaccia.clsToolStripButton
+    Friend WithEvents btnIconArticoli As ClassiInterfaccia.clsToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnAllArticoli As ClassiInterfaccia.clsToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnAllCategorie As ClassiInterfaccia.clsToolStripButton
+    Friend WithEvents lblTitleCategorie As ClassiInterfaccia.clsLabel
+    Friend WithEvents Label1 As ClassiInterfaccia.clsLabel
+    Friend WithEvents ToolStripButtonCAT_Add As ClassiInterfaccia.clsToolStripButton
+    Friend WithEvents ToolStripButtonCAT_Delete As ClassiInterfaccia.clsToolStripButton
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButtonCAT_Move As ClassiInterfaccia.clsToolStripButton
+    Friend WithEvents ToolStripButtonCAT_Edit As ClassiInterfaccia.clsToolStripButton
+    Friend WithEvents ToolStripButtonART_Add As ClassiInterfaccia.clsToolStripButton
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButtonART_Options As ClassiInterfaccia.clsToolStripButton
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ContextMenuStripARTICOLI As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolStripMenuItemART_EDIT As ClassiInterfaccia.clsToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripTextBox1 As ClassiInterfaccia.clsToolStripTextBox
+    Friend WithEvents ToolStripMenuItemART_ONLYNORMAL As ClassiInterfaccia.clsToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemART_ONLYHIDE As ClassiInterfaccia.clsToolStripMenuItem
+End Class

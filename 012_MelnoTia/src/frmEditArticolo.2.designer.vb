@@ -1,0 +1,54 @@
+Partial Class frmEditArticolo
+    Inherits ClassiInterfaccia.frmBase
+
+    Friend WithEvents Label1 As ClassiInterfaccia.clsLabel
+    Friend WithEvents Label3 As ClassiInterfaccia.clsLabel
+    Friend WithEvents Label4 As ClassiInterfaccia.clsLabel
+    Friend WithEvents cmbCATEGORIA As System.Windows.Forms.ComboBox
+    Friend WithEvents grpUDM As ClassiInterfaccia.clsGroupBox
+    Friend WithEvents cmbSCALA_UDM As System.Windows.Forms.ComboBox
+    Friend WithEvents Label5 As ClassiInterfaccia.clsLabel
+    Friend WithEvents cmbUDM As System.Windows.Forms.ComboBox
+    Friend WithEvents txtDESCR As System.Windows.Forms.TextBox
+    Friend WithEvents txtNOME As System.Windows.Forms.TextBox
+    Friend WithEvents grpGIACENZA As ClassiInterfaccia.clsGroupBox
+    Friend WithEvents chkFLAG_SERIALE As ClassiInterfaccia.clsCheckBox
+    Friend WithEvents chkGIACENZA As ClassiInterfaccia.clsCheckBox
+    Friend WithEvents btnSAVE As MelnoTia.frmEditArticolo.clsButtonSaveArticoloDouble
+    Friend WithEvents pctARTICOLO As System.Windows.Forms.PictureBox
+    Friend WithEvents chkVendibile As ClassiInterfaccia.clsCheckBox
+    Friend WithEvents grpPicture As ClassiInterfaccia.clsGroupBox
+    Friend WithEvents grpValori As ClassiInterfaccia.clsGroupBox
+    Friend WithEvents txtPrezzoLordo As ClassiInterfaccia.clsTextBoxNumber
+    Friend WithEvents cmbIVA As System.Windows.Forms.ComboBox
+    Friend WithEvents txtPrezzoNetto As ClassiInterfaccia.clsTextBoxNumber
+    Friend WithEvents Label9 As ClassiInterfaccia.clsLabel
+    Friend WithEvents Label8 As ClassiInterfaccia.clsLabel
+    Friend WithEvents Label7 As ClassiInterfaccia.clsLabel
+    Friend WithEvents btnDettagliPrezzo As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents btnClearImage As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents btnBrowseImageFile As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents lblSIGLA_UDM As ClassiInterfaccia.clsLabel
+    Friend WithEvents GroupBox1 As ClassiInterfaccia.clsGroupBox
+    Friend WithEvents OpenFileDialogArticolo As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents Label2 As ClassiInterfaccia.clsLabel
+    Friend WithEvents cmbValuta As System.Windows.Forms.ComboBox
+    Friend WithEvents txtQtaUnitaria As ClassiInterfaccia.clsTextBoxNumber
+    Friend WithEvents Label10 As ClassiInterfaccia.clsLabel
+    Friend WithEvents btnEXIT As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents Label12 As ClassiInterfaccia.clsLabel
+    Friend WithEvents TrackBarPrecisione As System.Windows.Forms.TrackBar
+    Friend WithEvents lblNumDec As ClassiInterfaccia.clsLabel
+    Friend WithEvents txtValIVA As ClassiInterfaccia.clsTextBoxNumber
+    Friend WithEvents Label13 As ClassiInterfaccia.clsLabel
+    Friend WithEvents chkVariabile As ClassiInterfaccia.clsCheckBox
+    Friend WithEvents btnDistintaBase As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents btnVarianti As MelnoTia.frmEditArticolo.clsButtonVariantiEdit
+    Friend WithEvents cmbPrint As System.Windows.Forms.ComboBox
+    Friend WithEvents btnGiacenza As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents txtGiacenza As ClassiInterfaccia.clsTextBoxNumber
+    Friend WithEvents chkSconto As ClassiInterfaccia.clsCheckBox
+    Friend WithEvents NumericUpDownSconto As System.Windows.Forms.NumericUpDown
+    Friend WithEvents cmbScarico As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbCarico As System.Windows.Forms.ComboBox
+End Class

@@ -1,0 +1,13 @@
+Imports ClassiInterfaccia
+
+
+
+Namespace LorlaVio
+''' <summary>
+''' Panels and base-form settings are defined in the designer partial.
+''' </summary>
+Public Class frmListaDocumenti
+
+
+End Class
+End Namespace

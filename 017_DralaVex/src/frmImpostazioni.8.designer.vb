@@ -1,0 +1,57 @@
+Partial Class frmImpostazioni
+    Inherits ClassiInterfaccia.frmBase
+
+    Friend WithEvents btnExit As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents pnlIVA As System.Windows.Forms.Panel
+    Friend WithEvents PanelAllProperties As System.Windows.Forms.Panel
+    Friend WithEvents pnlModPag As System.Windows.Forms.Panel
+    Friend WithEvents GroupBox1 As ClassiInterfaccia.clsGroupBox
+    Friend WithEvents Label10 As ClassiInterfaccia.clsLabel
+    Friend WithEvents cmbModPag As System.Windows.Forms.ComboBox
+    Friend WithEvents txtDescrModPag As System.Windows.Forms.TextBox
+    Friend WithEvents pctChangeImageModPag As System.Windows.Forms.PictureBox
+    Friend WithEvents Label11 As ClassiInterfaccia.clsLabel
+    Friend WithEvents pctModPag As System.Windows.Forms.PictureBox
+    Friend WithEvents btnSaveModPag As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents btnAbortModPag As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents chkModPag As ClassiInterfaccia.clsCheckBox
+    Friend WithEvents btnNewModPag As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents OpenFileDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents btnDelModPag As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents grpIVA As ClassiInterfaccia.clsGroupBox
+    Friend WithEvents cmbIVA As System.Windows.Forms.ComboBox
+    Friend WithEvents btnUndoIVA As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents btnSaveIVA As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents Label13 As ClassiInterfaccia.clsLabel
+    Friend WithEvents txtDescrIva As System.Windows.Forms.TextBox
+    Friend WithEvents Label12 As ClassiInterfaccia.clsLabel
+    Friend WithEvents cmbRepartoIVA As System.Windows.Forms.ComboBox
+    Friend WithEvents btnDelIVA As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents btnNewIVA As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents Label15 As ClassiInterfaccia.clsLabel
+    Friend WithEvents txtDecIva As System.Windows.Forms.NumericUpDown
+    Friend WithEvents txtPercIva As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label14 As ClassiInterfaccia.clsLabel
+    Friend WithEvents Label16 As ClassiInterfaccia.clsLabel
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents pnlFasceOrarieOrdini As System.Windows.Forms.Panel
+    Friend WithEvents grpFasceOrarieOrdini As ClassiInterfaccia.clsGroupBox
+    Private WithEvents lstFasceOrarieOrdini As System.Windows.Forms.ListView
+    Friend WithEvents COLGGSET As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colHide As System.Windows.Forms.ColumnHeader
+    Friend WithEvents COLGGFINEFASCE As System.Windows.Forms.ColumnHeader
+    Friend WithEvents COLGGPRENOTABILE As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Label17 As ClassiInterfaccia.clsLabel
+    Friend WithEvents COLGGINIZIOFASCE As System.Windows.Forms.ColumnHeader
+    Friend WithEvents COLGGDAYAFTER As System.Windows.Forms.ColumnHeader
+    Friend WithEvents pnlEditTurno As System.Windows.Forms.Panel
+    Friend WithEvents dtInizioTurno As System.Windows.Forms.DateTimePicker
+    Friend WithEvents cmbTurnoG As System.Windows.Forms.ComboBox
+    Friend WithEvents pnlTurnoprenotabile As System.Windows.Forms.Panel
+    Friend WithEvents rTurnoNO As ClassiInterfaccia.clsRadioButton
+    Friend WithEvents rTurnoSI As ClassiInterfaccia.clsRadioButton
+    Friend WithEvents txtTurno As System.Windows.Forms.TextBox
+    Friend WithEvents dtFineTurno As System.Windows.Forms.DateTimePicker
+    Friend WithEvents btnTurnoOK As ClassiInterfaccia.clsBoxButton
+    Friend WithEvents btnTurnoDel As ClassiInterfaccia.clsBoxButton
+End Class

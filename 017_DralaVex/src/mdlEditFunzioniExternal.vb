@@ -1,0 +1,45 @@
+Imports ClassiInterfaccia
+Imports Priradex.Data
+
+Module mdlEditFunzioniExternal
+
+    Public Sub EditFunzioniExternal(ByVal Connection As IConnection)
+        Dim OptionToSelect As New Collection
+        Dim OptionMenu As frmBoxMenu.BoxMsgBoxOptionMenu
+        Dim ResultMenu As String
+
+        OptionMenu = New frmBoxMenu.BoxMsgBoxOptionMenu("Funzioni per tastiera", "TASTIERA")
+        OptionToSelect.Add(OptionMenu)
+        OptionMenu = New frmBoxMenu.BoxMsgBoxOptionMenu("Funzioni Generiche", "GENERICHE")
+        OptionToSelect.Add(OptionMenu)
+        OptionMenu = New frmBoxMenu.BoxMsgBoxOptionMenu("Abbandona", "ABORT")
+        OptionToSelect.Add(OptionMenu)
+        ResultMenu = BoxMsgBox.MessageMenuFreeResult("Menu", "Tipo di funzioni", OptionToSelect)
+
+        ' ABORT or any other result returns without opening a form.
+        If ResultMenu = "TASTIERA" Then
+            Try
+                ' Errors from the edit form are swallowed. Close and Dispose run only if
+                ' ShowDialog returns normally, since a modal form is not disposed when it closes.
+                Dim oFrm As New frmEditCodiciFunzioniExternal(Connection)
+                oFrm.ShowDialog()
+                oFrm.Close()
+                oFrm.Dispose()
+            Catch ex As Exception
+
+            End Try
+            Exit Sub
+        ElseIf ResultMenu = "GENERICHE" Then
+            Try
+                Dim oFrm As New frmEditCodiciFunzioniGeneriche(Connection)
+                oFrm.ShowDialog()
+                oFrm.Close()
+                oFrm.Dispose()
+            Catch ex As Exception
+
+            End Try
+            Exit Sub
+        End If
+    End Sub
+
+End Module

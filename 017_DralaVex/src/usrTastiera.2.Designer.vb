@@ -1,0 +1,6 @@
+Imports ClassiInterfaccia
+Imports ClassiArticolo
+Partial Class usrTastiera
+    Inherits System.Windows.Forms.UserControl
+
+End Class
