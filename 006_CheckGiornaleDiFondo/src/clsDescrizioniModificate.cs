@@ -344,7 +344,7 @@ namespace CheckGiornaleDiFondo
             RsArticoli = (IRecordSet)Connection.ExecuteQuery(cQuery.ToString());
             // The array is sized from RecordCount before the loop. If the provider reports fewer
             // records than it returns, the write goes past the end of the array.
-            ListaCompletaArticoli = new clsArticoloGiornaleNonRiconosciuto[RsArticoli.RecordCount];
+            ListaCompletaArticoli = new clsArticoloGiornaleNonRiconosciuto[(int)RsArticoli.RecordCount];
             long nIndex = 0;
             while (!RsArticoli.EOF)
             {

@@ -23,6 +23,19 @@ namespace MelreRa {
         /// <summary>
         /// Negative, so a check such as "result &gt; 0" does not catch it.
         /// </summary>
-        EERR = -1
+        EERR = -1,
+        // Names the drivers of 021 use for the same codes (EPS_ = TM90F, EpsOP_ = TM90F v.1).
+        EPS_OK = OP_OK,
+        EPS_TIMEOUT_E = OP_ERR_OCXBUSY,
+        EpsOP_SUCCESS = OP_OK,
+        EpsOP_NO_CONNECTION = OP_ERR_NOCOLL,
+        EpsOP_CLOSED_PORT = OP_ERR_PORTCLOSE,
+        EpsOP_TIMEOUT = OP_ERR_TIMEOUT,
+        EpsOP_CHECKSUM_ERROR = OP_ERR_CHKS,
+        EpsOP_EURO_SETTING_OFF = OP_ERR_EUROLOCK,
+        EpsOP_NO_ANSWER = OP_ERR_ACKTIMEOUT,
+        EpsOP_RX_EMPTY_STRING = OP_ERR_STXTIMEOUT,
+        EpsOP_INVALID = OP_ERR_OCXBUSY,
+        EpsOP_PRINTER_ERROR = EERR
     }
 }

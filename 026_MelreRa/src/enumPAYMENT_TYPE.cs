@@ -10,6 +10,14 @@ namespace MelreRa {
         /// <summary>
         /// There is no member with value 4, so values cannot be treated as a dense index.
         /// </summary>
-        PAY_CASH_FOREIGNCURRENCY = 5
+        PAY_CASH_FOREIGNCURRENCY = 5,
+        CASH = PAY_CASH,
+        CHECK = PAY_CHECK,
+        CREDITCARD = PAY_CC,
+        TICKET = PAY_TICKET,
+        EpsPOS_PAYMENT_CA = PAY_CASH,
+        EpsPOS_PAYMENT_CH = PAY_CHECK,
+        EpsPOS_PAYMENT_CC = PAY_CC,
+        EpsPOS_PAYMENT_BR = PAY_TICKET
     }
 }

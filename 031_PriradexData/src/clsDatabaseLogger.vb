@@ -87,8 +87,16 @@ End Class
 ''' caller can adjust it further.
 ''' </summary>
 Public Class clsParameters
+    Implements IEnumerable(Of clsParameter)
     'Parametri della query se ve ne sono
     Public Parameters As New List(Of clsParameter)
+
+    Public Function GetEnumerator() As IEnumerator(Of clsParameter) Implements IEnumerable(Of clsParameter).GetEnumerator
+        Return Parameters.GetEnumerator()
+    End Function
+    Private Function GetEnumeratorUntyped() As IEnumerator Implements IEnumerable.GetEnumerator
+        Return Parameters.GetEnumerator()
+    End Function
     Public Sub New()
 
     End Sub

@@ -14,7 +14,15 @@ namespace libMultiCalend
         /// <summary>
         /// La data è considerata una data di fine
         /// </summary>
-        EndDate = 2
+        EndDate = 2,
+        /// <summary>
+        /// Nome usato dai chiamanti per StartDate
+        /// </summary>
+        INIZIO = StartDate,
+        /// <summary>
+        /// Nome usato dai chiamanti per EndDate
+        /// </summary>
+        FINE = EndDate
     }
     /// <summary>
     /// Indica i tipi di abilitazione restituiti come risultato della verifica comparazione di produzioni
@@ -41,6 +49,11 @@ namespace libMultiCalend
         /// Produzione da disabilitare
         /// </summary>
         DisabledNotAppend = 3,
+        /// <summary>
+        /// Nomi usati dai chiamanti per Enabled
+        /// </summary>
+        ENTRAMBI = Enabled,
+        DA_STAMPARE = Enabled,
     }
 
     /// <summary>
@@ -59,7 +72,12 @@ namespace libMultiCalend
         /// <summary>
         /// Paint effettuato dal proprietario
         /// </summary>
-        Owner
+        Owner,
+        /// <summary>
+        /// Nomi usati dai chiamanti per None e Additive
+        /// </summary>
+        NESSUNO = None,
+        PAINT = Additive
     }
 
 }

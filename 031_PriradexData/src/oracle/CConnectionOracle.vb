@@ -1,8 +1,6 @@
 Imports System.Data.Common
 Imports System.Data.OracleClient
 Imports System.IO
-Imports Priradex.Data.App
-Imports Priradex.Data.lib.Generali
 
 Namespace oracle
     ''' <summary>
@@ -33,6 +31,10 @@ Namespace oracle
         Const START_SEQUENCE As String = "909"
         Dim logEvoTransaction As Boolean = False
         Public Shared seq_nextval As Long = 0
+        ''' <summary>
+        ''' Culture name that a program sets for the connection layer (014 sets "en-US").
+        ''' </summary>
+        Public Shared Property CultureCode As String = ""
 
         Public Sub New()
             'instantiates a new connection object
@@ -54,9 +56,9 @@ Namespace oracle
             End Set
         End Property
 
-        Public ReadOnly Property TipoDatabase() As [lib].Generali.DefTipoDatabase Implements IConnection.TipoDatabase
+        Public ReadOnly Property TipoDatabase() As DefTipoDatabase Implements IConnection.TipoDatabase
             Get
-                Return [lib].Generali.DefTipoDatabase.Oracle
+                Return DefTipoDatabase.Oracle
             End Get
         End Property
 

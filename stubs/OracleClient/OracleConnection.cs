@@ -1,0 +1,128 @@
+// Stand-in for System.Data.OracleClient (see the README): the types and members that the suite calls,
+// handing on to MySqlConnector against MariaDB in sql_mode=ORACLE. The data source alias picks the server
+// through EV_DB_HOST / EV_DB_PORT (default the local stand-in, 127.0.0.1:3391, whose server runs in Oracle
+// mode); the Oracle user picks the database of that name, as an Oracle user is its schema.
+using System.Collections.Generic;
+using System.Data.Common;
+using MySqlConnector;
+
+namespace System.Data.OracleClient
+{
+    public enum OracleType
+    {
+        Int32 = 28,
+    }
+
+    public sealed class OracleConnection : IDisposable
+    {
+        private string connectionString = "";
+        internal MySqlConnection Inner;
+
+        public OracleConnection() { }
+
+        public string ConnectionString
+        {
+            get { return connectionString; }
+            set { connectionString = value ?? ""; }
+        }
+
+        public ConnectionState State => Inner == null ? ConnectionState.Closed : Inner.State;
+
+        public void Open()
+        {
+            if (Inner != null && Inner.State == ConnectionState.Open) return;
+            Inner = new MySqlConnection(MapConnectionString(connectionString));
+            Inner.Open();
+        }
+
+        public void Close()
+        {
+            Inner?.Close();
+        }
+
+        public void Dispose()
+        {
+            Inner?.Dispose();
+        }
+
+        public static void ClearPool(OracleConnection connection)
+        {
+            if (connection?.Inner != null) MySqlConnection.ClearPool(connection.Inner);
+        }
+
+        public OracleTransaction BeginTransaction()
+        {
+            return new OracleTransaction(this, Inner.BeginTransaction());
+        }
+
+        internal static string MapConnectionString(string oracle)
+        {
+            string user = null;
+            foreach (var pair in SplitPairs(oracle))
+            {
+                var key = pair.Key.Replace(" ", "").ToLowerInvariant();
+                if (key == "user" || key == "userid" || key == "uid" || key == "username") user = pair.Value.Trim();
+            }
+            if (string.IsNullOrEmpty(user)) throw new InvalidOperationException("ORA-01017: invalid username/password; logon denied");
+            var b = new MySqlConnectionStringBuilder
+            {
+                Server = Environment.GetEnvironmentVariable("EV_DB_HOST") ?? "127.0.0.1",
+                Port = uint.Parse(Environment.GetEnvironmentVariable("EV_DB_PORT") ?? "3391"),
+                UserID = Environment.GetEnvironmentVariable("EV_DB_USER") ?? "ev",
+                Password = Environment.GetEnvironmentVariable("EV_DB_PASSWORD") ?? "",
+                Database = user.ToLowerInvariant(),
+                AllowUserVariables = true,
+                IgnoreCommandTransaction = true,
+                ConvertZeroDateTime = true,
+                TreatTinyAsBoolean = false,
+                NoBackslashEscapes = true,
+                GuidFormat = MySqlGuidFormat.None,
+                CharacterSet = "utf8mb4",
+                DefaultCommandTimeout = 0,
+            };
+            return b.ConnectionString;
+        }
+
+        private static IEnumerable<KeyValuePair<string, string>> SplitPairs(string cs)
+        {
+            int depth = 0, start = 0;
+            for (int i = 0; i <= cs.Length; i++)
+            {
+                char c = i < cs.Length ? cs[i] : ';';
+                if (c == '(') depth++;
+                else if (c == ')') depth--;
+                else if (c == ';' && depth == 0)
+                {
+                    var part = cs.Substring(start, i - start);
+                    start = i + 1;
+                    int eq = part.IndexOf('=');
+                    if (eq > 0) yield return new KeyValuePair<string, string>(part.Substring(0, eq).Trim(), part.Substring(eq + 1));
+                }
+            }
+        }
+    }
+
+    public sealed class OracleTransaction : DbTransaction
+    {
+        private readonly OracleConnection connection;
+        internal readonly MySqlTransaction Inner;
+
+        internal OracleTransaction(OracleConnection connection, MySqlTransaction inner)
+        {
+            this.connection = connection;
+            Inner = inner;
+        }
+
+        public new OracleConnection Connection => connection;
+        protected override DbConnection DbConnection => connection.Inner;
+        public override IsolationLevel IsolationLevel => Inner.IsolationLevel;
+        public override void Commit() => Inner.Commit();
+        public override void Rollback() => Inner.Rollback();
+
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing) Inner.Dispose();
+            base.Dispose(disposing);
+        }
+    }
+}
