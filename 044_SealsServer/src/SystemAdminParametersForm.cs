@@ -4,10 +4,8 @@ using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
 using SealsServer.Oracle;
-using SIAELib.PCSCOperation;
 using System.Net.NetworkInformation;
 using SIAELib.SmartCardLibrary;
-using SIAELib.RFIDLibrary;
 
 namespace SealsServer
 {

@@ -466,7 +466,7 @@ namespace SIAELib.SmartCardLibrary
                 // "110", reversed "011", so slot 0 is empty and slots 1 and 2 hold cards. Leading
                 // zero bits are dropped, so readers above the highest occupied slot get no entry
                 // unless the mask is 0.
-                foreach (var item in cardsInReaders.ToCharArray().Reverse())
+                foreach (var item in Enumerable.Reverse(cardsInReaders.ToCharArray()))
                 {
                     Reader rdr = new Reader();
                     rdr.nSlot = i;

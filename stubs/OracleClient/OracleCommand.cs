@@ -179,7 +179,7 @@ namespace System.Data.OracleClient
                     for (int i = 0; i < columns.Length; i++)
                     {
                         object v = reader.GetValue(i);
-                        row[columns[i]] = numeric[i] && !(v is DBNull) ? Convert.ToDecimal(v) : v;
+                        row[columns[i]] = numeric[i] && !(v is DBNull) ? Number(v) : v;
                     }
                     table.Rows.Add(row);
                     rows++;
@@ -195,7 +195,10 @@ namespace System.Data.OracleClient
             t == typeof(ulong) || t == typeof(sbyte) || t == typeof(byte) || t == typeof(double) || t == typeof(float) ||
             t == typeof(decimal);
 
-        private static object Oracle(object v) => v != null && !(v is DBNull) && IsNumber(v.GetType()) ? Convert.ToDecimal(v) : v;
+        private static object Oracle(object v) => v != null && !(v is DBNull) && IsNumber(v.GetType()) ? Number(v) : v;
+
+        // Oracle NUMBER carries no trailing zeros (750, not 750.00).
+        private static decimal Number(object v) => Convert.ToDecimal(v) / 1.000000000000000000000000000000000m;
 
         // Binds written :name become @name (only names of this command's parameters, so that
         // :NEW/:OLD in trigger bodies stay); name@dblink_x becomes x.name; empty_blob() becomes ''.

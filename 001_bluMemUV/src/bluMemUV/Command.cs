@@ -68,9 +68,8 @@ namespace bluMemUV
         /// </summary>
         public static unsafe void FinalizeSession()
         {
-            // Ends the session for the current handle. Nothing here sets hCard back to zero
-            // afterwards, so the PIN methods will still pass the handle check.
-            Module1.sbluMemFinalize(hCard);
+            // Ends the session for the current handle; the library sets hCard back to zero.
+            fixed (uint* p = &hCard) Module1.sbluMemFinalize(p);
         }
         /// <summary>
         /// String overload: the PIN is turned into bytes first, then the byte-array overload does

@@ -771,10 +771,8 @@ namespace SealsServer.Listener
             }
             catch (Exception ex)
             {
+                // Logged only: a client that fails the handshake must not end the server.
                 RaiseMsg(Color.Red, "SSL Stream Exception: " + ex.Message, 0);
-                // After logging, the exception leaves the worker thread; finally still
-                // unsubscribes and writes the timing.
-                throw;
             }
             finally
             {

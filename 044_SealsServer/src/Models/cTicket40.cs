@@ -17,6 +17,8 @@ namespace SealsServer.Models
 
         public long IdVendTF { get; set; }
 
+        public long IdTex { get; set; }
+
 
         public long IdTransaction { get; set; }
 

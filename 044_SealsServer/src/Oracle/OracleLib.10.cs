@@ -18,7 +18,7 @@ using Priradex.Data.oracle;
 
 namespace SealsServer.Oracle
 {
-    public class OracleLib
+    public partial class OracleLib
     {
 
         private string csCinema = "user id=cinema;password=PASSWORD_PLACEHOLDER;data source=CINEMA";

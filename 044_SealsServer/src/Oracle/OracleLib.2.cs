@@ -664,7 +664,7 @@ namespace SealsServer.Oracle
                 // The insert is run through an overload that also names the LOG_ID column, and its
                 // int result is stored as the ticket's LogId; only a positive value counts as
                 // success, so zero or a negative result falls through to the final return false.
-                cTicket.LogId = conn.ExecuteNonQuery(csp, "LOG_ID", p, true);
+                cTicket.LogId = (long)conn.ExecuteNonQuery(csp, "LOG_ID", p, true);
                 if (cTicket.LogId > 0)
                     return true;
 

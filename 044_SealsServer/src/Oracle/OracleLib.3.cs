@@ -1,7 +1,6 @@
 using commonLib.Functions;
 using Newtonsoft.Json;
 using SealsServer.Models;
-using SmartCardReaderControl.Entity;
 using System;
 using System.Text;
 using Priradex.Data;
@@ -167,7 +166,7 @@ namespace SealsServer.Oracle
                 // row's key, and the check below treats only a positive value as a successful
                 // insert. The value is written to cTicket.LtaId before that check, so a failed
                 // insert can still overwrite a previous id.
-                cTicket.LtaId = conn.ExecuteNonQuery(v_sql, "LTA_ID", parameters, true);
+                cTicket.LtaId = (long)conn.ExecuteNonQuery(v_sql, "LTA_ID", parameters, true);
                 if (cTicket.LtaId > 0) return true;
             }
             catch (Exception ex)
@@ -310,7 +309,7 @@ namespace SealsServer.Oracle
                 // The new id goes into the same cTicket.LtaId property that LTAUpdaterAnnullamento
                 // later uses to find rows in LTA. After this call, that id belongs to a row in
                 // LTA_JX.
-                cTicket.LtaId = conn.ExecuteNonQuery(v_sql, "LTA_ID", parameters, true);
+                cTicket.LtaId = (long)conn.ExecuteNonQuery(v_sql, "LTA_ID", parameters, true);
                 if (cTicket.LtaId > 0) return true;
             }
             catch (Exception ex)

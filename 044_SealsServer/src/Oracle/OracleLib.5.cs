@@ -9,7 +9,6 @@ using log4net.Layout;
 
 namespace SealsServer.Oracle
 {
-    using DataTable = Priradex.Data.DataTable;
     using clsParameters = Priradex.Data.clsParameters;
     using clsParameter = Priradex.Data.clsParameter;
     using CRecordSetOracle = Priradex.Data.oracle.CRecordSetOracle;

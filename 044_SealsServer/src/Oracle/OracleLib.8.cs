@@ -1,8 +1,5 @@
 using Newtonsoft.Json;
-using SealsServer.Dati;
-using SealsServer.IPTrans;
 using SealsServer.Models;
-using SealsServer.Oscar;
 using SealsServer.Utility;
 using System;
 using System.Linq;
@@ -14,7 +11,6 @@ namespace SealsServer.Oracle {
     public partial class OracleLib {
 
 
-        public CConnectionOracle connWtic = null;
 
 
         public bool getVoucherSellData(CConnectionOracle conn, long idvend, cTicket ticket, ref string errorMessage, ref int errorCode) {
@@ -96,9 +92,9 @@ namespace SealsServer.Oracle {
                     ticket.IdVend = idvend;
                     // These lookups work with the connection only and do not read the current row;
                     // SpettacoloIntrattenimento may be overwritten with "I" further down.
-                    if (!GetSpettacoloIntrattenimento(conn, value => (ticket.SpettacoloIntrattenimento = value), ref errorMessage, ref errorCode)) return false;
-                    if (!GetValuta(conn, value => (ticket.Valuta = value), ref errorMessage, ref errorCode)) return false;
-                    if (!GetImponibilePerImpostaIntrattenimenti(conn, value => (ticket.ImponibilePerImpostaIntrattenimenti = value), ref errorMessage, ref errorCode)) return false;
+                    if (!GetSpettacoloIntrattenimento(conn, value => ticket.SpettacoloIntrattenimento = value, ref errorMessage, ref errorCode)) return false;
+                    if (!GetValuta(conn, value => ticket.Valuta = value, ref errorMessage, ref errorCode)) return false;
+                    if (!GetImponibilePerImpostaIntrattenimenti(conn, value => ticket.ImponibilePerImpostaIntrattenimenti = value, ref errorMessage, ref errorCode)) return false;
                     ticket.TitoloAbbonamento = "A";
                     ticket.IvaPreassolta = rs.Fields("tipo_iva").Value.ToString();
                     ticket.IdPosto = "";
@@ -126,7 +122,7 @@ namespace SealsServer.Oracle {
                     ticket.OrdineDiPosto = "";
                     ticket.TipoTitolo = rs.Fields("tipo_titolo").Value.ToString();
                     ticket.LogFileDate = ticket.DataOraEmissioneAnnullamentoTitolo.ToString("yyyy_MM_dd");
-                    if (!GetCodiceRichiedenteEmissioneSigillo(conn, value => (ticket.CodiceRichiedenteEmissioneSigillo = value), ticket.IdVend, ref errorMessage, ref errorCode)) return false;
+                    if (!GetCodiceRichiedenteEmissioneSigillo(conn, value => ticket.CodiceRichiedenteEmissioneSigillo = value, ticket.IdVend, ref errorMessage, ref errorCode)) return false;
                     // For a subscription the real amounts are 0; the price and VAT go only into
                     // the figurative fields below.
                     ticket.CorrispettivoPerTitoloAbbonamento = 0;
@@ -146,18 +142,18 @@ namespace SealsServer.Oracle {
                     if (ticket.RateoPerImponibileIntrattenimenti > 0) //NB: vuol dire che true anche il Campo Imponibile Preassolta
                     {
                         ticket.SpettacoloIntrattenimento = "I";
-                        if (!getTipoEventoAbbonamento(conn, value => (ticket.TipoEvento = value), (int)ticket.IdVend, ref errorMessage, ref errorCode)) return false;
+                        if (!getTipoEventoAbbonamento(conn, value => ticket.TipoEvento = value, (int)ticket.IdVend, ref errorMessage, ref errorCode)) return false;
                         double IvaIntrattenimento = 0;
                         // ticket.IdCalend is never read from the query in this method, so it keeps
                         // whatever value the caller left in it.
-                        if (!getIvaIntrattenimento(conn, value => (IvaIntrattenimento = value), ticket.IdCalend, ref errorMessage, ref errorCode)) return false;
+                        if (!getIvaIntrattenimento(conn, value => IvaIntrattenimento = value, ticket.IdCalend, ref errorMessage, ref errorCode)) return false;
                         double ImpostaSugliIntrattenimenti = 0;
-                        if (!GetImpostaIntrattenimenti(conn, value => (ImpostaSugliIntrattenimenti = value), ticket.TipoEvento, IvaIntrattenimento, ref errorMessage, ref errorCode)) return false;
+                        if (!GetImpostaIntrattenimenti(conn, value => ImpostaSugliIntrattenimenti = value, ticket.TipoEvento, IvaIntrattenimento, ref errorMessage, ref errorCode)) return false;
                         // The rate is replaced by the event-type default only after
                         // GetImpostaIntrattenimenti has already run with the zero rate; moving the
                         // default earlier would change the tax factor it returns.
                         if (IvaIntrattenimento == 0) {
-                            if (!GetIvaDefault(conn, value => (IvaIntrattenimento = value), ticket.TipoEvento, ref errorMessage, ref errorCode)) return false;
+                            if (!GetIvaDefault(conn, value => IvaIntrattenimento = value, ticket.TipoEvento, ref errorMessage, ref errorCode)) return false;
                         }
                         double tmp = 0;
                         // CorrispettivoPerTitoloAbbonamento was set to 0 a few lines above, so
@@ -178,7 +174,7 @@ namespace SealsServer.Oracle {
                 }
                 rs.Close();
                 // Pre-print data is read once per idvend, after every row has been processed.
-                if (!GetPrestampa(conn, value => (ticket.Prestampa = value), ticket.IdVend, ref errorMessage, ref errorCode)) return false;
+                if (!GetPrestampa(conn, value => ticket.Prestampa = value, ticket.IdVend, ref errorMessage, ref errorCode)) return false;
                 return true;
             } catch (Exception ex) {
                 errorMessage = ex.Message;
@@ -384,9 +380,9 @@ namespace SealsServer.Oracle {
                     ticket.IdPosto = rs.Fields("idposto").Value.ToString();
                     ticket.TipoEvento = rs.Fields("te").Value.ToString();
                     ticket.SpettacoloIntrattenimento = rs.Fields("si").Value.ToString();
-                    if (!GetValuta(conn, value => (ticket.Valuta = value), ref errorMessage, ref errorCode)) return false;
+                    if (!GetValuta(conn, value => ticket.Valuta = value, ref errorMessage, ref errorCode)) return false;
                     ticket.CFOrganizzatore = rs.Fields("organizzatore").Value.ToString();
-                    if (!GetImponibilePerImpostaIntrattenimenti(conn, value => (ticket.ImponibilePerImpostaIntrattenimenti = value), ref errorMessage, ref errorCode)) return false;
+                    if (!GetImponibilePerImpostaIntrattenimenti(conn, value => ticket.ImponibilePerImpostaIntrattenimenti = value, ref errorMessage, ref errorCode)) return false;
                     ticket.TitoloAbbonamento = "T";
                     ticket.IvaPreassolta = "F";
                     ticket.AnnullamentoTitolo = " ";
@@ -407,7 +403,7 @@ namespace SealsServer.Oracle {
                     // filler fields elsewhere.
                     ticket.CausaleOmaggioRiduzioneTitolo = new string(' ', 30);
                     ticket.TitoloEvento = rs.Fields("titolofilm").Value.ToString();
-                    if (!GetCodiceRichiedenteEmissioneSigillo(conn, value => (ticket.CodiceRichiedenteEmissioneSigillo = value), ticket.IdVend, ref errorMessage, ref errorCode)) return false;
+                    if (!GetCodiceRichiedenteEmissioneSigillo(conn, value => ticket.CodiceRichiedenteEmissioneSigillo = value, ticket.IdVend, ref errorMessage, ref errorCode)) return false;
                     ticket.CorrispettivoPerTitoloAbbonamento = 0;
                     ticket.CorrispettivoPrevendita = 0;
                     ticket.IVARelativaImportoTitolo = 0;
@@ -427,18 +423,18 @@ namespace SealsServer.Oracle {
                         // Intrattenimento
                         ticket.IdBiglietto = int.Parse(rs.Fields("idbiglietto").Value.ToString());
                         double IvaIntrattenimento = 0;
-                        if (!getIvaIntrattenimento(conn, value => (IvaIntrattenimento = value), ticket.IdCalend, ref errorMessage, ref errorCode)) return false;
+                        if (!getIvaIntrattenimento(conn, value => IvaIntrattenimento = value, ticket.IdCalend, ref errorMessage, ref errorCode)) return false;
                         double ImpostaSugliIntrattenimenti = 0;
-                        if (!GetImpostaIntrattenimenti(conn, value => (ImpostaSugliIntrattenimenti = value), ticket.TipoEvento, IvaIntrattenimento, ref errorMessage, ref errorCode)) return false;
+                        if (!GetImpostaIntrattenimenti(conn, value => ImpostaSugliIntrattenimenti = value, ticket.TipoEvento, IvaIntrattenimento, ref errorMessage, ref errorCode)) return false;
                         // Same order as in the subscription path: the tax factor is obtained with
                         // the rate as read, and only the VAT step below uses the default rate.
                         if (IvaIntrattenimento == 0) {
-                            if (!GetIvaDefault(conn, value => (IvaIntrattenimento = value), ticket.TipoEvento, ref errorMessage, ref errorCode)) return false;
+                            if (!GetIvaDefault(conn, value => IvaIntrattenimento = value, ticket.TipoEvento, ref errorMessage, ref errorCode)) return false;
                         }
                         // A zero price means a complimentary ticket, and its figurative amount is
                         // taken from the ticket configuration for the title type.
                         if (ticket.CorrispettivoFigurativoTitoloAbbonamento == 0) {
-                            if (!getImportoOmaggioIntrattenimento(conn, value => (ticket.CorrispettivoFigurativoTitoloAbbonamento = value), ticket.IdBiglietto, ticket.TipoTitolo, ref errorMessage, ref errorCode)) return false;
+                            if (!getImportoOmaggioIntrattenimento(conn, value => ticket.CorrispettivoFigurativoTitoloAbbonamento = value, ticket.IdBiglietto, ticket.TipoTitolo, ref errorMessage, ref errorCode)) return false;
 
                             double tmp = 0;
                             // The complimentary amount fetched just above supplies the figurative
@@ -472,15 +468,15 @@ namespace SealsServer.Oracle {
                     // and in that case capacity is read per sector; a sector capacity of 0 is
                     // treated as a failure with no message of its own.
                     if (ticket.OrdineDiPosto.Equals("00")) {
-                        if (!GetOrdineDiPosto(conn, value => (ticket.OrdineDiPosto = value), ticket.IdSala, ticket.IdPosto, ref errorMessage, ref errorCode)) return false;
-                        if (!GetCapienzaSettore(conn, value => (ticket.CapienzaSettore = value), ticket.IdSala, ticket.OrdineDiPosto, ref errorMessage, ref errorCode) || ticket.CapienzaSettore == 0) return false;
+                        if (!GetOrdineDiPosto(conn, value => ticket.OrdineDiPosto = value, ticket.IdSala, ticket.IdPosto, ref errorMessage, ref errorCode)) return false;
+                        if (!GetCapienzaSettore(conn, value => ticket.CapienzaSettore = value, ticket.IdSala, ticket.OrdineDiPosto, ref errorMessage, ref errorCode) || ticket.CapienzaSettore == 0) return false;
                     }
                     if (!GetPrestazioniComplementari(conn, ticket, ticket.IdVend, ref errorMessage, ref errorCode)) return false;
 
                     rs.MoveNext();
                 }
                 rs.Close();
-                if (!GetPrestampa(conn, value => (ticket.Prestampa = value), ticket.IdVend, ref errorMessage, ref errorCode)) return false;
+                if (!GetPrestampa(conn, value => ticket.Prestampa = value, ticket.IdVend, ref errorMessage, ref errorCode)) return false;
                 // These LTA steps run in order after the loop and rely on the fields filled above;
                 // VerificaDatiLTA comes last so it checks the completed ticket.
                 if (!ImpostaDatiLTA(conn, ticket, ref errorMessage, ref errorCode)) return false;

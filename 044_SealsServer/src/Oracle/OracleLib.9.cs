@@ -7,8 +7,6 @@ using SIAELib.SmartCardLibrary;
 using Priradex.Data;
 using System.Security.Cryptography;
 using System.Data;
-using SIAELib.SiaeCryptoLib;
-using SealsServer.Business;
 using SealsServer.Models;
 using System.Dynamic;
 using log4net;
@@ -17,7 +15,6 @@ namespace SealsServer.Oracle
 {
 	public partial class OracleLib
 	{
-		public CConnectionOracle connWtic;
 
 		/// <summary>
 		/// Fills ticket from the sale idvend, joined to the smart_tessere row for idtex and

@@ -6,9 +6,8 @@ namespace SealsServer.Oracle
 {
     public partial class OracleLib
     {
-        public Priradex.Data.oracle.CConnectionOracle connCinema;
-        public Priradex.Data.oracle.CConnectionOracle connWtic;
         Priradex.Data.oracle.CConnectionOracle connTex;
+        private static readonly log4net.ILog Logger = log4net.LogManager.GetLogger(typeof(OracleLib));
 
         public Boolean databaseUpdate(Priradex.Data.oracle.CConnectionOracle conn, ref String errorMessage, ref Int32 errorCode)
         {
