@@ -436,6 +436,9 @@ Imports System.Security.Cryptography
     Public Function GetHardDiskSerialNumber() As String
         Dim Result As String = ""
         Dim cValue As String = ""
+        ' WMI exists on Windows only: elsewhere the id of the system installation stands in for
+        ' the volume serial.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then Return IO.File.ReadAllText("/etc/machine-id").Trim().ToUpper()
         Dim colDisks As ManagementObjectSearcher = New ManagementObjectSearcher("select * from Win32_LogicalDisk")
         Dim lCalc As Boolean
         For Each objDisk As ManagementObject In colDisks.Get()
@@ -457,6 +460,16 @@ Imports System.Security.Cryptography
     Public Function GetMacAddress() As String
         Dim Result As String = ""
         Dim cValue As String = ""
+        ' WMI exists on Windows only: elsewhere the first working adapter that is not the loopback
+        ' gives the MAC, written as WMI writes it (00:1A:2B:3C:4D:5E).
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            For Each oNic As NetworkInformation.NetworkInterface In NetworkInformation.NetworkInterface.GetAllNetworkInterfaces()
+                If oNic.OperationalStatus = NetworkInformation.OperationalStatus.Up AndAlso oNic.NetworkInterfaceType <> NetworkInformation.NetworkInterfaceType.Loopback Then
+                    Return String.Join(":", oNic.GetPhysicalAddress().GetAddressBytes().Select(Function(b) b.ToString("X2")))
+                End If
+            Next
+            Return cValue
+        End If
         Dim colDisks As ManagementClass = New _
             ManagementClass("Win32_NetworkAdapterConfiguration")
         Dim lCalc As Boolean
@@ -759,3 +772,14 @@ Public Class clsSessioneBox
     End Function
 
 End Class
+
+''' <summary>
+''' The printer slots (POSTAZIONI_TIPDOC_STAMPANTI.IDTIP_DOC) that ClientPC.GetStampante reads for
+''' the documents of the bill screen; the pre-bill prints on the slot of the order summary.
+''' </summary>
+Public Enum enumTipiPrinterFatture As Long
+    FATTURE = 2
+    SCONTRINO = 10
+    PRECONTO = 16
+    DOCUMENTO_NON_FISCALE = 18
+End Enum

@@ -15,6 +15,26 @@ Public Class SplitterFrame
         ArrowRight
         ArrowTop
         ArrotBottom
+        ' Names used by the screens of the suite: aliases of the styles above, or drawn as the
+        ' plain gradient like every value without its own face.
+        Others
+        Etch
+        VerticalSolid
+        OnlyButtonText
+        Gradient
+        Draw3D
+        SimpleLine
+        GradientH
+        Simple
+        ColorSplitted
+        AllTriangleText
+        TextAndTriangelButton
+        Line
+        LineWithText
+        DrawNone = None
+        DrawGrip = Points
+        DrawGripAndLine = Points
+        Freccia = ArrowRight
     End Enum
 
     Private cTextSplitter As String = ""

@@ -13,7 +13,7 @@ Imports System.Windows.Forms.VisualStyles
     Private nCheckboxState As CheckBoxState = CheckBoxState.UncheckedNormal
     Private lMouseEnter As Boolean = False
     Private lChecked As Boolean = False
-    Private oCheckAlign As ContentAlignment = ContentAlignment.MiddleCenter
+    Private oCheckAlign As System.Drawing.ContentAlignment = System.Drawing.ContentAlignment.MiddleCenter
 
     Private nBorderType As clsBoxButton.DefBorderStyle = clsBoxButton.DefBorderStyle.None
     Private oBorderColor As Color = Color.DimGray
@@ -63,11 +63,11 @@ Imports System.Windows.Forms.VisualStyles
         End Set
     End Property
 
-    Property CheckAlign() As ContentAlignment
+    Property CheckAlign() As System.Drawing.ContentAlignment
         Get
             Return oCheckAlign
         End Get
-        Set(ByVal value As ContentAlignment)
+        Set(ByVal value As System.Drawing.ContentAlignment)
             oCheckAlign = value
             Invalidate()
         End Set
@@ -202,23 +202,23 @@ Imports System.Windows.Forms.VisualStyles
             Dim oImagePoint As New Point((Me.Width - Me.Image.Width) / 2, (Me.Height - Me.Image.Height) / 2)
 
             Select Case Me.ImageAlign
-                Case ContentAlignment.BottomCenter
+                Case System.Drawing.ContentAlignment.BottomCenter
                     oImagePoint = New Point((Me.Width - Me.Image.Width) / 2, Me.Height - Me.Image.Height - nMargin)
-                Case ContentAlignment.BottomLeft
+                Case System.Drawing.ContentAlignment.BottomLeft
                     oImagePoint = New Point(nMargin, Me.Height - Me.Image.Height - nMargin)
-                Case ContentAlignment.BottomRight
+                Case System.Drawing.ContentAlignment.BottomRight
                     oImagePoint = New Point(Me.Width - Me.Image.Width - nMargin, Me.Height - Me.Image.Height - nMargin)
-                Case ContentAlignment.MiddleCenter
+                Case System.Drawing.ContentAlignment.MiddleCenter
                     oImagePoint = New Point((Me.Width - Me.Image.Width) / 2, (Me.Height - Me.Image.Height) / 2)
-                Case ContentAlignment.MiddleLeft
+                Case System.Drawing.ContentAlignment.MiddleLeft
                     oImagePoint = New Point(nMargin, (Me.Height - Me.Image.Height) / 2)
-                Case ContentAlignment.MiddleRight
+                Case System.Drawing.ContentAlignment.MiddleRight
                     oImagePoint = New Point(Me.Width - Me.Image.Width - nMargin, (Me.Height - Me.Image.Height) / 2)
-                Case ContentAlignment.TopCenter
+                Case System.Drawing.ContentAlignment.TopCenter
                     oImagePoint = New Point((Me.Width - Me.Image.Width) / 2, nMargin)
-                Case ContentAlignment.TopLeft
+                Case System.Drawing.ContentAlignment.TopLeft
                     oImagePoint = New Point(nMargin, nMargin)
-                Case ContentAlignment.TopRight
+                Case System.Drawing.ContentAlignment.TopRight
                     oImagePoint = New Point(Me.Width - Me.Image.Width - nMargin, nMargin)
             End Select
 
@@ -244,23 +244,23 @@ Imports System.Windows.Forms.VisualStyles
         nPointIcon = New Point((Me.Width - nSizeChecks.Width) / 2, (Me.Height - nSizeChecks.Height) / 2)
 
         Select Case Me.CheckAlign
-            Case ContentAlignment.BottomCenter
+            Case System.Drawing.ContentAlignment.BottomCenter
                 nPointIcon = New Point((Me.Width - nSizeChecks.Width) / 2, Me.Height - nSizeChecks.Height - nMargin)
-            Case ContentAlignment.BottomLeft
+            Case System.Drawing.ContentAlignment.BottomLeft
                 nPointIcon = New Point(nMargin, Me.Height - nSizeChecks.Height - nMargin)
-            Case ContentAlignment.BottomRight
+            Case System.Drawing.ContentAlignment.BottomRight
                 nPointIcon = New Point(Me.Width - nSizeChecks.Width - nMargin, Me.Height - nSizeChecks.Height - nMargin)
-            Case ContentAlignment.MiddleCenter
+            Case System.Drawing.ContentAlignment.MiddleCenter
                 nPointIcon = New Point((Me.Width - nSizeChecks.Width) / 2, (Me.Height - nSizeChecks.Height) / 2)
-            Case ContentAlignment.MiddleLeft
+            Case System.Drawing.ContentAlignment.MiddleLeft
                 nPointIcon = New Point(nMargin, (Me.Height - nSizeChecks.Height) / 2)
-            Case ContentAlignment.MiddleRight
+            Case System.Drawing.ContentAlignment.MiddleRight
                 nPointIcon = New Point(Me.Width - nSizeChecks.Width - nMargin, (Me.Height - nSizeChecks.Height) / 2)
-            Case ContentAlignment.TopCenter
+            Case System.Drawing.ContentAlignment.TopCenter
                 nPointIcon = New Point((Me.Width - nSizeChecks.Width) / 2, nMargin)
-            Case ContentAlignment.TopLeft
+            Case System.Drawing.ContentAlignment.TopLeft
                 nPointIcon = New Point(nMargin, nMargin)
-            Case ContentAlignment.TopRight
+            Case System.Drawing.ContentAlignment.TopRight
                 nPointIcon = New Point(Me.Width - nSizeChecks.Width - nMargin, nMargin)
         End Select
 
@@ -307,23 +307,23 @@ Imports System.Windows.Forms.VisualStyles
         oPointThread = New Point((oRectF.Width - sSize.Width) / 2 + 2, (oRectF.Height - sSize.Height) / 2 - 1)
 
         Select Case Me.TextAlign
-            Case ContentAlignment.BottomCenter
+            Case System.Drawing.ContentAlignment.BottomCenter
                 oPointThread = New Point((Me.Width - sSize.Width) / 2, Me.Height - sSize.Height - nMargin)
-            Case ContentAlignment.BottomLeft
+            Case System.Drawing.ContentAlignment.BottomLeft
                 oPointThread = New Point(nMargin, Me.Height - sSize.Height - nMargin)
-            Case ContentAlignment.BottomRight
+            Case System.Drawing.ContentAlignment.BottomRight
                 oPointThread = New Point(Me.Width - sSize.Width - nMargin, Me.Height - sSize.Height - nMargin)
-            Case ContentAlignment.MiddleCenter
+            Case System.Drawing.ContentAlignment.MiddleCenter
                 oPointThread = New Point((Me.Width - sSize.Width) / 2 + 1, (Me.Height - sSize.Height) / 2)
-            Case ContentAlignment.MiddleLeft
+            Case System.Drawing.ContentAlignment.MiddleLeft
                 oPointThread = New Point(nMargin, (Me.Height - sSize.Height) / 2)
-            Case ContentAlignment.MiddleRight
+            Case System.Drawing.ContentAlignment.MiddleRight
                 oPointThread = New Point(Me.Width - sSize.Width - nMargin, (Me.Height - sSize.Height) / 2)
-            Case ContentAlignment.TopCenter
+            Case System.Drawing.ContentAlignment.TopCenter
                 oPointThread = New Point((Me.Width - sSize.Width) / 2, nMargin)
-            Case ContentAlignment.TopLeft
+            Case System.Drawing.ContentAlignment.TopLeft
                 oPointThread = New Point(nMargin, nMargin)
-            Case ContentAlignment.TopRight
+            Case System.Drawing.ContentAlignment.TopRight
                 oPointThread = New Point(Me.Width - sSize.Width - nMargin, nMargin)
         End Select
 

@@ -88,6 +88,10 @@ Public Class frmBoxMenu
         TextAreaWidth = 0
         TextAreaHeight = 0
 
+        ' Translate covers the title (through TextForm), the message and the option texts.
+        Me.TranslateObject = Translate
+        If Translate Then Message = clsCulturMessages.Translate(Message)
+
         Dim rows() As String
         Dim currentRow As String = ""
         Dim iRows As Integer = 0
@@ -209,6 +213,7 @@ Public Class frmBoxMenu
             End If
             isMenuButtonClass.MinimumSize = New System.Drawing.Size(0, 60)
             isMenuButtonClass.Tag = boxOptionMenu.OptionResult
+            isMenuButtonClass.TranslateObject = Translate
             isMenuButtonClass.Text = boxOptionMenu.OptionText
             isMenuButtonClass.Image = boxOptionMenu.OptionImage
             If isMenuButtonClass.Image IsNot Nothing Then

@@ -16,7 +16,15 @@ Public Class frmGetBarCode
 
     End Sub
 
+    ''' <summary>
+    ''' A scanner ends the code with a carriage return or a line feed: it confirms the dialog and
+    ''' stays out of the text.
+    ''' </summary>
     Private Sub CaptureKeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+        If e.KeyChar = ControlChars.Cr OrElse e.KeyChar = ControlChars.Lf Then
+            e.Handled = True
+            Me.Accept()
+        End If
     End Sub
 
     Private Sub CaptureKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)

@@ -6,7 +6,7 @@ Public Class frmMsgBoxInternal
     ''' and shows it modally. The result is the button's DialogResult, whose values match the
     ''' MsgBoxResult members.
     ''' </summary>
-    Public Function MsgBox(ByVal Message As String, ByVal ForeColor As Color, ByVal BackColor As Color, Optional ByVal MsgBoxStyle As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional ByVal TextAlign As ContentAlignment = ContentAlignment.MiddleCenter) As MsgBoxResult
+    Public Function MsgBox(ByVal Message As String, ByVal ForeColor As Color, ByVal BackColor As Color, Optional ByVal MsgBoxStyle As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional ByVal TextAlign As ContentAlignment = ContentAlignment.MiddleCenter, Optional ByVal Translate As Boolean = True) As MsgBoxResult
 
         Dim lstButtonVisibili As New Collection
         Dim nButtonDefault As Integer = 1
@@ -69,9 +69,9 @@ Public Class frmMsgBoxInternal
 
         lblMessage.Text = Message
         ' Sizing above used the untranslated text. If Translate throws, the original message stays
-        ' in the label.
+        ' in the label. With Translate False the message is shown as given.
         Try
-            lblMessage.Text = clsCulturMessages.Translate(Message)
+            If Translate Then lblMessage.Text = clsCulturMessages.Translate(Message)
         Catch ex As Exception
 
         End Try

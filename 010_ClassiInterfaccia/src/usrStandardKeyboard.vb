@@ -3,7 +3,7 @@ Public Class usrStandardKeyboard
     Public Enum EnumMaskKeyboard
         Full = 1
         Alpha = 2
-        IntNumber = 2
+        IntNumber = 4
         DecNumber = 3
     End Enum
 
@@ -79,8 +79,43 @@ Public Class usrStandardKeyboard
         End Set
     End Property
 
-    Private Sub SetMask()
+    Private nMask As EnumMaskKeyboard = EnumMaskKeyboard.Full
+    ''' <summary>
+    ''' The character keys that answer: Full all of them, Alpha letters, IntNumber digits and
+    ''' DecNumber digits with the decimal separators. Special keys (Enter, arrows, Backspace...)
+    ''' always answer.
+    ''' </summary>
+    Public Property Mask() As EnumMaskKeyboard
+        Get
+            Return nMask
+        End Get
+        Set(ByVal value As EnumMaskKeyboard)
+            nMask = value
+            SetMask()
+        End Set
+    End Property
 
+    ''' <summary>
+    ''' Enables each character key whose current value fits the mask and disables the others. It
+    ''' runs again whenever Caps Lock or AltGr change the keys' values.
+    ''' </summary>
+    Private Sub SetMask()
+        For Each oPanel As Panel In New Panel() {pnlKEY, pnlMID, pnlNUM}
+            For Each oTasto As clsTastoStandard In oPanel.Controls
+                If oTasto.TipoTasto <> clsTastoStandard.EnumTipoTasto.Special Then
+                    Select Case Mask
+                        Case EnumMaskKeyboard.Alpha
+                            oTasto.Enabled = oTasto.Value.All(AddressOf Char.IsLetter)
+                        Case EnumMaskKeyboard.IntNumber
+                            oTasto.Enabled = oTasto.Value.All(AddressOf Char.IsDigit)
+                        Case EnumMaskKeyboard.DecNumber
+                            oTasto.Enabled = oTasto.Value.All(Function(c) Char.IsDigit(c) OrElse c = "."c OrElse c = ","c)
+                        Case Else
+                            oTasto.Enabled = True
+                    End Select
+                End If
+            Next
+        Next
     End Sub
 
     Private Sub InternalCaptureButtonPress(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -277,6 +312,7 @@ Public Class usrStandardKeyboard
                 oTasto.IsUpper = value
             End If
         Next
+        SetMask()
     End Sub
 
     ''' <summary>
@@ -298,6 +334,7 @@ Public Class usrStandardKeyboard
                 oTasto.IsAltGr = value
             End If
         Next
+        SetMask()
     End Sub
 
     ''' <summary>

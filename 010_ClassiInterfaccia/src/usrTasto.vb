@@ -209,23 +209,23 @@ Public Class usrTasto
     End Set
   End Property
 
-    Private oImageAlign As ContentAlignment = ContentAlignment.MiddleCenter
-    Public Property ImageAling() As ContentAlignment
+    Private oImageAlign As System.Drawing.ContentAlignment = System.Drawing.ContentAlignment.MiddleCenter
+    Public Property ImageAling() As System.Drawing.ContentAlignment
         Get
             Return oImageAlign
         End Get
-        Set(ByVal value As ContentAlignment)
+        Set(ByVal value As System.Drawing.ContentAlignment)
             oImageAlign = value
             Me.Invalidate()
         End Set
     End Property
 
-    Private oTextAlign As ContentAlignment = ContentAlignment.MiddleCenter
-    Public Property TextAlign() As ContentAlignment
+    Private oTextAlign As System.Drawing.ContentAlignment = System.Drawing.ContentAlignment.MiddleCenter
+    Public Property TextAlign() As System.Drawing.ContentAlignment
         Get
             Return oTextAlign
         End Get
-        Set(ByVal value As ContentAlignment)
+        Set(ByVal value As System.Drawing.ContentAlignment)
             oTextAlign = value
             Me.Invalidate()
         End Set
@@ -539,23 +539,23 @@ Public Class usrTasto
         ' Fallback position; every named ContentAlignment value is handled below and replaces it.
         Dim ptText As Point = New Point((rClientIn.Width - oSizeText.Width) / 2 + 2, (rClientIn.Height - oSizeText.Height) / 2 - 1)
         Select Case TextAlign
-            Case ContentAlignment.BottomCenter
+            Case System.Drawing.ContentAlignment.BottomCenter
                 ptText = New Point(CType((rClient.Width - oSizeText.Width) / 2, Integer), CInt(rClient.Height - oSizeText.Height - nCorrectPosition))
-            Case ContentAlignment.BottomLeft
+            Case System.Drawing.ContentAlignment.BottomLeft
                 ptText = New Point(nCorrectPosition, CInt(rClient.Height - oSizeText.Height - nCorrectPosition))
-            Case ContentAlignment.BottomRight
+            Case System.Drawing.ContentAlignment.BottomRight
                 ptText = New Point(CType(rClient.Width - oSizeText.Width - nCorrectPosition, Integer), CType(rClient.Height - oSizeText.Height - nCorrectPosition, Integer))
-            Case ContentAlignment.MiddleCenter
+            Case System.Drawing.ContentAlignment.MiddleCenter
                 ptText = New Point(CType((rClient.Width - oSizeText.Width) / 2 + 1, Integer), CType((rClient.Height - oSizeText.Height) / 2, Integer))
-            Case ContentAlignment.MiddleLeft
+            Case System.Drawing.ContentAlignment.MiddleLeft
                 ptText = New Point(nCorrectPosition, CType((rClient.Height - oSizeText.Height) / 2, Integer))
-            Case ContentAlignment.MiddleRight
+            Case System.Drawing.ContentAlignment.MiddleRight
                 ptText = New Point(CType(rClient.Width - oSizeText.Width - nCorrectPosition, Integer), CType((rClient.Height - oSizeText.Height) / 2, Integer))
-            Case ContentAlignment.TopCenter
+            Case System.Drawing.ContentAlignment.TopCenter
                 ptText = New Point(CType((rClient.Width - oSizeText.Width) / 2, Integer), nCorrectPosition)
-            Case ContentAlignment.TopLeft
+            Case System.Drawing.ContentAlignment.TopLeft
                 ptText = New Point(nCorrectPosition, nCorrectPosition)
-            Case ContentAlignment.TopRight
+            Case System.Drawing.ContentAlignment.TopRight
                 ptText = New Point(CType(rClient.Width - oSizeText.Width - nCorrectPosition, Integer), nCorrectPosition)
         End Select
 
@@ -615,12 +615,16 @@ Public Class usrTasto
     IsMouseMove = False
   End Sub
 
+  ''' <summary>
+  ''' A touch screen sends no MouseLeave after a tap, so the end of the click clears the hover
+  ''' outline that the tap's MouseMove drew.
+  ''' </summary>
   Private Sub MyOnMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseClick
+    IsMouseMove = False
   End Sub
 
   ''' <summary>
-  ''' The key acts on mouse down, not on click, so dragging off the key does not cancel the press;
-  ''' the click handler does nothing.
+  ''' The key acts on mouse down, not on click, so dragging off the key does not cancel the press.
   ''' </summary>
   Private Sub MyOnMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
     PressButton()

@@ -1,0 +1,138 @@
+Imports System.Drawing
+Imports System.Windows.Forms
+Imports ClassiInterfaccia
+
+''' <summary>
+''' 010's screens under Xvfb: the base form, the message and menu boxes, the wait, progress and
+''' input dialogs and the on-screen keyboard. A timer answers each modal dialog as a user would.
+''' </summary>
+<Collection("WinForms")>
+Public Class DialogTests
+
+    ''' <summary>Runs act on the first visible form of type T once it is shown.</summary>
+    Private Shared Sub WhenShown(Of T As Form)(act As Action(Of T))
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 Dim f = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
+                                 If f Is Nothing Then Return
+                                 tmr.Stop()
+                                 act(f)
+                             End Sub
+        tmr.Start()
+    End Sub
+
+    Private Shared Function Find(Of C As Control)(root As Control, test As Func(Of C, Boolean)) As C
+        For Each ctl As Control In root.Controls
+            If TypeOf ctl Is C AndAlso test(DirectCast(ctl, C)) Then Return DirectCast(ctl, C)
+            Dim inner = Find(Of C)(ctl, test)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
+
+    Private Declare Function XOpenDisplay Lib "libX11" (name As IntPtr) As IntPtr
+    Private Declare Function XDefaultRootWindow Lib "libX11" (display As IntPtr) As IntPtr
+    Private Declare Function XInternAtom Lib "libX11" (display As IntPtr, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> name As String, onlyIfExists As Boolean) As IntPtr
+    Private Declare Function XChangeProperty Lib "libX11" (display As IntPtr, window As IntPtr, prop As IntPtr, type As IntPtr, format As Integer, mode As Integer, ByRef data As IntPtr, count As Integer) As Integer
+    Private Declare Function XCloseDisplay Lib "libX11" (display As IntPtr) As Integer
+
+    ''' <summary>
+    ''' Xvfb runs no window manager, so no form becomes active and SendKeys (which types into the
+    ''' active form) has no target: the root window is told the form is active, as a window
+    ''' manager would tell it.
+    ''' </summary>
+    Private Shared Sub ActivateWithoutWindowManager(f As Form)
+        Dim display = XOpenDisplay(IntPtr.Zero)
+        XChangeProperty(display, XDefaultRootWindow(display), XInternAtom(display, "_NET_ACTIVE_WINDOW", False), New IntPtr(33), 32, 0, f.Handle, 1)
+        XCloseDisplay(display)
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub BaseFormShowsItsTitleInTheHeader()
+        Using f As New frmBaseInstance
+            f.TextForm = "Anagrafica"
+            f.ButtonsFormEnabled = False
+            f.Show()
+            Application.DoEvents()
+            Dim header = Find(Of clsPanelTopForm)(f, Function(p) True)
+            Assert.Equal("Anagrafica", header.TextCaption)
+            Assert.False(header.ControlBoxButtonEnabled)
+            Assert.True(f.HeaderVisible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MessageReturnsThePressedButton()
+        WhenShown(Of frmMsgBoxInternal)(Sub(f) Find(Of clsBoxButton)(f, Function(b) b.Visible AndAlso b.Text = "&No").PerformClick())
+        Assert.Equal(MsgBoxResult.No, BoxMsgBox.Message("Eliminare la riga?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, ContentAlignment.MiddleCenter))
+        WhenShown(Of frmMsgBoxInternal)(Sub(f) Find(Of clsBoxButton)(f, Function(b) b.Visible AndAlso b.DialogResult = DialogResult.OK).PerformClick())
+        Assert.Equal(MsgBoxResult.Ok, BoxMsgBox.Message(False, "Fatto", MsgBoxStyle.Information, Color.Black, Color.Red))
+    End Sub
+
+    <Fact>
+    Public Sub MenuReturnsTheChosenOptionResult()
+        Dim options As New Collection From {New frmBoxMenu.BoxMsgBoxOptionMenu("Prima", "A"), New frmBoxMenu.BoxMsgBoxOptionMenu("Seconda", "B")}
+        WhenShown(Of frmBoxMenu)(Sub(f) Find(Of clsBoxButton)(f, Function(b) b.Text = "Seconda").PerformClick())
+        Assert.Equal("B", BoxMsgBox.MessageMenuFreeResult("Menu", "Scegliere", options, True, New Font("Tahoma", 12)))
+        WhenShown(Of frmBoxMenu)(Sub(f) f.Close())
+        Assert.Equal("", BoxMsgBox.MessageMenuFreeResult(False, "Menu", "Scegliere", options))
+    End Sub
+
+    <Fact>
+    Public Sub WaitProgressAndInputDialogsOpen()
+        Dim wait As New frmWaitMessage With {.Title = "Attendere", .Message = "Caricamento"}
+        wait.Show()
+        Assert.Equal("Caricamento", wait.Message)
+        wait.CloseWait()
+        Assert.True(wait.IsDisposed)
+        Using progress As New frmProgressBar
+            progress.ApplyHourglassImage()
+            progress.Show()
+            Assert.NotNull(progress.InfoImage)
+        End Using
+        WhenShown(Of frmEvInputBox)(Sub(f) Find(Of clsBoxButton)(f, Function(b) b.DialogResult = DialogResult.OK).PerformClick())
+        Assert.Equal("12,50", frmEvInputBox.GetInputValue("Prezzo", "Nuovo prezzo", "12,50", False))
+    End Sub
+
+    <Fact>
+    Public Sub KeyboardTypesOnlyTheKeysOfItsMask()
+        Using f As New Form, kb As New usrStandardKeyboard, txt As New TextBox
+            f.Controls.Add(kb)
+            f.Controls.Add(txt)
+            f.Show()
+            ActivateWithoutWindowManager(f)
+            kb.Mask = usrStandardKeyboard.EnumMaskKeyboard.IntNumber
+            Dim key = Function(v As String) Find(Of clsTastoStandard)(kb, Function(k) k.Value = v)
+            Assert.False(key("a").Enabled)
+            Assert.True(key("00").Enabled)
+            txt.Focus()
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(key("7"), {EventArgs.Empty})
+            Application.DoEvents()
+            Assert.Equal("7", txt.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GridMergesAndSplitsSelectedCells()
+        Using grid As New clsGrid
+            For nRow = 1 To 2
+                For nCol = 1 To 2
+                    grid.Controls.Add(New clsCell With {.MinRow = nRow, .MaxRow = nRow, .MinCol = nCol, .MaxCol = nCol})
+                Next
+            Next
+            grid.GetCell(1, 1).IsSelected = True
+            grid.GetCell(2, 2).IsSelected = True
+            grid.UnionSelected()
+            Dim merged = grid.GetCell(2, 1)
+            Assert.Equal(1, grid.Controls.Count)
+            Assert.Equal({1L, 2L, 1L, 2L}, {merged.MinRow, merged.MaxRow, merged.MinCol, merged.MaxCol})
+            merged.IsSelected = True
+            grid.SeparateSelected()
+            Assert.Equal(4, grid.Controls.Count)
+            Assert.Empty(grid.SelectedCells)
+            Assert.NotSame(grid.GetCell(1, 1), grid.GetCell(2, 2))
+        End Using
+    End Sub
+
+End Class
