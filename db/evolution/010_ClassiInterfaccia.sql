@@ -63,4 +63,4 @@ INSERT INTO ZONE_LOCALE (IDZONA, DESCR) VALUES (0, 'Default');
 
 -- The stand-in server runs on this machine, so its host name is the one the programs read.
 INSERT INTO POSTAZIONI (IDPOSTAZIONE, DESCR, STRINGID, TIPO, IDZONA)
-VALUES (1, 'Postazione 1', UPPER(REGEXP_REPLACE(MD5(CONVERT(@@hostname USING utf16le)), '(..)(?!$)', '\\1-')), 1, 0);
+VALUES (1, 'Postazione 1', UPPER(REGEXP_REPLACE(MD5(CONVERT(@@hostname USING utf16le)), '(..)(?!$)', '\1-')), 1, 0);
