@@ -1,5 +1,5 @@
 using libBordero;
-using libBordero.Bordero;
+using static libBordero.Bordero;
 using Newtonsoft.Json;
 using System;
 using System.Collections.Generic;

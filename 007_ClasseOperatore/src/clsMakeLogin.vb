@@ -14,6 +14,7 @@ Public Class clsMakeLogin
         manager = 2
         openCinema = 3
         closeCinema = 4
+        NAME_AND_PASSWORD = 5
     End Enum
 
     ''' <summary>

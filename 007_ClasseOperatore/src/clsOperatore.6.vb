@@ -205,7 +205,7 @@ Partial Public Class clsOperatore
 
 
 	End Function
-	Private Shared Function GetCurrentUser(ByVal oCon As IConnection) As String
+	Friend Shared Function GetCurrentUser(ByVal oCon As IConnection) As String
 		Dim sRes As String = ""
 		Try
 			Dim oRs As IRecordSet

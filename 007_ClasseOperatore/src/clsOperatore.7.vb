@@ -199,6 +199,9 @@ Public Class clsOperazione
             oOperazione = New clsOperazione("USER_MANAGER", clsMultiLanguageOperatori.ml_string("Gestione Operatori"))
             lista_operazioni.Add(oOperazione.IdOperazione, oOperazione)
 
+            oOperazione = New clsOperazione("GROUP_MANAGER", clsMultiLanguageOperatori.ml_string("Gestione Gruppi"))
+            lista_operazioni.Add(oOperazione.IdOperazione, oOperazione)
+
             oOperazione = New clsOperazione("SCONTO_CASSA_BAR", clsMultiLanguageOperatori.ml_string("Sconto Cassa Bar"))
             lista_operazioni.Add(oOperazione.IdOperazione, oOperazione)
 

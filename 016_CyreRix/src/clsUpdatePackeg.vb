@@ -491,11 +491,11 @@ Public Class clsUpdatePackeg
                         Try
                             For Each cdrv As System.IO.DriveInfo In My.Computer.FileSystem.Drives
                                 ' Picks the first fixed, ready drive that has free space. A name
-                                ' such as "C:\" becomes "C:" so later paths can append
-                                ' "\evolution\...". Any exception while reading drive information
-                                ' leaves "c:".
+                                ' such as "C:\" becomes "C:" (a root "/" becomes "") so later paths
+                                ' can append "\evolution\...". Any exception while reading drive
+                                ' information leaves "c:".
                                 If cdrv.DriveType = DriveType.Fixed AndAlso cdrv.TotalFreeSpace > 0 AndAlso cdrv.IsReady Then
-                                    currentLetter = cdrv.Name
+                                    currentLetter = cdrv.Name.TrimEnd("/"c)
                                     If Not currentLetter.EndsWith("\") Then
                                         Exit For
                                     End If
@@ -520,11 +520,10 @@ Public Class clsUpdatePackeg
                                     Application.DoEvents()
                                     Dim currentRow As clsUpdateRow = CType(curItem.Value, clsUpdateRow)
                                     Dim currentEx As Exception = Nothing
-                                    ' Installer packages get an empty destination, unlike the
-                                    ' application packages, which go to
-                                    ' <drive>\evolution\EvInstaller\Data. The first failed
-                                    ' download aborts the rest.
-                                    If Not currentRow.Download(currentEx, "") Then
+                                    ' Installer packages go to <drive>\evolution\EvInstaller, where
+                                    ' the installer is started from below; the application packages
+                                    ' go to its Data folder. The first failed download aborts the rest.
+                                    If Not currentRow.Download(currentEx, currentLetter & "\evolution\EvInstaller") Then
                                         ok = False
                                         currentResult.Result = DialogResult.Abort
                                         Me.ShowErrorMessage("Impossibile procedere con l'aggiornamento. Cartella di installazione protetta da scrittura." & vbNewLine & currentRow.PackegName)
@@ -569,12 +568,12 @@ Public Class clsUpdatePackeg
                         Try
                             'SE E' STATO PREMUTO OK ALLORA DEVO PROCEDERE CON L'AGGIORNAMENTO PERCHE' E' TUTTO OK
                             'avvio il dialog dell'importazione
-                            Dim cFileNamePackeg As String = currentLetter & "\evolution\evinstaller\" & Me.PackegInstall
+                            Dim cFileNamePackeg As String = currentLetter & "\evolution\EvInstaller\" & Me.PackegInstall
                             ' The .make file is deleted first because every directive below is
                             ' appended. A leftover file would otherwise gain a second set of
                             ' lines. For example, drive "C:" and "App.exe" give
-                            ' "C:\evolution\evinstaller\App.exe.make".
-                            Dim cFileNameMake As String = currentLetter & "\evolution\evinstaller\" & ApplicationName & ".make"
+                            ' "C:\evolution\EvInstaller\App.exe.make".
+                            Dim cFileNameMake As String = currentLetter & "\evolution\EvInstaller\" & ApplicationName & ".make"
                             If File.Exists(cFileNameMake) Then
                                 File.Delete(cFileNameMake)
                             End If
@@ -634,8 +633,8 @@ Public Class clsUpdatePackeg
                             File.AppendAllText(currentLetter & "\evolution\EvZipperCleaner.bat", "del " & currentLetter & "\evolution\EvZipperCleaner.bat" & vbNewLine)
                             Dim oProc As New Process
                             oProc.StartInfo.WorkingDirectory = currentLetter & "\evolution\EvInstaller"
-                            oProc.StartInfo.FileName = cFileNamePackeg
-                            oProc.StartInfo.Arguments = "MAKE:" & cFileNameMake
+                            oProc.StartInfo.FileName = cFileNamePackeg.Replace("\"c, Path.DirectorySeparatorChar)
+                            oProc.StartInfo.Arguments = "MAKE:""" & cFileNameMake & """"
                             GC.Collect()
                             ' Result and ProcessToRun are set before Start. If Start throws, the
                             ' Catch turns Result into Abort.

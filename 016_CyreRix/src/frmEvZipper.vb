@@ -11,8 +11,7 @@ Public Class frmEvZipper
 
     End Sub
     Public Sub SetMarque(ByVal Marque As Boolean)
-
-
+        pgBar.Style = IIf(Marque, ProgressBarStyle.Marquee, ProgressBarStyle.Blocks)
     End Sub
 
     Public Sub SetCounter(ByVal Count As Long, ByVal Max As Long)

@@ -42,6 +42,7 @@ Public Module mdlTalteZo
             ' Count is appended with no separator, e.g. "File" with 3 and 10 gives "File3 di 10".
             Console.WriteLine(Message & IIf(MaxCount > 0, Count.ToString & " di " & MaxCount.ToString, ""))
         End If
+        RaiseEvent Progress(Message, Count, MaxCount)
     End Sub
 
 End Module

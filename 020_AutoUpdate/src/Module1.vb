@@ -15,6 +15,8 @@ Module Module1
     Dim Version As String
     Dim app_name As String
     Dim StartupPath As String
+    ' Update host of the "ver" mode: the appSettings key UpdateServer in AutoUpdate.exe.config.
+    Dim UpdateServer As String = If(System.Configuration.ConfigurationManager.AppSettings("UpdateServer"), "http://www.updates.example/updater/")
 
     <STAThread()> _
     Sub Main()
@@ -71,18 +73,18 @@ Module Module1
             Try
                 If count_i = 1 Then
                     app_name = "engineer"
-                    RemoteUri = "http://www.updates.example/updater/engineer/"
+                    RemoteUri = UpdateServer + "engineer/"
                 ElseIf count_i = 2 Then
                     app_name = "technician"
-                    RemoteUri = "http://www.updates.example/updater/technician/"
+                    RemoteUri = UpdateServer + "technician/"
                 ElseIf count_i = 3 Then
                     app_name = "customer_drivers"
-                    RemoteUri = "http://www.updates.example/updater/customer_drivers/"
+                    RemoteUri = UpdateServer + "customer_drivers/"
                 ElseIf count_i = 4 Then
                     app_name = "customer_interfaces"
-                    RemoteUri = "http://www.updates.example/updater/customer_interfaces/"
+                    RemoteUri = UpdateServer + "customer_interfaces/"
                 End If
-                WebClient.DownloadFile(RemoteUri + ManifestFile, ManifestFile)
+                WebClient.DownloadFile(RemoteUri + ManifestFile, parent_dir + "\" + ManifestFile)
                 xmlDoc = New XmlDocument()
                 xmlDoc.XmlResolver = Nothing
                 xmlDoc.Load(parent_dir + "\" + ManifestFile)
@@ -114,7 +116,7 @@ Module Module1
 
         WebClient = New System.Net.WebClient()
         Try
-            WebClient.DownloadFile(RemoteUri + ManifestFile, ManifestFile)
+            WebClient.DownloadFile(RemoteUri + ManifestFile, parent_dir + "\" + ManifestFile)
             xmlDoc = New XmlDocument()
             xmlDoc.XmlResolver = Nothing
             xmlDoc.Load(parent_dir + "\" + ManifestFile)
@@ -213,7 +215,7 @@ Module Module1
         Try
             myForm.Label2.Text = ("Downloading manifest file " & ManifestFile)
             Application.DoEvents()
-            WebClient.DownloadFile(RemoteUri + ManifestFile, ManifestFile)
+            WebClient.DownloadFile(RemoteUri + ManifestFile, parent_dir + "\" + ManifestFile)
             myForm.Label2.Text = "Downloading manifest file done"
             Application.DoEvents()
         Catch e As Exception

@@ -28,7 +28,10 @@ Public Class frmListPianificazioni
 		End Set
 	End Property
 
-	Public Sub New()
+	''' <summary>
+	''' Lists the schedules on the connection the caller holds (033 hands in its CINEMA connection).
+	''' </summary>
+	Public Sub New(ByVal Connection As IConnection)
 		MyBase.New()
 
 		'This call is required by the Windows Form Designer.
@@ -37,10 +40,7 @@ Public Class frmListPianificazioni
 		'Add any initialization after the InitializeComponent() call
 
 		'set data for easy sql connection
-		oConnection = New CConnectionOracle
-		oConnection.ConnectionString = "user=<user>;password=<password>;data source=cinema;"
-		' The connection must be open before the first load below.
-		oConnection.Open()
+		oConnection = Connection
 
 		Call LoadPianificazioni()
 

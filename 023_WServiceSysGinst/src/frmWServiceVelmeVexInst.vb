@@ -48,8 +48,8 @@ Public Class frmWServiceVelmeVexInst
                                 Case "-I"
                                     'Installazione WService
                                     DisplayMessage("Termine processo di installazione...")
-                                    File = "C:\WINDOWS\Microsoft.NET\Framework\v2.0.50727\installutil"
-                                    Parametr = "/i C:\PRIRADEX\WServiceVelmeVex\WServiceVelmeVex.exe"
+                                    File = My.Settings.InstallUtil
+                                    Parametr = "/i " & My.Settings.CartellaServizio & "\WServiceVelmeVex.exe"
                                     Dim ProcessInfo As New System.Diagnostics.ProcessStartInfo(File, Parametr)
                                     ProcessInfo.WindowStyle = ProcessWindowStyle.Normal
                                     ProcessInfo.UseShellExecute = False
@@ -130,8 +130,8 @@ Public Class frmWServiceVelmeVexInst
                                 Case "-U"
                                     'Disinstallazione WService
                                     DisplayMessage("Termine processo di disinstallazione...")
-                                    File = "C:\WINDOWS\Microsoft.NET\Framework\v2.0.50727\installutil"
-                                    Parametr = "/u C:\PRIRADEX\WServiceVelmeVex\WServiceVelmeVex.exe"
+                                    File = My.Settings.InstallUtil
+                                    Parametr = "/u " & My.Settings.CartellaServizio & "\WServiceVelmeVex.exe"
                                     Dim ProcessInfo As New System.Diagnostics.ProcessStartInfo(File, Parametr)
                                     ProcessInfo.WindowStyle = ProcessWindowStyle.Normal
                                     ProcessInfo.UseShellExecute = False
@@ -154,8 +154,8 @@ Public Class frmWServiceVelmeVexInst
     End Sub
 
     Private Function CreaLink(ByVal cCreationPath As String) As Boolean
-        Dim cDestPath As String = "C:\PRIRADEX\WServiceVelmeVex"
-        Dim cFilePath As String = "C:\PRIRADEX\WServiceVelmeVex\WServiceVelmeVexConsole.exe"
+        Dim cDestPath As String = My.Settings.CartellaServizio
+        Dim cFilePath As String = cDestPath & "\WServiceVelmeVexConsole.exe"
         Dim Res As Boolean = CreateShortCut("WServiceVelmeVexConsole", cCreationPath, cFilePath, cDestPath, "", cDestPath & "\movie.ico", 0)
         Return Res
     End Function

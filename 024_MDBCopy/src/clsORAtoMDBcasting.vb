@@ -29,9 +29,9 @@ Public Class clsORAtoMDBcasting
                     End If
                 Case System.TypeCode.DateTime
                     If Value Is Nothing Then
-                        cValue = "#" & Format(Row(ColumnName), "dd-MM-yyyy hh.mm.ss") & "#"
+                        cValue = "#" & Format(Row(ColumnName), "dd-MM-yyyy HH.mm.ss") & "#"
                     Else
-                        cValue = "#" & Format(CDate(Value), "dd-MM-yyyy hh.mm.ss") & "#"
+                        cValue = "#" & Format(CDate(Value), "dd-MM-yyyy HH.mm.ss") & "#"
                     End If
                 Case System.TypeCode.SByte, System.TypeCode.Byte, System.TypeCode.Int16, System.TypeCode.UInt16, System.TypeCode.Int32, _
                      System.TypeCode.UInt32, System.TypeCode.Int64, System.TypeCode.UInt64, System.TypeCode.Single, System.TypeCode.Double, System.TypeCode.Decimal
@@ -85,7 +85,7 @@ Public Class clsORAtoMDBcasting
                         End If
                     Case System.TypeCode.DateTime
                         If Value Is Nothing Then
-                            oRowMDB(ColumnName) = CDate(Format(Row(ColumnName), "dd-MM-yyyy hh.mm.ss"))
+                            oRowMDB(ColumnName) = CDate(Format(Row(ColumnName), "yyyy-MM-dd HH:mm:ss"))
                         Else
                             Dim t As Type = Value.GetType()
                             If Object.Equals(GetType(String), t) Then
@@ -96,7 +96,7 @@ Public Class clsORAtoMDBcasting
                                 End Try
                             ElseIf Object.Equals(GetType(Date), t) Then
                                 Try
-                                    oRowMDB(ColumnName) = CDate(Format(Row(ColumnName), "dd-MM-yyyy hh.mm.ss"))
+                                    oRowMDB(ColumnName) = CDate(Format(Row(ColumnName), "yyyy-MM-dd HH:mm:ss"))
                                 Catch ex As Exception
                                     Throw ex
                                 End Try
@@ -148,7 +148,7 @@ Public Class clsORAtoMDBcasting
                     Case System.TypeCode.Char, System.TypeCode.String
                         lRet = (oRowMDB(ColumnName).ToString.TrimEnd = Row(ColumnName).ToString.TrimEnd)
                     Case System.TypeCode.DateTime
-                        lRet = (Format(oRowMDB(ColumnName), "dd-MM-yyyy hh.mm.ss") = Format(Row(ColumnName), "dd-MM-yyyy hh.mm.ss"))
+                        lRet = (Format(oRowMDB(ColumnName), "dd-MM-yyyy HH.mm.ss") = Format(Row(ColumnName), "dd-MM-yyyy HH.mm.ss"))
                     Case System.TypeCode.SByte, System.TypeCode.Byte, System.TypeCode.Int16, System.TypeCode.UInt16, System.TypeCode.Int32, _
                          System.TypeCode.UInt32, System.TypeCode.Int64, System.TypeCode.UInt64, System.TypeCode.Single, System.TypeCode.Double, System.TypeCode.Decimal
                         lRet = (oRowMDB(ColumnName).ToString = Row(ColumnName).ToString)

@@ -308,7 +308,7 @@ Public Class frmOperatore
                     Do While Not rs.EOF And Esito
                         SQL = "select * from utenti where "
                         SQL &= " codice = " & rs.Fields("codice").Value.ToString
-                        If ConnectionConcession.ExecuteQuery(SQL).EOF Then
+                        If CType(ConnectionConcession.ExecuteQuery(SQL), IRecordSet).EOF Then
                             SQL = "insert into utenti "
                             SQL &= " ("
                             SQL &= "  codice,"
@@ -383,7 +383,7 @@ Public Class frmOperatore
                                 OLEtoEsito2Row.AddFieldUpd("livello")
                                 OLEtoEsito2Row.AddFieldUpd("ultimoaccesso")
                                 OLEtoEsito2Row.AddFieldUpd("nome")
-                                If MDBOperatoriConcession.OpenMDB Then
+                                If MDBOperatoriConcession.OpenMDB AndAlso MDBOperatoriConcession.OpenORA Then
                                     MDBOperatoriConcession.CopyOracleTableToMDB("utenti", "select * from utenti", OLEtoEsito2Row, True)
                                     With txtSaving
                                         .Text &= vbCrLf & "Aggiornamento eseguito."

@@ -602,7 +602,7 @@ Public Class frmPriradexRunning
             End Try
 
             If Not oSelectedRunner Is Nothing AndAlso Not oSelectedRunner.Runner Is Nothing Then
-                Dim oForm As New IxroLio.frmListPianificazioni
+                Dim oForm As New IxroLio.frmListPianificazioni(Me.ConnectionPianificazione)
 
                 If oForm.ShowDialog = DialogResult.OK Then
                     ' Only the id is stored. LoadRunners builds the Pianifica object from it after

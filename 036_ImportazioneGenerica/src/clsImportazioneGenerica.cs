@@ -936,7 +936,7 @@ namespace ImportazioneGenerica
                                 {
                                     // Disabling stock removes the article's movement reasons.
                                     Connection.ExecuteNonQuery("DELETE ARTICOLI_TIPO_CAUSALE WHERE IDARTICOLO = :pIDARTICOLO", new clsParameters(":pIDARTICOLO", IdArticolo), false);
-                                    Connection.ExecuteNonQuery("DELETE ARTICOLI_FLAG_GIACENZA WHERE IDARTICOLO = :pIDARTICOLO", new clsParameters(":pIDARTICOLO", IdArticolo), false);
+                                    Connection.ExecuteNonQuery("DELETE ARTICOLI_FLAGS_GIACENZA WHERE IDARTICOLO = :pIDARTICOLO", new clsParameters(":pIDARTICOLO", IdArticolo), false);
                                 }
 
                                 long IdListinoArticolo = 0;
@@ -1107,8 +1107,8 @@ namespace ImportazioneGenerica
                                         P = new clsParameters();
                                         P.Add(":pIDARTICOLO", IdArticolo);
                                         P.Add(":pIDANAGRAFICA", IdArtForniDescr);
-                                        DataTable DTLil = Connection.ExecuteQuery(SQL.ToString(), P);
-                                        if (DTLil.Rows.Count == 0)
+                                        DataTable DTLilFor = Connection.ExecuteQuery(SQL.ToString(), P);
+                                        if (DTLilFor.Rows.Count == 0)
                                         {
                                             SQL = new StringBuilder();
                                             SQL.Append("INSERT INTO LISTINI_ARTICOLI (IDARTICOLO, IDANAGRAFICA, IDTIPO_LISTINO, IDVALUTA, IDVARIANTE, IDLISTINO) VALUES (:pIDARTICOLO, :pIDANAGRAFICA, 1, 'EUR', 0, SEQ_IDLISTINO.NEXTVAL)");
@@ -1119,7 +1119,7 @@ namespace ImportazioneGenerica
                                         }
                                         else
                                         {
-                                            IdListinoFornitore = long.Parse(DTLil.Rows[0]["IDLISTINO"].ToString());
+                                            IdListinoFornitore = long.Parse(DTLilFor.Rows[0]["IDLISTINO"].ToString());
                                         }
                                         if (IdListinoFornitore > 0)
                                         {

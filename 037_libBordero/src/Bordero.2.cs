@@ -4,7 +4,7 @@ namespace libBordero
     using System;
     using System.Drawing;
 
-    using IConnection;
+    using Priradex.Data;
 
     using System.Data;
     using System.Data.SqlClient;

@@ -2,7 +2,6 @@ using System.Data;
 using iTextSharp.text;
 using iTextSharp.text.pdf;
 using System.Drawing;
-using libConnection;
 using Font = iTextSharp.text.Font;
 using Rectangle = iTextSharp.text.Rectangle;
 

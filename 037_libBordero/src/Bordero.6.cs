@@ -8,7 +8,6 @@ using Newtonsoft.Json;
 
 using System.Data.OleDb;
 
-using libBordero.Exceptions;
 
 using iTextSharp.text.pdf;
 using System.Runtime.Remoting.Metadata.W3cXsd2001;

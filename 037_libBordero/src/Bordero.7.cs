@@ -354,14 +354,17 @@ namespace libBordero
             Font oFont = null;
             try
             {
-                // A style without a registered font, including Underline or Strikeout
-                // combinations, returns null rather than a fallback; Helvetica is used only when
-                // the lookup throws.
+                // A style without a registered font (the Swiss fonts absent, or Underline or
+                // Strikeout combinations) gets Helvetica, as does a lookup that throws.
                 if (oFonts.ContainsKey(Style))
                 {
                     // The style enum value is passed as the iText style; this relies on Regular,
                     // Bold and Italic having the same bit values in both libraries.
                     oFont = FontFactory.GetFont(oFonts[Style].Familyname, Size, (int)Style);
+                }
+                else
+                {
+                    oFont = FontFactory.GetFont("Helvetica", Size, (int)Style);
                 }
             }
             catch
@@ -384,7 +387,7 @@ namespace libBordero
 
             // The fill colour is switched to white before building and set back to black after;
             // the reset runs even when a barcode throws, because the catch swallows the exception.
-            parWriter.DirectContent.SetColorFill(BaseColor.WHITE);
+            parWriter.DirectContent.SetColorFill(BaseColor.White);
             try
             {
                 switch (parType)
@@ -395,7 +398,7 @@ namespace libBordero
                         Regex r = new Regex("^[0-9]*$");
                         if (r.IsMatch(parText) && parText.Length == 13)
                         {
-                            iTextSharp.text.pdf.BarcodeEAN codEan = new iTextSharp.text.pdf.BarcodeEAN();
+                            iTextSharp.text.pdf.BarcodeEan codEan = new iTextSharp.text.pdf.BarcodeEan();
                             codEan.CodeType = iTextSharp.text.pdf.Barcode.EAN13;
                             codEan.ChecksumText = true;
                             codEan.GenerateChecksum = true;
@@ -404,7 +407,7 @@ namespace libBordero
                             // lEmpty is always true, so the human-readable text under the bars is
                             // always the input string.
                             codEan.AltText = lEmpty ? parText : "";
-                            cRet = codEan.CreateImageWithBarcode(parWriter.DirectContent, iTextSharp.text.BaseColor.BLACK, iTextSharp.text.BaseColor.BLACK);
+                            cRet = codEan.CreateImageWithBarcode(parWriter.DirectContent, iTextSharp.text.BaseColor.Black, iTextSharp.text.BaseColor.Black);
 
                         }
                         break;
@@ -415,14 +418,14 @@ namespace libBordero
                         if (r1.IsMatch(parText) && parText.Length == 8)
                         {
 
-                            iTextSharp.text.pdf.BarcodeEAN codEan = new iTextSharp.text.pdf.BarcodeEAN();
+                            iTextSharp.text.pdf.BarcodeEan codEan = new iTextSharp.text.pdf.BarcodeEan();
                             codEan.CodeType = iTextSharp.text.pdf.Barcode.EAN8;
                             codEan.ChecksumText = true;
                             codEan.GenerateChecksum = true;
                             codEan.StartStopText = true;
                             codEan.Code = parText;
                             codEan.AltText = lEmpty ? parText : "";
-                            cRet = codEan.CreateImageWithBarcode(parWriter.DirectContent, iTextSharp.text.BaseColor.BLACK, iTextSharp.text.BaseColor.BLACK);
+                            cRet = codEan.CreateImageWithBarcode(parWriter.DirectContent, iTextSharp.text.BaseColor.Black, iTextSharp.text.BaseColor.Black);
                         }
                         break;
                     case "CODABAR":
@@ -433,7 +436,7 @@ namespace libBordero
                         codCodabar.StartStopText = true;
                         codCodabar.Code = parText;
                         codCodabar.AltText = lEmpty ? parText : "";
-                        cRet = codCodabar.CreateImageWithBarcode(parWriter.DirectContent, iTextSharp.text.BaseColor.BLACK, iTextSharp.text.BaseColor.BLACK);
+                        cRet = codCodabar.CreateImageWithBarcode(parWriter.DirectContent, iTextSharp.text.BaseColor.Black, iTextSharp.text.BaseColor.Black);
                         break;
                     case "CODE128":
                         iTextSharp.text.pdf.Barcode128 codCode128 = new iTextSharp.text.pdf.Barcode128();
@@ -443,7 +446,7 @@ namespace libBordero
                         codCode128.StartStopText = true;
                         codCode128.Code = parText;
                         codCode128.AltText = lEmpty ? parText : "";
-                        cRet = codCode128.CreateImageWithBarcode(parWriter.DirectContent, iTextSharp.text.BaseColor.BLACK, iTextSharp.text.BaseColor.BLACK);
+                        cRet = codCode128.CreateImageWithBarcode(parWriter.DirectContent, iTextSharp.text.BaseColor.Black, iTextSharp.text.BaseColor.Black);
 
                         break;
                     case "CODE39":
@@ -456,7 +459,7 @@ namespace libBordero
                         codCode39.StartStopText = true;
                         codCode39.Code = parText;
                         codCode39.AltText = lEmpty ? parText : "";
-                        cRet = codCode39.CreateImageWithBarcode(parWriter.DirectContent, iTextSharp.text.BaseColor.BLACK, iTextSharp.text.BaseColor.BLACK);
+                        cRet = codCode39.CreateImageWithBarcode(parWriter.DirectContent, iTextSharp.text.BaseColor.Black, iTextSharp.text.BaseColor.Black);
 
                         break;
                     default:
@@ -467,7 +470,7 @@ namespace libBordero
             {
                 cRet = null;
             }
-            parWriter.DirectContent.SetColorFill(BaseColor.BLACK);
+            parWriter.DirectContent.SetColorFill(BaseColor.Black);
             return cRet;
         }
 

@@ -9,7 +9,7 @@ using System.Drawing.Imaging;
 using System.IO;
 using System.Linq;
 using System.Xml.Serialization;
-using IConnection;
+using Priradex.Data;
 using Color = System.Drawing.Color;
 using Font = iTextSharp.text.Font;
 using Point = System.Drawing.Point;

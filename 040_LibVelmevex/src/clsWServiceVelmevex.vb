@@ -130,7 +130,7 @@ Public Class clsWServiceVelmevex
         Try
             Dim fileInfo As System.IO.FileInfo = New System.IO.FileInfo(System.Reflection.Assembly.GetExecutingAssembly.Location)
             Dim FileDir As String = fileInfo.Directory.FullName & "\"
-            Dim FileName As String = FileDir & "LibVelmevex.ini"
+            Dim FileName As String = FileDir & "LisVelmevex.ini"
             Return FileName
         Catch ex As Exception
             Return ""

@@ -1,10 +1,26 @@
 Imports Priradex.Data.oracle
 
 
+Public Enum WinsockStates
+    Closed
+    Open
+    Listening
+    ConnectionPending
+    ResolvingHost
+    HostResolved
+    Connecting
+    Connected
+    Closing
+    [Error]
+End Enum
+
 Public Class MdlWinsock
 
 
-    Public Declare Function GetTickCount Lib "Kernel32" () As Integer
+    ' Milliseconds since the system started, as kernel32 GetTickCount gives them.
+    Public Shared Function GetTickCount() As Integer
+        Return Environment.TickCount
+    End Function
 
     Public Delegate Sub ErrorServerComunicationEventHandler(ByVal Description As String, myEx As String)
     Public Delegate Sub StartRichiestaSigilloEventHandler(ByVal sender As MdlWinsock, ByVal sTartIdvend As Double)
@@ -51,18 +67,7 @@ Public Class MdlWinsock
     Public _SIAE_ORAEMI As String
     Public _SIAE_DESC_TIPO_EVENTO As String
 
-    Enum WinsockStates
-        Closed
-        Open
-        Listening
-        ConnectionPending
-        ResolvingHost
-        HostResolved
-        Connecting
-        Connected
-        Closing
-        [Error]
-    End Enum
+
 
     Public Sub New(ByVal IndirizzoIp As String, ByVal Porta As Integer, ByVal Login As String, ByVal Password As String, ByVal ConnString As String, cObjDb As CConnectionOracle)
 
@@ -901,7 +906,7 @@ Public Class MdlWinsock
 
             rslWK.Close()
 
-            Return True
+            Return lEmissione
 
         Catch ex As Exception
 

@@ -64,7 +64,8 @@ namespace System.Data.OracleClient
 
     public sealed class OracleCommand : IDisposable
     {
-        private static readonly Regex Returning = new Regex(@"\s+returning\s+(.+?)\s+into\s+(.+?)\s*;?\s*$", RegexOptions.IgnoreCase | RegexOptions.Singleline);
+        private static readonly Regex Returning = new Regex(@"\s+returning\s+(.+?)\s+into\s+([:@]?\w+(?:\s*,\s*[:@]?\w+)*)\s*;?\s*$", RegexOptions.IgnoreCase | RegexOptions.Singleline);
+        private static readonly Regex Ddl = new Regex(@"^\s*(?:CREATE|ALTER|DROP|RENAME)\b", RegexOptions.IgnoreCase);
         private static readonly Regex ForUpdate = new Regex(@"^\s*select\s+(.+?)\s+from\s+(.+?)\s+where\s+(.+?)\s+for\s+update\s*;?\s*$", RegexOptions.IgnoreCase | RegexOptions.Singleline);
 
         public OracleCommand(string sql, OracleConnection connection) : this(sql, connection, null) { }
@@ -86,6 +87,7 @@ namespace System.Data.OracleClient
         {
             if (CommandType == CommandType.StoredProcedure) return ExecuteProcedure();
             string sql = Translate(CommandText);
+            if (Ddl.IsMatch(sql)) Connection.SchemaChanged();
             var m = Returning.Match(sql);
             if (m.Success && m.Index > 0)
             {
@@ -144,7 +146,8 @@ namespace System.Data.OracleClient
         {
             var cmd = new MySqlCommand(sql, Connection.Inner, Transaction?.Inner);
             foreach (var p in Parameters.Where(p => !p.IsOutput || p.Direction == ParameterDirection.InputOutput))
-                cmd.Parameters.AddWithValue("@" + p.BareName, p.Value ?? DBNull.Value);
+                if (!cmd.Parameters.Contains("@" + p.BareName)) // a name given twice binds once
+                    cmd.Parameters.AddWithValue("@" + p.BareName, p.Value ?? DBNull.Value);
             return cmd;
         }
 
@@ -201,7 +204,8 @@ namespace System.Data.OracleClient
         private static decimal Number(object v) => Convert.ToDecimal(v) / 1.000000000000000000000000000000000m;
 
         // Binds written :name become @name (only names of this command's parameters, so that
-        // :NEW/:OLD in trigger bodies stay); name@dblink_x becomes x.name; empty_blob() becomes ''.
+        // :NEW/:OLD in trigger bodies stay); name@dblink_x becomes x.name; empty_blob() becomes '';
+        // then (+) joins (OuterJoin) and the other rewrites (SqlRewrite).
         private string Translate(string sql)
         {
             var names = new HashSet<string>(Parameters.Select(p => p.BareName), StringComparer.OrdinalIgnoreCase);
@@ -215,7 +219,20 @@ namespace System.Data.OracleClient
                 s = Regex.Replace(s, @"\bempty_[bc]lob\s*\(\s*\)", "''", RegexOptions.IgnoreCase);
                 sb.Append(s);
             }
-            return OuterJoin.Translate(sb.ToString());
+            var dates = new HashSet<string>(Parameters.Where(p => p.Value is DateTime).Select(p => p.BareName), StringComparer.OrdinalIgnoreCase);
+            return SqlRewrite.Translate(OuterJoin.Translate(sb.ToString()), dates, name => Connection.IsDateColumn(name, Transaction?.Inner), IndexTable);
+        }
+
+        // The schema.table of an index (Oracle names an index without its table), null when there is none.
+        private string IndexTable(string schema, string index)
+        {
+            using (var cmd = new MySqlCommand("SELECT CONCAT(TABLE_SCHEMA, '.', TABLE_NAME) FROM information_schema.STATISTICS " +
+                "WHERE TABLE_SCHEMA = IFNULL(LOWER(@s), DATABASE()) AND INDEX_NAME = @i LIMIT 1", Connection.Inner, Transaction?.Inner))
+            {
+                cmd.Parameters.AddWithValue("@s", (object)schema ?? DBNull.Value);
+                cmd.Parameters.AddWithValue("@i", index);
+                return cmd.ExecuteScalar() as string;
+            }
         }
 
         // Splits SQL into code and quoted parts ('...' strings, "..." names, comments).

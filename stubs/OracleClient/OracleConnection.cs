@@ -17,6 +17,7 @@ namespace System.Data.OracleClient
     {
         private string connectionString = "";
         internal MySqlConnection Inner;
+        private HashSet<string> dateColumns;
 
         public OracleConnection() { }
 
@@ -33,6 +34,7 @@ namespace System.Data.OracleClient
             if (Inner != null && Inner.State == ConnectionState.Open) return;
             Inner = new MySqlConnection(MapConnectionString(connectionString));
             Inner.Open();
+            dateColumns = null;
         }
 
         public void Close()
@@ -54,6 +56,24 @@ namespace System.Data.OracleClient
         {
             return new OracleTransaction(this, Inner.BeginTransaction());
         }
+
+        // Whether the schema holds a column of this name as a date in every table and view that has one (the
+        // names are read once, again after DDL): Oracle's date arithmetic on such columns is rewritten (SqlRewrite).
+        internal bool IsDateColumn(string name, MySqlTransaction transaction)
+        {
+            if (dateColumns == null)
+            {
+                var names = new HashSet<string>(StringComparer.OrdinalIgnoreCase);
+                using (var cmd = new MySqlCommand("SELECT UPPER(COLUMN_NAME) FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() " +
+                    "GROUP BY UPPER(COLUMN_NAME) HAVING MIN(DATA_TYPE IN ('date', 'datetime', 'timestamp')) = 1", Inner, transaction))
+                using (var reader = cmd.ExecuteReader())
+                    while (reader.Read()) names.Add(reader.GetString(0));
+                dateColumns = names;
+            }
+            return dateColumns.Contains(name);
+        }
+
+        internal void SchemaChanged() => dateColumns = null;
 
         internal static string MapConnectionString(string oracle)
         {

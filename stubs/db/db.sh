@@ -154,14 +154,19 @@ BEGIN
   END IF;
   RETURN CAST(TRIM(s) AS DOUBLE);
 END\$\$
--- TO_CHAR of a number or a date (the engine's own TO_CHAR takes dates only): ORA_TO_CHAR(x, NULL) is x as text,
--- a number mask (9 0 , . G D, FM) formats as Oracle does (sign column, '#'s on overflow), others are date masks
+-- TO_CHAR of a number or a date (the engine's own TO_CHAR takes dates only): ORA_TO_CHAR(x, NULL) is x as text
+-- (a decimal number as Oracle writes it: 22.50 as 22.5, 0.5 as .5), a number mask (9 0 , . G D, FM) formats as
+-- Oracle does (sign column, '#'s on overflow), others are date masks
 CREATE OR REPLACE FUNCTION ORA_TO_CHAR(v VARCHAR(4000), fmt VARCHAR(255)) RETURNS VARCHAR(4000) DETERMINISTIC
 BEGIN
   DECLARE m, ip, r, i VARCHAR(255);
   DECLARE n DECIMAL(65, 30);
   DECLARE fm, dp, z INT DEFAULT 0;
-  IF v IS NULL OR fmt IS NULL THEN RETURN v; END IF;
+  IF v IS NULL OR fmt IS NULL AND v NOT REGEXP '^-?[0-9]*[.][0-9]+\$' THEN RETURN v; END IF;
+  IF fmt IS NULL THEN
+    SET r = TRIM(TRAILING '.' FROM TRIM(TRAILING '0' FROM v));
+    RETURN IF(r LIKE '0.%', SUBSTRING(r, 2), IF(r LIKE '-0.%', CONCAT('-', SUBSTRING(r, 3)), r));
+  END IF;
   SET m = UPPER(fmt);
   IF m LIKE 'FM%' THEN SET fm = 1, m = SUBSTRING(m, 3); END IF;
   IF m = '' OR m NOT REGEXP '^[09,.GD]+\$' THEN RETURN TO_CHAR(v, fmt); END IF;

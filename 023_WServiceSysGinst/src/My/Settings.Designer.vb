@@ -43,6 +43,23 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        'Installer of Windows services, and folder of the service WServiceVelmeVex and its console.
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("C:\WINDOWS\Microsoft.NET\Framework\v2.0.50727\installutil")>  _
+        Public ReadOnly Property InstallUtil() As String
+            Get
+                Return CType(Me("InstallUtil"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("C:\PRIRADEX\WServiceVelmeVex")>  _
+        Public ReadOnly Property CartellaServizio() As String
+            Get
+                Return CType(Me("CartellaServizio"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 

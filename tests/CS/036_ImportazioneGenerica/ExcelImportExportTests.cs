@@ -1,0 +1,113 @@
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.Globalization;
+using System.IO;
+using System.Threading;
+using ImportazioneGenerica;
+using NPOI.HSSF.UserModel;
+using NPOI.SS.UserModel;
+using NPOI.XSSF.UserModel;
+using Xunit;
+
+namespace Tests.ImportazioneGenerica
+{
+    public class ExcelImportExportTests
+    {
+        private static string TempFile(string ext) => Path.Combine(Path.GetTempPath(), "t036_" + Guid.NewGuid().ToString("N") + ext);
+
+        private static DataTable Articoli()
+        {
+            var t = new DataTable();
+            t.Columns.Add("CODICE", typeof(string));
+            t.Columns.Add("DESCR", typeof(string));
+            t.Columns.Add("PREZZO", typeof(decimal));
+            t.Rows.Add("00123", "Acqua", 1.5m);
+            t.Rows.Add("00456", "Cola", 2.25m);
+            return t;
+        }
+
+        /// <summary>The export writes a real .xls: headers (renamed where asked) in a bold first row, text kept as text, prices as numbers.</summary>
+        [Fact]
+        public void Export_WritesAnXlsWorkbook()
+        {
+            string file = TempFile(".xls");
+            var writer = new clsExcelWriter(Articoli(), file, null, new Dictionary<string, string> { { "DESCR", "Descrizione" } });
+            Assert.True(writer.CreateXls(false, ""));
+
+            using (var fs = File.OpenRead(file))
+            {
+                ISheet sheet = new HSSFWorkbook(fs).GetSheetAt(0);
+                IRow head = sheet.GetRow(0), row = sheet.GetRow(2);
+                Assert.Equal("CODICE", head.GetCell(0).StringCellValue);
+                Assert.Equal("Descrizione", head.GetCell(1).StringCellValue);
+                Assert.True(head.GetCell(0).CellStyle.GetFont(sheet.Workbook).IsBold);
+                Assert.Equal(CellType.String, row.GetCell(0).CellType);
+                Assert.Equal("00456", row.GetCell(0).StringCellValue);
+                Assert.Equal(2.25, row.GetCell(2).NumericCellValue);
+                Assert.Equal("#,##0.00", row.GetCell(2).CellStyle.GetDataFormatString());
+            }
+            File.Delete(file);
+        }
+
+        [Fact]
+        public void Export_WritesACsvFile()
+        {
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("it-IT");
+            string file = TempFile(".csv");
+            Assert.True(new clsExcelWriter(Articoli(), file).CreateCsv(false, file));
+            Assert.Equal(new[] { "CODICE;DESCR;PREZZO", "00123;Acqua;1,5", "00456;Cola;2,25" }, File.ReadAllLines(file));
+            File.Delete(file);
+        }
+
+        /// <summary>
+        /// The import reads the template's columns from row 2 on, drops line breaks from a cell and stops at the first
+        /// row whose mapped cells are all empty; a file that can't be opened is reported, not thrown.
+        /// </summary>
+        [Fact]
+        public void Import_ReadsTheTemplateColumnsOfAWorkbook()
+        {
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("it-IT");
+            string file = TempFile(".xlsx");
+            var book = new XSSFWorkbook();
+            ISheet sheet = book.CreateSheet("Articoli");
+            object[][] rows = { new object[] { "Descrizione", "Barcode", "Prezzo" }, new object[] { "Acqua\nNaturale", 8001, 1.5 },
+                                new object[] { "Cola", "0042", 2.0 }, new object[] { "", "", "" }, new object[] { "Oltre", 1, 1.0 } };
+            for (int r = 0; r < rows.Length; r++)
+            {
+                IRow row = sheet.CreateRow(r);
+                for (int c = 0; c < 3; c++)
+                    if (rows[r][c] is string s) row.CreateCell(c).SetCellValue(s); else row.CreateCell(c).SetCellValue(Convert.ToDouble(rows[r][c]));
+            }
+            using (var fs = File.Create(file))
+                book.Write(fs);
+
+            var modello = new clsModello();
+            modello.Items.Add(new clsItemModello { CodiceInformazione = "ARTICOLO_DESCR", NomeInformazione = "Descrizione Articolo", Colonna = 1 });
+            modello.Items.Add(new clsItemModello { CodiceInformazione = "ARTICOLO_BAR_CODE", NomeInformazione = "Bar Code Articolo", Colonna = 2, Chiave = true });
+            modello.Items.Add(new clsItemModello { CodiceInformazione = "ARTICOLO_PREZZO_VEN", NomeInformazione = "Prezzo di Vendita", Colonna = 3 });
+            modello.Items.Add(new clsItemModello { CodiceInformazione = "PERC_IVA", NomeInformazione = "IVA", Colonna = 0 });
+
+            var reader = new clsExcelReader(file, modello, null);
+            Assert.True(reader.Init());
+            Assert.True(reader.OpenFile(file));
+            Assert.True(reader.ReadFile());
+            reader.Dispose();
+
+            DataTable t = reader.Table;
+            Assert.False(t.Columns.Contains("PERC_IVA"));
+            Assert.Equal(2, t.Rows.Count);
+            Assert.Equal("AcquaNaturale", t.Rows[0]["ARTICOLO_DESCR"]);
+            Assert.Equal("8001", t.Rows[0]["ARTICOLO_BAR_CODE"]);
+            Assert.Equal("1,5", t.Rows[0]["ARTICOLO_PREZZO_VEN"]);
+            Assert.Equal("0042", t.Rows[1]["ARTICOLO_BAR_CODE"]);
+            Assert.Equal("2", t.Rows[1]["_NUMBER_ROW_"]);
+
+            var missing = new clsExcelReader(file + ".none", modello, null);
+            Assert.True(missing.Init());
+            Assert.False(missing.OpenFile(file + ".none"));
+            missing.Dispose();
+            File.Delete(file);
+        }
+    }
+}

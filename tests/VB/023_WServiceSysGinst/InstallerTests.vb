@@ -1,0 +1,40 @@
+''' <summary>
+''' The installer run as its shortcut runs it: "-I" installs the service WServiceVelmeVex through
+''' the installutil of its settings (this machine: the stand-in), "-U" removes it.
+''' </summary>
+Public Class InstallerTests
+    Private Shared Function Root() As String
+        Dim cDir As String = IO.Path.GetDirectoryName(GetType(InstallerTests).Assembly.Location)
+        Do Until IO.File.Exists(IO.Path.Combine(cDir, "Evolution.sln"))
+            cDir = IO.Path.GetDirectoryName(cDir)
+        Loop
+        Return cDir
+    End Function
+
+    Private Shared Sub RunInstaller(cCommand As String, cServices As String)
+        Dim cExe As String = IO.Directory.GetFiles(IO.Path.Combine(Root(), "023_WServiceSysGinst/src/bin"), "WServiceSysGinst.exe", IO.SearchOption.AllDirectories).First()
+        Dim oStart As New ProcessStartInfo("mono", """" & cExe & """ " & cCommand) With {.UseShellExecute = False, .WorkingDirectory = Root()}
+        oStart.EnvironmentVariables("EV_SERVICES_DIR") = cServices
+        Using oProcess = Process.Start(oStart)
+            Assert.True(oProcess.WaitForExit(60000))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub InstallAndUninstall()
+        Dim cServices As String = IO.Path.Combine(IO.Path.GetTempPath(), "ev-services-" & Guid.NewGuid.ToString("N"))
+        Dim cRegistration As String = IO.Path.Combine(cServices, "WServiceVelmeVex.service")
+        RunInstaller("-I", cServices)
+        For i As Integer = 1 To 50
+            If IO.File.Exists(cRegistration) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal(IO.Path.Combine(Root(), "stubs/WServiceVelmeVex/bin/Release/net48/WServiceVelmeVex.exe"), IO.File.ReadAllText(cRegistration))
+        RunInstaller("-U", cServices)
+        For i As Integer = 1 To 50
+            If Not IO.File.Exists(cRegistration) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.False(IO.File.Exists(cRegistration))
+    End Sub
+End Class
