@@ -20,7 +20,7 @@ namespace Tests.SIAE
         /// <summary>The checkout's root folder.</summary>
         public static string Root()
         {
-            string root = AppDomain.CurrentDomain.BaseDirectory;
+            string root = Path.GetDirectoryName(typeof(SiaeCard).Assembly.Location);
             while (!File.Exists(Path.Combine(root, "stubs/libSIAE/setup.sh"))) root = Path.GetDirectoryName(root);
             return root;
         }
