@@ -1033,26 +1033,26 @@ Public Class clsButtonNode
             Dim MyImageRectangle As New Rectangle(0, 0, MyImageWidth, MyImageHeigth)
             Dim MyImagePoint As Object = New Point((MyRectangle.Width - MyImageWidth) / 2 + 1, (MyRectangle.Height - MyImageHeigth) / 2)
             Select Case Me.ImageAlign
-                Case ContentAlignment.BottomCenter
+                Case System.Drawing.ContentAlignment.BottomCenter
                     MyImagePoint = New Point((MyRectangle.Width - MyImageWidth) / 2, CInt(MyRectangle.Height - MyImageHeigth - MyOffset))
-                Case ContentAlignment.BottomLeft
+                Case System.Drawing.ContentAlignment.BottomLeft
                     MyImagePoint = New Point(MyOffset, CInt(MyRectangle.Height - Me.Image.Height - MyOffset))
-                Case ContentAlignment.BottomRight
+                Case System.Drawing.ContentAlignment.BottomRight
                     MyImagePoint = New Point(MyRectangle.Width - MyImageWidth - MyOffset, MyRectangle.Height - MyImageHeigth - MyOffset)
-                Case ContentAlignment.MiddleCenter
+                Case System.Drawing.ContentAlignment.MiddleCenter
                     MyImagePoint = New Point((MyRectangle.Width - MyImageWidth) / 2 + MyOffset, (MyRectangle.Height - MyImageHeigth) / 2 + MyOffset)
 
                     MyImagePoint = New Point((MyRectangle.Width - MyImageWidth) / 2, (MyRectangle.Height - MyImageHeigth) / 2)
 
-                Case ContentAlignment.MiddleLeft
+                Case System.Drawing.ContentAlignment.MiddleLeft
                     MyImagePoint = New Point(MyOffset, (MyRectangle.Height - MyImageHeigth) / 2)
-                Case ContentAlignment.MiddleRight
+                Case System.Drawing.ContentAlignment.MiddleRight
                     MyImagePoint = New Point(MyRectangle.Width - MyImageWidth - MyOffset, (MyRectangle.Height - MyImageHeigth) / 2)
-                Case ContentAlignment.TopCenter
+                Case System.Drawing.ContentAlignment.TopCenter
                     MyImagePoint = New Point((MyRectangle.Width - MyImageWidth) / 2, MyOffset)
-                Case ContentAlignment.TopLeft
+                Case System.Drawing.ContentAlignment.TopLeft
                     MyImagePoint = New Point(MyOffset, MyOffset)
-                Case ContentAlignment.TopRight
+                Case System.Drawing.ContentAlignment.TopRight
                     MyImagePoint = New Point(MyRectangle.Width - MyImageWidth - MyOffset, MyOffset)
                 Case Else
             End Select
@@ -1079,23 +1079,23 @@ Public Class clsButtonNode
         Dim MyTextLocation As Point = New Point((mRectangle.Width - MySize.Width) / 2 + 2, (mRectangle.Height - MySize.Height) / 2 - 1)
 
         Select Case Me.TextAlign
-            Case ContentAlignment.BottomCenter
+            Case System.Drawing.ContentAlignment.BottomCenter
                 MyTextLocation = New Point((MyRectangle.Width - MySize.Width) / 2, MyRectangle.Height - MySize.Height - MyOffset)
-            Case ContentAlignment.BottomLeft
+            Case System.Drawing.ContentAlignment.BottomLeft
                 MyTextLocation = New Point(MyOffset, MyRectangle.Height - MySize.Height - MyOffset)
-            Case ContentAlignment.BottomRight
+            Case System.Drawing.ContentAlignment.BottomRight
                 MyTextLocation = New Point(MyRectangle.Width - MySize.Width - MyOffset, MyRectangle.Height - MySize.Height - MyOffset)
-            Case ContentAlignment.MiddleCenter
+            Case System.Drawing.ContentAlignment.MiddleCenter
                 MyTextLocation = New Point((MyRectangle.Width - MySize.Width) / 2 + 1, (MyRectangle.Height - MySize.Height) / 2)
-            Case ContentAlignment.MiddleLeft
+            Case System.Drawing.ContentAlignment.MiddleLeft
                 MyTextLocation = New Point(MyOffset, (MyRectangle.Height - MySize.Height) / 2)
-            Case ContentAlignment.MiddleRight
+            Case System.Drawing.ContentAlignment.MiddleRight
                 MyTextLocation = New Point(MyRectangle.Width - MySize.Width - MyOffset, (MyRectangle.Height - MySize.Height) / 2)
-            Case ContentAlignment.TopCenter
+            Case System.Drawing.ContentAlignment.TopCenter
                 MyTextLocation = New Point((MyRectangle.Width - MySize.Width) / 2, MyOffset)
-            Case ContentAlignment.TopLeft
+            Case System.Drawing.ContentAlignment.TopLeft
                 MyTextLocation = New Point(MyOffset, MyOffset)
-            Case ContentAlignment.TopRight
+            Case System.Drawing.ContentAlignment.TopRight
                 MyTextLocation = New Point(MyRectangle.Width - MySize.Width - MyOffset, MyOffset)
             Case Else
 

@@ -185,6 +185,7 @@ Public Class clsNodeTastiera
     Public Sub New(ByVal IdTastiera As Long, ByVal IdNodo As Long, ByVal Descr As String, ByVal TypeOfNode As DefTypeOfNodeTastiera, ByVal oNodoPadre As clsNodeTastiera)
         nIdTastiera = IdTastiera
         nIdNodo = IdNodo
+        cDescr = Descr
         Me.oNodoPadre = oNodoPadre
         nTypeOfNodeTastiera = TypeOfNode
         If Not Me.oNodoPadre Is Nothing Then
@@ -350,7 +351,7 @@ Public Class clsNodeTastiera
 		If Not Me.cIdValuta.Trim = "" Then
 			If Not oArticolo Is Nothing Then
 				oValuta = New clsValuta(cIdValuta, Connection)
-				Dim oListino As clsListino = Me.oArticolo.Listino(Me.nIdTipoListino, Me.cIdValuta)
+				Dim oListino As clsListino = Me.oArticolo.GetCurrentListino(Me.nIdTipoListino, Me.cIdValuta)
 				If Not oListino Is Nothing Then
 					Me.nPrezzoCorrente = oListino.Lordo
 				End If
@@ -562,7 +563,7 @@ Public Class clsNodeTastiera
                                 ' price list the price keeps its current value.
                                 If Not cIdValuta.Trim = "" Then
                                     oValuta = New clsValuta(cIdValuta, Me.Connection)
-                                    Dim oListino As clsListino = Me.oArticolo.Listino(Me.nIdTipoListino, Me.cIdValuta)
+                                    Dim oListino As clsListino = Me.oArticolo.GetCurrentListino(Me.nIdTipoListino, Me.cIdValuta)
                                     If Not oListino Is Nothing Then
                                         Me.nPrezzoCorrente = oListino.Lordo
                                     End If
@@ -1148,7 +1149,7 @@ Public Class clsNodeTastiera
                 Me.oArticolo.LoadListiniArticolo(Me.nIdTipoListino = 1)
             End If
 
-            Dim oListino As clsListino = Me.oArticolo.Listino(Me.nIdTipoListino, Me.cIdValuta, DataOra)
+            Dim oListino As clsListino = Me.oArticolo.GetCurrentListino(Me.nIdTipoListino, Me.cIdValuta, DataOra)
             If Not oListino Is Nothing Then
                 nPrezzoCorrente = oListino.Lordo
             End If

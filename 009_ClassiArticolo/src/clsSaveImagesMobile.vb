@@ -212,7 +212,7 @@ Public Class clsSaveImagesMobile
             ' String64. Base64 output is pure ASCII, so the encoding below loses nothing.
             msg = "String64=" + Convert.ToBase64String(System.Text.Encoding.ASCII.GetBytes(msg + "&ImageString=" + Image64))
 
-            Dim EncoderASCII As New Text.ASCIIEncoding
+            Dim EncoderASCII As New System.Text.ASCIIEncoding
             Dim PostData() As Byte = EncoderASCII.GetBytes(msg)
 
             oWebRequest.Timeout = 30000

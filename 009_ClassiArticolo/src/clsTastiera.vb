@@ -373,7 +373,11 @@ Public Class clsTastiera
         Return lRet
     End Function
 
+    ''' <summary>Traces the steps of a keyboard load (threads log together, one line at a time).</summary>
     Public Shared Sub LogLoadingTastiera(ByVal Message As String, ByVal oError As Exception)
+        SyncLock oObjectLockLogLoadTastiera
+            Trace.WriteLine(Date.Now.ToString("HH:mm:ss.fff") & " [" & Threading.Thread.CurrentThread.ManagedThreadId.ToString & "] " & Message & If(oError Is Nothing, "", " " & oError.ToString))
+        End SyncLock
     End Sub
 
     Private Shared oObjectLockLogLoadTastiera As New Object
@@ -577,7 +581,7 @@ Public Class clsTastiera
                     If oNode.FunzioneTastiera Is Nothing Then
                         oPars.Add(":pIDARTICOLO", 0)
                     Else
-                        oPars.Add(":pIDARTICOLO", ClassiInterfaccia.clsCatalogoFunzioniEvBox.GetIdFunzione(oNode.FunzioneTastiera.Codice))
+                        oPars.Add(":pIDARTICOLO", clsCatalogoFunzioniEvBox.GetIdFunzione(oNode.FunzioneTastiera.Codice))
                     End If
                 End If
             Else
@@ -1593,7 +1597,7 @@ Public Class clsTastiera
                 Try
                     Dim oSaveImagesMobile As New ClassiArticolo.clsSaveImagesMobile
                     If oSaveImagesMobile.InitModeSaveImagesMobile(Connection) Then
-                        If Not oSaveImagesMobile.TypeSave = clsSaveImagesMobile.DefTypeSave.NoSave Then
+                        If Not oSaveImagesMobile.TypeSave = clsSaveImagesMobile.DefTypeSaveImageMobile.Undefined Then
                             AddHandler oSaveImagesMobile.EventSavingImages, AddressOf CaptureInternalSaveImageMobileEvent
                             oSaveImagesMobile.Save(Connection, "PASSWORD_PLACEHOLDER", IdTastiera)
                             RemoveHandler oSaveImagesMobile.EventSavingImages, AddressOf CaptureInternalSaveImageMobileEvent

@@ -36,7 +36,7 @@ Public Class frmPropagazioneGenerale
             If Not oSourceConnection Is Nothing Then
                 ' Read once, when the form is built. A missing, non-numeric or failing value
                 ' leaves nMaxThreads at 0, which means unlimited. "3" gives 3.
-                Dim cMaxThread = GetProprietaGenerale(oSourceConnection, "MAX_CONNESSIONI_PROPAGAZIONE", "0")
+                Dim cMaxThread = ClassiArticoli.clsProgressivoDocumento.GetProprietaGenerale(oSourceConnection, "MAX_CONNESSIONI_PROPAGAZIONE", "0")
                 If IsNumeric(cMaxThread) Then
                     nMaxThreads = Val(cMaxThread)
                 End If

@@ -11,7 +11,7 @@ Imports ClassiInterfaccia
 Imports ImageResizer
 
 
-Public Module mdlBaseClasses
+Partial Public Module mdlBaseClasses
 
     ''' <summary>
     ''' Creates OFFLINE_TABLES if missing, then registers every table used offline with its

@@ -8,7 +8,7 @@ Imports System.Data.SqlClient
 Imports ImageResizer
 Imports Newtonsoft
 
-Public Module mdlBaseClasses
+Partial Public Module mdlBaseClasses
     ''' <summary>
     ''' Each object is created only when the Oracle dictionary of the current schema lacks it.
     ''' Existing tables and triggers are never changed, so edits to the DDL here do not reach

@@ -329,7 +329,7 @@ Partial Public Module mdlBaseClasses
         Try
             ' Ordering by COLUMN_ID makes the view's columns follow the table's column order.
             Dim ors As IRecordSet = oConnection.ExecuteQuery("SELECT COLUMN_NAME FROM USER_TAB_COLUMNS WHERE TABLE_NAME = 'VENDITE' ORDER BY COLUMN_ID")
-            Dim sbfields As New Text.StringBuilder
+            Dim sbfields As New System.Text.StringBuilder
             Dim sSQL As String
             While Not ors.EOF
                 ' The fixed leading columns are written once, on the first column row. That first

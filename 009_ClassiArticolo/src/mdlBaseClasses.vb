@@ -8,6 +8,71 @@ Partial Public Module mdlBaseClasses
     Private Const VersioneDatabaseEvo As Integer = 206
 
     ''' <summary>
+    ''' Brings the EVOLUTION schema up to VersioneDatabaseEvo at program start. Nothing is done when
+    ''' VERSIONE_DATABASE already holds that version. Otherwise the update runs while this
+    ''' workstation holds the LOCK_AGGIORNAMENTO_DB row (LockDatabase), and each step below creates
+    ''' or completes the objects it checks, in this order: tables before the views, triggers and
+    ''' functions that read them. A failing step does not stop the next ones; the version is stored
+    ''' only when every step went through, so the next start tries again. Returns True when the
+    ''' update ran on this start (the callers then check the objects that depend on it).
+    ''' </summary>
+    Public Function Evolution_CheckDatabaseTables(ByVal oConnection As IConnection) As Boolean
+        If GetDatabaseEvolutionVersion(oConnection) >= VersioneDatabaseEvo Then Return False
+
+        Dim oLock As IConnection = LockDatabase(oConnection)
+        If oLock Is Nothing Then Return False
+
+        Dim bRan As Boolean = False
+        Try
+            ' Another workstation may have completed the update while this one waited for the lock.
+            If GetDatabaseEvolutionVersion(oConnection) < VersioneDatabaseEvo Then
+                Dim oSteps As New List(Of Action(Of IConnection)) From {
+                    AddressOf CheckWebReports,
+                    AddressOf CheckTablesEvoMenuBlink,
+                    AddressOf CheckFornitoriAbituali,
+                    AddressOf CreateTotaliGiornalieri,
+                    AddressOf CreateTableINFO_SCONTI_DOC,
+                    AddressOf CreateTableANNULLI_TECNICI,
+                    AddressOf CreateViewV_TRANS_FISCALI,
+                    AddressOf CreateViewV_RIGHE_DOCUMENTI,
+                    AddressOf CheckCreateConsumiPeriodo,
+                    AddressOf CreateTrgMovimenti,
+                    AddressOf CreateTrgVendite,
+                    AddressOf CheckCreateInventari,
+                    AddressOf CheckCreateImmaginiVarianti,
+                    AddressOf CheckCreateMemoriaFiscalePostazioni,
+                    AddressOf CheckCreateCodArtContatori,
+                    AddressOf CheckCreateCombinazioniVarianti,
+                    AddressOf CheckTabelleImportExport,
+                    AddressOf CheckAnagraficheBase,
+                    AddressOf CheckUpdateTabellaNazioni,
+                    AddressOf CheckTablesOffline,
+                    AddressOf CheckTableLogFiscale,
+                    AddressOf CheckTableWebIIS,
+                    AddressOf CheckTablesOperatori,
+                    AddressOf CheckTableLayoutTipoUbicazione,
+                    AddressOf ImpostaStampantiPostazioni}
+                Dim bOk As Boolean = True
+                bRan = True
+                For Each oStep As Action(Of IConnection) In oSteps
+                    Try
+                        oStep(oConnection)
+                    Catch ex As Exception
+                        bOk = False
+                        Trace.WriteLine("Evolution_CheckDatabaseTables " & oStep.Method.Name & ": " & ex.Message)
+                    End Try
+                Next
+                If bOk Then SetDatabaseEvolutionVersion(oConnection, VersioneDatabaseEvo)
+            End If
+        Finally
+            ' Ends the transaction that holds the lock row.
+            oLock.RollBack()
+            oLock.Close()
+        End Try
+        Return bRan
+    End Function
+
+    ''' <summary>
     ''' Returns 0 when the table is missing or empty, when the value is null, or on any error.
     ''' </summary>
     Public Function GetDatabaseEvolutionVersion(ByVal oConnection As IConnection) As Long

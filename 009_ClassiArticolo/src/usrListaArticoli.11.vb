@@ -158,7 +158,7 @@ Partial Public Class usrListaArticoli
                             bOK = CheckLivelloCategoria(Connection, IdNewCategoria)
                             If Not bOK Then
                                 IdNewCategoria = 0
-                                MessageExclamation(String.Format("Attenzione superato il livello massimo di {0} delle categorie articoli.",
+                                BoxMsgBox.MessageExclamation(String.Format("Attenzione superato il livello massimo di {0} delle categorie articoli.",
                                                            GetMaxLivelloCategoria().ToString))
                             End If
                         Else
@@ -341,7 +341,7 @@ Partial Public Class usrListaArticoli
                     ' failure rolls back the re-parenting.
                     If Not CheckLivelloCategoria(Connection, IdCategoria) Then
                         Connection.RollBack()
-                        MessageExclamation(String.Format("Attenzione superato il livello massimo di {0} delle categorie articoli.",
+                        BoxMsgBox.MessageExclamation(String.Format("Attenzione superato il livello massimo di {0} delle categorie articoli.",
                                                          GetMaxLivelloCategoria().ToString))
                     Else
                         Connection.EndTransaction()

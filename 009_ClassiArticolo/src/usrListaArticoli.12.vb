@@ -156,7 +156,7 @@ Partial Public Class usrListaArticoli
                             If IdCategoriaSostitutiva > 0 And Not CollCategorieSostitutive.Contains(IdCategoriaSostitutiva.ToString) Then
                                 NweCategoria = New ClassiArticolo.ClassiArticoli.clsCategoriaArticolo(IdCategoriaSostitutiva, Connection)
 
-                                If BoxMsgBox.Message("Spostare gli articoli dalla categoria " & vbCrLf & OldCat.Descr & vbCrLf & " alla categoria " & vbCrLf & NweCategoria.Descr & " ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, System.Drawing.ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
+                                If BoxMsgBox.Message("Spostare gli articoli dalla categoria " & vbCrLf & OldCat.Descr & vbCrLf & " alla categoria " & vbCrLf & NweCategoria.Descr & " ?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, System.Drawing.ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
 
                                     ' The wait cursor is set before the try and cleared after it,
                                     ' so both the success and error paths restore it.
@@ -372,7 +372,7 @@ Partial Public Class usrListaArticoli
                                 NweCategoria = New ClassiArticolo.ClassiArticoli.clsCategoriaArticolo(IdCategoriaSostitutiva, Connection)
                             End If
 
-                            If BoxMsgBox.Message("Spostare le sottocategorie alla categoria" & vbCrLf & NweCategoria.Descr & " ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, System.Drawing.ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
+                            If BoxMsgBox.Message("Spostare le sottocategorie alla categoria" & vbCrLf & NweCategoria.Descr & " ?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, System.Drawing.ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
 
                             End If
                         End If

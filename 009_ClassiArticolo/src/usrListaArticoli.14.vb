@@ -517,8 +517,8 @@ Partial Public Class usrListaArticoli
 
             Dim oListContenuti As List(Of ClassiArticolo.ClassiArticoli.clsContenutoArticolo) = Nothing
 
-            Dim oListCategorieContenuto As Dictionary(Of Long, ClassiArticolo.ClassiArticoli.clsCategoriaContenutoArticolo) = ClassiArticolo.ClassiArticoli.clsCategoriaContenutoArticolo.GetListCategorieContenuto(Connection)
-            Dim oListTipiContenuto As Dictionary(Of Long, ClassiArticolo.ClassiArticoli.clsTipoContenutoArticolo) = ClassiArticolo.ClassiArticoli.clsTipoContenutoArticolo.GetListTipiContenuto(Connection)
+            Dim oListCategorieContenuto As List(Of ClassiArticolo.ClassiArticoli.clsCategoriaContenutoArticolo) = ClassiArticolo.ClassiArticoli.clsCategoriaContenutoArticolo.GetListCategorieContenuto(Connection)
+            Dim oListTipiContenuto As List(Of ClassiArticolo.ClassiArticoli.clsTipoContenutoArticolo) = ClassiArticolo.ClassiArticoli.clsTipoContenutoArticolo.GetListTipiContenuto(Connection)
             oListContenuti = ClassiArticolo.ClassiArticoli.clsContenutoArticolo.LoadContenutiArticolo(IdArticolo, Connection)
             oListCategorieContenuto = ClassiArticolo.ClassiArticoli.clsCategoriaContenutoArticolo.GetListCategorieContenuto(Connection)
             oListTipiContenuto = ClassiArticolo.ClassiArticoli.clsTipoContenutoArticolo.GetListTipiContenuto(Connection)

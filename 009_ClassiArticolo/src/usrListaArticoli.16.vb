@@ -57,6 +57,28 @@ Partial Public Class usrListaArticoli
     End Enum
 
     ''' <summary>
+    ''' The category layout as stored in EDIT_ARTICOLI_LAYOUT_CATEGORIE (same numbers as
+    ''' DefTypeViewCategorie).
+    ''' </summary>
+    Public Enum TypeOfViewCategorieEnum
+        Tree = 1
+        List = 2
+        Icon = 3
+        SmallIcon = 4
+    End Enum
+
+    ''' <summary>
+    ''' The article layout as stored in EDIT_ARTICOLI_LAYOUT_ARTICOLI, that is the ListView View value.
+    ''' </summary>
+    Public Enum TypeOfViewArticoloEnum
+        LargeIcon = View.LargeIcon
+        Details = View.Details
+        SmallIcon = View.SmallIcon
+        List = View.List
+        Tile = View.Tile
+    End Enum
+
+    ''' <summary>
     ''' A new item always starts with State 0; Parent and Path default to "" rather than Nothing.
     ''' </summary>
     Private Class clsItemDirectory

@@ -64,7 +64,7 @@ Partial Public Class usrListaArticoli
                 ' dragged item is ignored. Otherwise only the dragged item is moved.
                 If ListViewArticoli.SelectedItems.Count > 1 Then
 
-                    If BoxMsgBox.Message("Spostare gli articoli selezionati nella categoria " & vbCrLf & oNode.Categoria.Descr & " ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
+                    If BoxMsgBox.Message("Spostare gli articoli selezionati nella categoria " & vbCrLf & oNode.Categoria.Descr & " ?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
                         Try
                             ' All updates share one transaction, so any failure rolls back every
                             ' move in the batch.
@@ -81,7 +81,7 @@ Partial Public Class usrListaArticoli
                     End If
                 Else
                     Dim IdNodeArticolo As mdlBaseClasses.clsNodeListViewItem = e.Data.GetData(GetType(mdlBaseClasses.clsNodeListViewItem))
-                    If BoxMsgBox.Message("Spostare l'articolo" & vbCrLf & IdNodeArticolo.Articolo.Descr & vbCrLf & " nella categoria " & oNode.Categoria.Descr & " ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
+                    If BoxMsgBox.Message("Spostare l'articolo" & vbCrLf & IdNodeArticolo.Articolo.Descr & vbCrLf & " nella categoria " & oNode.Categoria.Descr & " ?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
 
                         Try
                             Connection.BeginTransaction()

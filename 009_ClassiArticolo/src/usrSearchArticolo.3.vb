@@ -1,6 +1,5 @@
 Imports Priradex.Data
 Imports Newtonsoft.Json
-Imports Priradex.Data.IConnection
 Imports ClassiArticolo.ClassiArticoli
 Imports System.Windows.Forms
 Imports ClassiInterfaccia

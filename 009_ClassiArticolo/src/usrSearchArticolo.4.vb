@@ -192,7 +192,7 @@ Partial Public Class usrSearchArticolo
 
 
             Try
-                Dim oSQL As Text.StringBuilder = Nothing
+                Dim oSQL As System.Text.StringBuilder = Nothing
                 Dim oParam As clsParameters = Nothing
 
                 Dim cColonneQuery As String = GetColonneQueryRicerca()
@@ -200,7 +200,7 @@ Partial Public Class usrSearchArticolo
                 lCheckIdAnagrafica = CheckExistsFieldNameListaColonne("IDANAGRAFICA")
                 lCheckIdArticolo = CheckExistsFieldNameListaColonne("IDARTICOLO")
 
-                oSQL = New Text.StringBuilder
+                oSQL = New System.Text.StringBuilder
 
                 If BarCodeToSearch.Trim <> "" Then
                     oSQL.Append("SELECT " & cColonneQuery)

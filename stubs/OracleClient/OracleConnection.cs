@@ -1,7 +1,8 @@
 // Stand-in for System.Data.OracleClient (see the README): the types and members that the suite calls,
 // handing on to MySqlConnector against MariaDB in sql_mode=ORACLE. The data source alias picks the server
 // through EV_DB_HOST / EV_DB_PORT (default the local stand-in, 127.0.0.1:3391, whose server runs in Oracle
-// mode); the Oracle user picks the database of that name, as an Oracle user is its schema.
+// mode); the Oracle user picks the database of that name, as an Oracle user is its schema (EV_DB_SCHEMA_<ALIAS>
+// sends one alias to a database of its own, as a branch has).
 using System.Collections.Generic;
 using System.Data.Common;
 using MySqlConnector;
@@ -77,12 +78,15 @@ namespace System.Data.OracleClient
 
         internal static string MapConnectionString(string oracle)
         {
-            string user = null;
+            string user = null, alias = "";
             foreach (var pair in SplitPairs(oracle))
             {
                 var key = pair.Key.Replace(" ", "").ToLowerInvariant();
                 if (key == "user" || key == "userid" || key == "uid" || key == "username") user = pair.Value.Trim();
+                if (key == "datasource") alias = pair.Value.Trim();
             }
+            // a branch's alias may name a database of its own: EV_DB_SCHEMA_<ALIAS>=database
+            string schema = Environment.GetEnvironmentVariable("EV_DB_SCHEMA_" + alias.ToUpperInvariant());
             if (string.IsNullOrEmpty(user)) throw new InvalidOperationException("ORA-01017: invalid username/password; logon denied");
             var b = new MySqlConnectionStringBuilder
             {
@@ -90,7 +94,7 @@ namespace System.Data.OracleClient
                 Port = uint.Parse(Environment.GetEnvironmentVariable("EV_DB_PORT") ?? "3391"),
                 UserID = Environment.GetEnvironmentVariable("EV_DB_USER") ?? "ev",
                 Password = Environment.GetEnvironmentVariable("EV_DB_PASSWORD") ?? "",
-                Database = user.ToLowerInvariant(),
+                Database = string.IsNullOrEmpty(schema) ? user.ToLowerInvariant() : schema,
                 AllowUserVariables = true,
                 IgnoreCommandTransaction = true,
                 ConvertZeroDateTime = true,

@@ -4,6 +4,12 @@ Namespace ClassiArticoli
 ''' Stock tracking type. Only id 1 counts as tracked.
 ''' </summary>
 Public Class clsTipoGiacenza
+
+    ''' <summary>TIPO_GIACENZA ids: 0 not tracked, 1 tracked stock.</summary>
+    Public Enum DefTipiGiacenza As Long
+        NESSUNA = 0
+        STOCK = 1
+    End Enum
     ''' <summary>
     ''' -1 keeps a parameterless instance from counting as tracked.
     ''' </summary>

@@ -17,10 +17,10 @@ Namespace ClassiArticoli
         ''' result is Nothing when no code gives a value above 0.
         ''' </summary>
         Public Function CheckIdScontoInQuantita(ByVal nQta As Decimal _
-                                      ) As ClassiArticolo.ClassiSconto.clsCodiceSconto
+                                      ) As ClassiArticoli.clsCodiceSconto
             'Torna lo sconto Abbinato che ha maggiore importo 
             'rispetto alla quantià passata ai parametri
-            Dim oScontoRet As ClassiArticolo.ClassiSconto.clsCodiceSconto = Nothing
+            Dim oScontoRet As ClassiArticoli.clsCodiceSconto = Nothing
             Dim nImporto As Decimal = 0
             Try
                 If CodiciSconto IsNot Nothing Then

@@ -48,7 +48,7 @@ Namespace ClassiArticoli
         Private oValiditaArticolo As New clsValiditaOggetto()
         Public Proprieta As New SortedList
         Private nIdModello As Long = 0
-        Private oModello As ClassiInterfaccia.clsModelloProprieta = Nothing
+        Private oModello As ClassiArticoli.clsModelloProprieta = Nothing
         Private lViewDibaInVendita As Boolean = False
         Private nModProponiMenu As Long = 0
         Private lProtezioneLogin As Boolean = False

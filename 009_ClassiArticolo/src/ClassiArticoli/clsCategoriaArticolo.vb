@@ -736,10 +736,10 @@ Namespace ClassiArticoli
                 nIdModelloArticolo = value
                 If Me.oCon IsNot Nothing Then
                     Try
-                        oModelloArticolo = ClassiProprieta.clsModelloProprieta.GetModelloOptimized("ARTICOLI", Me.nIdModelloArticolo)
+                        oModelloArticolo = ClassiArticoli.clsModelloProprieta.GetModelloOptimized("ARTICOLI", Me.nIdModelloArticolo)
                         If oModelloArticolo Is Nothing Then
-                            oModelloArticolo = New ClassiProprieta.clsModelloProprieta("ARTICOLI", Me.nIdModelloArticolo, Me.oCon)
-                            ClassiProprieta.clsModelloProprieta.SetModelloOptimized("ARTICOLI", oModelloArticolo)
+                            oModelloArticolo = New ClassiArticoli.clsModelloProprieta("ARTICOLI", Me.nIdModelloArticolo, Me.oCon)
+                            ClassiArticoli.clsModelloProprieta.SetModelloOptimized("ARTICOLI", oModelloArticolo)
                         End If
                     Catch ex As Exception
 
@@ -775,7 +775,7 @@ Namespace ClassiArticoli
         ''' Same walk as IdModelloArticoloFamily, returning that ancestor's model object, or
         ''' Nothing.
         ''' </summary>
-        Public ReadOnly Property ModelloArticoloFamily() As ClassiProprieta.clsModelloProprieta
+        Public ReadOnly Property ModelloArticoloFamily() As ClassiArticoli.clsModelloProprieta
             Get
                 Dim oRes As clsModelloProprieta = Nothing
                 If Me.nIdModelloArticolo = 0 Then
@@ -807,7 +807,7 @@ Namespace ClassiArticoli
                 nIdModelloListino = value
                 If Me.oCon IsNot Nothing Then
                     Try
-                        Me.oModelloListino = New ClassiProprieta.clsModelloProprieta("LISTINI", Me.nIdModelloListino, Me.oCon)
+                        Me.oModelloListino = New ClassiArticoli.clsModelloProprieta("LISTINI", Me.nIdModelloListino, Me.oCon)
                     Catch ex As Exception
 
                     End Try
@@ -815,20 +815,20 @@ Namespace ClassiArticoli
             End Set
         End Property
 
-        Public Property ModelloArticolo() As ClassiProprieta.clsModelloProprieta
+        Public Property ModelloArticolo() As ClassiArticoli.clsModelloProprieta
             Get
                 Return oModelloArticolo
             End Get
-            Set(ByVal Value As ClassiProprieta.clsModelloProprieta)
+            Set(ByVal Value As ClassiArticoli.clsModelloProprieta)
                 Me.oModelloArticolo = Value
             End Set
         End Property
 
-        Public Property ModelloListino() As ClassiProprieta.clsModelloProprieta
+        Public Property ModelloListino() As ClassiArticoli.clsModelloProprieta
             Get
                 Return Me.oModelloListino
             End Get
-            Set(ByVal Value As ClassiProprieta.clsModelloProprieta)
+            Set(ByVal Value As ClassiArticoli.clsModelloProprieta)
                 Me.oModelloListino = Value
             End Set
         End Property
@@ -845,7 +845,7 @@ Namespace ClassiArticoli
 
             Dim oImageCat As System.Drawing.Image = Nothing
 
-            If ClassiArticolo.clsLoadCategoriaArticoloImage.LoadCategoriaArticoloImage = True Then
+            If ClassiArticoli.clsLoadCategoriaArticoloImage.LoadCategoriaArticoloImage = True Then
                 Try
                     If Me.Connection.State = ConnectionState.Open Then
 
@@ -891,7 +891,7 @@ Namespace ClassiArticoli
                 Dim cFileName As String = ""
                 If oRes Is Nothing Then
                     Try
-                        cFileName = String.Format(My.Application.Info.DirectoryPath & "\temp\cacheIMG_CATART_{0}_{1}_{2}.jpg", ClassiArticolo.clsCacheImageFileSettings.Prefix, IdCategoria.ToString, dDataAggImage.Year.ToString("0000") & dDataAggImage.Month.ToString("00") & dDataAggImage.Day.ToString("00") & dDataAggImage.Hour.ToString("00") & dDataAggImage.Minute.ToString("00") & dDataAggImage.Second.ToString("00") & dDataAggImage.Millisecond.ToString("00").Replace(",", "."))
+                        cFileName = String.Format(My.Application.Info.DirectoryPath & "\temp\cacheIMG_CATART_{0}_{1}_{2}.jpg", ClassiArticoli.clsCacheImageFileSettings.Prefix, IdCategoria.ToString, dDataAggImage.Year.ToString("0000") & dDataAggImage.Month.ToString("00") & dDataAggImage.Day.ToString("00") & dDataAggImage.Hour.ToString("00") & dDataAggImage.Minute.ToString("00") & dDataAggImage.Second.ToString("00") & dDataAggImage.Millisecond.ToString("00").Replace(",", "."))
                         If System.IO.File.Exists(cFileName) = True Then
                             Dim bImg() As Byte = System.IO.File.ReadAllBytes(cFileName)
                             Dim img2 As System.Drawing.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(bImg))
@@ -928,7 +928,7 @@ Namespace ClassiArticoli
                             ' A failure to create the folder or write the file turns caching off
                             ' for the whole process. Later calls go straight to the database, but
                             ' this call still returns the image.
-                            ClassiArticolo.clsArticolo.lCanCacheImages = False
+                            ClassiArticoli.clsArticolo.lCanCacheImages = False
                         End Try
                     End If
                 End If

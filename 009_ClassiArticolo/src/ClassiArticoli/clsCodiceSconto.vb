@@ -336,7 +336,7 @@ Public Class clsCodiceSconto
             ' Uses the lower of the code's own Perc and the allowed percentage, rounded to
             ' Arrotondamento decimals. Lordo 12.5, nQta 3 and 10% give 3.75. An allowed percentage
             ' of 0 or less gives 0.
-            CalcTotaleScontoRigaDocumento = Math.Round(oListino.Lordo * nQta / 100 * Math.Min(Me.Perc, nPerc), oListino.Arrotondamento)
+            CalcTotaleScontoRigaDocumento = Math.Round(oListino.Lordo * nQta / 100 * Math.Min(Me.Perc, nPerc), CInt(oListino.Arrotondamento))
           End If
         End If
       End If
@@ -374,11 +374,11 @@ Public Class clsCodiceSconto
         If Me.QtaMin <= nQta AndAlso Me.QtaScontata > 0 AndAlso Math.Truncate(nQta / Me.QtaMin) > 0 Then
           Dim nMoltQta As Decimal = Math.Truncate(nQta / Me.QtaMin)
           If nMoltQta > 0 Then
-            CalcTotaleScontoRigaDocumentoOverArticolo = Math.Round(oListino.Lordo * Me.QtaScontata * nMoltQta, oListino.Arrotondamento)
+            CalcTotaleScontoRigaDocumentoOverArticolo = Math.Round(oListino.Lordo * Me.QtaScontata * nMoltQta, CInt(oListino.Arrotondamento))
           End If
         End If
       Else
-        CalcTotaleScontoRigaDocumentoOverArticolo = Math.Round(oListino.Lordo * nQta / 100 * Me.Perc, oListino.Arrotondamento)
+        CalcTotaleScontoRigaDocumentoOverArticolo = Math.Round(oListino.Lordo * nQta / 100 * Me.Perc, CInt(oListino.Arrotondamento))
       End If
     Catch ex As Exception
       CalcTotaleScontoRigaDocumentoOverArticolo = 0

@@ -198,7 +198,7 @@ Public Class clsDistintaBase
                           oRecordSet.Fields("scala_udm").Value.ToString, _
                           oRecordSet.Fields("qta").Value, _
                           oRecordSet.Fields("inizio_validita").Value, _
-                          oRecordSet.Fields("riga_distinta").Value.ToString _
+                          CLng(oRecordSet.Fields("riga_distinta").Value) _
                           )
           Else
             oRigaDistintaBase = New clsRigaDistintaBase( _
@@ -212,7 +212,7 @@ Public Class clsDistintaBase
                           oRecordSet.Fields("scala_udm").Value.ToString, _
                           oRecordSet.Fields("qta").Value, _
                           oRecordSet.Fields("inizio_validita").Value, _
-                          oRecordSet.Fields("riga_distinta").Value.ToString _
+                          CLng(oRecordSet.Fields("riga_distinta").Value) _
                           )
           End If
         Else

@@ -202,14 +202,14 @@ Partial Public Class clsDocumento
             ' user_tables stores unquoted names in upper case, so the names compared here must
             ' stay upper case.
             Sql = "select table_name from user_tables where table_name = 'LOG_DOCUMENTI_ANN'"
-            If Me.Connection.ExecuteQuery(Sql).EOF Then
+            If CType(Me.Connection.ExecuteQuery(Sql), IRecordSet).EOF Then
                 ' The log table copies the column layout of DOCUMENTI. Only rows with IDDOC -1
                 ' would be copied into it.
                 Sql = "create table LOG_DOCUMENTI_ANN as select * from DOCUMENTI where IDDOC = -1"
                 Me.Connection.ExecuteNonQuery(Sql, False)
             End If
             Sql = "select table_name from user_tables where table_name = 'LOG_VENDITE_ANN'"
-            If Me.Connection.ExecuteQuery(Sql).EOF Then
+            If CType(Me.Connection.ExecuteQuery(Sql), IRecordSet).EOF Then
                 Sql = "create table LOG_VENDITE_ANN as select * from VENDITE where IDDOC = -1"
                 Me.Connection.ExecuteNonQuery(Sql, False)
             End If

@@ -29,6 +29,14 @@ Partial Public Class clsDocumento
         StatoDocumentiAnnullato = 1
         StatoDocumentoDaFatturare = 2
         StatoDocumentoFatturato = 3
+        ' Names the other parts use: a receipt set aside (Sospeso) and an order fulfilled (Evaso)
+        ' are states of their own.
+        APERTO = StatoDocumentoAttivo
+        [Default] = StatoDocumentoAttivo
+        Annullato = StatoDocumentiAnnullato
+        Cancellato = StatoDocumentiAnnullato
+        Sospeso = 4
+        Evaso = 5
     End Enum
 
     Public Enum DefTipiDocumento As Long
@@ -50,6 +58,108 @@ Partial Public Class clsDocumento
         DocumentoORDINE_FORNITORE = 38
         DocumentoTrasferimentoInterno = 40
         DocumentoSospesoScontrino = 42
+        DocumentoScontrino = DocumentoScontrinoNORMALE
+        ''' <summary>Customer-order rows: the type the row states (STATO_AVANZAMENTO) belong to.</summary>
+        DDT = DocumentoORDINE_CLIENTE
+        DocumentoRICHIESTA_FISCALE = 44
+        DocumentoPREVENTIVO_CONTRATTO = 46
+        DocumentoINVENTARIO_PREVISIONALE = 48
+        DocumentoDDT_RESO = 50
+        DocumentoDDT_ENTRATA_RESO = 52
+        DocumentoDDT_USC = 54
+        DocumentoDDT_ENTRATA_DEPOSTIO = 56
+        DocumentoDDT_TRASF_ASS = 58
+        DocumentoDDT_ENTRATA_ASS = 60
+        DocumentoDDT_TRASF_INTERNO = 62
+        ' Names the other parts (012 013 014 017) use for the types above.
+        Scontrino = DocumentoScontrinoNORMALE
+        SCONTR = DocumentoScontrinoNORMALE
+        Vendita = DocumentoScontrinoNORMALE
+        Fattura = DocumentoFATTURA_IMMEDIATA
+        FATTU = DocumentoFATTURA_IMMEDIATA
+        Ricevuta = DocumentoRICEVUTA_FISCALE
+        RicevutaFiscale = DocumentoRICEVUTA_FISCALE
+        Ordine = DocumentoORDINE_CLIENTE
+        ORDIN = DocumentoORDINE_CLIENTE
+        OrdineVE = DocumentoORDINE_CLIENTE
+        DOC_ORDINE_VENDITA = DocumentoORDINE_CLIENTE
+        OrdineClienteDaEvadere = DocumentoORDINE_CLIENTE
+        Reso_Cliente = DocumentoBollaDiReso
+        clsDocumento_BollaReso = DocumentoBollaDiReso
+        INVENTARIO = DocumentoINVENTARIO
+        DOC_INVENTARIO_DEFINITIVO = DocumentoINVENTARIO
+        BollaDiEntrata = DocumentoBollaDiEntrata
+        BollaDiCarico = DocumentoBollaDiEntrata
+        Bolla_Di_Entrata_Merce = DocumentoBollaDiEntrata
+        Carico = DocumentoBollaDiEntrata
+        clsDocumento_BollaEntrata = DocumentoBollaDiEntrata
+        BollaDiUscita = DocumentoBollaDiUscita
+        DOC_USCITA = DocumentoBollaDiUscita
+        Scarico = DocumentoBollaDiUscita
+        Scarico_Cliente = DocumentoBollaDiUscita
+        clsDocumento_BollaUscita = DocumentoBollaDiUscita
+        DOC_USCITA_DANNEGGIATA_SCADUTA = DocumentoBollaDiUscitaPerDanni
+        Scarto = DocumentoBollaDiUscitaPerDanni
+        clsDocumento_BollaUscitaDanni = DocumentoBollaDiUscitaPerDanni
+        DOC_TRASFERIMENTO = DocumentoBollaDiUscitaTrasferimento
+        clsDocumento_BollaTrasferimento = DocumentoBollaDiUscitaTrasferimento
+        INVENTARIO_PROVVISORIO = DocumentoINVENTARIO_PROVVISORIO
+        InventarioProvvisorio = DocumentoINVENTARIO_PROVVISORIO
+        EntrataAuto = DocumentoENTRATA_MERCE_AUTOMATICA
+        Bolla_Di_Entrata_Merce_Per_Giacenza_Negativa = DocumentoENTRATA_MERCE_AUTOMATICA
+        OrdineFornitore = DocumentoORDINE_FORNITORE
+        Ordine_Da_Fornitore = DocumentoORDINE_FORNITORE
+        OrdineCaricoASupplier = DocumentoORDINE_FORNITORE
+        Trasferimento = DocumentoTrasferimentoInterno
+        ' Types of their own that only the other parts name.
+        FatturaDifferita = 64
+        NotaCredito = 66
+        NotaDiCreditoAccredito = 68
+        Accredito = 70
+        FattureDaPagare = 72
+        BolleAccompagnato = 74
+        InventarioAnteprima = 76
+        InventarioScarico = 78
+        InventarioVENDITA = 80
+        SCARICO_INVENTARIO = 82
+        SCARICO_INVENTARIO_VENDITA = 84
+        MOV_STORAGE = 86
+        DocSottoscortaAnteprima = 88
+        EntrATConsAperto = 90
+        EntrATResiAperto = 92
+        PrenotazioneMerceInterna = 94
+        RapportoAssistenzaTecnicaASupplier = 96
+        ReportAcquistoTecnico = 98
+        ReportAssistenzaTecnicaToBC = 100
+        Reso_Cliente_DaScarico = 102
+        Reso_Gestore = 104
+        Scarico_Gestore = 106
+        Scarico_RifornimentoDID = 108
+    End Enum
+
+    ''' <summary>CAUSALI ids of the standard document types (2 sale, 4 load, 6 unload).</summary>
+    Public Enum DefCausaliDocumento As Long
+        Vendita = 2
+        Acquisto = 4
+        Reso = 6
+        Inventario = 8
+    End Enum
+
+    ''' <summary>COND_PAG id of the standard payment terms.</summary>
+    Public Enum DefCondizioniPagamento As Long
+        PAGA_E_STAMPA = 1
+    End Enum
+
+    ''' <summary>TIPO_GIACENZA ids: 0 no stock, 1 stock tracked.</summary>
+    Public Enum eTipoGiacenza As Long
+        NESSUNA_GESTIONE = 0
+        ROTTURA_CARICO = 1
+        GiacenzaReale = 1
+    End Enum
+
+    ''' <summary>Row state of a customer order that is closed (invoiced).</summary>
+    Public Enum DefStatoRigaOrdineCliente As Long
+        StatoRigaChiusa = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Fatturato
     End Enum
 
     ''' <summary>

@@ -11,20 +11,20 @@ Partial Public Class clsDocumento
 
 #Region "Events"
 
-    Public Event RigaDocumentoAdded(ByVal RigaDocumento As ClassiArticoli.clsRigheDocumento)
-    Public Event RigaDocumentoUpdated(ByVal RigaDocumento As ClassiArticoli.clsRigheDocumento)
-    Public Event RigaDocumentoRemove(ByVal RigaDocumento As ClassiArticoli.clsRigheDocumento)
-    Public Event TotaleDocumentoChanged(ByVal oDoc As ClassiArticoli.clsDocumento)
+    Public Event RigaDocumentoAdded As RigaDocumentoAddedEventHandler
+    Public Event RigaDocumentoUpdated As RigaDocumentoUpdatedEventHandler
+    Public Event RigaDocumentoRemove As RigaDocumentoRemoveEventHandler
+    Public Event TotaleDocumentoChanged As TotaleDocumentoChangedEventHandler
 
-    Public Event RigheDocumentoCleared()
+    Public Event RigheDocumentoCleared As RigheDocumentoClearedEventHandler
 
 
     ''' <summary>
     ''' Questo evento è scatenato quando le cards del documento cambiano
     ''' </summary>
-    Public Event CardsChanged(ByVal oCards As clsCardsDocumento)
+    Public Event CardsChanged As CardsChangedEventHandler
 
-    Public Event SESSION_ID_GIACENZA_Changed(sSession_id As String)
+    Public Event SESSION_ID_GIACENZA_Changed As SESSION_ID_GIACENZA_ChangedEventHandler
 
 
 #End Region

@@ -279,7 +279,7 @@ Public Class clsListinoArticolo
     ''' Default property. Returns the first active price (IdStato 0) valid at DataOra, in load
     ''' order. An end of Nothing means no expiry, and the end date itself is still valid.
     ''' </summary>
-    Default ReadOnly Property GetCurrentListino(Optional ByVal DataOra As DateTime = Nothing) As clsListino
+    ReadOnly Property GetCurrentListino(Optional ByVal DataOra As DateTime = Nothing) As clsListino
         Get
             Dim oCurList As clsListino = Nothing
             If Me.Listini.Count > 0 Then

@@ -21,7 +21,7 @@ Public Class clsProgressivoDocumento
   ''' <summary>
   ''' Returns DefaultValue when the property row is missing, its value is null, or the query fails.
   ''' </summary>
-  Private Shared Function GetProprietaGenerale(ByVal Connection As IConnection, _
+  Friend Shared Function GetProprietaGenerale(ByVal Connection As IConnection, _
                                 ByVal Proprieta As String, _
                                 ByVal DefaultValue As String) As String
     Dim cRet As String = DefaultValue

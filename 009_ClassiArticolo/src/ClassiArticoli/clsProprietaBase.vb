@@ -2284,7 +2284,7 @@ Namespace ClassiArticoli
                     If cCampo.Trim <> "" Then
                         ' A column that is already in the layout only gets its label refreshed.
                         ' Position, visibility and width set by users survive every rebuild.
-                        If Connection.ExecuteQuery("SELECT * FROM LAYOUT_RICERCA_ARTICOLO WHERE TIPO_RICERCA = -5 AND NOME_COLONNA = :pNOME_COLONNA", New Priradex.Data.clsParameters(":pNOME_COLONNA", cCampo)).EOF Then
+                        If CType(Connection.ExecuteQuery("SELECT * FROM LAYOUT_RICERCA_ARTICOLO WHERE TIPO_RICERCA = -5 AND NOME_COLONNA = :pNOME_COLONNA", New Priradex.Data.clsParameters(":pNOME_COLONNA", cCampo)), Priradex.Data.IRecordSet).EOF Then
                             ' New columns go after the last one. Example: positions 0 to 14 give
                             ' 15, and an empty layout gives 0.
                             Dim oRs As Priradex.Data.IRecordSet = Connection.ExecuteQuery("SELECT NVL(MAX(POS_COLONNA),-1) + 1 AS POS_COLONNA FROM LAYOUT_RICERCA_ARTICOLO WHERE TIPO_RICERCA = -5")
@@ -2310,7 +2310,7 @@ Namespace ClassiArticoli
                             ' comparison with null is not true.
                             Connection.ExecuteNonQuery("UPDATE LAYOUT_RICERCA_ARTICOLO SET DESC_COLONNA = :pDESC_COLONNA WHERE TIPO_RICERCA = :pTIPO_RICERCA AND NOME_COLONNA = :pNOME_COLONNA AND DESC_COLONNA <> :pDESC_COLONNA", cParameters, True)
                         End If
-                        If Connection.ExecuteQuery("SELECT * FROM LAYOUT_PRINT_ARTICOLO WHERE TIPO_RICERCA = -5 AND NOME_COLONNA = :pNOME_COLONNA", New Priradex.Data.clsParameters(":pNOME_COLONNA", cCampo)).EOF Then
+                        If CType(Connection.ExecuteQuery("SELECT * FROM LAYOUT_PRINT_ARTICOLO WHERE TIPO_RICERCA = -5 AND NOME_COLONNA = :pNOME_COLONNA", New Priradex.Data.clsParameters(":pNOME_COLONNA", cCampo)), Priradex.Data.IRecordSet).EOF Then
                             Dim oRs As Priradex.Data.IRecordSet = Connection.ExecuteQuery("SELECT NVL(MAX(POS_COLONNA),-1) + 1 AS POS_COLONNA FROM LAYOUT_PRINT_ARTICOLO WHERE TIPO_RICERCA = -5")
                             nPosColonna = oRs.Fields("POS_COLONNA").Value
                             oRs.Close()
@@ -2351,7 +2351,7 @@ Namespace ClassiArticoli
                         cDescrCampo = cCampo
                     End If
                     If cCampo.Trim <> "" Then
-                        If Connection.ExecuteQuery("SELECT * FROM LAYOUT_RICERCA_ARTICOLO WHERE TIPO_RICERCA = -5 AND NOME_COLONNA = :pNOME_COLONNA", New Priradex.Data.clsParameters(":pNOME_COLONNA", cCampo)).EOF Then
+                        If CType(Connection.ExecuteQuery("SELECT * FROM LAYOUT_RICERCA_ARTICOLO WHERE TIPO_RICERCA = -5 AND NOME_COLONNA = :pNOME_COLONNA", New Priradex.Data.clsParameters(":pNOME_COLONNA", cCampo)), Priradex.Data.IRecordSet).EOF Then
                             Dim oRs As Priradex.Data.IRecordSet = Connection.ExecuteQuery("SELECT NVL(MAX(POS_COLONNA),-1) + 1 AS POS_COLONNA FROM LAYOUT_RICERCA_ARTICOLO WHERE TIPO_RICERCA = -5")
                             nPosColonna = oRs.Fields("POS_COLONNA").Value
                             oRs.Close()
@@ -2370,7 +2370,7 @@ Namespace ClassiArticoli
                             cParameters.Add(":pDESC_COLONNA", cDescrCampo)
                             Connection.ExecuteNonQuery("UPDATE LAYOUT_RICERCA_ARTICOLO SET DESC_COLONNA = :pDESC_COLONNA WHERE TIPO_RICERCA = :pTIPO_RICERCA AND NOME_COLONNA = :pNOME_COLONNA AND DESC_COLONNA <> :pDESC_COLONNA", cParameters, True)
                         End If
-                        If Connection.ExecuteQuery("SELECT * FROM LAYOUT_PRINT_ARTICOLO WHERE TIPO_RICERCA = -5 AND NOME_COLONNA = :pNOME_COLONNA", New Priradex.Data.clsParameters(":pNOME_COLONNA", cCampo)).EOF Then
+                        If CType(Connection.ExecuteQuery("SELECT * FROM LAYOUT_PRINT_ARTICOLO WHERE TIPO_RICERCA = -5 AND NOME_COLONNA = :pNOME_COLONNA", New Priradex.Data.clsParameters(":pNOME_COLONNA", cCampo)), Priradex.Data.IRecordSet).EOF Then
                             Dim oRs As Priradex.Data.IRecordSet = Connection.ExecuteQuery("SELECT NVL(MAX(POS_COLONNA),-1) + 1 AS POS_COLONNA FROM LAYOUT_PRINT_ARTICOLO WHERE TIPO_RICERCA = -5")
                             nPosColonna = oRs.Fields("POS_COLONNA").Value
                             oRs.Close()
@@ -2397,7 +2397,7 @@ Namespace ClassiArticoli
                     End If
                     cDescrCampo = cCampo
                     If cCampo.Trim <> "" Then
-                        If Connection.ExecuteQuery("SELECT * FROM LAYOUT_RICERCA_ARTICOLO WHERE TIPO_RICERCA = -5 AND NOME_COLONNA = :pNOME_COLONNA", New Priradex.Data.clsParameters(":pNOME_COLONNA", cCampo)).EOF Then
+                        If CType(Connection.ExecuteQuery("SELECT * FROM LAYOUT_RICERCA_ARTICOLO WHERE TIPO_RICERCA = -5 AND NOME_COLONNA = :pNOME_COLONNA", New Priradex.Data.clsParameters(":pNOME_COLONNA", cCampo)), Priradex.Data.IRecordSet).EOF Then
                             Dim oRs As Priradex.Data.IRecordSet = Connection.ExecuteQuery("SELECT NVL(MAX(POS_COLONNA),-1) + 1 AS POS_COLONNA FROM LAYOUT_RICERCA_ARTICOLO WHERE TIPO_RICERCA = -5")
                             nPosColonna = oRs.Fields("POS_COLONNA").Value
                             oRs.Close()
@@ -2418,7 +2418,7 @@ Namespace ClassiArticoli
                             cParameters.Add(":pDESC_COLONNA", cDescrCampo)
                             Connection.ExecuteNonQuery("UPDATE LAYOUT_RICERCA_ARTICOLO SET DESC_COLONNA = :pDESC_COLONNA WHERE TIPO_RICERCA = :pTIPO_RICERCA AND NOME_COLONNA = :pNOME_COLONNA AND DESC_COLONNA <> :pDESC_COLONNA", cParameters, True)
                         End If
-                        If Connection.ExecuteQuery("SELECT * FROM LAYOUT_PRINT_ARTICOLO WHERE TIPO_RICERCA = -5 AND NOME_COLONNA = :pNOME_COLONNA", New Priradex.Data.clsParameters(":pNOME_COLONNA", cCampo)).EOF Then
+                        If CType(Connection.ExecuteQuery("SELECT * FROM LAYOUT_PRINT_ARTICOLO WHERE TIPO_RICERCA = -5 AND NOME_COLONNA = :pNOME_COLONNA", New Priradex.Data.clsParameters(":pNOME_COLONNA", cCampo)), Priradex.Data.IRecordSet).EOF Then
                             Dim oRs As Priradex.Data.IRecordSet = Connection.ExecuteQuery("SELECT NVL(MAX(POS_COLONNA),-1) + 1 AS POS_COLONNA FROM LAYOUT_PRINT_ARTICOLO WHERE TIPO_RICERCA = -5")
                             nPosColonna = oRs.Fields("POS_COLONNA").Value
                             oRs.Close()

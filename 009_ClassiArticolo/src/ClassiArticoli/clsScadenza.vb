@@ -251,6 +251,7 @@ Public Class clsModPagProviderAssembly
     End Sub
 
     Private Shared Sub DebugMsg(ByVal Message As String)
+        Debug.WriteLine(Message)
     End Sub
 
     Private Shared Function PercorsoInCartella(ByVal cCartella As String, ByVal cNomeFile As String) As String

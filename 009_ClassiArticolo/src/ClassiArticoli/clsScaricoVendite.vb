@@ -1141,7 +1141,7 @@ Public Class clsScaricoVendite
           oConnection.RollBack()
 
           ClassiInterfaccia.BoxMsgBox.Message("Errore durante lo scarico. Operazione Annullata." & vbCrLf & _
-                      "Dettagli: " & ex.ToString(), MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
+                      "Dettagli: " & ex.ToString(), MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
         End Try
       Else
         ' Taken when the run has no 'A' rows to move. It runs the same pass as above, but in
@@ -1250,7 +1250,7 @@ Public Class clsScaricoVendite
       lReturn = False
 
       ClassiInterfaccia.BoxMsgBox.Message("Errore durante lo scarico. Operazione Annullata." & vbCrLf & _
-                  "Dettagli: " & ex.ToString(), MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
+                  "Dettagli: " & ex.ToString(), MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
     End Try
 
     Return lReturn
@@ -1267,7 +1267,7 @@ Public Class clsScaricoVendite
       Dim oRSVenditaScaricata As IRecordSet = oConnection.ExecuteQuery("SELECT IDVEND FROM VENDITE WHERE IDSTATO = 0 AND IDVEND = :pIDVEND", New clsParameters(":pIDVEND", IdVend))
 
       Do While Not oRSVenditaScaricata.EOF
-        Dim sbSQL As New Text.StringBuilder
+        Dim sbSQL As New System.Text.StringBuilder
 
         sbSQL.Append("SELECT ")
         sbSQL.Append(" IDVEND,")
@@ -1308,7 +1308,7 @@ Public Class clsScaricoVendite
         Dim oRSVendita As IRecordSet = oConnection.ExecuteQuery(sbSQL.ToString(), New clsParameters(":pIDVEND", oRSVenditaScaricata.Fields("idvend").Value))
 
         Do While Not oRSVendita.EOF
-          sbSQL = New Text.StringBuilder
+          sbSQL = New System.Text.StringBuilder
 
           sbSQL.Append("INSERT INTO COSTO_VENDITE")
           sbSQL.Append(" (IDVEND, IDCOMPONENTE, IDSERIALE, IDUDM, SCALA_UDM, QTA_COMPONENTE, IDDISTINTA, RIGA_DISTINTA, IDTIPO_GIACENZA, CARICO, SCARICO, IDARTICOLO_VEN, IDSERIALE_VEN, IDUDM_VEN, SCALA_UDM_VEN, QTA_VEN, IDCAUSALE_VEN, DATA_VEN, IDMOV, IDCAUSALE, TIPO, IDMOV_ORG, IDVEND_ORG, IDCOSTO, COSTO_LORDO, COSTO_NETTO, TOT_LORDO, TOT_NETTO, TOT_LORDO_SCONTATO, TOT_NETTO_SCONTATO, PRC_SCONTO1, PRC_SCONTO2)")

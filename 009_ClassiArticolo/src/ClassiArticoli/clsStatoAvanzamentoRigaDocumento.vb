@@ -138,6 +138,56 @@ Public Class clsStatoAvanzamentoRigaDocumento
     InFatturazione = 22
     Fatturato = 24
     NonFatturato = 26
+    ' Names the other parts (013 014) use for the states above.
+    None = Undefined
+    STANDARD = Undefined
+    IN_SOSPESO = InSospeso
+    StatoInSospeso = InSospeso
+    IN_ORDINE = InOrdine
+    StatoInOrdine = InOrdine
+    ORDINATO = InOrdine
+    ORDINATA = InOrdine
+    IN_PRODUZIONE = InProduzione
+    StatoInProduzione = InProduzione
+    RIO_PRONTO = Pronto
+    rigaPronta = Pronto
+    StatoDaConsegnare = Pronto
+    CONSEGNATA = Consegnato
+    EVASO = Consegnato
+    ANNULLATO = Eliminato
+    rigaAnnullata = Eliminato
+    RIO_ELIMINATO = Eliminato
+    ' States of their own that only the other parts name.
+    PARZIALMENTE_IN_PRODUZIONE = 30
+    PARZIALMENTE_CONSEGNATO = 31
+    CONSEGNATA_PARTE = 31
+    PARZ_EVASO = 31
+    Parziale = 31
+    CONSEGNATA_TUTTO_NEGATIVO = 32
+    IN_CONSEGNA = 33
+    IN_DOCUMENTO_FINALE = 34
+    GIACENZA_DA_ASSEGNARE = 35
+    INSERTING_BY_CASSA = 36
+    Importato_da_sito = 37
+    ORDINE_A_CARICO = 38
+    Ordine_provvisorio = 39
+    PRENOTATO = 40
+    PRESA_IN_CARICO = 41
+    Pagato = 42
+    QUADRATI_CHIUSI = 43
+    Riportato_in_archivio_ed_eliminato = 44
+    STAMPA_SCONTRINO = 45
+    STORNATO = 46
+    Stampato = 47
+    StampatoInAttesaDiEvasione = 48
+    TAVOLI_COPERTI = 49
+    TICKET_STAMPATO = 50
+    VIA_ALIMENTI = 51
+    WAIT = 52
+    WAIT_PAY = 53
+    WAIT_PICK = 54
+    rigaImpegnata = 55
+    CONTO = 56
   End Enum
 
   ''' <summary>
@@ -179,23 +229,23 @@ Public Class clsStatoAvanzamentoRigaDocumento
       Case clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Undefined
         idtipdoc = 0
       Case clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.NonFatturato
-        idtipdoc = CStr(clsTipoDocumento.DefTipiDocumento.DDT)
+        idtipdoc = CStr(clsDocumento.DefTipiDocumento.DDT)
       Case clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InSospeso
-        idtipdoc = CStr(clsTipoDocumento.DefTipiDocumento.DDT)
+        idtipdoc = CStr(clsDocumento.DefTipiDocumento.DDT)
       Case clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InOrdine
-        idtipdoc = CStr(clsTipoDocumento.DefTipiDocumento.DDT)
+        idtipdoc = CStr(clsDocumento.DefTipiDocumento.DDT)
       Case clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InProduzione
-        idtipdoc = CStr(clsTipoDocumento.DefTipiDocumento.DDT)
+        idtipdoc = CStr(clsDocumento.DefTipiDocumento.DDT)
       Case clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Pronto
-        idtipdoc = CStr(clsTipoDocumento.DefTipiDocumento.DDT)
+        idtipdoc = CStr(clsDocumento.DefTipiDocumento.DDT)
       Case clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Consegnato
-        idtipdoc = CStr(clsTipoDocumento.DefTipiDocumento.DDT)
+        idtipdoc = CStr(clsDocumento.DefTipiDocumento.DDT)
       Case clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Eliminato
-        idtipdoc = CStr(clsTipoDocumento.DefTipiDocumento.DDT)
+        idtipdoc = CStr(clsDocumento.DefTipiDocumento.DDT)
       Case clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InFatturazione
-        idtipdoc = CStr(clsTipoDocumento.DefTipiDocumento.DDT)
+        idtipdoc = CStr(clsDocumento.DefTipiDocumento.DDT)
       Case clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Fatturato
-        idtipdoc = CStr(clsTipoDocumento.DefTipiDocumento.DDT)
+        idtipdoc = CStr(clsDocumento.DefTipiDocumento.DDT)
     End Select
     Return idtipdoc
   End Function

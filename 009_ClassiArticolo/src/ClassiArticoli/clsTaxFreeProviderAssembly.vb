@@ -11,6 +11,7 @@ Public Class clsTaxFreeProviderAssembly
         Me.TypeAssembly = TypeAssembly
     End Sub
     Private Shared Sub DebugMsg(ByVal Message As String)
+        Debug.WriteLine(Message)
     End Sub
 
     Private Shared Function PercorsoInCartella(ByVal Folder As String, ByVal NomeFile As String) As String

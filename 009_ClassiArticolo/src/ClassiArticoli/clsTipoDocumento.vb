@@ -2,6 +2,12 @@ Imports Priradex.Data
 Namespace ClassiArticoli
 Public Class clsTipoDocumento
 
+    ''' <summary>Warehouse document types that only the warehouse (014) names.</summary>
+    Public Enum enumTipoDocumenti As Long
+        RientroDanni = 110
+        FatturaDaCarico = 112
+    End Enum
+
     'id univoco tipo documento gestito in memoria nella singleton collection
     Private oConnection As IConnection
     Private nIdTipoDocumento As Long = 0

@@ -196,6 +196,13 @@ Public Class clsTipoListino
         Acquisto = 1
     End Enum
 
+    ''' <summary>TIPO_LISTINO ids: 0 sale prices, 1 purchase prices (costs).</summary>
+    Public Enum DefTipiListino As Long
+        Vendita = 0
+        COSTI = 1
+        Listino_Acquisto = 1
+    End Enum
+
 End Class
 
 ''' <summary>

@@ -43,6 +43,7 @@ Namespace ClassiArticoli.FunzioniArticoli
     ''' values but inserting a member shifts every later one.
     ''' </summary>
     Public Enum IFunzioneArticoloActions
+        None = 0
         SetupImplemented = 1
         ArticoloLinkedImplemented
         ArticoloUnLinkedImplemented

@@ -1,0 +1,51 @@
+Imports System.Drawing
+Imports Priradex.Data
+Imports ClassiArticolo
+Imports ClassiArticolo.ClassiArticoli
+
+''' <summary>Articles (clsArticolo) and the category tree (clsCategoriaArticolo) as the programs load them.</summary>
+<Collection("Db009")>
+Public Class ArticoliTests
+
+    <Fact>
+    Public Sub ArticleLoadsWithPriceAndVariantsAndKeepsItsImage()
+        Dim oConn = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        Dim oArt As New clsArticolo(9101, oConn)
+        Assert.Equal("ACQUA FRIZZANTE", oArt.Descr)
+        Assert.Equal(9100L, oArt.Categoria.IdCategoria)
+        Assert.Equal(2.5D, oArt.GetCurrentListino(0, "EUR").Lordo)
+        Assert.Equal(1, oArt.VariantiArticolo.Count)
+
+        oArt.Image = New Bitmap(8, 8)
+        Assert.True(oArt.SaveImageArticolo())
+        Assert.NotNull(Db009.Scalar(oConn, "select IMMAGINE_SMALL from IMMAGINI_ARTICOLO where IDARTICOLO = 9101"))
+        oConn.Close()
+    End Sub
+
+    <Fact>
+    Public Sub UnknownArticleLoadsEmpty()
+        Dim oConn = Db009.OpenChecked()
+        Dim oArt As New clsArticolo(987654321, oConn)
+        Assert.Equal("", oArt.Descr)
+        Assert.Null(oArt.GetCurrentListino(0, "EUR"))
+        oConn.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CategoryKnowsItsParentsAndLevelAndKeepsItsImage()
+        Dim oConn = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        oConn.ExecuteNonQuery("insert into CATEGORIA_ARTICOLI (IDCATEGORIA, DESCR, IDCATEGORIA_PADRE, IDMODELLO_ARTICOLO, IDMODELLO_LISTINO) values (9105, 'ACQUE', 9100, 0, 0)")
+        Dim oCat As New clsCategoriaArticolo(9105, oConn)
+        Assert.Equal("ACQUE", oCat.Descr)
+        Assert.Equal(9100L, oCat.CategoriaPadre.IdCategoria)
+        Assert.Equal(1L, clsCategoriaArticolo.GetLevel(9105, oConn))
+        Assert.Equal(0L, clsCategoriaArticolo.GetLevel(9100, oConn))
+
+        Assert.True(clsCategoriaArticolo.SaveImageCategoriaStatic(oConn, 9105, New Bitmap(8, 8)))
+        Assert.NotNull(clsCategoriaArticolo.GetImageCategoriaStatic(oConn, 9105))
+        oConn.Close()
+    End Sub
+
+End Class

@@ -1,0 +1,76 @@
+Imports Priradex.Data
+Imports ClassiArticolo
+Imports ClassiArticolo.mdlPropagazione
+
+''' <summary>
+''' The propagation engine (head office to a branch, mdlPropagazione): the stand-in branch is the
+''' "filiale" database, whose ids start elsewhere, so DECODE_FILIALE has to map them.
+''' </summary>
+<Collection("Db009")>
+Public Class PropagazioneTests
+
+    Private Shared Function Scalar(oConn As IConnection, cSql As String) As Object
+        Dim rs As IRecordSet = oConn.ExecuteQuery(cSql)
+        Scalar = If(rs.EOF, Nothing, rs.Fields(0).Value)
+        rs.Close()
+    End Function
+
+    ''' <summary>One table of EseguiPropagazione: mappings first, then each row, then the mappings reread.</summary>
+    Private Shared Sub Propaga(oProp As clsPropagazione, oDecode As clsDecodeFilialeAllTabs_Prt, oTable As clsTable_Prp, cQuery As String)
+        Dim rs As IRecordSet = oProp.SourceConnection.ExecuteQuery(cQuery)
+        oTable.CreateDecodeFiliale(oProp.TargetConnection, rs, oProp)
+        rs.MoveFirst()
+        While Not rs.EOF
+            Assert.Null(New clsRow_Prp(oTable, rs, oProp).Valid(oProp.TargetConnection, oProp, oDecode))
+            rs.MoveNext()
+        End While
+        rs.Close()
+        oTable.InitDecodeFiliale(oProp.TargetConnection, oDecode)
+    End Sub
+
+    Private Shared Sub PropagaIvaEAnagrafica(oProp As clsPropagazione)
+        Dim oDecode As New clsDecodeFilialeAllTabs_Prt
+        Dim oIva As New clsTable_Prp("IVA", oProp.TargetConnection, oProp)
+        oIva.GetColumn("IDIVA").UseDecodeFiliale = "IVA.IDIVA"
+        oIva.GetColumn("PERC").Search = True
+        oIva.GetColumn("REPARTO").Search = True
+        oIva.GetColumn("DESCR").Search = True
+        oIva.GetColumn("DATA_INS").NoCompareForUpdate = True
+        Propaga(oProp, oDecode, oIva, "select * from IVA where IDIVA = 91")
+        Dim oAna As New clsTable_Prp("ANAGRAFICA", oProp.TargetConnection, oProp)
+        oAna.GetColumn("IDANAGRAFICA").UseDecodeFiliale = "ANAGRAFICA.IDANAGRAFICA"
+        oAna.GetColumn("IDIVA").UseDecodeFiliale = "IVA.IDIVA"
+        oAna.GetColumn("DESCR").Search = True
+        oAna.GetColumn("DATA_INS").NoCompareForUpdate = True
+        Propaga(oProp, oDecode, oAna, "select * from ANAGRAFICA where IDANAGRAFICA = 901")
+    End Sub
+
+    <Fact>
+    Public Sub RowsReachTheBranchUnderItsOwnIdsOnceAndChangesFollow()
+        Dim src = TestDb.Open(), tgt = TestDb.Open("filiale")
+        src.ExecuteNonQuery("delete from ANAGRAFICA where IDANAGRAFICA = 901")
+        src.ExecuteNonQuery("delete from IVA where IDIVA = 91")
+        src.ExecuteNonQuery("insert into IVA (IDIVA, DESCR, PERC, REPARTO, ARROTONDAMENTO, DATA_INS) values (91, 'IVA PROVA 4%', 4, '4', 2, SYSDATE)")
+        src.ExecuteNonQuery("insert into ANAGRAFICA (IDANAGRAFICA, DESCR, RAG_SOC, IDIVA) values (901, 'CLIENTE PROVA', 'CLIENTE PROVA SRL', 91)")
+        For Each cTable In {"DECODE_FILIALE", "ANAGRAFICA", "IVA"}
+            tgt.ExecuteNonQuery("delete from " & cTable)
+        Next
+        Dim oProp As New clsPropagazione(src, 5) With {.TargetConnection = tgt}
+
+        PropagaIvaEAnagrafica(oProp)
+        Dim nIdIva As Long = CLng(Scalar(tgt, "select IDIVA from IVA where DESCR = 'IVA PROVA 4%'"))
+        Assert.True(nIdIva >= 100)
+        Assert.Equal(nIdIva, clsTable_Prp.GetDecodeFiliale(tgt, "IVA", "IDIVA", 91))
+        Assert.Equal(CDec(nIdIva), Scalar(tgt, "select IDIVA from ANAGRAFICA where DESCR = 'CLIENTE PROVA'"))
+        Assert.Equal(-1L, clsTable_Prp.GetDecodeFiliale(tgt, "IVA", "IDIVA", 92))
+
+        src.ExecuteNonQuery("update IVA set ARROTONDAMENTO = 3 where IDIVA = 91")
+        PropagaIvaEAnagrafica(oProp)
+        Assert.Equal(1D, Scalar(tgt, "select count(*) from IVA"))
+        Assert.Equal(1D, Scalar(tgt, "select count(*) from ANAGRAFICA"))
+        Assert.Equal(3D, Scalar(tgt, "select ARROTONDAMENTO from IVA"))
+        Assert.True(oProp.Optimizer.WriteSomething)
+        src.Close() : tgt.Close()
+    End Sub
+
+End Class
