@@ -619,7 +619,7 @@ namespace libMultiCalendLISTINO
             {
                 oConnSqlString = new StringBuilder();
                 oConnSqlString.Append("SELECT IDIVA, PERC, ARROTONDAMENTO, DESCR FROM IVA ORDER BY IDIVA");
-                oSQLRecordSet = Connection.ExecuteQuery(oConnSqlString.ToString());
+                oSQLRecordSet = (IRecordSet)Connection.ExecuteQuery(oConnSqlString.ToString());
                 while (oSQLRecordSet.EOF == false)
                 {
                     clsItemIVA oIva = new clsItemIVA(long.Parse(oSQLRecordSet.Fields("IDIVA").Value.ToString()), decimal.Parse(oSQLRecordSet.Fields("PERC").Value.ToString()), decimal.Parse(oSQLRecordSet.Fields("ARROTONDAMENTO").Value.ToString()), oSQLRecordSet.Fields("DESCR").Value.ToString());
@@ -660,7 +660,7 @@ namespace libMultiCalendLISTINO
                 clsParameters oParameters = new clsParameters();
                 oConnSqlString = new StringBuilder();
                 oConnSqlString.Append("SELECT IDIVA, PERC, ARROTONDAMENTO, DESCR FROM IVA ORDER BY IDIVA");
-                oSQLRecordSet = Connection.ExecuteQuery(oConnSqlString.ToString());
+                oSQLRecordSet = (IRecordSet)Connection.ExecuteQuery(oConnSqlString.ToString());
                 while (oSQLRecordSet.EOF == false)
                 {
                     clsItemIVA oIva = new clsItemIVA(long.Parse(oSQLRecordSet.Fields("IDIVA").Value.ToString()), decimal.Parse(oSQLRecordSet.Fields("PERC").Value.ToString()), decimal.Parse(oSQLRecordSet.Fields("ARROTONDAMENTO").Value.ToString()), oSQLRecordSet.Fields("DESCR").Value.ToString());
@@ -670,7 +670,7 @@ namespace libMultiCalendLISTINO
                 oSQLRecordSet.Close();
 
 
-                oSQLRecordSet = this.Connection.ExecuteQuery("SELECT SYSDATE AS DATA_CORRENTE FROM DUAL");
+                oSQLRecordSet = (IRecordSet)this.Connection.ExecuteQuery("SELECT SYSDATE AS DATA_CORRENTE FROM DUAL");
                 this.dMin = (DateTime)oSQLRecordSet.Fields("DATA_CORRENTE").Value;
                 this.dMax = this.dMin.AddDays(10000);
                 oSQLRecordSet.Close();
@@ -750,7 +750,7 @@ namespace libMultiCalendLISTINO
                         clsParameters oParameters = new clsParameters();
                         oConnSqlString = new StringBuilder();
                         oConnSqlString.Append("SELECT IDIVA, PERC, ARROTONDAMENTO, DESCR FROM IVA ORDER BY IDIVA");
-                        oSQLRecordSet = Connection.ExecuteQuery(oConnSqlString.ToString());
+                        oSQLRecordSet = (IRecordSet)Connection.ExecuteQuery(oConnSqlString.ToString());
                         while (oSQLRecordSet.EOF == false)
                         {
                             clsItemIVA oIva = new clsItemIVA(long.Parse(oSQLRecordSet.Fields("IDIVA").Value.ToString()), decimal.Parse(oSQLRecordSet.Fields("PERC").Value.ToString()), decimal.Parse(oSQLRecordSet.Fields("ARROTONDAMENTO").Value.ToString()), oSQLRecordSet.Fields("DESCR").Value.ToString());
@@ -782,12 +782,12 @@ namespace libMultiCalendLISTINO
                         // that order when rows overlap.
                         oConnSqlString.Append(" ORDER BY LISTINO.INIZIO_IDPREZZO, LISTINO.IDPREZZO");
                         oParameters.Add(":pIDLISTINO", this.IDLISTINO);
-                        oSQLRecordSet = this.Connection.ExecuteQuery(oConnSqlString.ToString(), oParameters);
+                        oSQLRecordSet = (IRecordSet)this.Connection.ExecuteQuery(oConnSqlString.ToString(), oParameters);
                         if (oSQLRecordSet.EOF)
                         {
                             oSQLRecordSet.Close();
 
-                            oSQLRecordSet = this.Connection.ExecuteQuery("SELECT SYSDATE AS DATA_CORRENTE FROM DUAL");
+                            oSQLRecordSet = (IRecordSet)this.Connection.ExecuteQuery("SELECT SYSDATE AS DATA_CORRENTE FROM DUAL");
                             this.dMin = (DateTime)oSQLRecordSet.Fields("DATA_CORRENTE").Value;
                             this.dMax = this.dMin.AddDays(10000);
                             oSQLRecordSet.Close();
@@ -926,7 +926,7 @@ namespace libMultiCalendLISTINO
 
                         oParameters = new clsParameters(":pIDARTICOLO", this.IDARTICOLO);
                         oConnSqlString.Append("SELECT IDLISTINO FROM LISTINI_ARTICOLI WHERE IDARTICOLO = :pIDARTICOLO AND IDTIPO_LISTINO = 0 AND IDANAGRAFICA = 0 AND IDVALUTA = 'EUR'");
-                        oSQLRecordSet = this.Connection.ExecuteQuery(oConnSqlString.ToString(), oParameters);
+                        oSQLRecordSet = (IRecordSet)this.Connection.ExecuteQuery(oConnSqlString.ToString(), oParameters);
                         if (!oSQLRecordSet.EOF && !oSQLRecordSet.Fields("IDLISTINO").IsNull)
                         {
                             this.IDLISTINO = long.Parse(oSQLRecordSet.Fields("IDLISTINO").Value.ToString());
@@ -938,7 +938,7 @@ namespace libMultiCalendLISTINO
                     {
                         oConnSqlString = new StringBuilder();
                         oConnSqlString.Append("select seq_idlistino.nextval as idlistino from dual");
-                        oSQLRecordSet = this.Connection.ExecuteQuery(oConnSqlString.ToString());
+                        oSQLRecordSet = (IRecordSet)this.Connection.ExecuteQuery(oConnSqlString.ToString());
                         if (!oSQLRecordSet.EOF && !oSQLRecordSet.Fields("IDLISTINO").IsNull)
                         {
                             this.IDLISTINO = long.Parse(oSQLRecordSet.Fields("IDLISTINO").Value.ToString());

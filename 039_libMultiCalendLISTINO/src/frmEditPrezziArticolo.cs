@@ -9,7 +9,6 @@ using System.Windows.Forms;
 using Priradex.Data;
 
 using libMultiCalend;
-using Erp.Classi.Articoli;
 
 namespace libMultiCalendLISTINO
 {

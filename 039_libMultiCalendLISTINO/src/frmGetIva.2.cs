@@ -1,7 +1,7 @@
 using System;
 using System.Drawing;
 using System.Windows.Forms;
-using clsListinoLinkToCalend;
+using static libMultiCalendLISTINO.clsListinoLinkToCalend;
 using System.Collections.Generic;
 
 namespace libMultiCalendLISTINO

@@ -2,16 +2,8 @@ using System;
 using System.Collections;
 using System.Collections.Generic;
 using System.Windows.Forms;
-using IConnection;
-using ClassiArticolo.ClassiDB;
 using ClassiArticolo.ClassiArticoli;
-using ClassiArticolo.ClassiArticoli.Utility.GestioneFtp;
-using Utility;
-using ClassiInterfaccia.Visuals;
-using ClassiArticolo.ClassiArticoli.Utility.GestioneErrori;
 using Excel = Microsoft.Office.Interop.Excel;
-using Utility.Errorsystem;
-using ClassiArticolo.ClassiArticoli.Utility.Messaggistica;
 using Microsoft.Win32;
 
 public partial class clsExcelInventario : ClassiArticolo.ClassiArticoli.IClassInventarioPrint

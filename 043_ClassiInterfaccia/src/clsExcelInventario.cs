@@ -4,7 +4,6 @@ using Excel = Microsoft.Office.Interop.Excel;
 using System.Data;
 using ClassiArticolo.ClassiArticoli;
 using ClassiInterfaccia;
-using PrintPreviewsProviders;
 using Priradex.Data;
 
 public partial class clsExcelInventario : IClassInventarioPrint
@@ -1535,12 +1534,6 @@ public partial class clsExcelInventario : IClassInventarioPrint
             clsExcelStandard.releaseObject(exWS);
             clsExcelStandard.releaseObject(exWB);
             clsExcelStandard.releaseObject(exApp);
-
-            // The references are released again after releaseObject. The worksheet wrappers of the
-            // other sheets are not released here.
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(exWS);
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(exWB);
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(exApp);
 
             GC.Collect();
             GC.WaitForPendingFinalizers();

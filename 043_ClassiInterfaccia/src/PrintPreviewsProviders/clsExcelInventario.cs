@@ -2,11 +2,8 @@ using System;
 using System.Windows.Forms;
 using Microsoft.Office.Interop.Excel;
 using ClassiArticolo.ClassiArticoli;
-using ClassiArticolo.ClassiInventario;
 using Priradex.Data;
 
-namespace PrintPreviewsProviders
-{
     public partial class clsExcelInventario : IClassInventarioPrint
     {
         /// <summary>
@@ -80,4 +77,3 @@ namespace PrintPreviewsProviders
             }
         }
     }
-}

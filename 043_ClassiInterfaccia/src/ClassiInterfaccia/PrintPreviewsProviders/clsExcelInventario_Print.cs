@@ -1,15 +1,12 @@
 using System;
 using System.Text;
 using System.Collections;
-using ClassiInterfaccia.InterfacciaUtente;
 using System.Windows.Forms;
 using Priradex;
 using Priradex.Data;
 using Microsoft.Office.Interop.Excel;
 
 
-namespace ClassiInterfaccia.PrintPreviewsProviders
-{
     public partial class clsExcelInventario : ClassiArticolo.ClassiArticoli.IClassInventarioPrint
     {
         
@@ -54,7 +51,7 @@ namespace ClassiInterfaccia.PrintPreviewsProviders
                         // 0 and is skipped on output but is still available as an operand for
                         // derived totals. The keys are sequential integers, so a SortedList keeps
                         // insertion order.
-                        listTotali.Add(listTotali.Count, new ClassiInterfaccia.PrintPreviewsProviders.clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_iniziale"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_iniziale"], 2)));
+                        listTotali.Add(listTotali.Count, new clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_iniziale"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_iniziale"], 2)));
 
                         oFrmWait.Message = "Visualizzazione e Stampa. Calcolo totali Entrato...";
                         oFrmWait.Refresh();
@@ -67,7 +64,7 @@ namespace ClassiInterfaccia.PrintPreviewsProviders
                             nCol++;
                             colForAddTotale = nCol;
                         }
-                        listTotali.Add(listTotali.Count, new ClassiInterfaccia.PrintPreviewsProviders.clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_entrato"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_entrato"], 2)));
+                        listTotali.Add(listTotali.Count, new clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_entrato"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_entrato"], 2)));
 
                         variabileForAddTotale = "INVENTARIO_VIEW_TOTFIX_ENTRATO_AUT";
                         descrForAddTotale = "Entrato Auto.";
@@ -77,7 +74,7 @@ namespace ClassiInterfaccia.PrintPreviewsProviders
                             nCol++;
                             colForAddTotale = nCol;
                         }
-                        listTotali.Add(listTotali.Count, new ClassiInterfaccia.PrintPreviewsProviders.clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_entrato_auto"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_entrato_auto"], 2)));
+                        listTotali.Add(listTotali.Count, new clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_entrato_auto"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_entrato_auto"], 2)));
 
                         oFrmWait.Message = "Visualizzazione e Stampa. Calcolo totali Uscito...";
                         oFrmWait.Refresh();
@@ -90,7 +87,7 @@ namespace ClassiInterfaccia.PrintPreviewsProviders
                             nCol++;
                             colForAddTotale = nCol;
                         }
-                        listTotali.Add(listTotali.Count, new ClassiInterfaccia.PrintPreviewsProviders.clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_uscito"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_uscito"], 2)));
+                        listTotali.Add(listTotali.Count, new clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_uscito"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_uscito"], 2)));
 
                         variabileForAddTotale = "INVENTARIO_VIEW_TOTFIX_DEPERITO";
                         descrForAddTotale = "Danni";
@@ -100,7 +97,7 @@ namespace ClassiInterfaccia.PrintPreviewsProviders
                             nCol++;
                             colForAddTotale = nCol;
                         }
-                        listTotali.Add(listTotali.Count, new ClassiInterfaccia.PrintPreviewsProviders.clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_deperito"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_deperito"], 2)));
+                        listTotali.Add(listTotali.Count, new clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_deperito"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_deperito"], 2)));
 
                         variabileForAddTotale = "INVENTARIO_VIEW_TOTFIX_TRASFERITO";
                         descrForAddTotale = "Trasferito";
@@ -110,7 +107,7 @@ namespace ClassiInterfaccia.PrintPreviewsProviders
                             nCol++;
                             colForAddTotale = nCol;
                         }
-                        listTotali.Add(listTotali.Count, new ClassiInterfaccia.PrintPreviewsProviders.clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_trasferito"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_trasferito"], 2)));
+                        listTotali.Add(listTotali.Count, new clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_trasferito"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_trasferito"], 2)));
 
                         oFrmWait.Message = "Visualizzazione e Stampa. Calcolo totali Consumo...";
                         oFrmWait.Refresh();
@@ -123,7 +120,7 @@ namespace ClassiInterfaccia.PrintPreviewsProviders
                             nCol++;
                             colForAddTotale = nCol;
                         }
-                        listTotali.Add(listTotali.Count, new ClassiInterfaccia.PrintPreviewsProviders.clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_consumato"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_consumato"], 2)));
+                        listTotali.Add(listTotali.Count, new clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_consumato"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_consumato"], 2)));
 
                         oFrmWait.Message = "Visualizzazione e Stampa. Calcolo totali Atteso...";
                         oFrmWait.Refresh();
@@ -136,7 +133,7 @@ namespace ClassiInterfaccia.PrintPreviewsProviders
                             nCol++;
                             colForAddTotale = nCol;
                         }
-                        listTotali.Add(listTotali.Count, new ClassiInterfaccia.PrintPreviewsProviders.clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_atteso"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_atteso"], 2)));
+                        listTotali.Add(listTotali.Count, new clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_atteso"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_atteso"], 2)));
 
                         oFrmWait.Message = "Visualizzazione e Stampa. Calcolo totali Contato...";
                         oFrmWait.Refresh();
@@ -149,7 +146,7 @@ namespace ClassiInterfaccia.PrintPreviewsProviders
                             nCol++;
                             colForAddTotale = nCol;
                         }
-                        listTotali.Add(listTotali.Count, new ClassiInterfaccia.PrintPreviewsProviders.clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_contato"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_contato"], 2)));
+                        listTotali.Add(listTotali.Count, new clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_contato"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_contato"], 2)));
 
                         oFrmWait.Message = "Visualizzazione e Stampa. Calcolo totali Differenze...";
                         oFrmWait.Refresh();
@@ -162,7 +159,7 @@ namespace ClassiInterfaccia.PrintPreviewsProviders
                             nCol++;
                             colForAddTotale = nCol;
                         }
-                        listTotali.Add(listTotali.Count, new ClassiInterfaccia.PrintPreviewsProviders.clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_diff"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_diff"], 2)));
+                        listTotali.Add(listTotali.Count, new clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, Math.Round((decimal)oKeysTotali["costo_netto_diff"], 2), Math.Round((decimal)oKeysTotali["costo_lordo_diff"], 2)));
 
                         variabileForAddTotale = "INVENTARIO_VIEW_TOTFIX_VENDUTO";
                         colForAddTotale = 0;
@@ -192,7 +189,7 @@ namespace ClassiInterfaccia.PrintPreviewsProviders
                             oQuery.Append("select max(data_ins) as data_ins from v_documenti where idtip_doc = 20 and iddoc < :pIDDOC");
                             clsParameters oParam = new clsParameters();
                             oParam.Add(":pIDDOC", nIdDoc);
-                            IRecordSet oRs = oConnection.ExecuteQuery(oQuery.ToString(), oParam);
+                            IRecordSet oRs = (IRecordSet)oConnection.ExecuteQuery(oQuery.ToString(), oParam);
                             if (!oRs.EOF)
                             {
                                 if (!oRs.Fields("data_ins").IsNull)
@@ -208,7 +205,7 @@ namespace ClassiInterfaccia.PrintPreviewsProviders
                             oQuery.Append("select data_ins from v_documenti where iddoc = :pIDDOC");
                             oParam = new clsParameters();
                             oParam.Add(":pIDDOC", nIdDoc);
-                            oRs = oConnection.ExecuteQuery(oQuery.ToString(), oParam);
+                            oRs = (IRecordSet)oConnection.ExecuteQuery(oQuery.ToString(), oParam);
                             if (!oRs.EOF)
                             {
                                 if (!oRs.Fields("data_ins").IsNull)
@@ -260,7 +257,7 @@ namespace ClassiInterfaccia.PrintPreviewsProviders
                             if (dtIniz != DateTime.MinValue)
                                 oParam.Add(":pINIZIO", dtIniz);
                             oParam.Add(":pFINE", dtFine);
-                            oRs = oConnection.ExecuteQuery(oQuery.ToString(), oParam);
+                            oRs = (IRecordSet)oConnection.ExecuteQuery(oQuery.ToString(), oParam);
                             // The aggregate query returns a single row. The loop adds up each
                             // column, and decimal.Parse goes through ToString, so it uses the
                             // current culture's decimal format.
@@ -276,7 +273,7 @@ namespace ClassiInterfaccia.PrintPreviewsProviders
                             }
                             oRs.Close();
                         }
-                        listTotali.Add(listTotali.Count, new ClassiInterfaccia.PrintPreviewsProviders.clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, totale_venduto_netto, totale_venduto_lordo));
+                        listTotali.Add(listTotali.Count, new clsExcelInventario.clsTotale(variabileForAddTotale, colForAddTotale, descrForAddTotale, totale_venduto_netto, totale_venduto_lordo));
 
                         //Totali da VARIABILI
                         foreach (System.Collections.DictionaryEntry objDictionVariabiliTotals in GetInventarioTotaliVariabili())
@@ -491,4 +488,3 @@ namespace ClassiInterfaccia.PrintPreviewsProviders
         #endregion
     }
 
-}
