@@ -1,5 +1,6 @@
 using System;
 using System.IO.Ports;
+using SerialPort = SerialPorts.SerialPort;
 using Priradex.Data;
 using ClassiArticolo.ClassiArticoli;
 /// <summary>

@@ -19,6 +19,29 @@ Public Interface IPrinterFiscale
         DoubleHeight = 4
         DoubleWidth = 5
         Italian = 6
+        ' Names the callers use for the same six fonts.
+        Normale = Normal
+        Font1 = Normal
+        Medio = Normal
+        FONT_NORMALE_NO_FISC = Normal
+        NotModifiable22Caratteri = Normal
+        FontBold = Bold
+        fontSectionA = Bold
+        fontSectionB = Normal
+        CONDENSED = Length42
+        SMALL = Length42
+        Piccola = Length42
+        Piccolo = Length42
+        LITTLE_POS = Length42
+        BIG = DoubleHeight
+        BIG_POS = DoubleHeight
+        Grande = DoubleHeight
+        Large = DoubleHeight
+        Large3Doubles = DoubleHeight
+        FONT_NORMAL_CENTRATO_DOPPIO = DoubleHeight
+        DOUBLE_WIDTH = DoubleWidth
+        BIG_STRETCHED = DoubleWidth
+        LargeDoubleWidth = DoubleWidth
     End Enum
 
     ''' <summary>
@@ -31,6 +54,29 @@ Public Interface IPrinterFiscale
         Check
         Ticket
         Prepaid
+        ' Payment kinds of the document's payment modes, printed as the kind the printer knows:
+        ' an electronic (virtual) payment as a card, a coupon as a ticket.
+        Vitual = CreditCard
+        Coupon = Ticket
+        PrePagato = Prepaid
+    End Enum
+
+    ''' <summary>
+    ''' Bar code symbologies passed as RigaBarCode's Tipo (the printers' own codes).
+    ''' </summary>
+    Enum EANTypes
+        BarCode_CODE39 = 4
+    End Enum
+
+    ''' <summary>
+    ''' Document states of a KUBE F printer reported in ExternalErrorCode, after the
+    ''' KubeFExternalErrorCodeDef codes 0-4.
+    ''' </summary>
+    Enum enumKubeFStatus
+        StoFinendoDocumento = 5
+        StoChiudendoDocumento
+        StoChiudendoDocumentoPagamentoInCorso
+        StoStampandoDatiPrevendita
     End Enum
 #End Region
 

@@ -691,11 +691,11 @@ Public Class clsEpsonTCP
         Dim lRet As Boolean = True
         Me.CreaXmlDoc()
         Try
-            Dim oRoot As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "printerFiscalReceipt", "")
+            Dim oRoot As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "printerFiscalReceipt", "")
 
             Me.oXmlDoc.GetElementsByTagName("s:Body").Item(0).AppendChild(oRoot)
 
-            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "beginFiscalReceipt", "")
+            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "beginFiscalReceipt", "")
             Dim oAtt As System.Xml.XmlAttribute = Me.oXmlDoc.CreateAttribute("operator")
             oAtt.Value = "1"
             oNode.Attributes.Append(oAtt)
@@ -718,7 +718,7 @@ Public Class clsEpsonTCP
         Try
             Dim oRoot As System.Xml.XmlNode = Me.oXmlDoc.GetElementsByTagName("printerFiscalReceipt").Item(0)
 
-            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "endFiscalReceipt", "")
+            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "endFiscalReceipt", "")
             Dim oAtt As System.Xml.XmlAttribute = Me.oXmlDoc.CreateAttribute("operator")
             oAtt.Value = "1"
             oNode.Attributes.Append(oAtt)
@@ -852,7 +852,7 @@ Public Class clsEpsonTCP
             ' returns False.
             Dim oBody As System.Xml.XmlNode = Me.oXmlDoc.DocumentElement.SelectSingleNode("//s:Body/printerFiscalReceipt", Me.oXmlManager)
 
-            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "printRecItem", "")
+            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "printRecItem", "")
 
             Dim oAtt As System.Xml.XmlAttribute = Me.oXmlDoc.CreateAttribute("operator")
             oAtt.Value = "1"
@@ -899,7 +899,7 @@ Public Class clsEpsonTCP
 
             Dim oBody As System.Xml.XmlNode = Me.oXmlDoc.GetElementsByTagName("printerFiscalReceipt").Item(0)
 
-            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "printRecItem", "")
+            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "printRecItem", "")
 
             Dim oAtt As System.Xml.XmlAttribute = Me.oXmlDoc.CreateAttribute("operator")
             oAtt.Value = "1"
@@ -946,7 +946,7 @@ Public Class clsEpsonTCP
 
             Dim oBody As System.Xml.XmlNode = Me.oXmlDoc.GetElementsByTagName("printerFiscalReceipt").Item(0)
 
-            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "printRecItemAdjustment", "")
+            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "printRecItemAdjustment", "")
 
             Dim oAtt As System.Xml.XmlAttribute = Me.oXmlDoc.CreateAttribute("operator")
             oAtt.Value = "1"
@@ -986,7 +986,7 @@ Public Class clsEpsonTCP
 
             Dim oBody As System.Xml.XmlNode = Me.oXmlDoc.GetElementsByTagName("printerFiscalReceipt").Item(0)
 
-            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "printRecTotal", "")
+            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "printRecTotal", "")
 
             Dim oAtt As System.Xml.XmlAttribute = Me.oXmlDoc.CreateAttribute("operator")
             oAtt.Value = "1"
@@ -1068,7 +1068,7 @@ Public Class clsEpsonTCP
                 End If
 
 
-                Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "printBarCode", "")
+                Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "printBarCode", "")
 
                 Dim oAtt As System.Xml.XmlAttribute = Me.oXmlDoc.CreateAttribute("operator")
                 oAtt.Value = "1"
@@ -1151,7 +1151,7 @@ Public Class clsEpsonTCP
 
             Dim oBody As System.Xml.XmlNode = Me.oXmlDoc.GetElementsByTagName("printerFiscalReceipt").Item(0)
 
-            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "printRecMessage", "")
+            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "printRecMessage", "")
 
             Dim oAtt As System.Xml.XmlAttribute = Me.oXmlDoc.CreateAttribute("operator")
             oAtt.Value = "1"
@@ -1219,11 +1219,11 @@ Public Class clsEpsonTCP
         Me.lFattura = True
 
         Try
-            Dim oRoot As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "printerFiscalDocument", "")
+            Dim oRoot As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "printerFiscalDocument", "")
 
             Me.oXmlDoc.GetElementsByTagName("s:Body").Item(0).AppendChild(oRoot)
 
-            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "beginFiscalDocument", "")
+            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "beginFiscalDocument", "")
             Dim oAtt As System.Xml.XmlAttribute = Me.oXmlDoc.CreateAttribute("operator")
             oAtt.Value = "1"
             oNode.Attributes.Append(oAtt)
@@ -1251,7 +1251,7 @@ Public Class clsEpsonTCP
         Try
             Dim oRoot As System.Xml.XmlNode = Me.oXmlDoc.GetElementsByTagName("printerFiscalDocument").Item(0)
 
-            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "endFiscalDocument", "")
+            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "endFiscalDocument", "")
             Dim oAtt As System.Xml.XmlAttribute = Me.oXmlDoc.CreateAttribute("operator")
             oAtt.Value = "1"
             oNode.Attributes.Append(oAtt)
@@ -1326,7 +1326,7 @@ Public Class clsEpsonTCP
         Me.CreaXmlDoc()
 
         Try
-            Dim oRoot As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "printerFiscalReceipt", "")
+            Dim oRoot As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "printerFiscalReceipt", "")
 
             Me.oXmlDoc.GetElementsByTagName("s:Body").Item(0).AppendChild(oRoot)
 
@@ -1350,7 +1350,7 @@ Public Class clsEpsonTCP
         Try
             Dim oRoot As System.Xml.XmlNode = Me.oXmlDoc.GetElementsByTagName("printerFiscalReceipt").Item(0)
 
-            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "endFiscalReceipt", "")
+            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "endFiscalReceipt", "")
             Dim oAtt As System.Xml.XmlAttribute = Me.oXmlDoc.CreateAttribute("operator")
             oAtt.Value = "1"
             oNode.Attributes.Append(oAtt)
@@ -1420,7 +1420,7 @@ Public Class clsEpsonTCP
 
             Dim oBody As System.Xml.XmlNode = Me.oXmlDoc.GetElementsByTagName("printerFiscalReceipt").Item(0)
 
-            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "printRecRefund", "")
+            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "printRecRefund", "")
 
             Dim oAtt As System.Xml.XmlAttribute = Me.oXmlDoc.CreateAttribute("operator")
             oAtt.Value = "1"
@@ -1467,11 +1467,11 @@ Public Class clsEpsonTCP
 
         Me.lNonFiscale = True
         Try
-            Dim oRoot As System.Xml.XmlNode = oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "printerNonFiscal", "")
+            Dim oRoot As System.Xml.XmlNode = oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "printerNonFiscal", "")
 
             oXmlDoc.GetElementsByTagName("s:Body").Item(0).AppendChild(oRoot)
 
-            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "beginNonFiscal", "")
+            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "beginNonFiscal", "")
             Dim oAtt As System.Xml.XmlAttribute = Me.oXmlDoc.CreateAttribute("operator")
             oAtt.Value = "1"
             oNode.Attributes.Append(oAtt)
@@ -1498,7 +1498,7 @@ Public Class clsEpsonTCP
             ' attribute. Otherwise it is printNormal with a data attribute.
             Dim oBody As System.Xml.XmlNode = Me.oXmlDoc.GetElementsByTagName(IIf(lFattura = False, "printerNonFiscal", "printerFiscalDocument")).Item(0)
 
-            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, IIf(lFattura = False, "printNormal", "printFiscalDocumentLine"), "")
+            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, IIf(lFattura = False, "printNormal", "printFiscalDocumentLine"), "")
 
             Dim oAtt As System.Xml.XmlAttribute = Me.oXmlDoc.CreateAttribute("operator")
             oAtt.Value = "1"
@@ -1571,7 +1571,7 @@ Public Class clsEpsonTCP
         Try
             Dim oRoot As System.Xml.XmlNode = oXmlDoc.GetElementsByTagName("printerNonFiscal").Item(0)
 
-            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "endNonFiscal", "")
+            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "endNonFiscal", "")
             Dim oAtt As System.Xml.XmlAttribute = Me.oXmlDoc.CreateAttribute("operator")
             oAtt.Value = "1"
             oNode.Attributes.Append(oAtt)
@@ -1640,11 +1640,11 @@ Public Class clsEpsonTCP
         Me.CreaXmlDoc()
 
         Try
-            Dim oRoot As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "printerFiscalReport", "")
+            Dim oRoot As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "printerFiscalReport", "")
 
             Me.oXmlDoc.GetElementsByTagName("s:Body").Item(0).AppendChild(oRoot)
 
-            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "printXReport", "")
+            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "printXReport", "")
             Dim oAtt As System.Xml.XmlAttribute = Me.oXmlDoc.CreateAttribute("operator")
             oAtt.Value = "1"
             oNode.Attributes.Append(oAtt)
@@ -1701,11 +1701,11 @@ Public Class clsEpsonTCP
         Me.CreaXmlDoc()
 
         Try
-            Dim oRoot As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "printerFiscalReport", "")
+            Dim oRoot As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "printerFiscalReport", "")
 
             Me.oXmlDoc.GetElementsByTagName("s:Body").Item(0).AppendChild(oRoot)
 
-            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "printXZReport", "")
+            Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "printXZReport", "")
             Dim oAtt As System.Xml.XmlAttribute = Me.oXmlDoc.CreateAttribute("operator")
             oAtt.Value = "1"
             oNode.Attributes.Append(oAtt)
@@ -1850,7 +1850,7 @@ Public Class clsEpsonTCP
                 ' throws and the method returns False.
                 Dim oBody As System.Xml.XmlNode = Me.oXmlDoc.GetElementsByTagName(IIf(lFattura = False, "printerNonFiscal", "printerFiscalDocument")).Item(0)
 
-                Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(Xml.XmlNodeType.Element, "printGraphicCoupon", "")
+                Dim oNode As System.Xml.XmlNode = Me.oXmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "printGraphicCoupon", "")
 
                 Dim oAtt As System.Xml.XmlAttribute = Me.oXmlDoc.CreateAttribute("operator")
                 oAtt.Value = "1"

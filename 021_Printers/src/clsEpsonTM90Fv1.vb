@@ -173,15 +173,15 @@ Partial Public Class clsEpsonTM90Fv1
             Dim vRet As System.IO.Ports.Parity = IO.Ports.Parity.None
             Select Case bParity
                 Case 2
-                    vRet = Ports.Parity.Even
+                    vRet = IO.Ports.Parity.Even
                 Case 3
-                    vRet = Ports.Parity.Mark
+                    vRet = IO.Ports.Parity.Mark
                 Case 0
-                    vRet = Ports.Parity.None
+                    vRet = IO.Ports.Parity.None
                 Case 1
-                    vRet = Ports.Parity.Odd
+                    vRet = IO.Ports.Parity.Odd
                 Case 4
-                    vRet = Ports.Parity.Space
+                    vRet = IO.Ports.Parity.Space
             End Select
             Parity = vRet
         End Get
@@ -216,16 +216,16 @@ Partial Public Class clsEpsonTM90Fv1
     ''' </summary>
     Public Property StopBit() As StopBits Implements IPrinterFiscale.StopBit
         Get
-            Dim vRet As System.IO.Ports.StopBits = Ports.StopBits.One
+            Dim vRet As System.IO.Ports.StopBits = IO.Ports.StopBits.One
             Select Case bStop
                 Case 0
-                    vRet = Ports.StopBits.None
+                    vRet = IO.Ports.StopBits.None
                 Case 1
-                    vRet = Ports.StopBits.One
+                    vRet = IO.Ports.StopBits.One
                 Case 2
-                    vRet = Ports.StopBits.Two
+                    vRet = IO.Ports.StopBits.Two
                 Case 3
-                    vRet = Ports.StopBits.OnePointFive
+                    vRet = IO.Ports.StopBits.OnePointFive
             End Select
             StopBit = vRet
         End Get

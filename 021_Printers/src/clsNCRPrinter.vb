@@ -290,7 +290,7 @@ Public Class clsNcrPrinter
 
     End Function
 
-    Public Function DocNonFiscaleRIGA(ByVal IdDoc As Long, ByVal IdVend As Long, ByVal cDesc As String, ByVal Font As TypeFont) As Boolean Implements IPrinterFiscale.DocNonFiscaleRIGA
+    Public Function DocNonFiscaleRIGA(ByVal IdDoc As Long, ByVal IdVend As Long, ByVal cDesc As String, ByVal Font As IPrinterFiscale.TypeFont) As Boolean Implements IPrinterFiscale.DocNonFiscaleRIGA
 
     End Function
 

@@ -16,6 +16,9 @@ Public Module mdlPrintDef
         NonFiscaleRete          '4 stampante non fiscale di rete
         WindowsNormaleLocale       'locale printer
         WindowsNormaleRete         'rete printer
+        ' Names the callers use for the two fiscal types (saved with the codes above).
+        Fiscale = FiscaleSeriale
+        Almenu = FiscaleRete
     End Enum
 
     ''' <summary>

@@ -24,7 +24,7 @@ Public Class usrEpsonF
         End Set
     End Property
 
-    Private Sub AxEpsonFPControl_FPError(ByVal sender As Object, ByVal e As AxMelreRa.__EpsonFPControl_FPErrorEvent)
+    Private Sub AxEpsonFPControl_FPError(ByVal sender As Object, ByVal e As AxMelreRa.__EpsonFPControl_FPErrorEvent) Handles AxEpsonFPControl1.FPError
         RaiseEvent FPError(e)
     End Sub
 End Class

@@ -152,7 +152,7 @@ Public Class clsEmettitoreScontrinoFiscale
     ''' </summary>
     Public Function PrintHeaders() As Boolean Implements IEmettitoreScontrinoFiscale.PrintHeaders
 
-        Dim bRet As Boolean = False
+        Dim bRet As Boolean = True
         Try
 
             Dim StampataLaRiga As Boolean = False
@@ -215,7 +215,7 @@ Public Class clsEmettitoreScontrinoFiscale
     ''' </summary>
     Public Function PrintRows() As Boolean Implements IEmettitoreScontrinoFiscale.PrintRows
 
-        Dim bRet As Boolean = False
+        Dim bRet As Boolean = True
         Try
             ' Counts every row, including unsold ones, toward the next paper check.
             Dim nRighe As Long = 0

@@ -376,6 +376,22 @@ namespace AxMelreRa
             return OK;
         }
 
+        /// <summary>A refund line (goods returned) on a department: printed and taken off the total.</summary>
+        public short opRepartoResoLight(short CodOpr, string DescProd, float QtaDec, decimal Prezzo, short Rep, short SxDx)
+        {
+            short n = Check(true, true);
+            if (n != OK)
+                return n;
+            if (cDoc == '1')
+                OpenFiscal('0');
+            else if (cDoc != '0')
+                return Fail(ERR_SEQUENCE);
+            decimal nAmount = Math.Round((decimal)QtaDec * Prezzo, 2);
+            Print("F", nDocNumber, Row("RESO " + DescProd, -nAmount));
+            nTotal -= nAmount;
+            return OK;
+        }
+
         public short opValMinusLight(short CodOpr, string Desc, decimal Importo, short TypeMinus, short Rep, short SxDx)
         {
             short n = Check(true, true);

@@ -132,6 +132,16 @@ namespace SerialPorts
                 oInBuffer.Clear();
         }
 
+        public void Write(char[] buffer, int offset, int count)
+        {
+            Write(new string(buffer, offset, count));
+        }
+
+        public void Dispose()
+        {
+            Close();
+        }
+
         public void Write(string text)
         {
             if (oReal != null)

@@ -1,0 +1,14 @@
+-- 030 EvChiusuraFiscaleAutomatica, CINEMA schema: the box office's working days (STATO 1 while the day
+-- is open) and its cash-desk sessions with the day each one falls in, read by the automatic fiscal close.
+CREATE TABLE MM_OPERATIVITA_ESERCIZIO (
+  IDGIORNO    NUMBER NOT NULL PRIMARY KEY,
+  DATA_INIZIO DATE NOT NULL,
+  DATA_FINE   DATE,
+  STATO       NUMBER DEFAULT 1 NOT NULL
+);
+
+CREATE OR REPLACE VIEW V_MM_SESSIONI AS
+SELECT S.IDSESSIONE, S.IDCASSA, S.IDOPERATORE, S.LOGIN, S.LOGOUT, S.STATO, S.TYPE, O.IDGIORNO
+  FROM MM_SESSIONI S, MM_OPERATIVITA_ESERCIZIO O
+ WHERE S.LOGIN >= O.DATA_INIZIO
+   AND S.LOGIN < NVL(O.DATA_FINE, SYSDATE + 1);
