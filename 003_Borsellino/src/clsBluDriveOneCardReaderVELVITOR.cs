@@ -263,7 +263,7 @@ namespace Borsellino
                 if (bluMemUV.Command.ErrorCode == 0)
                 {
                     lResult = true;
-                    string cRisultato = Utility.ByteToHex(Command.bDataBuffer, true, Utility.PacketSize.b16);
+                    string cRisultato = Utility.ByteToHex(Command.bDataBuffer, true, Utility.PacketSize.Size16);
 
                     // Replaces Memory with only the bytes just read, so Memory[0] holds card
                     // offset Start and not offset 0. If Length is larger than bDataBuffer, the

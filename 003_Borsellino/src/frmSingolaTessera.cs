@@ -846,9 +846,9 @@ namespace Borsellino {
             }
         }
 
-        private void oLoader_LoaderEvent(clsLoaderMovimentiTessera oLoader, string Message, DataRow NewRow) {
+        private void oLoader_LoaderEvent(object oLoader, string Message, DataRow NewRow) {
             try {
-                this.CaptureLoaderEvent(oLoader, Message, NewRow);
+                this.CaptureLoaderEvent((clsLoaderMovimentiTessera)oLoader, Message, NewRow);
             } catch {
             }
         }
@@ -2460,7 +2460,7 @@ namespace Borsellino {
                                 this.FiscalPrinter.RigaVenditaRepartoFiscale(0L, 0L, cLRepartoSCONTRINO, cLDescrSCONTRINO, nLVENDCOSTO);
                                 // The payment line always uses cash, whatever payment mode was
                                 // chosen in the panel.
-                                this.FiscalPrinter.RigaPagamento(0L, 0L, "CONTANTE", this.Tessera.CostoTessera, IPrinterFiscale.DefTypePayment.Contanti);
+                                this.FiscalPrinter.RigaPagamento(0L, 0L, "CONTANTE", this.Tessera.CostoTessera, IPrinterFiscale.DefTypePayment.Cash);
                                 this.FiscalPrinter.ChiudiScontrino(0L);
                                 this.FiscalPrinter.CloseComPort();
                             } else if (lRetCodeDocumentOpened == System.Windows.Forms.DialogResult.Abort) {
@@ -2596,7 +2596,7 @@ namespace Borsellino {
                                 }
 
                                 this.FiscalPrinter.RigaVenditaRepartoFiscale(0L, 0L, cLRepartoSCONTRINO, cLDescrSCONTRINO, nLVENDCOSTO);
-                                this.FiscalPrinter.RigaPagamento(0L, 0L, "CONTANTE", this.Tessera.CostoTessera, IPrinterFiscale.DefTypePayment.Contanti);
+                                this.FiscalPrinter.RigaPagamento(0L, 0L, "CONTANTE", this.Tessera.CostoTessera, IPrinterFiscale.DefTypePayment.Cash);
                                 this.FiscalPrinter.ChiudiScontrino(0L);
                                 this.FiscalPrinter.TaglioParziale(0L);
                                 this.FiscalPrinter.CloseComPort();
@@ -2858,18 +2858,18 @@ namespace Borsellino {
                                 if (cTipoIVA == "E") {
                                     this.FiscalPrinter.DocNonFiscaleRIGA_VALORIZZATA(0L, 0L, "CONTANTI", oRicarica.Valore + oRicarica.CostoRicarica, IPrinterFiscale.TypeFont.Normal);
                                 } else {
-                                    this.FiscalPrinter.RigaPagamento(0L, 0L, "CONTANTI", oRicarica.Valore + oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.Contanti);
+                                    this.FiscalPrinter.RigaPagamento(0L, 0L, "CONTANTI", oRicarica.Valore + oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.Cash);
                                 }
                             } else if (cTipoIVA == "E") {
                                 this.FiscalPrinter.DocNonFiscaleRIGA_VALORIZZATA(0L, 0L, oRicarica.ModPag.Descr, oRicarica.Valore + oRicarica.CostoRicarica, IPrinterFiscale.TypeFont.Normal);
                             } else if (oRicarica.ModPag.Descr.Trim().StartsWith("CONTANTI")) {
-                                this.FiscalPrinter.RigaPagamento(0L, 0L, oRicarica.ModPag.Descr, oRicarica.Valore + oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.Contanti);
+                                this.FiscalPrinter.RigaPagamento(0L, 0L, oRicarica.ModPag.Descr, oRicarica.Valore + oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.Cash);
                             } else if (oRicarica.ModPag.Descr.Trim().StartsWith("BANCOMAT")) {
-                                this.FiscalPrinter.RigaPagamento(0L, 0L, oRicarica.ModPag.Descr, oRicarica.Valore + oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.CartaCredito);
+                                this.FiscalPrinter.RigaPagamento(0L, 0L, oRicarica.ModPag.Descr, oRicarica.Valore + oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.CreditCard);
                             } else if (oRicarica.ModPag.Descr.Trim().StartsWith("CARTA DI CREDITO")) {
-                                this.FiscalPrinter.RigaPagamento(0L, 0L, oRicarica.ModPag.Descr, oRicarica.Valore + oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.CartaCredito);
+                                this.FiscalPrinter.RigaPagamento(0L, 0L, oRicarica.ModPag.Descr, oRicarica.Valore + oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.CreditCard);
                             } else {
-                                this.FiscalPrinter.RigaPagamento(0L, 0L, "CONTANTI", oRicarica.Valore + oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.Contanti);
+                                this.FiscalPrinter.RigaPagamento(0L, 0L, "CONTANTI", oRicarica.Valore + oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.Cash);
                             }
 
                             if (cTipoIVA == "E") {
@@ -2885,16 +2885,16 @@ namespace Borsellino {
                                 if (lRetCodeDocumentOpened == System.Windows.Forms.DialogResult.OK) {
                                     this.FiscalPrinter.RigaVenditaRepartoFiscale(0L, 0L, cLRepartoSCONTRINO, "Costo Ric.", oRicarica.CostoRicarica);
                                     if (oRicarica.ModPag == null) {
-                                        this.FiscalPrinter.RigaPagamento(0L, 0L, "CONTANTI", oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.Contanti);
+                                        this.FiscalPrinter.RigaPagamento(0L, 0L, "CONTANTI", oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.Cash);
                                     } else {
                                         if (oRicarica.ModPag.Descr.Trim().StartsWith("CONTANTI")) {
-                                            this.FiscalPrinter.RigaPagamento(0L, 0L, oRicarica.ModPag.Descr, oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.Contanti);
+                                            this.FiscalPrinter.RigaPagamento(0L, 0L, oRicarica.ModPag.Descr, oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.Cash);
                                         } else if (oRicarica.ModPag.Descr.Trim().StartsWith("BANCOMAT")) {
-                                            this.FiscalPrinter.RigaPagamento(0L, 0L, oRicarica.ModPag.Descr, oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.CartaCredito);
+                                            this.FiscalPrinter.RigaPagamento(0L, 0L, oRicarica.ModPag.Descr, oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.CreditCard);
                                         } else if (oRicarica.ModPag.Descr.Trim().StartsWith("CARTA DI CREDITO")) {
-                                            this.FiscalPrinter.RigaPagamento(0L, 0L, oRicarica.ModPag.Descr, oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.CartaCredito);
+                                            this.FiscalPrinter.RigaPagamento(0L, 0L, oRicarica.ModPag.Descr, oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.CreditCard);
                                         } else {
-                                            this.FiscalPrinter.RigaPagamento(0L, 0L, "CONTANTI", oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.Contanti);
+                                            this.FiscalPrinter.RigaPagamento(0L, 0L, "CONTANTI", oRicarica.CostoRicarica, IPrinterFiscale.DefTypePayment.Cash);
                                         }
                                     }
                                     this.FiscalPrinter.ChiudiScontrino(0L);
@@ -4048,6 +4048,7 @@ namespace Borsellino {
             this.usrKeyboardC1.MaximumSize = new System.Drawing.Size(691, 184);
             this.usrKeyboardC1.MinimumSize = new System.Drawing.Size(691, 184);
             this.usrKeyboardC1.Name = "usrKeyboardC1";
+            this.usrKeyboardC1.ButtonPressed += new usrKeyboardC.DButtonPressed(this.usrKeyboardC1_ButtonPressed);
             this.usrKeyboardC1.Size = new System.Drawing.Size(691, 184);
             this.usrKeyboardC1.TabIndex = 0;
             this.usrKeyboardC1.TabStop = false;

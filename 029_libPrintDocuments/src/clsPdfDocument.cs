@@ -66,9 +66,9 @@ namespace libPrintDocuments
         }
 
         /// <summary>
-        /// Returns null when the style has no registered font, for example Underline, or when
-        /// loading failed before any font was added. Helvetica is used only if the lookup itself
-        /// throws.
+        /// Helvetica is used when the style has no registered font, for example Underline, when
+        /// loading failed before any font was added (the font files are not next to the program),
+        /// or when the lookup itself throws.
         /// </summary>
         public Font GetFont(System.Drawing.FontStyle Style, int Size)
         {
@@ -77,6 +77,8 @@ namespace libPrintDocuments
             {
                 if (oFonts.ContainsKey(Style))
                     oFont = FontFactory.GetFont(((Font)oFonts[Style]).Familyname, Size, (int)Style);
+                else
+                    oFont = FontFactory.GetFont("Helvetica", Size, (int)Style);
             }
             catch
             {
@@ -103,7 +105,7 @@ namespace libPrintDocuments
             // The fill colour is set to white before drawing and reset to black afterwards, so
             // later text on the same content stream is drawn in black even when barcode creation
             // fails.
-            cb.SetColorFill(BaseColor.WHITE);
+            cb.SetColorFill(BaseColor.White);
             try
             {
                 switch (parType)
@@ -114,18 +116,18 @@ namespace libPrintDocuments
                         // rejects empty or short codes: 13 digits for EAN13, 8 for EAN8.
                         if (oRegEan13.IsMatch(parText) && parText.Length == 13)
                         {
-                            var barcode = new BarcodeEAN() { CodeType = BarcodeEAN.EAN13, ChecksumText = true, GenerateChecksum = true, StartStopText = true, Code = parText, AltText = lAltText ? parText : ("") };
+                            var barcode = new BarcodeEan() { CodeType = BarcodeEan.EAN13, ChecksumText = true, GenerateChecksum = true, StartStopText = true, Code = parText, AltText = lAltText ? parText : ("") };
                             barcode.BarHeight = barHeight <= 0 ? barcode.BarHeight : barHeight;
-                            img = barcode.CreateImageWithBarcode(cb, iTextSharp.text.BaseColor.BLACK, BaseColor.BLACK);
+                            img = barcode.CreateImageWithBarcode(cb, iTextSharp.text.BaseColor.Black, BaseColor.Black);
                         }
                         break;
                     case "EAN8":
                         var oRegEan8 = new Regex(@"^[0-9]*$");
                         if (oRegEan8.IsMatch(parText) && parText.Length == 8)
                         {
-                            var barcode = new BarcodeEAN() { CodeType = BarcodeEAN.EAN8, ChecksumText = true, GenerateChecksum = true, StartStopText = true, Code = parText, AltText = lAltText ? parText : ("") };
+                            var barcode = new BarcodeEan() { CodeType = BarcodeEan.EAN8, ChecksumText = true, GenerateChecksum = true, StartStopText = true, Code = parText, AltText = lAltText ? parText : ("") };
                             barcode.BarHeight = barHeight <= 0 ? barcode.BarHeight : barHeight;
-                            img = barcode.CreateImageWithBarcode(cb, iTextSharp.text.BaseColor.BLACK, BaseColor.BLACK);
+                            img = barcode.CreateImageWithBarcode(cb, iTextSharp.text.BaseColor.Black, BaseColor.Black);
                         }
 
                         break;
@@ -133,7 +135,7 @@ namespace libPrintDocuments
                     case "CODABAR":
                         var barcodeCo = new BarcodeCodabar() { CodeType = BarcodeCodabar.CODABAR, ChecksumText = true, GenerateChecksum = true, StartStopText = true, Code = parText, AltText = lAltText ? parText : ("") };
                         barcodeCo.BarHeight = barHeight <= 0 ? barcodeCo.BarHeight : barHeight;
-                        img = barcodeCo.CreateImageWithBarcode(cb, iTextSharp.text.BaseColor.BLACK, BaseColor.BLACK);
+                        img = barcodeCo.CreateImageWithBarcode(cb, iTextSharp.text.BaseColor.Black, BaseColor.Black);
                         break;
 
                     case "CODE128":
@@ -145,14 +147,14 @@ namespace libPrintDocuments
                         if (barWidth > 0)
                             barcode128.Size = barWidth;
 
-                        img = barcode128.CreateImageWithBarcode(cb, iTextSharp.text.BaseColor.BLACK, BaseColor.BLACK);
+                        img = barcode128.CreateImageWithBarcode(cb, iTextSharp.text.BaseColor.Black, BaseColor.Black);
                         break;
 
                     case "CODE39":
 
                         var barcode39 = new Barcode39() { CodeType = Barcode39.CODE128, ChecksumText = true, GenerateChecksum = true, StartStopText = true, Code = parText, AltText = lAltText ? parText : ("") };
                         barcode39.BarHeight = barHeight <= 0 ? barcode39.BarHeight : barHeight;
-                        img = barcode39.CreateImageWithBarcode(cb, BaseColor.BLACK, BaseColor.BLACK);
+                        img = barcode39.CreateImageWithBarcode(cb, BaseColor.Black, BaseColor.Black);
                         break;
 
                 }
@@ -162,7 +164,7 @@ namespace libPrintDocuments
                 img = null;
             }
 
-            cb.SetColorFill(BaseColor.BLACK);
+            cb.SetColorFill(BaseColor.Black);
             return img;
         }
         #endregion

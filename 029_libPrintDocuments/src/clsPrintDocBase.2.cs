@@ -358,7 +358,7 @@ namespace libPrintDocuments
 								}
 								
 								//inserimento stamaptura doc cancellato
-								if(oDocumento.StatoDocumento == ClassiArticolo.ClassiArticoli.clsDocumento.DefStatoDocumento.Cancellato){
+								if(oDocumento.StatoDocumento == ClassiArticolo.ClassiArticoli.clsDocumento.DefStatoDocumento.StatoDocumentiAnnullato){
 									// Cancelled documents get the overlay on every page, not only
 									// the last one.
 									AddTextOver("Annullato", 100f, 45f, cHeaderHeight);
@@ -465,7 +465,7 @@ namespace libPrintDocuments
 								}
 								
 								//Gestione trattino per documenti cancellati
-								if(oDocumento.StatoDocumento== ClassiArticolo.ClassiArticoli.clsDocumento.DefStatoDocumento.Cancellato){
+								if(oDocumento.StatoDocumento== ClassiArticolo.ClassiArticoli.clsDocumento.DefStatoDocumento.StatoDocumentiAnnullato){
 									AddTextOver("Annullato", 100f, 45f, cHeaderHeight);
 								}
 								

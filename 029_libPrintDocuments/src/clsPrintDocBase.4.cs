@@ -9,7 +9,6 @@ using iTextSharp.text;
 using System.Drawing;
 using System.Runtime.CompilerServices;
 using System.Collections;
-using IConnection;
 using System.ComponentModel.Design;
 using System.Drawing.Printing;
 using System.Windows.Forms;

@@ -3,9 +3,8 @@ using System.Collections.Generic;
 using ClassiArticolo.ClassiArticoli;
 using iTextSharp.text.pdf;
 using iTextSharp.text;
-using IConnection;
 using System.Drawing;
-using ClassiArticolo;
+using ClassiArticoli = ClassiArticolo.ClassiArticoli;
 
 namespace libPrintDocuments
 {
@@ -227,7 +226,7 @@ namespace libPrintDocuments
             // those columns always get their totals.
             foreach (System.Collections.DictionaryEntry oCelle in oConfigBodyColumns.Items)
             {
-                ClassiArticolo.clsItemConfigCell oCellaStampa = (ClassiArticolo.clsItemConfigCell)oCelle.Value;
+                clsItemConfigCell oCellaStampa = (clsItemConfigCell)oCelle.Value;
                 if (oCellaStampa.CodiceCampo == "TOT_NETTO"
                     || oCellaStampa.CodiceCampo == "TOT_NETTO_SCONTATO"
 ||
@@ -290,7 +289,7 @@ oCellaStampa.CodiceCampo == "TOT_LORDO_SCONTATO")
                 #region popolazione listaposizioni
                 foreach (System.Collections.DictionaryEntry oCelle in oConfigBodyColumns.Items)
                 {
-                    ClassiArticolo.clsItemConfigCell oCellaStampa = (ClassiArticolo.clsItemConfigCell)oCelle.Value;
+                    clsItemConfigCell oCellaStampa = (clsItemConfigCell)oCelle.Value;
                     string codicecampo = oCellaStampa.CodiceCampo;
                     if (codicecampo == "TOT_NETTO")
                     {
@@ -362,7 +361,7 @@ oCellaStampa.CodiceCampo == "TOT_LORDO_SCONTATO")
                 int j = 0;
                 foreach (System.Collections.DictionaryEntry oCelle in oConfigBodyColumns.Items)
                 {
-                    ClassiArticolo.clsItemConfigCell oCellaStampa = (ClassiArticolo.clsItemConfigCell)oCelle.Value;
+                    clsItemConfigCell oCellaStampa = (clsItemConfigCell)oCelle.Value;
 
                     string[] lbl = new string[] { EmptyChar };
                     Dictionary<int, string> ValoriRighechiusura = new Dictionary<int, string>();

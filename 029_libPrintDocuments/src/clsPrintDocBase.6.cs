@@ -1,7 +1,6 @@
 using ClassiArticolo.ClassiArticoli;
 using iTextSharp.text;
 using iTextSharp.text.pdf;
-using IConnection;
 using System;
 using System.Collections;
 using System.Collections.Generic;

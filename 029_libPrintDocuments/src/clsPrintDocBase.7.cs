@@ -2,17 +2,11 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using ClassiArticolo.ClassiArticoli;
-using ClassiArticolo.Docs;
 using System.Drawing.Imaging;
 using System.Collections;
-using libPrintDocuments.Class;
-using ClassiArticolo.Modules;
 using iTextSharp.text.pdf;
 using iTextSharp.text;
-using libPrintDocuments.Extentions;
 using System.Drawing;
-using ValviMex.Common;
-using ValviMex.Connection;
 
 namespace libPrintDocuments
 {
@@ -39,23 +33,23 @@ namespace libPrintDocuments
             iTextSharp.text.Font oFArticoli = oPdfDoc.GetFont(FontStyle.Regular, 6);
             oCell = GetDeafultCell(false, GetTranslatePrintDocument("Pagamenti"), oFArticoli, PdfPCell.ALIGN_LEFT);
             oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-            oCell.Border = PdfPCell.LEFT + PdfPCell.TOP;
+            oCell.Border = PdfPCell.LEFT_BORDER + PdfPCell.TOP_BORDER;
             oCell.BorderWidthLeft = 1f;
             oCell.BorderWidthTop = 1f;
             oTable.AddCell(oCell);
             oCell = GetDeafultCell(false, GetTranslatePrintDocument("Acconto") + "/" + GetTranslatePrintDocument("Saldo"), oFArticoli, PdfPCell.ALIGN_LEFT);
             oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-            oCell.Border = PdfPCell.TOP;
+            oCell.Border = PdfPCell.TOP_BORDER;
             oCell.BorderWidthTop = 1f;
             oTable.AddCell(oCell);
             oCell = GetDeafultCell(false, GetTranslatePrintDocument("Modalità di pagamento"), oFArticoli, PdfPCell.ALIGN_LEFT);
             oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-            oCell.Border = PdfPCell.TOP;
+            oCell.Border = PdfPCell.TOP_BORDER;
             oCell.BorderWidthTop = 1f;
             oTable.AddCell(oCell);
             oCell = GetDeafultCell(true, GetTranslatePrintDocument("Importo"), oFArticoli, PdfPCell.ALIGN_CENTER);
             oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-            oCell.Border = PdfPCell.RIGHT + PdfPCell.TOP;
+            oCell.Border = PdfPCell.RIGHT_BORDER + PdfPCell.TOP_BORDER;
             oCell.BorderWidthRight = 1f;
             oCell.BorderWidthTop = 1f;
             oTable.AddCell(oCell);
@@ -91,13 +85,13 @@ namespace libPrintDocuments
                             // none, the box stays open at the bottom.
                             if (totScadenze == oDocumento.Scadenze.Count && totPagamenti == oScad.Pagamenti.Count)
                             {
-                                oCell.Border = PdfPCell.BOTTOM + PdfPCell.LEFT;
+                                oCell.Border = PdfPCell.BOTTOM_BORDER + PdfPCell.LEFT_BORDER;
                                 oCell.BorderWidthLeft = 1f;
                                 oCell.BorderWidthBottom = 1f;
                             }
                             else
                             {
-                                oCell.Border = PdfPCell.LEFT;
+                                oCell.Border = PdfPCell.LEFT_BORDER;
                                 oCell.BorderWidthLeft = 1f;
                             }
                             oTable.AddCell(oCell);
@@ -112,7 +106,7 @@ namespace libPrintDocuments
 
                             oCell = GetDeafultCell(false, CellDate, oFArticoli, PdfPCell.ALIGN_LEFT);
                             oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-                            oCell.Border = (totScadenze == oDocumento.Scadenze.Count && totPagamenti == oScad.Pagamenti.Count ? PdfPCell.BOTTOM : 0);
+                            oCell.Border = (totScadenze == oDocumento.Scadenze.Count && totPagamenti == oScad.Pagamenti.Count ? PdfPCell.BOTTOM_BORDER : 0);
                             oCell.BorderWidthBottom = (totScadenze == oDocumento.Scadenze.Count && totPagamenti == oScad.Pagamenti.Count ? 1f : 0);
                             oTable.AddCell(oCell);
 
@@ -122,14 +116,14 @@ namespace libPrintDocuments
                             // The bottom border is switched on for every payment row of the last
                             // entry, but its width stays 0 except on the final row, so only that
                             // row draws a visible line.
-                            oCell.Border = (totScadenze == oDocumento.Scadenze.Count ? PdfPCell.BOTTOM : 0);
+                            oCell.Border = (totScadenze == oDocumento.Scadenze.Count ? PdfPCell.BOTTOM_BORDER : 0);
                             oCell.BorderWidthBottom = (totScadenze == oDocumento.Scadenze.Count && totPagamenti == oScad.Pagamenti.Count ? 1f : 0);
                             oTable.AddCell(oCell);
 
                             CellDate = ShowTotals == false ? EmptyChar : oPag.ImportoPagamento.ToString(FormatCurrencty);
                             oCell = GetDeafultCell(false, CellDate, oFArticoli, PdfPCell.ALIGN_RIGHT);
                             oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-                            oCell.Border = totScadenze == oDocumento.Scadenze.Count && totPagamenti == oScad.Pagamenti.Count ? PdfPCell.BOTTOM + PdfPCell.RIGHT : PdfPCell.RIGHT;
+                            oCell.Border = totScadenze == oDocumento.Scadenze.Count && totPagamenti == oScad.Pagamenti.Count ? PdfPCell.BOTTOM_BORDER + PdfPCell.RIGHT_BORDER : PdfPCell.RIGHT_BORDER;
                             oCell.BorderWidthRight = 1f;
                             oCell.BorderWidthBottom = (totScadenze == oDocumento.Scadenze.Count && totPagamenti == oScad.Pagamenti.Count ? 1f : 0);
                             oTable.AddCell(oCell);
@@ -145,22 +139,22 @@ namespace libPrintDocuments
                         CellDate = EmptyChar;
                         oCell = GetDeafultCell(false, CellDate, oFArticoli, PdfPCell.ALIGN_LEFT);
                         oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-                        oCell.Border = PdfPCell.BOTTOM;
+                        oCell.Border = PdfPCell.BOTTOM_BORDER;
                         oTable.AddCell(oCell);
                         CellDate = EmptyChar;
                         oCell = GetDeafultCell(false, CellDate, oFArticoli, PdfPCell.ALIGN_LEFT);
                         oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-                        oCell.Border = PdfPCell.BOTTOM;
+                        oCell.Border = PdfPCell.BOTTOM_BORDER;
                         oTable.AddCell(oCell);
                         CellDate = EmptyChar;
                         oCell = GetDeafultCell(false, CellDate, oFArticoli, PdfPCell.ALIGN_LEFT);
                         oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-                        oCell.Border = PdfPCell.BOTTOM;
+                        oCell.Border = PdfPCell.BOTTOM_BORDER;
                         oTable.AddCell(oCell);
                         CellDate = EmptyChar;
                         oCell = GetDeafultCell(false, CellDate, oFArticoli, PdfPCell.ALIGN_LEFT);
                         oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-                        oCell.Border = PdfPCell.BOTTOM;
+                        oCell.Border = PdfPCell.BOTTOM_BORDER;
                         oTable.AddCell(oCell);
                     }
                 }
@@ -300,32 +294,32 @@ namespace libPrintDocuments
 
             oCell = GetDeafultCell(false, GetTranslatePrintDocument("Trasporto"), oFNorm, PdfPCell.ALIGN_LEFT);
             oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-            oCell.Border = PdfPCell.TOP + PdfPCell.LEFT + PdfPCell.RIGHT;
+            oCell.Border = PdfPCell.TOP_BORDER + PdfPCell.LEFT_BORDER + PdfPCell.RIGHT_BORDER;
             oCell.BorderWidthLeft = 1f;
             oCell.BorderWidthTop = 1f;
             oTable.AddCell(oCell);
 
             oCell = GetDeafultCell(false, GetTranslatePrintDocument("Porto"), oFNorm, PdfPCell.ALIGN_LEFT);
             oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-            oCell.Border = PdfPCell.TOP + PdfPCell.LEFT + PdfPCell.RIGHT;
+            oCell.Border = PdfPCell.TOP_BORDER + PdfPCell.LEFT_BORDER + PdfPCell.RIGHT_BORDER;
             oCell.BorderWidthTop = 1f;
             oTable.AddCell(oCell);
 
             oCell = GetDeafultCell(false, GetTranslatePrintDocument("N.Colli"), oFNorm, PdfPCell.ALIGN_LEFT);
             oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-            oCell.Border = PdfPCell.TOP + PdfPCell.LEFT + PdfPCell.RIGHT;
+            oCell.Border = PdfPCell.TOP_BORDER + PdfPCell.LEFT_BORDER + PdfPCell.RIGHT_BORDER;
             oCell.BorderWidthTop = 1f;
             oTable.AddCell(oCell);
 
             oCell = GetDeafultCell(false, GetTranslatePrintDocument("Aspetto esteriore dei beni"), oFNorm, PdfPCell.ALIGN_LEFT);
             oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-            oCell.Border = PdfPCell.TOP + PdfPCell.LEFT + PdfPCell.RIGHT;
+            oCell.Border = PdfPCell.TOP_BORDER + PdfPCell.LEFT_BORDER + PdfPCell.RIGHT_BORDER;
             oCell.BorderWidthTop = 1f;
             oTable.AddCell(oCell);
 
             oCell = GetDeafultCell(false, GetTranslatePrintDocument("Causale"), oFNorm, PdfPCell.ALIGN_LEFT);
             oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-            oCell.Border = PdfPCell.TOP + PdfPCell.LEFT + PdfPCell.RIGHT;
+            oCell.Border = PdfPCell.TOP_BORDER + PdfPCell.LEFT_BORDER + PdfPCell.RIGHT_BORDER;
             oCell.BorderWidthRight = 1f;
             oCell.BorderWidthTop = 1f;
             oTable.AddCell(oCell);
@@ -338,7 +332,7 @@ namespace libPrintDocuments
                 CellDate = ShowTotals ? GetTranslatePrintDocument("A MEZZO DESTINATARIO") : EmptyChar;
                 oCell = GetDeafultCell(false, CellDate, oFBold, PdfPCell.ALIGN_MIDDLE);
                 oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-                oCell.Border = PdfPCell.BOTTOM + PdfPCell.LEFT + PdfPCell.RIGHT;
+                oCell.Border = PdfPCell.BOTTOM_BORDER + PdfPCell.LEFT_BORDER + PdfPCell.RIGHT_BORDER;
                 oCell.BorderWidthLeft = 1f;
                 oCell.BorderWidthBottom = 1f;
                 oTable.AddCell(oCell);
@@ -349,7 +343,7 @@ namespace libPrintDocuments
                 // font and alignment instead of those of a text cell.
                 oCell = GetDeafultCell(false);
                 oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-                oCell.Border = PdfPCell.BOTTOM + PdfPCell.LEFT + PdfPCell.RIGHT;
+                oCell.Border = PdfPCell.BOTTOM_BORDER + PdfPCell.LEFT_BORDER + PdfPCell.RIGHT_BORDER;
                 oCell.BorderWidthLeft = 1f;
                 oCell.BorderWidthBottom = 1f;
                 iTextSharp.text.Paragraph PrgDescr = null;
@@ -371,7 +365,7 @@ namespace libPrintDocuments
             CellDate = ShowTotals ? oDocumento.Porto : EmptyChar;
             oCell = GetDeafultCell(false, CellDate, oFBold, PdfPCell.ALIGN_LEFT);
             oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-            oCell.Border = PdfPCell.BOTTOM + PdfPCell.LEFT + PdfPCell.RIGHT;
+            oCell.Border = PdfPCell.BOTTOM_BORDER + PdfPCell.LEFT_BORDER + PdfPCell.RIGHT_BORDER;
             oCell.BorderWidthBottom = 1f;
             oTable.AddCell(oCell);
 
@@ -380,14 +374,14 @@ namespace libPrintDocuments
             CellDate = ShowTotals ? (oDocumento.NumColli == 0 ? 1 : oDocumento.NumColli).ToString() : EmptyChar;
             oCell = GetDeafultCell(false, CellDate, oFBold, PdfPCell.ALIGN_RIGHT);
             oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-            oCell.Border = PdfPCell.BOTTOM + PdfPCell.LEFT + PdfPCell.RIGHT;
+            oCell.Border = PdfPCell.BOTTOM_BORDER + PdfPCell.LEFT_BORDER + PdfPCell.RIGHT_BORDER;
             oCell.BorderWidthBottom = 1f;
             oTable.AddCell(oCell);
 
             CellDate = ShowTotals ? oDocumento.AspettoEsteriore : EmptyChar;
             oCell = GetDeafultCell(false, CellDate, oFBold, PdfPCell.ALIGN_LEFT);
             oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-            oCell.Border = PdfPCell.BOTTOM + PdfPCell.LEFT + PdfPCell.RIGHT;
+            oCell.Border = PdfPCell.BOTTOM_BORDER + PdfPCell.LEFT_BORDER + PdfPCell.RIGHT_BORDER;
             oCell.BorderWidthBottom = 1f;
             oTable.AddCell(oCell);
 
@@ -396,7 +390,7 @@ namespace libPrintDocuments
             CellDate = ShowTotals ? GetTranslatePrintDocument("VENDITA") : EmptyChar;
             oCell = GetDeafultCell(false, CellDate, oFBold, PdfPCell.ALIGN_LEFT);
             oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-            oCell.Border = PdfPCell.BOTTOM + PdfPCell.LEFT + PdfPCell.RIGHT;
+            oCell.Border = PdfPCell.BOTTOM_BORDER + PdfPCell.LEFT_BORDER + PdfPCell.RIGHT_BORDER;
             oCell.BorderWidthBottom = 1f;
             oCell.BorderWidthRight = 1f;
             oTable.AddCell(oCell);
@@ -429,7 +423,7 @@ namespace libPrintDocuments
                 CellDate = ShowTotals ? GetTranslatePrintDocument("A MEZZO DESTINATARIO") : EmptyChar;
                 oCell = GetDeafultCell(false, CellDate, oFNorm, PdfPCell.ALIGN_MIDDLE);
                 oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-                oCell.Border = PdfPCell.BOTTOM + PdfPCell.LEFT + PdfPCell.RIGHT;
+                oCell.Border = PdfPCell.BOTTOM_BORDER + PdfPCell.LEFT_BORDER + PdfPCell.RIGHT_BORDER;
                 oCell.BorderWidthLeft = 1f;
                 oCell.BorderWidthBottom = 1f;
                 oTable.AddCell(oCell);
@@ -460,7 +454,7 @@ namespace libPrintDocuments
             CellDate = ShowTotals ? oDocumento.Porto : EmptyChar;
             oCell = GetDeafultCell(false, CellDate, oFNorm, PdfPCell.ALIGN_LEFT);
             oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-            oCell.Border = PdfPCell.BOTTOM + PdfPCell.LEFT + PdfPCell.RIGHT;
+            oCell.Border = PdfPCell.BOTTOM_BORDER + PdfPCell.LEFT_BORDER + PdfPCell.RIGHT_BORDER;
             oCell.BorderWidthBottom = 1f;
             oTable.AddCell(oCell);
 
@@ -472,7 +466,7 @@ namespace libPrintDocuments
             CellDate = ShowTotals ? (oDocumento.NumColli == 0 ? 1 : oDocumento.NumColli).ToString() : EmptyChar;
             oCell = GetDeafultCell(false, CellDate, oFNorm, PdfPCell.ALIGN_RIGHT);
             oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-            oCell.Border = PdfPCell.BOTTOM + PdfPCell.LEFT + PdfPCell.RIGHT;
+            oCell.Border = PdfPCell.BOTTOM_BORDER + PdfPCell.LEFT_BORDER + PdfPCell.RIGHT_BORDER;
             oCell.BorderWidthBottom = 1f;
             oTable.AddCell(oCell);
 
@@ -483,7 +477,7 @@ namespace libPrintDocuments
             CellDate = ShowTotals ? oDocumento.AspettoEsteriore : EmptyChar;
             oCell = GetDeafultCell(false, CellDate, oFNorm, PdfPCell.ALIGN_LEFT);
             oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-            oCell.Border = PdfPCell.BOTTOM + PdfPCell.LEFT + PdfPCell.RIGHT;
+            oCell.Border = PdfPCell.BOTTOM_BORDER + PdfPCell.LEFT_BORDER + PdfPCell.RIGHT_BORDER;
             oCell.BorderWidthBottom = 1f;
             oTable.AddCell(oCell);
 
@@ -494,7 +488,7 @@ namespace libPrintDocuments
             CellDate = ShowTotals ? GetTranslatePrintDocument("VENDITA") : EmptyChar;
             oCell = GetDeafultCell(false, CellDate, oFNorm, PdfPCell.ALIGN_LEFT);
             oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-            oCell.Border = PdfPCell.BOTTOM + PdfPCell.LEFT + PdfPCell.RIGHT;
+            oCell.Border = PdfPCell.BOTTOM_BORDER + PdfPCell.LEFT_BORDER + PdfPCell.RIGHT_BORDER;
             oCell.BorderWidthBottom = 1f;
             oCell.BorderWidthRight = 1f;
             oTable.AddCell(oCell);
@@ -543,7 +537,7 @@ namespace libPrintDocuments
 
                 oCell = GetDeafultCell(false, "Note:", oFNormal, PdfPCell.ALIGN_LEFT);
                 oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
-                oCell.Border = PdfPCell.TOP + PdfPCell.LEFT + PdfPCell.RIGHT;
+                oCell.Border = PdfPCell.TOP_BORDER + PdfPCell.LEFT_BORDER + PdfPCell.RIGHT_BORDER;
                 oTable.AddCell(oCell);
 
                 int totrows = 0;
@@ -556,9 +550,9 @@ namespace libPrintDocuments
                     // Only the last note row draws the bottom edge; the earlier rows carry just
                     // the side edges, so the heading and the lines form one box.
                     if (totrows == nta.Count)
-                        oCell.Border = PdfPCell.BOTTOM + PdfPCell.LEFT + PdfPCell.RIGHT;
+                        oCell.Border = PdfPCell.BOTTOM_BORDER + PdfPCell.LEFT_BORDER + PdfPCell.RIGHT_BORDER;
                     else
-                        oCell.Border = PdfPCell.LEFT + PdfPCell.RIGHT;
+                        oCell.Border = PdfPCell.LEFT_BORDER + PdfPCell.RIGHT_BORDER;
                     oTable.AddCell(oCell);
                 }
             }

@@ -5,7 +5,6 @@ using System.Drawing;
 using iTextSharp.text;
 using iTextSharp.text.pdf;
 using ClassiArticolo.ClassiArticoli;
-using IConnection;
 using Font = iTextSharp.text.Font;
 
 namespace libPrintDocuments

@@ -542,7 +542,7 @@ namespace libPrintDocuments
                                 tabFooterPage.WriteSelectedRows(0, -1, lm, nFinalHeight, oPdfDoc.Writer.DirectContent);
                             }
 
-                            if (oDocumento.StatoDocumento == clsDocumento.DefStatoDocumento.Annullato)
+                            if (oDocumento.StatoDocumento == clsDocumento.DefStatoDocumento.StatoDocumentiAnnullato)
                             {
                                 // A cancelled document gets an overlay text on every page.
                                 AddTextOver("Annullato", 100, 45, nHeaderHeight);
@@ -652,7 +652,7 @@ namespace libPrintDocuments
                                 tabFooterPage.WriteSelectedRows(0, -1, lm, nFinalHeight, oPdfDoc.Writer.DirectContent);
 
                             }
-                            if (oDocumento.StatoDocumento == clsDocumento.DefStatoDocumento.Annullato)
+                            if (oDocumento.StatoDocumento == clsDocumento.DefStatoDocumento.StatoDocumentiAnnullato)
                             {
                                 AddTextOver("Annullato", 100, 45, nHeaderHeight);
                             }

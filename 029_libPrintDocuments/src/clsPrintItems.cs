@@ -259,19 +259,19 @@ namespace libPrintDocuments
                                 oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.A9);
                                 break;
                             case "ARCH_A":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ARCH_A);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ArchA);
                                 break;
                             case "ARCH_B":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ARCH_B);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ArchB);
                                 break;
                             case "ARCH_C":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ARCH_C);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ArchC);
                                 break;
                             case "ARCH_D":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ARCH_D);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ArchD);
                                 break;
                             case "ARCH_E":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ARCH_E);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ArchE);
                                 break;
                             case "B0":
                                 oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.B0);
@@ -307,76 +307,76 @@ namespace libPrintDocuments
                                 oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.B9);
                                 break;
                             case "CROWN_OCTAVO":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.CROWN_OCTAVO);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.CrownOctavo);
                                 break;
                             case "CROWN_QUARTO":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.CROWN_QUARTO);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.CrownQuarto);
                                 break;
                             case "DEMY_OCTAVO":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.DEMY_OCTAVO);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.DemyOctavo);
                                 break;
                             case "DEMY_QUARTO":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.DEMY_QUARTO);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.DemyQuarto);
                                 break;
                             case "EXECUTIVE":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.EXECUTIVE);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Executive);
                                 break;
                             case "FLSA":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.FLSA);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Flsa);
                                 break;
                             case "FLSE":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.FLSE);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Flse);
                                 break;
                             case "HALFLETTER":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.HALFLETTER);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Halfletter);
                                 break;
                             case "ID_1":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ID_1);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Id1);
                                 break;
                             case "ID_2":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ID_2);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Id2);
                                 break;
                             case "ID_3":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ID_3);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Id3);
                                 break;
                             case "LARGE_CROWN_OCTAVO":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.LARGE_CROWN_OCTAVO);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.LargeCrownOctavo);
                                 break;
                             case "LARGE_CROWN_QUARTO":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.LARGE_CROWN_QUARTO);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.LargeCrownQuarto);
                                 break;
                             case "LEDGER":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.LEDGER);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Ledger);
                                 break;
                             case "LEGAL":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.LEGAL);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Legal);
                                 break;
                             case "LETTER":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.LETTER);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Letter);
                                 break;
                             case "NOTE":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.NOTE);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Note);
                                 break;
                             case "PENGUIN_LARGE_PAPERBACK":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.PENGUIN_LARGE_PAPERBACK);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.PenguinLargePaperback);
                                 break;
                             case "PENGUIN_SMALL_PAPERBACK":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.PENGUIN_SMALL_PAPERBACK);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.PenguinSmallPaperback);
                                 break;
                             case "POSTCARD":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.POSTCARD);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Postcard);
                                 break;
                             case "ROYAL_OCTAVO":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ROYAL_OCTAVO);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.RoyalOctavo);
                                 break;
                             case "ROYAL_QUARTO":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ROYAL_QUARTO);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.RoyalQuarto);
                                 break;
                             case "SMALL_PAPERBACK":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.SMALL_PAPERBACK);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.SmallPaperback);
                                 break;
                             case "TABLOID":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.TABLOID);
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Tabloid);
                                 break;
                         }
                     }
@@ -423,19 +423,19 @@ namespace libPrintDocuments
                                 oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.A9.Rotate());
                                 break;
                             case "ARCH_A":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ARCH_A.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ArchA.Rotate());
                                 break;
                             case "ARCH_B":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ARCH_B.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ArchB.Rotate());
                                 break;
                             case "ARCH_C":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ARCH_C.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ArchC.Rotate());
                                 break;
                             case "ARCH_D":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ARCH_D.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ArchD.Rotate());
                                 break;
                             case "ARCH_E":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ARCH_E.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ArchE.Rotate());
                                 break;
                             case "B0":
                                 oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.B0.Rotate());
@@ -471,76 +471,76 @@ namespace libPrintDocuments
                                 oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.B9.Rotate());
                                 break;
                             case "CROWN_OCTAVO":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.CROWN_OCTAVO.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.CrownOctavo.Rotate());
                                 break;
                             case "CROWN_QUARTO":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.CROWN_QUARTO.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.CrownQuarto.Rotate());
                                 break;
                             case "DEMY_OCTAVO":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.DEMY_OCTAVO.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.DemyOctavo.Rotate());
                                 break;
                             case "DEMY_QUARTO":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.DEMY_QUARTO.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.DemyQuarto.Rotate());
                                 break;
                             case "EXECUTIVE":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.EXECUTIVE.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Executive.Rotate());
                                 break;
                             case "FLSA":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.FLSA.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Flsa.Rotate());
                                 break;
                             case "FLSE":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.FLSE.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Flse.Rotate());
                                 break;
                             case "HALFLETTER":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.HALFLETTER.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Halfletter.Rotate());
                                 break;
                             case "ID_1":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ID_1.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Id1.Rotate());
                                 break;
                             case "ID_2":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ID_2.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Id2.Rotate());
                                 break;
                             case "ID_3":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ID_3.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Id3.Rotate());
                                 break;
                             case "LARGE_CROWN_OCTAVO":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.LARGE_CROWN_OCTAVO.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.LargeCrownOctavo.Rotate());
                                 break;
                             case "LARGE_CROWN_QUARTO":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.LARGE_CROWN_QUARTO.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.LargeCrownQuarto.Rotate());
                                 break;
                             case "LEDGER":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.LEDGER.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Ledger.Rotate());
                                 break;
                             case "LEGAL":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.LEGAL.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Legal.Rotate());
                                 break;
                             case "LETTER":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.LETTER.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Letter.Rotate());
                                 break;
                             case "NOTE":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.NOTE.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Note.Rotate());
                                 break;
                             case "PENGUIN_LARGE_PAPERBACK":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.PENGUIN_LARGE_PAPERBACK.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.PenguinLargePaperback.Rotate());
                                 break;
                             case "PENGUIN_SMALL_PAPERBACK":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.PENGUIN_SMALL_PAPERBACK.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.PenguinSmallPaperback.Rotate());
                                 break;
                             case "POSTCARD":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.POSTCARD.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Postcard.Rotate());
                                 break;
                             case "ROYAL_OCTAVO":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ROYAL_OCTAVO.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.RoyalOctavo.Rotate());
                                 break;
                             case "ROYAL_QUARTO":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.ROYAL_QUARTO.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.RoyalQuarto.Rotate());
                                 break;
                             case "SMALL_PAPERBACK":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.SMALL_PAPERBACK.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.SmallPaperback.Rotate());
                                 break;
                             case "TABLOID":
-                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.TABLOID.Rotate());
+                                oPdfDoc.DocPdf.SetPageSize(iTextSharp.text.PageSize.Tabloid.Rotate());
                                 break;
                         }
                     }
@@ -744,7 +744,7 @@ namespace libPrintDocuments
                         oTableInRow.WriteSelectedRows(0, 1, nMarginLeft, nMaxHeight - nAcumTableHeight - 5, oPdfDoc.Writer.DirectContent);
                         // CalculateHeights returns the full table height, which moves the next row
                         // down by exactly this row's height.
-                        nAcumTableHeight = nAcumTableHeight + oTableInRow.CalculateHeights();
+                        nAcumTableHeight = nAcumTableHeight + oTableInRow.CalculateHeights(true);
                     }
                 }
                 // Closing the document is what finishes the file; an earlier exception skips it

@@ -355,7 +355,7 @@ End Class
         End If
 
         ' Flowing left or right scrolls horizontally, and flowing up or down scrolls
-        ' vertically. Without flow, Blocked chooses Block, otherwise None.
+        ' vertically. Without flow, Blocked scrolls both ways, otherwise None.
         If (lIsFlow) Then
             If (oScroller IsNot Nothing) Then
                 Select Case nFlowDirection
@@ -370,7 +370,7 @@ End Class
         Else
             If (oScroller IsNot Nothing) Then
                 If lBlocked Then
-                    oScroller.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Block
+                    oScroller.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Both
                 Else
                     oScroller.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.None
                 End If
@@ -608,7 +608,7 @@ End Class
             Me.Height = lMaxY + 1
         Else
             If (oScroller IsNot Nothing) Then
-                oScroller.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Block
+                oScroller.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Both
             End If
             Me.Width = lMaxX + 1
             Me.Height = lMaxY + 1

@@ -37,7 +37,7 @@ Public Class clsButtonTipoUbicazione
             ' Assigning Nothing leaves them as they were.
             If Not oTipoUbicazione Is Nothing Then
                 Text = oTipoUbicazione.Descr
-                TextAlign = ContentAlignment.BottomCenter
+                TextAlign = System.Drawing.ContentAlignment.BottomCenter
                 ForeColor = oTipoUbicazione.ForeColor
                 Size = oTipoUbicazione.Size
 

@@ -37,6 +37,14 @@ Public Class clsUbicazioneInVendita
     Public Enum DefTypeLoadChild As Long
         Ordini = 1
         Fatturazione = 2
+
+        ' Names the till (013) uses: the open places of a day, or the billed ones.
+        LoadAllChild = Ordini
+        LOAD_BY_ID = Ordini
+        LOAD_BY_STATI_COMBINAZIONE = Ordini
+        UbicazioneConSoloFiglioAttivi = Ordini
+        LOAD_CHILDS_RESULTS = Fatturazione
+        UbicazioneConFigliGiaListato = Fatturazione
     End Enum
 
     ' CLASSI INTERNAL 

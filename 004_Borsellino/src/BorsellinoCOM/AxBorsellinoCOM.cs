@@ -85,7 +85,7 @@ namespace BorsellinoCOM
             // The three server objects wrap one another. The listener is handed back to the
             // innermost one only after it exists.
             this.oServerImplemented = new ClasseServerBorsellinoImplemented(this);
-            this.oServerGeneric = new ClasseServerGenericBorsellino((IServerFactoryBorsellino)this.oServerImplemented);
+            this.oServerGeneric = new ClasseServerGenericBorsellino((IServerHandleDataBorsellino)this.oServerImplemented);
             this.oServerListener = new ClasseListenerBorsellino((IServerFactoryBorsellino)this.oServerGeneric);
 
             this.oServerImplemented.SetServerAndListenObjects(this.oServerListener);
