@@ -12,6 +12,17 @@ Public Enum defCheckAnagraficaActions
     StornoDocument = 4
     SendQueueDocuments = 5
     SendDocumentWithPdf = 6
+    ' Names the callers (013, 014) ask the modules for.
+    SendOne = SendDocument
+    SendDocuments = 7
+    PrintDocument = 8
+    ExpEFDocumento = 9
+    SendEFDocuments = 10
+    GetDocumentHTML = 11
+    SendDocumentBase64EncodedPDF = 12
+    FatturaElettronica = 13
+    CheckEmissioneFatturaElettronica = 14
+    STAMPA_FATTURA_ELETTRONICA = 15
 End Enum
 
 Public Delegate Sub delegateEventSendDocuments(message As String)

@@ -150,6 +150,13 @@ Public Class clsAnagraficaList
         Catch ex As Exception
         End Try
     End Sub
+    ''' <summary>
+    ''' Oracle's NVL for a field value: Value, or Default when it is DBNull or Nothing.
+    ''' </summary>
+    Private Shared Function NVL(ByVal Value As Object, ByVal [Default] As Object) As Object
+        If Value Is Nothing OrElse IsDBNull(Value) Then Return [Default]
+        Return Value
+    End Function
     Private Delegate Sub delegateLoadListBackground(ByVal Connection As IConnection, ByVal IdCategoria As Long)
     ''' <summary>
     ''' Thread.Start passes a single Object, so the connection and category travel together in this

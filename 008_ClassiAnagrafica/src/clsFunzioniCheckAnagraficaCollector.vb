@@ -551,10 +551,10 @@ Public Class clsFunzioniCheckAnagraficaCollector
         For Each xEntry As Collections.DictionaryEntry In oModules
             Dim oModule As ICheckDatiAnagrafici = CType(xEntry.Value, clsFunzioneCheckAnagraficaGenericaAssembly).CreateInstance()
             If Not oModule Is Nothing Then
-                If Connection Is Nothing AndAlso action = defCheckAnagraficaActions.NoAction Then
+                If Connection Is Nothing AndAlso action = defCheckAnagraficaActions.None Then
                     GetModulesPerTipo.Add(xEntry.Key, oModule)
                 Else
-                    If Not Connection Is Nothing AndAlso Not action = defCheckAnagraficaActions.NoAction Then
+                    If Not Connection Is Nothing AndAlso Not action = defCheckAnagraficaActions.None Then
                         If oModule.ActionsEnabled(Connection).Contains(action) Then
                             GetModulesPerTipo.Add(xEntry.Key, oModule)
                         Else

@@ -251,7 +251,7 @@ Partial Public Class fmEditAnagrafica
             oColumn.Visible = False
 
             oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            oColumn.Width = 0
+            oColumn.Width = oColumn.MinimumWidth
             dgvIndirizzo.Columns.Add(oColumn)
 
             oColumn = New DataGridViewTextBoxColumn
@@ -260,7 +260,7 @@ Partial Public Class fmEditAnagrafica
             oColumn.Visible = False
 
             oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            oColumn.Width = 0
+            oColumn.Width = oColumn.MinimumWidth
             dgvIndirizzo.Columns.Add(oColumn)
 
             oColumn = New DataGridViewTextBoxColumn
@@ -296,7 +296,7 @@ Partial Public Class fmEditAnagrafica
             oColumn.Visible = False
 
             oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            oColumn.Width = 0
+            oColumn.Width = oColumn.MinimumWidth
             dgvIndirizzo.Columns.Add(oColumn)
 
             oColumn = New DataGridViewTextBoxColumn
@@ -306,7 +306,7 @@ Partial Public Class fmEditAnagrafica
             oColumn.Visible = False
 
             oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            oColumn.Width = 0
+            oColumn.Width = oColumn.MinimumWidth
             dgvIndirizzo.Columns.Add(oColumn)
 
         End If
@@ -404,7 +404,7 @@ Partial Public Class fmEditAnagrafica
             oColumn.Visible = False
 
             oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            oColumn.Width = 0
+            oColumn.Width = oColumn.MinimumWidth
             dgvLocalita.Columns.Add(oColumn)
 
             oColumn = New DataGridViewTextBoxColumn
@@ -413,7 +413,7 @@ Partial Public Class fmEditAnagrafica
             oColumn.Visible = False
 
             oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            oColumn.Width = 0
+            oColumn.Width = oColumn.MinimumWidth
             dgvLocalita.Columns.Add(oColumn)
 
             oColumn = New DataGridViewTextBoxColumn
@@ -440,7 +440,7 @@ Partial Public Class fmEditAnagrafica
             oColumn.Visible = False
 
             oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            oColumn.Width = 0
+            oColumn.Width = oColumn.MinimumWidth
             dgvLocalita.Columns.Add(oColumn)
 
             oColumn = New DataGridViewTextBoxColumn
@@ -450,7 +450,7 @@ Partial Public Class fmEditAnagrafica
             oColumn.Visible = False
 
             oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            oColumn.Width = 0
+            oColumn.Width = oColumn.MinimumWidth
             dgvLocalita.Columns.Add(oColumn)
 
 
@@ -640,7 +640,7 @@ Partial Public Class fmEditAnagrafica
             oColumn.Visible = False
 
             oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            oColumn.Width = 0
+            oColumn.Width = oColumn.MinimumWidth
             dgvNazione.Columns.Add(oColumn)
 
             oColumn = New DataGridViewTextBoxColumn

@@ -50,7 +50,7 @@ Partial Public Class fmEditAnagrafica
         oCol.HeaderText = ""
         oCol.Visible = False
         oCol.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.None
-        oCol.Width = 0
+        oCol.Width = oCol.MinimumWidth
         dgvPROVINCIA.Columns.Add(oCol)
 
         oCol = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -148,7 +148,7 @@ Partial Public Class fmEditAnagrafica
 
         If SaveAzienda() Then
 
-            clsAnagraficaList.Add(CStr(nIdAnagrafica), New clsAnagrafica(nIdAnagrafica, oConnection))
+            clsAnagraficaList.List(CStr(nIdAnagrafica)) = New clsAnagrafica(nIdAnagrafica, oConnection)
 
             DialogResult = Windows.Forms.DialogResult.OK
 

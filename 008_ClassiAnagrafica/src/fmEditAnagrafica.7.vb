@@ -38,13 +38,13 @@ Partial Public Class fmEditAnagrafica
                 If Modello IsNot Nothing Then
                     ' Model 0 has no stored layout, so it is always drawn with the new layout.
                     If Modello.IdModello = 0 Then
-                        Modello.TipoLayoutModello = ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.ModelloNuovo
+                        Modello.TipoLayoutModello = ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.Campi
                     End If
 
                     ' In the traditional layout each property takes one column. Row 1 holds its
                     ' description and row 2 its edit control. These properties are not added to
                     ' ListaProprieta.
-                    If Modello.TipoLayoutModello = ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.ModelloTradizionale Then
+                    If Modello.TipoLayoutModello = ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.Tabella Then
                         Dim ColIdx As Object = 0
                         For Each nome As ClassiArticoli.clsNomeProprietaBase In Modello.NomiProprieta
                             ColIdx += 1
@@ -87,7 +87,7 @@ Partial Public Class fmEditAnagrafica
                         Exit Try
                     End If
 
-                    If Modello IsNot Nothing AndAlso Modello.TipoLayoutModello = ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.ModelloNuovo Then
+                    If Modello IsNot Nothing AndAlso Modello.TipoLayoutModello = ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.Campi Then
                         Dim MaxRows As Long = 0
                         Dim MaxCols As Long = 0
 
@@ -272,6 +272,27 @@ Partial Public Class fmEditAnagrafica
 
     Private Sub btnCheckAnagrafica_Click(sender As Object, e As EventArgs) Handles btnCheckAnagrafica.Click
         CheckAnagrafica()
+    End Sub
+
+    ''' <summary>
+    ''' Sends the fields to the first module that offers Check; its answer fills the form through
+    ''' AssignCheckAnagrafica, an error it hands back is shown.
+    ''' </summary>
+    Private Sub CheckAnagrafica()
+        Try
+            Dim oModuli As SortedList = clsFunzioniCheckAnagraficaCollector.GetModulesPerTipo(oConnection, defCheckAnagraficaActions.Check)
+            If oModuli.Count = 0 Then Exit Sub
+            Dim oChecker As ICheckDatiAnagrafici = DirectCast(oModuli.GetByIndex(0), ICheckDatiAnagrafici)
+            Dim oInfo As New clsCheckAnagrafica(nIdAnagrafica, txtNazione.Text, txtNome.Text, txtCognome.Text, txtCFazienda.Text, txtRagSoc.Text, txtPIazienda.Text, txtIndirizzo.Text, txtCivico.Text, txtLocalita.Text, txtCap.Text, txtProvincia.Text, "", "")
+            Dim oError As Exception = Nothing
+            Dim oResult As clsCheckAnagrafica = oChecker.Check(oConnection, oInfo, oError)
+            If oError IsNot Nothing Then
+                ClassiInterfaccia.BoxMsgBox.MessageExclamation(oError.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
+            ElseIf oResult IsNot Nothing Then
+                AssignCheckAnagrafica(oResult)
+            End If
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub btnCaptureQRCode_Click(sender As Object, e As EventArgs) Handles btnCaptureQRCode.Click

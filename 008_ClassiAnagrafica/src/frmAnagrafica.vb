@@ -659,7 +659,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = ""
         oColumn.Visible = False
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.None
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -667,7 +667,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = "Descrizione"
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -675,7 +675,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = ""
         oColumn.Visible = False
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.None
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -683,7 +683,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = "Categoria"
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -691,7 +691,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = ""
         oColumn.Visible = False
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.None
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -699,7 +699,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = "Tipo Anagrafica"
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -707,7 +707,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = ""
         oColumn.Visible = False
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.None
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -715,7 +715,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = ""
         oColumn.Visible = False
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.None
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -723,7 +723,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = "Valuta"
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -731,7 +731,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = ""
         oColumn.Visible = False
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.None
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -739,7 +739,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = "Aliquota IVA"
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -747,7 +747,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = ""
         oColumn.Visible = False
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.None
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -755,7 +755,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = "Modalità di pagamento"
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -763,7 +763,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = ""
         oColumn.Visible = False
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.None
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -771,7 +771,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = "Condizioni di pagamento"
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -779,7 +779,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = "Indirizzo"
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -787,7 +787,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = "Civ."
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -795,7 +795,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = "CAP"
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -803,7 +803,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = "Località"
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -811,7 +811,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = "Prov."
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -819,7 +819,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = "Naz."
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -827,7 +827,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = "Tel."
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -835,7 +835,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = "Fax"
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -843,7 +843,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = "Cell."
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -851,7 +851,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = "E-Mail"
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -859,7 +859,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = ""
         oColumn.Visible = False
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.None
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -867,7 +867,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = ""
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -875,7 +875,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = ""
         oColumn.Visible = False
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.None
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -883,7 +883,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = ""
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
         oColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -891,7 +891,7 @@ Public Class frmAnagrafica
         oColumn.HeaderText = "Filiale"
         oColumn.Visible = True
         oColumn.AutoSizeMode = Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvANAGRAFICA.Columns.Add(oColumn)
 
     End Sub

@@ -730,7 +730,7 @@ Partial Public Class frmAnagraficaFatturazione
             oColumn.HeaderText = ""
             oColumn.Visible = False
             oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            oColumn.Width = 0
+            oColumn.Width = oColumn.MinimumWidth
             dgvIndirizzo.Columns.Add(oColumn)
 
             oColumn = New DataGridViewTextBoxColumn()
@@ -738,7 +738,7 @@ Partial Public Class frmAnagraficaFatturazione
             oColumn.HeaderText = ""
             oColumn.Visible = False
             oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            oColumn.Width = 0
+            oColumn.Width = oColumn.MinimumWidth
             dgvIndirizzo.Columns.Add(oColumn)
 
             oColumn = New DataGridViewTextBoxColumn()
@@ -769,7 +769,7 @@ Partial Public Class frmAnagraficaFatturazione
             oColumn.HeaderText = ""
             oColumn.Visible = False
             oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            oColumn.Width = 0
+            oColumn.Width = oColumn.MinimumWidth
             dgvIndirizzo.Columns.Add(oColumn)
 
             oColumn = New DataGridViewTextBoxColumn()
@@ -777,7 +777,7 @@ Partial Public Class frmAnagraficaFatturazione
             oColumn.HeaderText = ""
             oColumn.Visible = False
             oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            oColumn.Width = 0
+            oColumn.Width = oColumn.MinimumWidth
             dgvIndirizzo.Columns.Add(oColumn)
 
         End If

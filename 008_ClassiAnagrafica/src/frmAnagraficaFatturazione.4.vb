@@ -39,14 +39,14 @@ Partial Public Class frmAnagraficaFatturazione
             oColumn.HeaderText = ""
             oColumn.Visible = False
             oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            oColumn.Width = 0
+            oColumn.Width = oColumn.MinimumWidth
             Me.dgvLocalita.Columns.Add(oColumn)
             oColumn = New DataGridViewTextBoxColumn
             oColumn.DataPropertyName = "IDPROVINCIA"
             oColumn.HeaderText = ""
             oColumn.Visible = False
             oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            oColumn.Width = 0
+            oColumn.Width = oColumn.MinimumWidth
             Me.dgvLocalita.Columns.Add(oColumn)
             oColumn = New DataGridViewTextBoxColumn
             oColumn.DataPropertyName = "DESCR"
@@ -67,14 +67,14 @@ Partial Public Class frmAnagraficaFatturazione
             oColumn.HeaderText = ""
             oColumn.Visible = False
             oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            oColumn.Width = 0
+            oColumn.Width = oColumn.MinimumWidth
             Me.dgvLocalita.Columns.Add(oColumn)
             oColumn = New DataGridViewTextBoxColumn
             oColumn.DataPropertyName = "NAZIONE"
             oColumn.HeaderText = ""
             oColumn.Visible = False
             oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            oColumn.Width = 0
+            oColumn.Width = oColumn.MinimumWidth
             Me.dgvLocalita.Columns.Add(oColumn)
         End If
     End Sub
@@ -197,7 +197,7 @@ Partial Public Class frmAnagraficaFatturazione
             oColumn.HeaderText = ""
             oColumn.Visible = False
             oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            oColumn.Width = 0
+            oColumn.Width = oColumn.MinimumWidth
             Me.dgvNazione.Columns.Add(oColumn)
             oColumn = New DataGridViewTextBoxColumn
             oColumn.DataPropertyName = "DESCR"
@@ -264,7 +264,7 @@ Partial Public Class frmAnagraficaFatturazione
             oColumn.HeaderText = ""
             oColumn.Visible = False
             oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            oColumn.Width = 0
+            oColumn.Width = oColumn.MinimumWidth
             Me.dgvPROVINCIA.Columns.Add(oColumn)
             oColumn = New DataGridViewTextBoxColumn
             oColumn.DataPropertyName = "SIGLA"

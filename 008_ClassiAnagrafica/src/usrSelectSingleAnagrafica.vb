@@ -751,7 +751,7 @@ Public Class usrSelectSingleAnagrafica
                 .HeaderText = ""
                 .Visible = False
                 .AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-                .Width = 0
+                .Width = .MinimumWidth
             End With
             dgvIndirizzo.Columns.Add(Col)
 
@@ -762,7 +762,7 @@ Public Class usrSelectSingleAnagrafica
                 .HeaderText = ""
                 .Visible = False
                 .AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-                .Width = 0
+                .Width = .MinimumWidth
             End With
             dgvIndirizzo.Columns.Add(Col)
 
@@ -805,7 +805,7 @@ Public Class usrSelectSingleAnagrafica
                 .HeaderText = ""
                 .Visible = False
                 .AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-                .Width = 0
+                .Width = .MinimumWidth
             End With
             dgvIndirizzo.Columns.Add(Col)
 
@@ -816,7 +816,7 @@ Public Class usrSelectSingleAnagrafica
                 .HeaderText = ""
                 .Visible = False
                 .AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-                .Width = 0
+                .Width = .MinimumWidth
             End With
             dgvIndirizzo.Columns.Add(Col)
 
@@ -941,7 +941,7 @@ Public Class usrSelectSingleAnagrafica
                 .HeaderText = ""
                 .Visible = False
                 .AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-                .Width = 0
+                .Width = .MinimumWidth
             End With
             dgvLocalita.Columns.Add(Col)
 
@@ -952,7 +952,7 @@ Public Class usrSelectSingleAnagrafica
                 .HeaderText = ""
                 .Visible = False
                 .AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-                .Width = 0
+                .Width = .MinimumWidth
             End With
             dgvLocalita.Columns.Add(Col)
 
@@ -985,7 +985,7 @@ Public Class usrSelectSingleAnagrafica
                 .HeaderText = ""
                 .Visible = False
                 .AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-                .Width = 0
+                .Width = .MinimumWidth
             End With
             dgvLocalita.Columns.Add(Col)
 
@@ -996,7 +996,7 @@ Public Class usrSelectSingleAnagrafica
                 .HeaderText = ""
                 .Visible = False
                 .AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-                .Width = 0
+                .Width = .MinimumWidth
             End With
             dgvLocalita.Columns.Add(Col)
 

@@ -83,7 +83,23 @@ namespace System.Data.OracleClient
         public OracleTransaction Transaction { get; set; }
         public OracleParameterCollection Parameters { get; } = new OracleParameterCollection();
 
+        // One connection is shared by the program's threads, as Oracle allows: its commands run one at a time.
         public int ExecuteNonQuery()
+        {
+            lock (Connection) return NonQuery();
+        }
+
+        public OracleDataReader ExecuteReader(CommandBehavior behavior)
+        {
+            lock (Connection) return Reader();
+        }
+
+        internal int Fill(DataTable table)
+        {
+            lock (Connection) return FillTable(table);
+        }
+
+        private int NonQuery()
         {
             if (CommandType == CommandType.StoredProcedure) return ExecuteProcedure();
             string sql = Translate(CommandText);
@@ -110,7 +126,7 @@ namespace System.Data.OracleClient
                 return cmd.ExecuteNonQuery();
         }
 
-        public OracleDataReader ExecuteReader(CommandBehavior behavior)
+        private OracleDataReader Reader()
         {
             string sql = Translate(CommandText);
             var table = new DataTable();
@@ -122,7 +138,7 @@ namespace System.Data.OracleClient
 
         public void Dispose() { }
 
-        internal int Fill(DataTable table)
+        private int FillTable(DataTable table)
         {
             string sql = Translate(CommandText);
             using (var cmd = Create(sql))
@@ -204,8 +220,8 @@ namespace System.Data.OracleClient
         private static decimal Number(object v) => Convert.ToDecimal(v) / 1.000000000000000000000000000000000m;
 
         // Binds written :name become @name (only names of this command's parameters, so that
-        // :NEW/:OLD in trigger bodies stay); name@dblink_x becomes x.name; empty_blob() becomes '';
-        // then (+) joins (OuterJoin) and the other rewrites (SqlRewrite).
+        // :NEW/:OLD in trigger bodies stay); name@dblink_x becomes x.name; empty_blob() becomes ''; a column LEFT/RIGHT is quoted;
+        // then object types and table functions (ObjectTypes), (+) joins (OuterJoin) and the other rewrites (SqlRewrite).
         private string Translate(string sql)
         {
             var names = new HashSet<string>(Parameters.Select(p => p.BareName), StringComparer.OrdinalIgnoreCase);
@@ -217,10 +233,40 @@ namespace System.Data.OracleClient
                 string s = code.Replace(text, m => names.Contains(m.Groups[1].Value) ? "@" + m.Groups[1].Value : m.Value);
                 s = Regex.Replace(s, @"\b(\w+)@dblink_(\w+)", "$2.$1", RegexOptions.IgnoreCase);
                 s = Regex.Replace(s, @"\bempty_[bc]lob\s*\(\s*\)", "''", RegexOptions.IgnoreCase);
+                // LEFT and RIGHT are reserved in MariaDB: as a column name (no function call, no join) they are quoted
+                s = Regex.Replace(s, @"(?<![\w$#@:""])\b(LEFT|RIGHT)\b(?!\s*\()(?!\s+(?:OUTER\s+)?JOIN\b)", "\"$1\"", RegexOptions.IgnoreCase);
                 sb.Append(s);
             }
             var dates = new HashSet<string>(Parameters.Where(p => p.Value is DateTime).Select(p => p.BareName), StringComparer.OrdinalIgnoreCase);
-            return SqlRewrite.Translate(OuterJoin.Translate(sb.ToString()), dates, name => Connection.IsDateColumn(name, Transaction?.Inner), IndexTable);
+            string typed = ObjectTypes.Translate(sb.ToString(), Types, TableFunction);
+            return SqlRewrite.Translate(OuterJoin.Translate(typed), dates, name => Connection.IsDateColumn(name, Transaction?.Inner), IndexTable);
+        }
+
+        // The object types of a schema (null: this one) by name (ObjectTypes).
+        private IDictionary<string, ObjectTypes.OraType> Types(string schema)
+        {
+            var types = new Dictionary<string, ObjectTypes.OraType>(StringComparer.OrdinalIgnoreCase);
+            using (var cmd = new MySqlCommand("SELECT type_name, attributes, elem_type FROM stubs_meta.ora_types WHERE owner = IFNULL(LOWER(@s), DATABASE())", Connection.Inner, Transaction?.Inner))
+            {
+                cmd.Parameters.AddWithValue("@s", (object)schema ?? DBNull.Value);
+                using (var reader = cmd.ExecuteReader())
+                    while (reader.Read())
+                        types[reader.GetString(0)] = new ObjectTypes.OraType { Attributes = reader.IsDBNull(1) ? null : reader.GetString(1), Element = reader.IsDBNull(2) ? null : reader.GetString(2) };
+            }
+            return types;
+        }
+
+        // The collection type a table function of a schema (null: this one) returns, null when it is none (ObjectTypes).
+        private string TableFunction(string schema, string name)
+        {
+            using (var cmd = new MySqlCommand("SELECT ROUTINE_COMMENT FROM information_schema.ROUTINES WHERE ROUTINE_SCHEMA = IFNULL(LOWER(@s), DATABASE()) " +
+                "AND ROUTINE_NAME = @n AND ROUTINE_TYPE = 'FUNCTION' LIMIT 1", Connection.Inner, Transaction?.Inner))
+            {
+                cmd.Parameters.AddWithValue("@s", (object)schema ?? DBNull.Value);
+                cmd.Parameters.AddWithValue("@n", name);
+                string comment = cmd.ExecuteScalar() as string;
+                return string.IsNullOrEmpty(comment) ? null : comment;
+            }
         }
 
         // The schema.table of an index (Oracle names an index without its table), null when there is none.

@@ -33,7 +33,7 @@ launch() {
   UMASK=0664 nohup setsid mariadbd --no-defaults --user=root --datadir="$data" --socket="$sock" --pid-file="$run/mariadbd.pid" \
     --bind-address=127.0.0.1 --port="$port" --skip-name-resolve --lower-case-table-names=1 \
     --sql-mode=ORACLE,EMPTY_STRING_IS_NULL,NO_BACKSLASH_ESCAPES --character-set-server=utf8mb4 --collation-server=utf8mb4_bin \
-    --log-bin-trust-function-creators=1 --explicit-defaults-for-timestamp=1 --max-allowed-packet=1G \
+    --log-bin-trust-function-creators=1 --max-sp-recursion-depth=255 --explicit-defaults-for-timestamp=1 --max-allowed-packet=1G \
     --secure-file-priv="$data" --innodb-flush-log-at-trx-commit=2 --log-error="$run/error.log" \
     </dev/null >/dev/null 2>&1 9>&- &
   local pid=$!
@@ -53,6 +53,12 @@ common_sql() {
 SET SESSION sql_mode = '';
 CREATE DATABASE IF NOT EXISTS stubs_meta;
 CREATE TABLE IF NOT EXISTS stubs_meta.loaded_files (file VARCHAR(255) PRIMARY KEY, loaded_at DATETIME NOT NULL);
+-- Oracle object types (the stand-in writes CREATE TYPE here, stubs/OracleClient/ObjectTypes.cs): an OBJECT with its
+-- attribute list, or a COLLECTION (TABLE OF) of an object
+CREATE TABLE IF NOT EXISTS stubs_meta.ora_types (owner VARCHAR(64) NOT NULL, type_name VARCHAR(128) NOT NULL,
+  typecode VARCHAR(30) NOT NULL, attributes TEXT, elem_type VARCHAR(128), created DATETIME NOT NULL, PRIMARY KEY (owner, type_name));
+-- a table function calls itself (as Oracle allows) through its procedure F$ROWS
+SET GLOBAL max_sp_recursion_depth = 255;
 CREATE DATABASE IF NOT EXISTS utl_match;
 CREATE DATABASE IF NOT EXISTS dbms_random;
 DELIMITER $$
@@ -99,7 +105,7 @@ SELECT UPPER(TABLE_SCHEMA) AS OWNER, UPPER(TABLE_NAME) AS OBJECT_NAME,
 FROM information_schema.TABLES WHERE TABLE_SCHEMA $1 AND TABLE_NAME NOT IN ($own)
 UNION ALL
 SELECT UPPER(ROUTINE_SCHEMA), UPPER(ROUTINE_NAME), ROUTINE_TYPE, CREATED, LAST_ALTERED, 'VALID'
-FROM information_schema.ROUTINES WHERE ROUTINE_SCHEMA $1 AND ROUTINE_NAME NOT IN ($own)
+FROM information_schema.ROUTINES WHERE ROUTINE_SCHEMA $1 AND ROUTINE_NAME NOT IN ($own) AND ROUTINE_NAME NOT LIKE '%\$ROWS'
 UNION ALL
 SELECT UPPER(TRIGGER_SCHEMA), UPPER(TRIGGER_NAME), 'TRIGGER', CREATED, CREATED, 'VALID'
 FROM information_schema.TRIGGERS WHERE TRIGGER_SCHEMA $1
@@ -249,10 +255,9 @@ SELECT UPPER(TRIGGER_NAME) AS TRIGGER_NAME, CONCAT(ACTION_TIMING, ' EACH ROW') A
 FROM information_schema.TRIGGERS WHERE TRIGGER_SCHEMA $in;
 CREATE OR REPLACE VIEW USER_PROCEDURES AS
 SELECT UPPER(ROUTINE_NAME) AS OBJECT_NAME, CAST(NULL AS CHAR(128)) AS PROCEDURE_NAME, ROUTINE_TYPE AS OBJECT_TYPE
-FROM information_schema.ROUTINES WHERE ROUTINE_SCHEMA $in AND ROUTINE_NAME NOT IN ($own);
--- MariaDB has no object types: the view is there and empty
+FROM information_schema.ROUTINES WHERE ROUTINE_SCHEMA $in AND ROUTINE_NAME NOT IN ($own) AND ROUTINE_NAME NOT LIKE '%\$ROWS';
 CREATE OR REPLACE VIEW USER_TYPES AS
-SELECT CAST(NULL AS CHAR(128)) AS TYPE_NAME, CAST(NULL AS CHAR(30)) AS TYPECODE FROM DUAL WHERE 1 = 0;
+SELECT type_name AS TYPE_NAME, typecode AS TYPECODE FROM stubs_meta.ora_types WHERE owner $in;
 CREATE OR REPLACE VIEW ALL_CONSTRAINTS AS
 SELECT UPPER(CONSTRAINT_SCHEMA) AS OWNER, $(keyname CONSTRAINT_NAME) AS CONSTRAINT_NAME,
   CASE CONSTRAINT_TYPE WHEN 'PRIMARY KEY' THEN 'P' WHEN 'UNIQUE' THEN 'U' WHEN 'FOREIGN KEY' THEN 'R' ELSE 'C' END

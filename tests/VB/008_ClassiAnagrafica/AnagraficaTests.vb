@@ -1,0 +1,176 @@
+Imports System.Windows.Forms
+Imports ClassiAnagrafica
+Imports ClassiInterfaccia
+
+''' <summary>
+''' 008's registry screens under Xvfb, on the stand-in: the browser's search, the editor's save and
+''' its checks, the till's customer picker and the documents to invoice on credit.
+''' </summary>
+<Collection("WinForms")>
+Public Class AnagraficaTests
+
+    Private Shared Sub Fill(f As Form, cRagSoc As String)
+        Ctl(Of TextBox)(f, "txtRagSoc").Text = cRagSoc
+        Ctl(Of TextBox)(f, "txtPIazienda").Text = "11122233344"
+        Ctl(Of TextBox)(f, "txtIndirizzo").Text = "VIA VERDI"
+        Ctl(Of TextBox)(f, "txtCivico").Text = "7"
+        Ctl(Of TextBox)(f, "txtLocalita").Text = "TORINO"
+        Ctl(Of TextBox)(f, "txtCap").Text = "10100"
+        Ctl(Of TextBox)(f, "txtProvincia").Text = "TO"
+        Ctl(Of TextBox)(f, "txtNazione").Text = "IT"
+        For Each cmb In {"cmbIVA", "cmbValuta", "cmbTipoListino", "cmbCONDPAG", "cmbMODPAG"}.Select(Function(n) Ctl(Of ComboBox)(f, n))
+            If cmb.SelectedItem Is Nothing Then cmb.SelectedIndex = 0
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub EditorSavesANewCompanyAndLoadsItBack()
+        Dim oConn = Open008()
+        Dim nId As Long
+        Using f As New fmEditAnagrafica(oConn, 1)
+            f.Show() : Application.DoEvents()
+            Dim cmb = Ctl(Of ComboBox)(f, "cmbCategoria")
+            cmb.SelectedItem = cmb.Items.Cast(Of clsItemComboStandard)().First(Function(i) i.Id = 9800)
+            Fill(f, "T008 VERDI SNC")
+            Ctl(Of TextBox)(f, "txtCellulare").Text = "3331234567"
+            Ctl(Of clsBoxButton)(f, "btnSaveAzienda").PerformClick()
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+            nId = CLng(Db009.Scalar(oConn, "select IDANAGRAFICA from ANAGRAFICA where DESCR = 'T008 VERDI SNC'"))
+            Assert.Equal("3331234567", Db009.Scalar(oConn, "select CELLULARE from ANAGRAFICA where IDANAGRAFICA = " & nId))
+            Assert.Equal("T008 VERDI SNC", clsAnagraficaList.List(nId.ToString).Descr)
+        End Using
+        Using f As New fmEditAnagrafica(oConn, 1)
+            f.AssignIdAnagrafica(nId)
+            Assert.Equal("T008 VERDI SNC", Ctl(Of TextBox)(f, "txtRagSoc").Text)
+            Assert.Equal("TORINO", Ctl(Of TextBox)(f, "txtLocalita").Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditorRefusesADuplicateOrNamelessRecord()
+        Dim oConn = Open008()
+        Using f As New fmEditAnagrafica(oConn, 1)
+            f.Show() : Application.DoEvents()
+            Dim cmb = Ctl(Of ComboBox)(f, "cmbCategoria")
+            cmb.SelectedItem = cmb.Items.Cast(Of clsItemComboStandard)().First(Function(i) i.Id = 9800)
+            Fill(f, "")
+            Ctl(Of clsBoxButton)(f, "btnSaveAzienda").PerformClick()
+            Assert.NotEqual(DialogResult.OK, f.DialogResult)
+            Ctl(Of TextBox)(f, "txtRagSoc").Text = "T008 ROSSI SRL"
+            Answer("Ok")
+            Ctl(Of clsBoxButton)(f, "btnSaveAzienda").PerformClick()
+            Assert.Equal("Descrizione duplicata", LastMessage)
+            Assert.NotEqual(DialogResult.OK, f.DialogResult)
+        End Using
+        Assert.Equal(1D, CDec(Db009.Scalar(oConn, "select count(*) from ANAGRAFICA where DESCR = 'T008 ROSSI SRL'")))
+    End Sub
+
+    <Fact>
+    Public Sub BrowserListsSearchesAndDisablesRecords()
+        Dim oConn = Open008()
+        Using f As New frmAnagrafica(oConn, True)
+            f.Show() : Application.DoEvents()
+            Dim dgv = Ctl(Of DataGridView)(f, "dgvANAGRAFICA")
+            Ctl(Of TextBox)(f, "txtSearch").Text = "t008 ros"
+            Ctl(Of clsBoxButton)(f, "btnSEARCH").PerformClick()
+            Dim nCol = dgv.Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.DataPropertyName = "DESCR").Index
+            Assert.Equal({"T008 ROSSI SRL"}, dgv.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(nCol).Value.ToString()).ToArray())
+            dgv.CurrentCell = dgv.Rows(0).Cells(nCol)
+            f.IdAnagraficaSelected = 9801
+            Answer("Si")
+            Ctl(Of clsBoxButton)(f, "btnDELETE").PerformClick()
+            Assert.Equal("Disattivare " & vbCrLf & "T008 ROSSI SRL ?", LastMessage)
+            Assert.Equal(0D, CDec(Db009.Scalar(oConn, "select IDSTATO from ANAGRAFICA where IDANAGRAFICA = 9801")))
+            Assert.Equal(0, dgv.Rows.Count)
+        End Using
+    End Sub
+End Class
+
+<Collection("WinForms")>
+Public Class AnagraficaPickerTests
+
+    <Fact>
+    Public Sub TillPickerCreatesAPrivateCustomerAndFindsARegisteredOne()
+        Dim oConn = Open008()
+        Dim oCat As New ClassiArticolo.ClassiArticoli.clsCategoriaAnagrafica(9800, oConn)
+        Using f As New frmAnagraficaFatturazione(oConn, 2, oCat)
+            f.Show() : Application.DoEvents()
+            Ctl(Of clsBoxButton)(f, "btnNew").PerformClick()
+            Ctl(Of clsBoxCheckBox)(f, "chkPrivato").PerformClick()
+            Ctl(Of TextBox)(f, "txtCognome").Text = "T008 NERI"
+            Ctl(Of TextBox)(f, "txtNome").Text = "ANNA"
+            Ctl(Of TextBox)(f, "txtCFazienda").Text = "NRENNA80A41L219X"
+            For Each n In {"txtIndirizzo", "txtCivico", "txtLocalita", "txtCap", "txtProvincia", "txtNazione"}
+                Ctl(Of TextBox)(f, n).Text = "X"
+            Next
+            Answer("No")
+            Ctl(Of clsBoxButton)(f, "btnSaveAzienda").PerformClick()
+            Assert.Equal("Partita IVA non valido/a" & vbCrLf & "Proseguire comunque ?", LastMessage)
+            Assert.Equal(0L, f.IdAnagrafica)
+            Answer("Si")
+            Ctl(Of clsBoxButton)(f, "btnSaveAzienda").PerformClick()
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+            Assert.Equal("T008 NERI ANNA", Db009.Scalar(oConn, "select DESCR from ANAGRAFICA where IDCATEGORIA = 9800 and IDANAGRAFICA = " & f.IdAnagrafica))
+        End Using
+        Using f As New frmAnagraficaFatturazione(oConn, 2, oCat) With {.ShowEditAfterSelect = False}
+            f.Show() : Activate(f)
+            Ctl(Of clsBoxButton)(f, "btnCloseEditor").PerformClick()
+            Ctl(Of TextBox)(f, "txtSearch").Text = "T008 BIA"
+            Ctl(Of clsBoxButton)(f, "btnOKRicerca").PerformClick()
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+            Assert.Equal(9802L, f.IdAnagrafica)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DocumentsOnCreditAreListedAndMarkedInvoiced()
+        Dim oConn = Open008()
+        For Each nDoc In {9810, 9811}
+            Call New ClassiArticolo.ClassiArticoli.clsDocumentoDaFatturare(nDoc, nDoc - 9800D, 9801, 1, 1, oConn).Create()
+        Next
+        Using f As New frmDocumentiDaFatturareACredito(oConn, 9801)
+            f.Show() : Application.DoEvents()
+            Dim dgv = Ctl(Of DataGridView)(f, "dgvDOC")
+            Assert.Equal({"9810", "9811", ""}, dgv.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value.ToString()).ToArray())
+            Assert.Equal(21D, Decimal.Parse(dgv.Rows(2).Cells(2).Value.ToString()))
+            dgv.ClearSelection() : dgv.Rows(0).Selected = True
+            Answer("Si")
+            Ctl(Of clsBoxButton)(f, "btnFATTURATO").PerformClick()
+            Assert.Equal({"9811", ""}, dgv.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value.ToString()).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub InlineSelectorTakesARegisteredCustomerAndChecksIt()
+        Dim oConn = Open008()
+        clsSingletonLocalita.InitAll(oConn)
+        Using host As New Form, u As New usrSelectSingleAnagrafica
+            host.Controls.Add(u) : host.Show()
+            u.InitSingleAnagrafica(oConn)
+            Dim t = Date.Now
+            While Not clsAnagraficaSearcher.Done AndAlso Date.Now < t.AddSeconds(20)
+                Application.DoEvents()
+            End While
+            Ctl(Of TextBox)(u, "txtRagSoc").Text = "T008 BIA"
+            Dim dgv = Ctl(Of DataGridView)(u, "dgvAnagrafica")
+            Assert.Equal(1, dgv.Rows.Count)
+            dgv.Rows(0).Selected = True
+            GetType(DataGridView).GetMethod("OnCellMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(dgv, {New DataGridViewCellMouseEventArgs(1, 0, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))})
+            Assert.Equal(9802L, u.Anagrafica.IdAnagrafica)
+            Assert.True(u.AnagraficaIsValid())
+            Ctl(Of TextBox)(u, "txtCivico").Text = ""
+            Assert.False(u.AnagraficaIsValid())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EveryScreenOpens()
+        Dim oConn = Open008()
+        For Each f As Form In {New frmAnagrafica(oConn, True), New fmEditAnagrafica(oConn, 1), New frmAnagraficaFatturazione(oConn, 2),
+                               New frmDocumentiDaFatturareACredito(oConn), New frmAnagraficaMultiSelect(), New frmBrowserView()}
+            f.Show() : Application.DoEvents()
+            Assert.True(f.Visible)
+            f.Close() : f.Dispose()
+        Next
+    End Sub
+End Class
