@@ -275,7 +275,7 @@ Public Class usrEditValoreProprieta
         Dim nSortfilterList As New SortedList
 
         'configurazione rendering Ordinamento-Filtraggio
-        Dim prop As New ClassiArticolo.classiarticoli.clsProprietaBase("", "", 0, New ClassiArticolo.classiarticoli.clsNomeProprietaBase("", 0, "Descrizione", New ClassiArticolo.classiarticoli.clsTipoDato(ClassiArticolo.classiarticoli.clsTipoDato.DefTipoDato.STRINGA, Nothing), False))
+        Dim prop As New ClassiArticolo.classiarticoli.clsProprietaBase("", "", 0, New ClassiArticolo.classiarticoli.clsNomeProprietaBase("", 0, "Descrizione", New ClassiArticolo.classiarticoli.clsTipoDato(ClassiArticolo.classiarticoli.clsTipoDato.DefTipoDato.Testo, Nothing), False))
         ' The list is keyed by data type id, and SortedList.Add throws on a duplicate key, so
         ' there is one image per type.
         nSortfilterList.Add(prop.NomeProprieta.TipoDato.IdTipoDato, GetRenderingSingleProprieta(prop))
@@ -302,12 +302,12 @@ Public Class usrEditValoreProprieta
             ' programmatic values are not written back into the property. It is set back to False
             ' at the end of AssignValue.
             lInitializing = True
-            ' Mai shows a fixed editor chosen by data type. Dinamicamente shows a combo filled
+            ' Nullo shows a fixed editor chosen by data type. Abilitato shows a combo filled
             ' with values already stored for this property. Any other flag leaves every editor
             ' hidden.
-            If oProprieta.NomeProprieta.FlagRiproponi = ClassiArticolo.ClassiArticoli.iNomeProprietaBase.DefFlagRiproponi.Mai Then
+            If oProprieta.NomeProprieta.FlagRiproponi = ClassiArticolo.ClassiArticoli.iNomeProprietaBase.DefFlagRiproponi.Nullo Then
                 Select Case oProprieta.NomeProprieta.TipoDato.IdTipoDato
-                    Case clsTipoDato.DefTipoDato.STRINGA
+                    Case clsTipoDato.DefTipoDato.Testo
                         txtString.Visible = True
                         If oProprieta.Value Is Nothing Then
                             txtString.Text = ""
@@ -315,7 +315,7 @@ Public Class usrEditValoreProprieta
                             txtString.Text = oProprieta.Value.ToString()
                         End If
 
-                    Case clsTipoDato.DefTipoDato.INTERO
+                    Case clsTipoDato.DefTipoDato.Numero
 
                         txtNumero.Visible = True
                         txtNumero.Mask = "###,###,##0"
@@ -328,7 +328,7 @@ Public Class usrEditValoreProprieta
                         ' six decimals, 84 for currency.
                         txtNumero.Width = 92
 
-                    Case clsTipoDato.DefTipoDato.DECIMALE
+                    Case clsTipoDato.DefTipoDato.Quantita
                         txtNumero.Visible = True
                         txtNumero.Mask = "###,###,##0.000000"
                         If oProprieta.Value IsNot Nothing AndAlso IsNumeric(oProprieta.Value) Then
@@ -371,10 +371,10 @@ Public Class usrEditValoreProprieta
                             dtValue.Value = CDate(oProprieta.Value)
                         End If
                         dtValue.Width = 125
-                    Case clsTipoDato.DefTipoDato.ELENCO
+                    Case clsTipoDato.DefTipoDato.Id
 
                 End Select
-            ElseIf oProprieta.NomeProprieta.FlagRiproponi = ClassiArticolo.ClassiArticoli.iNomeProprietaBase.DefFlagRiproponi.Dinamicamente Then
+            ElseIf oProprieta.NomeProprieta.FlagRiproponi = ClassiArticolo.ClassiArticoli.iNomeProprietaBase.DefFlagRiproponi.Abilitato Then
                 cmbValue.Items.Clear()
                 Try
 
@@ -383,7 +383,7 @@ Public Class usrEditValoreProprieta
                     If oProprieta.NomeProprieta.TipoDato IsNot Nothing Then
                         Select Case oProprieta.NomeProprieta.TipoDato.IdTipoDato
 
-                            Case clsTipoDato.DefTipoDato.DECIMALE, clsTipoDato.DefTipoDato.VALUTA, clsTipoDato.DefTipoDato.INTERO, clsTipoDato.DefTipoDato.ELENCO
+                            Case clsTipoDato.DefTipoDato.Quantita, clsTipoDato.DefTipoDato.VALUTA, clsTipoDato.DefTipoDato.Numero, clsTipoDato.DefTipoDato.Id
                                 ' The VALORE alias keeps the column name the same in every branch,
                                 ' so the read loop can use rs.Fields("valore") regardless of the
                                 ' data type. Sorting on the converted value, not the raw text,
