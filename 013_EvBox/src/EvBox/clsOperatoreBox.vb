@@ -399,7 +399,7 @@ Public Class clsOperatoreBox
     Public Shared Function ChangePassword(ByVal Connection As IConnection, ByVal IdOperatore As Long) As Boolean
         Dim bRet As Boolean = False
         Try
-            Dim f As New frmLoginUserChangePsw(Connection, IdOperatore)
+            Dim f As New MelnoTia.LorlaVio.frmLoginUserChangePsw(Connection, IdOperatore)
             bRet = f.ShowDialog = DialogResult.OK
             f.Close()
             f.Dispose()

@@ -264,7 +264,7 @@ Partial Public Class frmBoxBar
     ''' The customer display has two rows of 20 characters: quantity, unit and description on top,
     ''' line amount and receipt total below.
     ''' </summary>
-    Private Sub WritePrinterDisplayRigaSelectedUpdate(oRigaScontrino As ClassiArticoli.clsRigaDocumento, Optional Force As Boolean = False)
+    Private Sub WritePrinterDisplayRigaSelectedUpdate(oRigaScontrino As ClassiArticolo.ClassiArticoli.clsRigaDocumento, Optional Force As Boolean = False)
         If Force OrElse ClientPC.GetProprieta("VIEW_RIGA_DISPLAY_STAMPANTE", "ABILITATO") = "ABILITATO" Then
             Dim cRiga1 As String = ""
             Dim cRiga2 As String = ""

@@ -462,7 +462,6 @@ Partial Public Class frmBoxBar
         UsrVirtualModPagPanel.SetMessage(Message)
     End Sub
 
-    Public Property ModPagSelected() As clsModPag
 
     ''' <summary>
     ''' Returns the purse balance, or 0 when there is no purse or its text does not parse as a

@@ -15,7 +15,7 @@ Imports XML.Utility
 Namespace EvBox
 
 Partial Public Class frmBoxBar
-    Inherits frmBase
+    Inherits ClassiInterfaccia.frmBase
 
 #Region " Windows Form Designer generated code "
 

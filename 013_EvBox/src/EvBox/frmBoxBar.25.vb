@@ -636,17 +636,17 @@ Partial Public Class frmBoxBar
         ' mode with id 0 of the matching kind is used.
         If lRichiestaCinemaInCorso Then
 
-            Dim oCin As clsModPag = Nothing
+            Dim oCin As ClassiArticolo.ClassiArticoli.clsModPag = Nothing
 
             If oListModPagClientPc.Count > 0 Then
 
                 Try
                     If nIdModPagRichiestaCinema > 0 Then
-                        oCin = New clsModPag(nIdModPagRichiestaCinema, Connection, False)
+                        oCin = New ClassiArticolo.ClassiArticoli.clsModPag(nIdModPagRichiestaCinema, Connection, False)
                     Else
                         For Each lIdModPagClientPc As Long In oListModPagClientPc
 
-                            Dim oMd As New clsModPag(lIdModPagClientPc, Connection, False)
+                            Dim oMd As New ClassiArticolo.ClassiArticoli.clsModPag(lIdModPagClientPc, Connection, False)
                             If lRichiestaCinemaPagaBorsellino Then
                                 If oMd.IsPrepagato Then
                                     oCin = oMd
@@ -675,34 +675,34 @@ Partial Public Class frmBoxBar
 
                     If oCin Is Nothing Then
                         If lRichiestaCinemaPagaBorsellino Then
-                            oCin = New clsModPag(0, "BORSELLINO", "P")
+                            oCin = New ClassiArticolo.ClassiArticoli.clsModPag(0, "BORSELLINO", "P")
                         ElseIf lRichiestaCinemaATM Then
-                            oCin = New clsModPag(0, "CARTA DI CREDITO", "V")
+                            oCin = New ClassiArticolo.ClassiArticoli.clsModPag(0, "CARTA DI CREDITO", "V")
                         Else
-                            oCin = New clsModPag(0, "CONTANTI", "C")
+                            oCin = New ClassiArticolo.ClassiArticoli.clsModPag(0, "CONTANTI", "C")
                         End If
                     End If
 
                 Catch ex As Exception
-                    oCin = New clsModPag(0, "CONTANTI", "C")
+                    oCin = New ClassiArticolo.ClassiArticoli.clsModPag(0, "CONTANTI", "C")
 
                     If lRichiestaCinemaPagaBorsellino Then
-                        oCin = New clsModPag(0, "BORSELLINO", "P")
+                        oCin = New ClassiArticolo.ClassiArticoli.clsModPag(0, "BORSELLINO", "P")
                     ElseIf lRichiestaCinemaATM Then
-                        oCin = New clsModPag(0, "CARTA DI CREDITO", "V")
+                        oCin = New ClassiArticolo.ClassiArticoli.clsModPag(0, "CARTA DI CREDITO", "V")
                     Else
-                        oCin = New clsModPag(0, "CONTANTI", "C")
+                        oCin = New ClassiArticolo.ClassiArticoli.clsModPag(0, "CONTANTI", "C")
                     End If
 
                 End Try
 
             Else
                 If lRichiestaCinemaPagaBorsellino Then
-                    oCin = New clsModPag(0, "BORSELLINO", "P")
+                    oCin = New ClassiArticolo.ClassiArticoli.clsModPag(0, "BORSELLINO", "P")
                 ElseIf lRichiestaCinemaATM Then
-                    oCin = New clsModPag(0, "CARTA DI CREDITO", "V")
+                    oCin = New ClassiArticolo.ClassiArticoli.clsModPag(0, "CARTA DI CREDITO", "V")
                 Else
-                    oCin = New clsModPag(0, "CONTANTI", "C")
+                    oCin = New ClassiArticolo.ClassiArticoli.clsModPag(0, "CONTANTI", "C")
                 End If
 
             End If

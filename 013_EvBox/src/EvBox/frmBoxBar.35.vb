@@ -145,28 +145,6 @@ Partial Public Class frmBoxBar
             Return lRet
         End Function
     End Class
-    Private Class clsRaggruppaVariantiOrdine
-        Public IdVendPrec As Long = 0
-
-        Public IdGruppo As Long = 0
-        Public NumRiga As Long = 0
-        Public SubRiga As Long = 0
-
-        Public IdGruppoScontrino As Long = 0
-        Public NumRigaScontrino As Long = 0
-        Public IdTipoListino As Long = 0
-
-        Public Sub New(ByVal IdVendPrec As Long, ByVal IdGruppo As Long, ByVal NumRiga As Long, ByVal IdTipoListino As Long, ByVal IdGruppoScontrino As Long, ByVal NumRigaScontrino As Long)
-            Me.IdVendPrec = IdVendPrec
-            Me.IdGruppo = IdGruppo
-            Me.NumRiga = NumRiga
-            ' A new group always starts at sub-row 0.
-            Me.SubRiga = 0
-            Me.IdGruppoScontrino = IdGruppoScontrino
-            Me.NumRigaScontrino = NumRigaScontrino
-            Me.IdTipoListino = IdTipoListino
-        End Sub
-    End Class
     Private Class clsValidatoreCodiceVenditore
         Implements frmCodiceInterno.IValidatoreCodiceInterno
         Public Connection As Priradex.Data.IConnection = Nothing

@@ -36,14 +36,14 @@ Public Class frmCodiceInterno
             Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
     End Sub
-    Private Sub UsrKeyboardNumeric_ButtonPressed(ByVal oTasto As usrTasto) Handles UsrKeyboardNumeric.ButtonPressed
-        If oTasto.TipoTasto = usrTasto.EnumTipoTasto.Special Then
+    Private Sub UsrKeyboardNumeric_ButtonPressed(ByVal oTasto As ClassiInterfaccia.usrTasto) Handles UsrKeyboardNumeric.ButtonPressed
+        If oTasto.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Special Then
             If oTasto.ValueChar = "DELETE" Then
                 Me.lblNumCoupon.Text = ""
             ElseIf oTasto.ValueChar = "ENTER" Then
                 ControllaConferma()
             End If
-        ElseIf oTasto.TipoTasto = usrTasto.EnumTipoTasto.Normal Then
+        ElseIf oTasto.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Normal Then
             If IsNumeric(oTasto.ValueChar) Then
                 ' The keypad digit is kept only if the whole text still parses as a number.
                 If IsNumeric(Me.lblNumCoupon.Text & oTasto.ValueChar) Then

@@ -63,10 +63,10 @@ Public Class frmCoperti
 #End Region
 
 #Region "Private Method"
-    Private Sub CaptureKeybPressed(ByVal oTasto As usrTasto)
+    Private Sub CaptureKeybPressed(ByVal oTasto As ClassiInterfaccia.usrTasto)
 
         Select Case oTasto.TipoTasto
-            Case usrTasto.EnumTipoTasto.Special
+            Case ClassiInterfaccia.usrTasto.EnumTipoTasto.Special
 
                 If oTasto.ValueChar = "ENTER" Then
                     ' Confirmation needs a positive count; the maximum is not checked here.
@@ -82,7 +82,7 @@ Public Class frmCoperti
                     End If
                 End If
 
-            Case usrTasto.EnumTipoTasto.Normal
+            Case ClassiInterfaccia.usrTasto.EnumTipoTasto.Normal
 
 
                 ' The first keypad digit replaces the preset value instead of appending to it: a
@@ -99,7 +99,7 @@ Public Class frmCoperti
 
                 End If
 
-            Case usrTasto.EnumTipoTasto.Arrows
+            Case ClassiInterfaccia.usrTasto.EnumTipoTasto.Arrows
 
 
         End Select

@@ -228,9 +228,9 @@ Partial Public Class frmFatturazione
     Private Sub ImpostaFiltroTavoliTUTTI_OCCUPATI()
         UsrVenditaUbicazioni.ResetFiltroStatoTavoli(False)
         UsrVenditaUbicazioni.ResetFiltroStatoOrdine(False)
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(clsUbicazioneInVendita.StatoRigaUbicazione.OCCUPATA, False)
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(clsUbicazioneInVendita.StatoRigaUbicazione.IN_ATTESA_CONTO, False)
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(clsUbicazioneInVendita.StatoRigaUbicazione.CONTO_CHIUSO, False)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(clsUbicazioneInVendita.StatoRigaUbicazione.Occupato, False)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(clsUbicazioneInVendita.StatoRigaUbicazione.RichiestaConto, False)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(clsUbicazioneInVendita.StatoRigaUbicazione.Conto, False)
 
         ' On the first call, assigning the parent loads the map. Afterwards the parent is already
         ' set, so the new filters take effect only through a refresh.
@@ -245,8 +245,8 @@ Partial Public Class frmFatturazione
         UsrVenditaUbicazioni.ResetFiltroStatoOrdine(False)
         ' Unlike the all-occupied filter, CONTO_CHIUSO is left out and an order-state filter is
         ' added.
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(clsUbicazioneInVendita.StatoRigaUbicazione.OCCUPATA, False)
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(clsUbicazioneInVendita.StatoRigaUbicazione.IN_ATTESA_CONTO, False)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(clsUbicazioneInVendita.StatoRigaUbicazione.Occupato, False)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(clsUbicazioneInVendita.StatoRigaUbicazione.RichiestaConto, False)
         UsrVenditaUbicazioni.AddFiltroStatoOrdine(22, False)
 
         If UsrVenditaUbicazioni.UbicazioneParent Is Nothing Then

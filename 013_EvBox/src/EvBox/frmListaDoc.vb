@@ -987,7 +987,7 @@ Public Class frmListaDoc
     ''' DELETE cancels the search, ENTER searches, and any other key is appended to the typed
     ''' number. A non-numeric or zero entry closes the keypad without reloading.
     ''' </summary>
-    Private Sub CaptureKeybordButtonPressed(ByVal oTasto As usrTasto)
+    Private Sub CaptureKeybordButtonPressed(ByVal oTasto As ClassiInterfaccia.usrTasto)
         If oTasto.ValueChar = "DELETE" Then
             nIdDocFilter = 0
             pnlSearch.Enabled = True

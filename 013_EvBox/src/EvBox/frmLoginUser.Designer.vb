@@ -46,7 +46,7 @@ Partial Class frmLoginUser
         Me.pnlLoginPasswordRight = New System.Windows.Forms.Panel()
         Me.PictureBox1 = New System.Windows.Forms.PictureBox()
         Me.pnlContainTastiera = New System.Windows.Forms.Panel()
-        Me.UsrKeyboardLogin = New EvBox.usrKeyboardLogin()
+        Me.UsrKeyboardLogin = New ClassiInterfaccia.usrKeyboard()
         Me.ImageListTipoAccesso = New System.Windows.Forms.ImageList(Me.components)
         Me.Panel1.SuspendLayout()
         Me.Panel2.SuspendLayout()
@@ -435,7 +435,7 @@ Partial Class frmLoginUser
     Friend WithEvents Label2 As ClassiInterfaccia.clsLabel
     Friend WithEvents txtLOGIN As System.Windows.Forms.TextBox
     Friend WithEvents Label1 As ClassiInterfaccia.clsLabel
-    Friend WithEvents UsrKeyboardLogin As EvBox.usrKeyboardLogin
+    Friend WithEvents UsrKeyboardLogin As ClassiInterfaccia.usrKeyboard
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents pctUser As System.Windows.Forms.PictureBox
     Friend WithEvents lblOperatoreRichiesto As ClassiInterfaccia.clsLabel

@@ -23,7 +23,6 @@ Namespace EvBox
 Partial Public Class frmMenuFunzioni
   Inherits ClassiInterfaccia.frmBase
 
-    Public Property Operazione As String
     Private Sub InitButtonsFromStampanti(ByVal AllEnabled As Boolean, ByVal Operatore As clsOperatoreBox)
     Dim lAbilitaBtns As Boolean = True
 

@@ -72,10 +72,10 @@ Public Class frmMiniLoginUser
 
 
 #Region "Metodi"
-    Private Sub MyCaptureButtonPressed(ByVal oTasto As EvBox.usrTasto)
+    Private Sub MyCaptureButtonPressed(ByVal oTasto As ClassiInterfaccia.usrTasto)
         Dim Stringa As String = oTasto.ValueChar
 
-        If oTasto.TipoTasto = usrTasto.EnumTipoTasto.Normal Then
+        If oTasto.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Normal Then
             If Me.Position = 1 Then
                 Me.txtLOGIN.Text += Stringa
                 Me.txtLOGIN.SelectionStart = Me.txtLOGIN.TextLength
@@ -85,7 +85,7 @@ Public Class frmMiniLoginUser
                 Me.txtPASSWORD.SelectionStart = Me.txtPASSWORD.TextLength
                 Me.txtPASSWORD.SelectionLength = 0
             End If
-        ElseIf oTasto.TipoTasto = usrTasto.EnumTipoTasto.Special Then
+        ElseIf oTasto.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Special Then
             If oTasto.ValueChar = "ENTER" Or oTasto.ValueChar = "TAB" Then
                 If Me.Position = 1 Then
                     Me.txtPASSWORD.Select()

@@ -74,7 +74,7 @@ Public Class frmModificaTavoliOrdine
                     AddUbicazione(oBtn.UbicazioneInvendita)
                 End If
 
-            Case clsUbicazioneInVendita.StatoRigaUbicazione.APERTO 'APERTO
+            Case clsUbicazioneInVendita.StatoRigaUbicazione.Occupato 'APERTO
                 If oBtn.UbicazioneInvendita.IdPrenota = nIdOrdine Then
                     If oUbicazioniSelected.Contains(oBtn.UbicazioneInvendita.UniqueKey) Then
                         RemoveUbicazione(oBtn.UbicazioneInvendita)

@@ -42,15 +42,15 @@ Public Class frmNumCoupon
         End Get
     End Property
 
-    Private Sub UsrKeyboardNumeric_ButtonPressed(ByVal oTasto As EvBox.usrTasto) Handles UsrKeyboardNumeric.ButtonPressed
+    Private Sub UsrKeyboardNumeric_ButtonPressed(ByVal oTasto As ClassiInterfaccia.usrTasto) Handles UsrKeyboardNumeric.ButtonPressed
 
-        If oTasto.TipoTasto = usrTasto.EnumTipoTasto.Special Then
+        If oTasto.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Special Then
             If oTasto.ValueChar = "DELETE" Then
                 lblNumCoupon.Text = ""
             ElseIf oTasto.ValueChar = "ENTER" Then
                 If CheckCouponNumber() Then Me.DialogResult = Windows.Forms.DialogResult.OK
             End If
-        ElseIf oTasto.TipoTasto = usrTasto.EnumTipoTasto.Normal Then
+        ElseIf oTasto.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Normal Then
             If IsNumeric(oTasto.ValueChar) Then
                 lblNumCoupon.Text &= oTasto.ValueChar
             End If

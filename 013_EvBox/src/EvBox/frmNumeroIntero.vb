@@ -3,15 +3,15 @@ Public Class frmNumeroIntero
 
     Private nMaxNumber As Long = 0
 
-    Private Sub UsrKeyboardNumeric_ButtonPressed(ByVal oTasto As usrTasto) Handles UsrKeyboardNumeric.ButtonPressed
-        If oTasto.TipoTasto = evBox.usrTasto.EnumTipoTasto.Special Then
+    Private Sub UsrKeyboardNumeric_ButtonPressed(ByVal oTasto As ClassiInterfaccia.usrTasto) Handles UsrKeyboardNumeric.ButtonPressed
+        If oTasto.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Special Then
             If oTasto.ValueChar = "DELETE" Then
                 Me.lblNumCoupon.Text = ""
             ElseIf oTasto.ValueChar = "ENTER" Then
                 ' When the dialog is shown with ShowDialog, setting DialogResult closes it.
                 Me.DialogResult = Windows.Forms.DialogResult.OK
             End If
-        ElseIf oTasto.TipoTasto = evBox.usrTasto.EnumTipoTasto.Normal Then
+        ElseIf oTasto.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Normal Then
 
             If IsNumeric(oTasto.ValueChar) Then
                 Dim sNew As String

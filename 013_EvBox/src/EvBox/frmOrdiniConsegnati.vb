@@ -39,7 +39,7 @@ Public Class frmOrdiniConsegnati
         End If
     End Sub
 
-    Private Sub NumberKeyPressed(Tasto As usrTasto)
+    Private Sub NumberKeyPressed(Tasto As ClassiInterfaccia.usrTasto)
         If Tasto.ValueChar = "ENTER" Then
             ' ENTER closes with OK only once an order has been picked.
             If IdDoc > 0 Then

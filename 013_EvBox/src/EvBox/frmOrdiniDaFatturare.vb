@@ -44,7 +44,7 @@ Public Class frmOrdiniDaFatturare
 #End Region
 
 #Region " Tastiera numerica "
-    Private Sub NumberKeyPressed(ByVal Tasto As usrTasto)
+    Private Sub NumberKeyPressed(ByVal Tasto As ClassiInterfaccia.usrTasto)
         If Tasto.ValueChar = "ENTER" Then
             ' ENTER closes with OK only once an order is set; otherwise the key is ignored.
             If Me.IdOrdine > 0 Then

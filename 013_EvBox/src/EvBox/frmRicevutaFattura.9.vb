@@ -193,13 +193,13 @@ Partial Public Class frmRicevutaFattura
                 Dim bDatoAggiunto As Boolean = False
 
                 If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                    Me.oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " ", IPrinterFiscale.TypeFont.Normal)
+                    oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " ", IPrinterFiscale.TypeFont.Normal)
 
-                    Me.oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "Documento interno n." & oDoc.IdDoc.ToString.Trim, IPrinterFiscale.TypeFont.Normal)
+                    oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "Documento interno n." & oDoc.IdDoc.ToString.Trim, IPrinterFiscale.TypeFont.Normal)
                 Else
-                    Me.oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, 0, " ")
+                    oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, 0, " ")
 
-                    Me.oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, 0, "Documento interno n." & oDoc.IdDoc.ToString.Trim)
+                    oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, 0, "Documento interno n." & oDoc.IdDoc.ToString.Trim)
                 End If
 
                 ' The default is DISABILITATO, so the cashier line appears only when the setting
@@ -207,9 +207,9 @@ Partial Public Class frmRicevutaFattura
                 If oClientPc.GetProprieta("PRINT_CASSA_SCONTRINO", "DISABILITATO") = "ABILITATO" Then
                     bDatoAggiunto = True
                     If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                        Me.oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "Cassa " & oClientPc.Descr, IPrinterFiscale.TypeFont.Normal)
+                        oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "Cassa " & oClientPc.Descr, IPrinterFiscale.TypeFont.Normal)
                     Else
-                        Me.oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, 0, "Cassa " & oClientPc.Descr)
+                        oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, 0, "Cassa " & oClientPc.Descr)
                     End If
                 End If
 
@@ -237,9 +237,9 @@ Partial Public Class frmRicevutaFattura
                     If strDesOperatore.Trim <> "" Then
                         bDatoAggiunto = True
                         If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                            Me.oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "Oper. " & strDesOperatore, IPrinterFiscale.TypeFont.Normal)
+                            oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "Oper. " & strDesOperatore, IPrinterFiscale.TypeFont.Normal)
                         Else
-                            Me.oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, 0, "Oper. " & strDesOperatore)
+                            oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, 0, "Oper. " & strDesOperatore)
                         End If
                     End If
                 End If
@@ -248,13 +248,13 @@ Partial Public Class frmRicevutaFattura
                 ' added.
                 If bDatoAggiunto Then
                     If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                        Me.oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "_".PadRight(35, "_"), IPrinterFiscale.TypeFont.Normal)
+                        oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "_".PadRight(35, "_"), IPrinterFiscale.TypeFont.Normal)
 
-                        Me.oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " ", IPrinterFiscale.TypeFont.Normal)
+                        oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " ", IPrinterFiscale.TypeFont.Normal)
                     Else
-                        Me.oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, 0, "_".PadRight(35, "_"))
+                        oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, 0, "_".PadRight(35, "_"))
 
-                        Me.oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, 0, " ")
+                        oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, 0, " ")
                     End If
                 End If
             End If
@@ -275,23 +275,23 @@ Partial Public Class frmRicevutaFattura
                                 ' quantity.
                                 If oRiga.SubRiga = 0 Then
                                     If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                                        bRet = Me.oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " X " & oRiga.Qta.ToString, IPrinterFiscale.TypeFont.Normal)
+                                        bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " X " & oRiga.Qta.ToString, IPrinterFiscale.TypeFont.Normal)
                                     Else
-                                        Me.oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " X " & oRiga.Qta.ToString)
+                                        oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " X " & oRiga.Qta.ToString)
                                     End If
                                 Else
                                     If oRiga.ImportoScontato = 0 Then
                                         If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                                            bRet = Me.oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " " & oRiga.Qta.ToString & " X", IPrinterFiscale.TypeFont.Normal)
+                                            bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " " & oRiga.Qta.ToString & " X", IPrinterFiscale.TypeFont.Normal)
                                         Else
-                                            Me.oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, " " & oRiga.Qta.ToString & " X")
+                                            oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, " " & oRiga.Qta.ToString & " X")
                                         End If
 
                                     Else
                                         If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                                            bRet = Me.oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " " & Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " X " & oRiga.Qta.ToString, IPrinterFiscale.TypeFont.Normal)
+                                            bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " " & Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " X " & oRiga.Qta.ToString, IPrinterFiscale.TypeFont.Normal)
                                         Else
-                                            Me.oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, " " & Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " X " & oRiga.Qta.ToString)
+                                            oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, " " & Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " X " & oRiga.Qta.ToString)
                                         End If
 
                                     End If
@@ -311,24 +311,24 @@ Partial Public Class frmRicevutaFattura
                                 If oClientPc.ProprietaGenerali.GetProprieta("STAMPASCONTRINO_QTA_PREZZO_UNITARIO", "ABILITATO") = "ABILITATO" Then
                                     If oRiga.SubRiga = 0 Then
                                         If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                                            bRet = Me.oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, Format(nPrezzoTmp.ToString, "#,##0.00") & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla, IPrinterFiscale.TypeFont.Normal)
+                                            bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, Format(nPrezzoTmp.ToString, "#,##0.00") & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla, IPrinterFiscale.TypeFont.Normal)
                                         Else
-                                            Me.oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, Format(nPrezzoTmp.ToString, "#,##0.00") & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla)
+                                            oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, Format(nPrezzoTmp.ToString, "#,##0.00") & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla)
                                         End If
                                     Else
                                         If oRiga.ImportoScontato = 0 Then
                                             If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                                                bRet = Me.oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla & " X", IPrinterFiscale.TypeFont.Normal)
+                                                bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla & " X", IPrinterFiscale.TypeFont.Normal)
                                             Else
-                                                Me.oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, " " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla & " X")
+                                                oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, " " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla & " X")
                                             End If
 
 
                                         Else
                                             If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                                                bRet = Me.oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " " & Format(nPrezzoTmp.ToString, "#,##0.00") & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla, IPrinterFiscale.TypeFont.Normal)
+                                                bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " " & Format(nPrezzoTmp.ToString, "#,##0.00") & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla, IPrinterFiscale.TypeFont.Normal)
                                             Else
-                                                Me.oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, " " & Format(nPrezzoTmp.ToString, "#,##0.00") & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla)
+                                                oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, " " & Format(nPrezzoTmp.ToString, "#,##0.00") & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla)
                                             End If
                                         End If
                                     End If
@@ -337,23 +337,23 @@ Partial Public Class frmRicevutaFattura
                                 If oClientPc.ProprietaGenerali.GetProprieta("STAMPASCONTRINO_QTA_PREZZO_UNITARIO", "ABILITATO") = "ABILITATO" Then
                                     If oRiga.SubRiga = 0 Then
                                         If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                                            bRet = Me.oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla, IPrinterFiscale.TypeFont.Normal)
+                                            bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla, IPrinterFiscale.TypeFont.Normal)
                                         Else
-                                            Me.oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla)
+                                            oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla)
                                         End If
                                     Else
                                         If oRiga.ImportoScontato = 0 Then
                                             If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                                                bRet = Me.oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla & " X", IPrinterFiscale.TypeFont.Normal)
+                                                bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla & " X", IPrinterFiscale.TypeFont.Normal)
                                             Else
-                                                Me.oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, " " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla & " X")
+                                                oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, " " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla & " X")
                                             End If
 
                                         Else
                                             If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                                                bRet = Me.oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " " & Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla, IPrinterFiscale.TypeFont.Normal)
+                                                bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " " & Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla, IPrinterFiscale.TypeFont.Normal)
                                             Else
-                                                Me.oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, " " & Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla)
+                                                oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, " " & Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla)
                                             End If
                                         End If
                                     End If
@@ -373,19 +373,19 @@ Partial Public Class frmRicevutaFattura
                                     oPrinter.Modello = "CUSTOM KUBE F WIN7GREATER" OrElse _
                                     oPrinter.Modello = "CUSTOM KUBE F ROMANIA" Then
                                     If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                                        Me.oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, oRiga.IdVend, oRiga.Articolo.Descr, oRiga.ImportoScontato, IPrinterFiscale.TypeFont.Normal)
-                                        Me.oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "  (Sconto " & oRiga.Importo & " - " & Format(oRiga.ValSconto, "#,##0.00") & ")", IPrinterFiscale.TypeFont.Normal)
+                                        oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, oRiga.IdVend, oRiga.Articolo.Descr, oRiga.ImportoScontato, IPrinterFiscale.TypeFont.Normal)
+                                        oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "  (Sconto " & oRiga.Importo & " - " & Format(oRiga.ValSconto, "#,##0.00") & ")", IPrinterFiscale.TypeFont.Normal)
                                     Else
-                                        Me.oPrinter.RigaVenditaRepartoFiscale(oDoc.IdDoc, oRiga.IdVend, oRiga.Iva.Reparto, oRiga.Articolo.Descr, oRiga.ImportoScontato, oRiga.Qta)
-                                        Me.oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, "  (Sconto " & oRiga.Importo & " - " & Format(oRiga.ValSconto, "#,##0.00") & ")")
+                                        oPrinter.RigaVenditaRepartoFiscale(oDoc.IdDoc, oRiga.IdVend, oRiga.Iva.Reparto, oRiga.Articolo.Descr, oRiga.ImportoScontato, oRiga.Qta)
+                                        oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, "  (Sconto " & oRiga.Importo & " - " & Format(oRiga.ValSconto, "#,##0.00") & ")")
                                     End If
                                 Else
                                     If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                                        Me.oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, oRiga.IdVend, oRiga.Articolo.Descr, oRiga.ImportoScontato, IPrinterFiscale.TypeFont.Normal)
-                                        Me.oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "  (Sconto " & oRiga.Importo & " - " & Format(oRiga.ValSconto, "#,##0.00") & ")", IPrinterFiscale.TypeFont.Normal)
+                                        oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, oRiga.IdVend, oRiga.Articolo.Descr, oRiga.ImportoScontato, IPrinterFiscale.TypeFont.Normal)
+                                        oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "  (Sconto " & oRiga.Importo & " - " & Format(oRiga.ValSconto, "#,##0.00") & ")", IPrinterFiscale.TypeFont.Normal)
                                     Else
-                                        Me.oPrinter.RigaVenditaRepartoFiscale(oDoc.IdDoc, oRiga.IdVend, oRiga.Iva.Reparto, oRiga.Articolo.Descr, oRiga.Importo, oRiga.Qta)
-                                        Me.oPrinter.RigaScontoRepartoFiscale(oDoc.IdDoc, oRiga.IdVend, oRiga.Iva.Reparto, "Sconto", oRiga.ValSconto)
+                                        oPrinter.RigaVenditaRepartoFiscale(oDoc.IdDoc, oRiga.IdVend, oRiga.Iva.Reparto, oRiga.Articolo.Descr, oRiga.Importo, oRiga.Qta)
+                                        oPrinter.RigaScontoRepartoFiscale(oDoc.IdDoc, oRiga.IdVend, oRiga.Iva.Reparto, "Sconto", oRiga.ValSconto)
                                     End If
 
                                 End If
@@ -395,25 +395,25 @@ Partial Public Class frmRicevutaFattura
                                 ' main row.
                                 If oRiga.ImportoScontato = 0 Then
                                     If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                                        Me.oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, oRiga.IdVend, oRiga.Articolo.Descr, oRiga.ImportoScontato, IPrinterFiscale.TypeFont.Normal)
+                                        oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, oRiga.IdVend, oRiga.Articolo.Descr, oRiga.ImportoScontato, IPrinterFiscale.TypeFont.Normal)
                                     Else
-                                        Me.oPrinter.RigaVenditaRepartoFiscale(oDoc.IdDoc, oRiga.IdVend, oRiga.Iva.Reparto, " " & oRiga.Articolo.Descr, oRiga.ImportoScontato, oRiga.Qta)
+                                        oPrinter.RigaVenditaRepartoFiscale(oDoc.IdDoc, oRiga.IdVend, oRiga.Iva.Reparto, " " & oRiga.Articolo.Descr, oRiga.ImportoScontato, oRiga.Qta)
                                     End If
                                 Else
                                     If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                                        Me.oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, oRiga.IdVend, oRiga.Articolo.Descr, oRiga.ImportoScontato, IPrinterFiscale.TypeFont.Normal)
-                                        Me.oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "  (Sconto " & oRiga.Importo & " - " & Format(oRiga.ValSconto, "#,##0.00") & ")", IPrinterFiscale.TypeFont.Normal)
+                                        oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, oRiga.IdVend, oRiga.Articolo.Descr, oRiga.ImportoScontato, IPrinterFiscale.TypeFont.Normal)
+                                        oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "  (Sconto " & oRiga.Importo & " - " & Format(oRiga.ValSconto, "#,##0.00") & ")", IPrinterFiscale.TypeFont.Normal)
                                     Else
-                                        Me.oPrinter.RigaVenditaRepartoFiscale(oDoc.IdDoc, oRiga.IdVend, oRiga.Iva.Reparto, " " & oRiga.Articolo.Descr, oRiga.ImportoScontato, oRiga.Qta)
-                                        Me.oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, "  (Sconto " & oRiga.Importo & " - " & Format(oRiga.ValSconto, "#,##0.00") & ")")
+                                        oPrinter.RigaVenditaRepartoFiscale(oDoc.IdDoc, oRiga.IdVend, oRiga.Iva.Reparto, " " & oRiga.Articolo.Descr, oRiga.ImportoScontato, oRiga.Qta)
+                                        oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, "  (Sconto " & oRiga.Importo & " - " & Format(oRiga.ValSconto, "#,##0.00") & ")")
                                     End If
                                 End If
                             End If
                         Else
                             If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                                Me.oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, oRiga.IdVend, oRiga.Articolo.Descr, oRiga.ImportoScontato, IPrinterFiscale.TypeFont.Normal)
+                                oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, oRiga.IdVend, oRiga.Articolo.Descr, oRiga.ImportoScontato, IPrinterFiscale.TypeFont.Normal)
                             Else
-                                Me.oPrinter.RigaVenditaRepartoFiscale(oDoc.IdDoc, oRiga.IdVend, oRiga.Iva.Reparto, oRiga.Articolo.Descr, oRiga.Importo, oRiga.Qta)
+                                oPrinter.RigaVenditaRepartoFiscale(oDoc.IdDoc, oRiga.IdVend, oRiga.Iva.Reparto, oRiga.Articolo.Descr, oRiga.Importo, oRiga.Qta)
                             End If
                         End If
                     End If
@@ -580,7 +580,7 @@ Partial Public Class frmRicevutaFattura
             If bRet = True Then
                 If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
                     ' Only invoices print an explicit total line.
-                    Me.oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, 0, "Totale", oDoc.ImportoScontato, IPrinterFiscale.TypeFont.Large)
+                    oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, 0, "Totale", oDoc.ImportoScontato, IPrinterFiscale.TypeFont.Large)
                 End If
 
                 Dim nResto As Decimal = 0
@@ -590,20 +590,20 @@ Partial Public Class frmRicevutaFattura
                         ' On receipts, a payment whose mode matches none of these flags is not
                         ' sent to the printer, though it is still checked for change below.
                         If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                            Me.oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, 0, oPag.ModPag.Descr, oPag.ImportoPagato, IPrinterFiscale.TypeFont.Large)
+                            oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, 0, oPag.ModPag.Descr, oPag.ImportoPagato, IPrinterFiscale.TypeFont.Large)
                         Else
                             If oPag.ModPag.IsCash Then
-                                Me.oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, TypeMedPag.Contanti)
+                                oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, TypeMedPag.Contanti)
                             ElseIf oPag.ModPag.IsVirtual Then
-                                Me.oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, TypeMedPag.Elettronico)
+                                oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, TypeMedPag.Elettronico)
                             ElseIf oPag.ModPag.IsTicketRestaurant Then
-                                Me.oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, TypeMedPag.TicketRistorante)
+                                oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, TypeMedPag.TicketRistorante)
                             ElseIf oPag.ModPag.IsCoupon Then
-                                Me.oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, TypeMedPag.Coupon)
+                                oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, TypeMedPag.Coupon)
                             ElseIf oPag.ModPag.IsPrepagato Then
-                                Me.oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, TypeMedPag.Prepagato)
+                                oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, TypeMedPag.Prepagato)
                             ElseIf oPag.ModPag.IsACredito Then
-                                Me.oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, TypeMedPag.ACredito)
+                                oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, TypeMedPag.ACredito)
                             End If
                         End If
 
@@ -625,7 +625,7 @@ Partial Public Class frmRicevutaFattura
 
                         ' Status is checked after every payment, but a failure only stops the loop
                         ' once the current scadenza's payments are done.
-                        bRet = Me.oPrinter.CheckStatusInStampa
+                        bRet = oPrinter.CheckStatusInStampa
                     Next
 
                     If bRet = False Then
@@ -636,7 +636,7 @@ Partial Public Class frmRicevutaFattura
                 ' RESTO is printed only on invoices and only when positive.
                 If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
                     If nResto > 0 Then
-                        Me.oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, 0, "RESTO", nResto, IPrinterFiscale.TypeFont.Normal)
+                        oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, 0, "RESTO", nResto, IPrinterFiscale.TypeFont.Normal)
                     End If
                 End If
             End If
@@ -645,14 +645,14 @@ Partial Public Class frmRicevutaFattura
             ' only after a successful close.
             If bRet = True Then
                 If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                    bRet = Me.oPrinter.ChiudiFattura(oDoc.IdDoc)
+                    bRet = oPrinter.ChiudiFattura(oDoc.IdDoc)
                 Else
-                    bRet = Me.oPrinter.ChiudiScontrino(oDoc.IdDoc)
+                    bRet = oPrinter.ChiudiScontrino(oDoc.IdDoc)
                 End If
             End If
 
             If bRet = True Then
-                Me.oPrinter.TaglioParziale(oDoc.IdDoc)
+                oPrinter.TaglioParziale(oDoc.IdDoc)
             End If
 
             If bRet = False Then

@@ -7,14 +7,14 @@ Partial Public Class frmRicevutaFattura
     Friend WithEvents pnlRicevuta As System.Windows.Forms.Panel
     Friend WithEvents pnlVenditeTop As System.Windows.Forms.Panel
     Friend WithEvents pnlTopAnagrafica As System.Windows.Forms.Panel
-    Friend WithEvents btnRICEVUTA As frmRicevutaFattura.clsBtnRicevutaFattura
+    Friend WithEvents btnRICEVUTA As clsBtnRicevutaFattura
     Friend WithEvents pnlItemVendite As ClassiInterfaccia.clsPanelScroll
     Friend WithEvents pnlItemAnagrafica As System.Windows.Forms.Panel
     Friend WithEvents pnlBottomRicevuta As System.Windows.Forms.Panel
     Friend WithEvents pnlBottomAnagrafica As System.Windows.Forms.Panel
     Friend WithEvents pnlBottomVendite As System.Windows.Forms.Panel
     Friend WithEvents btnAGGIUNGI As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents btnAnagrafica As frmRicevutaFattura.clsBtnRicevutaFattura
+    Friend WithEvents btnAnagrafica As clsBtnRicevutaFattura
     Friend WithEvents btnEliminaRICEVUTA As ClassiInterfaccia.clsBoxButton
     Friend WithEvents btnArchiviaRICEVUTA As ClassiInterfaccia.clsBoxButton
     Friend WithEvents btnRIMUOVI As ClassiInterfaccia.clsBoxButton
@@ -53,7 +53,7 @@ Partial Public Class frmRicevutaFattura
     Friend WithEvents lblScontoTotale As ClassiInterfaccia.clsLabel
     Friend WithEvents btnScontoDocumento As ClassiInterfaccia.clsBoxButton
     Friend WithEvents lblPercScontoTot As ClassiInterfaccia.clsLabel
-    Friend WithEvents btnSCONTRINO As EvBox.frmRicevutaFattura.clsBtnRicevutaFattura
+    Friend WithEvents btnSCONTRINO As EvBox.clsBtnRicevutaFattura
     Friend WithEvents pnlItemVenditeMAIN As ClassiInterfaccia.clsPanelMainContainer
     Friend WithEvents pnlItemRicevutaMAIN As ClassiInterfaccia.clsPanelMainContainer
     Friend WithEvents pnlFunzRICEVUTA As System.Windows.Forms.Panel

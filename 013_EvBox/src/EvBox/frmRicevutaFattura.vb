@@ -38,95 +38,53 @@ Partial Public Class frmRicevutaFattura
     Friend WithEvents btnScontoDocumentoTOP As ClassiInterfaccia.clsBoxButton
 
     Const SECONDS_TIMER_FATTURA_MOUSE_DOWN As Long = 2000
-    Dim dStartMouseDownFattura As DateTime
 
-    Dim ScaleFactor As SizeF
 
-    Dim oConnection As IConnection
-    Dim oClientPc As ClientPC
 
     ''' <summary>
     ''' Microsoft.VisualBasic.Collection indexes from 1, not 0. Adding an item under a key already
     ''' present raises an error.
     ''' </summary>
-    Dim oNumeriOrdini As Collection
-    Dim oOrdini As Collection
 
 
     ''' <summary>
     ''' Amounts are Decimal, so values such as 0.10 are held exactly and sums do not drift by binary
     ''' rounding.
     ''' </summary>
-    Dim nSaldoIniziale As Decimal
-    Dim nTotaleElaborato As Decimal
-    Dim nTotaleDocumento As Decimal
-    Dim nPercScontoRicevuta As Decimal
-    Dim nScontoRicevuta As Decimal
-    Dim lForstActivation As Boolean
-    Dim nIdAnagraficaDefault As Long
 
-    Dim ModPagSelected As ClassiArticolo.ClassiArticoli.clsModPag
-    Dim oListModPagClientPc As Collection
 
-    Dim oDocumentiEmessi As Collection
-    Dim oRigheOrdiniTolte As Collection
-    Dim oRigheOrdiniEliminate As Collection
-    Dim oRigheNonElaborate As Collection
 
-    Dim oRigheCopertiBackup As Collection
-    Dim nIdArticoloCopertoBackup As Long
-    Dim oDocumentiACredito As Collection
 
-    Dim oDocumentiTicketsDaFatturare As Collection
 
     ''' <summary>
     ''' Windows Forms controls may only be touched from the thread that created them, so work
     ''' running on this thread must update the UI through Invoke.
     ''' </summary>
-    Dim oThreadLoadRighe As Thread
-    Dim nTotaleDaSaldare As Decimal
-    Dim nNumeroCoperti As Decimal
 
-    Dim nTotalePagato As Decimal
     ''' <summary>
     ''' A non-generic SortedList needs unique, mutually comparable keys. Add throws
     ''' ArgumentException on a duplicate key and InvalidOperationException on keys of types that
     ''' cannot be compared.
     ''' </summary>
-    Dim oListaPagamenti As SortedList
-    Dim ListaCoupon As SortedList
 
-    Dim oListaTickets As SortedList
-    Dim lEmettiContoScalare As Boolean
-    Dim oListaDocumentiContoScalare As SortedList
 
-    Dim oOperatore As clsOperatoreBox
 
     ''' <summary>
     ''' System.Timers.Timer raises Elapsed on a thread-pool thread unless SynchronizingObject is
     ''' set. A handler that touches controls must marshal back through Invoke or BeginInvoke.
     ''' </summary>
-    Dim oTimerMouseDownFattura As System.Timers.Timer
 
-    Dim nNUM_FATTURA_MANUALE As Long
-    Dim nIdAnagraficaACredito As Long
 
 #Region " Contro Scalare Temporaneo"
-    Dim oBitmapContoScalare As Bitmap
 #End Region
 
 #Region " Fattura Elettronica"
-    Dim FatturaElettronicaProvider As ClassiAnagrafica.ICheckDatiAnagrafici
     ''' <summary>
     ''' Add throws on a key already present, while assigning through the indexer overwrites the
     ''' stored value.
     ''' </summary>
-    Dim FattureElettronicheEmesse As Generic.Dictionary(Of Long, Long)
-    Dim oItemCheckFatturaElettronicaSent As ICheckDatiAnagrafici
-    Dim IdExpEF_Documento As Long
 #End Region
 
-    Dim lMustRemoveAllRighe As Boolean
 
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -56,7 +56,7 @@ Public Class frmSelectNumFatturaManuale
     End Sub
 
 #Region "GESTIONE INPUT NUMERICO"
-    Private Sub UsrKeyboardNumeric_ButtonPressed(oTasto As EvBox.usrTasto) Handles UsrKeyboardNumeric.ButtonPressed
+    Private Sub UsrKeyboardNumeric_ButtonPressed(oTasto As ClassiInterfaccia.usrTasto) Handles UsrKeyboardNumeric.ButtonPressed
         ' Zeroing also re-arms first-press replacement.
         If (oTasto.ValueChar = "DELETE") Then
             Me.NumeroFattura = 0

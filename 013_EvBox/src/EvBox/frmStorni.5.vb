@@ -132,7 +132,7 @@ Partial Public Class frmStorni
     ''' DELETE closes the panel and drops the document filter, ENTER applies the typed number, and
     ''' any other key is appended to the text.
     ''' </summary>
-    Private Sub CaptureKeybordButtonPressed(ByVal oTasto As usrTasto)
+    Private Sub CaptureKeybordButtonPressed(ByVal oTasto As ClassiInterfaccia.usrTasto)
 
         If oTasto.ValueChar = "DELETE" Then
             nIdDocFilter = 0

@@ -58,7 +58,7 @@ Partial Public Class frmVendita
 
                         ' A reserved table opens only its linked order, IdPrenota, after the
                         ' selection has been cleared.
-                        If oUbicazioneInVendita.IdStato = ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_PRENOTATA Then
+                        If oUbicazioneInVendita.IdStato = ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato Then
                             oUsrVenditaUbicazioni.ClearUbicazioniInVenditaSelected()
                             'Apri solo l'ordine Associato
                             Me.ApriFormOrdine(oUbicazioneInVendita.IdPrenota, oUsrVenditaUbicazioni, False)
@@ -349,13 +349,13 @@ Partial Public Class frmVendita
         'Visibilità Menu
         btnTavoliALL.Visible = True
         'se UbicazioneInVendita = Libero allora FREE
-        btnTavoliFREE.Visible = UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_LIBERA, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString())
+        btnTavoliFREE.Visible = UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Libero, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString())
         ' Occupied covers every in-use table state, plus tables whose order is in WAIT or
         ' WAIT_PICK.
-        btnTavoliOCC.Visible = UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_OCCUPATA, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) _
-            OrElse UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_PRENOTATA, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) _
-            OrElse UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_CONTO, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) _
-            OrElse UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_PRECONTO, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) _
+        btnTavoliOCC.Visible = UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Occupato, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) _
+            OrElse UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) _
+            OrElse UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.RichiestaConto, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) _
+            OrElse UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Conto, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) _
            OrElse UbicazioniInVenditaStatoOrdine.Contains(CType(ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.WAIT, ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine).ToString()) _
            OrElse UbicazioniInVenditaStatoOrdine.Contains(CType(ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.WAIT_PICK, ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine).ToString())
 
@@ -364,12 +364,12 @@ Partial Public Class frmVendita
         btnTavoliWAIT.Visible = UbicazioniInVenditaStatoOrdine.Contains(CType(ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.WAIT, ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine).ToString())
 
         btnTavoliMERCE_PRONTA.Visible = UbicazioniInVenditaStatoOrdine.Contains(CType(ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.WAIT_PICK, ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine).ToString())
-        btnTavoliWAIT_CONTO.Visible = UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_CONTO, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString())
+        btnTavoliWAIT_CONTO.Visible = UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.RichiestaConto, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString())
 
         ' This button needs WAIT_PAY both as a table state and as an order state.
-        btnWaitPAY.Visible = UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_WAIT_PAY, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) AndAlso UbicazioniInVenditaStatoOrdine.Contains(CType(ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.WAIT_PAY, ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine).ToString())
+        btnWaitPAY.Visible = UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Pagamento, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) AndAlso UbicazioniInVenditaStatoOrdine.Contains(CType(ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.WAIT_PAY, ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine).ToString())
         ' This button needs a pre-bill or closed table together with an order in CONTO.
-        btnFatturazione.Visible = (UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_PRECONTO, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) OrElse UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_CHIUSA, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString())) AndAlso UbicazioniInVenditaStatoOrdine.Contains(CType(ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.CONTO, ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine).ToString())
+        btnFatturazione.Visible = (UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Conto, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) OrElse UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Chiuso, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString())) AndAlso UbicazioniInVenditaStatoOrdine.Contains(CType(ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.CONTO, ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine).ToString())
 
         ' The caption names the mode a click switches to, not the current mode.
         If UsrVenditaUbicazioni.MultiSelect Then
@@ -429,7 +429,7 @@ Partial Public Class frmVendita
         UsrVenditaUbicazioni.ModeLoadChild = clsUbicazioneInVendita.DefTypeLoadChild.LOAD_BY_ID
         UsrVenditaUbicazioni.ResetFiltroStatoTavoli(False)
         UsrVenditaUbicazioni.ResetFiltroStatoOrdine(False)
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_LIBERA, True)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Libero, True)
         EvidenziaFiltroTavoli(btnTavoliFREE)
     End Sub
 
@@ -437,9 +437,9 @@ Partial Public Class frmVendita
         UsrVenditaUbicazioni.ModeLoadChild = clsUbicazioneInVendita.DefTypeLoadChild.LOAD_BY_ID
         UsrVenditaUbicazioni.ResetFiltroStatoTavoli(False)
         UsrVenditaUbicazioni.ResetFiltroStatoOrdine(False)
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_CONTO, False)
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_PRENOTATA, False)
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_PRECONTO, True)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.RichiestaConto, False)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato, False)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Conto, True)
 
         EvidenziaFiltroTavoli(btnTavoliOCC)
     End Sub
@@ -448,7 +448,7 @@ Partial Public Class frmVendita
         UsrVenditaUbicazioni.ModeLoadChild = clsUbicazioneInVendita.DefTypeLoadChild.LOAD_BY_ID
         UsrVenditaUbicazioni.ResetFiltroStatoTavoli(False)
         UsrVenditaUbicazioni.ResetFiltroStatoOrdine(False)
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_PRENOTATA, False)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato, False)
         UsrVenditaUbicazioni.AddFiltroStatoOrdine(ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.WAIT, True)
 
         EvidenziaFiltroTavoli(btnTavoliWAIT)
@@ -458,7 +458,7 @@ Partial Public Class frmVendita
         UsrVenditaUbicazioni.ModeLoadChild = clsUbicazioneInVendita.DefTypeLoadChild.LOAD_BY_ID
         UsrVenditaUbicazioni.ResetFiltroStatoTavoli(False)
         UsrVenditaUbicazioni.ResetFiltroStatoOrdine(False)
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_CONTO, True)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.RichiestaConto, True)
         EvidenziaFiltroTavoli(btnTavoliWAIT_CONTO)
 
     End Sub
@@ -467,7 +467,7 @@ Partial Public Class frmVendita
         UsrVenditaUbicazioni.ModeLoadChild = clsUbicazioneInVendita.DefTypeLoadChild.LOAD_BY_ID
         UsrVenditaUbicazioni.ResetFiltroStatoTavoli(False)
         UsrVenditaUbicazioni.ResetFiltroStatoOrdine(False)
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_PRENOTATA, False)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato, False)
         UsrVenditaUbicazioni.AddFiltroStatoOrdine(ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.WAIT_PICK, True)
         EvidenziaFiltroTavoli(btnTavoliMERCE_PRONTA)
 
@@ -479,10 +479,10 @@ Partial Public Class frmVendita
         UsrVenditaUbicazioni.ModeLoadChild = clsUbicazioneInVendita.DefTypeLoadChild.LOAD_BY_STATI_COMBINAZIONE
         UsrVenditaUbicazioni.ResetFiltroStatoTavoli(False)
         UsrVenditaUbicazioni.ResetFiltroStatoOrdine(False)
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_PRENOTATA, False)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato, False)
 
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_PRECONTO, False)
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_WAIT_PAY, False)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Conto, False)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Pagamento, False)
 
         UsrVenditaUbicazioni.AddFiltroStatoOrdine(ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.CONTO, True)
     End Sub
@@ -491,7 +491,7 @@ Partial Public Class frmVendita
         UsrVenditaUbicazioni.ModeLoadChild = clsUbicazioneInVendita.DefTypeLoadChild.LOAD_BY_ID
         UsrVenditaUbicazioni.ResetFiltroStatoTavoli(False)
         UsrVenditaUbicazioni.ResetFiltroStatoOrdine(False)
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.StatoRigaUbicazione_WAIT_PAY, True)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Pagamento, True)
         EvidenziaFiltroTavoli(btnWaitPAY)
 
     End Sub

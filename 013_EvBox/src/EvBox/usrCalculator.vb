@@ -319,7 +319,7 @@ Public Class usrCalculator
     ''' This is the default property. The optional arguments only matter when setting: Decimali 0
     ''' gives integer input with the comma disabled.
     ''' </summary>
-    Default Public Property CalcTypeOfUse(Optional ByVal Decimali As Integer = 0, _
+    Public Property CalcTypeOfUse(Optional ByVal Decimali As Integer = 0, _
                                          Optional ByVal oScalaUdm As clsScalaUDM = Nothing, _
                                          Optional ByVal oArticoloPassed As clsArticolo = Nothing) As DefCalcTypeOfUse
         Get

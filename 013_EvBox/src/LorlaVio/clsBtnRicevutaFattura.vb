@@ -1,6 +1,6 @@
 Imports System.Timers
 
-Namespace LorlaVio
+Namespace EvBox
 ''' <summary>
 ''' Button for a document kind or a customer. Scontrino, Ricevuta and PreConto exclude each other.
 ''' When focused it draws an X, with optional text at the top right and a bar during a long press.

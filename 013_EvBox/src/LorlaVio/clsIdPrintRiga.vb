@@ -4,7 +4,7 @@ Option Explicit On
 Imports Microsoft.VisualBasic
 Imports Printers.mdlPrintDef
 
-Namespace LorlaVio
+Namespace EvBox
 ''' <summary>
 ''' Pairs one printer with the lines to print on it, starting empty.
 ''' </summary>

@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports Microsoft.VisualBasic
 
-Namespace LorlaVio
+Namespace EvBox
 ''' <summary>
 ''' One order or reorder line, keyed by group and line number, tagged with its print job.
 ''' </summary>

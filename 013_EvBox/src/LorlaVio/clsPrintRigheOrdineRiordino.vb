@@ -4,7 +4,7 @@ Option Explicit On
 Imports System.Collections.Generic
 Imports Microsoft.VisualBasic
 
-Namespace LorlaVio
+Namespace EvBox
 Public Class clsPrintRigheOrdineRiordino
 
     Public Righe As New SortedList

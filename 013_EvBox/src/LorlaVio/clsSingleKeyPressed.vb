@@ -1,4 +1,4 @@
-Namespace LorlaVio
+Namespace EvBox
 ''' <summary>
 ''' One calculator row: the operator Key, the typed Text and the parsed Value. Setting Value always
 ''' rewrites Text.

@@ -2,7 +2,7 @@ Imports ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento
 Imports Borsellino.clsGruppiBorsellino
 Imports Printers.mdlPrintDef
 
-Namespace LorlaVio
+Namespace EvBox
 ''' <summary>
 ''' Prints the pending lines of one order on the printers configured for them and moves those lines
 ''' to their next production state. Lines are grouped into one clsIdPrintRiga per printer id, and

@@ -1,5 +1,5 @@
 Imports Priradex.Data
-Namespace LorlaVio
+Namespace EvBox
 Partial Public Class frmBoxBar
 	Inherits ClassiInterfaccia.frmBase
 #Region " Dichiarazioni "
@@ -14,9 +14,7 @@ Partial Public Class frmBoxBar
 
 #End Region
 
-    Private nIdTipoListinoDefaultBox As Long
 
-    Private cAggiungiRigaDocumentoError As String
 
 #Region " Variabili per ArticoliSM "
 
@@ -31,7 +29,6 @@ Partial Public Class frmBoxBar
     ''' <summary>
     ''' When set, this code replaces the article's discount codes for every appended line.
     ''' </summary>
-    Private oCodiceScontoManuale As ClassiArticolo.ClassiArticoli.clsCodiceSconto
 
 #End Region
 
@@ -39,12 +36,10 @@ Partial Public Class frmBoxBar
 
 #End Region
 
-    Private oLastRigaDocumentoAppended As ClassiArticolo.ClassiArticoli.clsRigaDocumento
     ''' <summary>
     ''' Holds the last main line (SubRiga 0) of a group. It is returned by
     ''' GetLastRigaDocumentoAppended.
     ''' </summary>
-    Private oLastMainRigaDocumentoAppended As ClassiArticolo.ClassiArticoli.clsRigaDocumento
 
 
 #End Region

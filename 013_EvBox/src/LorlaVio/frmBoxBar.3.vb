@@ -5,30 +5,16 @@ Imports System.Threading
 Imports ClassiArticolo.ClassiArticoli
 Imports libTicketoEvolution
 
-Namespace LorlaVio
+Namespace EvBox
 Partial Public Class frmBoxBar
     Inherits ClassiInterfaccia.frmBase
 
-    Private lCheckLastLoginAfterPause As Boolean
-    Private lPaused As Boolean
 
-    Private oArticoliPreferiti As SortedList
 
-    Private oTipiCards As clsTipiCards
-    Private oBadgeReaderCom As HardwareInterfaces.clsBadgeReaderCom
 
-    Private oTipoCardWaitInsert As clsTipoCard
-    Private oModelloSconto As clsInfoScontoMODELLO
 
-    Private lRichiestaCinemaInCorso As Boolean
 
-    Private oPanelMenuTopControlsStates As SortedList
 
-    Friend WithEvents pnlMAIN As System.Windows.Forms.Panel
-    Friend WithEvents pnlRestartPausa As LorlaVio.clsPanelMarginGradient
-    Friend WithEvents pctRestartPausa As System.Windows.Forms.PictureBox
-    Friend WithEvents panelMenuTop As System.Windows.Forms.Panel
-    Private WithEvents TimerIntegrazione As System.Windows.Forms.Timer
 
     Private Function GetArticoloPreferiti(ByVal IdArticoloPreferred As Long) As clsArticolo
         Dim oArticoloPreferiti As clsArticolo = Nothing

@@ -2,15 +2,10 @@ Imports ClassiArticolo.ClassiArticoli
 Imports ClassiArticolo.mdlBaseClasses
 Imports ClassiInterfaccia
 
-Namespace LorlaVio
+Namespace EvBox
 Partial Public Class frmBoxBar
     Inherits ClassiInterfaccia.frmBase
 
-    Friend WithEvents PanelTASTIERA As System.Windows.Forms.Panel
-    Friend WithEvents PanelCALCDOC As System.Windows.Forms.Panel
-    Friend WithEvents btnEMETTI As frmBoxBar.clsBtnEmetti
-    Friend WithEvents btnEmiSubTotale As ClassiInterfaccia.clsBoxButton
-    Private WithEvents TimerVenditeEsterne As System.Windows.Forms.Timer
 
 #Region " Close & Open "
 
@@ -18,18 +13,15 @@ Partial Public Class frmBoxBar
 
 #Region " EVENT CLASS ARTICOLO "
 
-    Private oBarCodeScanned As Collection
 
 #End Region
 
 
 #Region "variable for multi document proprieties"
-    Private lCreatingDocumento As Boolean
 #End Region
 
 #Region "resolve relational document"
 
-    Private lCreatedDocumentoDaOrdineInCassa As Boolean
 
     ''' <summary>
     ''' Loads the open order nIdDoc into the current receipt: main rows are added first, then each
@@ -213,25 +205,18 @@ Partial Public Class frmBoxBar
     ''' Pending external sale requests, taken one per tick; handled requests are placed in
     ''' oQueueExternDocResponse.
     ''' </summary>
-    Private oQueueExternDoc As Queue
-    Private oQueueExternDocResponse As Queue
 
-    Private oExternDoc As clsExternDoc
 
     ''' <summary>
     ''' Held for the whole automatic emission so other code locking the same object waits until it
     ''' ends.
     ''' </summary>
-    Private oSyncLockObjectExternProcess As Object
 
 #End Region
 
 #Region "variable for timer emissione automatica"
 
-    Private lEmissioneAutomaticaInCorso As Boolean
-    Private lEmissioneAutomaticaTerminata As Boolean
 
-    Private ReflectorStatus As ReflectorStatusDef
 
 #End Region
 

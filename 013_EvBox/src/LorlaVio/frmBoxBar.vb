@@ -3,51 +3,20 @@ Imports ClassiGestionePosti
 Imports ClassiArticolo
 Imports ClassiArticolo.ClassiArticoli
 Imports ClassiArticolo.ClassiArticoli.PromoDinamiche
-Imports Printers = HardwareInterfaces.Printers
 Imports HardwareInterfaces.Printers
 Imports ClassiArticolo.ClassiArticoli.FunzioniArticoli
 
-Namespace LorlaVio
+Namespace EvBox
 Partial Public Class frmBoxBar
     Inherits ClassiInterfaccia.frmBase
 
-    Private oDocumento As ClassiArticolo.ClassiArticoli.clsDocumento
-    Private oClientPc As ClassiInterfaccia.ClientPC
-    Private lPrinterFiscale As Boolean
-    Public nNumRigaArticoliVarianti As Long
-    Private cExecuteArticoloPressedError As String
 
-    Private oTaxFreeProvider As ITaxFreeProvider
 
-    Public IdPrintScontrino As Long
-    Public IdPrintScontrinoNonFiscale As Long
-    Public IdPrintRicevuta As Long
-    Public IdPrintFattura As Long
-    Private lRichiestaCinemaATM As Boolean
 
-    Friend WithEvents usrTastieraBox As usrTastieraBox
-    Friend WithEvents btnUNDO As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents btnExit As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents lblBottomMessage As ClassiInterfaccia.clsLabel
-    Friend WithEvents btnFunzioni As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents btnPausa As ClassiInterfaccia.clsTimeSpanBoxButton
-    Friend WithEvents btnIntegrazione As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents btnOpenCashDrawer As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents btnMenuBACK As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents btnStorno As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents btnSconto As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents btnBarCode As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents btnOrdini As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents btnIconize As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents btnRicerca As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents btnCards As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents btnRicercaFull As ClassiInterfaccia.clsBoxButton
-    Public WithEvents usrViewScontrino As usrViewScontrino
 
 #Region "Gestione Estensioni Tastiera"
 
 
-    Private oListFunzioniTastieraExternDocumento As List(Of ClassiArticolo.ClassiArticoli.IFunzioneTastieraExternal)
 
 
 #End Region
@@ -286,19 +255,19 @@ Partial Public Class frmBoxBar
 
             Case "FNZ_PRELIEVO_BANCOMAT"
                 If Not Me.ClientPC Is Nothing Then
-                    Dim oSessioneVenditoreCorrente As ClassiGestionePosti.clsSessione = ClientPC.Sessione
+                    Dim oSessioneVenditoreCorrente As ClassiInterfaccia.clsSessioneBox = ClientPC.Sessione
                 End If
                 lPressedHandled = True
 
             Case "FNZ_DROP"
                 If Not Me.ClientPC Is Nothing Then
-                    Dim oSessioneVenditoreCorrente As ClassiGestionePosti.clsSessione = ClientPC.Sessione
+                    Dim oSessioneVenditoreCorrente As ClassiInterfaccia.clsSessioneBox = ClientPC.Sessione
                 End If
                 lPressedHandled = True
 
             Case "FNZ_GRATTA_VINCI"
                 If Not Me.ClientPC Is Nothing Then
-                    Dim oSessioneVenditoreCorrente As ClassiGestionePosti.clsSessione = ClientPC.Sessione
+                    Dim oSessioneVenditoreCorrente As ClassiInterfaccia.clsSessioneBox = ClientPC.Sessione
                 End If
                 lPressedHandled = True
 
@@ -385,7 +354,6 @@ Partial Public Class frmBoxBar
 
     End Sub
 
-    Private oListScontriniResumed As List(Of Long)
 
     Private Sub SospesoSaveScontrino()
 

@@ -1,7 +1,7 @@
 Imports ClassiInterfaccia
 Imports HardwareInterfaces
 
-Namespace LorlaVio
+Namespace EvBox
 Partial Public Class frmCalculator
     Inherits ClassiInterfaccia.frmBase
 

@@ -1,6 +1,6 @@
 Imports System.Windows.Forms
 
-Namespace LorlaVio
+Namespace EvBox
 
     Public Class frmGetPrezzoPerOgniArticolo
 

@@ -2,7 +2,7 @@ Imports ClassiInterfaccia
 
 
 
-Namespace LorlaVio
+Namespace EvBox
 ''' <summary>
 ''' Panels and base-form settings are defined in the designer partial.
 ''' </summary>

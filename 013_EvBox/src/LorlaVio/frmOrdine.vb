@@ -5,7 +5,7 @@ Imports Priradex.Data
 Imports ClassiGestionePosti
 Imports ClassiArticolo.ClassiArticoli
 
-Namespace LorlaVio
+Namespace EvBox
 Public Class frmOrdine
     Inherits ClassiInterfaccia.frmBase
 
@@ -1420,7 +1420,7 @@ Public Class frmOrdine
 
 
             If lRichiestaConto Then
-                lResult = ImpostaStatoTavoli(clsUbicazioneInVendita.StatoRigaUbicazione.IN_RICHIESTA_CONTO)
+                lResult = ImpostaStatoTavoli(clsUbicazioneInVendita.StatoRigaUbicazione.RichiestaConto)
                 If lResult Then
                     Me.BeforeCloseFormOrdine()
                     Me.DialogResult = DialogResult.OK
@@ -1441,9 +1441,9 @@ Public Class frmOrdine
                             Dim ofrm As New frmRicevutaFattura(Connection, ClientPC, ocol, oOperatore, Me.ScaleFactor)
                             If ofrm.ShowDialog() = DialogResult.OK AndAlso ofrm.RigheNonElaborate.Count = 0 Then
                                 If sMod = "NON_LIBERARE_ATTENDI_PAGAMENTO" Then
-                                    lResult = ImpostaStatoTavoli(clsUbicazioneInVendita.StatoRigaUbicazione.CONTO_DA_PAGARE)
+                                    lResult = ImpostaStatoTavoli(clsUbicazioneInVendita.StatoRigaUbicazione.Pagamento)
                                 ElseIf sMod = "LIBERA_TAVOLO_MANDA_IN_FATTURAZIONE" Then
-                                    lResult = ImpostaStatoTavoli(clsUbicazioneInVendita.StatoRigaUbicazione.ELIMINARE)
+                                    lResult = ImpostaStatoTavoli(clsUbicazioneInVendita.StatoRigaUbicazione.Chiuso)
                                 End If
                             End If
                             ofrm.Close()
@@ -1483,7 +1483,7 @@ Public Class frmOrdine
                     ocol.Add(Documento.Documento.IdDoc.ToString, Documento.Documento.IdDoc)
                     Dim ofrm As New frmRicevutaFattura(Connection, ClientPC, ocol, oOperatore, Me.ScaleFactor)
                     If ofrm.ShowDialog() = DialogResult.OK AndAlso ofrm.RigheNonElaborate.Count = 0 Then
-                        Me.ImpostaStatoTavoli(clsUbicazioneInVendita.StatoRigaUbicazione.ELIMINARE)
+                        Me.ImpostaStatoTavoli(clsUbicazioneInVendita.StatoRigaUbicazione.Chiuso)
                     End If
                     ofrm.Close()
                     ofrm.Dispose()
@@ -1501,13 +1501,13 @@ Public Class frmOrdine
     Private Function ImpostaStatoTavoli(ByVal nStato As clsUbicazioneInVendita.StatoRigaUbicazione) As Boolean
         Dim lResult As Boolean = True
         For Each oUbicazione As clsUbicazioneInVendita In UbicazioniInVendita
-            If nStato = clsUbicazioneInVendita.StatoRigaUbicazione.ELIMINARE Then
+            If nStato = clsUbicazioneInVendita.StatoRigaUbicazione.Chiuso Then
                 lResult = oUbicazione.ChiudiEdElimina(Nothing)
             ElseIf nStato = clsUbicazioneInVendita.StatoRigaUbicazione.CONTO Then
                 lResult = oUbicazione.InConto(Nothing)
-            ElseIf nStato = clsUbicazioneInVendita.StatoRigaUbicazione.CONTO_DA_PAGARE Then
+            ElseIf nStato = clsUbicazioneInVendita.StatoRigaUbicazione.Pagamento Then
                 lResult = oUbicazione.InPagamento()
-            ElseIf nStato = clsUbicazioneInVendita.StatoRigaUbicazione.IN_RICHIESTA_CONTO Then
+            ElseIf nStato = clsUbicazioneInVendita.StatoRigaUbicazione.RichiestaConto Then
                 lResult = oUbicazione.RichiestaConto()
             End If
             If lResult = False Then

@@ -1,6 +1,6 @@
 Imports ClassiInterfaccia
 
-Namespace LorlaVio
+Namespace EvBox
 Public Class frmResto
     Inherits frmBase
 

@@ -10,13 +10,12 @@ Imports BorsellinoCOM
 Imports EvXmlData
 
 
-Namespace LorlaVio
+Namespace EvBox
     Partial Public Class frmRicevutaFattura
         Inherits ClassiInterfaccia.frmBase
 
 #Region "WinForm Builder Item"
 
-        Friend WithEvents pnlItemAnagrafica As System.Windows.Forms.Panel
 
 #End Region
 
@@ -275,7 +274,7 @@ Namespace LorlaVio
         ''' hold only those buttons. The document buttons are cleared by the callers.
         ''' </summary>
         Private Sub DeselectAnagrafica()
-            For Each btnItem As LorlaVio.clsBtnRicevutaFattura In Me.pnlItemAnagrafica.Controls
+            For Each btnItem As EvBox.clsBtnRicevutaFattura In Me.pnlItemAnagrafica.Controls
                 btnItem.FocusedButton = False
             Next
         End Sub
@@ -321,6 +320,5 @@ Namespace LorlaVio
             End Sub
         End Class
 
-        Private Delegate Sub DelegateInitRigheOrdini()
     End Class
 End Namespace

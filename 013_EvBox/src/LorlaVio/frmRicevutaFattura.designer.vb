@@ -1,4 +1,4 @@
-Namespace LorlaVio
+Namespace EvBox
 Partial Class frmRicevutaFattura
     Inherits ClassiInterfaccia.frmBase
 
@@ -41,10 +41,10 @@ Partial Class frmRicevutaFattura
         Me.lblSALDO = New ClassiInterfaccia.clsLabel()
         Me.lblDescSaldo = New ClassiInterfaccia.clsLabel()
         Me.pnlTopAnagrafica = New System.Windows.Forms.Panel()
-        Me.btnAnagrafica = New LorlaVio.clsBtnRicevutaFattura()
-        Me.btnRICEVUTA = New LorlaVio.clsBtnRicevutaFattura()
-        Me.btnSCONTRINO = New LorlaVio.clsBtnRicevutaFattura()
-        Me.btnPRECONTO = New LorlaVio.clsBtnRicevutaFattura()
+        Me.btnAnagrafica = New EvBox.clsBtnRicevutaFattura()
+        Me.btnRICEVUTA = New EvBox.clsBtnRicevutaFattura()
+        Me.btnSCONTRINO = New EvBox.clsBtnRicevutaFattura()
+        Me.btnPRECONTO = New EvBox.clsBtnRicevutaFattura()
         Me.pnlRicevuta = New System.Windows.Forms.Panel()
         Me.pnlFunzRICEVUTA = New System.Windows.Forms.Panel()
         Me.btnChiudiFunzRICEVUTA = New ClassiInterfaccia.clsBoxButton()
@@ -72,7 +72,7 @@ Partial Class frmRicevutaFattura
         Me.btnScontoDocumentoTOP = New ClassiInterfaccia.clsBoxButton()
         Me.btnFunctionRICEVUTA = New ClassiInterfaccia.clsBoxButton()
         Me.btnSave = New ClassiInterfaccia.clsBoxButton()
-        Me.UsrModPag = New LorlaVio.usrModPag()
+        Me.UsrModPag = New EvBox.usrModPag()
         Me.pnlVendite.SuspendLayout()
         Me.pnlFunzORDINE.SuspendLayout()
         Me.pnlItemVenditeMAIN.SuspendLayout()

@@ -1,22 +1,7 @@
-Namespace LorlaVio
+Namespace EvBox
 Partial Public Class frmRicevutaFattura
   Inherits ClassiInterfaccia.frmBase
 
-  Friend WithEvents pnlVendite As System.Windows.Forms.Panel
-  Friend WithEvents pnlAnagrafica As System.Windows.Forms.Panel
-  Friend WithEvents btnRICEVUTA As LorlaVio.clsBtnRicevutaFattura
-  Friend WithEvents btnAnagrafica As LorlaVio.clsBtnRicevutaFattura
-  Friend WithEvents btnSCONTRINO As LorlaVio.clsBtnRicevutaFattura
-  Friend WithEvents btnContoPerPersona As ClassiInterfaccia.clsBoxButton
-  Friend WithEvents btnFunctionRICEVUTA As ClassiInterfaccia.clsBoxButton
-  Friend WithEvents pnlFunzORDINE As System.Windows.Forms.Panel
-  Friend WithEvents btnChiudiFunzORDINE As ClassiInterfaccia.clsBoxButton
-  Friend WithEvents btnFunctionORDINE As ClassiInterfaccia.clsBoxButton
-  Friend WithEvents btnAGGIUNGI_RIGA As ClassiInterfaccia.clsBoxButton
-  Friend WithEvents pnlItemTavoli As System.Windows.Forms.Panel
-  Friend WithEvents btnContoScalare As ClassiInterfaccia.clsBoxButton
-  Friend WithEvents btnPRECONTO As LorlaVio.clsBtnRicevutaFattura
-  Friend WithEvents btnScontoDocumentoTOP As ClassiInterfaccia.clsBoxButton
 
   Dim dStartMouseDownFattura As DateTime = DateTime.MinValue
   Private ScaleFactor As New System.Drawing.SizeF(1.0F, 1.0F)

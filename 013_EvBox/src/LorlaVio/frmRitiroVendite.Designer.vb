@@ -1,4 +1,4 @@
-Namespace LorlaVio
+Namespace EvBox
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmRitiroVendite
     Inherits ClassiInterfaccia.frmBase
@@ -36,7 +36,7 @@ Partial Class frmRitiroVendite
         Me.dgvVendite = New System.Windows.Forms.DataGridView()
         Me.txtCodice = New System.Windows.Forms.TextBox()
         Me.ImageListFLAG = New System.Windows.Forms.ImageList(Me.components)
-        Me.usrKeyboardNumeric = New LorlaVio.usrKeyboardNumeric()
+        Me.usrKeyboardNumeric = New EvBox.usrKeyboardNumeric()
         Me.Panel1.SuspendLayout()
         Me.Panel3.SuspendLayout()
         Me.Panel2.SuspendLayout()
@@ -263,7 +263,7 @@ Partial Class frmRitiroVendite
 
     End Sub
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
-    Friend WithEvents usrKeyboardNumeric As LorlaVio.usrKeyboardNumeric
+    Friend WithEvents usrKeyboardNumeric As EvBox.usrKeyboardNumeric
     Friend WithEvents dgvVendite As System.Windows.Forms.DataGridView
     Friend WithEvents txtCodice As System.Windows.Forms.TextBox
     Friend WithEvents btnExit As ClassiInterfaccia.clsBoxButton

@@ -1,4 +1,4 @@
-Namespace LorlaVio
+Namespace EvBox
 ''' <summary>
 ''' Pickup screen: loads one sale line and its components by code, lets staff toggle lines from
 ''' nIdStatoRead to nIdStatoWrite, and exposes the chosen lines through ListIdVendSelected once the
@@ -446,7 +446,7 @@ Public Class frmRitiroVendite
     ''' Every text change made here raises TextChanged, which already calls TryLoad, so ENTER loads
     ''' the same code again.
     ''' </summary>
-    Private Sub NumberKeyPressed(ByVal Tasto As usrTasto)
+    Private Sub NumberKeyPressed(ByVal Tasto As ClassiInterfaccia.usrTasto)
         If Tasto.ValueChar = "ENTER" Then
             TryLoad()
         ElseIf Tasto.ValueChar = "DELETE" Then

@@ -1,4 +1,4 @@
-Namespace LorlaVio
+Namespace EvBox
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmScontoDocumento
     Inherits ClassiInterfaccia.frmBase
@@ -22,39 +22,39 @@ Partial Class frmScontoDocumento
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmScontoDocumento))
         Me.pnlNumbers = New System.Windows.Forms.Panel
-        Me.btnNUM_P_50 = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_P_40 = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_P_90 = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_P_70 = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_P_60 = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_P_100 = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_P_00 = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_P_30 = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_P_20 = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_P_10 = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_P_80 = New LorlaVio.clsNumberButtonSconto
-        Me.btnCANC = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_08 = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_0 = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_03 = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_07 = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_02 = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_09 = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_01 = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_COMMA = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_04 = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_05 = New LorlaVio.clsNumberButtonSconto
-        Me.btnNUM_06 = New LorlaVio.clsNumberButtonSconto
+        Me.btnNUM_P_50 = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_P_40 = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_P_90 = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_P_70 = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_P_60 = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_P_100 = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_P_00 = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_P_30 = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_P_20 = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_P_10 = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_P_80 = New EvBox.clsNumberButtonSconto
+        Me.btnCANC = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_08 = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_0 = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_03 = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_07 = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_02 = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_09 = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_01 = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_COMMA = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_04 = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_05 = New EvBox.clsNumberButtonSconto
+        Me.btnNUM_06 = New EvBox.clsNumberButtonSconto
         Me.pnlEdit = New System.Windows.Forms.Panel
-        Me.btnPag = New LorlaVio.clsNumberButtonSconto
+        Me.btnPag = New EvBox.clsNumberButtonSconto
         Me.lblResult = New ClassiInterfaccia.clsLabel
         Me.Label1 = New ClassiInterfaccia.clsLabel
-        Me.btnOK = New LorlaVio.clsNumberButtonSconto
-        Me.btnExit = New LorlaVio.clsNumberButtonSconto
+        Me.btnOK = New EvBox.clsNumberButtonSconto
+        Me.btnExit = New EvBox.clsNumberButtonSconto
         Me.lblVal = New ClassiInterfaccia.clsLabel
         Me.lblPerc = New ClassiInterfaccia.clsLabel
-        Me.btnPerc = New LorlaVio.clsNumberButtonSconto
-        Me.btnVal = New LorlaVio.clsNumberButtonSconto
+        Me.btnPerc = New EvBox.clsNumberButtonSconto
+        Me.btnVal = New EvBox.clsNumberButtonSconto
         Me.pnlDescArt = New System.Windows.Forms.Panel
         Me.lblDesc = New ClassiInterfaccia.clsLabel
         Me.lblImporto = New ClassiInterfaccia.clsLabel
@@ -1063,42 +1063,42 @@ Partial Class frmScontoDocumento
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents btnNUM_0 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_07 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_09 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_08 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_04 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_06 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_05 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_COMMA As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_01 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_02 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_03 As LorlaVio.clsNumberButtonSconto
+    Friend WithEvents btnNUM_0 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_07 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_09 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_08 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_04 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_06 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_05 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_COMMA As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_01 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_02 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_03 As EvBox.clsNumberButtonSconto
     Friend WithEvents pnlNumbers As System.Windows.Forms.Panel
-    Friend WithEvents btnPerc As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnVal As LorlaVio.clsNumberButtonSconto
+    Friend WithEvents btnPerc As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnVal As EvBox.clsNumberButtonSconto
     Friend WithEvents pnlEdit As System.Windows.Forms.Panel
     Friend WithEvents pnlDescArt As System.Windows.Forms.Panel
-    Friend WithEvents btnExit As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnOK As LorlaVio.clsNumberButtonSconto
+    Friend WithEvents btnExit As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnOK As EvBox.clsNumberButtonSconto
     Friend WithEvents lblDesc As ClassiInterfaccia.clsLabel
     Friend WithEvents lblImporto As ClassiInterfaccia.clsLabel
     Friend WithEvents lblResult As ClassiInterfaccia.clsLabel
     Friend WithEvents Label1 As ClassiInterfaccia.clsLabel
-    Friend WithEvents btnCANC As LorlaVio.clsNumberButtonSconto
+    Friend WithEvents btnCANC As EvBox.clsNumberButtonSconto
     Friend WithEvents lblVal As ClassiInterfaccia.clsLabel
     Friend WithEvents lblPerc As ClassiInterfaccia.clsLabel
-    Friend WithEvents btnNUM_P_20 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_P_10 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_P_80 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_P_40 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_P_90 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_P_70 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_P_60 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_P_100 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_P_00 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_P_30 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnNUM_P_50 As LorlaVio.clsNumberButtonSconto
-    Friend WithEvents btnPag As LorlaVio.clsNumberButtonSconto
+    Friend WithEvents btnNUM_P_20 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_P_10 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_P_80 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_P_40 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_P_90 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_P_70 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_P_60 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_P_100 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_P_00 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_P_30 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnNUM_P_50 As EvBox.clsNumberButtonSconto
+    Friend WithEvents btnPag As EvBox.clsNumberButtonSconto
 End Class
 End Namespace

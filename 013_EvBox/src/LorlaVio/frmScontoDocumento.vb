@@ -1,4 +1,4 @@
-Namespace LorlaVio
+Namespace EvBox
 Friend Class frmScontoDocumento
     Inherits ClassiInterfaccia.frmBase
 

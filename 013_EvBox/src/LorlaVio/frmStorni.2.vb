@@ -8,20 +8,16 @@ Imports ClassiInterfaccia
 Imports ClassiArticolo.ClassiArticoli
 Imports ClassiAnagrafica.ClassiAnagrafica
 
-Namespace LorlaVio
+Namespace EvBox
 Partial Public Class frmStorni
     Inherits ClassiInterfaccia.frmBase
 
     ''' <summary>
     ''' Keys are the idvend of the selected document lines.
     ''' </summary>
-    Private oListIdVendSelected As SortedList
 
 #Region " Windows Form Designer generated code "
 
-    Friend WithEvents pnlScontrinoInside As System.Windows.Forms.Panel
-    Friend WithEvents lblSearchNumDoc As System.Windows.Forms.Label
-    Friend WithEvents btnCatGiacenza As ClassiInterfaccia.clsBoxButton
 
 #End Region
 
@@ -107,7 +103,7 @@ Partial Public Class frmStorni
                                 "select iddoc from vendite " & _
                                 "where idvend = :pIDVEND"
 
-                            With Connection.ExecuteQuery(cSQL, New clsParameters(":pIDVEND", nIdVend))
+                            With CType(Connection.ExecuteQuery(cSQL, New clsParameters(":pIDVEND", nIdVend)), IRecordSet)
                                 lOk = Not .EOF
                                 If lOk Then
                                     nIdDoc = .Fields("iddoc").Value
@@ -121,7 +117,7 @@ Partial Public Class frmStorni
                                     "select importo_scontato from documenti " & _
                                     " where iddoc = :pIDDOC"
 
-                                With Connection.ExecuteQuery(cSQL, New clsParameters(":pIDDOC", nIdDoc))
+                                With CType(Connection.ExecuteQuery(cSQL, New clsParameters(":pIDDOC", nIdDoc)), IRecordSet)
                                     lOk = Not .EOF
                                     If lOk Then
                                         nValoreScontatoIniziale = .Fields("importo_scontato").Value
@@ -201,7 +197,7 @@ Partial Public Class frmStorni
                                 "select nvl(sum(importo_scontato),0) as importo_scontato from documenti " & _
                                 " where iddoc = :pIDDOC"
 
-                        With oConnection.ExecuteQuery(cSQL, New clsParameters(":pIDDOC", nIdDoc))
+                        With CType(oConnection.ExecuteQuery(cSQL, New clsParameters(":pIDDOC", nIdDoc)), IRecordSet)
 
                             If Not .EOF Then
 
@@ -220,7 +216,7 @@ Partial Public Class frmStorni
                                     "where idstato = 0 " & _
                                     " and iddoc = :pIDDOC"
 
-                                With Connection.ExecuteQuery(cSQL, New clsParameters(":pIDDOC", nIdDoc))
+                                With CType(Connection.ExecuteQuery(cSQL, New clsParameters(":pIDDOC", nIdDoc)), IRecordSet)
                                     nTotaleScadenze = .Fields("totale_scadenze").Value
                                     .Close()
                                 End With
@@ -240,7 +236,7 @@ Partial Public Class frmStorni
                                         "select idscad, importo from scadenze where importo > 0 and idstato = 0" & _
                                         " and iddoc = :pIDDOC"
 
-                                    With Connection.ExecuteQuery(cSQL, New clsParameters(":pIDDOC", nIdDoc))
+                                    With CType(Connection.ExecuteQuery(cSQL, New clsParameters(":pIDDOC", nIdDoc)), IRecordSet)
 
                                         ' The total is re-read from the database after every
                                         ' update, so each gap is computed from the stored amounts
@@ -267,7 +263,7 @@ Partial Public Class frmStorni
                                                     "where idstato = 0 " & _
                                                     " and iddoc = :pIDDOC"
 
-                                                With Connection.ExecuteQuery(cSQL, New clsParameters(":pIDDOC", nIdDoc))
+                                                With CType(Connection.ExecuteQuery(cSQL, New clsParameters(":pIDDOC", nIdDoc)), IRecordSet)
                                                     nTotaleScadenze = .Fields("totale_scadenze").Value
                                                     .Close()
                                                 End With
@@ -295,7 +291,7 @@ Partial Public Class frmStorni
                                                     "where idstato = 0 " & _
                                                     " and iddoc = :pIDDOC"
 
-                                                With Connection.ExecuteQuery(cSQL, New clsParameters(":pIDDOC", nIdDoc))
+                                                With CType(Connection.ExecuteQuery(cSQL, New clsParameters(":pIDDOC", nIdDoc)), IRecordSet)
                                                     nTotaleScadenze = .Fields("totale_scadenze").Value
                                                     .Close()
                                                 End With
@@ -316,7 +312,7 @@ Partial Public Class frmStorni
                                             "select idscad, importo from scadenze where  idstato = 0" & _
                                             " and iddoc = :pIDDOC"
 
-                                        With oConnection.ExecuteQuery(cSQL, New clsParameters(":pIDDOC", nIdDoc))
+                                        With CType(oConnection.ExecuteQuery(cSQL, New clsParameters(":pIDDOC", nIdDoc)), IRecordSet)
 
                                             While Not .EOF
 
@@ -329,7 +325,7 @@ Partial Public Class frmStorni
                                                     "where idstato = 1 " & _
                                                     " and idscad = :pIDSCAD"
 
-                                                With Connection.ExecuteQuery(cSQL, New clsParameters(":pIDSCAD", .Fields("idscad").Value))
+                                                With CType(Connection.ExecuteQuery(cSQL, New clsParameters(":pIDSCAD", .Fields("idscad").Value)), IRecordSet)
                                                     nSommaPagamenti = .Fields("totale_pagamenti").Value
                                                     .Close()
                                                 End With
@@ -379,7 +375,7 @@ Partial Public Class frmStorni
                                                             "where idstato = 1 " & _
                                                             " and idscad = :pIDSCAD"
 
-                                                        With Connection.ExecuteQuery(cSQL, New clsParameters(":pIDSCAD", .Fields("idscad").Value))
+                                                        With CType(Connection.ExecuteQuery(cSQL, New clsParameters(":pIDSCAD", .Fields("idscad").Value)), IRecordSet)
                                                             nSommaPagamenti = .Fields("totale_pagamenti").Value
                                                             .Close()
                                                         End With
@@ -406,7 +402,7 @@ Partial Public Class frmStorni
                                             "where idstato = 0 " & _
                                             " and iddoc = :pIDDOC"
 
-                                        With Connection.ExecuteQuery(cSQL, New clsParameters(":pIDDOC", nIdDoc))
+                                        With CType(Connection.ExecuteQuery(cSQL, New clsParameters(":pIDDOC", nIdDoc)), IRecordSet)
                                             nTotaleScadenze = .Fields("totale_scadenze").Value
                                             .Close()
                                         End With
@@ -571,7 +567,7 @@ Partial Public Class frmStorni
                             cSQL__.Append(" ORDER BY")
                             cSQL__.Append(" VENDITE.IDVEND")
 
-                            With Connection.ExecuteQuery(cSQL__.ToString, New clsParameters(":pIDDOC", nIdDocStorno))
+                            With CType(Connection.ExecuteQuery(cSQL__.ToString, New clsParameters(":pIDDOC", nIdDocStorno)), IRecordSet)
 
                                 While Not .EOF
 
@@ -609,7 +605,7 @@ Partial Public Class frmStorni
                                     cSqlCom_.Append(" AND")
                                     cSqlCom_.Append(" COMPONENTI.CARICO = 'A'")
 
-                                    With Connection.ExecuteQuery(cSqlCom_.ToString, New clsParameters(":pIDVEND", nIdVendReso))
+                                    With CType(Connection.ExecuteQuery(cSqlCom_.ToString, New clsParameters(":pIDVEND", nIdVendReso)), IRecordSet)
 
                                         While Not .EOF
 
@@ -691,7 +687,7 @@ Partial Public Class frmStorni
                                     cSqlCosti.Append(" AND")
                                     cSqlCosti.Append(" VENDITE.IDSTATO = 0")
 
-                                    With Connection.ExecuteQuery(cSqlCosti.ToString, New clsParameters(":pIDDOC", nIdDocStorno))
+                                    With CType(Connection.ExecuteQuery(cSqlCosti.ToString, New clsParameters(":pIDDOC", nIdDocStorno)), IRecordSet)
                                         While Not .EOF
 
                                             Dim cSql_ As New StringBuilder

@@ -2,26 +2,20 @@ Imports ClassiArticolo.ClassiArticoli
 Imports ClassiInterfaccia
 Imports Priradex.Data
 
-Namespace LorlaVio
+Namespace EvBox
 Partial Public Class frmStorni
     Inherits ClassiInterfaccia.frmBase
 
-    Friend WithEvents pnlSearch As System.Windows.Forms.Panel
-    Friend WithEvents pnlGrid As System.Windows.Forms.Panel
-    Friend WithEvents pnlNumeroDoc As System.Windows.Forms.Panel
 
     'Usato per filtrare il documento
     ''' <summary>
     ''' Document whose lines the grid shows. 0 means none, and LoadGrid is only called when it is
     ''' above 0.
     ''' </summary>
-    Private nIdDocFilter As Long
-    Private nIdVendSelected As Long
 
     ''' <summary>
     ''' May be Nothing. In that case a typed reference never resolves to a document.
     ''' </summary>
-    Private oTaxFreeProvider As ClassiArticolo.ClassiArticoli.ITaxFreeProvider
 
     'ricerca velocizzata con barcode
     Private Sub frmStorni_KeyPress(sender As System.Object, e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress

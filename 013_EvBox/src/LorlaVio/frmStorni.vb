@@ -13,21 +13,10 @@ Imports ClassiInterfaccia
 Imports ClassiInterfaccia.frmMsgbox
 Imports ClassiInterfaccia.InterfacciaStampa
 
-Namespace LorlaVio
+Namespace EvBox
 Partial Public Class frmStorni
     Inherits ClassiInterfaccia.frmBase
 
-    Private oConnection As IConnection
-    Private oConCinema As IConnection
-    Private oClientPc As ClassiInterfaccia.ClientPC
-    Private oOperatore As clsOperatoreBox
-    Private oOperatoreAutorizzato As clsOperatoreBox
-    Private nIdDocCorrente As Long
-    Private lWriteDetailsOnCinema As Boolean
-    Private cTnsConnessioneCinema As String
-    Private lScaricoImmediato As Boolean
-    Private nContoResi As Long
-    Private nIdDocStorno As Long
 
     Private Function EseguiStornoDocumento(ByRef nValoreStornato As Decimal, _
                                            ByVal oDocStornoModPagProvider As ClassiArticolo.ClassiArticoli.clsDocumento) As Boolean

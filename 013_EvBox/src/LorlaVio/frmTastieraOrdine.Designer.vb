@@ -1,4 +1,4 @@
-Namespace LorlaVio
+Namespace EvBox
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmTastieraOrdine
     Inherits System.Windows.Forms.Form
@@ -26,7 +26,7 @@ Partial Class frmTastieraOrdine
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmTastieraOrdine))
         Me.TimerTextBasket = New System.Windows.Forms.Timer(Me.components)
-        Me.UsrTastieraORDINE = New LorlaVio.usrTastieraORDINE()
+        Me.UsrTastieraORDINE = New EvBox.usrTastieraORDINE()
         Me.SuspendLayout()
         '
         'TimerTextBasket
@@ -67,7 +67,7 @@ Partial Class frmTastieraOrdine
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents UsrTastieraORDINE As LorlaVio.usrTastieraORDINE
+    Friend WithEvents UsrTastieraORDINE As EvBox.usrTastieraORDINE
     Friend WithEvents TimerTextBasket As System.Windows.Forms.Timer
 End Class
 End Namespace

@@ -3,7 +3,7 @@ Imports ClassiArticolo.ClassiArticoli
 Imports Priradex.Data
 Imports Priradex.Data.Oracle
 
-Namespace LorlaVio
+Namespace EvBox
 ''' <summary>
 ''' Borderless window around usrTastieraORDINE. It re-raises the control's item and close events to
 ''' its own subscribers.

@@ -1,4 +1,4 @@
-Namespace LorlaVio
+Namespace EvBox
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmTestObjects
     Inherits System.Windows.Forms.Form
@@ -24,7 +24,7 @@ Partial Class frmTestObjects
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.Button2 = New System.Windows.Forms.Button()
-        Me.UsrVariantiTastieraOrdine1 = New LorlaVio.usrVariantiTastieraOrdine()
+        Me.UsrVariantiTastieraOrdine1 = New EvBox.usrVariantiTastieraOrdine()
         Me.SuspendLayout()
         '
         'Button2
@@ -59,6 +59,6 @@ Partial Class frmTestObjects
 
     End Sub
     Friend WithEvents Button2 As System.Windows.Forms.Button
-    Friend WithEvents UsrVariantiTastieraOrdine1 As LorlaVio.usrVariantiTastieraOrdine
+    Friend WithEvents UsrVariantiTastieraOrdine1 As EvBox.usrVariantiTastieraOrdine
 End Class
 End Namespace

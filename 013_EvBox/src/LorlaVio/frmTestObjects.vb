@@ -6,7 +6,7 @@ Imports Priradex.Data.Oracle
 Imports ClassiArticolo.ClassiArticoli
 Imports Printers
 
-Namespace LorlaVio
+Namespace EvBox
 Public Class frmTestObjects
 
     Private oCon As IConnection

@@ -1,7 +1,7 @@
 Imports ClassiArticolo
 Imports ClassiGestionePosti
 Imports IConnection
-Imports LorlaVio.Wait
+Imports EvBox.Wait
 Imports Printers
 
 Imports EvDigitalSignLib
@@ -21,14 +21,13 @@ Imports MelnoTia
 Imports Microsoft.Win32
 Imports EvXmlData
 
-Namespace LorlaVio
+Namespace EvBox
 
     Partial Public Class frmVendita
         Inherits frmBase
 
 #Region "Private"
 
-        Private oConnection As Priradex.Data.IConnection
 
         ''' <summary>
         ''' Rebuilds the fiscal driver from the printer definition. The caller's reference is always

@@ -2,7 +2,7 @@ Imports ClassiInterfaccia
 Imports ClassiGestionePosti
 Imports ClassiArticolo.ClassiArticoli
 
-Namespace LorlaVio
+Namespace EvBox
 Partial Class frmVendita
     Inherits ClassiInterfaccia.frmBase
 
@@ -10,18 +10,7 @@ Partial Class frmVendita
     ''' Lists all of this form's action buttons; ImpostaMenuAZIONI decides which are visible and
     ''' what btnOccupa reads for the current selection.
     ''' </summary>
-    Friend WithEvents UsrVenditaUbicazioni As LorlaVio.usrVenditaUbicazioni
-    Friend WithEvents btnFaiContoLibera As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents btnFaiConto As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents btnLibera As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents btnUNLOCK As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents btnLOCK As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents btnRistampaOrdine As ClassiInterfaccia.clsBoxButton
-    Friend WithEvents btnOccupa As ClassiInterfaccia.clsBoxButton
 
-    Private oClientPC As ClassiInterfaccia.ClientPC
-    Private oOperatore As clsOperatoreBox
-    Private oFactorForm As SizeF
 
 
     ''' <summary>
@@ -52,14 +41,14 @@ Partial Class frmVendita
                     Select Case oCLickBoxPosti.UbicazioneInvendita.IdStato
 
                         ' A free table can be locked or occupied.
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Libera
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Libero
                             '-Libera = 0 (Permette il lock)
                             btnLOCK.Visible = True
                             btnOccupa.Visible = True
                             btnOccupa.Text = "OCCUPA"
 
                         ' A locked table can only be unlocked.
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Locked
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Bloccato
                             '- Locked = 100 (Permette lo Sblocco)
                             btnUNLOCK.Visible = True
 
@@ -93,7 +82,7 @@ Partial Class frmVendita
 
                         ' A confirmed booking can be freed in either load mode, and its order can
                         ' always be reprinted.
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Confermato
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato
                             '-Confermato = 360;
                             If UsrVenditaUbicazioni.ModeLoadChild = ClassiGestionePosti.clsUbicazioneInVendita.DefTypeLoadChild.UbicazioneConSoloFiglioAttivi Then
                                 btnLibera.Visible = True
@@ -104,11 +93,11 @@ Partial Class frmVendita
                             btnRistampaOrdine.Visible = True
 
                         ' Tables awaiting payment or invoicing get no action at all.
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.OccupatoInPagamento
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Pagamento
                             '  -OccupatoInPagamento = 400; Eliminare
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.OccupatoInFatturazione
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Conto
                             '  -OccupatoInFatturazione = 500; Eliminare
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.OccupatoConOrdinazione
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Occupato
                             '- OccupatoConOrdinazione = 340; (Permette il fai Ordine)
 
 
@@ -149,13 +138,13 @@ Partial Class frmVendita
                 If bAllStesso Then
                     Select Case StatoUbicazione
 
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Libera
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Libero
                             '-Libera = 0 (Permette il lock)
                             btnLOCK.Visible = True
                             btnOccupa.Visible = True
                             btnOccupa.Text = "OCCUPA"
 
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Locked
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Bloccato
                             '- Locked = 100 (Permette lo Sblocco)
                             btnUNLOCK.Visible = True
 
@@ -174,7 +163,7 @@ Partial Class frmVendita
                             ElseIf UsrVenditaUbicazioni.ModeLoadChild = ClassiGestionePosti.clsUbicazioneInVendita.DefTypeLoadChild.UbicazioneConFigliGiaListato Then
                             End If
 
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Confermato
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato
                             '-Confermato = 360;
                             If UsrVenditaUbicazioni.ModeLoadChild = ClassiGestionePosti.clsUbicazioneInVendita.DefTypeLoadChild.UbicazioneConSoloFiglioAttivi Then
                                 btnLibera.Visible = True
@@ -182,11 +171,11 @@ Partial Class frmVendita
                                 btnLibera.Visible = True
                             End If
                             btnRistampaOrdine.Visible = True
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.OccupatoInPagamento
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Pagamento
                             '  -OccupatoInPagamento = 400; Eliminare
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.OccupatoInFatturazione
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Conto
                             '  -OccupatoInFatturazione = 500; Eliminare
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.OccupatoConOrdinazione
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Occupato
                             '- OccupatoConOrdinazione = 340; (Permette il fai Ordine)
                             btnFaiConto.Visible = True
                             btnFaiContoLibera.Visible = True
@@ -239,7 +228,7 @@ Partial Class frmVendita
             ' Only booked or confirmed tables count. The booking id, as text, is the key, so a
             ' booking spanning several selected tables is collected once.
             If oCLickBoxPosti.UbicazioneInvendita.IdStato = clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato OrElse _
-               oCLickBoxPosti.UbicazioneInvendita.IdStato = clsUbicazioneInVendita.StatoRigaUbicazione.Confermato Then
+               oCLickBoxPosti.UbicazioneInvendita.IdStato = clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato Then
                 If Not oCollectionUbicazioniAListareIdPrenotazione.Contains(oCLickBoxPosti.UbicazioneInvendita.IdPrenota.ToString()) Then
                     oCollectionUbicazioniAListareIdPrenotazione.Add(oCLickBoxPosti.UbicazioneInvendita.IdPrenota, oCLickBoxPosti.UbicazioneInvendita.IdPrenota.ToString())
                 End If

@@ -1,6 +1,6 @@
 Imports ClassiInterfaccia
 
-Namespace LorlaVio
+Namespace EvBox
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmViewCheckGiacenzaLorlaVio
     Inherits ClassiInterfaccia.frmBase

@@ -1,6 +1,6 @@
 Imports ClassiArticolo.ClassiArticoli
 
-Namespace LorlaVio
+Namespace EvBox
 
 ''' <summary>
 ''' Lists the products whose stock cannot cover the requested quantity. The grid is rebuilt from

@@ -1,4 +1,4 @@
-Namespace LorlaVio
+Namespace EvBox
 Public Class frmWaitLoadingTastiera
     Inherits ClassiInterfaccia.frmBase
 

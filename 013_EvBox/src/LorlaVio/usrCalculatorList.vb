@@ -1,4 +1,4 @@
-Namespace LorlaVio
+Namespace EvBox
 
 Partial Public Class usrCalculatorList
     Inherits System.Windows.Forms.UserControl

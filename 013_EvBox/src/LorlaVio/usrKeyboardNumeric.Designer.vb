@@ -1,4 +1,4 @@
-Namespace LorlaVio
+Namespace EvBox
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class usrKeyboardNumeric
     Inherits System.Windows.Forms.UserControl
@@ -23,18 +23,18 @@ Partial Class usrKeyboardNumeric
     'Non modificarla nell'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.UsrTasto_miniCANC = New LorlaVio.usrTasto
-        Me.UsrTasto_miniENTER = New LorlaVio.usrTasto
-        Me.usrTasto_mini0 = New LorlaVio.usrTasto
-        Me.usrTasto_mini7 = New LorlaVio.usrTasto
-        Me.usrTasto_mini8 = New LorlaVio.usrTasto
-        Me.usrTasto_mini9 = New LorlaVio.usrTasto
-        Me.usrTasto_mini4 = New LorlaVio.usrTasto
-        Me.usrTasto_mini3 = New LorlaVio.usrTasto
-        Me.usrTasto_mini5 = New LorlaVio.usrTasto
-        Me.usrTasto_mini2 = New LorlaVio.usrTasto
-        Me.usrTasto_mini6 = New LorlaVio.usrTasto
-        Me.usrTasto_mini1 = New LorlaVio.usrTasto
+        Me.UsrTasto_miniCANC = New ClassiInterfaccia.usrTasto
+        Me.UsrTasto_miniENTER = New ClassiInterfaccia.usrTasto
+        Me.usrTasto_mini0 = New ClassiInterfaccia.usrTasto
+        Me.usrTasto_mini7 = New ClassiInterfaccia.usrTasto
+        Me.usrTasto_mini8 = New ClassiInterfaccia.usrTasto
+        Me.usrTasto_mini9 = New ClassiInterfaccia.usrTasto
+        Me.usrTasto_mini4 = New ClassiInterfaccia.usrTasto
+        Me.usrTasto_mini3 = New ClassiInterfaccia.usrTasto
+        Me.usrTasto_mini5 = New ClassiInterfaccia.usrTasto
+        Me.usrTasto_mini2 = New ClassiInterfaccia.usrTasto
+        Me.usrTasto_mini6 = New ClassiInterfaccia.usrTasto
+        Me.usrTasto_mini1 = New ClassiInterfaccia.usrTasto
         Me.SuspendLayout()
         '
         'UsrTasto_miniCANC
@@ -54,7 +54,7 @@ Partial Class usrKeyboardNumeric
         Me.UsrTasto_miniCANC.TabIndex = 135
         Me.UsrTasto_miniCANC.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.UsrTasto_miniCANC.TextImageRelation = System.Windows.Forms.TextImageRelation.TextAboveImage
-        Me.UsrTasto_miniCANC.TipoTasto = LorlaVio.usrTasto.EnumTipoTasto.Special
+        Me.UsrTasto_miniCANC.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Special
         Me.UsrTasto_miniCANC.UseBackgroundImage = False
         Me.UsrTasto_miniCANC.ValueChar = "DELETE"
         Me.UsrTasto_miniCANC.ValueImage = Nothing
@@ -77,7 +77,7 @@ Partial Class usrKeyboardNumeric
         Me.UsrTasto_miniENTER.TabIndex = 134
         Me.UsrTasto_miniENTER.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.UsrTasto_miniENTER.TextImageRelation = System.Windows.Forms.TextImageRelation.TextAboveImage
-        Me.UsrTasto_miniENTER.TipoTasto = LorlaVio.usrTasto.EnumTipoTasto.Special
+        Me.UsrTasto_miniENTER.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Special
         Me.UsrTasto_miniENTER.UseBackgroundImage = False
         Me.UsrTasto_miniENTER.ValueChar = "ENTER"
         Me.UsrTasto_miniENTER.ValueImage = Nothing
@@ -100,7 +100,7 @@ Partial Class usrKeyboardNumeric
         Me.usrTasto_mini0.TabIndex = 124
         Me.usrTasto_mini0.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.usrTasto_mini0.TextImageRelation = System.Windows.Forms.TextImageRelation.TextAboveImage
-        Me.usrTasto_mini0.TipoTasto = LorlaVio.usrTasto.EnumTipoTasto.Normal
+        Me.usrTasto_mini0.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Normal
         Me.usrTasto_mini0.UseBackgroundImage = False
         Me.usrTasto_mini0.ValueChar = "0"
         Me.usrTasto_mini0.ValueImage = Nothing
@@ -123,7 +123,7 @@ Partial Class usrKeyboardNumeric
         Me.usrTasto_mini7.TabIndex = 125
         Me.usrTasto_mini7.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.usrTasto_mini7.TextImageRelation = System.Windows.Forms.TextImageRelation.TextAboveImage
-        Me.usrTasto_mini7.TipoTasto = LorlaVio.usrTasto.EnumTipoTasto.Normal
+        Me.usrTasto_mini7.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Normal
         Me.usrTasto_mini7.UseBackgroundImage = False
         Me.usrTasto_mini7.ValueChar = "7"
         Me.usrTasto_mini7.ValueImage = Nothing
@@ -146,7 +146,7 @@ Partial Class usrKeyboardNumeric
         Me.usrTasto_mini8.TabIndex = 126
         Me.usrTasto_mini8.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.usrTasto_mini8.TextImageRelation = System.Windows.Forms.TextImageRelation.TextAboveImage
-        Me.usrTasto_mini8.TipoTasto = LorlaVio.usrTasto.EnumTipoTasto.Normal
+        Me.usrTasto_mini8.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Normal
         Me.usrTasto_mini8.UseBackgroundImage = False
         Me.usrTasto_mini8.ValueChar = "8"
         Me.usrTasto_mini8.ValueImage = Nothing
@@ -169,7 +169,7 @@ Partial Class usrKeyboardNumeric
         Me.usrTasto_mini9.TabIndex = 127
         Me.usrTasto_mini9.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.usrTasto_mini9.TextImageRelation = System.Windows.Forms.TextImageRelation.TextAboveImage
-        Me.usrTasto_mini9.TipoTasto = LorlaVio.usrTasto.EnumTipoTasto.Normal
+        Me.usrTasto_mini9.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Normal
         Me.usrTasto_mini9.UseBackgroundImage = False
         Me.usrTasto_mini9.ValueChar = "9"
         Me.usrTasto_mini9.ValueImage = Nothing
@@ -192,7 +192,7 @@ Partial Class usrKeyboardNumeric
         Me.usrTasto_mini4.TabIndex = 128
         Me.usrTasto_mini4.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.usrTasto_mini4.TextImageRelation = System.Windows.Forms.TextImageRelation.TextAboveImage
-        Me.usrTasto_mini4.TipoTasto = LorlaVio.usrTasto.EnumTipoTasto.Normal
+        Me.usrTasto_mini4.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Normal
         Me.usrTasto_mini4.UseBackgroundImage = False
         Me.usrTasto_mini4.ValueChar = "4"
         Me.usrTasto_mini4.ValueImage = Nothing
@@ -215,7 +215,7 @@ Partial Class usrKeyboardNumeric
         Me.usrTasto_mini3.TabIndex = 133
         Me.usrTasto_mini3.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.usrTasto_mini3.TextImageRelation = System.Windows.Forms.TextImageRelation.TextAboveImage
-        Me.usrTasto_mini3.TipoTasto = LorlaVio.usrTasto.EnumTipoTasto.Normal
+        Me.usrTasto_mini3.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Normal
         Me.usrTasto_mini3.UseBackgroundImage = False
         Me.usrTasto_mini3.ValueChar = "3"
         Me.usrTasto_mini3.ValueImage = Nothing
@@ -238,7 +238,7 @@ Partial Class usrKeyboardNumeric
         Me.usrTasto_mini5.TabIndex = 129
         Me.usrTasto_mini5.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.usrTasto_mini5.TextImageRelation = System.Windows.Forms.TextImageRelation.TextAboveImage
-        Me.usrTasto_mini5.TipoTasto = LorlaVio.usrTasto.EnumTipoTasto.Normal
+        Me.usrTasto_mini5.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Normal
         Me.usrTasto_mini5.UseBackgroundImage = False
         Me.usrTasto_mini5.ValueChar = "5"
         Me.usrTasto_mini5.ValueImage = Nothing
@@ -261,7 +261,7 @@ Partial Class usrKeyboardNumeric
         Me.usrTasto_mini2.TabIndex = 132
         Me.usrTasto_mini2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.usrTasto_mini2.TextImageRelation = System.Windows.Forms.TextImageRelation.TextAboveImage
-        Me.usrTasto_mini2.TipoTasto = LorlaVio.usrTasto.EnumTipoTasto.Normal
+        Me.usrTasto_mini2.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Normal
         Me.usrTasto_mini2.UseBackgroundImage = False
         Me.usrTasto_mini2.ValueChar = "2"
         Me.usrTasto_mini2.ValueImage = Nothing
@@ -284,7 +284,7 @@ Partial Class usrKeyboardNumeric
         Me.usrTasto_mini6.TabIndex = 130
         Me.usrTasto_mini6.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.usrTasto_mini6.TextImageRelation = System.Windows.Forms.TextImageRelation.TextAboveImage
-        Me.usrTasto_mini6.TipoTasto = LorlaVio.usrTasto.EnumTipoTasto.Normal
+        Me.usrTasto_mini6.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Normal
         Me.usrTasto_mini6.UseBackgroundImage = False
         Me.usrTasto_mini6.ValueChar = "6"
         Me.usrTasto_mini6.ValueImage = Nothing
@@ -307,7 +307,7 @@ Partial Class usrKeyboardNumeric
         Me.usrTasto_mini1.TabIndex = 131
         Me.usrTasto_mini1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.usrTasto_mini1.TextImageRelation = System.Windows.Forms.TextImageRelation.TextAboveImage
-        Me.usrTasto_mini1.TipoTasto = LorlaVio.usrTasto.EnumTipoTasto.Normal
+        Me.usrTasto_mini1.TipoTasto = ClassiInterfaccia.usrTasto.EnumTipoTasto.Normal
         Me.usrTasto_mini1.UseBackgroundImage = False
         Me.usrTasto_mini1.ValueChar = "1"
         Me.usrTasto_mini1.ValueImage = Nothing
@@ -338,18 +338,18 @@ Partial Class usrKeyboardNumeric
 
     End Sub
 
-    Friend WithEvents UsrTasto_miniCANC As LorlaVio.usrTasto
-    Friend WithEvents UsrTasto_miniENTER As LorlaVio.usrTasto
-    Friend WithEvents usrTasto_mini0 As LorlaVio.usrTasto
-    Friend WithEvents usrTasto_mini7 As LorlaVio.usrTasto
-    Friend WithEvents usrTasto_mini8 As LorlaVio.usrTasto
-    Friend WithEvents usrTasto_mini9 As LorlaVio.usrTasto
-    Friend WithEvents usrTasto_mini4 As LorlaVio.usrTasto
-    Friend WithEvents usrTasto_mini3 As LorlaVio.usrTasto
-    Friend WithEvents usrTasto_mini5 As LorlaVio.usrTasto
-    Friend WithEvents usrTasto_mini2 As LorlaVio.usrTasto
-    Friend WithEvents usrTasto_mini6 As LorlaVio.usrTasto
-    Friend WithEvents usrTasto_mini1 As LorlaVio.usrTasto
+    Friend WithEvents UsrTasto_miniCANC As ClassiInterfaccia.usrTasto
+    Friend WithEvents UsrTasto_miniENTER As ClassiInterfaccia.usrTasto
+    Friend WithEvents usrTasto_mini0 As ClassiInterfaccia.usrTasto
+    Friend WithEvents usrTasto_mini7 As ClassiInterfaccia.usrTasto
+    Friend WithEvents usrTasto_mini8 As ClassiInterfaccia.usrTasto
+    Friend WithEvents usrTasto_mini9 As ClassiInterfaccia.usrTasto
+    Friend WithEvents usrTasto_mini4 As ClassiInterfaccia.usrTasto
+    Friend WithEvents usrTasto_mini3 As ClassiInterfaccia.usrTasto
+    Friend WithEvents usrTasto_mini5 As ClassiInterfaccia.usrTasto
+    Friend WithEvents usrTasto_mini2 As ClassiInterfaccia.usrTasto
+    Friend WithEvents usrTasto_mini6 As ClassiInterfaccia.usrTasto
+    Friend WithEvents usrTasto_mini1 As ClassiInterfaccia.usrTasto
 
 End Class
 End Namespace

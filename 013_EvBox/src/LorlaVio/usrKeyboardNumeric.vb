@@ -1,7 +1,7 @@
-Namespace LorlaVio
+Namespace EvBox
 Public Class usrKeyboardNumeric
 
-    Public Event ButtonPressed(ByVal oTasto As LorlaVio.usrTasto)
+    Public Event ButtonPressed(ByVal oTasto As ClassiInterfaccia.usrTasto)
 
     Public Sub New()
 
@@ -23,7 +23,7 @@ Public Class usrKeyboardNumeric
 
     End Sub
 
-    Private Sub CaptureButtonPressed(ByVal oTasto As LorlaVio.usrTasto)
+    Private Sub CaptureButtonPressed(ByVal oTasto As ClassiInterfaccia.usrTasto)
         RaiseEvent ButtonPressed(oTasto)
     End Sub
 

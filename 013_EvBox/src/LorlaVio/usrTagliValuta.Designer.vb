@@ -1,4 +1,4 @@
-Namespace LorlaVio
+Namespace EvBox
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class usrTagliValuta
     Inherits System.Windows.Forms.UserControl
@@ -26,7 +26,7 @@ Partial Class usrTagliValuta
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(usrTagliValuta))
         Me.btnBOT = New ClassiInterfaccia.clsTrasparentButton
         Me.btnTOP = New ClassiInterfaccia.clsTrasparentButton
-        Me.pnlMainMoney = New LorlaVio.clsPanelMarginGradient
+        Me.pnlMainMoney = New EvBox.clsPanelMarginGradient
         Me.FlowLayoutPanelMoney = New System.Windows.Forms.Panel
         Me.pnlMainMoney.SuspendLayout()
         Me.SuspendLayout()
@@ -103,7 +103,7 @@ Partial Class usrTagliValuta
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents pnlMainMoney As LorlaVio.clsPanelMarginGradient
+    Friend WithEvents pnlMainMoney As EvBox.clsPanelMarginGradient
     Friend WithEvents FlowLayoutPanelMoney As System.Windows.Forms.Panel
     Friend WithEvents btnBOT As ClassiInterfaccia.clsTrasparentButton
     Friend WithEvents btnTOP As ClassiInterfaccia.clsTrasparentButton

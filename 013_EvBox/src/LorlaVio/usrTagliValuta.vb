@@ -1,6 +1,6 @@
 Imports Priradex.Data
 Imports System.IO
-Namespace LorlaVio
+Namespace EvBox
 ''' <summary>
 ''' Funzione:     Pannello per visualizzazione e gestione tagli valuta
 ''' </summary>

@@ -1,4 +1,4 @@
-Namespace LorlaVio
+Namespace EvBox
 Public Class usrViewRigaScontrino
     ''' <summary>
     ''' All marks a whole-line selection made from code. IsSelected is true for every value except
@@ -308,7 +308,7 @@ Public Class usrViewRigaScontrino
                     ' gives Nothing and reading Connection throws; the Catch leaves the discount
                     ' description empty until RefreshLayoutRiga runs with the control on a
                     ' frmBoxBar. A different form type fails the cast and ends the same way.
-                    oSconto = New ClassiArticolo.ClassiArticoli.clsCodiceSconto(RigaScontrino.IdSconto, CType(Me.FindForm, LorlaVio.frmBoxBar).Connection)
+                    oSconto = New ClassiArticolo.ClassiArticoli.clsCodiceSconto(RigaScontrino.IdSconto, CType(Me.FindForm, EvBox.frmBoxBar).Connection)
                     cDescriz = oSconto.Descr
                     If Not oSconto.IsScontoInQuantita Then
                         ' For a percent-type code, a line percent that differs from the code's own
