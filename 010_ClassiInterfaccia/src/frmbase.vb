@@ -324,6 +324,7 @@ Public Class frmBase
         None
         ScrollVertical
         ScrollHorizontal
+        FadeIn
     End Enum
     Private nAnimation As DefTypeOfAnimation = DefTypeOfAnimation.None
     Property Animation() As DefTypeOfAnimation

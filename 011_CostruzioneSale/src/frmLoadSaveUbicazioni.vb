@@ -31,12 +31,12 @@ Public Class frmLoadSaveUbicazioni
             My.Application.DoEvents()
         End If
     End Sub
-    Public Sub SetMaxBar(ByVal Max As Long)
+    Public Sub SetMaxBar(Optional ByVal Max As Long = 0)
         pnlInside.MaxValue = Max
-        ' A zero or negative maximum hides the bar.
+        ' A zero or negative maximum (the default, while the count is unknown) hides the bar.
         pnlInside.Visible = (Max > 0)
     End Sub
-    Public Sub SetValueBar(ByVal Value As Long)
+    Public Sub SetValueBar(Optional ByVal Value As Long = 0)
         If lFirstRefresh = False Then
             lFirstRefresh = True
             Me.Show()

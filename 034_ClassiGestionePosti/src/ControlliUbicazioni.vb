@@ -511,7 +511,7 @@ End Class
             For lX_Coord As Single = 0 To Me.Width Step lGridSize
                 e.Graphics.DrawLine(New Drawing.Pen(oGridColor), lX_Coord, 0, lX_Coord, Me.ClientRectangle.Height)
             Next
-            Me.ResumeLayout()
+            Me.ResumeLayout(False)
         End If
 
         ' The selection shows as a translucent black overlay.
