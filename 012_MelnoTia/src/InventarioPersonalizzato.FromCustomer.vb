@@ -5,11 +5,6 @@ Imports ClassiInterfaccia
 Partial Public Class frmInventario
     Inherits ClassiInterfaccia.frmBase
 
-#Region "Declaration"
-
-    Private Property RowSelected As DataGridViewRow
-
-#End Region
 
     Private Sub OpenEdit()
 

@@ -1,7 +1,7 @@
 Imports ClassiArticolo.ClassiArticoli
 ''' <summary>
-''' Date picker with a button drawn over its right side that switches TipoValore. Acquisto toggles
-''' between ValoreData and Nessuno, while Decorrenza cycles ValoreData, Nessuno, AnzichePrecedente.
+''' Date picker with a button drawn over its right side that switches TipoValore. Inizio toggles
+''' between EditData and Immediato, while Fine cycles EditData, Immediato, Indefinito.
 ''' For any other TipoData a click or Space does nothing.
 ''' </summary>
 Public Class clsDateTimePikerValidita
@@ -10,12 +10,12 @@ Public Class clsDateTimePikerValidita
 #Region "PROPRIETA Properties"
     Public Event ValueIsChanged(ByVal Value As Date)
     Public Event TipoValueIsChanged(ByVal Tipo As TipoValoreData, ByVal Value As Date)
-    Private nTipoData As TipoDataValidita = Global.ClassiArticolo.ClassiArticoli.TipoDataValidita.Acquisto
-    Private nTipoValore As TipoValoreData = Global.ClassiArticolo.ClassiArticoli.TipoValoreData.ValoreData
+    Private nTipoData As TipoDataValidita = Global.ClassiArticolo.ClassiArticoli.TipoDataValidita.Inizio
+    Private nTipoValore As TipoValoreData = Global.ClassiArticolo.ClassiArticoli.TipoValoreData.EditData
     Dim oRectInternalButton As Rectangle = New Rectangle(0, 0, 0, 0)
     ''' <summary>
-    ''' Last date chosen while in ValoreData mode. The other modes put Value back to this date, so
-    ''' the explicit date comes back when ValoreData is chosen again.
+    ''' Last date chosen while in EditData mode. The other modes put Value back to this date, so
+    ''' the explicit date comes back when EditData is chosen again.
     ''' </summary>
     Private dActualValue As Date = Date.MinValue
     ''' <summary>
@@ -45,7 +45,7 @@ Public Class clsDateTimePikerValidita
         Me.oFontButton = New Font(Me.Font.FontFamily, 8, FontStyle.Bold)
         Me.dActualValue = Me.Value
         ' The given date replaces the one read from Value, so the other modes show dNow until the
-        ' user picks a date in ValoreData mode.
+        ' user picks a date in EditData mode.
         Me.dActualValue = dNow
         Me.ResizeRedraw = True
         AdjustMinimumSize()
@@ -109,10 +109,10 @@ Public Class clsDateTimePikerValidita
         Set(ByVal Value As TipoValoreData)
             nTipoValore = Value
             Try
-                ' Entering Nessuno puts the remembered date back into Value. nTipoValore is
+                ' Entering Immediato puts the remembered date back into Value. nTipoValore is
                 ' already set, so the ValueChanged this raises takes the restoring branch.
-                If nTipoValore = TipoValoreData.Nessuno Then
-                    If TipoData = TipoDataValidita.Acquisto Then
+                If nTipoValore = TipoValoreData.Immediato Then
+                    If TipoData = TipoDataValidita.Inizio Then
                         Me.Value = Me.dActualValue
                     Else
                         Me.Value = Me.dActualValue
@@ -149,10 +149,10 @@ Public Class clsDateTimePikerValidita
         Dim sText As String = ""
         Dim s As Single = 0
         Select Case Me.TipoValore
-            Case TipoValoreData.ValoreData
-                If Me.TipoData = TipoDataValidita.Acquisto Then
+            Case TipoValoreData.EditData
+                If Me.TipoData = TipoDataValidita.Inizio Then
                     sText = "  Adesso  "
-                ElseIf Me.TipoData = TipoDataValidita.Decorrenza Then
+                ElseIf Me.TipoData = TipoDataValidita.Fine Then
                     sText = "  Adesso  "
                 End If
                 If Me.TranslateObject AndAlso Not Me.DesignMode Then
@@ -170,11 +170,11 @@ Public Class clsDateTimePikerValidita
                 Else
                     ButtonRenderer.DrawButton(e.Graphics, Me.oRectInternalButton, sText, Me.oFontButton, False, Windows.Forms.VisualStyles.PushButtonState.Disabled)
                 End If
-            Case TipoValoreData.Nessuno, TipoValoreData.AnzichePrecedente
-                If Me.TipoData = TipoDataValidita.Acquisto Then
+            Case TipoValoreData.Immediato, TipoValoreData.Indefinito
+                If Me.TipoData = TipoDataValidita.Inizio Then
                     sText = "  Posticipa  "
-                ElseIf Me.TipoData = TipoDataValidita.Decorrenza Then
-                    If TipoValore = TipoValoreData.Nessuno Then
+                ElseIf Me.TipoData = TipoDataValidita.Fine Then
+                    If TipoValore = TipoValoreData.Immediato Then
                         sText = "  Nessuna  "
                     Else
                         sText = "  Modifica  "
@@ -187,13 +187,13 @@ Public Class clsDateTimePikerValidita
                 Me.oRectInternalButton = New Rectangle(Me.ClientRectangle.Width - s - 18, -1, s, Me.ClientRectangle.Height + 2)
                 Dim sText2 As String = ""
                 Dim rectLabel As Rectangle = New Rectangle(0, 1, Me.ClientRectangle.Width - Me.oRectInternalButton.Width, Me.ClientRectangle.Height)
-                If Me.TipoValore = TipoValoreData.Nessuno Then
-                    If Me.TipoData = TipoDataValidita.Decorrenza Then
+                If Me.TipoValore = TipoValoreData.Immediato Then
+                    If Me.TipoData = TipoDataValidita.Fine Then
                         sText2 = "Fino ad ora"
                     Else
                         sText2 = "In Vigore da subito"
                     End If
-                ElseIf Me.TipoValore = TipoValoreData.AnzichePrecedente Then
+                ElseIf Me.TipoValore = TipoValoreData.Indefinito Then
                     sText2 = "Fino alla prossima modifica"
                 End If
                 If Me.TranslateObject AndAlso Not Me.DesignMode Then
@@ -229,28 +229,28 @@ Public Class clsDateTimePikerValidita
         End If
         ' Clicks outside the button, or while disabled, leave the mode unchanged.
         If Me.Enabled Then
-            If TipoData = TipoDataValidita.Acquisto Then
-                If TipoValore = TipoValoreData.ValoreData Then
+            If TipoData = TipoDataValidita.Inizio Then
+                If TipoValore = TipoValoreData.EditData Then
                     If bClicked Then
-                        Me.TipoValore = TipoValoreData.Nessuno
+                        Me.TipoValore = TipoValoreData.Immediato
                     End If
-                ElseIf TipoValore = TipoValoreData.Nessuno Then
+                ElseIf TipoValore = TipoValoreData.Immediato Then
                     If bClicked Then
-                        Me.TipoValore = TipoValoreData.ValoreData
+                        Me.TipoValore = TipoValoreData.EditData
                     End If
                 End If
-            ElseIf TipoData = TipoDataValidita.Decorrenza Then
-                If TipoValore = TipoValoreData.ValoreData Then
+            ElseIf TipoData = TipoDataValidita.Fine Then
+                If TipoValore = TipoValoreData.EditData Then
                     If bClicked Then
-                        Me.TipoValore = TipoValoreData.Nessuno
+                        Me.TipoValore = TipoValoreData.Immediato
                     End If
-                ElseIf TipoValore = TipoValoreData.Nessuno Then
+                ElseIf TipoValore = TipoValoreData.Immediato Then
                     If bClicked Then
-                        Me.TipoValore = TipoValoreData.AnzichePrecedente
+                        Me.TipoValore = TipoValoreData.Indefinito
                     End If
-                ElseIf TipoValore = TipoValoreData.AnzichePrecedente Then
+                ElseIf TipoValore = TipoValoreData.Indefinito Then
                     If bClicked Then
-                        Me.TipoValore = TipoValoreData.ValoreData
+                        Me.TipoValore = TipoValoreData.EditData
                     End If
                 End If
             End If
@@ -262,19 +262,19 @@ Public Class clsDateTimePikerValidita
         If Me.Enabled Then
             ' Only a bare Space matches. Space with Shift, Ctrl or Alt is ignored.
             If e.KeyData = Keys.Space Then
-                If TipoData = TipoDataValidita.Acquisto Then
-                    If TipoValore = TipoValoreData.ValoreData Then
-                        Me.TipoValore = TipoValoreData.Nessuno
-                    ElseIf TipoValore = TipoValoreData.Nessuno Then
-                        Me.TipoValore = TipoValoreData.ValoreData
+                If TipoData = TipoDataValidita.Inizio Then
+                    If TipoValore = TipoValoreData.EditData Then
+                        Me.TipoValore = TipoValoreData.Immediato
+                    ElseIf TipoValore = TipoValoreData.Immediato Then
+                        Me.TipoValore = TipoValoreData.EditData
                     End If
-                ElseIf TipoData = TipoDataValidita.Decorrenza Then
-                    If TipoValore = TipoValoreData.ValoreData Then
-                        Me.TipoValore = TipoValoreData.Nessuno
-                    ElseIf TipoValore = TipoValoreData.Nessuno Then
-                        Me.TipoValore = TipoValoreData.AnzichePrecedente
-                    ElseIf TipoValore = TipoValoreData.AnzichePrecedente Then
-                        Me.TipoValore = TipoValoreData.ValoreData
+                ElseIf TipoData = TipoDataValidita.Fine Then
+                    If TipoValore = TipoValoreData.EditData Then
+                        Me.TipoValore = TipoValoreData.Immediato
+                    ElseIf TipoValore = TipoValoreData.Immediato Then
+                        Me.TipoValore = TipoValoreData.Indefinito
+                    ElseIf TipoValore = TipoValoreData.Indefinito Then
+                        Me.TipoValore = TipoValoreData.EditData
                     End If
                 End If
 
@@ -285,14 +285,14 @@ Public Class clsDateTimePikerValidita
     Private Sub clsDateTimePikerValidita_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ValueChanged
         Try
             If Not Me.lAssignValue Then
-                ' Only ValoreData records what the user picks. In the other modes the date is
+                ' Only EditData records what the user picks. In the other modes the date is
                 ' frozen and any change is reverted.
-                If Me.TipoValore = TipoValoreData.ValoreData Then
+                If Me.TipoValore = TipoValoreData.EditData Then
                     Me.dActualValue = Me.Value
                     RaiseEvent ValueIsChanged(Me.Value)
                 Else
                     Me.lAssignValue = True
-                    If Me.TipoData = TipoDataValidita.Acquisto Then
+                    If Me.TipoData = TipoDataValidita.Inizio Then
                         Me.Value = Me.dActualValue
                     Else
                         Me.Value = Me.dActualValue

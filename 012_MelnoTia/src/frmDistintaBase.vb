@@ -261,12 +261,12 @@ Public Class frmDistintaBase
             If Not (lChk1) Then
                 ' CONTROLLO SE CI SONO MODIFICHE IN FINE VALIDITA
                 If dFineValidita = Nothing Then
-                    If UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Nessuna Then
+                    If UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito Then
                         lChk1 = False
                     Else
                         lChk1 = True
                     End If
-                ElseIf UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Nessuna Then
+                ElseIf UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito Then
                     lChk1 = True
                 Else
                     lChk1 = (dFineValidita <> UsrDateTimePikerValidita.dtFINE.Value)
@@ -284,9 +284,9 @@ Public Class frmDistintaBase
                 ' validazione della data di inizio validità rispetto alla data di adesso
                 If dInizioValidita = UsrDateTimePikerValidita.dtINIZIO.Value OrElse UsrDateTimePikerValidita.dtINIZIO.Value > Now Then
                     ' se è vuota la data di fine validità non va fatto alcun controllo rispetto alla data di fine stessa
-                    If UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Nessuna Then
+                    If UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito Then
                         lChk2 = True
-                    ElseIf UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Normale Then
+                    ElseIf UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
                         lChk2 = (UsrDateTimePikerValidita.dtFINE.Value > UsrDateTimePikerValidita.dtINIZIO.Value)
                         If Not lChk2 Then
                             ClassiInterfaccia.BoxMsgBox.Message("La Fine Validità deve essere superiore all'Inizio Validita.", MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
@@ -305,10 +305,10 @@ Public Class frmDistintaBase
                     ' An immediate start is passed as Nothing; Normale passes the chosen date.
                     If UsrDateTimePikerValidita.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Immediato Then
                         dIniVal = Nothing
-                    ElseIf UsrDateTimePikerValidita.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Normale Then
+                    ElseIf UsrDateTimePikerValidita.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
                         dIniVal = UsrDateTimePikerValidita.dtINIZIO.Value
                     End If
-                    If UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Nessuna Then
+                    If UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito Then
                         dFinVal = Nothing
                     Else
                         dFinVal = UsrDateTimePikerValidita.dtFINE.Value
@@ -357,11 +357,11 @@ Public Class frmDistintaBase
             ' date.
             If UsrDateTimePikerValidita.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Immediato Then
                 dInizioValid = Nothing
-            ElseIf UsrDateTimePikerValidita.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Normale Then
+            ElseIf UsrDateTimePikerValidita.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
                 dInizioValid = UsrDateTimePikerValidita.dtINIZIO.Value
             End If
 
-            If UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Nessuna Then
+            If UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito Then
                 dFineValid = Nothing
             Else
                 dFineValid = UsrDateTimePikerValidita.dtFINE.Value
@@ -510,7 +510,7 @@ Public Class frmDistintaBase
                     If Not Check Then
                         ClassiInterfaccia.BoxMsgBox.Message("La Validità della nuova lista componenti deve iniziare dopo il" & vbNewLine & Format(dFineValidita, "dddd dd MMMM yyyy HH.mm.ss"), MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
                     Else
-                        If UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Nessuna Then
+                        If UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito Then
                             Check = True
                         ElseIf UsrDateTimePikerValidita.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Immediato Then
                             Check = (UsrDateTimePikerValidita.dtFINE.Value > Now)
@@ -532,15 +532,15 @@ Public Class frmDistintaBase
 
         If Check Then
             If lFindDistinta Then
-                If UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Nessuna Then
+                If UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito Then
                     Check = True
-                ElseIf UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Normale Then
+                ElseIf UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
                     If UsrDateTimePikerValidita.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Immediato Then
                         Check = (UsrDateTimePikerValidita.dtFINE.Value > Now)
                         If Not Check Then
                             ClassiInterfaccia.BoxMsgBox.Message("Indicare un Fine Validità superiore as adesso.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
                         End If
-                    ElseIf UsrDateTimePikerValidita.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Normale Then
+                    ElseIf UsrDateTimePikerValidita.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
                         Check = (UsrDateTimePikerValidita.dtFINE.Value > UsrDateTimePikerValidita.dtINIZIO.Value)
                         If Not Check Then
                             ClassiInterfaccia.BoxMsgBox.Message("Indicare un Fine Validita superiore all'Inizio Validità.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
@@ -550,15 +550,15 @@ Public Class frmDistintaBase
 
             Else
 
-                If UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Nessuna Then
+                If UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito Then
                     Check = True
-                ElseIf UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Normale Then
+                ElseIf UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
                     If UsrDateTimePikerValidita.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Immediato Then
                         Check = (UsrDateTimePikerValidita.dtFINE.Value > Now)
                         If Not Check Then
                             ClassiInterfaccia.BoxMsgBox.Message("Indicare un Fine Validità superiore as adesso.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
                         End If
-                    ElseIf UsrDateTimePikerValidita.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Normale Then
+                    ElseIf UsrDateTimePikerValidita.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
                         Check = (UsrDateTimePikerValidita.dtFINE.Value > UsrDateTimePikerValidita.dtINIZIO.Value)
                         If Not Check Then
                             ClassiInterfaccia.BoxMsgBox.Message("Indicare un Fine Validita superiore all'Inizio Validità.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
@@ -616,7 +616,7 @@ Public Class frmDistintaBase
             UsrDateTimePikerValidita.dtINIZIO.Value = dInizioValidita.AddSeconds(1)
             UsrDateTimePikerValidita.dtINIZIO.MinDate = dInizioValidita.AddSeconds(1)
             ' The new list starts with no end date.
-            UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Nessuna
+            UsrDateTimePikerValidita.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito
         End If
         dgvComponenti.ClearSelection()
     End Sub
@@ -640,7 +640,7 @@ Public Class frmDistintaBase
         DataColumn.HeaderText = ""
         DataColumn.Visible = False
         DataColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-        DataColumn.Width = 0
+        DataColumn.Width = DataColumn.MinimumWidth
         dgvComponenti.Columns.Add(DataColumn)
 
         DataColumn = New DataGridViewTextBoxColumn
@@ -648,7 +648,7 @@ Public Class frmDistintaBase
         DataColumn.HeaderText = ""
         DataColumn.Visible = False
         DataColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-        DataColumn.Width = 0
+        DataColumn.Width = DataColumn.MinimumWidth
         dgvComponenti.Columns.Add(DataColumn)
 
         DataColumn = New DataGridViewTextBoxColumn
@@ -656,7 +656,7 @@ Public Class frmDistintaBase
         DataColumn.HeaderText = ""
         DataColumn.Visible = False
         DataColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-        DataColumn.Width = 0
+        DataColumn.Width = DataColumn.MinimumWidth
         dgvComponenti.Columns.Add(DataColumn)
 
         DataColumn = New DataGridViewTextBoxColumn
@@ -664,7 +664,7 @@ Public Class frmDistintaBase
         DataColumn.HeaderText = ""
         DataColumn.Visible = False
         DataColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-        DataColumn.Width = 0
+        DataColumn.Width = DataColumn.MinimumWidth
         dgvComponenti.Columns.Add(DataColumn)
 
         DataColumn = New DataGridViewTextBoxColumn
@@ -672,7 +672,7 @@ Public Class frmDistintaBase
         DataColumn.HeaderText = ""
         DataColumn.Visible = False
         DataColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-        DataColumn.Width = 0
+        DataColumn.Width = DataColumn.MinimumWidth
         dgvComponenti.Columns.Add(DataColumn)
 
         DataColumn = New DataGridViewTextBoxColumn
@@ -774,10 +774,10 @@ Public Class frmDistintaBase
             UsrDateTimePikerValidita.dtINIZIO.Enabled = (dInizioValidita > Now)
             If oArticoloPadre.DistintaBase.FineValidita = Nothing Then
                 dFineValidita = Nothing
-                UsrDateTimePikerValidita.dtFINE.InitialDataFine = Nothing
+                UsrDateTimePikerValidita.InitialDataFine(UsrDateTimePikerValidita.dtFINE.Enabled) = Nothing
             Else
                 dFineValidita = oArticoloPadre.DistintaBase.FineValidita
-                UsrDateTimePikerValidita.dtFINE.InitialDataFine = dFineValidita
+                UsrDateTimePikerValidita.InitialDataFine(UsrDateTimePikerValidita.dtFINE.Enabled) = dFineValidita
             End If
             Dim Row As DataGridViewRow
             oFrmLoading.MaxValue = oArticoloPadre.DistintaBase.Componenti.Count
@@ -794,7 +794,7 @@ Public Class frmDistintaBase
             btnModificaDistinta.Enabled = False
             lEditDistinta = True
             UsrDateTimePikerValidita.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Immediato
-            UsrDateTimePikerValidita.dtFINE.InitialDataFine = Nothing
+            UsrDateTimePikerValidita.InitialDataFine(UsrDateTimePikerValidita.dtFINE.Enabled) = Nothing
 
         End If
         oFrmLoading.Close()

@@ -15,17 +15,7 @@ Partial Public Class frmEditArticolo
 
 
 
-#Region " PROPRIETA "
-    Public Property Connection() As IConnection
 
-    Public Property Articolo() As ClassiArticolo.ClassiArticoli.clsArticolo
-
-    ''' <summary>
-    ''' The template currently laid out. AssignModello may append the article's extra properties to
-    ''' it.
-    ''' </summary>
-    Private Property Modello() As clsModelloProprieta
-#End Region
 
 
     Private Sub AssignModello()
@@ -84,15 +74,15 @@ Partial Public Class frmEditArticolo
                         ' call Articolo.IdModello is no longer 0 whenever a template was found.
                         Articolo.IdModello = Modello.IdModello
 
-                        ' A template with id 0 is always laid out as FLUSSO, whatever layout it
+                        ' A template with id 0 is always laid out as Campi, whatever layout it
                         ' carries.
                         If Modello.IdModello = 0 Then
                             'SE NON ESISTE UN MODELLO
-                            Modello.TipoLayoutModello = ClassiArticolo.ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.FLUSSO
+                            Modello.TipoLayoutModello = ClassiArticolo.ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.Campi
                         End If
 
-                        If Modello.TipoLayoutModello = ClassiArticolo.ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.GRID Then
-                            ' In GRID layout each property takes its own column, numbered from 1:
+                        If Modello.TipoLayoutModello = ClassiArticolo.ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.Tabella Then
+                            ' In Tabella layout each property takes its own column, numbered from 1:
                             ' the description goes in row 1 and the editor in row 2. Three
                             ' properties give a 2 x 3 grid. Despite its name, iMaxRow counts
                             ' columns.
@@ -131,7 +121,7 @@ Partial Public Class frmEditArticolo
                                 oCella.MaxCol = iMaxRow
                                 Me.GridModello.Controls.Add(oCella)
                             Next
-                        ElseIf Modello IsNot Nothing AndAlso Modello.TipoLayoutModello = ClassiArticolo.ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.FLUSSO Then
+                        ElseIf Modello IsNot Nothing AndAlso Modello.TipoLayoutModello = ClassiArticolo.ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.Campi Then
 
                             Dim iMaxRowModello As Long = 0
                             Dim iMaxColModello As Long = 0

@@ -392,7 +392,7 @@ Partial Public Class frmEditArticolo
                     ' clones are added to Articolo.ListiniArticolo.
                     If oListinoArticolo Is Nothing AndAlso ListiniArticoloCopy IsNot Nothing AndAlso ListiniArticoloCopy.Count > 0 Then
                         For Each oListinoCopy As clsListinoArticolo In ListiniArticoloCopy
-                            If oListinoCopy.TipoListino.Tipologia = clsTipoListino.TipologiaTipoListino.ACQUISTI Then
+                            If oListinoCopy.TipoListino.Tipologia = clsTipoListino.TipologiaTipoListino.Acquisto Then
                                 Dim oNewListino As New clsListinoArticolo(0, Connection)
                                 oNewListino.Connection = oListinoCopy.Connection
                                 oNewListino.IdListino = 0

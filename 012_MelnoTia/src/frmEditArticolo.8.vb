@@ -6,8 +6,6 @@ Imports Priradex.Data.sqlClient
 Partial Public Class frmEditArticolo
     Inherits ClassiInterfaccia.frmBase
 
-    Public Property Connection As IConnection
-    Public Property Articolo As clsArticolo
 
     Private Function GetListinoArticoloFromAnagrafica(
             ByVal IdAnagrafica As Long,

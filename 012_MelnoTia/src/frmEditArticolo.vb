@@ -89,7 +89,7 @@ Partial Public Class frmEditArticolo
     Private oModelloVuoto As clsModelloProprieta
 
     ''' <summary>Proprietà introdotta per poter visualizzare in frmEditArticolo l'ultimo fonitore inserito nelle note del carico che ci si accinge a generare.</summary>
-    Public FornitoreProposto As clsAnagrafica
+    Public FornitoreProposto As ClassiArticolo.ClassiArticoli.clsAnagrafica
 
 #End Region
 

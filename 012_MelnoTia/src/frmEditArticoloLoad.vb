@@ -31,7 +31,7 @@ Partial Public Class frmEditArticolo
     'se true replica il valore dell'attributo recuperato dal campo in modo sincrono su tutte le varianti
     Dim ReplicaPerProprieta As Boolean = False
 
-    Dim CostoLordoProposto As Decimal = 0
+    Public CostoLordoProposto As Decimal = 0
 
     Dim nTotLordoComponenti As Decimal = 0
     Dim nTotNettoComponenti As Decimal = 0

@@ -307,14 +307,14 @@ Public Class frmEditListinoArticolo
     End Sub
     ''' <summary>
     ''' On leaving a row's last control, selection moves to the next editable row below with the
-    ''' same type, VAT and currency. The same inner control is focused there unless focus was on
-    ''' Ricerca, so tabbing stays in the same column.
+    ''' same type, VAT and currency. The same inner control is focused there unless no field had
+    ''' focus (None), so tabbing stays in the same column.
     ''' </summary>
     Private Sub CaptureLastControlLostFocus(oItem As usrEditRigaIdPrezzo)
         Dim usrEditRigaIdPrevious As usrEditRigaIdPrezzo = GetNextItem(True)
         If usrEditRigaIdPrevious IsNot Nothing Then
             Me.ItemListinoSelected = usrEditRigaIdPrevious
-            If oItem.LastControlFocused <> usrEditRigaIdPrezzo.DefControlloSetFocus.Ricerca Then
+            If oItem.LastControlFocused <> usrEditRigaIdPrezzo.DefControlloSetFocus.None Then
                 Me.ItemListinoSelected.SetInternalFocusControl(oItem.LastControlFocused)
             End If
         End If
@@ -481,19 +481,19 @@ Public Class frmEditListinoArticolo
                                (oItem.Listino.Iva.Perc * 100).ToString("0000000000") +
                                oItem.Listino.Iva.Descr
 
-                ' A start of kind MaxDate adds nothing to the key, so such rows sort ahead of
+                ' A start of kind Indefinito adds nothing to the key, so such rows sort ahead of
                 ' dated rows in the same group.
-                If oItem.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value Then
+                If oItem.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
                     sKey = sKey & oItem.dtINIZIO.Value.Year.ToString("0000") & oItem.dtINIZIO.Value.Month.ToString("00") & oItem.dtINIZIO.Value.Day.ToString("00") & oItem.dtINIZIO.Value.Hour.ToString("00") & oItem.dtINIZIO.Value.Minute.ToString("00") & oItem.dtINIZIO.Value.Second.ToString("00")
-                ElseIf oItem.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Now Then
+                ElseIf oItem.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Immediato Then
                     sKey = sKey & GetNow.Year.ToString("0000") & GetNow.Month.ToString("00") & GetNow.Day.ToString("00") & GetNow.Hour.ToString("00") & GetNow.Minute.ToString("00") & GetNow.Second.ToString("00")
                 End If
 
-                If oItem.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value Then
+                If oItem.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
                     sKey = sKey & oItem.dtFINE.Value.Year.ToString("0000") & oItem.dtFINE.Value.Month.ToString("00") & oItem.dtFINE.Value.Day.ToString("00") & oItem.dtFINE.Value.Hour.ToString("00") & oItem.dtFINE.Value.Minute.ToString("00") & oItem.dtFINE.Value.Second.ToString("00")
-                ElseIf oItem.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Now Then
+                ElseIf oItem.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Immediato Then
                     sKey = sKey & GetNow.Year.ToString("0000") & GetNow.Month.ToString("00") & GetNow.Day.ToString("00") & GetNow.Hour.ToString("00") & GetNow.Minute.ToString("00") & GetNow.Second.ToString("00")
-                ElseIf oItem.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.MaxDate Then
+                ElseIf oItem.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito Then
                     sKey = sKey & MaxDate.Year.ToString("0000") & MaxDate.Month.ToString("00") & MaxDate.Day.ToString("00") & MaxDate.Hour.ToString("00") & MaxDate.Minute.ToString("00") & MaxDate.Second.ToString("00")
                 End If
 
@@ -712,7 +712,7 @@ Public Class frmEditListinoArticolo
     ''' <summary>
     ''' Renew creates a Proposto successor for the selected row, or for every eligible visible row
     ''' when there is no selection or the user answers No. The successor copies prices and
-    ''' quantities and stays open-ended (MaxDate).
+    ''' quantities and stays open-ended (Indefinito).
     ''' </summary>
     Private Sub btnRINNOVO_Click(sender As Object, e As EventArgs) Handles btnRINNOVO.Click
 
@@ -732,10 +732,10 @@ Public Class frmEditListinoArticolo
             oNewListino.TipoListino = New ClassiArticolo.ClassiArticoli.clsTipoListino(oItemStart.Listino.TipoListino)
             oNewListino.Valuta = New ClassiArticolo.ClassiArticoli.clsValuta(oItemStart.Valuta)
             '==================================================
-            If oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value Then
+            If oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
                 oNewListino.InizioIdPrezzo = oItemStart.Listino.InizioIdPrezzo.AddSeconds(1)
                 oNewListino.FineIdPrezzo = MaxDate()
-            ElseIf oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.MaxDate Then
+            ElseIf oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito Then
                 oNewListino.InizioIdPrezzo = Me.GetNow.AddSeconds(1)
                 oNewListino.FineIdPrezzo = MaxDate()
             End If
@@ -752,13 +752,13 @@ Public Class frmEditListinoArticolo
 
             ' A source whose end is of kind Now matches neither branch, so neither date is
             ' assigned here for the new listino.
-            If oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value Then
-                oItemNew.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value
-            ElseIf oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.MaxDate Then
-                oItemNew.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Now
-                oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Now
+            If oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
+                oItemNew.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData
+            ElseIf oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito Then
+                oItemNew.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Immediato
+                oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Immediato
             End If
-            oItemNew.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.MaxDate
+            oItemNew.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito
             oItemNew.Stato = usrEditRigaIdPrezzo.DefStatoIdPrezzo.Proposto
 
             AddHandlerSingleItemlistino(oItemNew)
@@ -772,11 +772,11 @@ Public Class frmEditListinoArticolo
             Dim oItemsOk As New Collections.SortedList
             For Each oItemFrom As usrEditRigaIdPrezzo In pnlRows.Controls
                 ' Bulk renewal covers only visible Modificabile rows with an explicit start date,
-                ' and only when their end is an explicit date or MaxDate.
+                ' and only when their end is an explicit date or Indefinito.
                 If oItemFrom.Visible AndAlso
                     oItemFrom.Stato = usrEditRigaIdPrezzo.DefStatoIdPrezzo.Modificabile AndAlso
-                    oItemFrom.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value Then
-                    If oItemFrom.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.MaxDate OrElse oItemFrom.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value Then
+                    oItemFrom.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
+                    If oItemFrom.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito OrElse oItemFrom.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
                         Dim oItemStart As usrEditRigaIdPrezzo = oItemFrom
 
                         Me.nShadowCounter += 1
@@ -784,10 +784,10 @@ Public Class frmEditListinoArticolo
                         oNewListino.TipoListino = New ClassiArticolo.ClassiArticoli.clsTipoListino(oItemStart.Listino.TipoListino)
                         oNewListino.Valuta = New ClassiArticolo.ClassiArticoli.clsValuta(oItemStart.Valuta)
                         '==================================================
-                        If oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value Then
+                        If oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
                             oNewListino.InizioIdPrezzo = oItemStart.Listino.InizioIdPrezzo.AddSeconds(1)
                             oNewListino.FineIdPrezzo = MaxDate()
-                        ElseIf oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.MaxDate Then
+                        ElseIf oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito Then
                             oNewListino.InizioIdPrezzo = Me.GetNow.AddSeconds(1)
                             oNewListino.FineIdPrezzo = MaxDate()
                         End If
@@ -802,13 +802,13 @@ Public Class frmEditListinoArticolo
                         '==================================================
                         Dim oItemNew As usrEditRigaIdPrezzo = New usrEditRigaIdPrezzo(Connection, GetNow, oNewListino, GetAnagraficaFromId(oItemStart.Anagrafica.IdAnagrafica))
 
-                        If oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value Then
-                            oItemNew.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value
-                        ElseIf oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.MaxDate Then
-                            oItemNew.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Now
-                            oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Now
+                        If oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
+                            oItemNew.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData
+                        ElseIf oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito Then
+                            oItemNew.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Immediato
+                            oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Immediato
                         End If
-                        oItemNew.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.MaxDate
+                        oItemNew.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito
                         oItemNew.Stato = usrEditRigaIdPrezzo.DefStatoIdPrezzo.Proposto
 
                         ' New rows are collected first and added after the loop, because adding to
@@ -1154,7 +1154,7 @@ Public Class frmEditListinoArticolo
                 Else
                     oNewListino.QtaUni = oItemPrec.Listino.QtaUni
 
-                    If oItemPrec.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value Then
+                    If oItemPrec.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
                         oNewListino.FineIdPrezzo = DateTime.MinValue
 
                         oItemNew = New usrEditRigaIdPrezzo(Connection, GetNow, oNewListino, GetAnagraficaFromId(idAnagraficaSelected))
@@ -1165,8 +1165,8 @@ Public Class frmEditListinoArticolo
                         InitListinoStorageDetails()
                         ItemListinoSelected = oItemNew
                         oItemNew.SetInternalFocusControl(usrEditRigaIdPrezzo.DefControlloSetFocus.Importo)
-                    ElseIf oItemPrec.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Now OrElse oItemPrec.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.MaxDate Then
-                        oItemPrec.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Now
+                    ElseIf oItemPrec.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Immediato OrElse oItemPrec.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito Then
+                        oItemPrec.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Immediato
                         oNewListino.FineIdPrezzo = DateTime.MinValue
 
                         oItemNew = New usrEditRigaIdPrezzo(Connection, GetNow, oNewListino, GetAnagraficaFromId(idAnagraficaSelected))
@@ -1284,9 +1284,9 @@ Public Class frmEditListinoArticolo
             dInizioItemChecked = itmFirst.dtINIZIO.Value
             itmFirst.ErrorMessage = ""
 
-            If itmFirst.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value Then
+            If itmFirst.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
                 dInizioItemChecked = itmFirst.dtINIZIO.Value
-            ElseIf itmFirst.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Now Then
+            ElseIf itmFirst.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Immediato Then
                 ' A start of kind Now resolves to dNow plus one second and an end of kind Now
                 ' resolves to dNow. A row that both starts and ends "now" therefore has its end
                 ' one second before its start, and it is rejected by the check below.
@@ -1295,9 +1295,9 @@ Public Class frmEditListinoArticolo
                 dInizioItemChecked = MaxDate()
             End If
 
-            If itmFirst.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value Then
+            If itmFirst.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
                 dFineItemChecked = itmFirst.dtFINE.Value
-            ElseIf itmFirst.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Now Then
+            ElseIf itmFirst.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Immediato Then
                 dFineItemChecked = dNowFixed
             Else
                 dFineItemChecked = MaxDate()
@@ -1368,26 +1368,26 @@ Public Class frmEditListinoArticolo
         Dim Msg As String = ""
 
         ' IIf evaluates every argument before choosing one, so GetNow, MinDate and MaxDate all run
-        ' even when the Value branch is taken. A start of kind MaxDate is read here as MinDate,
+        ' even when the EditData branch is taken. A start of kind Indefinito is read here as MinDate,
         ' meaning "from the earliest date".
-        Dim dInizioItem As Date = CDate(IIf(Item.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value,
+        Dim dInizioItem As Date = CDate(IIf(Item.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData,
                      Item.dtINIZIO.Value,
-                     IIf(Item.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.MaxDate,
+                     IIf(Item.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito,
                          MinDate, GetNow.AddSeconds(1))))
 
-        Dim dFineItem As Date = CDate(IIf(Item.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value,
+        Dim dFineItem As Date = CDate(IIf(Item.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData,
                      Item.dtFINE.Value,
-                     IIf(Item.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.MaxDate,
+                     IIf(Item.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito,
                          MaxDate, GetNow)))
 
-        Dim dInizioItemVicino As Date = CDate(IIf(ItemCompare.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value,
+        Dim dInizioItemVicino As Date = CDate(IIf(ItemCompare.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData,
                      ItemCompare.dtINIZIO.Value,
-                     IIf(ItemCompare.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.MaxDate,
+                     IIf(ItemCompare.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito,
                          MinDate, GetNow.AddSeconds(1))))
 
-        Dim dFineItemVicino As Date = CDate(IIf(ItemCompare.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value,
+        Dim dFineItemVicino As Date = CDate(IIf(ItemCompare.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData,
                      ItemCompare.dtFINE.Value,
-                     IIf(ItemCompare.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.MaxDate,
+                     IIf(ItemCompare.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito,
                          MaxDate, GetNow)))
 
         '=============================================
@@ -1432,27 +1432,27 @@ Public Class frmEditListinoArticolo
                 Msg = "Sovrapposizione di date:" & vbCrLf &
                     Item.Listino.TipoListino.Descr & " " & Item.Listino.Valuta.IdValuta & vbCrLf &
                     Item.Anagrafica.Descr & vbCrLf &
-                    IIf(Item.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value,
+                    IIf(Item.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData,
                         Item.dtINIZIO.Value.ToLongDateString & " " & Item.dtINIZIO.Value.ToLongTimeString,
-                        IIf(Item.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.MaxDate,
+                        IIf(Item.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito,
                             "Fino a successive modifiche",
                             "Da adesso")) & vbCrLf &
-                    IIf(Item.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value,
+                    IIf(Item.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData,
                         Item.dtFINE.Value.ToLongDateString & " " & Item.dtFINE.Value.ToLongTimeString,
-                        IIf(Item.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.MaxDate,
+                        IIf(Item.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito,
                             "Fino a successive modifiche",
                             "Fino ad ora")) & vbCrLf &
                     vbCrLf &
                     ItemCompare.Listino.TipoListino.Descr & " " & ItemCompare.Listino.Valuta.IdValuta & vbCrLf &
                     ItemCompare.Anagrafica.Descr & vbCrLf &
-                    IIf(ItemCompare.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value,
+                    IIf(ItemCompare.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData,
                         ItemCompare.dtINIZIO.Value.ToLongDateString & " " & ItemCompare.dtINIZIO.Value.ToLongTimeString,
-                        IIf(ItemCompare.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.MaxDate,
+                        IIf(ItemCompare.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito,
                             "Fino a successive modifiche",
                             "Da adesso")) & vbCrLf &
-                    IIf(ItemCompare.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value,
+                    IIf(ItemCompare.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData,
                         ItemCompare.dtFINE.Value.ToLongDateString & " " & ItemCompare.dtFINE.Value.ToLongTimeString,
-                        IIf(ItemCompare.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.MaxDate,
+                        IIf(ItemCompare.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito,
                             "Fino a successive modifiche",
                             "Fino ad ora")) & vbCrLf &
                         vbCrLf

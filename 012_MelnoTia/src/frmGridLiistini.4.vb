@@ -17,8 +17,8 @@ Partial Public Class frmGridLiistini
             ' still be picked.
             dtInizio.MinDate = GetNowFixedInizio().AddSeconds(-1)
             dtTermin.MinDate = GetNowFixedFine().AddSeconds(-1)
-            dtInizio.TipoValore = ClassiArticoli.TipoValoreData.DaSubito
-            dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Infinita
+            dtInizio.TipoValore = ClassiArticoli.TipoValoreData.Immediato
+            dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Indefinito
             ' The default text uses a comma decimal, matching what GetImportoFromTextBox expects.
             oTxtPrezzo.Text = "0,00"
             ' A row whose IDANAGRAFICA is not 0 starts from the price and VAT of the IDANAGRAFICA
@@ -47,18 +47,18 @@ Partial Public Class frmGridLiistini
             ' as a set date and read from OLD_INIZIO_IDPREZZO.
             Select Case oRowEdit.Cells("INIZIO_IDPREZZO").Value
                 Case DescDaSubito
-                    dtInizio.TipoValore = ClassiArticoli.TipoValoreData.DaSubito
+                    dtInizio.TipoValore = ClassiArticoli.TipoValoreData.Immediato
                 Case Else
-                    dtInizio.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare
+                    dtInizio.TipoValore = ClassiArticoli.TipoValoreData.EditData
                     dtInizio.Value = CDate(oRowEdit.Cells("OLD_INIZIO_IDPREZZO").Value)
             End Select
             Select Case oRowEdit.Cells("FINE_IDPREZZO").Value
                 Case DescFineOpen
-                    dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Infinita
+                    dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Indefinito
                 Case DescFineClos
-                    dtTermin.TipoValore = ClassiArticoli.TipoValoreData.DaSubito
+                    dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Immediato
                 Case Else
-                    dtTermin.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare
+                    dtTermin.TipoValore = ClassiArticoli.TipoValoreData.EditData
                     dtTermin.Value = CDate(oRowEdit.Cells("OLD_FINE_IDPREZZO").Value)
             End Select
             oTxtPrezzo.Text = oRowEdit.Cells("IMPORTO").Value.ToString
@@ -75,18 +75,18 @@ Partial Public Class frmGridLiistini
             If oRowEdit.Cells("OLD_INIZIO_IDPREZZO").Value > GetNowFixedInizio() Then
                 dtInizio.MinDate = GetNowFixedInizio().AddSeconds(-1)
                 If oRowEdit.Cells("NEW_INIZIO_IDPREZZO").Value = Nothing Then
-                    dtInizio.TipoValore = ClassiArticoli.TipoValoreData.DaSubito
+                    dtInizio.TipoValore = ClassiArticoli.TipoValoreData.Immediato
                 ElseIf oRowEdit.Cells("NEW_INIZIO_IDPREZZO").Value = GetNowFixedInizio() Then
-                    dtInizio.TipoValore = ClassiArticoli.TipoValoreData.DaSubito
+                    dtInizio.TipoValore = ClassiArticoli.TipoValoreData.Immediato
                 Else
-                    dtInizio.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare
+                    dtInizio.TipoValore = ClassiArticoli.TipoValoreData.EditData
                     dtInizio.Value = CDate(oRowEdit.Cells("NEW_INIZIO_IDPREZZO").Value)
                 End If
                 dtTermin.MinDate = GetNowFixedFine().AddSeconds(-1)
                 If oRowEdit.Cells("NEW_FINE_IDPREZZO").Value = Nothing Then
-                    dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Infinita
+                    dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Indefinito
                 Else
-                    dtTermin.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare
+                    dtTermin.TipoValore = ClassiArticoli.TipoValoreData.EditData
                     dtTermin.Value = CDate(oRowEdit.Cells("NEW_FINE_IDPREZZO").Value)
                 End If
                 dtInizio.Enabled = True
@@ -96,15 +96,15 @@ Partial Public Class frmGridLiistini
                 ' MinDate goes one second below the old start so the past start can be assigned to
                 ' Value without falling under MinDate.
                 dtInizio.MinDate = CDate(oRowEdit.Cells("OLD_INIZIO_IDPREZZO").Value).AddSeconds(-1)
-                dtInizio.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare
+                dtInizio.TipoValore = ClassiArticoli.TipoValoreData.EditData
                 dtInizio.Value = CDate(oRowEdit.Cells("OLD_INIZIO_IDPREZZO").Value)
                 dtTermin.MinDate = GetNowFixedFine.AddSeconds(-1)
                 If oRowEdit.Cells("NEW_FINE_IDPREZZO").Value = Nothing Then
-                    dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Infinita
+                    dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Indefinito
                 ElseIf oRowEdit.Cells("NEW_FINE_IDPREZZO").Value = GetNowFixedFine Then
-                    dtTermin.TipoValore = ClassiArticoli.TipoValoreData.DaSubito
+                    dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Immediato
                 Else
-                    dtTermin.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare
+                    dtTermin.TipoValore = ClassiArticoli.TipoValoreData.EditData
                     dtTermin.Value = CDate(oRowEdit.Cells("NEW_FINE_IDPREZZO").Value)
                 End If
                 dtTermin.Enabled = True
@@ -167,12 +167,12 @@ Partial Public Class frmGridLiistini
         Dim nImporto As Decimal = 0
         If oRowEdit Is Nothing = False Then
             If oRowEdit.Cells("IDPREZZO").Value = -1 Then
-                If dtInizio.TipoValore = ClassiArticoli.TipoValoreData.DaSubito Then
+                If dtInizio.TipoValore = ClassiArticoli.TipoValoreData.Immediato Then
                     ' A new row needs an open end, or a set end later than the fixed start.
-                    lEsito = dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Infinita OrElse (dtTermin.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare AndAlso dtTermin.Value > GetNowFixedInizio)
+                    lEsito = dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Indefinito OrElse (dtTermin.TipoValore = ClassiArticoli.TipoValoreData.EditData AndAlso dtTermin.Value > GetNowFixedInizio)
                     If Not lEsito Then ClassiInterfaccia.BoxMsgBox.Message("Data di fine non valida.", MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
-                ElseIf dtInizio.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare Then
-                    lEsito = dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Infinita OrElse (dtTermin.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare AndAlso dtTermin.Value > dtInizio.Value)
+                ElseIf dtInizio.TipoValore = ClassiArticoli.TipoValoreData.EditData Then
+                    lEsito = dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Indefinito OrElse (dtTermin.TipoValore = ClassiArticoli.TipoValoreData.EditData AndAlso dtTermin.Value > dtInizio.Value)
                     If Not lEsito Then ClassiInterfaccia.BoxMsgBox.Message("Data di fine non valida.", MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
                 Else
                     lEsito = False
@@ -187,22 +187,22 @@ Partial Public Class frmGridLiistini
                     ' Setting 0 here sends the next OpenEdit on this row into the "entered here"
                     ' branch, which rebuilds the pickers from the display texts.
                     oRowEdit.Cells("IDPREZZO").Value = 0
-                    If dtInizio.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare Then
+                    If dtInizio.TipoValore = ClassiArticoli.TipoValoreData.EditData Then
                         oRowEdit.Cells("OLD_INIZIO_IDPREZZO").Value = dtInizio.Value
                         oRowEdit.Cells("INIZIO_IDPREZZO").Value = dtInizio.Value.ToString
-                    ElseIf dtInizio.TipoValore = ClassiArticoli.TipoValoreData.DaSubito Then
+                    ElseIf dtInizio.TipoValore = ClassiArticoli.TipoValoreData.Immediato Then
                         ' "Now" is stored as the fixed start date, and the description is shown
                         ' instead of the date.
                         oRowEdit.Cells("OLD_INIZIO_IDPREZZO").Value = GetNowFixedInizio()
                         oRowEdit.Cells("INIZIO_IDPREZZO").Value = DescDaSubito
                     End If
-                    If dtTermin.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare Then
+                    If dtTermin.TipoValore = ClassiArticoli.TipoValoreData.EditData Then
                         oRowEdit.Cells("OLD_FINE_IDPREZZO").Value = dtTermin.Value
                         oRowEdit.Cells("FINE_IDPREZZO").Value = dtTermin.Value.ToString
-                    ElseIf dtTermin.TipoValore = ClassiArticoli.TipoValoreData.DaSubito Then
+                    ElseIf dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Immediato Then
                         oRowEdit.Cells("OLD_FINE_IDPREZZO").Value = GetNowFixedFine()
                         oRowEdit.Cells("FINE_IDPREZZO").Value = DescFineClos
-                    ElseIf dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Infinita Then
+                    ElseIf dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Indefinito Then
                         ' An open end is stored as Nothing. OpenEdit's third branch reads Nothing
                         ' as a price that is still running.
                         oRowEdit.Cells("OLD_FINE_IDPREZZO").Value = Nothing
@@ -226,11 +226,11 @@ Partial Public Class frmGridLiistini
                     SetNextLineToEdit(-1, True)
                 End If
             ElseIf oRowEdit.Cells("IDPREZZO").Value = 0 Then
-                If dtInizio.TipoValore = ClassiArticoli.TipoValoreData.DaSubito Then
-                    lEsito = dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Infinita OrElse (dtTermin.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare AndAlso dtTermin.Value > GetNowFixedInizio)
+                If dtInizio.TipoValore = ClassiArticoli.TipoValoreData.Immediato Then
+                    lEsito = dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Indefinito OrElse (dtTermin.TipoValore = ClassiArticoli.TipoValoreData.EditData AndAlso dtTermin.Value > GetNowFixedInizio)
                     If Not lEsito Then ClassiInterfaccia.BoxMsgBox.Message("Data di fine non valida.", MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
-                ElseIf dtInizio.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare Then
-                    lEsito = dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Infinita OrElse (dtTermin.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare AndAlso dtTermin.Value > dtInizio.Value)
+                ElseIf dtInizio.TipoValore = ClassiArticoli.TipoValoreData.EditData Then
+                    lEsito = dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Indefinito OrElse (dtTermin.TipoValore = ClassiArticoli.TipoValoreData.EditData AndAlso dtTermin.Value > dtInizio.Value)
                     If Not lEsito Then ClassiInterfaccia.BoxMsgBox.Message("Data di fine non valida.", MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
                 Else
                     lEsito = False
@@ -241,20 +241,20 @@ Partial Public Class frmGridLiistini
                     If Not lEsito Then ClassiInterfaccia.BoxMsgBox.Message("Importo non valido.", MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
                 End If
                 If lEsito Then
-                    If dtInizio.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare Then
+                    If dtInizio.TipoValore = ClassiArticoli.TipoValoreData.EditData Then
                         oRowEdit.Cells("OLD_INIZIO_IDPREZZO").Value = dtInizio.Value
                         oRowEdit.Cells("INIZIO_IDPREZZO").Value = dtInizio.Value.ToString
-                    ElseIf dtInizio.TipoValore = ClassiArticoli.TipoValoreData.DaSubito Then
+                    ElseIf dtInizio.TipoValore = ClassiArticoli.TipoValoreData.Immediato Then
                         oRowEdit.Cells("OLD_INIZIO_IDPREZZO").Value = GetNowFixedInizio()
                         oRowEdit.Cells("INIZIO_IDPREZZO").Value = DescDaSubito
                     End If
-                    If dtTermin.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare Then
+                    If dtTermin.TipoValore = ClassiArticoli.TipoValoreData.EditData Then
                         oRowEdit.Cells("OLD_FINE_IDPREZZO").Value = dtTermin.Value
                         oRowEdit.Cells("FINE_IDPREZZO").Value = dtTermin.Value.ToString
-                    ElseIf dtTermin.TipoValore = ClassiArticoli.TipoValoreData.DaSubito Then
+                    ElseIf dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Immediato Then
                         oRowEdit.Cells("OLD_FINE_IDPREZZO").Value = GetNowFixedFine()
                         oRowEdit.Cells("FINE_IDPREZZO").Value = DescFineClos
-                    ElseIf dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Infinita Then
+                    ElseIf dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Indefinito Then
                         oRowEdit.Cells("OLD_FINE_IDPREZZO").Value = Nothing
                         oRowEdit.Cells("FINE_IDPREZZO").Value = DescFineOpen
                     End If
@@ -264,7 +264,7 @@ Partial Public Class frmGridLiistini
                     RefreshRowUpdated(oRowEdit)
                     ' An open-ended end on a row entered here makes the row held in oKeys for the
                     ' same pair redundant, so that row and its key are removed.
-                    If dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Infinita Then
+                    If dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Indefinito Then
                         Dim cId As String
                         cId = oRowEdit.Cells("IDANAGRAFICA").Value.ToString("0000000000") + "_" + oRowEdit.Cells("IDARTICOLO").Value.ToString("0000000000")
                         If oKeys.ContainsKey(cId) Then
@@ -280,14 +280,14 @@ Partial Public Class frmGridLiistini
                     SetNextLineToEdit(0, True)
                 End If
             Else
-                If dtInizio.TipoValore = ClassiArticoli.TipoValoreData.DaSubito Then
-                    lEsito = dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Infinita OrElse (dtTermin.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare AndAlso dtTermin.Value > GetNowFixedInizio)
+                If dtInizio.TipoValore = ClassiArticoli.TipoValoreData.Immediato Then
+                    lEsito = dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Indefinito OrElse (dtTermin.TipoValore = ClassiArticoli.TipoValoreData.EditData AndAlso dtTermin.Value > GetNowFixedInizio)
                     If Not lEsito Then ClassiInterfaccia.BoxMsgBox.Message("Data di fine non valida.", MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
-                ElseIf dtInizio.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare Then
-                    ' This is the only place an end of "now" (DaSubito) is accepted, and only when
+                ElseIf dtInizio.TipoValore = ClassiArticoli.TipoValoreData.EditData Then
+                    ' This is the only place an end of "now" (Immediato) is accepted, and only when
                     ' the chosen start is earlier than the fixed end. A new row, a row entered
                     ' here, or a start of "now" rejects it.
-                    lEsito = (dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Infinita) OrElse ((dtTermin.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare) AndAlso (dtTermin.Value > dtInizio.Value)) OrElse ((dtTermin.TipoValore = ClassiArticoli.TipoValoreData.DaSubito) AndAlso (dtInizio.Value < GetNowFixedFine))
+                    lEsito = (dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Indefinito) OrElse ((dtTermin.TipoValore = ClassiArticoli.TipoValoreData.EditData) AndAlso (dtTermin.Value > dtInizio.Value)) OrElse ((dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Immediato) AndAlso (dtInizio.Value < GetNowFixedFine))
                     If Not lEsito Then ClassiInterfaccia.BoxMsgBox.Message("Data di fine non valida.", MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
                 Else
                     lEsito = False
@@ -304,7 +304,7 @@ Partial Public Class frmGridLiistini
                     ' stored values.
                     If oRowEdit.Cells("OLD_INIZIO_IDPREZZO").Value > GetNowFixedInizio() Then
                         lStatoRowImp = True
-                        If dtInizio.TipoValore = ClassiArticoli.TipoValoreData.DaSubito Then
+                        If dtInizio.TipoValore = ClassiArticoli.TipoValoreData.Immediato Then
                             oRowEdit.Cells("NEW_INIZIO_IDPREZZO").Value = GetNowFixedInizio()
                             oRowEdit.Cells("INIZIO_IDPREZZO").Value = DescDaSubito
                         Else
@@ -313,15 +313,15 @@ Partial Public Class frmGridLiistini
                         End If
                         oRowEdit.Cells("IMPORTO").Value = nImporto
                     End If
-                    If dtTermin.TipoValore = ClassiArticoli.TipoValoreData.DaImpostare Then
+                    If dtTermin.TipoValore = ClassiArticoli.TipoValoreData.EditData Then
                         oRowEdit.Cells("NEW_FINE_IDPREZZO").Value = dtTermin.Value
                         oRowEdit.Cells("FINE_IDPREZZO").Value = dtTermin.Value.ToString
                         lStatoRowImp = True
-                    ElseIf dtTermin.TipoValore = ClassiArticoli.TipoValoreData.DaSubito Then
+                    ElseIf dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Immediato Then
                         oRowEdit.Cells("NEW_FINE_IDPREZZO").Value = GetNowFixedFine()
                         oRowEdit.Cells("FINE_IDPREZZO").Value = DescFineClos
                         lStatoRowImp = True
-                    ElseIf dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Infinita Then
+                    ElseIf dtTermin.TipoValore = ClassiArticoli.TipoValoreData.Indefinito Then
                         oRowEdit.Cells("NEW_FINE_IDPREZZO").Value = Nothing
                         oRowEdit.Cells("FINE_IDPREZZO").Value = DescFineOpen
                     End If

@@ -281,7 +281,7 @@ Partial Public Class frmGridLiistini
             ' line.
             If e.KeyData = Keys.Enter Then
 
-                If sender.TipoData = TipoDataValidita.DATA_INIZIO_VALIDITA Then
+                If sender.TipoData = TipoDataValidita.Inizio Then
                     If dtTermin.Enabled Then
 
                         dtTermin.Focus()
@@ -296,7 +296,7 @@ Partial Public Class frmGridLiistini
                         CloseEdit()
 
                     End If
-                ElseIf sender.TipoData = TipoDataValidita.DATA_TERMINE_VALIDITA Then
+                ElseIf sender.TipoData = TipoDataValidita.Fine Then
 
                     If oTxtPrezzo.Enabled Then
 

@@ -30,7 +30,7 @@ Partial Public Class frmGridLiistini
     ''' open price nor a missing one.
     ''' </summary>
     Private Function GetQueryGridListiniAnagraficaFULL() As String
-        Dim oSB As New clsMyStringBuilder
+        Dim oSB As New System.Text.StringBuilder
 
         oSB.Append(" SELECT ")
         oSB.Append(" X.IDROW,")

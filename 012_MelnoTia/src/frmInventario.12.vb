@@ -5,10 +5,6 @@ Imports ClassiArticolo.ClassiArticoli
 Partial Public Class frmInventario
     Inherits ClassiInterfaccia.frmBase
 
-#Region " Delegates "
-    Private Delegate Sub DelegateSetTotaliInventario(ByVal cTipo As String, ByVal cCol As String, ByVal nValue As Decimal)
-    Private Delegate Sub DelegateSetTotaliInventarioTITOLO(ByVal cTitolo As String)
-#End Region
 
 #Region " Private Methods "
     ''' <summary>

@@ -42,7 +42,7 @@ Partial Public Class frmInventario
         Try
             oClientPc = New ClassiInterfaccia.ClientPC(Connection)
             oClientPc.ClientCrypted = False
-            oClientPc.TypeClientRefMode = ClassiInterfaccia.ClientPC.ClientReferenceMode.IDMacAddr
+            oClientPc.TypeClientRefMode = ClassiInterfaccia.ClientPC.ClientReferenceMode.NetworkMacAddress
             If Not oClientPc.Login() Then
                 oClientPc = Nothing
             End If

@@ -36,7 +36,7 @@ Partial Public Class frmInventario
         oColumn.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
         oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
         oColumn.Visible = False
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         ' Freezing a column also freezes every column to its left. Because this is the first
         ' column, only this hidden column is frozen.
         oColumn.Frozen = True
@@ -75,7 +75,7 @@ Partial Public Class frmInventario
         oColumn.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
         oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
         oColumn.Visible = False
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvInventario.Columns.Add(oColumn)
 
         oColumn = New DataGridViewColumn(oCell)
@@ -177,7 +177,7 @@ Partial Public Class frmInventario
         oColumn.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
         oColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
         oColumn.Visible = False
-        oColumn.Width = 0
+        oColumn.Width = oColumn.MinimumWidth
         dgvInventario.Columns.Add(oColumn)
 
         oColumn = New DataGridViewColumn(oCell)

@@ -121,11 +121,11 @@ Partial Public Class frmInventario
                     End If
                     ' Sender, recipient and goods recipient are all the company, each with
                     ' category 2.
-                    oDoc.Mittente = New ClassiArticolo.ClassiArticoli.clsAnagrafica((New ClassiArticolo.ClassiArticoli.clsAzienda()).IdAzienda, oDoc.Connection)
+                    oDoc.Mittente = New ClassiArticolo.ClassiArticoli.clsAnagrafica((New clsAzienda()).IdAzienda, oDoc.Connection)
                     oDoc.IdCategoriaMittente = 2
-                    oDoc.Destinatario = New ClassiArticolo.ClassiArticoli.clsAnagrafica((New ClassiArticolo.ClassiArticoli.clsAzienda()).IdAzienda, oDoc.Connection)
+                    oDoc.Destinatario = New ClassiArticolo.ClassiArticoli.clsAnagrafica((New clsAzienda()).IdAzienda, oDoc.Connection)
                     oDoc.IdCategoriaDestinatario = 2
-                    oDoc.DestinatarioMerce = New ClassiArticolo.ClassiArticoli.clsAnagrafica((New ClassiArticolo.ClassiArticoli.clsAzienda()).IdAzienda, oDoc.Connection)
+                    oDoc.DestinatarioMerce = New ClassiArticolo.ClassiArticoli.clsAnagrafica((New clsAzienda()).IdAzienda, oDoc.Connection)
                     oDoc.IdCategoriaDestinatarioMerce = 2
                     oDoc.Valuta = New ClassiArticolo.ClassiArticoli.clsValuta(oDoc.Mittente.Valuta.IdValuta, oDoc.Connection)
                     oDoc.IdOperatore = ClassiArticolo.ClassiArticoli.clsEvWorking.IdOperatore

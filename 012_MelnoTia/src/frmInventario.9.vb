@@ -3,8 +3,6 @@ Imports ClassiArticolo.ClassiArticoli
 Partial Public Class frmInventario
     Inherits ClassiInterfaccia.frmBase
 
-    Private WithEvents RowSelected As DataGridViewRow
-    Private WithEvents Connection As IConnection
 
     Private Sub txtQta_TextChanged(sender As Object, e As System.EventArgs) Handles txtQta.TextChanged
         ' Values are written back only when the box is enabled and a row is selected, so setting

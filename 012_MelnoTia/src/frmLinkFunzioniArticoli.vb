@@ -835,7 +835,7 @@ Public Class frmLinkFunzioniArticoli
                     oFunzArtColl.CreateInstance(oConnection)
                 End If
                 If oFunzArtColl.Instance IsNot Nothing Then
-                    If oFunzArtColl.Instance.ActionImplemented(ClassiArticolo.ClassiArticoli.FunzioniArticoli.IFunzioneArticoloActions.OnArticoloLinked) Then
+                    If oFunzArtColl.Instance.ActionImplemented(ClassiArticolo.ClassiArticoli.FunzioniArticoli.IFunzioneArticoloActions.ArticoloLinkedImplemented) Then
                         bResult = oFunzArtColl.Instance.ExecuteOnArticoloLinked(oConnection, New ClassiArticolo.ClassiArticoli.clsArticolo(lIDARTICOLO, oConnection))
                     Else
                         bResult = True
@@ -864,7 +864,7 @@ Public Class frmLinkFunzioniArticoli
                 End If
                 If oFunzArtColl.Instance IsNot Nothing Then
                     ' This follows the same rules as LinkArticolo, using the unlinked action.
-                    If oFunzArtColl.Instance.ActionImplemented(ClassiArticolo.ClassiArticoli.FunzioniArticoli.IFunzioneArticoloActions.OnArticoloUnLinked) Then
+                    If oFunzArtColl.Instance.ActionImplemented(ClassiArticolo.ClassiArticoli.FunzioniArticoli.IFunzioneArticoloActions.ArticoloUnLinkedImplemented) Then
                         bResult = oFunzArtColl.Instance.ExecuteOnArticoloUnlinked(oConnection, New ClassiArticolo.ClassiArticoli.clsArticolo(lIDARTICOLO, oConnection))
                     Else
                         bResult = True

@@ -39,7 +39,7 @@ Partial Class frmLoginUserMelnoTia
         Me.pnlLoginPasswordRight = New System.Windows.Forms.Panel
         Me.PictureBox1 = New System.Windows.Forms.PictureBox
         Me.pnlContainTastiera = New System.Windows.Forms.Panel
-        Me.UsrKeyboardLogin = New MelnoTia.usrKeyboardLoginMelnoTia
+        Me.UsrKeyboardLogin = New ClassiInterfaccia.usrKeyboard
         Me.ImageListTipoAccesso = New System.Windows.Forms.ImageList(Me.components)
         Me.Panel1.SuspendLayout()
         Me.Panel2.SuspendLayout()
@@ -349,7 +349,7 @@ Partial Class frmLoginUserMelnoTia
     Friend WithEvents Label2 As ClassiInterfaccia.clsLabel
     Friend WithEvents txtLOGIN As System.Windows.Forms.TextBox
     Friend WithEvents Label1 As ClassiInterfaccia.clsLabel
-    Friend WithEvents UsrKeyboardLogin As MelnoTia.usrKeyboardLoginMelnoTia
+    Friend WithEvents UsrKeyboardLogin As ClassiInterfaccia.usrKeyboard
     Friend WithEvents PictureBox1 As PictureBox
     Friend WithEvents pctUser As PictureBox
     Friend WithEvents lblOperatoreRichiesto As ClassiInterfaccia.clsLabel

@@ -82,9 +82,9 @@ Public Class frmLoginUserMelnoTia
         End If
     End Sub
 
-    Private Sub MyCaptureButtonPressed(ByVal oTasto As usrTastoMelnoTia)
+    Private Sub MyCaptureButtonPressed(ByVal oTasto As usrTasto)
         Dim cValue As String = oTasto.ValueChar
-        If oTasto.TipoTasto = usrTastoMelnoTia.EnumTipoTasto.Normal Then
+        If oTasto.TipoTasto = usrTasto.EnumTipoTasto.Normal Then
             If Position = 1 Then
                 ' A selection of only spaces counts as no selection, so the key is appended.
                 ' GotFocus selects all, so the first key after focusing replaces the whole text:
@@ -111,7 +111,7 @@ Public Class frmLoginUserMelnoTia
                     Me.txtPASSWORD.SelectionLength = 0
                 End If
             End If
-        ElseIf oTasto.TipoTasto = usrTastoMelnoTia.EnumTipoTasto.Special Then
+        ElseIf oTasto.TipoTasto = usrTasto.EnumTipoTasto.Special Then
             ' ENTER and TAB move focus in the order login, password, OK, EXIT, then back to login.
             If oTasto.ValueChar = "ENTER" Or oTasto.ValueChar = "TAB" Then
                 If Position = 1 Then
@@ -185,7 +185,7 @@ Public Class frmLoginUserMelnoTia
     Private Function ChangePswChg(ByVal Connection As Priradex.Data.IConnection, ByVal IdOperatore As Long) As Boolean
         Dim lRet As Boolean = False
         Try
-            Dim frmLoginChangePsw As New frmLoginUserChangePsw(Connection, IdOperatore)
+            Dim frmLoginChangePsw As New LorlaVio.frmLoginUserChangePsw(Connection, IdOperatore)
             lRet = frmLoginChangePsw.ShowDialog() = Windows.Forms.DialogResult.OK
             frmLoginChangePsw.Close()
             frmLoginChangePsw.Dispose()

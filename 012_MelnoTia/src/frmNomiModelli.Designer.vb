@@ -259,7 +259,7 @@ Partial Class frmNomiModelli
         ClsModelloProprieta1.NomiProprieta = CType(resources.GetObject("ClsModelloProprieta1.NomiProprieta"), Microsoft.VisualBasic.Collection)
         ClsModelloProprieta1.Table = ""
         ClsModelloProprieta1.TabsProprieta = CType(resources.GetObject("ClsModelloProprieta1.TabsProprieta"), Microsoft.VisualBasic.Collection)
-        ClsModelloProprieta1.TipoLayoutModello = ClassiArticolo.ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.FullSpace
+        ClsModelloProprieta1.TipoLayoutModello = ClassiArticolo.ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.Tabella
         Me.UsrEditModello.Modello = ClsModelloProprieta1
         Me.UsrEditModello.Name = "UsrEditModello"
         Me.UsrEditModello.Size = New System.Drawing.Size(574, 701)

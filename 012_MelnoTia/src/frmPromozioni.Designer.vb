@@ -400,8 +400,8 @@ Partial Class frmPromozioni
         Me.dtFine.Name = "dtFine"
         Me.dtFine.Size = New System.Drawing.Size(286, 23)
         Me.dtFine.TabIndex = 5
-        Me.dtFine.TipoData = ClassiInterfaccia.clsDateTimeValidita.TipoDataValidita.DataFineValidita
-        Me.dtFine.TipoValore = ClassiInterfaccia.clsDateTimeValidita.TipoValoreData.ValoreAssente
+        Me.dtFine.TipoData = ClassiInterfaccia.clsDateTimeValidita.TipoDataValidita.Fine
+        Me.dtFine.TipoValore = ClassiInterfaccia.clsDateTimeValidita.TipoValoreData.Indefinito
         Me.dtFine.TranslateObject = False
         '
         'ClsLabel3
@@ -426,8 +426,8 @@ Partial Class frmPromozioni
         Me.dtInizio.Name = "dtInizio"
         Me.dtInizio.Size = New System.Drawing.Size(286, 23)
         Me.dtInizio.TabIndex = 4
-        Me.dtInizio.TipoData = ClassiInterfaccia.clsDateTimeValidita.TipoDataValidita.DataIniziovalidita
-        Me.dtInizio.TipoValore = ClassiInterfaccia.clsDateTimeValidita.TipoValoreData.ValoreAssegnato
+        Me.dtInizio.TipoData = ClassiInterfaccia.clsDateTimeValidita.TipoDataValidita.Inizio
+        Me.dtInizio.TipoValore = ClassiInterfaccia.clsDateTimeValidita.TipoValoreData.EditData
         Me.dtInizio.TranslateObject = False
         '
         'ClsLabel2

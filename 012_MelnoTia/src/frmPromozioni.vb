@@ -188,8 +188,8 @@ Public Class frmPromozioni
 
         ' These are the defaults for an empty editor or a new promo: start at the current date and
         ' no end.
-        Me.dtInizio.TipoValore = clsDateTimeValidita.TipoValoreData.ValoreDataCorrente
-        Me.dtFine.TipoValore = clsDateTimeValidita.TipoValoreData.ValoreAssente
+        Me.dtInizio.TipoValore = clsDateTimeValidita.TipoValoreData.Immediato
+        Me.dtFine.TipoValore = clsDateTimeValidita.TipoValoreData.Indefinito
 
         Me.txtDESCR.Text = ""
         Me.chkDescScontrino.Checked = False
@@ -240,17 +240,17 @@ Public Class frmPromozioni
                 ' A promo not yet saved (IdPromo 0) starts at the current date. A saved one shows
                 ' its stored start.
                 If oPromo.IdPromo = 0 Then
-                    Me.dtInizio.TipoValore = clsDateTimeValidita.TipoValoreData.ValoreDataCorrente
+                    Me.dtInizio.TipoValore = clsDateTimeValidita.TipoValoreData.Immediato
                 Else
-                    Me.dtInizio.TipoValore = clsDateTimeValidita.TipoValoreData.ValoreAssegnato
+                    Me.dtInizio.TipoValore = clsDateTimeValidita.TipoValoreData.EditData
                     Me.dtInizio.Value = oPromo.InizioValidita
                 End If
                 ' Date.MinValue stands for "no end date". The model handlers use it for
                 ' ValoreAssente, and the save writes NULL.
                 If oPromo.FineValidita = Date.MinValue Then
-                    Me.dtFine.TipoValore = clsDateTimeValidita.TipoValoreData.ValoreAssente
+                    Me.dtFine.TipoValore = clsDateTimeValidita.TipoValoreData.Indefinito
                 Else
-                    Me.dtFine.TipoValore = clsDateTimeValidita.TipoValoreData.ValoreAssegnato
+                    Me.dtFine.TipoValore = clsDateTimeValidita.TipoValoreData.EditData
                     Me.dtFine.Value = oPromo.FineValidita
                 End If
                 Me.chkDescScontrino.Checked = (oPromo.PrintDescScontrino = 1)
@@ -342,12 +342,12 @@ Public Class frmPromozioni
 
                     oItemComboQta = New clsItemComboStandard(1, "Q.tà minima tra tutti")
                     cboModQtaMin.Items.Add(oItemComboQta)
-                    If oItemGruppo.Value.ModalitaCheckQtaMin = clsGruppoPromo.DefCheckQtaMin.CheckQtaMinTraTutti Then
+                    If oItemGruppo.Value.ModalitaCheckQtaMin = clsGruppoPromo.DefCheckQtaMin.QtaMinimaTraTuttiIProdotti Then
                         cboModQtaMin.SelectedItem = oItemComboQta
                     End If
                     oItemComboQta = New clsItemComboStandard(2, "Q.tà minima per articolo")
                     cboModQtaMin.Items.Add(oItemComboQta)
-                    If oItemGruppo.Value.ModalitaCheckQtaMin = clsGruppoPromo.DefCheckQtaMin.CheckQtaMinPerOgniSingolArticolo Then
+                    If oItemGruppo.Value.ModalitaCheckQtaMin = clsGruppoPromo.DefCheckQtaMin.QtaMinimaPerSingoloArticolo Then
                         cboModQtaMin.SelectedItem = oItemComboQta
                     End If
                     cboModQtaMin.DropDownStyle = ComboBoxStyle.DropDownList
@@ -976,7 +976,7 @@ Public Class frmPromozioni
     End Sub
     Private Sub dtInizio_TipoValueIsChanged(ByVal Tipo As clsDateTimeValidita.TipoValoreData, ByVal Value As Date) Handles dtInizio.TipoValueIsChanged
         If Me.dtInizio.Enabled AndAlso Not Me.oCurrentPromo Is Nothing Then
-            If Me.dtInizio.TipoValore = clsDateTimeValidita.TipoValoreData.ValoreDataCorrente Then
+            If Me.dtInizio.TipoValore = clsDateTimeValidita.TipoValoreData.Immediato Then
                 ' "Current date" stores Date.Now in the model. The save writes SYSDATE, reading
                 ' the control's mode rather than this value.
                 Me.oCurrentPromo.InizioValidita = Date.Now
@@ -987,7 +987,7 @@ Public Class frmPromozioni
     End Sub
     Private Sub dtFine_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles dtFine.ValueChanged
         If Me.dtFine.Enabled AndAlso Not Me.oCurrentPromo Is Nothing Then
-            If Me.dtFine.TipoValore = clsDateTimeValidita.TipoValoreData.ValoreAssente Then
+            If Me.dtFine.TipoValore = clsDateTimeValidita.TipoValoreData.Indefinito Then
                 Me.oCurrentPromo.FineValidita = Date.MinValue
             Else
                 Me.oCurrentPromo.FineValidita = Me.dtFine.Value
@@ -996,7 +996,7 @@ Public Class frmPromozioni
     End Sub
     Private Sub dtFine_TipoValueIsChanged(ByVal Tipo As clsDateTimeValidita.TipoValoreData, ByVal Value As Date) Handles dtFine.TipoValueIsChanged
         If Me.dtFine.Enabled AndAlso Not Me.oCurrentPromo Is Nothing Then
-            If Me.dtFine.TipoValore = clsDateTimeValidita.TipoValoreData.ValoreAssente Then
+            If Me.dtFine.TipoValore = clsDateTimeValidita.TipoValoreData.Indefinito Then
                 Me.oCurrentPromo.FineValidita = Date.MinValue
             Else
                 Me.oCurrentPromo.FineValidita = Me.dtFine.Value
@@ -1030,9 +1030,9 @@ Public Class frmPromozioni
                     oGruppo.IdSconto = nIdSconto.IdSconto
                     ' Choosing a discount defaults the mode to the most expensive line unless it
                     ' is already most or least expensive.
-                    If oGruppo.ModalitaApplicazioneSconto <> clsGruppoPromo.DefApplicazioneSconto.ScontoApplicatoAlProdottoDelGruppoIlCuiValoreUnitarioESuperioriAdAltriTraTuttiILeArrotondatoInEccessoAQuantitaIntera AndAlso _
-                    oGruppo.ModalitaApplicazioneSconto <> clsGruppoPromo.DefApplicazioneSconto.ScontoApplicatoAlProdottoDelGruppoIlCuiValoreUnitarioEInferioriAdAltriTraTuttiILeArrotondatoInEccessoAQuantitaIntera Then
-                        oGruppo.ModalitaApplicazioneSconto = clsGruppoPromo.DefApplicazioneSconto.ScontoApplicatoAlProdottoDelGruppoIlCuiValoreUnitarioESuperioriAdAltriTraTuttiILeArrotondatoInEccessoAQuantitaIntera
+                    If oGruppo.ModalitaApplicazioneSconto <> clsGruppoPromo.DefApplicazioneSconto.ScontoInQuantitaSuRigaPiuCostosa AndAlso _
+                    oGruppo.ModalitaApplicazioneSconto <> clsGruppoPromo.DefApplicazioneSconto.ScontoInQuantitaSuRigaPiuEconomica Then
+                        oGruppo.ModalitaApplicazioneSconto = clsGruppoPromo.DefApplicazioneSconto.ScontoInQuantitaSuRigaPiuCostosa
                     End If
                     InitComboBoxItemModSconto(cboModSconto, CBool(nIdSconto.IsScontoInQuantita), oGruppo.ModalitaApplicazioneSconto)
                 Else
@@ -1060,9 +1060,9 @@ Public Class frmPromozioni
             ' Only these three enum values become items.
             If nValue = 0 Then
                 oCombo.Items.Add(New clsItemComboStandard(nValue, "Nessuno"))
-            ElseIf nValue = clsGruppoPromo.DefApplicazioneSconto.ScontoApplicatoAlProdottoDelGruppoIlCuiValoreUnitarioESuperioriAdAltriTraTuttiILeArrotondatoInEccessoAQuantitaIntera Then
+            ElseIf nValue = clsGruppoPromo.DefApplicazioneSconto.ScontoInQuantitaSuRigaPiuCostosa Then
                 oCombo.Items.Add(New clsItemComboStandard(nValue, "Sulla riga più costosa"))
-            ElseIf nValue = clsGruppoPromo.DefApplicazioneSconto.ScontoApplicatoAlProdottoDelGruppoIlCuiValoreUnitarioEInferioriAdAltriTraTuttiILeArrotondatoInEccessoAQuantitaIntera Then
+            ElseIf nValue = clsGruppoPromo.DefApplicazioneSconto.ScontoInQuantitaSuRigaPiuEconomica Then
                 oCombo.Items.Add(New clsItemComboStandard(nValue, "Sulla riga meno costosa"))
             End If
             If ModApplicazioneSconto = nValue Then
@@ -1126,10 +1126,10 @@ Public Class frmPromozioni
                     ' no end. With an assigned start: no end is accepted, a "current date" end is
                     ' rejected, and otherwise the end must be strictly later. For example, 10:00
                     ' to 10:00 is rejected.
-                    If Me.dtInizio.TipoValore <> clsDateTimeValidita.TipoValoreData.ValoreDataCorrente OrElse Me.dtFine.TipoValore <> clsDateTimeValidita.TipoValoreData.ValoreAssente Then
-                        If Me.dtInizio.TipoValore = clsDateTimeValidita.TipoValoreData.ValoreAssegnato Then
-                            If Me.dtFine.TipoValore <> clsDateTimeValidita.TipoValoreData.ValoreAssente Then
-                                If Me.dtFine.TipoValore = clsDateTimeValidita.TipoValoreData.ValoreDataCorrente Then
+                    If Me.dtInizio.TipoValore <> clsDateTimeValidita.TipoValoreData.Immediato OrElse Me.dtFine.TipoValore <> clsDateTimeValidita.TipoValoreData.Indefinito Then
+                        If Me.dtInizio.TipoValore = clsDateTimeValidita.TipoValoreData.EditData Then
+                            If Me.dtFine.TipoValore <> clsDateTimeValidita.TipoValoreData.Indefinito Then
+                                If Me.dtFine.TipoValore = clsDateTimeValidita.TipoValoreData.Immediato Then
                                     lOk = False
                                 Else
                                     lOk = (Me.dtFine.Value > Me.dtInizio.Value)
@@ -1158,7 +1158,7 @@ Public Class frmPromozioni
                             lOk = False
                             BoxMsgBox.Message("Indicare la quantità minima per il gruppo " & oItemGruppo.Value.GruppoPromo.ToString, MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
                         End If
-                        If lOk AndAlso oItemGruppo.Value.ModalitaCheckQtaMin = clsGruppoPromo.DefCheckQtaMin.NoCheckQtaMin Then
+                        If lOk AndAlso oItemGruppo.Value.ModalitaCheckQtaMin = clsGruppoPromo.DefCheckQtaMin.None Then
                             lOk = False
                             BoxMsgBox.Message("Indicare la modalità di verifica della quantità per il gruppo " & oItemGruppo.Value.GruppoPromo.ToString, MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
                         End If
@@ -1166,7 +1166,7 @@ Public Class frmPromozioni
                             ' A group without a discount is forced to mode Nessuno. At least one
                             ' group must carry a discount (1812).
                             If oItemGruppo.Value.IdSconto = 0 Then
-                                oItemGruppo.Value.ModalitaApplicazioneSconto = clsGruppoPromo.DefApplicazioneSconto.Nessuno
+                                oItemGruppo.Value.ModalitaApplicazioneSconto = clsGruppoPromo.DefApplicazioneSconto.None
                             Else
                                 nNumScontiCheck += 1
                                 Dim oScontoSel As clsCodiceSconto = Nothing
@@ -1188,14 +1188,14 @@ Public Class frmPromozioni
                                             lOk = False
                                             BoxMsgBox.Message("Indicare la quantità minima di " & oScontoSel.QtaMin.ToString & " per il gruppo " & oItemGruppo.Value.GruppoPromo.ToString, MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
                                         Else
-                                            lOk = (oItemGruppo.Value.ModalitaApplicazioneSconto = clsGruppoPromo.DefApplicazioneSconto.ScontoApplicatoAlProdottoDelGruppoIlCuiValoreUnitarioESuperioriAdAltriTraTuttiILeArrotondatoInEccessoAQuantitaIntera OrElse _
-                                            oItemGruppo.Value.ModalitaApplicazioneSconto = clsGruppoPromo.DefApplicazioneSconto.ScontoApplicatoAlProdottoDelGruppoIlCuiValoreUnitarioEInferioriAdAltriTraTuttiILeArrotondatoInEccessoAQuantitaIntera)
+                                            lOk = (oItemGruppo.Value.ModalitaApplicazioneSconto = clsGruppoPromo.DefApplicazioneSconto.ScontoInQuantitaSuRigaPiuCostosa OrElse _
+                                            oItemGruppo.Value.ModalitaApplicazioneSconto = clsGruppoPromo.DefApplicazioneSconto.ScontoInQuantitaSuRigaPiuEconomica)
                                             If Not lOk Then BoxMsgBox.Message("Indicare la modalità corretta di applicazione dello sconto per il gruppo " & oItemGruppo.Value.GruppoPromo.ToString, MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
                                         End If
                                     Else
-                                        lOk = (oItemGruppo.Value.ModalitaApplicazioneSconto <> clsGruppoPromo.DefApplicazioneSconto.Nessuno OrElse _
-                                        oItemGruppo.Value.ModalitaApplicazioneSconto <> clsGruppoPromo.DefApplicazioneSconto.ScontoApplicatoAlProdottoDelGruppoIlCuiValoreUnitarioESuperioriAdAltriTraTuttiILeArrotondatoInEccessoAQuantitaIntera OrElse _
-                                        Not oItemGruppo.Value.ModalitaApplicazioneSconto = clsGruppoPromo.DefApplicazioneSconto.ScontoApplicatoAlProdottoDelGruppoIlCuiValoreUnitarioEInferioriAdAltriTraTuttiILeArrotondatoInEccessoAQuantitaIntera)
+                                        lOk = (oItemGruppo.Value.ModalitaApplicazioneSconto <> clsGruppoPromo.DefApplicazioneSconto.None OrElse _
+                                        oItemGruppo.Value.ModalitaApplicazioneSconto <> clsGruppoPromo.DefApplicazioneSconto.ScontoInQuantitaSuRigaPiuCostosa OrElse _
+                                        Not oItemGruppo.Value.ModalitaApplicazioneSconto = clsGruppoPromo.DefApplicazioneSconto.ScontoInQuantitaSuRigaPiuEconomica)
                                         If Not lOk Then BoxMsgBox.Message("Indicare la modalità corretta di applicazione dello sconto per il gruppo " & oItemGruppo.Value.GruppoPromo.ToString, MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
                                     End If
                                 End If
@@ -1226,13 +1226,13 @@ Public Class frmPromozioni
                     Sql.Append("VALUES (:pDESCR, :pENABLED, ")
                     Params.Add(":pDESCR", Me.oCurrentPromo.Descr)
                     Params.Add(":pENABLED", 1)
-                    If Me.dtInizio.TipoValore = clsDateTimeValidita.TipoValoreData.ValoreDataCorrente Then
+                    If Me.dtInizio.TipoValore = clsDateTimeValidita.TipoValoreData.Immediato Then
                         Sql.Append(" SYSDATE,")
                     Else
                         Sql.Append(" :pINIZIO_VALIDITA,")
                         Params.Add(":pINIZIO_VALIDITA", Me.dtInizio.Value)
                     End If
-                    If Me.dtFine.TipoValore = clsDateTimeValidita.TipoValoreData.ValoreAssente Then
+                    If Me.dtFine.TipoValore = clsDateTimeValidita.TipoValoreData.Indefinito Then
                         Sql.Append(" NULL)")
                     Else
                         Sql.Append(" :pFINE_VALIDITA)")
@@ -1249,13 +1249,13 @@ Public Class frmPromozioni
                     Sql.Append("SET DESCR = :pDESCR, ENABLED = :pENABLED, ")
                     Params.Add(":pDESCR", Me.oCurrentPromo.Descr)
                     Params.Add(":pENABLED", Me.oCurrentPromo.Enabled)
-                    If Me.dtInizio.TipoValore = clsDateTimeValidita.TipoValoreData.ValoreDataCorrente Then
+                    If Me.dtInizio.TipoValore = clsDateTimeValidita.TipoValoreData.Immediato Then
                         Sql.Append(" INIZIO_VALIDITA = SYSDATE,")
                     Else
                         Sql.Append(" INIZIO_VALIDITA = :pINIZIO_VALIDITA,")
                         Params.Add(":pINIZIO_VALIDITA", Me.dtInizio.Value)
                     End If
-                    If Me.dtFine.TipoValore = clsDateTimeValidita.TipoValoreData.ValoreAssente Then
+                    If Me.dtFine.TipoValore = clsDateTimeValidita.TipoValoreData.Indefinito Then
                         Sql.Append(" FINE_VALIDITA = NULL")
                     Else
                         Sql.Append(" FINE_VALIDITA = :pFINE_VALIDITA")

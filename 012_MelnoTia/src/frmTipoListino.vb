@@ -59,7 +59,7 @@ Public Class frmTipoListino
         oColT.HeaderText = ""
         oColT.Visible = False
         oColT.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-        oColT.Width = 0
+        oColT.Width = oColT.MinimumWidth
         dgvTIPO_LISTINO.Columns.Add(oColT)
 
         oColT = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -67,7 +67,7 @@ Public Class frmTipoListino
         oColT.HeaderText = "Descrizione"
         oColT.Visible = True
         oColT.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
-        oColT.Width = 0
+        oColT.Width = oColT.MinimumWidth
         dgvTIPO_LISTINO.Columns.Add(oColT)
 
         InitGridFasce()
@@ -86,7 +86,7 @@ Public Class frmTipoListino
         oColT.DataPropertyName = "IDTIPO_LISTINO"
         oColT.HeaderText = ""
         oColT.Visible = False
-        oColT.Width = 0
+        oColT.Width = oColT.MinimumWidth
         oColT.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
         dgvFASCE.Columns.Add(oColT)
 
@@ -94,7 +94,7 @@ Public Class frmTipoListino
         oColT.DataPropertyName = "IDGIORNO"
         oColT.HeaderText = ""
         oColT.Visible = False
-        oColT.Width = 0
+        oColT.Width = oColT.MinimumWidth
         oColT.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
         dgvFASCE.Columns.Add(oColT)
 

@@ -44,7 +44,7 @@ Public Class frmValiditaOggetto
         ' week of year (1–52).
         Select Case oValidita.ModalitaRangeGiorniSettimana
 
-            Case clsValiditaOggetto.defModRangeGiorniSettimana.SoloAlcuniGiorniSettimana
+            Case clsValiditaOggetto.defModRangeGiorniSettimana.AlcuniGiorniSettimana
                 radioGIORNI_SETTIMANA.Checked = True
                 ' Value is set to 1 first, so it lies inside every range set next, before Minimum
                 ' and Maximum change.
@@ -59,11 +59,11 @@ Public Class frmValiditaOggetto
                 numInizioGiorni.Enabled = False
                 numFineGiorni.Enabled = False
 
-            Case clsValiditaOggetto.defModRangeGiorniSettimana.AlcuniGiorniMese
+            Case clsValiditaOggetto.defModRangeGiorniSettimana.Giorni
 
                 Select Case oValidita.ModalitaRangeGiorni
 
-                    Case clsValiditaOggetto.defModRangeGiorni.AlcuniGiorniMese
+                    Case clsValiditaOggetto.defModRangeGiorni.Mese
                         radioGIORNI_MESE.Checked = True
                         numInizioGiorni.Value = 1
                         numInizioGiorni.Minimum = 1
@@ -76,7 +76,7 @@ Public Class frmValiditaOggetto
                         numInizioGiorni.Enabled = True
                         numFineGiorni.Enabled = True
 
-                    Case clsValiditaOggetto.defModRangeGiorni.AlcuniGiorniAnno
+                    Case clsValiditaOggetto.defModRangeGiorni.Anno
                         radioGIORNI_ANNO.Checked = True
                         numInizioGiorni.Value = 1
                         numInizioGiorni.Minimum = 1
@@ -96,11 +96,11 @@ Public Class frmValiditaOggetto
                 numInizioGiorni.Value = oValidita.GiorniInizio
                 numFineGiorni.Value = oValidita.GiorniFine
 
-            Case clsValiditaOggetto.defModRangeGiorniSettimana.AlcuneSettimaneMese
+            Case clsValiditaOggetto.defModRangeGiorniSettimana.GiorniSettimana
 
                 Select Case oValidita.ModalitaRangeGiorni
 
-                    Case clsValiditaOggetto.defModRangeGiorni.AlcuniGiorniMese
+                    Case clsValiditaOggetto.defModRangeGiorni.Mese
                         radioGIORNI_SETTIMANA_MESE.Checked = True
                         numInizioGiorni.Value = 1
                         numInizioGiorni.Minimum = 1
@@ -113,7 +113,7 @@ Public Class frmValiditaOggetto
                         numInizioGiorni.Enabled = True
                         numFineGiorni.Enabled = True
 
-                    Case clsValiditaOggetto.defModRangeGiorni.AlcuniGiorniAnno
+                    Case clsValiditaOggetto.defModRangeGiorni.Anno
                         radioGIORNI_SETTIMANA_ANNO.Checked = True
                         numInizioGiorni.Value = 1
                         numInizioGiorni.Minimum = 1
@@ -203,29 +203,29 @@ Public Class frmValiditaOggetto
 
         Select Case oValidita.ModalitaRangeGiorniSettimana
 
-            Case clsValiditaOggetto.defModRangeGiorniSettimana.SoloAlcuniGiorniSettimana
+            Case clsValiditaOggetto.defModRangeGiorniSettimana.AlcuniGiorniSettimana
                 ' In the week-of-month and week-of-year modes, both labels get the same text with
                 ' a different suffix.
                 lblNumGiorniInizio.Text = oValidita.GetDescGGSettimanaValidi
                 lblNumGiorniFine.Text = ""
 
-            Case clsValiditaOggetto.defModRangeGiorniSettimana.AlcuniGiorniMese
+            Case clsValiditaOggetto.defModRangeGiorniSettimana.Giorni
                 Select Case oValidita.ModalitaRangeGiorni
-                    Case clsValiditaOggetto.defModRangeGiorni.AlcuniGiorniMese
+                    Case clsValiditaOggetto.defModRangeGiorni.Mese
                         lblNumGiorniInizio.Text = "Solo " & oValidita.GetDescGGSettimanaValidi
                         lblNumGiorniFine.Text = ""
-                    Case clsValiditaOggetto.defModRangeGiorni.AlcuniGiorniAnno
+                    Case clsValiditaOggetto.defModRangeGiorni.Anno
                         lblNumGiorniInizio.Text = "Solo " & oValidita.GetDescGGSettimanaValidi
                         lblNumGiorniFine.Text = ""
                 End Select
 
-            Case clsValiditaOggetto.defModRangeGiorniSettimana.AlcuneSettimaneMese
+            Case clsValiditaOggetto.defModRangeGiorniSettimana.GiorniSettimana
 
                 Select Case oValidita.ModalitaRangeGiorni
-                    Case clsValiditaOggetto.defModRangeGiorni.AlcuniGiorniMese
+                    Case clsValiditaOggetto.defModRangeGiorni.Mese
                         lblNumGiorniInizio.Text = oValidita.GetDescGGSettimanaValidi & " del mese."
                         lblNumGiorniFine.Text = oValidita.GetDescGGSettimanaValidi & " del mese."
-                    Case clsValiditaOggetto.defModRangeGiorni.AlcuniGiorniAnno
+                    Case clsValiditaOggetto.defModRangeGiorni.Anno
                         lblNumGiorniInizio.Text = oValidita.GetDescGGSettimanaValidi & " dell'anno."
                         lblNumGiorniFine.Text = oValidita.GetDescGGSettimanaValidi & " dell'anno."
                 End Select
@@ -245,33 +245,33 @@ Public Class frmValiditaOggetto
             oValidita.FinePeriodo = IIf(dtFINE_PERIODO.Value.Date = dtFINE_PERIODO.MaxDate.Date, Date.MaxValue.Date, dtFINE_PERIODO.Value.Date)
 
             If radioGIORNI_SETTIMANA.Checked Then
-                oValidita.ModalitaRangeGiorniSettimana = clsValiditaOggetto.defModRangeGiorniSettimana.SoloAlcuniGiorniSettimana
+                oValidita.ModalitaRangeGiorniSettimana = clsValiditaOggetto.defModRangeGiorniSettimana.AlcuniGiorniSettimana
                 ' In weekday-only mode no day numbers are used and 0 is stored.
                 ' ModalitaRangeGiorni keeps its previous value.
                 oValidita.GiorniInizio = 0
                 oValidita.GiorniFine = 0
 
             ElseIf radioGIORNI_MESE.Checked Then
-                oValidita.ModalitaRangeGiorniSettimana = clsValiditaOggetto.defModRangeGiorniSettimana.AlcuniGiorniMese
-                oValidita.ModalitaRangeGiorni = clsValiditaOggetto.defModRangeGiorni.AlcuniGiorniMese
+                oValidita.ModalitaRangeGiorniSettimana = clsValiditaOggetto.defModRangeGiorniSettimana.Giorni
+                oValidita.ModalitaRangeGiorni = clsValiditaOggetto.defModRangeGiorni.Mese
                 oValidita.GiorniInizio = numInizioGiorni.Value
                 oValidita.GiorniFine = numFineGiorni.Value
 
             ElseIf radioGIORNI_ANNO.Checked Then
-                oValidita.ModalitaRangeGiorniSettimana = clsValiditaOggetto.defModRangeGiorniSettimana.AlcuniGiorniMese
-                oValidita.ModalitaRangeGiorni = clsValiditaOggetto.defModRangeGiorni.AlcuniGiorniAnno
+                oValidita.ModalitaRangeGiorniSettimana = clsValiditaOggetto.defModRangeGiorniSettimana.Giorni
+                oValidita.ModalitaRangeGiorni = clsValiditaOggetto.defModRangeGiorni.Anno
                 oValidita.GiorniInizio = numInizioGiorni.Value
                 oValidita.GiorniFine = numFineGiorni.Value
 
             ElseIf radioGIORNI_SETTIMANA_MESE.Checked Then
-                oValidita.ModalitaRangeGiorniSettimana = clsValiditaOggetto.defModRangeGiorniSettimana.AlcuneSettimaneMese
-                oValidita.ModalitaRangeGiorni = clsValiditaOggetto.defModRangeGiorni.AlcuniGiorniMese
+                oValidita.ModalitaRangeGiorniSettimana = clsValiditaOggetto.defModRangeGiorniSettimana.GiorniSettimana
+                oValidita.ModalitaRangeGiorni = clsValiditaOggetto.defModRangeGiorni.Mese
                 oValidita.GiorniInizio = numInizioGiorni.Value
                 oValidita.GiorniFine = numFineGiorni.Value
 
             ElseIf radioGIORNI_SETTIMANA_ANNO.Checked Then
-                oValidita.ModalitaRangeGiorniSettimana = clsValiditaOggetto.defModRangeGiorniSettimana.AlcuneSettimaneMese
-                oValidita.ModalitaRangeGiorni = clsValiditaOggetto.defModRangeGiorni.AlcuniGiorniAnno
+                oValidita.ModalitaRangeGiorniSettimana = clsValiditaOggetto.defModRangeGiorniSettimana.GiorniSettimana
+                oValidita.ModalitaRangeGiorni = clsValiditaOggetto.defModRangeGiorni.Anno
                 oValidita.GiorniInizio = numInizioGiorni.Value
                 oValidita.GiorniFine = numFineGiorni.Value
 

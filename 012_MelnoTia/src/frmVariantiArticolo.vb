@@ -30,6 +30,8 @@ Public Class frmVariantiArticolo
         ''' </summary>
         Public Overrides ReadOnly Property LayoutEngine() As System.Windows.Forms.Layout.LayoutEngine
             Get
+                ' Mono's ListView constructor asks for the engine before the field is set.
+                If oEngine Is Nothing Then oEngine = New clsLayoutengineItems
                 Return oEngine
             End Get
 
@@ -373,7 +375,7 @@ Public Class frmVariantiArticolo
                             ' shows a message, so each id appears once per collection.
                             If Not CategoriaLinked.Varianti.Contains(oArt.IdArticolo.ToString) Then
                                 oVariante = New clsVarianteArticolo(oArt)
-                                oVariante.TipoVariante = clsVarianteArticolo.DefTipoVariante.NONE
+                                oVariante.TipoVariante = clsVarianteArticolo.DefTipoVariante.NonDefinito
                                 Dim oNode As clsNodeListViewItem = Nothing
                                 If oArt.Image Is Nothing Then
                                     oNode = New clsNodeListViewItem(CLng(oVariante.IdArticolo.ToString), oVariante.Descr, Nothing, "I0")
@@ -406,7 +408,7 @@ Public Class frmVariantiArticolo
 
                             If Not Me.ArticoloLink.VariantiArticolo.Contains(oArt.IdArticolo.ToString) Then
                                 oVariante = New clsVarianteArticolo(oArt)
-                                oVariante.TipoVariante = clsVarianteArticolo.DefTipoVariante.NONE
+                                oVariante.TipoVariante = clsVarianteArticolo.DefTipoVariante.NonDefinito
                                 Dim oNode As clsNodeListViewItem = Nothing
 
                                 If oArt.Image Is Nothing Then

@@ -43,8 +43,8 @@ Partial Class usrDateTimePikerValidita
         Me.dtINIZIO.ShowUpDown = True
         Me.dtINIZIO.Size = New System.Drawing.Size(310, 23)
         Me.dtINIZIO.TabIndex = 0
-        Me.dtINIZIO.TipoData = ClassiArticolo.ClassiArticoli.TipoDataValidita.DataInizioValidita
-        Me.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.visibleDATA
+        Me.dtINIZIO.TipoData = ClassiArticolo.ClassiArticoli.TipoDataValidita.Inizio
+        Me.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData
         Me.dtINIZIO.TranslateObject = False
         '
         'pnlInizio
@@ -92,8 +92,8 @@ Partial Class usrDateTimePikerValidita
         Me.dtFINE.ShowUpDown = True
         Me.dtFINE.Size = New System.Drawing.Size(310, 23)
         Me.dtFINE.TabIndex = 0
-        Me.dtFINE.TipoData = ClassiArticolo.ClassiArticoli.TipoDataValidita.DataFineValidita
-        Me.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.visibleDATA
+        Me.dtFINE.TipoData = ClassiArticolo.ClassiArticoli.TipoDataValidita.Fine
+        Me.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData
         Me.dtFINE.TranslateObject = False
         '
         'lblA

@@ -31,14 +31,14 @@ Public Class usrDateTimePikerValidita
     End Property
     ''' <summary>
     ''' Default property indexed by the enabled state, so a caller can write ctl(True) = date. A
-    ''' Date Nothing equals Date.MinValue, so passing either sets the start to noData.
+    ''' Date Nothing equals Date.MinValue, so passing either sets the start to Immediato.
     ''' </summary>
     Default WriteOnly Property InitialDataInizio(ByVal Enabled As Boolean) As Date
         Set(ByVal value As Date)
             If value = Nothing Then
-                dtINIZIO.TipoValore() = ClassiArticolo.ClassiArticoli.TipoValoreData.noData
+                dtINIZIO.TipoValore() = ClassiArticolo.ClassiArticoli.TipoValoreData.Immediato
             Else
-                Me.dtINIZIO.TipoValore() = ClassiArticolo.ClassiArticoli.TipoValoreData.visibleDATA
+                Me.dtINIZIO.TipoValore() = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData
                 dtINIZIO.Value = value
             End If
             ' Enabled is applied in both branches, including when no date is set.
@@ -47,11 +47,11 @@ Public Class usrDateTimePikerValidita
     End Property
     WriteOnly Property InitialDataFine(ByVal Enabled As Boolean) As Date
         Set(ByVal value As Date)
-            ' A missing end date becomes minData, not noData as for the start.
+            ' A missing end date becomes Indefinito, not Immediato as for the start.
             If value = Nothing Then
-                Me.dtFINE.TipoValore() = ClassiArticolo.ClassiArticoli.TipoValoreData.minData
+                Me.dtFINE.TipoValore() = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito
             Else
-                Me.dtFINE.TipoValore() = ClassiArticolo.ClassiArticoli.TipoValoreData.visibleDATA
+                Me.dtFINE.TipoValore() = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData
                 dtFINE.Value = value
             End If
             dtFINE.Enabled = Enabled

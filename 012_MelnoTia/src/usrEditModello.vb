@@ -204,7 +204,7 @@ Public Class usrEditModello
                 ' Table layout: one column per name, in NomiProprieta order, starting at column 1.
                 ' Row 1 holds only the description and row 2 only the edit control. Example: three
                 ' names give columns 1 to 3 and six cells.
-                If Modello.TipoLayoutModello = ClassiArticolo.ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.TABELLA_ORIZZONTALE Then   'a Tabella Orizzinatale
+                If Modello.TipoLayoutModello = ClassiArticolo.ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.Tabella Then   'a Tabella Orizzinatale
                     Me.chkStyleGridTAB.Checked = True
                     Me.chkStyleGridFORM.Checked = False
 
@@ -246,7 +246,7 @@ Public Class usrEditModello
                         Me.GridModello.Controls.Add(oCell)
 
                     Next
-                ElseIf Modello.TipoLayoutModello = ClassiArticolo.ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.FORM_VERTICALE Then
+                ElseIf Modello.TipoLayoutModello = ClassiArticolo.ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.Campi Then
                     Me.chkStyleGridTAB.Checked = False
                     Me.chkStyleGridFORM.Checked = True
 
@@ -758,9 +758,9 @@ Public Class usrEditModello
         ' The saved layout follows the field-layout check box; otherwise the template is saved as
         ' table layout.
         If Me.chkStyleGridFORM.Checked Then
-            oModello.TipoLayoutModello = ClassiArticolo.ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.FORM_VERTICALE
+            oModello.TipoLayoutModello = ClassiArticolo.ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.Campi
         Else
-            oModello.TipoLayoutModello = ClassiArticolo.ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.TABELLA_ORIZZONTALE
+            oModello.TipoLayoutModello = ClassiArticolo.ClassiArticoli.clsModelloProprieta.DefTipoLayoutModello.Tabella
         End If
 
         ' Each pass of this outer loop saves the not-yet-saved property whose cell is topmost,

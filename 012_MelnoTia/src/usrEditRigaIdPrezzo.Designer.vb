@@ -441,8 +441,8 @@ Partial Class usrEditRigaIdPrezzo
         Me.dtINIZIO.Name = "dtINIZIO"
         Me.dtINIZIO.Size = New System.Drawing.Size(240, 23)
         Me.dtINIZIO.TabIndex = 3
-        Me.dtINIZIO.TipoData = ClassiArticolo.ClassiArticoli.TipoDataValidita.DataInizio
-        Me.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value
+        Me.dtINIZIO.TipoData = ClassiArticolo.ClassiArticoli.TipoDataValidita.Inizio
+        Me.dtINIZIO.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData
         Me.dtINIZIO.TranslateObject = False
         Me.dtINIZIO.Value = New Date(2012, 11, 14, 19, 33, 55, 773)
         '
@@ -455,8 +455,8 @@ Partial Class usrEditRigaIdPrezzo
         Me.dtFINE.Name = "dtFINE"
         Me.dtFINE.Size = New System.Drawing.Size(240, 23)
         Me.dtFINE.TabIndex = 5
-        Me.dtFINE.TipoData = ClassiArticolo.ClassiArticoli.TipoDataValidita.DataFine
-        Me.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Value
+        Me.dtFINE.TipoData = ClassiArticolo.ClassiArticoli.TipoDataValidita.Fine
+        Me.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData
         Me.dtFINE.TranslateObject = False
         '
         'lblSeModificato

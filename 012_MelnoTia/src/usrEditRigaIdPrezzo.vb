@@ -149,20 +149,20 @@ Public Class usrEditRigaIdPrezzo
                 ' A start equal to GetNowFixedInizio is shown as "from now" rather than as a date.
                 ' This matches only when the row is built with the same fixed moment that was used
                 ' to store it.
-                dtINIZIO.TipoValore = TipoValoreData.DataInizioNow
+                dtINIZIO.TipoValore = TipoValoreData.Immediato
             Else
-                dtINIZIO.TipoValore = TipoValoreData.Value
+                dtINIZIO.TipoValore = TipoValoreData.EditData
                 dtINIZIO.Value = oListino.InizioIdPrezzo
             End If
 
-            ' No end date means open-ended (DataFinale). An end equal to the fixed moment is shown
+            ' No end date means open-ended (Indefinito). An end equal to the fixed moment is shown
             ' as "until now".
             If oListino.FineIdPrezzo = Nothing Then
-                dtFINE.TipoValore = TipoValoreData.DataFinale
+                dtFINE.TipoValore = TipoValoreData.Indefinito
             ElseIf oListino.FineIdPrezzo = GetNowFixedFine() Then
-                dtFINE.TipoValore = TipoValoreData.DataInizioNow
+                dtFINE.TipoValore = TipoValoreData.Immediato
             Else
-                dtFINE.TipoValore = TipoValoreData.Value
+                dtFINE.TipoValore = TipoValoreData.EditData
                 dtFINE.Value = oListino.FineIdPrezzo
             End If
 
@@ -198,18 +198,18 @@ Public Class usrEditRigaIdPrezzo
                         End If
 
                         If oListino.InizioIdPrezzo = Nothing OrElse oListino.InizioIdPrezzo = GetNowFixedInizio() Then
-                            dtINIZIO.TipoValore = TipoValoreData.DataInizioNow
+                            dtINIZIO.TipoValore = TipoValoreData.Immediato
                         Else
-                            dtINIZIO.TipoValore = TipoValoreData.Value
+                            dtINIZIO.TipoValore = TipoValoreData.EditData
                             dtINIZIO.Value = oListino.InizioIdPrezzo
                         End If
 
                         If oListino.FineIdPrezzo = Nothing Then
-                            dtFINE.TipoValore = TipoValoreData.DataFinale
+                            dtFINE.TipoValore = TipoValoreData.Indefinito
                         ElseIf oListino.FineIdPrezzo = GetNowFixedFine() Then
-                            dtFINE.TipoValore = TipoValoreData.DataInizioNow
+                            dtFINE.TipoValore = TipoValoreData.Immediato
                         Else
-                            dtFINE.TipoValore = TipoValoreData.Value
+                            dtFINE.TipoValore = TipoValoreData.EditData
                             dtFINE.Value = oListino.FineIdPrezzo
                         End If
                         txtQTA_UNI.Number = oListino.QtaUni
@@ -232,15 +232,15 @@ Public Class usrEditRigaIdPrezzo
                         ' OldInizioIdPrezzo and only the end date is enabled. Quantity and price
                         ' boxes stay disabled, and the price recalculations, which test
                         ' dtINIZIO.Enabled, never re-enable them.
-                        dtINIZIO.TipoValore = TipoValoreData.Value
+                        dtINIZIO.TipoValore = TipoValoreData.EditData
                         dtINIZIO.Value = oListino.OldInizioIdPrezzo
 
                         If oListino.FineIdPrezzo = Nothing Then
-                            dtFINE.TipoValore = TipoValoreData.DataFinale
+                            dtFINE.TipoValore = TipoValoreData.Indefinito
                         ElseIf oListino.FineIdPrezzo = GetNowFixedFine() Then
-                            dtFINE.TipoValore = TipoValoreData.DataInizioNow
+                            dtFINE.TipoValore = TipoValoreData.Immediato
                         Else
-                            dtFINE.TipoValore = TipoValoreData.Value
+                            dtFINE.TipoValore = TipoValoreData.EditData
                             dtFINE.Value = oListino.FineIdPrezzo
                         End If
 
@@ -263,15 +263,15 @@ Public Class usrEditRigaIdPrezzo
 
                 Else
                     ' Storico
-                    dtINIZIO.TipoValore = TipoValoreData.Value
+                    dtINIZIO.TipoValore = TipoValoreData.EditData
                     dtINIZIO.Value = oListino.OldInizioIdPrezzo
 
                     If oListino.FineIdPrezzo = Nothing Then
-                        dtFINE.TipoValore = TipoValoreData.DataFinale
+                        dtFINE.TipoValore = TipoValoreData.Indefinito
                     ElseIf oListino.FineIdPrezzo = GetNowFixedFine() Then
-                        dtFINE.TipoValore = TipoValoreData.DataInizioNow
+                        dtFINE.TipoValore = TipoValoreData.Immediato
                     Else
-                        dtFINE.TipoValore = TipoValoreData.Value
+                        dtFINE.TipoValore = TipoValoreData.EditData
                         dtFINE.Value = oListino.FineIdPrezzo
                     End If
 
@@ -295,15 +295,15 @@ Public Class usrEditRigaIdPrezzo
                 Else
                     Me.Stato = DefStatoIdPrezzo.StoricoEliminato
                 End If
-                dtINIZIO.TipoValore = TipoValoreData.Value
+                dtINIZIO.TipoValore = TipoValoreData.EditData
                 dtINIZIO.Value = oListino.OldInizioIdPrezzo
 
                 If oListino.FineIdPrezzo = Nothing Then
-                    dtFINE.TipoValore = TipoValoreData.DataFinale
+                    dtFINE.TipoValore = TipoValoreData.Indefinito
                 ElseIf oListino.FineIdPrezzo = GetNowFixedFine() Then
-                    dtFINE.TipoValore = TipoValoreData.DataInizioNow
+                    dtFINE.TipoValore = TipoValoreData.Immediato
                 Else
-                    dtFINE.TipoValore = TipoValoreData.Value
+                    dtFINE.TipoValore = TipoValoreData.EditData
                     dtFINE.Value = oListino.FineIdPrezzo
                 End If
 
@@ -673,16 +673,16 @@ Public Class usrEditRigaIdPrezzo
                     cDescr &= IIf(cDescr.Trim = "", "", " ") & Me.Listino.Iva.Descr
                 End If
                 ' Reads the picker mode, not Listino, so the text follows what the row shows.
-                If Me.dtINIZIO.TipoValore = TipoValoreData.DataInizioNow Then
+                If Me.dtINIZIO.TipoValore = TipoValoreData.Immediato Then
                     cDescr &= IIf(cDescr.Trim = "", "", " ") & "Da ora"
-                ElseIf Me.dtINIZIO.TipoValore = TipoValoreData.Value Then
+                ElseIf Me.dtINIZIO.TipoValore = TipoValoreData.EditData Then
                     cDescr &= IIf(cDescr.Trim = "", "", " ") & "Da " & Me.dtINIZIO.Value.Day.ToString("00") & "-" & Me.dtINIZIO.Value.Month.ToString("00") & "-" & Me.dtINIZIO.Value.Year.ToString("0000") & " " & Me.dtINIZIO.Value.Hour.ToString("00") & "." & Me.dtINIZIO.Value.Minute.ToString("00") & "." & Me.dtINIZIO.Value.Second.ToString("00")
                 End If
-                If Me.dtFINE.TipoValore = TipoValoreData.DataInizioNow Then
+                If Me.dtFINE.TipoValore = TipoValoreData.Immediato Then
                     cDescr &= IIf(cDescr.Trim = "", "", " ") & "Fino ad ora"
-                ElseIf Me.dtFINE.TipoValore = TipoValoreData.Value Then
+                ElseIf Me.dtFINE.TipoValore = TipoValoreData.EditData Then
                     cDescr &= IIf(cDescr.Trim = "", "", " ") & "Fino a " & Me.dtFINE.Value.Day.ToString("00") & "-" & Me.dtFINE.Value.Month.ToString("00") & "-" & Me.dtFINE.Value.Year.ToString("0000") & " " & Me.dtFINE.Value.Hour.ToString("00") & "." & Me.dtFINE.Value.Minute.ToString("00") & "." & Me.dtFINE.Value.Second.ToString("00")
-                ElseIf Me.dtFINE.TipoValore = TipoValoreData.DataFinale Then
+                ElseIf Me.dtFINE.TipoValore = TipoValoreData.Indefinito Then
                     cDescr &= IIf(cDescr.Trim = "", "", " ") & "Fino alla prossima modifica"
                 End If
             End If
@@ -932,9 +932,9 @@ Public Class usrEditRigaIdPrezzo
     Private Sub dtINIZIO_TipoValoreChanged(ByVal Tipo As ClassiArticolo.ClassiArticoli.TipoValoreData, ByVal Value As Date)
         If dtINIZIO.Enabled Then
             If Not Listino Is Nothing Then
-                If Tipo = TipoValoreData.Value Then
+                If Tipo = TipoValoreData.EditData Then
                     Listino.InizioIdPrezzo = Value
-                ElseIf Tipo = TipoValoreData.DataInizioNow Then
+                ElseIf Tipo = TipoValoreData.Immediato Then
                     Listino.InizioIdPrezzo = GetNowFixedInizio()
                 End If
                 Call ViewSeModificato()
@@ -945,7 +945,7 @@ Public Class usrEditRigaIdPrezzo
     Private Sub dtINIZIO_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtINIZIO.ValueChanged
         If dtINIZIO.Enabled Then
             If Not Listino Is Nothing Then
-                If dtINIZIO.TipoValore = TipoValoreData.Value Then
+                If dtINIZIO.TipoValore = TipoValoreData.EditData Then
                     Listino.InizioIdPrezzo = dtINIZIO.Value
                 Else
                     ' Any mode other than Value stores now plus one second as the start.
@@ -962,14 +962,14 @@ Public Class usrEditRigaIdPrezzo
 
     ''' <summary>
     ''' The three modes store an explicit date, the fixed moment, or the zero Date for open-ended.
-    ''' SetControlDataInizioFine reads the zero Date back as DataFinale.
+    ''' SetControlDataInizioFine reads the zero Date back as Indefinito.
     ''' </summary>
     Private Sub dtFINE_TipoValueIsChanged(ByVal Tipo As ClassiArticolo.ClassiArticoli.TipoValoreData, ByVal Value As Date) Handles dtFINE.TipoValueIsChanged
         If dtFINE.Enabled Then
             If Not Listino Is Nothing Then
-                If dtFINE.TipoValore = TipoValoreData.Value Then
+                If dtFINE.TipoValore = TipoValoreData.EditData Then
                     Listino.FineIdPrezzo = dtFINE.Value
-                ElseIf dtFINE.TipoValore = TipoValoreData.DataInizioNow Then
+                ElseIf dtFINE.TipoValore = TipoValoreData.Immediato Then
                     Listino.FineIdPrezzo = GetNowFixedFine()
                 Else
                     Listino.FineIdPrezzo = #12:00:00 AM#
@@ -985,9 +985,9 @@ Public Class usrEditRigaIdPrezzo
     Private Sub dtFINE_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtFINE.ValueChanged
         If dtFINE.Enabled Then
             If Not Listino Is Nothing Then
-                If dtFINE.TipoValore = TipoValoreData.Value Then
+                If dtFINE.TipoValore = TipoValoreData.EditData Then
                     Listino.FineIdPrezzo = dtFINE.Value
-                ElseIf dtFINE.TipoValore = TipoValoreData.DataInizioNow Then
+                ElseIf dtFINE.TipoValore = TipoValoreData.Immediato Then
                     Listino.FineIdPrezzo = GetNowFixedFine()
                 Else
                     Listino.FineIdPrezzo = #12:00:00 AM#
@@ -1177,7 +1177,7 @@ Public Class usrEditRigaIdPrezzo
     Private Sub dtINIZIO_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dtINIZIO.KeyDown
         If e.KeyCode = Keys.Return Or e.KeyCode = Keys.Tab Then
 
-            If dtFINE.Enabled And dtFINE.TipoValore = TipoValoreData.Value Then
+            If dtFINE.Enabled And dtFINE.TipoValore = TipoValoreData.EditData Then
                 dtFINE.Select()
             ElseIf txtQTA_UNI.Enabled And txtQTA_UNI.Visible Then
                 txtQTA_UNI.Select()
@@ -1251,7 +1251,7 @@ Public Class usrEditRigaIdPrezzo
                 RaiseEvent LastControlLostFocus(Me)
             End If
         ElseIf e.KeyCode = Keys.Up Then
-            If dtFINE.Enabled And dtFINE.Visible And dtFINE.TipoValore = TipoValoreData.Value Then
+            If dtFINE.Enabled And dtFINE.Visible And dtFINE.TipoValore = TipoValoreData.EditData Then
                 dtFINE.Select()
             ElseIf dtINIZIO.Enabled And dtINIZIO.Visible Then
                 dtINIZIO.Select()
@@ -1278,7 +1278,7 @@ Public Class usrEditRigaIdPrezzo
         ElseIf e.KeyCode = Keys.Up Then
             If txtQTA_UNI.Enabled And txtQTA_UNI.Visible Then
                 txtQTA_UNI.Select()
-            ElseIf dtFINE.Enabled And dtFINE.Visible And dtFINE.TipoValore = TipoValoreData.Value Then
+            ElseIf dtFINE.Enabled And dtFINE.Visible And dtFINE.TipoValore = TipoValoreData.EditData Then
                 dtFINE.Select()
             ElseIf dtINIZIO.Enabled And dtINIZIO.Visible Then
                 dtINIZIO.Select()
@@ -1305,7 +1305,7 @@ Public Class usrEditRigaIdPrezzo
                 txtQtaMin.Select()
             ElseIf txtQTA_UNI.Enabled And txtQTA_UNI.Visible Then
                 txtQTA_UNI.Select()
-            ElseIf dtFINE.Enabled And dtFINE.Visible And dtFINE.TipoValore = TipoValoreData.Value Then
+            ElseIf dtFINE.Enabled And dtFINE.Visible And dtFINE.TipoValore = TipoValoreData.EditData Then
                 dtFINE.Select()
             ElseIf dtINIZIO.Enabled And dtINIZIO.Visible Then
                 dtINIZIO.Select()
@@ -1332,7 +1332,7 @@ Public Class usrEditRigaIdPrezzo
                 txtQtaMin.Select()
             ElseIf txtQTA_UNI.Enabled And txtQTA_UNI.Visible Then
                 txtQTA_UNI.Select()
-            ElseIf dtFINE.Enabled And dtFINE.Visible And dtFINE.TipoValore = TipoValoreData.Value Then
+            ElseIf dtFINE.Enabled And dtFINE.Visible And dtFINE.TipoValore = TipoValoreData.EditData Then
                 dtFINE.Select()
             ElseIf dtINIZIO.Enabled And dtINIZIO.Visible Then
                 dtINIZIO.Select()
@@ -1362,7 +1362,7 @@ Public Class usrEditRigaIdPrezzo
                 txtQtaMin.Select()
             ElseIf txtQTA_UNI.Enabled And txtQTA_UNI.Visible Then
                 txtQTA_UNI.Select()
-            ElseIf dtFINE.Enabled And dtFINE.Visible And dtFINE.TipoValore = TipoValoreData.Value Then
+            ElseIf dtFINE.Enabled And dtFINE.Visible And dtFINE.TipoValore = TipoValoreData.EditData Then
                 dtFINE.Select()
             ElseIf dtINIZIO.Enabled And dtINIZIO.Visible Then
                 dtINIZIO.Select()
@@ -1392,7 +1392,7 @@ Public Class usrEditRigaIdPrezzo
                 txtQtaMin.Select()
             ElseIf txtQTA_UNI.Enabled And txtQTA_UNI.Visible Then
                 txtQTA_UNI.Select()
-            ElseIf dtFINE.Enabled And dtFINE.Visible And dtFINE.TipoValore = TipoValoreData.Value Then
+            ElseIf dtFINE.Enabled And dtFINE.Visible And dtFINE.TipoValore = TipoValoreData.EditData Then
                 dtFINE.Select()
             ElseIf dtINIZIO.Enabled And dtINIZIO.Visible Then
                 dtINIZIO.Select()

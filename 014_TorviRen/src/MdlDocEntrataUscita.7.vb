@@ -30,7 +30,7 @@ Partial Public Module MdlDocEntrataUscita
         Public Function SaveDocMagazzino(ByVal Mittente As clsAnagrafica, ByVal Destinatario As clsAnagrafica, ByVal Documento As clsDocumento, ByVal FormDocumento As frmDocMagazzino) As Boolean Implements frmDocMagazzino.ISaverProvider.SaveDocMagazzino
             Dim bRet As Boolean = True
             Dim sMsg As String = ""
-            Dim Risp As PriradexMessageResult
+            Dim Risp As MsgBoxResult
             Dim IdNewDoc = Documento.IdDoc
 
             Dim frmWait As New frmWaitMessage

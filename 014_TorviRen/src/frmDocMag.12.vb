@@ -329,12 +329,12 @@ Partial Public Class frmDocMag
             ' Decimal Math.Round uses round-half-to-even. For example, 200 with 10% and then 5%
             ' gives 200 - 20 = 180, then 180 - 9 = 171, not 170.
             If nPrcSconto1 > 0 Then
-                nTotLordoScontato -= Math.Round(((nTotLordoScontato / 100) * nPrcSconto1), oListinoTmp.Arrotondamento)
-                nTotNettoScontato -= Math.Round(((nTotNettoScontato / 100) * nPrcSconto1), oListinoTmp.Arrotondamento)
+                nTotLordoScontato -= Math.Round(((nTotLordoScontato / 100) * nPrcSconto1), CInt(oListinoTmp.Arrotondamento))
+                nTotNettoScontato -= Math.Round(((nTotNettoScontato / 100) * nPrcSconto1), CInt(oListinoTmp.Arrotondamento))
             End If
             If nPrcSconto2 > 0 Then
-                nTotLordoScontato -= Math.Round(((nTotLordoScontato / 100) * nPrcSconto2), oListinoTmp.Arrotondamento)
-                nTotNettoScontato -= Math.Round(((nTotNettoScontato / 100) * nPrcSconto2), oListinoTmp.Arrotondamento)
+                nTotLordoScontato -= Math.Round(((nTotLordoScontato / 100) * nPrcSconto2), CInt(oListinoTmp.Arrotondamento))
+                nTotNettoScontato -= Math.Round(((nTotNettoScontato / 100) * nPrcSconto2), CInt(oListinoTmp.Arrotondamento))
             End If
             oRow.Cells("TOT_LORDO").Value = nTotLordo
             oRow.Cells("TOT_NETTO").Value = nTotNetto

@@ -6,13 +6,11 @@ Imports ClassiArticolo.ClassiArticoli.clsDocumento
 Partial Public Class frmDocMag
     Inherits frmBase
 
-    Private Property AnagraficaArticoli As ClassiArticolo.ClassiArticoli.clsAnagrafica
-
 #Region "Gestione Datagrid"
     Private Function GetNewRow(ByVal oRS As IRecordSet) As DataGridViewRow
         Dim oArticolo As New clsArticolo(oRS.Fields("idarticolo").Value, Connection)
-        Dim oScalaUdm As New clsScalaUDM(oRS.Fields("idudm").Value, oRS.Fields("scala_udm").Value, Connection)
-        Dim oListino As New clsListino(oRS.Fields("idprezzo").Value, Connection)
+        Dim oScalaUdm As New clsScalaUDM(CLng(oRS.Fields("idudm").Value), CLng(oRS.Fields("scala_udm").Value), Connection)
+        Dim oListino As New clsListino(CLng(oRS.Fields("idprezzo").Value), Connection)
         ' IIf evaluates both branches, so Value is read even when the field is null; a null field
         ' yields 0.
         Dim nNumConfezioni As Decimal = IIf(oRS.Fields("num_confezioni").IsNull, 0, oRS.Fields("num_confezioni").Value)

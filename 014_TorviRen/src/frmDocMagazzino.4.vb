@@ -10,7 +10,6 @@ Partial Public Class frmDocMagazzino
 #End Region
 
 #Region " Properties "
-    Public Property Documento As clsDocumento
 #End Region
 
 #Region " Methods "
@@ -213,7 +212,7 @@ Partial Public Class frmDocMagazzino
             ' Every scale sharing the article's unit of measure is listed, in scale order.
             Dim oRs As IRecordSet = Connection.ExecuteQuery(sSQL, New clsParameters(":pIDUDM", Articolo.ScalaUdm.IdUdm))
             While oRs.EOF = False
-                Dim UomDest As New clsScalaUDM(oRs.Fields("idudm").Value, oRs.Fields("scala_udm").Value, oRs.Fields("descr").Value.ToString, oRs.Fields("sigla").Value.ToString)
+                Dim UomDest As New clsScalaUDM(CLng(oRs.Fields("idudm").Value), CLng(oRs.Fields("scala_udm").Value), oRs.Fields("descr").Value.ToString, oRs.Fields("sigla").Value.ToString)
                 Me.cmbUDM.Items.Add(UomDest)
                 ' The article's own scale is preselected. If none of the rows matches it, the
                 ' combo has no selection.

@@ -19,8 +19,8 @@ Partial Public Class frmDocMagazzino
         Dim oArticolo As clsArticolo = New clsArticolo(oRS.Fields("idarticolo").Value, Connection)
         Dim oCategoria As clsCategoriaArticolo = oArticolo.Categoria
         Dim nQta As Decimal = oRS.Fields("qta").Value
-        Dim oListino As clsListino = New clsListino(oRS.Fields("idprezzo").Value, Connection)
-        Dim oScalaUdm As clsScalaUDM = New clsScalaUDM(oRS.Fields("idudm").Value, oRS.Fields("scala_udm").Value, Connection)
+        Dim oListino As clsListino = New clsListino(CLng(oRS.Fields("idprezzo").Value), Connection)
+        Dim oScalaUdm As clsScalaUDM = New clsScalaUDM(CLng(oRS.Fields("idudm").Value), CLng(oRS.Fields("scala_udm").Value), Connection)
 
         Return GetNewRow(nIDVEND, oArticolo, oCategoria, nQta, oListino, oScalaUdm)
     End Function

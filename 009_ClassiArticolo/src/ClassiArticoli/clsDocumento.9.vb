@@ -110,6 +110,7 @@ Partial Public Class clsDocumento
         OrdineFornitore = DocumentoORDINE_FORNITORE
         Ordine_Da_Fornitore = DocumentoORDINE_FORNITORE
         OrdineCaricoASupplier = DocumentoORDINE_FORNITORE
+        OrdV_PAGATO_IN_NEGOZIO = DocumentoORDINE_FORNITORE
         Trasferimento = DocumentoTrasferimentoInterno
         ' Types of their own that only the other parts name.
         FatturaDifferita = 64

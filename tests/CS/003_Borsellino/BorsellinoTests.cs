@@ -185,5 +185,117 @@ namespace Tests.Borsellino
                 oDesk1.ChiudiBorsellino();
             }
         }
+
+        /// <summary>A new card, sold and topped up with the given amount.</summary>
+        private static clsTessera NewCard(IConnection oConn, string cPrefix, decimal nRicarica)
+        {
+            clsTessera oTessera = new clsTessera(oConn, cPrefix + DateTime.Now.ToString("HHmmssfff"), 1);
+            oTessera.Tipology = "STD";
+            oTessera.PIN = "1234";
+            oTessera.IdNegozioIns = oTessera.IdNegozioAgg = clsDriverTessera.IdNegozio;
+            oTessera.DescCassaAgg = "Cassa 1";
+            oTessera.DescOperatoreAgg = oTessera.TipoCassaAgg = "";
+            Assert.True(oTessera.Create());
+            Assert.NotNull(clsRicarica.Create(oConn, oTessera, "V", nRicarica, 0, false));
+            return oTessera;
+        }
+
+        [Fact]
+        public void CardPaysAReceiptTakesOverAnotherBalanceChangesPinIsDisabledAndListsItsUses()
+        {
+            clsDriverTessera.LocalOracleUser = "CINEMA";
+            Assert.True(clsDriverTessera.InitDriver(null, 0), clsDriverTessera.ErrorBorsellino);
+            IConnection oConn = clsDriverTessera.Connection;
+            clsTessera oTessera = NewCard(oConn, "R", 10m);
+
+            // a till receipt of 4.00 paid from the card; one of 100.00 is refused
+            IConnection oEvo = Open("evolution");
+            int nIdPag = 0;
+            foreach (decimal nImporto in new[] { 4m, 100m })
+            {
+                int nIdDoc = Convert.ToInt32(((System.Data.DataTable)oEvo.ExecuteQuery("select nvl(max(iddoc), 0) + 1 as id from documenti")).Rows[0]["id"]);
+                nIdPag = Convert.ToInt32(((System.Data.DataTable)oEvo.ExecuteQuery("select nvl(max(idpag), 0) + 1 as id from pagamenti")).Rows[0]["id"]);
+                oEvo.ExecuteNonQuery("insert into documenti (iddoc, idtip_doc, importo, perc_sconto, val_sconto, importo_scontato) values (:pId, 10, :pImp, 0, 0, :pImp)", new clsParameters(":pId", nIdDoc) { new clsParameter(":pImp", nImporto) }, true);
+                oEvo.ExecuteNonQuery("insert into pagamenti (idpag, iddoc, idscad, importo, data_pagamento) values (:pId, :pDoc, 1, :pImp, sysdate)", new clsParameters(":pId", nIdPag) { new clsParameter(":pDoc", nIdDoc), new clsParameter(":pImp", nImporto) }, true);
+                Assert.True(oTessera.InizioEmissioneEvolution(clsDriverTessera.IdNegozio));
+                Assert.Equal(nImporto == 4m, oTessera.PagaScontrino(oEvo, nIdPag));
+                oTessera.FineEmissioneEvolution();
+            }
+            oEvo.Close();
+            Assert.Equal(6m, clsTessera.GetSaldoTessera(oConn, oTessera.IdTessera, 1));
+
+            // its last use: the receipt payment, 4.00 out of 10.00
+            clsUtilizzoDettaglio oUso = clsUtilizzoDettaglio.GetUtilizzoDettaglio(oConn, clsTessera.GetMaxIdOperazione(oConn, oTessera.IdTessera, 1));
+            Assert.Equal("P", oUso.Operazione);
+            Assert.Equal(4m, oUso.Valore);
+            Assert.Equal(10m, oUso.SaldoPrecedente);
+
+            // the balance of an old card (3.00) moves onto this one; the old card is emptied and disabled
+            clsTessera oVecchia = NewCard(oConn, "O", 3m);
+            oTessera.TransferIdTessera = oVecchia.IdTessera;
+            oTessera.TransferIdTipo = 1;
+            Assert.True(oTessera.UpdateTransfer());
+            Assert.Equal(9m, oTessera.Saldo);
+            Assert.True(oVecchia.Load());
+            Assert.Equal(0m, oVecchia.Saldo);
+            Assert.False(oVecchia.Enabled);
+
+            // a new PIN, then disabled and enabled again
+            oTessera.PIN = "4321";
+            Assert.True(clsTessera.SavePin(oConn, oTessera));
+            Assert.True(oTessera.UpdateEnable(false));
+            clsTessera oLetta = new clsTessera(oConn, oTessera.IdTessera, 1);
+            Assert.True(oLetta.Load());
+            Assert.Equal("4321", oLetta.PIN);
+            Assert.False(oLetta.Enabled);
+            Assert.True(oTessera.UpdateEnable(true));
+            Assert.True(oLetta.Load());
+            Assert.True(oLetta.Enabled);
+            Assert.False(clsTessera.SavePin(oConn, new clsTessera(oConn, "NONESISTE", 1) { PIN = "1" }));
+
+            // printed through the report: the printer chosen, then the preview of the card and its movements
+            PrintPreviewDialog oPreview = new PrintPreviewDialog();
+            EventHandler oIdle = null;
+            oIdle = (s, e) =>
+            {
+                Form oOpen = Application.OpenForms.Cast<Form>().LastOrDefault(f => f is frmSelezioneStampante || f == oPreview);
+                if (oOpen is frmSelezioneStampante) oOpen.DialogResult = DialogResult.OK;
+                else if (oOpen != null) { Application.Idle -= oIdle; oOpen.Close(); }
+            };
+            Application.Idle += oIdle;
+            ClassiStampeBorsellino.StampaTessera(oConn, oTessera.IdTessera, 1, oPreview, null);
+            Application.Idle -= oIdle;
+            Assert.IsType<daReport.DaPrintDocument>(oPreview.Document);
+            string cPdf = System.IO.Path.GetTempFileName();
+            ((daReport.DaPrintDocument)oPreview.Document).PdfFileName = cPdf;
+            Assert.True(new System.IO.FileInfo(cPdf).Length > 0);
+            System.IO.File.Delete(cPdf);
+        }
+
+        [Fact]
+        public void ReaderFocusIsHandedOffOverTheLoopback()
+        {
+            BorsellinoCOM.AxBorsellinoCOM oDesk = new BorsellinoCOM.AxBorsellinoCOM();
+            try
+            {
+                oDesk.ApplicationId = "EVBOX";
+                Assert.Equal("TRUE", oDesk.SetApplicationFocusId("EVBOX"));
+                clsDriverTessera.PollingCard = true;
+                int nPort = int.Parse(Ask("CHECK_LISTENER", 11000).Substring(7).Split(';')[0]);
+
+                // another desk takes the reader: this one stops polling and says it released it
+                Assert.Equal("#VALID#SET_FOCUS_APPLICATION=EVBAR;RELEASED_FOCUS=EVBOX", ClasseConnessioneSocketBorsellino.SendMessageToServer("SET_FOCUS_APPLICATION=EVBAR", nPort));
+                Assert.False(clsDriverTessera.PollingCard);
+                Assert.Equal("EVBAR", oDesk.ApplicationFocusId);
+                // and gives it back
+                Assert.Equal("#VALID#OK", ClasseConnessioneSocketBorsellino.SendMessageToServer("RESTORE_FOCUS_APPLICATION=EVBOX", nPort));
+                Assert.True(clsDriverTessera.PollingCard);
+                Assert.Equal("EVBOX", oDesk.ApplicationFocusId);
+            }
+            finally
+            {
+                oDesk.ChiudiBorsellino();
+            }
+        }
     }
 }

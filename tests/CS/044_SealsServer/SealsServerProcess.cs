@@ -54,9 +54,10 @@ namespace Tests.Seals
         }
 
         /// <summary>
-        /// Sends one request and returns the reply ("" when the server closes without one).
+        /// Sends one request and returns the reply ("" when the server closes without one); with a
+        /// confirmation, sends it as the desk's answer to the reply and waits for the server to close.
         /// </summary>
-        public static string Ask(string request, int port = Port, X509Certificate2 clientCertificate = null)
+        public static string Ask(string request, int port = Port, X509Certificate2 clientCertificate = null, string confirmation = null)
         {
             using (var client = new TcpClient("127.0.0.1", port))
             {
@@ -74,6 +75,11 @@ namespace Tests.Seals
                 stream.Write(bytes, 0, bytes.Length);
                 var reply = new byte[4096];
                 int n = stream.Read(reply, 0, reply.Length);
+                if (confirmation != null)
+                {
+                    stream.Write(Encoding.ASCII.GetBytes(confirmation), 0, confirmation.Length);
+                    while (stream.Read(new byte[64], 0, 64) > 0) { }
+                }
                 return Encoding.ASCII.GetString(reply, 0, n);
             }
         }

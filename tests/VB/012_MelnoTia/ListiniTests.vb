@@ -1,0 +1,87 @@
+Imports System.Windows.Forms
+Imports Priradex.Data
+Imports ClassiArticolo.ClassiArticoli
+Imports MelnoTia
+
+''' <summary>
+''' The price grid (frmGridLiistini, as the article editor opens it for one article) and the usual
+''' suppliers per branch (frmEditFornitoriAbituali), driven through their own edit and save steps.
+''' </summary>
+<Collection("WinForms")>
+Public Class ListiniTests
+
+    Private Shared Function Rows(f As frmGridLiistini) As List(Of DataGridViewRow)
+        Return Ui012.Find(Of DataGridView)(f, Function(g) g.Name = "dgvRow").Rows.Cast(Of DataGridViewRow).ToList
+    End Function
+
+    <Fact>
+    Public Sub ClosingAPriceAndEnteringTheNextOneIsSaved()
+        Dim oCulture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT") ' amounts typed with a decimal comma
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        Dim msgs As New List(Of String)
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs)
+        Using f As New frmGridLiistini(oConn, 0, -1, -1, 9101)
+            f.Show()
+            Application.DoEvents()
+            Dim oPrezzo = Rows(f).Single(Function(r) r.Cells("IDPREZZO").Value = 9103)
+            Assert.Equal(2.5D, CDec(oPrezzo.Cells("IMPORTO").Value))
+            ' the current price ends now ("Fino ad ora"), which opens a row for the next one
+            Ui012.Invoke(f, "OpenEdit", oPrezzo)
+            CType(Ui012.Field(f, "dtTermin"), clsDateTimePikerValidita).TipoValore = TipoValoreData.Immediato
+            Assert.True(Ui012.Invoke(f, "SetEdit"), String.Join("|", msgs))
+            Dim oNuovo = Rows(f).Single(Function(r) r.Cells("IDPREZZO").Value = -1)
+            Ui012.Invoke(f, "OpenEdit", oNuovo)
+            CType(Ui012.Field(f, "oTxtPrezzo"), TextBox).Text = "3,00"
+            Assert.True(Ui012.Invoke(f, "SetEdit"))
+            Assert.True(Ui012.Invoke(f, "CheckDati"))
+            Assert.True(Ui012.Invoke(f, "SaveListini"), String.Join("|", msgs))
+        End Using
+        tmr.Stop()
+        Threading.Thread.CurrentThread.CurrentCulture = oCulture
+        Assert.NotNull(Db009.Scalar(oConn, "select FINE_IDPREZZO from LISTINO where IDPREZZO = 9103"))
+        ' the next price, in the same price list, from the second after: 3.00 of which 2.46 net at 22% VAT
+        Assert.Equal("3|2.46", Db009.Scalar(oConn, "select IMPORTO || '|' || IMPONIBILE from LISTINO where IDLISTINO = 9102 and FINE_IDPREZZO is null and INIZIO_IDPREZZO > (select FINE_IDPREZZO from LISTINO where IDPREZZO = 9103)"))
+        oConn.Close()
+    End Sub
+
+    <Fact>
+    Public Sub OverlappingPricesAreRejected()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        oConn.ExecuteNonQuery("insert into LISTINO (IDPREZZO, IDLISTINO, IDSTATO, IDIVA, IMPORTO, IMPONIBILE, VAL_IVA, ARROTONDAMENTO, QTA_MIN, QTA_UNI, INIZIO_IDPREZZO) values (9106, 9102, 0, 1, 2.8, 2.3, 0.5, 2, 0, 1, TO_DATE('01-06-2021','DD-MM-YYYY'))")
+        Using f As New frmGridLiistini(oConn, 0, -1, -1, 9101)
+            f.Show()
+            Application.DoEvents()
+            Assert.False(Ui012.Invoke(f, "CheckDati"))
+            Assert.All(Rows(f).Where(Function(r) r.Cells("IDPREZZO").Value > 9100), Sub(r) Assert.Equal(1, CInt(r.Cells("ERROR").Value)))
+        End Using
+        oConn.ExecuteNonQuery("delete from LISTINO where IDPREZZO = 9106")
+        oConn.Close()
+    End Sub
+
+    <Fact>
+    Public Sub UsualSupplierOfABranchIsSaved()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        For Each cSql In {"delete from FORNITORI_ABITUALI_FILIALI where IDARTICOLO = 9101", "delete from FILIALI where IDANAGRAFICA = 9200",
+                          "delete from ANAGRAFICA where IDANAGRAFICA in (9200, 9201)", "delete from LISTINI_ARTICOLI where IDLISTINO = 9202",
+                          "insert into ANAGRAFICA (IDANAGRAFICA, DESCR, IDVALUTA) values (9200, 'FILIALE NORD', 'EUR')",
+                          "insert into ANAGRAFICA (IDANAGRAFICA, DESCR, IDVALUTA) values (9201, 'BIBITE SRL', 'EUR')",
+                          "insert into FILIALI (IDANAGRAFICA, ENABLED) values (9200, 1)",
+                          "insert into LISTINI_ARTICOLI (IDLISTINO, IDARTICOLO, IDANAGRAFICA, IDTIPO_LISTINO, IDVARIANTE, IDVALUTA) values (9202, 9101, 9201, 1, 0, 'EUR')"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Using f As New frmEditFornitoriAbituali(oConn)
+            Dim oGrid = Ui012.Find(Of DataGridView)(f)
+            Dim oRow = CType(Ui012.Field(f, "oTable"), DataTable).Rows.Cast(Of DataRow).Single(Function(r) r("IDARTICOLO") = 9101 AndAlso r("IDFILIALE") = 9200)
+            oRow("IDFORNITORE") = 9201
+            Assert.True(f.Save())
+        End Using
+        Assert.Equal(9201D, Db009.Scalar(oConn, "select IDFORNITORE from FORNITORI_ABITUALI_FILIALI where IDFILIALE = 9200 and IDARTICOLO = 9101"))
+        oConn.ExecuteNonQuery("delete from FILIALI where IDANAGRAFICA = 9200")
+        oConn.Close()
+    End Sub
+
+End Class

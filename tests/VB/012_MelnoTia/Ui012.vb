@@ -1,0 +1,40 @@
+Imports System.Windows.Forms
+Imports Priradex.Data
+
+''' <summary>Helpers of 012's tests: the article manager's screens as a user drives them under Xvfb.</summary>
+Public Module Ui012
+
+    Public Function Find(Of C As Control)(root As Control, Optional test As Func(Of C, Boolean) = Nothing) As C
+        For Each ctl As Control In root.Controls
+            If TypeOf ctl Is C AndAlso (test Is Nothing OrElse test(DirectCast(ctl, C))) Then Return DirectCast(ctl, C)
+            Dim inner = Find(Of C)(ctl, test)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Answers every message box the job raises with the button giving answer; their texts go to messages.</summary>
+    Public Function AnswerBoxes(answer As DialogResult, Optional messages As List(Of String) = Nothing) As Timer
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 For Each f In Application.OpenForms.OfType(Of ClassiInterfaccia.frmMsgBoxInternal).Where(Function(x) x.Visible).ToList
+                                     If messages IsNot Nothing Then messages.Add(Find(Of Label)(f, Function(l) l.Name = "lblMessage").Text)
+                                     Dim b = Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(x) x.Visible AndAlso x.DialogResult = answer)
+                                     If b Is Nothing Then b = Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(x) x.Visible)
+                                     b.PerformClick()
+                                 Next
+                             End Sub
+        tmr.Start()
+        Return tmr
+    End Function
+
+    ''' <summary>Calls a private member of a screen, as its own button or handler does.</summary>
+    Public Function Invoke(o As Object, cName As String, ParamArray args() As Object) As Object
+        Return o.GetType.GetMethod(cName, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(o, args)
+    End Function
+
+    Public Function Field(o As Object, cName As String) As Object
+        Return o.GetType.GetField(cName, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(o)
+    End Function
+
+End Module

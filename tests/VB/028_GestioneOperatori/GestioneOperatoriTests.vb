@@ -1,0 +1,311 @@
+Imports System.Windows.Forms
+Imports System.Xml.Linq
+Imports ClasseOperatore
+Imports GestioneOperatori
+Imports Microsoft.Data.Sqlite
+Imports Priradex.Data
+
+''' <summary>
+''' 028's screens driven from code on the CINEMA schema, as an operator manager uses them after the
+''' start code (clsOperatore.CheckDatabase); a timer answers each modal dialog as a user would.
+''' </summary>
+<Collection("Operatori CINEMA")>
+Public Class GestioneOperatoriTests
+    Implements IDisposable
+
+    Private ReadOnly oConn As Priradex.Data.oracle.CConnectionOracle = TestDb.Open("cinema")
+    Private ReadOnly cTag As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+    Private ReadOnly oSaved As New Dictionary(Of String, Object)
+    Private ReadOnly aOperatori As New List(Of Long)
+    Private ReadOnly aGruppi As New List(Of clsGruppoOperatori)
+    Private ReadOnly aMessages As New List(Of String)
+    Private ReadOnly tmrBoxes As New Timer With {.Interval = 100}
+
+    Public Sub New()
+        clsOperatore.CheckDatabase(oConn, False)
+        clsOperazione.CheckTableOperazioni(oConn)
+        For Each cName As String In {"CECHK_AND_CAMBIO_PASSWORD", "GG_SCADENZA_PASSWORD", "DAY_ASK_CHG_PWD", "HM_STORICAL_PWD_COMP", "MINLENGHT_PWD_POLICY", "HIERARCHY_USERS", "PRELIEVO_CASH_MANAGER", "CONCESSION_ENABLED", "CONCESSION_NCR"}
+            Dim rs As IRecordSet = oConn.ExecuteQuery("select property_value from parametri_cassa where property_name = :pN", New clsParameters(":pN", cName))
+            oSaved(cName) = If(rs.EOF, Nothing, rs.Fields("property_value").Value)
+        Next
+        ' every message box the screens raise is closed and its text kept
+        AddHandler tmrBoxes.Tick, Sub()
+                                 For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.GetType.Name = "MessageBoxForm").ToList
+                                     aMessages.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)))
+                                     f.Close()
+                                 Next
+                             End Sub
+        tmrBoxes.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        tmrBoxes.Dispose()
+        For Each kv In oSaved
+            oConn.ExecuteNonQuery("delete from parametri_cassa where property_name = :pN", New clsParameters(":pN", kv.Key))
+            If kv.Value IsNot Nothing AndAlso Not IsDBNull(kv.Value) Then
+                Dim oPars As New clsParameters(":pN", kv.Key)
+                oPars.Add(":pV", kv.Value)
+                oConn.ExecuteNonQuery("insert into parametri_cassa (property_name, property_value) values (:pN, :pV)", oPars)
+            End If
+        Next
+        For Each oGruppo In aGruppi
+            oGruppo.Operatori.Clear()
+            oGruppo.Save(0)
+            oGruppo.Delete()
+        Next
+        For Each nId In aOperatori
+            For Each cTab As String In {"gruppi_operatori_link", "pwd_operatori", "codici_operatori", "operatori_concession", "log_user_admin", "operatori"}
+                oConn.ExecuteNonQuery("delete from " & cTab & " where idoperatore = :pID", New clsParameters(":pID", nId))
+            Next
+        Next
+        oConn.Close()
+    End Sub
+
+    Private Function NewOperatore() As Long
+        Dim oOp As New clsOperatore(oConn, 0)
+        oOp.Login = "t028_" & cTag
+        oOp.Password = "Pwd" & cTag
+        oOp.Nome = "Anna"
+        oOp.Cognome = "Bianchi"
+        Assert.True(oOp.SaveOperatore(False), oOp.LastErrorSave)
+        aOperatori.Add(oOp.IdOperatore)
+        Return oOp.IdOperatore
+    End Function
+
+    Private Function NewGruppo(cNome As String, ParamArray aOperazioni() As String) As clsGruppoOperatori
+        Dim oGruppo As New clsGruppoOperatori(oConn, 0, cNome & " " & cTag)
+        For Each cOp In aOperazioni
+            oGruppo.Operazioni.Add(New clsOperazione(oConn, cOp, True), cOp)
+        Next
+        Assert.True(oGruppo.Save(0))
+        aGruppi.Add(oGruppo)
+        Return oGruppo
+    End Function
+
+    Private Function Parametro(cName As String) As String
+        Dim rs As IRecordSet = oConn.ExecuteQuery("select property_value from parametri_cassa where property_name = :pN", New clsParameters(":pN", cName))
+        Return If(rs.EOF, Nothing, rs.Fields("property_value").Value.ToString)
+    End Function
+
+    Private Sub SetParametro(cName As String, cValue As String)
+        oConn.ExecuteNonQuery("delete from parametri_cassa where property_name = :pN", New clsParameters(":pN", cName))
+        Dim oPars As New clsParameters(":pN", cName)
+        oPars.Add(":pV", cValue)
+        oConn.ExecuteNonQuery("insert into parametri_cassa (property_name, property_value) values (:pN, :pV)", oPars)
+    End Sub
+
+    Private Shared Function Ctl(Of C As Control)(root As Control, cName As String) As C
+        Dim a = root.Controls.Find(cName, True)
+        Return DirectCast(a(0), C)
+    End Function
+
+    Private Shared Function All(root As Control) As IEnumerable(Of Control)
+        Return root.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(All(c)))
+    End Function
+
+    ''' <summary>Runs act once on the first visible form that test picks.</summary>
+    Private Shared Sub WhenShown(test As Func(Of Form, Boolean), act As Action(Of Form))
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 Dim f = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso test(x))
+                                 If f Is Nothing Then Return
+                                 tmr.Stop()
+                                 act(f)
+                             End Sub
+        tmr.Start()
+    End Sub
+
+    Private Shared Sub WhenShown(Of T As Form)(act As Action(Of T))
+        WhenShown(Function(f) TypeOf f Is T, Sub(f) act(DirectCast(f, T)))
+    End Sub
+
+    ''' <summary>Types login (if shown) and password into the login dialog and presses OK.</summary>
+    Private Shared Sub TypeLogin(f As Form, cLogin As String, cPassword As String)
+        If cLogin IsNot Nothing Then Ctl(Of TextBox)(f, "txtLOGIN").Text = cLogin
+        Ctl(Of TextBox)(f, "txtPASSWORD").Text = cPassword
+        Ctl(Of Button)(f, "btnOK").PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub LoginDialogRefusesAWrongPasswordAndReturnsTheOperator()
+        Dim cHelp As String = Nothing
+        WhenShown(Of frmLogin)(Sub(f)
+                                   TypeLogin(f, "admin", "sbagliata")
+                                   cHelp = Ctl(Of Label)(f, "lblHelp").Text
+                                   TypeLogin(f, "admin", "admin")
+                               End Sub)
+        Dim oOp = clsMakeLogin.GetOperatore(oConn, New clsOperazione(oConn, "USER_MANAGER", False), "Gestione Operatori", clsMakeLogin.TypeLoginDefine.NAME_AND_PASSWORD)
+        Assert.Equal(1L, oOp.IdOperatore)
+        Assert.Equal("Accesso negato.", cHelp)
+        WhenShown(Of frmLogin)(Sub(f) Ctl(Of Button)(f, "btnEXIT").PerformClick())
+        Assert.Null(clsMakeLogin.GetOperatore(oConn, "Accesso"))
+    End Sub
+
+    <Fact>
+    Public Sub ExportWritesTheOperatorsToOperatoriXml()
+        Dim cFile As String = Path.Combine(Path.GetTempPath(), "t028_" & cTag & ".xml")
+        Dim cDefault As String = Nothing
+        Using f As New frmMainGestioneOperatori(oConn, 1)
+            f.Show()
+            ' the save dialog: the proposed name is read, then the file name typed and Save pressed
+            WhenShown(Function(x) x.GetType.Namespace = "System.Windows.Forms" AndAlso x.GetType.Name <> "MessageBoxForm" AndAlso Not TypeOf x Is frmMainGestioneOperatori,
+                      Sub(d)
+                          Dim oName = All(d).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                          cDefault = oName.Text
+                          oName.Text = cFile
+                          All(d).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
+                      End Sub)
+            Ctl(Of Button)(f, "btnExport").PerformClick()
+        End Using
+        Assert.Equal("Operatori.xml", cDefault)
+        Dim oXml = XDocument.Load(cFile)
+        File.Delete(cFile)
+        Dim oAdmin = oXml.Root.Elements("OPERATORE").Single(Function(x) x.@CODICE = "1")
+        Assert.Equal("Operatori", oAdmin.@COGNOME)
+        Assert.Equal("Amministratore", oAdmin.@NOME)
+        Assert.Equal(oConn.ExecuteQuery("select idoperatore from operatori").Rows.Count, oXml.Root.Elements("OPERATORE").Count)
+    End Sub
+
+    <Fact>
+    Public Sub SettingsSavePolicyDaysFlagsAndTheGroupHierarchy()
+        Dim oPadre = NewGruppo("T028 padre")
+        Dim oFiglio = NewGruppo("T028 figlio")
+        Using f As New frmUsersSettings(oConn)
+            f.Show()
+            Ctl(Of CheckBox)(f, "chkCambioPassword").Checked = True
+            Ctl(Of NumericUpDown)(f, "NumScadenza").Value = 60
+            Ctl(Of NumericUpDown)(f, "numAvviso").Value = 7
+            Ctl(Of CheckBox)(f, "chkGerarchia").Checked = True
+            ' hierarchy: the child group gets the parent group as its upper group
+            WhenShown(Of frmGerarchie)(Sub(g)
+                                           Dim dgv = Ctl(Of DataGridView)(g, "dgvGruppi")
+                                           dgv.Rows.Cast(Of DataGridViewRow).Single(Function(r) CLng(r.Cells("IDGRUPPO").Value) = oFiglio.IdGruppo).Selected = True
+                                           Dim cmb = Ctl(Of ComboBox)(g, "cmbGruppo")
+                                           cmb.SelectedItem = cmb.Items.Cast(Of Object).Single(Function(i) i.ToString = oPadre.Nome)
+                                           Ctl(Of Button)(g, "btnSAVE").PerformClick()
+                                       End Sub)
+            Ctl(Of Button)(f, "btnGerarchia").PerformClick()
+            Ctl(Of Button)(f, "btnSAVE").PerformClick()
+        End Using
+        Assert.Equal(oPadre.IdGruppo, CLng(oConn.ExecuteQuery("select idparent from gruppi_operatori where idgruppo = " & oFiglio.IdGruppo).Rows(0)(0)))
+        Assert.Equal({"ABILITATO", "60", "7", "ABILITATO"}, {Parametro("CECHK_AND_CAMBIO_PASSWORD"), Parametro("GG_SCADENZA_PASSWORD"), Parametro("DAY_ASK_CHG_PWD"), Parametro("HIERARCHY_USERS")})
+        ' read back; turning the hierarchy off puts every group back at the root
+        Using f As New frmUsersSettings(oConn)
+            f.Show()
+            Assert.Equal(60D, Ctl(Of NumericUpDown)(f, "NumScadenza").Value)
+            Assert.True(Ctl(Of CheckBox)(f, "chkGerarchia").Checked)
+            Ctl(Of CheckBox)(f, "chkGerarchia").Checked = False
+            Ctl(Of Button)(f, "btnSAVE").PerformClick()
+        End Using
+        Assert.Equal(0L, CLng(oConn.ExecuteQuery("select idparent from gruppi_operatori where idgruppo = " & oFiglio.IdGruppo).Rows(0)(0)))
+        Assert.Equal("DISABILITATO", Parametro("HIERARCHY_USERS"))
+    End Sub
+
+    <Fact>
+    Public Sub OperatorCodesAreSavedWithTheOperator()
+        Dim nId As Long = NewOperatore()
+        Using f As New frmOperatore(oConn, nId, 1)
+            f.Show()
+            WhenShown(Of frmCodiciOperatore)(Sub(c)
+                                                 Dim cmb = Ctl(Of ComboBox)(c, "cmbTipoCodice")
+                                                 cmb.SelectedIndex = 0
+                                                 Ctl(Of TextBox)(c, "txtCodice").Text = "BC" & cTag
+                                                 cmb.SelectedIndex = 1
+                                                 Ctl(Of TextBox)(c, "txtCodice").Text = "MB" & cTag
+                                                 Ctl(Of Button)(c, "btnSave").PerformClick()
+                                             End Sub)
+            Ctl(Of Button)(f, "btnCodici").PerformClick()
+            Ctl(Of Button)(f, "btnSave").PerformClick()
+        End Using
+        Dim oRow = oConn.ExecuteQuery("select bar_code, banda_magnetica from codici_operatori where idoperatore = " & nId).Rows(0)
+        Assert.Equal("BC" & cTag, oRow("bar_code").ToString)
+        Assert.Equal("MB" & cTag, oRow("banda_magnetica").ToString)
+    End Sub
+
+    <Fact>
+    Public Sub CashWithdrawalPasswordIsSetGuardedAndAsked()
+        oConn.ExecuteNonQuery("delete from parametri_cassa where property_name = 'PRELIEVO_CASH_MANAGER'")
+        Dim cPrelievo As String = "Pr" & cTag
+        Using f As New frmPasswordPrelievo(oConn, 1)
+            f.Show()
+            Ctl(Of TextBox)(f, "txtNewPswNORMALE").Text = "admin"
+            Ctl(Of TextBox)(f, "txtNewPswSECONDARIA").Text = cPrelievo
+            Ctl(Of Button)(f, "btnNewUser").PerformClick()
+        End Using
+        Assert.Equal("1#->#" & cPrelievo, Parametro("PRELIEVO_CASH_MANAGER"))
+        ' a new holder needs the current holder's passwords
+        Using f As New frmPasswordPrelievo(oConn, 1)
+            f.Show()
+            Ctl(Of TextBox)(f, "txtOldPswNORMALE").Text = "admin"
+            Ctl(Of TextBox)(f, "txtOldPswSECONDARIA").Text = "sbagliata"
+            Ctl(Of TextBox)(f, "txtNewPswNORMALE").Text = "admin"
+            Ctl(Of TextBox)(f, "txtNewPswSECONDARIA").Text = "altra"
+            Ctl(Of Button)(f, "btnNewUser").PerformClick()
+            Application.DoEvents()
+        End Using
+        Assert.Equal("1#->#" & cPrelievo, Parametro("PRELIEVO_CASH_MANAGER"))
+        Assert.Contains("Non tutte le password sono state digitare correttamente.", aMessages)
+        ' the till asks the withdrawal password of the holder
+        Dim cHelp As String = Nothing
+        WhenShown(Of frmLogin)(Sub(l)
+                                   TypeLogin(l, Nothing, "admin")
+                                   cHelp = Ctl(Of Label)(l, "lblHelp").Text
+                                   TypeLogin(l, Nothing, cPrelievo)
+                               End Sub)
+        Assert.Equal(1L, clsMakeLogin.GetOperatorePrelievo(oConn, New clsOperatore(oConn, 1)).IdOperatore)
+        Assert.Equal("Accesso negato.", cHelp)
+    End Sub
+
+    <Fact>
+    Public Sub ConcessionSyncCopiesTheOperatorIntoTheServersMdb()
+        Dim cMdb As String = Path.Combine(Path.GetTempPath(), "t028_" & cTag & ".mdb")
+        Dim oConc As Priradex.Data.oracle.CConnectionOracle = TestDb.Open("concession")
+        Dim nCodice As Integer = 97
+        Try
+            Using oCon As New SqliteConnection("Data Source=" & cMdb)
+                oCon.Open()
+                Using oCmd = oCon.CreateCommand()
+                    oCmd.CommandText = "create table UTENTI (CODICE INTEGER, LOGIN TEXT(50), PASSWORD TEXT(50), LIVELLO INTEGER, ULTIMOACCESSO DATETIME, NOME TEXT(5))"
+                    oCmd.ExecuteNonQuery()
+                End Using
+            End Using
+            oConc.ExecuteNonQuery("delete from utenti where codice = " & nCodice)
+            oConc.ExecuteNonQuery("insert into sync_servers (idserver, nome, path_mdb) values (928, 'T028', :pP)", New clsParameters(":pP", cMdb))
+            Dim nId As Long = NewOperatore()
+            SetParametro("CONCESSION_ENABLED", "ABILITATO")
+            SetParametro("CONCESSION_NCR", "DISABILITATO")
+            Dim oGruppo = NewGruppo("T028 manager", "USER_MANAGER")
+            oGruppo.Operatori.Add(New clsOperatore(oConn, nId), nId.ToString)
+            Assert.True(oGruppo.Save(0))
+
+            Using f As New frmOperatore(oConn, nId, 1)
+                f.Show()
+                ' the till code is 1 to 98
+                Ctl(Of TextBox)(f, "txtCodiceCONCESSION").Text = "99"
+                Ctl(Of TextBox)(f, "txtLoginCONCESSION").Text = "bar" & cTag
+                Ctl(Of TextBox)(f, "txtPasswordCONCESSION").Text = "977"
+                Ctl(Of Button)(f, "btnSave").PerformClick()
+                Application.DoEvents()
+                Assert.Contains("Login operatore Concession non valido (inserire un numero da 1 a 98).", aMessages)
+                Ctl(Of TextBox)(f, "txtCodiceCONCESSION").Text = nCodice.ToString
+                Ctl(Of Button)(f, "btnSave").PerformClick()
+            End Using
+            Assert.Equal("bar" & cTag & "|977|1|" & ("bar" & cTag).Substring(0, 5),
+                         String.Join("|", oConc.ExecuteQuery("select login, password, livello, nome from utenti where codice = " & nCodice).Rows(0).ItemArray))
+            Using oCon As New SqliteConnection("Data Source=" & cMdb)
+                oCon.Open()
+                Using oCmd = oCon.CreateCommand()
+                    oCmd.CommandText = "select LOGIN || '|' || PASSWORD from UTENTI where CODICE = " & nCodice
+                    Assert.Equal("bar" & cTag & "|977", CStr(oCmd.ExecuteScalar()))
+                End Using
+            End Using
+        Finally
+            oConc.ExecuteNonQuery("delete from utenti where codice = " & nCodice)
+            oConc.ExecuteNonQuery("delete from sync_servers where idserver = 928")
+            oConc.Close()
+            SqliteConnection.ClearAllPools()
+            File.Delete(cMdb)
+        End Try
+    End Sub
+
+End Class
