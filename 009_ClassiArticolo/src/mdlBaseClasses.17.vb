@@ -655,6 +655,14 @@ Partial Public Module mdlBaseClasses
                 sRet = "Operazione abortita dall'operatore"
             Case ReflectorStatusDef.Errore_Generico
                 sRet = "Errore generico"
+            Case ReflectorStatusDef.Errore_Segnalato
+                sRet = "Errore segnalato dalla stampante"
+            Case ReflectorStatusDef.Errore_ScontrinoDaChiudere
+                sRet = "Scontrino da chiudere"
+            Case ReflectorStatusDef.Errore_ScontrinoDaChiuderePagamento
+                sRet = "Scontrino da chiudere: pagamento in corso"
+            Case ReflectorStatusDef.Errore_DaVerificare
+                sRet = "Esito da verificare"
         End Select
 
         Return sRet

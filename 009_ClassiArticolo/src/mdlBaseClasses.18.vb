@@ -465,6 +465,11 @@ Partial Public Module mdlBaseClasses
     Errore_CodiceArticoloNonTrovato = 108
     Errore_UserAbort = 109
     Errore_Generico = 110
+    ' States of a Kube F printer caught mid-document (013 frmBoxBar.GetDecodeReflectorStatus).
+    Errore_Segnalato = 111
+    Errore_ScontrinoDaChiudere = 112
+    Errore_ScontrinoDaChiuderePagamento = 113
+    Errore_DaVerificare = 114
   End Enum
 
 End Module

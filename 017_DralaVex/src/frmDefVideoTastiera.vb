@@ -122,7 +122,7 @@ Public Class frmDefVideoTastiera
         Get
             ' When no mode button is checked, the getter returns the enum's zero value.
             If radioDefVideoMAXIMIZE.Checked Then
-                Return ClassiArticolo.clsTastiera.DefScreenMode.MAXIMIZE
+                Return ClassiArticolo.clsTastiera.DefScreenMode.Normal
             ElseIf radioDefVideoEXACT.Checked Then
                 Return ClassiArticolo.clsTastiera.DefScreenMode.EXACT
             ElseIf radioDefVideoPROPORTIONAL.Checked Then
@@ -131,7 +131,7 @@ Public Class frmDefVideoTastiera
         End Get
         Set(ByVal value As ClassiArticolo.clsTastiera.DefScreenMode)
             Select Case value
-                Case ClassiArticolo.clsTastiera.DefScreenMode.MAXIMIZE
+                Case ClassiArticolo.clsTastiera.DefScreenMode.Normal
                     Me.radioDefVideoMAXIMIZE.Checked() = True
                     Me.radioDefVideoEXACT.Checked() = False
                     Me.radioDefVideoPROPORTIONAL.Checked() = False

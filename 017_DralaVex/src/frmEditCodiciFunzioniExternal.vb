@@ -350,7 +350,7 @@ Public Class frmEditCodiciFunzioniExternal
         If dgvDll.SelectedRows.Count > 0 Then
             Try
                 Dim oFT As ClassiArticolo.clsFunzioneTastiera = Nothing
-                oFT = ClassiArticolo.clsCatalogoFunzioniLorlaVio.GetFunzioneTastiera(dgvDll.SelectedRows(0).Cells("CODICE").Value.ToString)
+                oFT = ClassiArticolo.clsCatalogoFunzioniEvBox.GetFunzioneTastiera(dgvDll.SelectedRows(0).Cells("CODICE").Value.ToString)
                 ' Functions missing from Modules are skipped without a message. If oFT is Nothing,
                 ' the outer Catch swallows the exception.
                 If ClassiArticolo.ClassiArticoli.clsFunzioneTastieraExternalAssembly.Modules IsNot Nothing AndAlso ClassiArticolo.ClassiArticoli.clsFunzioneTastieraExternalAssembly.Modules.ContainsKey(oFT.Codice) Then

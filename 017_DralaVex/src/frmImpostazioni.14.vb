@@ -170,7 +170,7 @@ Partial Public Class frmImpostazioni
 
         oRs = Connection.ExecuteQuery(sSql.ToString)
         While Not oRs.EOF
-            oColl.Add(New frmBoxMenu.BoxMsgBoxOptionMenu(oRs("DESCR").Value.ToString, oRs("CODICE").Value.ToString))
+            oColl.Add(New frmBoxMenu.BoxMsgBoxOptionMenu(oRs.Fields("DESCR").Value.ToString, oRs.Fields("CODICE").Value.ToString))
             oRs.MoveNext()
         End While
         oRs.Close()
@@ -236,7 +236,7 @@ Partial Public Class frmImpostazioni
             oRs = Connection.ExecuteQuery(sSql.ToString, New clsParameters(":pCODICE", cCodice))
             ' If the code is no longer in the table, cDescr stays empty.
             If Not oRs.EOF Then
-                cDescr = oRs("DESCR").Value.ToString
+                cDescr = oRs.Fields("DESCR").Value.ToString
             End If
             oRs.Close()
             oColl = New Collection

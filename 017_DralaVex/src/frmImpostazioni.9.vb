@@ -2044,23 +2044,23 @@ Partial Public Class frmImpostazioni
 					sQuery &= " (:pIDTIP_DOC, :pMAIL_MITT, :pMAIL_DEST, :pSMTP_SERVER, :pSMTP_PORT, :pMAIL_USER, :pMAIL_PASSWORD, :pUSE_DEFAULT_CREDENTIALS, :pENABLE_SSL, :pDELIVERY_METHOD)"
 
 					Dim oParam As New clsParameters()
-					oParam.Add(":pIDTIP_DOC", ItemTipDoc.IdTipDoc())
-					oParam.Add(":pMAIL_MITT", ItemTipDoc.Mittente())
-					oParam.Add(":pMAIL_DEST", ItemTipDoc.Destinatari())
-					oParam.Add(":pSMTP_SERVER", ItemTipDoc.Smtp())
-					oParam.Add(":pSMTP_PORT", ItemTipDoc.Porta())
-					oParam.Add(":pMAIL_USER", ItemTipDoc.User())
-					oParam.Add(":pMAIL_PASSWORD", ItemTipDoc.Password())
+					oParam.Add(":pIDTIP_DOC", ItemTipDoc.IdTipDoc)
+					oParam.Add(":pMAIL_MITT", ItemTipDoc.Mittente)
+					oParam.Add(":pMAIL_DEST", ItemTipDoc.Destinatari)
+					oParam.Add(":pSMTP_SERVER", ItemTipDoc.Smtp)
+					oParam.Add(":pSMTP_PORT", ItemTipDoc.Porta)
+					oParam.Add(":pMAIL_USER", ItemTipDoc.User)
+					oParam.Add(":pMAIL_PASSWORD", ItemTipDoc.Password)
 					' Boolean flags are stored as the text TRUE or FALSE.
-					oParam.Add(":pUSE_DEFAULT_CREDENTIALS", IIf(ItemTipDoc.UseDeafultCredentials(), "TRUE", "FALSE"))
-					oParam.Add(":pENABLE_SSL", IIf(ItemTipDoc.EnableSsl(), "TRUE", "FALSE"))
+					oParam.Add(":pUSE_DEFAULT_CREDENTIALS", IIf(ItemTipDoc.UseDeafultCredentials, "TRUE", "FALSE"))
+					oParam.Add(":pENABLE_SSL", IIf(ItemTipDoc.EnableSsl, "TRUE", "FALSE"))
 					' Network, and any value not listed here, is stored as NETWORK. The two
 					' pickup modes are stored under their own names.
-					If ItemTipDoc.DeliveryMethod() = Net.Mail.SmtpDeliveryMethod.Network Then
+					If ItemTipDoc.DeliveryMethod = Net.Mail.SmtpDeliveryMethod.Network Then
 						oParam.Add(":pDELIVERY_METHOD", "NETWORK")
-					ElseIf ItemTipDoc.DeliveryMethod() = Net.Mail.SmtpDeliveryMethod.PickupDirectoryFromIis Then
+					ElseIf ItemTipDoc.DeliveryMethod = Net.Mail.SmtpDeliveryMethod.PickupDirectoryFromIis Then
 						oParam.Add(":pDELIVERY_METHOD", "PICKUPDIRECTORYFROMIIS")
-					ElseIf ItemTipDoc.DeliveryMethod() = Net.Mail.SmtpDeliveryMethod.SpecifiedPickupDirectory Then
+					ElseIf ItemTipDoc.DeliveryMethod = Net.Mail.SmtpDeliveryMethod.SpecifiedPickupDirectory Then
 						oParam.Add(":pDELIVERY_METHOD", "SPECIFIEDPICKUPDIRECTORY")
 					Else
 						oParam.Add(":pDELIVERY_METHOD", "NETWORK")

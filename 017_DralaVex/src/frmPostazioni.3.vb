@@ -224,10 +224,10 @@ Partial Public Class frmPostazioni
         ' Each entry pairs a ClientReferenceMode with its label. The order of these lines is the
         ' order of the list.
         cmbTipoIdentificativo.Items.Clear()
-        cmbTipoIdentificativo.Items.Add(New clsTipoIdPostazione(ClientPC.ClientReferenceMode.COMPUTERNAME, "Nome computer"))
-        cmbTipoIdentificativo.Items.Add(New clsTipoIdPostazione(ClientPC.ClientReferenceMode.HDDSERIALNUMBER, "Numero di serie HardDisk"))
-        cmbTipoIdentificativo.Items.Add(New clsTipoIdPostazione(ClientPC.ClientReferenceMode.NICADDRESS, "Indirizzo IP di rete"))
-        cmbTipoIdentificativo.Items.Add(New clsTipoIdPostazione(ClientPC.ClientReferenceMode.NICIPADDRESS, "Indirizzo fisico di rete (Mac)"))
+        cmbTipoIdentificativo.Items.Add(New clsTipoIdPostazione(ClientPC.ClientReferenceMode.MachineName, "Nome computer"))
+        cmbTipoIdentificativo.Items.Add(New clsTipoIdPostazione(ClientPC.ClientReferenceMode.HardDiskSerialNumber, "Numero di serie HardDisk"))
+        cmbTipoIdentificativo.Items.Add(New clsTipoIdPostazione(ClientPC.ClientReferenceMode.NetworkIPAddress, "Indirizzo IP di rete"))
+        cmbTipoIdentificativo.Items.Add(New clsTipoIdPostazione(ClientPC.ClientReferenceMode.NetworkMacAddress, "Indirizzo fisico di rete (Mac)"))
         cmbTipoIdentificativo.Items.Add(New clsTipoIdPostazione(ClientPC.ClientReferenceMode.USERNAME, "Nome utente locale del computer"))
 
         InitZone()

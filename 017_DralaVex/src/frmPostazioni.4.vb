@@ -60,7 +60,7 @@ Partial Public Class frmPostazioni
             If oPostazione IsNot Nothing Then
                 sSQL &= " and idpostazione <> " & oPostazione.ClientID.ToString
             End If
-            With oConnection.ExecuteQuery(sSQL)
+            With CType(oConnection.ExecuteQuery(sSQL), IRecordSet)
                 ' EOF means no other till already uses this description.
                 bExit = .EOF
                 .Close()
@@ -275,7 +275,7 @@ Partial Public Class frmPostazioni
                     sSQL = "select * from tastiere_postazioni where idpostazione = " & oId.ToString
                     ' Each till has at most one keyboard row. If a row exists it is updated;
                     ' otherwise one is inserted.
-                    With oConnection.ExecuteQuery(sSQL)
+                    With CType(oConnection.ExecuteQuery(sSQL), IRecordSet)
                         If .EOF Then
                             sSQL = "insert into tastiere_postazioni (idpostazione, idtastiera)"
                             sSQL &= " values (" & oId.ToString & "," & IdTastiera.ToString & ")"
@@ -291,7 +291,7 @@ Partial Public Class frmPostazioni
                     ' select-then-insert-or-update pattern.
                     If Me.chkSalvaDefault.Checked Then
                         sSQL = "select * from tastiere_postazioni where idpostazione = 0"
-                        With oConnection.ExecuteQuery(sSQL)
+                        With CType(oConnection.ExecuteQuery(sSQL), IRecordSet)
                             If .EOF Then
                                 sSQL = "insert into tastiere_postazioni (idpostazione, idtastiera)"
                                 sSQL &= " values (0," & IdTastiera.ToString & ")"
@@ -595,7 +595,7 @@ Partial Public Class frmPostazioni
                                 oModPag = CType(oItem.ObjectRef, clsModPag)
                                 'ricerca del codice sulla postazione di default
                                 sSQLProvLink = "SELECT CODICE FROM MODPAG_PROVIDERS_LINK WHERE IDPOSTAZIONE = 0 AND IDMOD_PAG = :pIDMOD_PAG"
-                                With oConnection.ExecuteQuery(sSQLProvLink, New clsParameters(":pIDMOD_PAG", oModPag.IdModPag))
+                                With CType(oConnection.ExecuteQuery(sSQLProvLink, New clsParameters(":pIDMOD_PAG", oModPag.IdModPag)), IRecordSet)
                                     If Not .EOF Then
                                         sSQLProvLink = "INSERT INTO MODPAG_PROVIDERS_LINK (IDMOD_PAG, IDPOSTAZIONE, CODICE, DATA_INS) VALUES (:pIDMOD_PAG, :pIDPOSTAZIONE, :pCODICE, SYSDATE)"
                                         Dim cParams As New clsParameters

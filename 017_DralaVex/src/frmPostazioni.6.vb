@@ -2,7 +2,6 @@ Imports ClassiArticolo.ClassiArticoli
 Imports ClassiInterfaccia
 Imports CyreRix.ZipUtility
 Imports Priradex.Data
-Imports Priradex.Data.IConnection
 Imports ClassiAnagrafica
 Imports ClassiGestionePosti
 Imports Printers.mdlPrintDef

@@ -13,7 +13,7 @@ Partial Public Class frmPostazioni
     Private Class clsTipoIdPostazione
 
 
-        Public TipoId As ClientPC.ClientReferenceMode = ClientPC.ClientReferenceMode.Nessuno
+        Public TipoId As ClientPC.ClientReferenceMode = ClientPC.ClientReferenceMode.NoReference
         Public Descr As String = "Nessuno"
 
         Public Sub New(ByVal TipoId As ClientPC.ClientReferenceMode, ByVal Descr As String)
@@ -236,17 +236,17 @@ Partial Public Class frmPostazioni
             ' Setting the text box raises its TextChanged handler, which stores the value on the
             ' workstation.
             Select Case CType(Me.cmbTipoIdentificativo.SelectedItem, clsTipoIdPostazione).TipoId
-                Case ClientPC.ClientReferenceMode.Nessuno
+                Case ClientPC.ClientReferenceMode.NoReference
                     sIdSecurity = ""
-                Case ClientPC.ClientReferenceMode.NomeMacchina
+                Case ClientPC.ClientReferenceMode.MachineName
                     sIdSecurity = System.Environment.MachineName
-                Case ClientPC.ClientReferenceMode.NumeroSerialeHardDisk
+                Case ClientPC.ClientReferenceMode.HardDiskSerialNumber
                     sIdSecurity = oClientPC.GetHardDiskSerialNumber
-                Case ClientPC.ClientReferenceMode.IndirizzoIP
+                Case ClientPC.ClientReferenceMode.NetworkIPAddress
                     sIdSecurity = oClientPC.GetIPAddress
-                Case ClientPC.ClientReferenceMode.IndirizzoMAC
+                Case ClientPC.ClientReferenceMode.NetworkMacAddress
                     sIdSecurity = oClientPC.GetMacAddress
-                Case ClientPC.ClientReferenceMode.UtenteWindows
+                Case ClientPC.ClientReferenceMode.UserName
                     sIdSecurity = System.Environment.UserName
             End Select
 

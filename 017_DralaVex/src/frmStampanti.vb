@@ -259,19 +259,19 @@ Public Partial Class frmStampanti
         If cmbTipo.SelectedItem IsNot Nothing Then
             ' The demo types show no panel, so saving them stores empty parameters.
             Select Case CType(cmbTipo.SelectedItem, clsItemComboTipoStampante).Tipo
-                Case Printers.mdlPrintDef.TipoStampante.DEMO_FISCALE
-                Case Printers.mdlPrintDef.TipoStampante.DEMO_NON_FISCALE
-                Case Printers.mdlPrintDef.TipoStampante.RETE
+                Case Printers.mdlPrintDef.TipoStampante.Indefinita
+                Case Printers.mdlPrintDef.TipoStampante.Indefinita
+                Case Printers.mdlPrintDef.TipoStampante.NonFiscaleRete
                     pnlRete.Visible = True
-                Case Printers.mdlPrintDef.TipoStampante.COM
+                Case Printers.mdlPrintDef.TipoStampante.NonFiscaleSeriale
                     pnlCOM.Visible = True
-                Case Printers.mdlPrintDef.TipoStampante.FISCALE_RETE
+                Case Printers.mdlPrintDef.TipoStampante.FiscaleRete
                     pnlRete.Visible = True
-                Case Printers.mdlPrintDef.TipoStampante.FISCALE_COM
+                Case Printers.mdlPrintDef.TipoStampante.FiscaleSeriale
                     pnlCOM.Visible = True
-                Case Printers.mdlPrintDef.TipoStampante.WINDOWS
+                Case Printers.mdlPrintDef.TipoStampante.WindowsNormaleLocale
                     pnlWindowsLocale.Visible = True
-                Case Printers.mdlPrintDef.TipoStampante.WIN_RETE
+                Case Printers.mdlPrintDef.TipoStampante.WindowsNormaleRete
                     pnlWindowsRete.Visible = True
             End Select
         End If
@@ -648,7 +648,7 @@ Public Partial Class frmStampanti
         If cmbTipo.SelectedItem Is Nothing Then
             Exit Sub
         End If
-        If CType(cmbTipo.SelectedItem, clsItemComboTipoStampante).Tipo <> Printers.mdlPrintDef.TipoStampante.COM Then
+        If CType(cmbTipo.SelectedItem, clsItemComboTipoStampante).Tipo <> Printers.mdlPrintDef.TipoStampante.NonFiscaleSeriale Then
             Exit Sub
         End If
         If cmbModello.SelectedItem Is Nothing Then

@@ -1,7 +1,7 @@
 Imports ClassiInterfaccia
 Imports Priradex.Data
 
-Module mdlEditFunzioniExternal
+Public Module mdlEditFunzioniExternal
 
     Public Sub EditFunzioniExternal(ByVal Connection As IConnection)
         Dim OptionToSelect As New Collection

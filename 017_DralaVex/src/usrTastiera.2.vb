@@ -111,16 +111,16 @@ Partial Public Class usrTastiera
             If Not oSelectedButton Is Nothing Then
                 EnableEditButton = True
                 Select Case oSelectedButton.Node.TypeOfNode
-                    Case clsNodeTastiera.DefTypeOfNodeTastiera.Comanda
+                    Case clsNodeTastiera.DefTypeOfNodeTastiera.Funzione
                         CType(oSelectedButton, Control).BringToFront()
                         Try
                             EnableEditButton = True
                         Catch ex As Exception
                         End Try
-                    Case clsNodeTastiera.DefTypeOfNodeTastiera.Desktop
+                    Case clsNodeTastiera.DefTypeOfNodeTastiera.Articolo
                         CType(oSelectedButton, Control).BringToFront()
                         lblNomeArticolo.Text = GetParentsDesc(oSelectedButton.Node) + oSelectedButton.Node.Descr
-                    Case clsNodeTastiera.DefTypeOfNodeTastiera.NodoChiuso
+                    Case clsNodeTastiera.DefTypeOfNodeTastiera.Categoria
                         CType(oSelectedButton, Control).BringToFront()
                         If ViewFix Then
                             lblNomeArticolo.Text = "..."
@@ -136,7 +136,7 @@ Partial Public Class usrTastiera
                             EnableEditButton = True
                         Catch ex As Exception
                         End Try
-                    Case clsNodeTastiera.DefTypeOfNodeTastiera.NodoComanda
+                    Case clsNodeTastiera.DefTypeOfNodeTastiera.SubMenu
                         CType(oSelectedButton, Control).BringToFront()
                         If ViewFix Then
                             lblNomeArticolo.Text = "..."
@@ -171,7 +171,7 @@ Partial Public Class usrTastiera
             If Not (SelectedButton Is Nothing) Then
                 ' Item buttons use the main delete and property buttons. The fixed-menu buttons
                 ' and Enter are not used for them.
-                If SelectedButton.Node.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Desktop OrElse SelectedButton.Node.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Comanda Then
+                If SelectedButton.Node.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Articolo OrElse SelectedButton.Node.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Funzione Then
                     btnDelete.ImageKey = "erasure_cook.png"
                     btnProperty.ImageKey = "cookies_zoom_48_hot.png"
                     btnDelete.Enabled = lEnabled

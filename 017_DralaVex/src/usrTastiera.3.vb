@@ -46,7 +46,7 @@ Partial Public Class usrTastiera
                         Else
                             For Each oNode In oTastiera.Root.NodeChilds
                                 If oNode.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Articolo _
-                                Or oNode.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.CopertoConto _
+                                Or oNode.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Articolo _
                                 Then
                                     If MinWidth = -1 Then
                                         MinWidth = Math.Min(oNode.Button.Width, oNode.Button.Height)
@@ -85,7 +85,7 @@ Partial Public Class usrTastiera
                     If oTastiera.ViewFix Then
                         For Each oTemp In oTastiera.Root.NodeChilds
                             If oTemp.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Articolo _
-                            Or oTemp.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.CopertoConto _
+                            Or oTemp.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Articolo _
                             Then
                                 If TrackBarFixValue > 0 Then
                                     TrackBarFix.Value = CInt(TrackBarFixValue)
@@ -164,8 +164,8 @@ Partial Public Class usrTastiera
                     colTop.Add(0, 0)
                     colLeft.Add(0, 0)
                     For Each oTemp In oParentNode.NodeChilds
-                        If oTemp.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Vendibile _
-                        Or oTemp.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Coperto _
+                        If oTemp.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Articolo _
+                        Or oTemp.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Funzione _
                         Or Not oTastiera.ViewFix _
                         Then
                             'recupero la minima larghezza o altezza per ricavare la grandezza minima consentita
@@ -268,8 +268,8 @@ Partial Public Class usrTastiera
                         ' inside a category the step can still drop to the smallest side of a
                         ' root-level button.
                         For Each oTemp In oTastiera.Root.NodeChilds
-                            If oTemp.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Vendibile _
-                            Or oTemp.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Coperto _
+                            If oTemp.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Articolo _
+                            Or oTemp.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Funzione _
                             Or Not oTastiera.ViewFix _
                             Then
                                 If MinWidthTa = -1 Then
@@ -281,8 +281,8 @@ Partial Public Class usrTastiera
                         Next
                     Else
                         For Each oTemp In oTastiera.Root.NodeChilds
-                            If oTemp.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Vendibile _
-                            Or oTemp.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Coperto _
+                            If oTemp.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Articolo _
+                            Or oTemp.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Funzione _
                             Or Not oTastiera.ViewFix _
                             Then
                                 If MinWidthTa = -1 Then
@@ -317,18 +317,18 @@ Partial Public Class usrTastiera
                     End If
 
                     For Each oTemp In oParentNode.NodeChilds
-                        If oTemp.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Vendibile _
-                        Or oTemp.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Coperto _
+                        If oTemp.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Articolo _
+                        Or oTemp.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Funzione _
                         Or Not oTastiera.ViewFix _
                         Then
                             ' Categoria buttons are not added to pnlTastiera here, yet they are
                             ' still made visible and get handlers.
                             Select Case oTemp.TypeOfNode
-                                Case clsNodeTastiera.DefTypeOfNodeTastiera.Articolo, clsNodeTastiera.DefTypeOfNodeTastiera.CopertoConto
+                                Case clsNodeTastiera.DefTypeOfNodeTastiera.Articolo, clsNodeTastiera.DefTypeOfNodeTastiera.Articolo
                                     pnlTastiera.Controls.Add(oTemp.Button)
-                                Case clsNodeTastiera.DefTypeOfNodeTastiera.Vendibile
+                                Case clsNodeTastiera.DefTypeOfNodeTastiera.Articolo
                                     pnlTastiera.Controls.Add(oTemp.Button)
-                                Case clsNodeTastiera.DefTypeOfNodeTastiera.Coperto
+                                Case clsNodeTastiera.DefTypeOfNodeTastiera.Funzione
                                     pnlTastiera.Controls.Add(oTemp.Button)
                                 Case clsNodeTastiera.DefTypeOfNodeTastiera.Categoria
                             End Select
@@ -450,7 +450,7 @@ Partial Public Class usrTastiera
             If Not SelectedButton Is Nothing AndAlso Not oButton Is Nothing AndAlso SelectedButton.Equals(oButton) AndAlso Not SelectedButton.Node Is Nothing AndAlso SelectedButton.Node.NodeChilds.Count > 0 Then
                 SelectedButton = oButton
                 If Not SelectedButton Is Nothing AndAlso (SelectedButton.Node.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Articolo _
-                Or SelectedButton.Node.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.CopertoConto) Then
+                Or SelectedButton.Node.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Articolo) Then
                     NodeParent = SelectedButton.Node
                     ResetListButtonsMultiSelected()
                     Exit Sub
@@ -468,7 +468,7 @@ Partial Public Class usrTastiera
             ' sender must be a clsButtonNode.
             oButton = sender
             If Not oButton.Node Is Nothing AndAlso (oButton.Node.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Articolo _
-            Or oButton.Node.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.CopertoConto) _
+            Or oButton.Node.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Articolo) _
             Then
                 e.Effect = DragDropEffects.Copy
             End If

@@ -16,8 +16,8 @@ Partial Public Class usrTastiera
         If Tastiera.ViewFix = True Then Exit Sub
         Dim aNodeButtonTarget As clsButtonNode = CType(sender, clsButtonNode)
         If aNodeButtonTarget.Node Is Nothing Then Exit Sub
-        If Not (aNodeButtonTarget.Node.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.CatArticoli Or _
-                aNodeButtonTarget.Node.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.CatMenu) Then Exit Sub
+        If Not (aNodeButtonTarget.Node.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Categoria Or _
+                aNodeButtonTarget.Node.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.SubMenu) Then Exit Sub
 
         Dim msg As String = ""
         ' More than one multi-selected button gives the plural question. Otherwise the selected
@@ -83,9 +83,9 @@ Partial Public Class usrTastiera
                 ' Only CatPCollegato nodes carry over the article and only CatArticoli nodes the
                 ' category. Other types keep just text, type and image.
                 Select Case cNode.TypeOfNode
-                    Case clsNodeTastiera.DefTypeOfNodeTastiera.CatPCollegato
+                    Case clsNodeTastiera.DefTypeOfNodeTastiera.Articolo
                         aNode.Articolo = cNode.Articolo
-                    Case clsNodeTastiera.DefTypeOfNodeTastiera.CatArticoli
+                    Case clsNodeTastiera.DefTypeOfNodeTastiera.Categoria
                         aNode.Categoria = cNode.Categoria
                 End Select
                 '*** AGGIUNGO IL NUOVO NODO
@@ -155,7 +155,7 @@ Partial Public Class usrTastiera
                 Dim aSize As Size = New Size(1, 1)
                 If Not aButton.Node Is Nothing Then
                     Select Case aButton.Node.TypeOfNode
-                        Case clsNodeTastiera.DefTypeOfNodeTastiera.CatPCollegato
+                        Case clsNodeTastiera.DefTypeOfNodeTastiera.Articolo
                             aGridSize = pnlTastiera.GridSize
                             ' Size in grid cells, rounded up so a partial cell counts whole: width
                             ' 75 on grid 20 is 4 cells.
@@ -168,7 +168,7 @@ Partial Public Class usrTastiera
                             Else
                                 pnlTastiera.AddCurrentCellDirections(aButton.Location, aSize)
                             End If
-                        Case clsNodeTastiera.DefTypeOfNodeTastiera.CatArticoli
+                        Case clsNodeTastiera.DefTypeOfNodeTastiera.Categoria
                             If DragIsPanelArticoli(aButton.Parent) Then
                                 aGridSize = pnlTastiera.GridSize
                                 aSize = New Size(System.Math.Ceiling(aButton.Width / aGridSize), System.Math.Ceiling(aButton.Height / aGridSize))
@@ -186,7 +186,7 @@ Partial Public Class usrTastiera
                                     pnlTastiera.AddCurrentCellDirections(aButton.Location, aSize)
                                 End If
                             End If
-                        Case clsNodeTastiera.DefTypeOfNodeTastiera.CatMenu
+                        Case clsNodeTastiera.DefTypeOfNodeTastiera.SubMenu
                             If DragIsPanelArticoli(aButton.Parent) Then
                                 aGridSize = pnlTastiera.GridSize
                                 aSize = New Size(System.Math.Ceiling(aButton.Width / aGridSize), System.Math.Ceiling(aButton.Height / aGridSize))
@@ -204,7 +204,7 @@ Partial Public Class usrTastiera
                                     pnlTastiera.AddCurrentCellDirections(aButton.Location, aSize)
                                 End If
                             End If
-                        Case clsNodeTastiera.DefTypeOfNodeTastiera.CatCassa
+                        Case clsNodeTastiera.DefTypeOfNodeTastiera.Funzione
                             If DragIsPanelArticoli(aButton.Parent) Then
                                 aGridSize = pnlTastiera.GridSize
                                 aSize = New Size(System.Math.Ceiling(aButton.Width / aGridSize), System.Math.Ceiling(aButton.Height / aGridSize))
@@ -222,7 +222,7 @@ Partial Public Class usrTastiera
                                     pnlTastiera.AddCurrentCellDirections(aButton.Location, aSize)
                                 End If
                             End If
-                        Case clsNodeTastiera.DefTypeOfNodeTastiera.CatDelivery
+                        Case clsNodeTastiera.DefTypeOfNodeTastiera.Undefined
                             aGridSize = pnlTastiera.GridSize
                             aSize = New Size(System.Math.Ceiling(aButton.Width / aGridSize), System.Math.Ceiling(aButton.Height / aGridSize))
                             If Not aButton.MultiSelected Then
@@ -441,30 +441,30 @@ Partial Public Class usrTastiera
                 Dim aGridSize As Integer = 0
                 If Not aButton.Node Is Nothing Then
                     Select Case aButton.Node.TypeOfNode
-                        Case clsNodeTastiera.DefTypeOfNodeTastiera.CatPCollegato
+                        Case clsNodeTastiera.DefTypeOfNodeTastiera.Articolo
                             aGridSize = pnlTastiera.GridSize
 
-                        Case clsNodeTastiera.DefTypeOfNodeTastiera.CatArticoli
+                        Case clsNodeTastiera.DefTypeOfNodeTastiera.Categoria
                             If DragIsPanelArticoli(aButton.Parent) Then
                                 aGridSize = pnlTastiera.GridSize
                             Else
                                 aGridSize = pnlFixTastiera.GridSize
                             End If
-                        Case clsNodeTastiera.DefTypeOfNodeTastiera.CatMenu
+                        Case clsNodeTastiera.DefTypeOfNodeTastiera.SubMenu
                             aGridSize = pnlFixTastiera.GridSize
                             If DragIsPanelArticoli(aButton.Parent) Then
                                 aGridSize = pnlTastiera.GridSize
                             Else
                                 aGridSize = pnlFixTastiera.GridSize
                             End If
-                        Case clsNodeTastiera.DefTypeOfNodeTastiera.CatCassa
+                        Case clsNodeTastiera.DefTypeOfNodeTastiera.Funzione
                             aGridSize = pnlFixTastiera.GridSize
                             If DragIsPanelArticoli(aButton.Parent) Then
                                 aGridSize = pnlTastiera.GridSize
                             Else
                                 aGridSize = pnlFixTastiera.GridSize
                             End If
-                        Case clsNodeTastiera.DefTypeOfNodeTastiera.CatDelivery
+                        Case clsNodeTastiera.DefTypeOfNodeTastiera.Undefined
                             aGridSize = pnlTastiera.GridSize
                     End Select
                 Else

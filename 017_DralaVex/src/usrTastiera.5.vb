@@ -227,7 +227,7 @@ Partial Public Class usrTastiera
         Dim oNewNode As clsNodeTastiera = New ClassiArticolo.clsNodeTastiera(Tastiera.IdTastiera,
                                                                              c,
                                                                              "Tasto Fisso " & c.ToString(),
-                                                                             clsNodeTastiera.DefTypeOfNodeTastiera.ItemNode,
+                                                                             clsNodeTastiera.DefTypeOfNodeTastiera.Undefined,
                                                                              Tastiera.Root)
         Tastiera.AddNode(oNewNode, Tastiera.Root)
         AddNewNodeButton(True, oNewNode, 0, 0)
@@ -360,7 +360,7 @@ Partial Public Class usrTastiera
             ' constructor runs.
             If oNewFunzione Is Nothing Then
                 oNewNode = New ClassiArticolo.clsNodeTastiera(Tastiera.IdTastiera, c, Descr,
-                                                             clsNodeTastiera.DefTypeOfNodeTastiera.ItemNode,
+                                                             clsNodeTastiera.DefTypeOfNodeTastiera.Undefined,
                                                              NodeParent, oImgNew)
             Else
                 oNewNode = New ClassiArticolo.clsNodeTastiera(Tastiera.IdTastiera, c, oNewFunzione, NodeParent)

@@ -290,7 +290,7 @@ Partial Public Class usrTastiera
                     End If
                 ElseIf oCategoria IsNot Nothing Then
                     'è una categoria
-                    If Tastiera.EsisteDescrizione(oCategoria.Descr, ClassiArticolo.clsNodeTastiera.DefTypeOfNodeTastiera.nessuno, 0, 0) IsNot Nothing Then
+                    If Tastiera.EsisteDescrizione(oCategoria.Descr, ClassiArticolo.clsNodeTastiera.DefTypeOfNodeTastiera.Undefined, 0, 0) IsNot Nothing Then
                         If ClassiInterfaccia.BoxMsgBox.Message("Esiste già un tasto con descrizione " & oCategoria.Descr & ", aggiungerlo comunque ?", CType(MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, MsgBoxStyle), ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
                             lAggiungere = True
                         Else
@@ -304,7 +304,7 @@ Partial Public Class usrTastiera
 
                     If lAggiungere = True Then
                         nIdNodo = Tastiera.GetNewCounter
-                        oNodo = New ClassiArticolo.clsNodeTastiera(Tastiera.IdTastiera, nIdNodo, oCategoria.Descr, ClassiArticolo.clsNodeTastiera.DefTypeOfNodeTastiera.pulsanteCategoria, Me.NodeParent, oCategoria)
+                        oNodo = New ClassiArticolo.clsNodeTastiera(Tastiera.IdTastiera, nIdNodo, oCategoria.Descr, ClassiArticolo.clsNodeTastiera.DefTypeOfNodeTastiera.Categoria, Me.NodeParent, oCategoria)
                         If oCategoria.Image IsNot Nothing Then oNodo.ImageNodo = oCategoria.Image
                         Tastiera.AddNode(oNodo, Me.NodeParent)
                         'creo un button
@@ -334,7 +334,7 @@ Partial Public Class usrTastiera
 
             If lNodoValido = True Then
                 If oCategoria IsNot Nothing Then
-                    If Tastiera.EsisteDescrizione(oCategoria.Descr, ClassiArticolo.clsNodeTastiera.DefTypeOfNodeTastiera.nessuno, 0, 0) IsNot Nothing Then
+                    If Tastiera.EsisteDescrizione(oCategoria.Descr, ClassiArticolo.clsNodeTastiera.DefTypeOfNodeTastiera.Undefined, 0, 0) IsNot Nothing Then
                         If ClassiInterfaccia.BoxMsgBox.Message("Esiste già un tasto con descrizione " & oCategoria.Descr & ", aggiungerlo comunque ?", CType(MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, MsgBoxStyle), ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
                             lAggiungere = True
                         Else
@@ -350,7 +350,7 @@ Partial Public Class usrTastiera
                         nIdNodo = Tastiera.GetNewCounter
                         ' Fixed category buttons always hang off Tastiera.Root, whatever
                         ' NodeParent is.
-                        oNodo = New ClassiArticolo.clsNodeTastiera(Tastiera.IdTastiera, nIdNodo, oCategoria.Descr, ClassiArticolo.clsNodeTastiera.DefTypeOfNodeTastiera.pulsanteCategoriaFissa, Me.Tastiera.Root, oCategoria.Image)
+                        oNodo = New ClassiArticolo.clsNodeTastiera(Tastiera.IdTastiera, nIdNodo, oCategoria.Descr, ClassiArticolo.clsNodeTastiera.DefTypeOfNodeTastiera.Categoria, Me.Tastiera.Root, oCategoria.Image)
                         Tastiera.AddNode(oNodo, Me.Tastiera.Root)
                         'creo un button
                         Me.AddNewNodeButton(lDragInFidex, oNodo, nX, nY)
@@ -609,7 +609,7 @@ Partial Public Class usrTastiera
     ''' touched; the nodes stay in Tastiera.
     ''' </summary>
     Private Sub RemoveButton(ByVal oButton As ClassiArticolo.clsButtonNode)
-        If oButton.Node.TypeOfNode = ClassiArticolo.clsNodeTastiera.DefTypeOfNodeTastiera.pulsanteArticolo OrElse oButton.Node.TypeOfNode = ClassiArticolo.clsNodeTastiera.DefTypeOfNodeTastiera.pulsanteFunzione OrElse Not (Tastiera.ViewFix) Then
+        If oButton.Node.TypeOfNode = ClassiArticolo.clsNodeTastiera.DefTypeOfNodeTastiera.Articolo OrElse oButton.Node.TypeOfNode = ClassiArticolo.clsNodeTastiera.DefTypeOfNodeTastiera.Funzione OrElse Not (Tastiera.ViewFix) Then
             For Each oBtn As ClassiArticolo.clsButtonNode In pnlTastiera.Controls
                 If oBtn.Node.IdNodo = oButton.Node.IdNodo Then
                     Me.RemoveHandlerEventToNodeButton(oBtn)

@@ -249,7 +249,7 @@ Partial Public Class usrTastiera
         ' carry into the new level.
         If Not IsNothing(SelectedButton) Then
             If SelectedButton.Node.TypeOfNode = ClassiArticolo.clsNodeTastiera.DefTypeOfNodeTastiera.Categoria _
-            Or SelectedButton.Node.TypeOfNode = ClassiArticolo.clsNodeTastiera.DefTypeOfNodeTastiera.Menu Then
+            Or SelectedButton.Node.TypeOfNode = ClassiArticolo.clsNodeTastiera.DefTypeOfNodeTastiera.SubMenu Then
                 ' Posso solo entrare in una categoria
                 NodeParent = SelectedButton.Node
 

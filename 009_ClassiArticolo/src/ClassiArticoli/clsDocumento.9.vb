@@ -146,6 +146,11 @@ Partial Public Class clsDocumento
         Inventario = 8
     End Enum
 
+    ''' <summary>IdGruppo of order rows: the first comanda turn is group 1.</summary>
+    Public Enum DefTipiGruppoRigaDocumento As Long
+        COMANDA = 1
+    End Enum
+
     ''' <summary>COND_PAG id of the standard payment terms.</summary>
     Public Enum DefCondizioniPagamento As Long
         PAGA_E_STAMPA = 1

@@ -201,10 +201,10 @@ Public Class clsOperatoreBox
                     End If
 
                     Select Case Tipo
-                        Case ClassiInterfaccia.clsTipoAccesso.DefTipoAccesso.Tessera_Operatore
+                        Case ClassiInterfaccia.clsTipoAccesso.DefTipoAccesso.Magnet
                             cSql &= " where"
                             cSql &= " banda_magnetica = '" & oCode.ToString.Replace("'", "''").Replace(vbCrLf, "").Replace(vbCr, "").Replace(vbLf, "") & "'"
-                        Case ClassiInterfaccia.clsTipoAccesso.DefTipoAccesso.Cod_Barre
+                        Case ClassiInterfaccia.clsTipoAccesso.DefTipoAccesso.BarCode
                             cSql &= " where"
                             cSql &= " bar_code = '" & oCode.ToString.Replace("'", "''").Replace(vbCrLf, "").Replace(vbCr, "").Replace(vbLf, "") & "'"
                     End Select

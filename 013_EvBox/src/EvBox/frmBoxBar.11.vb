@@ -1005,11 +1005,11 @@ Partial Public Class frmBoxBar
                                                                 ' line.
                                                                 If Not lRichiestaAbbonamento Then
 
-                                                                    oRichiestaCinema = New frmBoxBar.clsRichiestaCinema(Connection, cIdVend, nIdPostazione, nIdOperatore, nIdDocumento, nIdCinema)
+                                                                    oRichiestaCinema = New frmBoxBar.clsRichiestaCinema(Connection, CLng(cIdVend), nIdPostazione, nIdOperatore, nIdDocumento, nIdCinema)
 
                                                                 Else
 
-                                                                    oRichiestaCinema = New frmBoxBar.clsRichiestaCinema(Connection, cIdVend, nIdPostazione, nIdOperatore, nIdDocumento, True)
+                                                                    oRichiestaCinema = New frmBoxBar.clsRichiestaCinema(Connection, CLng(cIdVend), nIdPostazione, nIdOperatore, nIdDocumento, True)
 
                                                                 End If
 
@@ -1482,11 +1482,11 @@ Partial Public Class frmBoxBar
 
                                                             If Not lRichiestaAbbonamento Then
 
-                                                                oRichiestaCinema = New frmBoxBar.clsRichiestaCinema(Connection, cIdVend, nIdPostazione, nIdOperatore, nIdDocumento, nIdCinema)
+                                                                oRichiestaCinema = New frmBoxBar.clsRichiestaCinema(Connection, CLng(cIdVend), nIdPostazione, nIdOperatore, nIdDocumento, nIdCinema)
 
                                                             Else
 
-                                                                oRichiestaCinema = New frmBoxBar.clsRichiestaCinema(Connection, cIdVend, nIdPostazione, nIdOperatore, nIdDocumento, True)
+                                                                oRichiestaCinema = New frmBoxBar.clsRichiestaCinema(Connection, CLng(cIdVend), nIdPostazione, nIdOperatore, nIdDocumento, True)
 
                                                             End If
 
@@ -1548,7 +1548,7 @@ Partial Public Class frmBoxBar
 
                                                             Else
 
-                                                                BoxMsgBox.Message("Impossibile determinare l'articolo dello scontrino con codice " + cIdArticolo, MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
+                                                                ClassiInterfaccia.BoxMsgBox.Message("Impossibile determinare l'articolo dello scontrino con codice " + cIdArticolo, MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
 
                                                                 Exit For
 

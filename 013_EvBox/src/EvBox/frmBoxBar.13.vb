@@ -686,7 +686,7 @@ Partial Public Class frmBoxBar
 
                 End If
 
-                oCard.Status = clsCard.DefCardStatus.NonVerificata
+                oCard.Status = clsCard.DefCardStatus.Readed
                 Dim lInserita As Boolean = False
 
                 'Gestore nel caso esecuga controlli specifici
@@ -695,16 +695,16 @@ Partial Public Class frmBoxBar
                     'pulsanti della Ticketo per la verifica e cambiare lo status della card
                     AddHandler oCard.TipoCard.TipoCardProvider.CardProviderEvent, AddressOf CaptureCardProviderEvent
                     If oCard.TipoCard.TipoCardProvider.Check(Connection, oCard, Documento) Then
-                        oCard.Status = clsCard.DefCardStatus.Verificata
+                        oCard.Status = clsCard.DefCardStatus.Checked
                         lInserita = True
                     Else
-                        oCard.Status = clsCard.DefCardStatus.Inserita_MA_Errore_In_Verifica
+                        oCard.Status = clsCard.DefCardStatus.CheckError
                     End If
                     RemoveHandler oCard.TipoCard.TipoCardProvider.CardProviderEvent, AddressOf CaptureCardProviderEvent
 
                 Else
                     'gestore nullo
-                    oCard.Status = clsCard.DefCardStatus.Verificata
+                    oCard.Status = clsCard.DefCardStatus.Checked
                     lInserita = True
                 End If
 

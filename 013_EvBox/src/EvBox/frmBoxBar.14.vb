@@ -26,8 +26,8 @@ Partial Public Class frmBoxBar
         If Params IsNot Nothing AndAlso Params.Length > 0 Then
             Dim cMsg As String = Params(0).ToString
             Dim cInfo As String = Params(1).ToString
-            Dim oCardSelected As ClassiArticoli.clsCard = Params(2)
-            Dim oDocSelected As ClassiArticoli.clsDocumento = Params(3)
+            Dim oCardSelected As ClassiArticolo.ClassiArticoli.clsCard = Params(2)
+            Dim oDocSelected As ClassiArticolo.ClassiArticoli.clsDocumento = Params(3)
             Select Case cMsg
                 Case "CHECK"
                     Select Case cInfo

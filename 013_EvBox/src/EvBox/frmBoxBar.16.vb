@@ -574,7 +574,7 @@ Partial Public Class frmBoxBar
             ' The document counter is saved only for these four document types. An exception here
             ' is only logged and lOk stays True, so closing goes on.
             Select Case Documento.TipoDocumento.IdTipoDocumento
-                Case enumTipoDoc.FTD, enumTipoDoc.PFD, enumTipoDoc.PFA, enumTipoDoc.FTA
+                Case clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA, clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE, clsDocumento.DefTipiDocumento.DocumentoRICEVUTA_FISCALE, clsDocumento.DefTipiDocumento.DocumentoPRE_CONTO
                     lOk = Documento.SaveContatoreDocumento(False, 0)
             End Select
         Catch ex As Exception

@@ -65,7 +65,7 @@ Partial Public Class frmBoxBar
         End If
 
         Printer = Nothing
-        If oStandardPrinter.Tipo = TipoStampante.FISCALE Or oStandardPrinter.Tipo = TipoStampante.FISCALE_EXP Then
+        If oStandardPrinter.Tipo = TipoStampante.Fiscale Or oStandardPrinter.Tipo = TipoStampante.FiscaleRete Then
             Select Case oStandardPrinter.Modello.ToUpper
                 Case "CUSTOM KUBE F", _
                     "CUSTOM KUBE F WIN7GREATER", _
@@ -279,17 +279,17 @@ Partial Public Class frmBoxBar
             End Select
 
         Else
-            ' ETH and COM types get a Kube object built from the same parameter string. USB and
-            ' WINDOWS get a dummy printer.
+            ' Non-fiscal network and serial types get a Kube object built from the same parameter string.
+            ' Windows printers get a dummy printer.
             Select Case oStandardPrinter.Tipo
 
-                Case TipoStampante.ETH_NON_FISCALE : Me.oKubeEth = Me.InitStampanteCustomKubeEth(oStandardPrinter.Parametri)
+                Case TipoStampante.NonFiscaleRete : Me.oKubeEth = Me.InitStampanteCustomKubeEth(oStandardPrinter.Parametri)
 
-                Case TipoStampante.COM : Me.oKubeCom = Me.InitStampanteCustomKubeCOM(oStandardPrinter.Parametri)
+                Case TipoStampante.NonFiscaleSeriale : Me.oKubeCom = Me.InitStampanteCustomKubeCOM(oStandardPrinter.Parametri)
 
-                Case TipoStampante.USB
+                Case TipoStampante.WindowsNormaleLocale
                     Me.oPrinterNonFiscale = New clsDummyPrinter
-                Case TipoStampante.WINDOWS
+                Case TipoStampante.WindowsNormaleRete
                     Me.oPrinterNonFiscale = New clsDummyPrinter
             End Select
 
@@ -427,7 +427,7 @@ Partial Public Class frmBoxBar
     ''' <returns>True/False</returns>
     ''' <remarks></remarks>
     Private Function PrnStandardOpen() As Boolean
-        ' lOpen starts True, so USB, WINDOWS and a missing printer all report success.
+        ' lOpen starts True, so Windows printers and a missing printer all report success.
         Dim lPrintStatus As Boolean = True
         Dim lOpen As Boolean = True
         Dim cAdditionalMessage As String = ""
@@ -436,9 +436,9 @@ Partial Public Class frmBoxBar
 
             Select Case Me.StandardPrinter.Tipo
 
-                Case TipoStampante.USB
+                Case TipoStampante.WindowsNormaleLocale
 
-                Case TipoStampante.ETH_NON_FISCALE
+                Case TipoStampante.NonFiscaleRete
                     lOpen = Me.oKubeEth.Open()
 
                     If lOpen Then
@@ -463,7 +463,7 @@ Partial Public Class frmBoxBar
 
                     Me.BackGroundMessagePrinterError(lOpen, cAdditionalMessage)
 
-                Case TipoStampante.COM
+                Case TipoStampante.NonFiscaleSeriale
                     lOpen = Me.oKubeCom.Open()
 
                     If lOpen Then
@@ -485,7 +485,7 @@ Partial Public Class frmBoxBar
                     End If
 
 
-                Case TipoStampante.WINDOWS
+                Case TipoStampante.WindowsNormaleRete
 
             End Select
 
@@ -504,15 +504,15 @@ Partial Public Class frmBoxBar
 
             Select Case Me.StandardPrinter.Tipo
 
-                Case TipoStampante.USB
+                Case TipoStampante.WindowsNormaleLocale
 
-                Case TipoStampante.ETH_NON_FISCALE
+                Case TipoStampante.NonFiscaleRete
                     oKubeEth.Close()
 
-                Case TipoStampante.COM
+                Case TipoStampante.NonFiscaleSeriale
                     oKubeCom.Close()
 
-                Case TipoStampante.WINDOWS
+                Case TipoStampante.WindowsNormaleRete
 
             End Select
 
@@ -532,16 +532,16 @@ Partial Public Class frmBoxBar
 
             Select Case Me.StandardPrinter.Tipo
 
-                Case TipoStampante.USB
+                Case TipoStampante.WindowsNormaleLocale
 
-                Case TipoStampante.ETH_NON_FISCALE
+                Case TipoStampante.NonFiscaleRete
                     lRet = Me.oKubeEth.ControllaStatoStampante()
 
-                Case TipoStampante.COM
+                Case TipoStampante.NonFiscaleSeriale
 
                     lRet = Me.oKubeCom.ControllaStatoStampante()
 
-                Case TipoStampante.WINDOWS
+                Case TipoStampante.WindowsNormaleRete
 
             End Select
 
@@ -557,15 +557,15 @@ Partial Public Class frmBoxBar
             If Not Me.StandardPrinter Is Nothing Then
                 Select Case Me.StandardPrinter.Tipo
 
-                    Case TipoStampante.USB
+                    Case TipoStampante.WindowsNormaleLocale
 
-                    Case TipoStampante.ETH_NON_FISCALE
+                    Case TipoStampante.NonFiscaleRete
                         cRet = oKubeEth.ErrorMessage
 
-                    Case TipoStampante.COM
+                    Case TipoStampante.NonFiscaleSeriale
                         cRet = oKubeCom.ErrorMessage
 
-                    Case TipoStampante.WINDOWS
+                    Case TipoStampante.WindowsNormaleRete
 
                 End Select
             End If
@@ -584,7 +584,7 @@ Partial Public Class frmBoxBar
         ' lRet is never set to False, so every type, including the fiscal ones that do nothing
         ' here, returns True.
         Select Case oStandardPrinter.Tipo
-            Case TipoStampante.COM, TipoStampante.ETH_NON_FISCALE
+            Case TipoStampante.NonFiscaleSeriale, TipoStampante.NonFiscaleRete
                 If oStandardPrinter.Modello = "EPSON IMPATTO" Then
                     ' KubeBill receives whether the document has any rows.
                     Me.oKubeBill = New KubeBill(Me.Documento.Righe.Count <> 0)
@@ -643,7 +643,7 @@ Partial Public Class frmBoxBar
                     Me.oKubeBill.footer.Eng_msg = Me.ClientPC.GetProprieta("FOOTER_RICEVUTA_RIGA2", "")
                 End If
 
-            Case TipoStampante.WINDOWS, TipoStampante.USB
+            Case TipoStampante.WindowsNormaleRete, TipoStampante.WindowsNormaleLocale
                 ' With lWindowsPrint False, the document is rendered to a PDF at a fixed path that
                 ' every call overwrites. With lWindowsPrint True, nothing happens here.
                 If Not lWindowsPrint Then
@@ -654,7 +654,7 @@ Partial Public Class frmBoxBar
                     oClsPrintDocBase.PrintToFile(cPrintPdfFile)
                 End If
 
-            Case TipoStampante.FISCALE, TipoStampante.FISCALE_EXP
+            Case TipoStampante.Fiscale, TipoStampante.FiscaleRete
 
         End Select
         Return lRet
@@ -670,13 +670,13 @@ Partial Public Class frmBoxBar
 
             Select Case Me.StandardPrinter.Tipo
 
-                Case TipoStampante.COM
+                Case TipoStampante.NonFiscaleSeriale
 
-                Case TipoStampante.ETH_NON_FISCALE
+                Case TipoStampante.NonFiscaleRete
 
-                Case TipoStampante.USB
+                Case TipoStampante.WindowsNormaleLocale
 
-                Case TipoStampante.WINDOWS
+                Case TipoStampante.WindowsNormaleRete
 
             End Select
         End If
@@ -692,15 +692,15 @@ Partial Public Class frmBoxBar
 
             Select Case Me.StandardPrinter.Tipo
 
-                Case TipoStampante.COM
+                Case TipoStampante.NonFiscaleSeriale
 
 
-                Case TipoStampante.ETH_NON_FISCALE
+                Case TipoStampante.NonFiscaleRete
 
 
-                Case TipoStampante.USB
+                Case TipoStampante.WindowsNormaleLocale
 
-                Case TipoStampante.WINDOWS
+                Case TipoStampante.WindowsNormaleRete
 
             End Select
 

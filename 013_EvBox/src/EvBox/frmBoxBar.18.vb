@@ -28,11 +28,11 @@ Partial Public Class frmBoxBar
 
         If StandardPrinter Is Nothing Then Exit Sub
 
-        ' Only KUBE_ETH and KUBE_COM1 add the line to oKubeBill. Thermal and KUBE_COM2 ignore it.
+        ' Only the non-fiscal network and serial printers add the line to oKubeBill; Windows printers ignore it.
         Select Case StandardPrinter.Tipo
-            Case Printers.mdlPrintDef.TipoStampante.Thermal
-            Case Printers.mdlPrintDef.TipoStampante.KUBE_COM2
-            Case Printers.mdlPrintDef.TipoStampante.KUBE_ETH, Printers.mdlPrintDef.TipoStampante.KUBE_COM1
+            Case Printers.mdlPrintDef.TipoStampante.WindowsNormaleLocale
+            Case Printers.mdlPrintDef.TipoStampante.WindowsNormaleRete
+            Case Printers.mdlPrintDef.TipoStampante.NonFiscaleRete, Printers.mdlPrintDef.TipoStampante.NonFiscaleSeriale
                 oKubeBill.addBody(nQta, cDescr, nImporto, nImponibile, nPercIva, nValIva, PrezzoLordo)
 
         End Select
@@ -44,15 +44,15 @@ Partial Public Class frmBoxBar
 
         If StandardPrinter Is Nothing Then Exit Sub
 
-        ' Commands reach only KUBE_ETH and KUBE_COM1. Other types do nothing.
+        ' Commands reach only the non-fiscal network and serial printers. Other types do nothing.
         Select Case StandardPrinter.Tipo
-            Case Printers.mdlPrintDef.TipoStampante.Thermal
+            Case Printers.mdlPrintDef.TipoStampante.WindowsNormaleLocale
 
-            Case Printers.mdlPrintDef.TipoStampante.KUBE_ETH
+            Case Printers.mdlPrintDef.TipoStampante.NonFiscaleRete
                 oKubeEth.SendCommand(Command, False)
-            Case Printers.mdlPrintDef.TipoStampante.KUBE_COM2
+            Case Printers.mdlPrintDef.TipoStampante.WindowsNormaleRete
 
-            Case Printers.mdlPrintDef.TipoStampante.KUBE_COM1
+            Case Printers.mdlPrintDef.TipoStampante.NonFiscaleSeriale
                 oKubeCom.SendCommand(Command, False)
         End Select
 
@@ -65,11 +65,11 @@ Partial Public Class frmBoxBar
 
 
         Select Case StandardPrinter.Tipo
-            Case Printers.mdlPrintDef.TipoStampante.Thermal
+            Case Printers.mdlPrintDef.TipoStampante.WindowsNormaleLocale
 
             ' Feeds 10 lines before the cut. If the feed fails, the cut is not tried, and one
             ' error message covers either failure.
-            Case Printers.mdlPrintDef.TipoStampante.KUBE_ETH
+            Case Printers.mdlPrintDef.TipoStampante.NonFiscaleRete
                 lSuccess = oKubeEth.AvanzaLinea(10)
                 If lSuccess Then
                     lSuccess = oKubeEth.TaglioParziale()
@@ -79,9 +79,9 @@ Partial Public Class frmBoxBar
                 End If
                 Exit Sub
 
-            Case Printers.mdlPrintDef.TipoStampante.KUBE_COM2
+            Case Printers.mdlPrintDef.TipoStampante.WindowsNormaleRete
 
-            Case Printers.mdlPrintDef.TipoStampante.KUBE_COM1
+            Case Printers.mdlPrintDef.TipoStampante.NonFiscaleSeriale
                 lSuccess = oKubeCom.AvanzaLinea(10)
                 If lSuccess Then
                     lSuccess = oKubeCom.TaglioParziale()

@@ -1022,7 +1022,7 @@ Partial Public Class frmBoxBar
         Me.btnPausa.TextAlign = System.Drawing.ContentAlignment.BottomCenter
         Me.btnPausa.TotalTime = 0.0R
         Me.btnPausa.TranslateObject = True
-        Me.btnPausa.TypeAnimation = ClassiInterfaccia.clsTimeSpanBoxButton.DefTypeAnimation.NOTIFY
+        Me.btnPausa.TypeAnimation = ClassiInterfaccia.clsTimeSpanBoxButton.DefTypeAnimation.Circle
         Me.btnPausa.TypeAnimationAlign = System.Drawing.ContentAlignment.TopCenter
         Me.btnPausa.TypeAnimationBorderSize = 3.0!
         Me.btnPausa.TypeAnimationSize = New System.Drawing.Size(40, 40)
@@ -1402,7 +1402,7 @@ Partial Public Class frmBoxBar
         Me.ButtonsFormEnabled = False
         Me.CaptionFormFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.ClientSize = New System.Drawing.Size(1291, 762)
-        Me.ClockAlign = ClassiInterfaccia.clsPanelTopForm.DefClockAlign.TOP_RIGHT
+        Me.ClockAlign = ClassiInterfaccia.clsPanelTopForm.DefClockAlign.Right
         Me.Controls.Add(Me.pnlRestartPausa)
         Me.Controls.Add(Me.pnlMAIN)
         Me.Controls.Add(Me.PanelTOP)

@@ -83,9 +83,9 @@ Partial Public Class frmBoxBar
                         lStornaFiscale = False
                     End Try
                     If lStornaFiscale Then
-                        oList.Add(ClassiInterfaccia.frmCheckOperazioni.GetNewItem(CheckState.Checked, "Annullo sulla stampante fiscale OK"))
+                        oList.Add(frmCheckOperazioni.GetNewItem(CheckState.Checked, "Annullo sulla stampante fiscale OK"))
                     Else
-                        oList.Add(ClassiInterfaccia.frmCheckOperazioni.GetNewItem(CheckState.Unchecked, "Annullo sulla stampante fiscale FALLITO", IIf(Me.Printer.ErrorDescription.Trim <> "", Me.Printer.ErrorDescription, "")))
+                        oList.Add(frmCheckOperazioni.GetNewItem(CheckState.Unchecked, "Annullo sulla stampante fiscale FALLITO", IIf(Me.Printer.ErrorDescription.Trim <> "", Me.Printer.ErrorDescription, "")))
                     End If
                 Else
                     Try
@@ -108,9 +108,9 @@ Partial Public Class frmBoxBar
                         lStornaFiscale = False
                     End Try
                     If lStornaFiscale Then
-                        oList.Add(ClassiInterfaccia.frmCheckOperazioni.GetNewItem(CheckState.Checked, "Annullo sulla stampante fiscale OK"))
+                        oList.Add(frmCheckOperazioni.GetNewItem(CheckState.Checked, "Annullo sulla stampante fiscale OK"))
                     Else
-                        oList.Add(ClassiInterfaccia.frmCheckOperazioni.GetNewItem(CheckState.Unchecked, "Annullo sulla stampante fiscale FALLITO", IIf(Me.Printer.ErrorDescription.Trim <> "", Me.Printer.ErrorDescription, "")))
+                        oList.Add(frmCheckOperazioni.GetNewItem(CheckState.Unchecked, "Annullo sulla stampante fiscale FALLITO", IIf(Me.Printer.ErrorDescription.Trim <> "", Me.Printer.ErrorDescription, "")))
                     End If
                 End If
 
@@ -323,7 +323,7 @@ lblProsegui:
                         ' The export record is marked removed only after a successful deletion.
                         ' The id is then zeroed so the same record is not updated twice.
                         If Me.IdExpEF_Documento > 0 Then
-                            ClassiAnagrafica.clsCheckAnagrafica.ExpEFDocumentoSetStato(Me.Connection, Me.Documento.IdDoc, ClassiAnagrafica.clsCheckAnagrafica.defEF_Stato_Documento.Rimosso)  '-10
+                            ClassiAnagrafica.clsCheckAnagrafica.ExpEFDocumentoSetStato(Me.Connection, Me.Documento.IdDoc, ClassiAnagrafica.clsCheckAnagrafica.defEF_Stato_Documento.CANCELLATO)
                             Me.IdExpEF_Documento = 0
                         End If
                     Else
@@ -345,7 +345,7 @@ lblProsegui:
 
                     ' The summary dialog is modal. It lists the steps in the order they ran, then
                     ' the form is disposed.
-                    Dim oFrmResults As New ClassiInterfaccia.frmCheckOperazioni
+                    Dim oFrmResults As New frmCheckOperazioni
                     oFrmResults.Title = "Annullo"
                     For Each oItem As frmCheckOperazioni.clsItemCheck In oList
                         oFrmResults.AddItem(oItem)

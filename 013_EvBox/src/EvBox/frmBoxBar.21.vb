@@ -686,7 +686,7 @@ Partial Public Class frmBoxBar
                             Dim oArticoloTmp As clsArticolo = usrViewScontrino.GetLastSelectedViewRigaScontrino.RigaScontrino.Articolo
                             '
                             If oArticoloTmp.TipoGiacenza IsNot Nothing _
-                            AndAlso oArticoloTmp.TipoGiacenza.IdTipoGiacenza = eTipoGiacenza.GiacenzaReale _
+                            AndAlso oArticoloTmp.TipoGiacenza.IdTipoGiacenza = clsDocumento.eTipoGiacenza.GiacenzaReale _
                             AndAlso oArticoloTmp.TipoCausaleUsc IsNot Nothing AndAlso oArticoloTmp.TipoCausaleUsc.Scarico IsNot Nothing _
                             AndAlso oArticoloTmp.TipoCausaleUsc.Scarico.Tipo <> "N" _
                             AndAlso oArticoloTmp.FlagBilancia = False _

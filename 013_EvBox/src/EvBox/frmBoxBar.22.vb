@@ -212,7 +212,7 @@ Partial Public Class frmBoxBar
                 ElseIf ModPagSelected.IsPrepagato = True Then
                     usrCALC.Symbol = Documento.Valuta.Simbolo
                     usrCALC.SymbolDisplayed = True
-                    usrCALC(2, Nothing, Nothing) = usrCalculator.DefCalcTypeOfUse.CalcUseCurrency
+                    usrCALC.CalcTypeOfUse(2, Nothing, Nothing) = usrCalculator.DefCalcTypeOfUse.CalcUseCurrency
                     usrCALC.SetInputRESULT_TEXT("=")
                     usrCALC.SetInput_BTN_RESULT(False)
                     usrCALC.SymbolDisplayed = True
@@ -229,7 +229,7 @@ Partial Public Class frmBoxBar
                     'visualizza importo da pagare
                     usrCALC.Symbol = Documento.Valuta.Simbolo
                     usrCALC.SymbolDisplayed = True
-                    usrCALC(2, Nothing, Nothing) = usrCalculator.DefCalcTypeOfUse.CalcUseCurrency
+                    usrCALC.CalcTypeOfUse(2, Nothing, Nothing) = usrCalculator.DefCalcTypeOfUse.CalcUseCurrency
                     usrCALC.SetInputRESULT_TEXT("=")
                     usrCALC.SetInput_BTN_RESULT(False)
                     usrCALC.SymbolDisplayed = True
@@ -361,7 +361,7 @@ Partial Public Class frmBoxBar
 
             usrCALC.Symbol = Documento.Valuta.Simbolo
             usrCALC.SymbolDisplayed = True
-            usrCALC(2, Nothing, Nothing) = usrCalculator.DefCalcTypeOfUse.CalcUseCurrency
+            usrCALC.CalcTypeOfUse(2, Nothing, Nothing) = usrCalculator.DefCalcTypeOfUse.CalcUseCurrency
             usrCALC.SetInput_BTN_RESULT(True)
             usrCALC.SymbolDisplayed = True
 
@@ -542,9 +542,9 @@ Partial Public Class frmBoxBar
 
                             ' Articles with zero or negative Decimali get integer quantity input.
                             If arti.Decimali > 0 Then
-                                usrCALC(arti.Decimali, arti.ScalaUdm, arti) = usrCalculator.DefCalcTypeOfUse.CalcUseQuantity
+                                usrCALC.CalcTypeOfUse(arti.Decimali, arti.ScalaUdm, arti) = usrCalculator.DefCalcTypeOfUse.CalcUseQuantity
                             Else
-                                usrCALC(0, arti.ScalaUdm, arti) = usrCalculator.DefCalcTypeOfUse.CalcUseQuantity
+                                usrCALC.CalcTypeOfUse(0, arti.ScalaUdm, arti) = usrCalculator.DefCalcTypeOfUse.CalcUseQuantity
 
                             End If
 
@@ -564,7 +564,7 @@ Partial Public Class frmBoxBar
             usrCALC.SetInputINTEGER()
             ' Quantity use is applied only when a value other than 0 is passed.
             If CalcTypeOfUse <> 0 Then
-                usrCALC(0, Nothing, Nothing) = usrCalculator.DefCalcTypeOfUse.CalcUseQuantity
+                usrCALC.CalcTypeOfUse(0, Nothing, Nothing) = usrCalculator.DefCalcTypeOfUse.CalcUseQuantity
             End If
         End If
 

@@ -426,7 +426,7 @@ Partial Public Class frmBoxBar
 
                             Dim btmp As DictionaryEntry = .Current
                             With CType(btmp.Value, clsCard)
-                                If .Status = ClassiArticolo.ClassiArticoli.clsCard.DefCardStatus.InStampa Then
+                                If .Status = ClassiArticolo.ClassiArticoli.clsCard.DefCardStatus.Checked Then
 
                                     If Not .TipoCard Is Nothing AndAlso Not .TipoCard.TipoCardProvider Is Nothing Then
 
@@ -455,10 +455,10 @@ Partial Public Class frmBoxBar
                                         ff = Nothing
 
                                         If lCardConfermata Then
-                                            .Status = ClassiArticolo.ClassiArticoli.clsCard.DefCardStatus.Utilizzata
+                                            .Status = ClassiArticolo.ClassiArticoli.clsCard.DefCardStatus.Confirmed
                                         Else
 
-                                            .Status = ClassiArticolo.ClassiArticoli.clsCard.DefCardStatus.Errore
+                                            .Status = ClassiArticolo.ClassiArticoli.clsCard.DefCardStatus.ConfirmError
 
                                             Try
                                                 If Not .TipoCard.TipoCardProvider.ErrorException Is Nothing Then
@@ -476,7 +476,7 @@ Partial Public Class frmBoxBar
                                     Else
                                         ' A card type without a provider is marked Utilizzata
                                         ' without any confirmation call.
-                                        .Status = ClassiArticolo.ClassiArticoli.clsCard.DefCardStatus.Utilizzata
+                                        .Status = ClassiArticolo.ClassiArticoli.clsCard.DefCardStatus.Confirmed
 
                                     End If
 

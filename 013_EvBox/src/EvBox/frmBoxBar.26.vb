@@ -266,7 +266,7 @@ Partial Public Class frmBoxBar
                 ' When the session state cannot be reloaded, nothing more happens and the form
                 ' stays open.
                 If Me.ClientPC.Sessione.RealoadStato = True Then
-                    If Me.ClientPC.Sessione.Stato = TipoStatoSessione.SESSIONE_CHUISA_SISTEMA Then
+                    If Me.ClientPC.Sessione.Stato = ClasseOperatore.clsOperatore.TypeStatoOperatore.Login Then
                         ' No is the default button, so an accidental Enter does not end the work
                         ' session.
                         If BoxMsgBox.Message("Chiudere la sessione di lavoro ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
@@ -283,7 +283,7 @@ Partial Public Class frmBoxBar
                             ' the form stays open.
                             lNoError = Me.CheckChiusuraFiscaleFineTurno
                             If lNoError = True Then
-                                lNoError = Me.ClientPC.Sessione.UpdateStato(TipoStatoSessione.UTENTE_USCITO)
+                                lNoError = Me.ClientPC.Sessione.UpdateStato(ClasseOperatore.clsOperatore.TypeStatoOperatore.Logout)
                             End If
 
                             If lNoError = True Then
@@ -305,10 +305,10 @@ Partial Public Class frmBoxBar
 
                             End If
                         End If
-                    ElseIf Me.ClientPC.Sessione.Stato = TipoStatoSessione.SESSIONE_STAND_BY Then
+                    ElseIf Me.ClientPC.Sessione.Stato = ClasseOperatore.clsOperatore.TypeStatoOperatore.Pause Then
                         ' A session in stand-by goes to the pause screen instead of closing.
                         Me.CallPausa()
-                    ElseIf Me.ClientPC.Sessione.Stato = TipoStatoSessione.UTENTE_USCITO Then
+                    ElseIf Me.ClientPC.Sessione.Stato = ClasseOperatore.clsOperatore.TypeStatoOperatore.Logout Then
                         BoxMsgBox.Message("La sessione di lavoro è stata chiusa.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
 
                         Try

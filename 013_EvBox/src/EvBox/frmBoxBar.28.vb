@@ -58,7 +58,7 @@ Partial Public Class frmBoxBar
 
         If Me.ClientPC.Sessione IsNot Nothing Then
             ' With no session, the menu stays enabled.
-            bIsEnabled = (Me.ClientPC.Sessione.Stato = ClassiGestionePosti.clsSessione.DefStatoSessione.Aperta)
+            bIsEnabled = (Me.ClientPC.Sessione.Stato = ClasseOperatore.clsOperatore.TypeStatoOperatore.Login)
         End If
 
         If bIsEnabled Then

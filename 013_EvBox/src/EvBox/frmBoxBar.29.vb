@@ -91,7 +91,7 @@ Partial Public Class frmBoxBar
 
 							If Not mapDocOrd.ContainsKey(skeyMap) Then
 								oDocOrd = New clsDocumento(Connection)
-								oDocOrd.TipoDocumento = New clsTipoDocumento(DefTipoDocumento.BOLLA_DI_USCITA, Connection)
+								oDocOrd.TipoDocumento = New clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoBollaDiUscita, Connection)
 								' The sender is registry 1, and the note's currency comes from the
 								' sender. Each row uses the order's own currency.
 								oDocOrd.Mittente = New clsAnagrafica(1, Connection)
@@ -114,10 +114,10 @@ Partial Public Class frmBoxBar
 							If lCatGiacenza_ABILITATO Then
 								oRiga.IdCategoriaMittente = nCatGiacenza_VENDITA
 							Else
-								oRiga.IdCategoriaMittente = clsCategoria.DefCategoria.GIACENZA_NORMALE
+								oRiga.IdCategoriaMittente = 2
 							End If
-							oRiga.IdCategoriaDestinatario = clsCategoria.DefCategoria.GIACENZA_NORMALE
-							oRiga.IdCategoriaDestinatarioMerce = clsCategoria.DefCategoria.GIACENZA_NORMALE
+							oRiga.IdCategoriaDestinatario = 2
+							oRiga.IdCategoriaDestinatarioMerce = 2
 							oRiga.Mittente = oDocOrd.Mittente
 							oRiga.Destinatario = oDocOrd.Destinatario
 							oRiga.DestinatarioMerce = oDocOrd.DestinatarioMerce

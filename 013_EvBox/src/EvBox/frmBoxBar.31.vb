@@ -522,7 +522,7 @@ Partial Public Class frmBoxBar
     '-------------------------------------------------------
     Private Sub btnRicercaFull_Click(sender As Object, e As EventArgs) Handles btnRicercaFull.Click
         Dim frm As New ClassiArticolo.frmSearchArt()
-        Dim artSelezionato As ClassiArticolo.ClassiArticoli.clsArticolo
+        Dim artSelezionato As String
         If frm.ShowDialog() = DialogResult.OK Then
             artSelezionato = frm.SearchValue
         End If

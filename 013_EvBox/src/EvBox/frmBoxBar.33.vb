@@ -107,7 +107,7 @@ Partial Public Class frmBoxBar
                         cSQL &= " IDPOSTAZIONE = " & ClientPC.ClientID.ToString
                         cSQL &= " and"
                         cSQL &= " ("
-                        cSQL &= " STATUS = " & ReflectorStatusDef.ToSell
+                        cSQL &= " STATUS = " & ReflectorStatusDef.InAttesa
                         cSQL &= " OR "
                         cSQL &= " STATUS = " & ReflectorStatusDef.InCarico
                         cSQL &= " )"

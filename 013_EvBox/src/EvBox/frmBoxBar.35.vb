@@ -67,7 +67,7 @@ Partial Public Class frmBoxBar
         Public IdDoc As Long = 0
         Public IdOperatore As Long = 0
         Public Rows As New SortedList
-        Public Stato As mdlBaseClasses.ReflectorStatusDef = mdlBaseClasses.ReflectorStatusDef.TIPO_STATO_BLANC
+        Public Stato As mdlBaseClasses.ReflectorStatusDef = mdlBaseClasses.ReflectorStatusDef.InAttesa
         Public Connection As Priradex.Data.IConnection = Nothing
 
         Public Sub New(ByVal IdDoc As Long, ByVal IdOperatore As Long, ByVal Connection As Priradex.Data.IConnection)
@@ -105,7 +105,7 @@ Partial Public Class frmBoxBar
                 ' Only the SELECTED status goes on to write IdVend. For every other status the
                 ' result is True whenever no exception occurred, whatever the affected-row count
                 ' was.
-                If NewStatus = mdlBaseClasses.ReflectorStatusDef.TIPO_STATO_SELECTED Then
+                If NewStatus = mdlBaseClasses.ReflectorStatusDef.Elaborato Then
                     lRet = UpdateIdVendDocReflector()
                 Else
                     lRet = True
@@ -200,6 +200,7 @@ Partial Public Class frmBoxBar
         ScontiScontrino
         Pagamenti
         ChiusuraScontrino
+        AllaFineStampaScontrino
     End Enum
     '*********************************************************************
 

@@ -264,7 +264,7 @@ Partial Public Class frmBoxBar
                             ' per-control Catch skips those and keeps looping.
                             Dim oBTN As clsButtonNode = DirectCast(oControl, clsButtonNode)
                             If oBTN.Node IsNot Nothing Then
-                                If oBTN.Node.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.TYPE_FUNZIONI_TASTIERA Then
+                                If oBTN.Node.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Funzione Then
                                     If oBTN.Node.FunzioneTastiera IsNot Nothing Then
                                         If oBTN.Node.FunzioneTastiera.Codice = "FNZ_VENDITORE" Then
                                             ' The text is reset to the function description first,
@@ -337,7 +337,7 @@ Partial Public Class frmBoxBar
                 oConn.Open()
             End If
 
-            Dim oAnag As clsAnagrafica = New clsAnagrafica(gDittaCorrente, Connection)
+            Dim oAnag As clsAnagrafica = New clsAnagrafica(1, Connection)
 
             ' Handlers are detached and the old keyboard is disposed before the new one loads, so
             ' events from the old keyboard do not reach this form.

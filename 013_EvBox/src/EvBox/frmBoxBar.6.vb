@@ -154,7 +154,7 @@ Partial Public Class frmBoxBar
             If Not bReturn Then
                 ' The caption is the unit symbol and a line break (when ScalaUdm exists) followed
                 ' by the quantity.
-                Dim oForm As New ClassiArticolo.frmViewCheckGiacenza(oArticolo.Nome, IIf(oArticolo.ScalaUdm IsNot Nothing, oArticolo.ScalaUdm.Sigla & vbCrLf, "") & nQta.ToString)
+                Dim oForm As New frmViewCheckGiacenzaLorlaVio(oArticolo.Nome, IIf(oArticolo.ScalaUdm IsNot Nothing, oArticolo.ScalaUdm.Sigla & vbCrLf, "") & nQta.ToString)
                 oForm.ListaItemCheckGiacenza = oListaItemBloccante
                 oForm.ShowDialog()
                 oForm.Close()
@@ -320,7 +320,7 @@ Partial Public Class frmBoxBar
             Next
 
 
-            Dim oForm As frmViewCheckGiacenzaEvBox
+            Dim oForm As frmViewCheckGiacenzaLorlaVio
             If slGiacenze.Count > 0 Then
                 For Each oItem As DictionaryEntry In slGiacenze
                     Dim oItemGiacenza As clsBoxGiacenzaComponente = oItem.Value
@@ -342,7 +342,7 @@ Partial Public Class frmBoxBar
             ' True only when no component is short. An empty slGiacenze also gives True.
             bReturn = (nNumProdottiScarseDisponibilita = 0)
             If Not bReturn Then
-                oForm = New frmViewCheckGiacenzaEvBox(oArticoloPassed.Nome, IIf(oArticoloPassed.ScalaUdm IsNot Nothing, oArticoloPassed.ScalaUdm.Sigla & vbCrLf, "") & nQtaUnitariaArticolo.ToString)
+                oForm = New frmViewCheckGiacenzaLorlaVio(oArticoloPassed.Nome, IIf(oArticoloPassed.ScalaUdm IsNot Nothing, oArticoloPassed.ScalaUdm.Sigla & vbCrLf, "") & nQtaUnitariaArticolo.ToString)
                 If slGiacenze.Count > 0 Then
                     For Each oItem As DictionaryEntry In slGiacenze
                         Dim oItemGiacenza As clsBoxGiacenzaComponente = oItem.Value

@@ -405,7 +405,7 @@ Partial Public Class frmBoxBar
                                                     ' the last such function seen. A
                                                     ' "TASTIERE_VARIANTI_ARTICOLI" function runs only on
                                                     ' fresh taps.
-                                                    If oFunzione.Instance.ActionImplemented(IFunzioneArticoloActions.TastieraVariantiRiga) Then
+                                                    If oFunzione.Instance.ActionImplemented(IFunzioneArticoloActions.ArticoloSelecedImplemented) Then
                                                         TastiereVarianti = (oFunzione.Codice = "TASTIERE_VARIANTI_ARTICOLI")
 
                                                         If Not TastiereVarianti OrElse IdVendPrec = 0 Then
@@ -689,7 +689,7 @@ Partial Public Class frmBoxBar
                                 Try
                                     For Each Obj As DictionaryEntry In FunzioniRiga
                                         Dim Item As clsFunzioneArticoloCode = CType(Obj.Value, clsFunzioneArticoloCode)
-                                        If Not Item Is Nothing AndAlso Not Item.Instance Is Nothing AndAlso Item.Instance.ActionImplemented(IFunzioneArticoloActions.OnArticoloAdded) Then
+                                        If Not Item Is Nothing AndAlso Not Item.Instance Is Nothing AndAlso Item.Instance.ActionImplemented(IFunzioneArticoloActions.ArticoloAddedImplemented) Then
                                             Item.Instance.ExecuteOnArticoloAdded(Connection, Documento, oArticolo, cExecuteArticoloPressedError)
                                         End If
                                     Next

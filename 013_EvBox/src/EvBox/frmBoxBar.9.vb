@@ -150,7 +150,7 @@ Partial Public Class frmBoxBar
         oSyncLockObjectExternProcess = New Object
         lEmissioneAutomaticaInCorso = False
         lEmissioneAutomaticaTerminata = False
-        ReflectorStatus = ClassiArticolo.mdlBaseClasses.ReflectorStatusDef.Idle
+        ReflectorStatus = ClassiArticolo.mdlBaseClasses.ReflectorStatusDef.InAttesa
         lReflectorDESCRIPTIONS = False
         lReflectorDISCOUNT_VALUE = False
         lReflectorDISCOUNT_DESCRIPTION = False
@@ -200,7 +200,7 @@ Partial Public Class frmBoxBar
         ' handling as the else branch.
         If oSizeTastiera.Width > 0 And oSizeTastiera.Height > 0 Then
             Select Case nScreenMode
-                Case ClassiArticolo.clsTastiera.DefScreenMode.FullScreen
+                Case ClassiArticolo.clsTastiera.DefScreenMode.Normal
                     ' Screen.Bounds covers the whole monitor, including the taskbar area, and a
                     ' Normal window pinned by equal minimum and maximum sizes fills it. Maximized
                     ' is limited to the working area.
@@ -213,7 +213,7 @@ Partial Public Class frmBoxBar
                     Else
                         Me.WindowState = FormWindowState.Maximized
                     End If
-                Case ClassiArticolo.clsTastiera.DefScreenMode.FixedSize
+                Case ClassiArticolo.clsTastiera.DefScreenMode.Exact
                     Dim oSizeFixed As Size = oSizeTastiera
                     Me.MinimumSize = New Size(oSizeFixed)
                     Me.MaximumSize = New Size(oSizeFixed)
@@ -222,7 +222,7 @@ Partial Public Class frmBoxBar
                 ' Only two cases size the form here: both sides equal to the screen, or both sides
                 ' larger or both smaller. A layout that is wider but shorter than the screen
                 ' matches none of the branches, so no size or window state is set by this block.
-                Case ClassiArticolo.clsTastiera.DefScreenMode.Scaled
+                Case ClassiArticolo.clsTastiera.DefScreenMode.Proportional
                     Dim oSizeScreen As New Size(My.Computer.Screen.Bounds.Width, My.Computer.Screen.Bounds.Height)
                     If oSizeTastiera.Width = oSizeScreen.Width AndAlso oSizeTastiera.Height = oSizeScreen.Height Then
                         Me.MinimumSize = New Size(oSizeTastiera)

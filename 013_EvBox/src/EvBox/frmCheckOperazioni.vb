@@ -161,7 +161,7 @@ Public Class frmCheckOperazioni
 
     Public Shared Function GetNewItem(ByVal Stato As Windows.Forms.CheckState, _
                                       ByVal Descr As String, _
-                                      ByVal Text As String)
+                                      Optional ByVal Text As String = "")
         Return New clsItemCheck(Stato, Descr, Text)
     End Function
 

@@ -126,7 +126,7 @@ Public Class frmInfoScontoDocumento
                 If iWidthLabel > iMaxWidthItem Then iMaxWidthItem = iWidthLabel
                 Dim cntrl As System.Windows.Forms.Control = Nothing
                 Select Case .TipoDato.IdTipoDato
-                    Case ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.TipoInt, ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.TipoNum, ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.TipoPercent
+                    Case ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.Numero, ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.Valuta, ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.Quantita
 
                         Dim txtBoxNum As New ClassiInterfaccia.clsTextBoxNumber
                         txtBoxNum.Mask = .TipoDato.Format
@@ -135,23 +135,23 @@ Public Class frmInfoScontoDocumento
                         AddHandler txtBoxNum.TextChanged, AddressOf CaptureTextNumChanged
 
                         cntrl = txtBoxNum
-                    Case ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.TipoDate, ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.TipoTime, ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.TipoDateTime
+                    Case ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.Data, ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.Ora, ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.DataOra
                         Select Case .TipoDato.IdTipoDato
-                            Case ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.TipoDate
+                            Case ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.Data
                                 Dim dtpDate As New System.Windows.Forms.DateTimePicker
                                 dtpDate.Format = DateTimePickerFormat.Custom
                                 dtpDate.CustomFormat = "dddd dd MMMM yyyy"
                                 dtpDate.Value = dtpDate.MinDate
                                 AddHandler dtpDate.ValueChanged, AddressOf CaptureDateChanged
                                 cntrl = dtpDate
-                            Case ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.TipoDateTime
+                            Case ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.DataOra
                                 Dim dtpDateTime As New System.Windows.Forms.DateTimePicker
                                 dtpDateTime.Format = DateTimePickerFormat.Custom
                                 dtpDateTime.CustomFormat = "dddd dd MMMM yyyy HH.mm"
                                 dtpDateTime.Value = dtpDateTime.MinDate
                                 AddHandler dtpDateTime.ValueChanged, AddressOf CaptureDateChanged
                                 cntrl = dtpDateTime
-                            Case ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.TipoTime
+                            Case ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.Ora
                                 Dim dtpDateTime As New System.Windows.Forms.DateTimePicker
                                 dtpDateTime.Format = DateTimePickerFormat.Custom
                                 dtpDateTime.CustomFormat = "HH.mm"
@@ -160,7 +160,7 @@ Public Class frmInfoScontoDocumento
                                 cntrl = dtpDateTime
                         End Select
 
-                    Case ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.TipoString
+                    Case ClassiArticolo.ClassiArticoli.clsTipoDato.DefTipoDato.Testo
 
                         Dim txtBox As New System.Windows.Forms.TextBox
                         txtBox.Text = ""

@@ -90,7 +90,7 @@ Public Class frmLoginUser
     Private Sub ImpostaTipoAccesso()
         ' With no client PC, or an access type of NONE, only username and password are used. Any
         ' other type shows the code panel instead.
-        If oClientPc Is Nothing OrElse (Not oClientPc Is Nothing AndAlso oClientPc.TipoAccesso.Tipo = clsTipoAccesso.DefTipoAccesso.NONE) Then
+        If oClientPc Is Nothing OrElse (Not oClientPc Is Nothing AndAlso oClientPc.TipoAccesso.Tipo = clsTipoAccesso.DefTipoAccesso.Manual) Then
             pnlTipoAccesso.Visible = False
             pnlLoginText.Visible = True
             txtLOGIN.Select()
@@ -112,7 +112,7 @@ Public Class frmLoginUser
             End If
 
             Select Case oClientPc.TipoAccesso.Tipo
-                Case clsTipoAccesso.DefTipoAccesso.TOUCH_SCREEN
+                Case clsTipoAccesso.DefTipoAccesso.PIN
                     pctTipoAccesso.Image = ImageListTipoAccesso.Images(1)
 
                 Case clsTipoAccesso.DefTipoAccesso.BARCODE
@@ -131,10 +131,10 @@ Public Class frmLoginUser
                         End If
                     End If
 
-                Case clsTipoAccesso.DefTipoAccesso.SMART_CARD
+                Case clsTipoAccesso.DefTipoAccesso.Magnet
                     pctTipoAccesso.Image = ImageListTipoAccesso.Images(3)
 
-                Case clsTipoAccesso.DefTipoAccesso.RETINA_SCAN
+                Case clsTipoAccesso.DefTipoAccesso.IrisEye
                     pctTipoAccesso.Image = ImageListTipoAccesso.Images(4)
 
             End Select
@@ -481,7 +481,7 @@ Public Class frmLoginUser
     Private Sub CaptureBadgeReaderDataReceived(ByVal Text As String)
 
         If Not oClientPc Is Nothing Then
-            If oClientPc Is Nothing OrElse oClientPc.TipoAccesso.Tipo <> clsTipoAccesso.DefTipoAccesso.NONE Then
+            If oClientPc Is Nothing OrElse oClientPc.TipoAccesso.Tipo <> clsTipoAccesso.DefTipoAccesso.Manual Then
                 ' A scan overwrites the field and submits at once, with no Enter needed.
                 txtTipoAccesso.Text = Text
                 btnOK_Click(btnOK, Nothing)

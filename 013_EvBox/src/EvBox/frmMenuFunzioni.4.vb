@@ -22,7 +22,7 @@ Partial Public Class frmMenuFunzioni
         oPrinter = Nothing
 
 
-        If (oStandardPrinter.Tipo = TipoStampante.Fiscale) OrElse (oStandardPrinter.Tipo = TipoStampante.StampanteFiscaleTCP) Then
+        If (oStandardPrinter.Tipo = TipoStampante.Fiscale) OrElse (oStandardPrinter.Tipo = TipoStampante.FiscaleRete) Then
             ' Istanzio comunque la stampante in base al modello
             Select Case oStandardPrinter.Modello
 

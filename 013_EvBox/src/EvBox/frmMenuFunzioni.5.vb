@@ -239,9 +239,9 @@ Partial Public Class frmMenuFunzioni
                                     Me.oPrinter.DocNonFiscaleRIGA(oDocumentoDaPagare.IdDoc, oRiga.IdVend, PadCenter(clsCulturMessages.Translate("Pagamento") & " " & oRiga.Articolo.Descr, 30), Printers.IPrinterFiscale.TypeFont.Font1)
                                     Me.oPrinter.DocNonFiscaleRIGA(oDocumentoDaPagare.IdDoc, oRiga.IdVend, " ", Printers.IPrinterFiscale.TypeFont.Font1)
                                 End If
-                                Me.oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDocumentoDaPagare.IdDoc, oRiga.IdVend, oRiga.Articolo.Descr, oRiga.ImportoScontato, Printers.IPrinterFiscale.TypeFont.[Default])
+                                Me.oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDocumentoDaPagare.IdDoc, oRiga.IdVend, oRiga.Articolo.Descr, oRiga.ImportoScontato, Printers.IPrinterFiscale.TypeFont.Normal)
                             Next
-                            Me.oPrinter.DocNonFiscaleRIGA(oDocumentoDaPagare.IdDoc, 0, "-".PadRight(30, "-"c), Printers.IPrinterFiscale.TypeFont.[Default])
+                            Me.oPrinter.DocNonFiscaleRIGA(oDocumentoDaPagare.IdDoc, 0, "-".PadRight(30, "-"c), Printers.IPrinterFiscale.TypeFont.Normal)
                             Me.oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDocumentoDaPagare.IdDoc, 0, clsCulturMessages.Translate("Totale Pagato"), oDocumentoDaPagare.Importo, Printers.IPrinterFiscale.TypeFont.Font1)
                             Me.oPrinter.DocNonFiscaleCLOSE(oDocumentoDaPagare.IdDoc)
                         End If
@@ -373,12 +373,12 @@ Partial Public Class frmMenuFunzioni
                                                                 Me.oPrinter.DocNonFiscaleRIGA(0, 0, PadCenter("DROP", 30), Printers.IPrinterFiscale.TypeFont.Font1)
                                                                 Me.oPrinter.DocNonFiscaleRIGA(0, 0, PadCenter("Cassa " & Me.oClientPC.Descr, 30), Printers.IPrinterFiscale.TypeFont.Normal)
                                                                 Me.oPrinter.DocNonFiscaleRIGA(0, 0, PadCenter("Operatore " & Me.oOperatore.Descrizione, 30), Printers.IPrinterFiscale.TypeFont.Normal)
-                                                                Me.oPrinter.DocNonFiscaleRIGA(0, 0, "", Printers.IPrinterFiscale.TypeFont.[Default])
+                                                                Me.oPrinter.DocNonFiscaleRIGA(0, 0, "", Printers.IPrinterFiscale.TypeFont.Normal)
                                                                 ' Format uses the current culture's separators, so
                                                                 ' the printed amount follows the till's regional
                                                                 ' settings.
                                                                 Me.oPrinter.DocNonFiscaleRIGA(0, 0, PadCenter(Format(nValoreDrop, "#,##0.00").Trim & " EURO", 30), Printers.IPrinterFiscale.TypeFont.Font1)
-                                                                Me.oPrinter.DocNonFiscaleRIGA(0, 0, "", Printers.IPrinterFiscale.TypeFont.[Default])
+                                                                Me.oPrinter.DocNonFiscaleRIGA(0, 0, "", Printers.IPrinterFiscale.TypeFont.Normal)
 
                                                                 ' The amounts are right-aligned in 13-character
                                                                 ' columns behind a 13-character label, so they line
@@ -389,8 +389,8 @@ Partial Public Class frmMenuFunzioni
                                                                 Me.oPrinter.DocNonFiscaleRIGA(0, 0, "             " & "-".PadRight(13).Replace(" ", "-"), Printers.IPrinterFiscale.TypeFont.Normal)
                                                                 Me.oPrinter.DocNonFiscaleRIGA(0, 0, "             " & Format(nCashIniziale - nValoreDrop, "#,##0.00").PadLeft(13), Printers.IPrinterFiscale.TypeFont.Font1)
                                                                 Me.oPrinter.DocNonFiscaleRIGA(0, 0, "_".PadRight(30).Replace(" ", "_"), Printers.IPrinterFiscale.TypeFont.Normal)
-                                                                Me.oPrinter.DocNonFiscaleRIGA(0, 0, "", Printers.IPrinterFiscale.TypeFont.[Default])
-                                                                Me.oPrinter.DocNonFiscaleRIGA(0, 0, "", Printers.IPrinterFiscale.TypeFont.[Default])
+                                                                Me.oPrinter.DocNonFiscaleRIGA(0, 0, "", Printers.IPrinterFiscale.TypeFont.Normal)
+                                                                Me.oPrinter.DocNonFiscaleRIGA(0, 0, "", Printers.IPrinterFiscale.TypeFont.Normal)
                                                             Else
                                                                 oWait.Close()
                                                                 My.Application.DoEvents()

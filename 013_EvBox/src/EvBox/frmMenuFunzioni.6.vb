@@ -320,8 +320,8 @@ Partial Public Class frmMenuFunzioni
 
             ' Only Epson and Custom direct fiscal printers print the price list; with any other
             ' printer type the button does nothing.
-            If oPrinterFiscal.Tipo = Printers.mdlPrintDef.TipoStampante.DIRECT_PRINTER_FISCAL_EPSON OrElse _
-                oPrinterFiscal.Tipo = Printers.mdlPrintDef.TipoStampante.DIRECT_PRINTER_FISCAL_CUSTOM Then
+            If oPrinterFiscal.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse _
+                oPrinterFiscal.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
 
                 If CheckFiscalPrinter() AndAlso Not (oTastiera Is Nothing) Then
 
@@ -363,7 +363,7 @@ Partial Public Class frmMenuFunzioni
 
                                             oColl.Add(oNode.IdNodo.ToString, oNode.IdNodo.ToString)
 
-                                            If oNode.TypeOfNode = ClassiArticolo.clsNodeTastiera.DefTypeOfNodeTastiera.REPARTO Then
+                                            If oNode.TypeOfNode = ClassiArticolo.clsNodeTastiera.DefTypeOfNodeTastiera.SubMenu Then
 
                                                 oPrinter.DocNonFiscaleRIGA(0, 0, oNode.Descr, Printers.IPrinterFiscale.TypeFont.DOUBLE_WIDTH)
 
@@ -376,7 +376,7 @@ Partial Public Class frmMenuFunzioni
                                                 mTxt = oNode.Descr
                                                 oPrinter.DocNonFiscaleRIGA(0, 0, mTxt, Printers.IPrinterFiscale.TypeFont.BIG_STRETCHED)
 
-                                                With oNode.Articolo.GetCurrentListino(oTastiera.IdTipoListino, oTastiera.IdValuta, Nothing)
+                                                With oNode.Articolo.GetCurrentListino(oTastiera.IdTipoListino, oTastiera.IdValuta)
 
                                                     ' With Perc 10 and Lordo 7.5, under a culture with
                                                     ' comma decimals, this gives "10,00 %" followed by a

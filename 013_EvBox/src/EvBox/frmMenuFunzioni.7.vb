@@ -87,19 +87,19 @@ Partial Public Class frmMenuFunzioni
             ' Epson and RCH go through the form-level fiscal printer. Ethernet and Seriale get a
             ' local non-fiscal printer. Any other Tipo leaves oPrinterNF as Nothing, so nothing is
             ' printed and False is returned.
-            If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+            If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                 bRes = CheckFiscalPrinter()
             Else
-                If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Ethernet Then
+                If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.NonFiscaleRete Then
                     oPrinterNF = InitStampanteCustomKubeEth(oStdPrinter.Parametri)
-                ElseIf oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Seriale Then
+                ElseIf oStdPrinter.Tipo = mdlPrintDef.TipoStampante.NonFiscaleSeriale Then
                     oPrinterNF = InitStampanteCustomKubeCOM(oStdPrinter.Parametri)
                 End If
                 bRes = oPrinterNF IsNot Nothing
             End If
 
             If bRes = True Then
-                If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                     ' These fixed pauses, 4 s here and 4 s after the close, block the calling
                     ' thread for about 8 s per report.
                     Thread.Sleep(4000)
@@ -109,7 +109,7 @@ Partial Public Class frmMenuFunzioni
                 End If
 
                 If bRes = True Then
-                    If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                    If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                         bRes = oPrinter.DocNonFiscaleINTESTAZIONE(0)
                     Else
                         ' AndAlso stops at the first font call that fails, so the later ones are
@@ -118,14 +118,14 @@ Partial Public Class frmMenuFunzioni
                     End If
 
                     If bRes = True Then
-                        If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                        If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                             oPrinter.DocNonFiscaleRIGA(0, 0, PadCenter(Translate("Incasso Tipo Documento"), 30), Printers.IPrinterFiscale.TypeFont.NORMAL)
                         Else
                             bRes = oPrinterNF.PrintLine(PadCenter(Translate("Incasso Tipo Documento"), 30))
                         End If
 
                         If IdPostazione > 0 Then
-                            If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                            If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                                 oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.NORMAL)
                                 oPrinter.DocNonFiscaleRIGA(0, 0, "Cassa", Printers.IPrinterFiscale.TypeFont.BOLD)
                                 oPrinter.DocNonFiscaleRIGA(0, 0, DescPostazione, Printers.IPrinterFiscale.TypeFont.BOLD)
@@ -135,7 +135,7 @@ Partial Public Class frmMenuFunzioni
                                 oPrinterNF.PrintLine(DescPostazione)
                             End If
                         Else
-                            If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                            If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                                 oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.NORMAL)
                                 oPrinter.DocNonFiscaleRIGA(0, 0, Translate("Tutte le Casse"), Printers.IPrinterFiscale.TypeFont.BOLD)
                             Else
@@ -145,7 +145,7 @@ Partial Public Class frmMenuFunzioni
                         End If
 
                         If IdOperatore > 0 Then
-                            If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                            If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                                 oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.NORMAL)
                                 oPrinter.DocNonFiscaleRIGA(0, 0, Translate("Operatore"), Printers.IPrinterFiscale.TypeFont.BOLD)
                                 oPrinter.DocNonFiscaleRIGA(0, 0, DescOperatore, Printers.IPrinterFiscale.TypeFont.BOLD)
@@ -155,7 +155,7 @@ Partial Public Class frmMenuFunzioni
                                 oPrinterNF.PrintLine(DescOperatore)
                             End If
                         Else
-                            If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                            If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                                 oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.NORMAL)
                                 oPrinter.DocNonFiscaleRIGA(0, 0, Translate("Tutti gli Operatori"), Printers.IPrinterFiscale.TypeFont.BOLD)
                             Else
@@ -164,7 +164,7 @@ Partial Public Class frmMenuFunzioni
                             End If
                         End If
 
-                        If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                        If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                             oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.NORMAL)
                             oPrinter.DocNonFiscaleRIGA(0, 0, PadCenter(Translate("Da") & " " & Format(Inizio, "dd-MM-yyyy HH.mm"), 30), Printers.IPrinterFiscale.TypeFont.NORMAL)
                             oPrinter.DocNonFiscaleRIGA(0, 0, PadCenter(Translate("A") & " " & Format(Termine, "dd-MM-yyyy HH.mm"), 30), Printers.IPrinterFiscale.TypeFont.NORMAL)
@@ -191,7 +191,7 @@ Partial Public Class frmMenuFunzioni
                                 TOTA = TOTA + oRecord.Fields("importo").Value
                             End If
 
-                            If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                            If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                                 If oRecord.Fields("idstato").Value = 0 Then
                                     oPrinter.DocNonFiscaleRIGA(0, 0, oRecord.Fields("tipo_documento").Value.ToString, Printers.IPrinterFiscale.TypeFont.CONDENSED)
                                 Else
@@ -216,7 +216,7 @@ Partial Public Class frmMenuFunzioni
                             Thread.Sleep(100)
                         End While
 
-                        If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                        If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                             oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.NORMAL)
                             oPrinter.DocNonFiscaleRIGA(0, 0, Translate("Tot.    ") & Format(TOT, "#,##0.00").PadLeft(26), Printers.IPrinterFiscale.TypeFont.NORMAL)
                             oPrinter.DocNonFiscaleRIGA(0, 0, Translate("Tot.Ann.") & Format(TOTA, "#,##0.00").PadLeft(26), Printers.IPrinterFiscale.TypeFont.NORMAL)
@@ -231,7 +231,7 @@ Partial Public Class frmMenuFunzioni
 
                     ' This close sits outside the header check, so once Open has succeeded the
                     ' document is closed even if the header or font setup failed.
-                    If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                    If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                         oPrinter.DocNonFiscaleCLOSE(0)
                         Thread.Sleep(4000)
                         CloseFiscalPrinter()
@@ -333,19 +333,19 @@ Partial Public Class frmMenuFunzioni
 
             ' Printer selection follows the same rule as in IncassoTipoDocumento. An unknown Tipo
             ' returns False without printing.
-            If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+            If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                 bRes = CheckFiscalPrinter()
             Else
-                If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Ethernet Then
+                If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.NonFiscaleRete Then
                     oPrinterNF = InitStampanteCustomKubeEth(oStdPrinter.Parametri)
-                ElseIf oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Seriale Then
+                ElseIf oStdPrinter.Tipo = mdlPrintDef.TipoStampante.NonFiscaleSeriale Then
                     oPrinterNF = InitStampanteCustomKubeCOM(oStdPrinter.Parametri)
                 End If
                 bRes = oPrinterNF IsNot Nothing
             End If
 
             If bRes = True Then
-                If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                     ' These fixed 4 s pauses block the calling thread, about 8 s per report.
                     Thread.Sleep(4000)
                     bRes = oPrinter.DocNonFiscaleOPEN(0)
@@ -354,7 +354,7 @@ Partial Public Class frmMenuFunzioni
                 End If
 
                 If bRes = True Then
-                    If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                    If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                         bRes = oPrinter.DocNonFiscaleINTESTAZIONE(0)
                     Else
                         ' AndAlso skips the remaining font calls after the first failure.
@@ -365,14 +365,14 @@ Partial Public Class frmMenuFunzioni
                 ' The body and the close of the document both run only when Open and the header
                 ' setup succeeded.
                 If bRes = True Then
-                    If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                    If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                         oPrinter.DocNonFiscaleRIGA(0, 0, PadCenter(Translate("Tipo Documento/Aliquota"), 30), Printers.IPrinterFiscale.TypeFont.NORMAL)
                     Else
                         bRes = oPrinterNF.PrintLine(PadCenter(Translate("Incasso Tipo Documento/Aliquota"), 30))
                     End If
 
                     If IdPostazione > 0 Then
-                        If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                        If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                             oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.NORMAL)
                             oPrinter.DocNonFiscaleRIGA(0, 0, "Cassa", Printers.IPrinterFiscale.TypeFont.BOLD)
                             oPrinter.DocNonFiscaleRIGA(0, 0, DescPostazione, Printers.IPrinterFiscale.TypeFont.BOLD)
@@ -382,7 +382,7 @@ Partial Public Class frmMenuFunzioni
                             oPrinterNF.PrintLine(DescPostazione)
                         End If
                     Else
-                        If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                        If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                             oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.NORMAL)
                             oPrinter.DocNonFiscaleRIGA(0, 0, Translate("Tutte le Casse"), Printers.IPrinterFiscale.TypeFont.BOLD)
                         Else
@@ -392,7 +392,7 @@ Partial Public Class frmMenuFunzioni
                     End If
 
                     If IdOperatore > 0 Then
-                        If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                        If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                             oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.NORMAL)
                             oPrinter.DocNonFiscaleRIGA(0, 0, Translate("Operatore"), Printers.IPrinterFiscale.TypeFont.BOLD)
                             oPrinter.DocNonFiscaleRIGA(0, 0, DescOperatore, Printers.IPrinterFiscale.TypeFont.BOLD)
@@ -402,7 +402,7 @@ Partial Public Class frmMenuFunzioni
                             oPrinterNF.PrintLine(DescOperatore)
                         End If
                     Else
-                        If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                        If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                             oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.NORMAL)
                             oPrinter.DocNonFiscaleRIGA(0, 0, Translate("Tutti gli Operatori"), Printers.IPrinterFiscale.TypeFont.BOLD)
                         Else
@@ -412,7 +412,7 @@ Partial Public Class frmMenuFunzioni
                     End If
 
 
-                    If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                    If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                         oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.NORMAL)
                         oPrinter.DocNonFiscaleRIGA(0, 0, PadCenter(Translate("Da") & " " & Format(Inizio, "dd-MM-yyyy HH.mm"), 30), Printers.IPrinterFiscale.TypeFont.NORMAL)
                         oPrinter.DocNonFiscaleRIGA(0, 0, PadCenter(Translate("A") & " " & Format(Termine, "dd-MM-yyyy HH.mm"), 30), Printers.IPrinterFiscale.TypeFont.NORMAL)
@@ -444,7 +444,7 @@ Partial Public Class frmMenuFunzioni
                         If TipoDoc <> oRecord.Fields("tipo_documento").Value.ToString Then
                             TipoDoc = oRecord.Fields("tipo_documento").Value.ToString
 
-                            If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                            If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                                 oPrinter.DocNonFiscaleRIGA(0, 0, oRecord.Fields("tipo_documento").Value.ToString, Printers.IPrinterFiscale.TypeFont.CONDENSED)
                             Else
                                 oPrinterNF.PrintLine(oRecord.Fields("tipo_documento").Value.ToString)
@@ -452,7 +452,7 @@ Partial Public Class frmMenuFunzioni
                         End If
                         Iva = oRecord.Fields("iva").Value.ToString
 
-                        If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                        If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                             ' The leading space indents each VAT line under its document type.
                             oPrinter.DocNonFiscaleRIGA(0, 0, " " & Iva, Printers.IPrinterFiscale.TypeFont.CONDENSED)
                             ' Amounts are formatted with the current culture and right-aligned in
@@ -469,7 +469,7 @@ Partial Public Class frmMenuFunzioni
                         Thread.Sleep(100)
                     End While
 
-                    If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                    If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                         oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.CONDENSED)
                         oPrinter.DocNonFiscaleRIGA(0, 0, Translate("Tot.    ") & Format(TOT, "#,##0.00").PadLeft(26), Printers.IPrinterFiscale.TypeFont.NORMAL)
                         oPrinter.DocNonFiscaleRIGA(0, 0, Translate("Tot.Ann.") & Format(TOTA, "#,##0.00").PadLeft(26), Printers.IPrinterFiscale.TypeFont.NORMAL)
@@ -481,7 +481,7 @@ Partial Public Class frmMenuFunzioni
                         oPrinterNF.PrintLine(" ")
                     End If
 
-                    If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.Epson OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.RCH Then
+                    If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                         ' The fiscal document is closed before CloseFiscalPrinter, with the same 4
                         ' s pause as after opening.
                         oPrinter.DocNonFiscaleCLOSE(0)

@@ -92,22 +92,22 @@ Partial Public Class frmMenuFunzioni
 
 
             'Modifica 05/03/2010: inizializzazione stampante fiscale
-            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                 'CHECK STAMPANTE FISCALE 
                 bret = CheckFiscalPrinter()
             Else
                 ' CREAZIONE OGGETTO STAMPANTE NON FISCALE CustomKube
-                If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.CustomKube_Eth Then
+                If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NonFiscaleRete Then
                     ' For a non-fiscal type that is neither CustomKube variant, oPrnNonFiscal
                     ' stays Nothing. The Open call below then throws, and the Catch returns False.
                     oPrnNonFiscal = InitStampanteCustomKubeEth(oStdPrinter.Parametri)
-                ElseIf oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.CustomKube_Com Then
+                ElseIf oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NonFiscaleSeriale Then
                     oPrnNonFiscal = InitStampanteCustomKubeCOM(oStdPrinter.Parametri)
                 End If
                 bret = Not (oPrnNonFiscal Is Nothing)
             End If
 
-            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                 ' le stampante fiscali hanno bisogno di temi per completare la stampa 
                 Threading.Thread.Sleep(4000)
                 'Apre il giornale di cassa
@@ -118,7 +118,7 @@ Partial Public Class frmMenuFunzioni
             End If
 
             If bret Then
-                If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                     ' apertura intestazione
                     bret = oPrinter.DocNonFiscaleINTESTAZIONE(0)
                 Else
@@ -132,7 +132,7 @@ Partial Public Class frmMenuFunzioni
 
             If bret Then
 
-                If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                     oPrinter.DocNonFiscaleRIGA(0, 0, PadCenter("Tipo Doc./Mod.Pag.", 30), Printers.IPrinterFiscale.TypeFont.fontSectionB)
                 Else
                     ' lo stesso dovrebbe fare la stampante non fiscale e aggiungerlo al suo buffer
@@ -143,7 +143,7 @@ Partial Public Class frmMenuFunzioni
 
                     If IdPostazione > 0 Then
 
-                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                             oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.fontSectionB)
                             oPrinter.DocNonFiscaleRIGA(0, 0, "Cassa", Printers.IPrinterFiscale.TypeFont.FontBold)
                             oPrinter.DocNonFiscaleRIGA(0, 0, DescPostazione, Printers.IPrinterFiscale.TypeFont.FontBold)
@@ -153,7 +153,7 @@ Partial Public Class frmMenuFunzioni
                             oPrnNonFiscal.PrintLine(DescPostazione)
                         End If
                     Else
-                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                             oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.fontSectionB)
                             oPrinter.DocNonFiscaleRIGA(0, 0, clsCulturMessages.Translate("Tutte le Casse"), Printers.IPrinterFiscale.TypeFont.FontBold)
                         Else
@@ -164,7 +164,7 @@ Partial Public Class frmMenuFunzioni
 
                     If IdOperatore > 0 Then
 
-                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                             oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.fontSectionB)
                             oPrinter.DocNonFiscaleRIGA(0, 0, clsCulturMessages.Translate("Operatore"), Printers.IPrinterFiscale.TypeFont.FontBold)
                             oPrinter.DocNonFiscaleRIGA(0, 0, DescOperatore, Printers.IPrinterFiscale.TypeFont.FontBold)
@@ -174,7 +174,7 @@ Partial Public Class frmMenuFunzioni
                             oPrnNonFiscal.PrintLine(DescOperatore)
                         End If
                     Else
-                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                             oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.fontSectionB)
                             oPrinter.DocNonFiscaleRIGA(0, 0, clsCulturMessages.Translate("Tutti gli Operatori"), Printers.IPrinterFiscale.TypeFont.FontBold)
                         Else
@@ -183,7 +183,7 @@ Partial Public Class frmMenuFunzioni
                         End If
                     End If
 
-                    If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                    If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                         oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.fontSectionB)
                         ' Both header lines are centred in 30 columns, the same width as the
                         ' amount column and the dash rule.
@@ -226,7 +226,7 @@ Partial Public Class frmMenuFunzioni
                         If sTipoDocLetto <> oTable.Fields("tipo_documento").Value.ToString() Then
                             sTipoDocLetto = oTable.Fields("tipo_documento").Value.ToString()
 
-                            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                                 If oTable.Fields("idstato").Value = 0 Then
                                     oPrinter.DocNonFiscaleRIGA(0, 0, oTable.Fields("tipo_documento").Value.ToString(), Printers.IPrinterFiscale.TypeFont.fontSectionA)
                                 Else
@@ -251,7 +251,7 @@ Partial Public Class frmMenuFunzioni
                         If sModPagLetto <> oTable.Fields("modalita_pagamento").Value.ToString() Then
                             sModPagLetto = oTable.Fields("modalita_pagamento").Value.ToString()
 
-                            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                                 oPrinter.DocNonFiscaleRIGA(0, 0, " " & sModPagLetto, Printers.IPrinterFiscale.TypeFont.fontSectionA)
                             Else
                                 oPrnNonFiscal.PrintLine(" " & sModPagLetto)
@@ -266,14 +266,14 @@ Partial Public Class frmMenuFunzioni
                         If sTipoPagLetto <> oTable.Fields("tipo_pagamento").Value.ToString() Then
                             sTipoPagLetto = oTable.Fields("tipo_pagamento").Value.ToString()
 
-                            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                                 oPrinter.DocNonFiscaleRIGA(0, 0, " " & sTipoPagLetto, Printers.IPrinterFiscale.TypeFont.fontSectionA)
                             Else
                                 oPrnNonFiscal.PrintLine(" " & sTipoPagLetto)
                             End If
                         End If
 
-                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                             ' The amount is right-aligned in 30 columns. Group and decimal
                             ' separators follow the current culture, e.g. 1234.5 prints as
                             ' 1,234.50 in an English culture.
@@ -288,7 +288,7 @@ Partial Public Class frmMenuFunzioni
                         oTable.MoveNext()
                     Loop
 
-                    If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                    If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                         oPrinter.DocNonFiscaleRIGA(0, 0, " " & sModPagLetto, Printers.IPrinterFiscale.TypeFont.fontSectionA)
 
                         oPrinter.DocNonFiscaleRIGA(0, 0, clsCulturMessages.Translate("Tot.    ") & Format(decIncassoTot, "#,##0.00").PadLeft(26), Printers.IPrinterFiscale.TypeFont.fontSectionB)
@@ -308,7 +308,7 @@ Partial Public Class frmMenuFunzioni
 
                 ' This close step is reached only when the header steps above succeeded. Otherwise
                 ' the method returns False without closing the document.
-                If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                     ' CHIUDE IL DOCUMENTO NON FISCALE
                     oPrinter.DocNonFiscaleCLOSE(0)
                     ' A further 4 s wait follows the close, before the fiscal printer is released.
@@ -408,22 +408,22 @@ Partial Public Class frmMenuFunzioni
 
 
             'Modifica 05/03/2010: inizializzazione stampante fiscale
-            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                 'CHECK STAMPANTE FISCALE 
                 bret = CheckFiscalPrinter()
             Else
                 ' CREAZIONE OGGETTO STAMPANTE NON FISCALE CustomKube
-                If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.CustomKube_Eth Then
+                If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NonFiscaleRete Then
                     ' As in the other report, any other non-fiscal type leaves this Nothing, and
                     ' the Open call below throws into the Catch.
                     oPrnNonFiscal = InitStampanteCustomKubeEth(oStdPrinter.Parametri)
-                ElseIf oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.CustomKube_Com Then
+                ElseIf oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NonFiscaleSeriale Then
                     oPrnNonFiscal = InitStampanteCustomKubeCOM(oStdPrinter.Parametri)
                 End If
                 bret = Not (oPrnNonFiscal Is Nothing)
             End If
 
-            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                 ' le stampante fiscali hanno bisogno di temi per completare la stampa 
                 Threading.Thread.Sleep(4000)
                 'Apre il giornale di cassa
@@ -434,7 +434,7 @@ Partial Public Class frmMenuFunzioni
             End If
 
             If bret Then
-                If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                     ' apertura intestazione
                     bret = oPrinter.DocNonFiscaleINTESTAZIONE(0)
                 Else
@@ -446,7 +446,7 @@ Partial Public Class frmMenuFunzioni
 
             If bret Then
 
-                If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                     ' Unlike the other report, the result of the title line is checked here, and a
                     ' 4 s pause follows it.
                     bret = oPrinter.DocNonFiscaleRIGA(0, 0, PadCenter(clsCulturMessages.Translate("Mod.Pagamento"), 30), Printers.IPrinterFiscale.TypeFont.fontSectionB)
@@ -458,7 +458,7 @@ Partial Public Class frmMenuFunzioni
                 If bret Then
 
                     If IdPostazione > 0 Then
-                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                             oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.fontSectionB)
                             oPrinter.DocNonFiscaleRIGA(0, 0, "Cassa", Printers.IPrinterFiscale.TypeFont.FontBold)
                             oPrinter.DocNonFiscaleRIGA(0, 0, DescPostazione, Printers.IPrinterFiscale.TypeFont.FontBold)
@@ -468,7 +468,7 @@ Partial Public Class frmMenuFunzioni
                             oPrnNonFiscal.PrintLine(DescPostazione)
                         End If
                     Else
-                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                             oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.fontSectionB)
                             oPrinter.DocNonFiscaleRIGA(0, 0, clsCulturMessages.Translate("Tutte le Casse"), Printers.IPrinterFiscale.TypeFont.FontBold)
                         Else
@@ -478,7 +478,7 @@ Partial Public Class frmMenuFunzioni
                     End If
 
                     If IdOperatore > 0 Then
-                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                             oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.fontSectionB)
                             oPrinter.DocNonFiscaleRIGA(0, 0, clsCulturMessages.Translate("Operatore"), Printers.IPrinterFiscale.TypeFont.FontBold)
                             oPrinter.DocNonFiscaleRIGA(0, 0, DescOperatore, Printers.IPrinterFiscale.TypeFont.FontBold)
@@ -488,7 +488,7 @@ Partial Public Class frmMenuFunzioni
                             oPrnNonFiscal.PrintLine(DescOperatore)
                         End If
                     Else
-                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                             oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.fontSectionB)
                             oPrinter.DocNonFiscaleRIGA(0, 0, clsCulturMessages.Translate("Tutti gli Operatori"), Printers.IPrinterFiscale.TypeFont.FontBold)
                         Else
@@ -497,7 +497,7 @@ Partial Public Class frmMenuFunzioni
                         End If
                     End If
 
-                    If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                    If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                         oPrinter.DocNonFiscaleRIGA(0, 0, " ", Printers.IPrinterFiscale.TypeFont.fontSectionB)
                         oPrinter.DocNonFiscaleRIGA(0, 0, PadCenter(clsCulturMessages.Translate("Da") & " " & Format(Inizio, "dd-MM-yyyy HH.mm"), 30), Printers.IPrinterFiscale.TypeFont.fontSectionB)
                         oPrinter.DocNonFiscaleRIGA(0, 0, PadCenter(clsCulturMessages.Translate("A") & " " & Format(Termine, "dd-MM-yyyy HH.mm"), 30), Printers.IPrinterFiscale.TypeFont.fontSectionB)
@@ -530,7 +530,7 @@ Partial Public Class frmMenuFunzioni
                         If sModPagLetto <> oTable.Fields("modalita_pagamento").Value.ToString() Then
                             sModPagLetto = oTable.Fields("modalita_pagamento").Value.ToString()
 
-                            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                                 oPrinter.DocNonFiscaleRIGA(0, 0, " " & sModPagLetto, Printers.IPrinterFiscale.TypeFont.fontSectionA)
                             Else
                                 oPrnNonFiscal.PrintLine(" " & sModPagLetto)
@@ -543,7 +543,7 @@ Partial Public Class frmMenuFunzioni
                         If sTipoPagLetto <> oTable.Fields("tipo_pagamento").Value.ToString() Then
                             sTipoPagLetto = oTable.Fields("tipo_pagamento").Value.ToString()
 
-                            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                                 oPrinter.DocNonFiscaleRIGA(0, 0, " " & sTipoPagLetto, Printers.IPrinterFiscale.TypeFont.fontSectionA)
                             Else
                                 oPrnNonFiscal.PrintLine(" " & sTipoPagLetto)
@@ -559,7 +559,7 @@ Partial Public Class frmMenuFunzioni
                         If sIdStatoDoc <> oTable.Fields("idstato").Value.ToString() Then
                             sIdStatoDoc = oTable.Fields("idstato").Value.ToString()
 
-                            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                                 If Not oTable.Fields("idstato").Value = 0 Then
                                     oPrinter.DocNonFiscaleRIGA(0, 0, " (annullato)", Printers.IPrinterFiscale.TypeFont.fontSectionA)
                                 End If
@@ -570,7 +570,7 @@ Partial Public Class frmMenuFunzioni
                             End If
                         End If
 
-                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                        If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                             oPrinter.DocNonFiscaleRIGA(0, 0, Format(oTable.Fields("importo").Value, "#,##0.00").PadLeft(30), Printers.IPrinterFiscale.TypeFont.fontSectionA)
                             Threading.Thread.Sleep(100)
                         Else
@@ -580,7 +580,7 @@ Partial Public Class frmMenuFunzioni
                         oTable.MoveNext()
                     Loop
 
-                    If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+                    If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                         ' These totals come from the running sums kept row by row. They are not
                         ' taken from the printed group lines.
                         oPrinter.DocNonFiscaleRIGA(0, 0, clsCulturMessages.Translate("Tot.    ") & Format(decIncassoTot, "#,##0.00").PadLeft(26), Printers.IPrinterFiscale.TypeFont.fontSectionB)
@@ -598,7 +598,7 @@ Partial Public Class frmMenuFunzioni
 
             ' Unlike the other report, the close runs whatever bret holds. The document is closed
             ' and the paper cut even when a header step failed.
-            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.EuroSystem OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.NCR Then
+            If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                 ' CHIUDE IL DOCUMENTO NON FISCALE
                 oPrinter.DocNonFiscaleCLOSE(0)
                 Threading.Thread.Sleep(4000)

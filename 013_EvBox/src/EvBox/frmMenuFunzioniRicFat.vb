@@ -149,7 +149,7 @@ Public Class frmMenuFunzioniRicFat
 
             Dim oPrinter As Object = MenuGetIdPrinter("RICEVUTE;FATTURE")
             If oPrinter IsNot Nothing Then
-                If oPrinter.Tipo = TipoStampante.CUSTOM_KUBE_ETH Then
+                If oPrinter.Tipo = TipoStampante.NonFiscaleRete Then
                     oStmpCustomKubeEth = Me.InitStampanteCustomKubeEth(oPrinter.Parametri)
 
                     If oStmpCustomKubeEth.Open() Then
@@ -163,7 +163,7 @@ Public Class frmMenuFunzioniRicFat
                         oStmpCustomKubeEth.Close()
                     End If
 
-                ElseIf oPrinter.Tipo = TipoStampante.CUSTOM_KUBE_COM Then
+                ElseIf oPrinter.Tipo = TipoStampante.NonFiscaleSeriale Then
                     oStmpCustomKubeCOM = Me.InitStampanteCustomKubeCOM(oPrinter.Parametri)
 
                     If oStmpCustomKubeCOM.Open() Then
@@ -213,7 +213,7 @@ Public Class frmMenuFunzioniRicFat
                 Dim sSql As String = ""
                 ' Only documents still of type CONTO are accepted. An already converted document
                 ' reports "PreConto non trovato".
-                sSql = "select * from V_DOCUMENTI where IDDOC = " + Numero2Convert.ToString() + " and IDTIP_DOC = " + Long.Parse(TipoDocumento.CONTO).ToString()
+                sSql = "select * from V_DOCUMENTI where IDDOC = " + Numero2Convert.ToString() + " and IDTIP_DOC = " + Long.Parse(clsDocumento.DefTipiDocumento.DocumentoPRE_CONTO).ToString()
 
                 Dim rsIntestazione As IRecordSet = Me.oConnection.ExecuteQuery(sSql)
 
@@ -252,9 +252,9 @@ Public Class frmMenuFunzioniRicFat
                     If oPrinterSelected IsNot Nothing Then
 
                         If sTipoDoc = "RICEVUTA" Then
-                            sSql = "update DOCUMENTI set IDTIP_DOC = " + CStr(Long.Parse(TipoDocumento.RICEVUTA_FISCALE)) + " where IDDOC = " + Numero2Convert.ToString()
+                            sSql = "update DOCUMENTI set IDTIP_DOC = " + CStr(Long.Parse(clsDocumento.DefTipiDocumento.DocumentoRICEVUTA_FISCALE)) + " where IDDOC = " + Numero2Convert.ToString()
                         ElseIf sTipoDoc = "FATTURA" Then
-                            sSql = "update DOCUMENTI set IDTIP_DOC = " + CStr(Long.Parse(TipoDocumento.FATTURA_IMMEDIATA)) + " where IDDOC = " + Numero2Convert.ToString()
+                            sSql = "update DOCUMENTI set IDTIP_DOC = " + CStr(Long.Parse(clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA)) + " where IDDOC = " + Numero2Convert.ToString()
                         End If
 
                         Dim bError As Boolean = False
@@ -510,7 +510,7 @@ Public Class frmMenuFunzioniRicFat
 
             Dim bDitta As Boolean = True
 
-            If oDocumento.TipoDocumento.IdTipoDocumento = TipoDocumento.FATTURA_IMMEDIATA Then
+            If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                 ' The flag passed to KubeBill comes from the DOPPIA_COPIA property of the document
                 ' type and is True only for the exact value "ABILITATO".
                 bDitta = oClientPC.GetProprieta("FATTURA_DOPPIA_COPIA") = "ABILITATO"
@@ -537,7 +537,7 @@ Public Class frmMenuFunzioniRicFat
             oBill.emittente.Tel = oDocumento.Mittente.Telefono
             oBill.emittente.Fax = oDocumento.Mittente.Fax
 
-            If oDocumento.TipoDocumento.IdTipoDocumento = TipoDocumento.FATTURA_IMMEDIATA Then
+            If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                 oBill.header.Isfattura = True
                 oBill.intestazione.Denominazione = oDocumento.Destinatario.Descr
                 oBill.intestazione.Indirizzo = oDocumento.Destinatario.Indirizzo.Trim() + " " + oDocumento.Destinatario.Civico
@@ -600,9 +600,9 @@ Public Class frmMenuFunzioniRicFat
                         ' example 5 gives "Sconto -5.00", while a percentage discount shows the
                         ' document's PercSconto. Separators follow the current culture in both
                         ' cases.
-                        oBill.addBody(1, "Sconto " + (-oSconto.TotaleScontoLordo).ToString("#,##0.00"), -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto)
+                        oBill.addBody(1, "Sconto " + (-oSconto.TotaleScontoLordo).ToString("#,##0.00"), -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto, -oSconto.TotaleScontoLordo)
                     Else
-                        oBill.addBody(1, "Sconto " + Format(oDocumento.PercSconto, "#,##0.00") + " %", -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto)
+                        oBill.addBody(1, "Sconto " + Format(oDocumento.PercSconto, "#,##0.00") + " %", -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto, -oSconto.TotaleScontoLordo)
                     End If
 
                 Next
@@ -660,7 +660,7 @@ Public Class frmMenuFunzioniRicFat
                 oBill.footer.Eng_msg = oClientPC.GetProprieta("FOOTER_RICEVUTA_RIGA2", "")
             End If
 
-            If oDocumento.TipoDocumento.IdTipoDocumento = TipoDocumento.FATTURA_IMMEDIATA Then
+            If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
 
                 ' The first argument is True only when the BLACKMARK property is exactly
                 ' "DISABILITATO". A missing property defaults to "ABILITATO" and gives False. A
@@ -856,7 +856,7 @@ Public Class frmMenuFunzioniRicFat
 
             Dim bDitta As Boolean = True
 
-            If oDocumento.TipoDocumento.IdTipoDocumento = TipoDocumento.FATTURA_IMMEDIATA Then
+            If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                 bDitta = oClientPC.GetProprieta("FATTURA_DOPPIA_COPIA") = "ABILITATO"
             Else
                 bDitta = oClientPC.GetProprieta("RICEVUTA_FISCALE_DOPPIA_COPIA") = "ABILITATO"
@@ -877,7 +877,7 @@ Public Class frmMenuFunzioniRicFat
             oBill.emittente.Tel = oDocumento.Mittente.Telefono
             oBill.emittente.Fax = oDocumento.Mittente.Fax
 
-            If oDocumento.TipoDocumento.IdTipoDocumento = TipoDocumento.FATTURA_IMMEDIATA Then
+            If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                 oBill.header.Isfattura = True
                 oBill.intestazione.Denominazione = oDocumento.Destinatario.Descr
                 oBill.intestazione.Indirizzo = oDocumento.Destinatario.Indirizzo.Trim() + " " + oDocumento.Destinatario.Civico
@@ -926,9 +926,9 @@ Public Class frmMenuFunzioniRicFat
                     Dim oSconto As clsScontoDocumentoPerAliquota = oScontoCur.Value
 
                     If oSconto.ScontoInValore Then
-                        oBill.addBody(1, "Sconto " + (-oSconto.TotaleScontoLordo).ToString("#,##0.00"), -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto)
+                        oBill.addBody(1, "Sconto " + (-oSconto.TotaleScontoLordo).ToString("#,##0.00"), -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto, -oSconto.TotaleScontoLordo)
                     Else
-                        oBill.addBody(1, "Sconto " + Format(oDocumento.PercSconto, "#,##0.00") + " %", -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto)
+                        oBill.addBody(1, "Sconto " + Format(oDocumento.PercSconto, "#,##0.00") + " %", -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto, -oSconto.TotaleScontoLordo)
                     End If
 
                 Next
@@ -985,7 +985,7 @@ Public Class frmMenuFunzioniRicFat
                 End If
 
 
-                If oDocumento.TipoDocumento.IdTipoDocumento = TipoDocumento.FATTURA_IMMEDIATA Then
+                If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
 
                     oBill.makeReceipt(oClientPC.GetProprieta("FATTURA_BLACKMARK", "ABILITATO") = "DISABILITATO",
                                       oClientPC.GetProprieta("FATTURA_PREFINCATA", "ABILITATO") = "ABILITATO")
@@ -1144,7 +1144,7 @@ Public Class frmMenuFunzioniRicFat
 
             Dim bDitta As Boolean = True
 
-            If oDocumento.TipoDocumento.IdTipoDocumento = TipoDocumento.FATTURA_IMMEDIATA Then
+            If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                 bDitta = oClientPC.GetProprieta("FATTURA_DOPPIA_COPIA") = "ABILITATO"
             Else
                 bDitta = oClientPC.GetProprieta("RICEVUTA_FISCALE_DOPPIA_COPIA") = "ABILITATO"
@@ -1164,7 +1164,7 @@ Public Class frmMenuFunzioniRicFat
             oBill.emittente.Tel = oDocumento.Mittente.Telefono
             oBill.emittente.Fax = oDocumento.Mittente.Fax
 
-            If oDocumento.TipoDocumento.IdTipoDocumento = TipoDocumento.FATTURA_IMMEDIATA Then
+            If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                 oBill.header.Isfattura = True
                 oBill.intestazione.Denominazione = oDocumento.Destinatario.Descr
                 oBill.intestazione.Indirizzo = oDocumento.Destinatario.Indirizzo.Trim() + " " + oDocumento.Destinatario.Civico
@@ -1212,9 +1212,9 @@ Public Class frmMenuFunzioniRicFat
                     Dim oSconto As clsScontoDocumentoPerAliquota = oScontoCur.Value
 
                     If oSconto.ScontoInValore Then
-                        oBill.addBody(1, "Sconto " + (-oSconto.TotaleScontoLordo).ToString("#,##0.00"), -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto)
+                        oBill.addBody(1, "Sconto " + (-oSconto.TotaleScontoLordo).ToString("#,##0.00"), -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto, -oSconto.TotaleScontoLordo)
                     Else
-                        oBill.addBody(1, "Sconto " + Format(oDocumento.PercSconto, "#,##0.00") + " %", -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto)
+                        oBill.addBody(1, "Sconto " + Format(oDocumento.PercSconto, "#,##0.00") + " %", -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto, -oSconto.TotaleScontoLordo)
                     End If
 
                 Next
@@ -1243,7 +1243,7 @@ Public Class frmMenuFunzioniRicFat
                 oBill.footer.Eng_msg = oClientPC.GetProprieta("FOOTER_RICEVUTA_RIGA2", "")
             End If
 
-            If oDocumento.TipoDocumento.IdTipoDocumento = TipoDocumento.FATTURA_IMMEDIATA Then
+            If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
 
                 oBill.makeReceipt(oClientPC.GetProprieta("FATTURA_BLACKMARK", "ABILITATO") = "DISABILITATO",
                                   oClientPC.GetProprieta("FATTURA_PREFINCATA", "ABILITATO") = "ABILITATO")
@@ -1449,7 +1449,7 @@ Public Class frmMenuFunzioniRicFat
 
             Dim bDitta As Boolean = True
 
-            If oDocumento.TipoDocumento.IdTipoDocumento = TipoDocumento.FATTURA_IMMEDIATA Then
+            If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                 bDitta = oClientPC.GetProprieta("FATTURA_DOPPIA_COPIA") = "ABILITATO"
             Else
                 bDitta = oClientPC.GetProprieta("RICEVUTA_FISCALE_DOPPIA_COPIA") = "ABILITATO"
@@ -1469,7 +1469,7 @@ Public Class frmMenuFunzioniRicFat
             oBill.emittente.Tel = oDocumento.Mittente.Telefono
             oBill.emittente.Fax = oDocumento.Mittente.Fax
 
-            If oDocumento.TipoDocumento.IdTipoDocumento = TipoDocumento.FATTURA_IMMEDIATA Then
+            If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                 oBill.header.Isfattura = True
                 oBill.intestazione.Denominazione = oDocumento.Destinatario.Descr
                 oBill.intestazione.Indirizzo = oDocumento.Destinatario.Indirizzo.Trim() + " " + oDocumento.Destinatario.Civico
@@ -1504,7 +1504,7 @@ Public Class frmMenuFunzioniRicFat
                             ' " - ", and a missing entry gets three spaces. The amounts are
                             ' printed unchanged in all three cases.
                             If oRiga.Articolo.Varianti.Contains(oRiga.Articolo.IdArticolo.ToString()) Then
-                                If CType(oRiga.Articolo.Varianti(oRiga.Articolo.IdArticolo.ToString()), ClassiArticolo.ClassiArticoli.clsVarianteArticolo).TipoVariante = ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.AGGIUNTA Then
+                                If CType(oRiga.Articolo.Varianti(oRiga.Articolo.IdArticolo.ToString()), ClassiArticolo.ClassiArticoli.clsVarianteArticolo).TipoVariante = ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.InAggiunta Then
                                     oBill.addBody(oRiga.Qta, " + " + oRiga.Articolo.Descr, oRiga.ImportoScontato, oRiga.ImponibileScontato, oRiga.Iva.Perc, oRiga.ImportoScontato - oRiga.ImponibileScontato, oRiga.PrezzoLordo)
                                 Else
                                     oBill.addBody(oRiga.Qta, " - " + oRiga.Articolo.Descr, oRiga.ImportoScontato, oRiga.ImponibileScontato, oRiga.Iva.Perc, oRiga.ImportoScontato - oRiga.ImponibileScontato, oRiga.PrezzoLordo)
@@ -1526,9 +1526,9 @@ Public Class frmMenuFunzioniRicFat
                     Dim oSconto As clsScontoDocumentoPerAliquota = oScontoCur.Value
 
                     If oSconto.ScontoInValore Then
-                        oBill.addBody(1, "Sconto " + (-oSconto.TotaleScontoLordo).ToString("#,##0.00"), -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto)
+                        oBill.addBody(1, "Sconto " + (-oSconto.TotaleScontoLordo).ToString("#,##0.00"), -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto, -oSconto.TotaleScontoLordo)
                     Else
-                        oBill.addBody(1, "Sconto " + Format(oDocumento.PercSconto, "#,##0.00") + " %", -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto)
+                        oBill.addBody(1, "Sconto " + Format(oDocumento.PercSconto, "#,##0.00") + " %", -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto, -oSconto.TotaleScontoLordo)
                     End If
                 Next
             End If
@@ -1554,7 +1554,7 @@ Public Class frmMenuFunzioniRicFat
                 oBill.footer.Eng_msg = oClientPC.GetProprieta("FOOTER_RICEVUTA_RIGA2", "")
             End If
 
-            If oDocumento.TipoDocumento.IdTipoDocumento = TipoDocumento.FATTURA_IMMEDIATA Then
+            If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
 
                 oBill.makeReceipt(oClientPC.GetProprieta("FATTURA_BLACKMARK", "ABILITATO") = "DISABILITATO",
                                   oClientPC.GetProprieta("FATTURA_PREFINCATA", "ABILITATO") = "ABILITATO")
@@ -1630,7 +1630,7 @@ Public Class frmMenuFunzioniRicFat
 
             Dim bDitta As Boolean = True
 
-            If oDocumento.TipoDocumento.IdTipoDocumento = TipoDocumento.FATTURA_IMMEDIATA Then
+            If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                 bDitta = oClientPC.GetProprieta("FATTURA_DOPPIA_COPIA") = "ABILITATO"
             Else
                 bDitta = oClientPC.GetProprieta("RICEVUTA_FISCALE_DOPPIA_COPIA") = "ABILITATO"
@@ -1650,7 +1650,7 @@ Public Class frmMenuFunzioniRicFat
             oBill.emittente.Tel = oDocumento.Mittente.Telefono
             oBill.emittente.Fax = oDocumento.Mittente.Fax
 
-            If oDocumento.TipoDocumento.IdTipoDocumento = TipoDocumento.FATTURA_IMMEDIATA Then
+            If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                 oBill.header.Isfattura = True
                 oBill.intestazione.Denominazione = oDocumento.Destinatario.Descr
                 oBill.intestazione.Indirizzo = oDocumento.Destinatario.Indirizzo.Trim() + " " + oDocumento.Destinatario.Civico
@@ -1688,9 +1688,9 @@ Public Class frmMenuFunzioniRicFat
                     Dim oSconto As clsScontoDocumentoPerAliquota = oScontoCur.Value
 
                     If oSconto.ScontoInValore Then
-                        oBill.addBody(1, "Sconto " + (-oSconto.TotaleScontoLordo).ToString("#,##0.00"), -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto)
+                        oBill.addBody(1, "Sconto " + (-oSconto.TotaleScontoLordo).ToString("#,##0.00"), -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto, -oSconto.TotaleScontoLordo)
                     Else
-                        oBill.addBody(1, "Sconto " + Format(oDocumento.PercSconto, "#,##0.00") + " %", -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto)
+                        oBill.addBody(1, "Sconto " + Format(oDocumento.PercSconto, "#,##0.00") + " %", -oSconto.TotaleScontoLordo, -oSconto.TotaleScontoNetto, oSconto.PercIva, -oSconto.TotaleValoreIvaSconto, -oSconto.TotaleScontoLordo)
                     End If
 
                 Next
@@ -1717,7 +1717,7 @@ Public Class frmMenuFunzioniRicFat
                 oBill.footer.Eng_msg = oClientPC.GetProprieta("FOOTER_RICEVUTA_RIGA2", "")
             End If
 
-            If oDocumento.TipoDocumento.IdTipoDocumento = TipoDocumento.FATTURA_IMMEDIATA Then
+            If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
 
                 oBill.makeReceipt(oClientPC.GetProprieta("FATTURA_BLACKMARK", "ABILITATO") = "DISABILITATO",
                                   oClientPC.GetProprieta("FATTURA_PREFINCATA", "ABILITATO") = "ABILITATO")

@@ -27,8 +27,8 @@ Public Class frmPagaVincite
             Case "+"
                 ' Only a positive calculator total becomes a row; zero or negative totals are
                 ' ignored and the calculator is left as it is.
-                If usrCalc.Total > 0 Then
-                    AddValue(usrCalc.Total)
+                If usrCalc.Total(False) > 0 Then
+                    AddValue(usrCalc.Total(False))
                     usrCalc.ResetListProposedValues()
                     usrCalc.ResetValue()
                 End If

@@ -4,7 +4,7 @@ Public Class frmPrelievoBANCOMAT
 
         ' Chiamata richiesta da Progettazione Windows Form.
         InitializeComponent()
-        usrCalculator.CalcUseCurrency = usrCalculator.DefCalcTypeOfUse.CalcUseCurrency
+        usrCalculator.CalcTypeOfUse(2) = usrCalculator.DefCalcTypeOfUse.CalcUseCurrency
         ' Aggiungere le eventuali istruzioni di inizializzazione dopo la chiamata a InitializeComponent().
     End Sub
     Public ReadOnly Property Numero() As Decimal

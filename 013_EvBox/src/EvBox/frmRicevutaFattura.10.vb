@@ -156,7 +156,7 @@ Partial Public Class frmRicevutaFattura
         ' Cleared here so only a recognised fiscal model can leave a new object in the caller's
         ' variable.
         oPrinterFiscale = Nothing
-        If (oStandardPrinter.Tipo = TipoStampante.FISCALE) Then
+        If (oStandardPrinter.Tipo = TipoStampante.Fiscale) Then
             'EPSON T90 F
             'CUSTOM KUBE F
             Select Case oStandardPrinter.Modello

@@ -346,7 +346,7 @@ Partial Public Class frmRicevutaFattura
                 Dim oSlPagine As New SortedList()
                 Dim oSlPaginaCurrent As SortedList = Nothing
                 Dim nIdxPaginaCurrent As Long = 1
-                For Each command As String In oBill.print_commands()
+                For Each command As String In oBill.print_commands
                     ' Only the first "Tav:" command is sent in bold. The flag is never reset,
                     ' including before a reprint.
                     If Not bLabelTavolo AndAlso (command.StartsWith("Tav:")) Then

@@ -134,7 +134,7 @@ Partial Public Class frmRicevutaFattura
                             ' " + " for PiLire, " - " for any other type, and three spaces when
                             ' there is no such variant.
                             If oRig.Articolo.Varianti.Contains(oRig.Articolo.IdArticolo.ToString) Then
-                                If CType(oRig.Articolo.Varianti(oRig.Articolo.IdArticolo.ToString), clsVarianteArticolo).TipoVariante = clsVarianteArticolo.DefTipoVariante.PiLire Then
+                                If CType(oRig.Articolo.Varianti(oRig.Articolo.IdArticolo.ToString), clsVarianteArticolo).TipoVariante = clsVarianteArticolo.DefTipoVariante.InAggiunta Then
                                     ' The VAT amount passed is discounted amount minus discounted
                                     ' taxable. For example, 12.20 - 10.00 gives 2.20 at 22%.
                                     oStampaRicevuta.addBody(oRig.Qta, " + " + oRig.Articolo.Descr, oRig.ImportoScontato, oRig.ImponibileScontato, oRig.Iva.Perc, oRig.ImportoScontato - oRig.ImponibileScontato, oRig.PrezzoLordo)

@@ -97,7 +97,7 @@ Partial Public Class frmRicevutaFattura
                             Dim nPrinterType = (New clsPrinter(nIdPrintFattura, Connection)).Tipo
                             ' Receipt-bin and thermal printers get False as the third argument;
                             ' all other printer types get True.
-                            If nPrinterType = TipoStampante.OutputBinRicevuta Or nPrinterType = TipoStampante.StampanteTermiche Then
+                            If nPrinterType = TipoStampante.NonFiscaleSeriale Or nPrinterType = TipoStampante.NonFiscaleRete Then
                                 sBase64DocPdf = clsPrintDocBase.GetStringBase64Pdf_FATTURA(oDocumento, oListReferenceFatturaElettronica, False, False)
                             Else
                                 sBase64DocPdf = clsPrintDocBase.GetStringBase64Pdf_FATTURA(oDocumento, oListReferenceFatturaElettronica, True, False)

@@ -593,17 +593,17 @@ Partial Public Class frmRicevutaFattura
                             oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, 0, oPag.ModPag.Descr, oPag.ImportoPagato, IPrinterFiscale.TypeFont.Large)
                         Else
                             If oPag.ModPag.IsCash Then
-                                oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, TypeMedPag.Contanti)
+                                oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, Printers.IPrinterFiscale.DefTypePayment.Cash)
                             ElseIf oPag.ModPag.IsVirtual Then
-                                oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, TypeMedPag.Elettronico)
+                                oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, Printers.IPrinterFiscale.DefTypePayment.Vitual)
                             ElseIf oPag.ModPag.IsTicketRestaurant Then
-                                oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, TypeMedPag.TicketRistorante)
+                                oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, Printers.IPrinterFiscale.DefTypePayment.Ticket)
                             ElseIf oPag.ModPag.IsCoupon Then
-                                oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, TypeMedPag.Coupon)
+                                oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, Printers.IPrinterFiscale.DefTypePayment.Coupon)
                             ElseIf oPag.ModPag.IsPrepagato Then
-                                oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, TypeMedPag.Prepagato)
+                                oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, Printers.IPrinterFiscale.DefTypePayment.PrePagato)
                             ElseIf oPag.ModPag.IsACredito Then
-                                oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, TypeMedPag.ACredito)
+                                oPrinter.RigaPagamento(oDoc.IdDoc, oPag.IdPag, oPag.ModPag.Descr, oPag.ImportoPagato, Printers.IPrinterFiscale.DefTypePayment.Check)
                             End If
                         End If
 

@@ -49,10 +49,10 @@ Partial Class frmRicevutaFatturaCambioPrezzo
         scroller1.DestinationPoint = New System.Drawing.Point(0, 0)
         scroller1.IsComplexControlInside = True
         scroller1.LastPoint = New System.Drawing.Point(0, 0)
-        scroller1.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.ScrollVert
+        scroller1.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Vertical
         scroller1.Tollerance = 10.0!
         Me.panelRighe.Scroller = scroller1
-        Me.panelRighe.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.ScrollVert
+        Me.panelRighe.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Vertical
         Me.panelRighe.Size = New System.Drawing.Size(50, 50)
         Me.panelRighe.TabIndex = 0
         Me.panelRighe.TouchScroll = True

@@ -386,19 +386,19 @@ Public Class frmRicevutaFatturaContoScalare
     Private Sub SetModPagPanel(ByVal oParentMain As Panel)
         Dim oContent As clsPanelRigaScalare = CType(oParentMain.Tag, clsPanelRigaScalare)
         If oContent.TipDoc = "P" Then
-            Me.UsrModPag.SetCondPag(New ClassiArticolo.ClassiArticoli.clsTipoDocumento(ClassiArticolo.ClassiArticoli.clsTipoDocumento.DefIdTipoDocumento.PRE_CONTO, oConnection).CondPag, oConnection, oListModPagClientPc)
+            Me.UsrModPag.SetCondPag(New ClassiArticolo.ClassiArticoli.clsTipoDocumento(ClassiArticolo.ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoPRE_CONTO, oConnection).CondPag, oConnection, oListModPagClientPc)
 
         ElseIf oContent.TipDoc = "S" Then
-            Me.UsrModPag.SetCondPag(New ClassiArticolo.ClassiArticoli.clsTipoDocumento(ClassiArticolo.ClassiArticoli.clsTipoDocumento.DefIdTipoDocumento.SCONTRINO, oConnection).CondPag, oConnection, oListModPagClientPc)
+            Me.UsrModPag.SetCondPag(New ClassiArticolo.ClassiArticoli.clsTipoDocumento(ClassiArticolo.ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE, oConnection).CondPag, oConnection, oListModPagClientPc)
 
         ElseIf oContent.TipDoc = "R" Then
-            Me.UsrModPag.SetCondPag(New ClassiArticolo.ClassiArticoli.clsTipoDocumento(ClassiArticolo.ClassiArticoli.clsTipoDocumento.DefIdTipoDocumento.RICEVUTA, oConnection).CondPag, oConnection, oListModPagClientPc)
+            Me.UsrModPag.SetCondPag(New ClassiArticolo.ClassiArticoli.clsTipoDocumento(ClassiArticolo.ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoRICEVUTA_FISCALE, oConnection).CondPag, oConnection, oListModPagClientPc)
 
         ElseIf oContent.TipDoc = "F" Then
-            Me.UsrModPag.SetCondPag(New ClassiArticolo.ClassiArticoli.clsTipoDocumento(ClassiArticolo.ClassiArticoli.clsTipoDocumento.DefIdTipoDocumento.FATTURA, oConnection).CondPag, oConnection, oListModPagClientPc)
+            Me.UsrModPag.SetCondPag(New ClassiArticolo.ClassiArticoli.clsTipoDocumento(ClassiArticolo.ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA, oConnection).CondPag, oConnection, oListModPagClientPc)
 
         ElseIf oContent.TipDoc <> "N" Then
-            Me.UsrModPag.SetCondPag(New ClassiArticolo.ClassiArticoli.clsTipoDocumento(ClassiArticolo.ClassiArticoli.clsTipoDocumento.DefIdTipoDocumento.FATTURA_ACCOMPAGNATORIA, oConnection).CondPag, oConnection, oListModPagClientPc)
+            Me.UsrModPag.SetCondPag(New ClassiArticolo.ClassiArticoli.clsTipoDocumento(ClassiArticolo.ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA, oConnection).CondPag, oConnection, oListModPagClientPc)
         End If
 
         Dim oBtn As ClassiInterfaccia.clsBoxButton = Nothing

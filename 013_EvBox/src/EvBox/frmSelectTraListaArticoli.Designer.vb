@@ -108,7 +108,7 @@ Partial Class frmSelectTraListaArticoli
         Me.pnlScroll.Location = New System.Drawing.Point(0, 0)
         Me.pnlScroll.MinimumSize = New System.Drawing.Size(50, 50)
         Me.pnlScroll.Name = "pnlScroll"
-        Me.pnlScroll.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Normal
+        Me.pnlScroll.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.None
         Me.pnlScroll.Size = New System.Drawing.Size(50, 50)
         Me.pnlScroll.TabIndex = 0
         Me.pnlScroll.TouchScroll = True

@@ -133,7 +133,7 @@ Public Class frmSelectTraListaArticoli
             Else    'sono in modalita scrollplus'
                 ' In scroll mode buttons keep their measured size, and touch scrolling is forced
                 ' on whatever the constructor was given.
-                pnlScroll.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.ScrollPlus
+                pnlScroll.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Vertical
                 pnlScroll.TouchScroll = True
             End If
 

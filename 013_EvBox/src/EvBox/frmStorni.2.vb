@@ -135,7 +135,7 @@ Partial Public Class frmStorni
                     Dim aTipoDocumentiAbilitati As List(Of Long) = oItemCheck.GetTypeDocumentsEnabled
 
                     If aAnagraficaActions IsNot Nothing AndAlso aAnagraficaActions.Count > 0 AndAlso aAnagraficaActions.Contains(ClassiAnagrafica.defCheckAnagraficaActions.STAMPA_FATTURA_ELETTRONICA) AndAlso _
-                        aTipoDocumentiAbilitati IsNot Nothing AndAlso aTipoDocumentiAbilitati.Contains(ClassiArticolo.ClassiArticoli.defTipoDocumento.SCONTRINO) Then
+                        aTipoDocumentiAbilitati IsNot Nothing AndAlso aTipoDocumentiAbilitati.Contains(ClassiArticolo.ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE) Then
                         'Controlla se le tipologie di documenti sono abilitate.
                         FatturaElettronicaProvider = oItemCheck
                         Exit Do
@@ -289,11 +289,11 @@ Partial Public Class frmStorni
             cSql = cSql & " d.idstato = 0"
             cSql = cSql & " and"
             cSql = cSql & " ("
-            cSql = cSql & "  d.idtip_doc = " & ClassiArticolo.ClassiArticoli.defTipoDocumento.SCONTRINO
+            cSql = cSql & "  d.idtip_doc = " & ClassiArticolo.ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE
             cSql = cSql & "  or "
-            cSql = cSql & "  d.idtip_doc = " & ClassiArticolo.ClassiArticoli.defTipoDocumento.SCONTRINO_SOSPESO
+            cSql = cSql & "  d.idtip_doc = " & ClassiArticolo.ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoSospesoScontrino
             cSql = cSql & "  or "
-            cSql = cSql & "  d.idtip_doc = " & ClassiArticolo.ClassiArticoli.defTipoDocumento.BIGLIETTO
+            cSql = cSql & "  d.idtip_doc = " & ClassiArticolo.ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE
             cSql = cSql & " )"
 
             If nIdDocFilter = 0 Then
@@ -438,11 +438,11 @@ Partial Public Class frmStorni
             cSql = cSql & " idstato = 0"
             cSql = cSql & " and"
             cSql = cSql & " ("
-            cSql = cSql & "  idtip_doc = " & ClassiArticolo.ClassiArticoli.defTipoDocumento.SCONTRINO
+            cSql = cSql & "  idtip_doc = " & ClassiArticolo.ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE
             cSql = cSql & "  or "
-            cSql = cSql & "  idtip_doc = " & ClassiArticolo.ClassiArticoli.defTipoDocumento.SCONTRINO_SOSPESO
+            cSql = cSql & "  idtip_doc = " & ClassiArticolo.ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoSospesoScontrino
             cSql = cSql & "  or "
-            cSql = cSql & "  idtip_doc = " & ClassiArticolo.ClassiArticoli.defTipoDocumento.BIGLIETTO
+            cSql = cSql & "  idtip_doc = " & ClassiArticolo.ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE
             cSql = cSql & " )"
 
             oRS = Connection.ExecuteQuery(cSql)

@@ -160,8 +160,8 @@ Partial Public Class frmStorni
                                     ' The PDF sent with the document is rendered with the third
                                     ' argument False for electronic-invoice printer types and True
                                     ' for any other printer.
-                                    If oPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.STAMPANTE_FATTURA_ELETTRONICA OrElse _
-                                        oPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.STAMPANTE_FATTURA_ELETTRONICA_SDI_RT Then
+                                    If oPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.WindowsNormaleLocale OrElse _
+                                        oPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.WindowsNormaleRete Then
                                         sBase64 = clsPrintDocBase.GetStringBase64Pdf_FATTURA(oNtc, ListReferenceData, False, False)
                                     Else
                                         sBase64 = clsPrintDocBase.GetStringBase64Pdf_FATTURA(oNtc, ListReferenceData, True, False)
@@ -523,8 +523,8 @@ Partial Public Class frmStorni
 
                     ' Only electronic-invoice printer types produce a PDF here. Any other printer
                     ' type leaves bRet True without printing.
-                    If oPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.STAMPANTE_FATTURA_ELETTRONICA OrElse _
-                        oPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.STAMPANTE_FATTURA_ELETTRONICA_SDI_RT Then
+                    If oPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.WindowsNormaleLocale OrElse _
+                        oPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.WindowsNormaleRete Then
                         Dim sNomeDOCTMP As String
                         Dim bErroreStampa As Boolean = False
 
@@ -606,7 +606,7 @@ Partial Public Class frmStorni
         ' for a type 12 note, SendDocument succeeded, and the whole issue and print returned True.
         ' nIdDocNotaCredito is used because oNtc is out of scope here.
         If bRet AndAlso IdExpEF_Documento > 0 AndAlso oItemCheckFatturaElettronicaSent IsNot Nothing Then
-            clsCheckAnagrafica.ExpEFDocumentoSetStato(Connection, nIdDocNotaCredito, defEF_Stato_Documento.MessageDelivered)
+            clsCheckAnagrafica.ExpEFDocumentoSetStato(Connection, nIdDocNotaCredito, defEF_Stato_Documento.DEFINITIVO)
         End If
 
         ' These fields are cleared again so they never outlive this call.

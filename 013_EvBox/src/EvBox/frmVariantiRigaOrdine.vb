@@ -231,7 +231,7 @@ Public Class frmVariantiRigaOrdine
                     ' ids are recorded so the catalogue loop below does not show them a second
                     ' time in the source panels.
                     If RiempimentoIniziale And nNumRigaPrincipale = NumRiga Then
-                        InsertButtonVariante(oRigaGruppo.Articolo, ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.VARIANTE_IN_AGGIUNTA, False)
+                        InsertButtonVariante(oRigaGruppo.Articolo, ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.InAggiunta, False)
                         ' Collection.Add throws on a duplicate key, so the key is checked first.
                         ' The same variant article can appear on more than one group row.
                         If (oInserted.Contains(oRigaGruppo.Articolo.IdArticolo.ToString) = False) Then
@@ -244,7 +244,7 @@ Public Class frmVariantiRigaOrdine
                     cDescRemove = cDescRemove & "- " & oRigaGruppo.Articolo.Descr
 
                     If RiempimentoIniziale And nNumRigaPrincipale = NumRiga Then
-                        InsertButtonVariante(oRigaGruppo.Articolo, ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.VARIANTE_IN_RIMOZIONE, False)
+                        InsertButtonVariante(oRigaGruppo.Articolo, ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.InRimozione, False)
                         If (oInserted.Contains(oRigaGruppo.Articolo.IdArticolo.ToString) = False) Then
                             oInserted.Add(oRigaGruppo.Articolo.IdArticolo, oRigaGruppo.Articolo.IdArticolo.ToString)
                         End If
@@ -261,12 +261,12 @@ Public Class frmVariantiRigaOrdine
             ' Essere inserite ma solo visualizzate nella Visualizzazione Default
             For Each oVar As ClassiArticolo.ClassiArticoli.clsVarianteArticolo In oRiga.Articolo.VariantiInAggiunta
                 If (oInserted.Contains(oVar.IdArticolo.ToString) = False) Then
-                    InsertButtonVariante(oVar.IdArticolo, oVar.Descr, ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.VARIANTE_IN_AGGIUNTA, True)
+                    InsertButtonVariante(oVar.IdArticolo, oVar.Descr, ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.InAggiunta, True)
                 End If
             Next
             For Each oVar As ClassiArticolo.ClassiArticoli.clsVarianteArticolo In oRiga.Articolo.VariantiInRimozione
                 If (oInserted.Contains(oVar.IdArticolo.ToString) = False) Then
-                    InsertButtonVariante(oVar.IdArticolo, oVar.Descr, ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.VARIANTE_IN_RIMOZIONE, True)
+                    InsertButtonVariante(oVar.IdArticolo, oVar.Descr, ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.InRimozione, True)
                 End If
             Next
         End If
@@ -435,13 +435,13 @@ Public Class frmVariantiRigaOrdine
     Private Sub InsertButtonVariante(ByVal IdArticoloVariante As Long, ByVal DescrVariante As String, ByVal Tipo As ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante, ByVal lSource As Boolean)
 
         Dim oBtn As New clsButtonVariante(IdArticoloVariante, DescrVariante, Tipo, lSource)
-        If oBtn.Tipo = ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.VARIANTE_IN_AGGIUNTA Then
+        If oBtn.Tipo = ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.InAggiunta Then
             If oBtn.InSource Then
                 pnlADD_SOURCE.Controls.Add(oBtn)
             Else
                 pnlADD_TARGET.Controls.Add(oBtn)
             End If
-        ElseIf oBtn.Tipo = ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.VARIANTE_IN_RIMOZIONE Then
+        ElseIf oBtn.Tipo = ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.InRimozione Then
             If oBtn.InSource Then
                 pnlDEL_SOURCE.Controls.Add(oBtn)
             Else
@@ -460,13 +460,13 @@ Public Class frmVariantiRigaOrdine
     ''' </summary>
     Private Sub DeleteButtonVariante(ByVal oBtn As clsButtonVariante)
         RemoveHandlerButtonVariante(oBtn)
-        If oBtn.Tipo = ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.VARIANTE_IN_AGGIUNTA Then
+        If oBtn.Tipo = ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.InAggiunta Then
             If oBtn.InSource Then
                 pnlADD_SOURCE.Controls.Remove(oBtn)
             Else
                 pnlADD_TARGET.Controls.Remove(oBtn)
             End If
-        ElseIf oBtn.Tipo = ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.VARIANTE_IN_RIMOZIONE Then
+        ElseIf oBtn.Tipo = ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.InRimozione Then
             If oBtn.InSource Then
                 pnlDEL_SOURCE.Controls.Remove(oBtn)
             Else

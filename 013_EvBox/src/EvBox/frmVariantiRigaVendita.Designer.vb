@@ -206,7 +206,7 @@ Partial Class frmVariantiRigaVendita
         Me.pnlMenuVarianti.Location = New System.Drawing.Point(0, 0)
         Me.pnlMenuVarianti.MinimumSize = New System.Drawing.Size(50, 50)
         Me.pnlMenuVarianti.Name = "pnlMenuVarianti"
-        Me.pnlMenuVarianti.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.VERTICALE
+        Me.pnlMenuVarianti.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Vertical
         Me.pnlMenuVarianti.Size = New System.Drawing.Size(50, 50)
         Me.pnlMenuVarianti.TabIndex = 0
         Me.pnlMenuVarianti.TouchScroll = True

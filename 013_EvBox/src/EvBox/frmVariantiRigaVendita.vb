@@ -388,8 +388,8 @@ Public Class frmVariantiRigaVendita
             If Not lOK Then
                 ' On failure, the per-component detail is loaded and shown modally, and False is
                 ' returned.
-                oListaItemCheckGiacenzaVarianti = ClassiArticolo.ClassiArticoli.clsCheckGiacenza.CheckGiacenzaListaComponenti(oConnection, cSESSION_ID_GIACENZA_VARIANTI, oArticolo.IdArticolo, 0, 1, nCatGiacenza_VENDITA_VARIANTI, nQta, oArticolo.ScalaUdm.IdUdm, oArticolo.ScalaUdm.ScalaUdm)
-                Dim frmViewCheckGiacenzaVariante As New ClassiArticolo.frmViewCheckGiacenza(oArticolo.Nome, IIf(oArticolo.ScalaUdm IsNot Nothing, oArticolo.ScalaUdm.Sigla & vbCrLf, "") & nQta.ToString) With {.ListaItemCheckGiacenza = oListaItemCheckGiacenzaVarianti}
+                oListaItemCheckGiacenzaVarianti = ClassiArticolo.ClassiArticoli.clsCheckGiacenza.CheckGiacenzaListaComponenti(oConnection, cSESSION_ID_GIACENZA_VARIANTI, oArticolo.IdArticolo, 0, 1, nCatGiacenza_VENDITA_VARIANTI, nQta, oArticolo.ScalaUdm.IdUdm, oArticolo.ScalaUdm.ScalaUdm, False)
+                Dim frmViewCheckGiacenzaVariante As New frmViewCheckGiacenzaLorlaVio(oArticolo.Nome, IIf(oArticolo.ScalaUdm IsNot Nothing, oArticolo.ScalaUdm.Sigla & vbCrLf, "") & nQta.ToString) With {.ListaItemCheckGiacenza = oListaItemCheckGiacenzaVarianti}
                 frmViewCheckGiacenzaVariante.ShowDialog()
                 frmViewCheckGiacenzaVariante.Close()
                 frmViewCheckGiacenzaVariante.Dispose()

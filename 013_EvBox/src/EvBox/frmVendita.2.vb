@@ -168,7 +168,7 @@ Partial Public Class frmVendita : Inherits frmBase
                 ' settings: full screen, or maximized when the Windows bar is not hidden.
                 If szScreenSizeTastiera.Width > 0 And szScreenSizeTastiera.Height > 0 Then
                     Select Case nScreenModeTastiera
-                        Case clsTastiera.DefScreenMode.[Default]
+                        Case clsTastiera.DefScreenMode.Normal
                             ' With the Windows bar hidden, the window is pinned to the full screen
                             ' bounds instead of being maximized.
                             If Me.ClientPC.GetProprieta("HIDE_WINDOWS_BAR", "") = "ABILITATO" Then
@@ -180,14 +180,14 @@ Partial Public Class frmVendita : Inherits frmBase
                             Else
                                 Me.WindowState = FormWindowState.Maximized
                             End If
-                        Case clsTastiera.DefScreenMode.PersonalSIze
+                        Case clsTastiera.DefScreenMode.Exact
                             ' Equal minimum, maximum and current size pin the window to the stored
                             ' keypad size, so it cannot be resized.
                             Me.MinimumSize = New Size(szScreenSizeTastiera)
                             Me.MaximumSize = New Size(szScreenSizeTastiera)
                             Me.Size = New Size(szScreenSizeTastiera)
                             Me.WindowState = FormWindowState.Normal
-                        Case clsTastiera.DefScreenMode.ScalaDelGiusto
+                        Case clsTastiera.DefScreenMode.Proportional
                             Dim sz As New Size(My.Computer.Screen.Bounds.Width, My.Computer.Screen.Bounds.Height)
                             ' In this mode the reference size is always 800x600; the screen bounds
                             ' read on the line above are replaced.

@@ -297,7 +297,9 @@ Public Module MdlMainBox
         If Not bRetCheck AndAlso Not bExitUpdatePackeg Then
 
             'CASO EVBOX OFFLINE SI CONTROLLA SE ESISTE DATABASE LOCALE
-            oConnection = EvXmlData.clsXmlData.ExistLocalData("evolution", My.Application.Info.DirectoryPath)
+            ' The local copy is the folder "evolution" in the program's folder, read through 031's XMLConnection.
+            Dim oXmlConnection As New Priradex.Data.XML.XMLConnection
+            oConnection = IIf(oXmlConnection.Open(IO.Path.Combine(My.Application.Info.DirectoryPath, "evolution")), oXmlConnection, Nothing)
             bRetCheck = (oConnection IsNot Nothing)
 
         End If
@@ -336,7 +338,7 @@ Public Module MdlMainBox
             oStartAppForm.Message = "Autenticazione..."
             Dim oClientPc As New ClassiInterfaccia.ClientPC(oConnection)
             oClientPc.ClientCrypted = False
-            oClientPc.TypeClientRefMode = ClassiInterfaccia.ClientPC.ClientReferenceMode.Undefined
+            oClientPc.TypeClientRefMode = ClassiInterfaccia.ClientPC.ClientReferenceMode.NoReference
 
             'Questo codice è necessario in tutte le applicazioni.
 
@@ -514,19 +516,19 @@ Public Module MdlMainBox
                                     ' the second update runs only if the first succeeded. A closed
                                     ' session refuses startup. States not listed leave bRetCheck
                                     ' True.
-                                    If oClientPc.Sessione.Stato = clsSessioneOperatore.EnumStati.STATO_APERTURA_CASSA Then
+                                    If oClientPc.Sessione.Stato = ClasseOperatore.clsOperatore.TypeStatoOperatore.CashDrawer Then
                                         'METTE CHIUSURA CASSA
-                                        bRetCheck = oClientPc.Sessione.UpdateStato(clsSessioneOperatore.EnumStati.STATO_CHIUDURA_CASSA)
+                                        bRetCheck = oClientPc.Sessione.UpdateStato(ClasseOperatore.clsOperatore.TypeStatoOperatore.Linking)
                                         If bRetCheck Then
-                                            bRetCheck = oClientPc.Sessione.UpdateStato(clsSessioneOperatore.EnumStati.STATO_IN_CORSO_DI_LAVORO)
+                                            bRetCheck = oClientPc.Sessione.UpdateStato(ClasseOperatore.clsOperatore.TypeStatoOperatore.Login)
                                         End If
-                                    ElseIf oClientPc.Sessione.Stato = clsSessioneOperatore.EnumStati.STATO_CHIUDURA_CASSA Then
-                                        bRetCheck = oClientPc.Sessione.UpdateStato(clsSessioneOperatore.EnumStati.STATO_IN_CORSO_DI_LAVORO)
-                                    ElseIf oClientPc.Sessione.Stato = clsSessioneOperatore.EnumStati.STATO_IN_CORSO_DI_LAVORO Then
+                                    ElseIf oClientPc.Sessione.Stato = ClasseOperatore.clsOperatore.TypeStatoOperatore.Linking Then
+                                        bRetCheck = oClientPc.Sessione.UpdateStato(ClasseOperatore.clsOperatore.TypeStatoOperatore.Login)
+                                    ElseIf oClientPc.Sessione.Stato = ClasseOperatore.clsOperatore.TypeStatoOperatore.Login Then
                                         bRetCheck = True
-                                    ElseIf oClientPc.Sessione.Stato = clsSessioneOperatore.EnumStati.STATO_FATTURAZIONE Then
-                                        bRetCheck = oClientPc.Sessione.UpdateStato(clsSessioneOperatore.EnumStati.STATO_IN_CORSO_DI_LAVORO)
-                                    ElseIf oClientPc.Sessione.Stato = clsSessioneOperatore.EnumStati.STATO_CHIUSURA_SESSIONE Then
+                                    ElseIf oClientPc.Sessione.Stato = ClasseOperatore.clsOperatore.TypeStatoOperatore.Linked Then
+                                        bRetCheck = oClientPc.Sessione.UpdateStato(ClasseOperatore.clsOperatore.TypeStatoOperatore.Login)
+                                    ElseIf oClientPc.Sessione.Stato = ClasseOperatore.clsOperatore.TypeStatoOperatore.Logout Then
                                         bRetCheck = False
                                         oStartAppForm.HideForm()
                                         BoxMsgBox.Message("Sessione operatore chiusa. Impossibile procedere.", MsgBoxStyle.Information)

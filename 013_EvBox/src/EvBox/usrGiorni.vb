@@ -24,7 +24,7 @@ Public Class usrGiorni
         AddHandler btnToday.MouseClick, AddressOf CaptureDayClick
 
         ' oScroller is a field initialised before this constructor body runs.
-        oScroller.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.ScrollAutoCenterOnSelect
+        oScroller.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Horizontal
         oScroller.ContainerToScroll = pnlInside
 
     End Sub

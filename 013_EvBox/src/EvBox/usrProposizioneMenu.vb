@@ -65,7 +65,7 @@ Public Class usrProposizioneMenu
 
             ' If no list price is found, the menu price stays 0 and the new total equals the other
             ' charges.
-            Dim oListino As clsListino = oArticoloMenu.GetCurrentListino(0, clsValuta.GetValutaDefault(Connection).IdValuta, Nothing)
+            Dim oListino As clsListino = oArticoloMenu.GetCurrentListino(0, clsValuta.GetValutaDefault(Connection).IdValuta)
             If Not oListino Is Nothing Then
                 decPrezzoMenu = oListino.Lordo
             End If

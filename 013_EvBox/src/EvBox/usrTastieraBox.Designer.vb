@@ -181,7 +181,7 @@ Partial Class usrTastieraBox
         Me.pnlButtonsTastiera.Location = New System.Drawing.Point(0, 0)
         Me.pnlButtonsTastiera.MinimumSize = New System.Drawing.Size(50, 50)
         Me.pnlButtonsTastiera.Name = "pnlButtonsTastiera"
-        Me.pnlButtonsTastiera.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.ScrollBoth
+        Me.pnlButtonsTastiera.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Both
         Me.pnlButtonsTastiera.Size = New System.Drawing.Size(50, 50)
         Me.pnlButtonsTastiera.TabIndex = 0
         Me.pnlButtonsTastiera.TouchScroll = False
@@ -223,7 +223,7 @@ Partial Class usrTastieraBox
         Me.pnlCATEGORIE.Location = New System.Drawing.Point(0, 0)
         Me.pnlCATEGORIE.MinimumSize = New System.Drawing.Size(50, 50)
         Me.pnlCATEGORIE.Name = "pnlCATEGORIE"
-        Me.pnlCATEGORIE.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.ScrollBoth
+        Me.pnlCATEGORIE.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Both
         Me.pnlCATEGORIE.Size = New System.Drawing.Size(50, 50)
         Me.pnlCATEGORIE.TabIndex = 0
         Me.pnlCATEGORIE.TouchScroll = False

@@ -259,7 +259,7 @@ Public Class usrTastieraBox
                 Select Case Me.oSelectedButton.Node.TypeOfNode
                     Case clsNodeTastiera.DefTypeOfNodeTastiera.Articolo
                         RaiseEvent ArticoloPressed(Me.oSelectedButton.Node.Articolo, Me.oSelectedButton)
-                    Case clsNodeTastiera.DefTypeOfNodeTastiera.CategoriaMenu
+                    Case clsNodeTastiera.DefTypeOfNodeTastiera.Categoria
                         ' Opening a category reloads the keys through the NodeParent setter. The
                         ' selection then moves to the first category button, and if there is none,
                         ' or the cast fails, it stays on the pressed node.
@@ -277,7 +277,7 @@ Public Class usrTastieraBox
                         End Try
                         Me.AbilitaTastiScrollTastiera()
                         RaiseEvent SubMenuPressed(Me.oSelectedButton)
-                    Case clsNodeTastiera.DefTypeOfNodeTastiera.FunzioneTastiera
+                    Case clsNodeTastiera.DefTypeOfNodeTastiera.Funzione
                         RaiseEvent FunzioneTastieraPressed(Me.oSelectedButton.Node.FunzioneTastiera, Me.oSelectedButton)
                 End Select
 
@@ -1394,7 +1394,7 @@ Public Class usrTastieraBox
                             Me.pnlCATEGORIE.Visible = True
                             Me.pnlCATEGORIE.BringToFront()
                         End If
-                        If Me.NodeParent.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.CategoriaMenu Or Me.NodeParent.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.SubMenu Then
+                        If Me.NodeParent.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Categoria Or Me.NodeParent.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.SubMenu Then
                             Me.SplitterFrameCATEGORIE_ARTICOLI.TextSplitter = Me.NodeParent.Descr
                         Else
                             If Me.NodeParent.IdNodo <> Me.Tastiera.Root.IdNodo Then
@@ -1404,7 +1404,7 @@ Public Class usrTastieraBox
                             End If
                         End If
                     Else
-                        If Me.NodeParent.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.CategoriaMenu Or Me.NodeParent.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.SubMenu Then
+                        If Me.NodeParent.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Categoria Or Me.NodeParent.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.SubMenu Then
                             Me.SplitterFrameCATEGORIE_ARTICOLI.TextSplitter = Me.NodeParent.Descr
                         Else
                             If Me.NodeParent.IdNodo <> Me.Tastiera.Root.IdNodo Then
@@ -1440,7 +1440,7 @@ Public Class usrTastieraBox
                             oNode.Button.Size = oNode.OriginalSize
                         End If
 
-                        If oNode.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.CategoriaMenu Or oNode.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.SubMenu Then
+                        If oNode.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Categoria Or oNode.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.SubMenu Then
                             'Categoria e SubMenu
 
                             If Me.lFirstLoad Then
@@ -1497,7 +1497,7 @@ Public Class usrTastieraBox
                                     oChildNode.Descr.ToUpper.Contains(Me.cTextFilter.Trim.ToUpper) Then
                                     ' With a fixed category panel, only articles and keyboard
                                     ' functions appear among the filter results.
-                                    If Not Me.Tastiera.ViewFix Or (oChildNode.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Articolo Or oChildNode.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.FunzioneTastiera) Then
+                                    If Not Me.Tastiera.ViewFix Or (oChildNode.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Articolo Or oChildNode.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Funzione) Then
                                         oAppScan.Add(oChildNode.IdNodo.ToString, oChildNode.IdNodo)
 
                                         ' Buttons flow left to right and wrap to a new row when
@@ -1538,7 +1538,7 @@ Public Class usrTastieraBox
                                         ' enabled only for keyboard functions. Buttons with an
                                         ' article follow ReadyToSale.
                                         If oChildNode.Articolo Is Nothing Then
-                                            oChildNode.Button.Enabled = oChildNode.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.FunzioneTastiera
+                                            oChildNode.Button.Enabled = oChildNode.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Funzione
                                         Else
                                             oChildNode.Button.Enabled = oChildNode.Articolo.ReadyToSale
                                         End If
@@ -1576,7 +1576,7 @@ Public Class usrTastieraBox
 
                             ' In the normal view, category and submenu nodes stay out of the key
                             ' panel when the fixed category panel is in use.
-                            If Not Me.Tastiera.ViewFix Or (oNode.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Articolo Or oNode.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.FunzioneTastiera) Then
+                            If Not Me.Tastiera.ViewFix Or (oNode.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Articolo Or oNode.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Funzione) Then
 
 
                                 Me.pnlButtonsTastiera.Controls.Add(oNode.Button)
@@ -1609,32 +1609,32 @@ Public Class usrTastieraBox
                 ' each axis.
                 If Me.pnlButtonsTastiera.Width > Me.pnlButtonsTastiera.Parent.Width And Me.pnlButtonsTastiera.Height > Me.pnlButtonsTastiera.Parent.Height Then
                     'sia orizzontale che verticale
-                    Me.pnlButtonsTastiera.ScrollType = clsScroller.ScrollTypeDef.ScrollBoth
+                    Me.pnlButtonsTastiera.ScrollType = clsScroller.ScrollTypeDef.Both
                 ElseIf Me.pnlButtonsTastiera.Width <= Me.pnlButtonsTastiera.Parent.Width And Me.pnlButtonsTastiera.Height > Me.pnlButtonsTastiera.Parent.Height Then
                     'solo verticale
-                    Me.pnlButtonsTastiera.ScrollType = clsScroller.ScrollTypeDef.ScrollVertical
+                    Me.pnlButtonsTastiera.ScrollType = clsScroller.ScrollTypeDef.Vertical
                 ElseIf Me.pnlButtonsTastiera.Width > Me.pnlButtonsTastiera.Parent.Width And Me.pnlButtonsTastiera.Height <= Me.pnlButtonsTastiera.Parent.Height Then
                     'solo orizzontale
-                    Me.pnlButtonsTastiera.ScrollType = clsScroller.ScrollTypeDef.ScrollOrizontal
+                    Me.pnlButtonsTastiera.ScrollType = clsScroller.ScrollTypeDef.Horizontal
                 ElseIf Me.pnlButtonsTastiera.Width <= Me.pnlButtonsTastiera.Parent.Width And Me.pnlButtonsTastiera.Height <= Me.pnlButtonsTastiera.Parent.Height Then
                     'Nessuno scroll
-                    Me.pnlButtonsTastiera.ScrollType = clsScroller.ScrollTypeDef.NoScroll
+                    Me.pnlButtonsTastiera.ScrollType = clsScroller.ScrollTypeDef.None
                 End If
 
 
                 If Me.Tastiera.ViewFix Then
                     If Me.pnlCATEGORIE.Width > Me.pnlCATEGORIE.Parent.Width And Me.pnlCATEGORIE.Height > Me.pnlCATEGORIE.Parent.Height Then
                         'sia orizzontale che verticale
-                        Me.pnlCATEGORIE.ScrollType = clsScroller.ScrollTypeDef.ScrollBoth
+                        Me.pnlCATEGORIE.ScrollType = clsScroller.ScrollTypeDef.Both
                     ElseIf Me.pnlCATEGORIE.Width <= Me.pnlCATEGORIE.Parent.Width And Me.pnlCATEGORIE.Height > Me.pnlCATEGORIE.Parent.Height Then
                         'solo verticale
-                        Me.pnlCATEGORIE.ScrollType = clsScroller.ScrollTypeDef.ScrollVertical
+                        Me.pnlCATEGORIE.ScrollType = clsScroller.ScrollTypeDef.Vertical
                     ElseIf Me.pnlCATEGORIE.Width > Me.pnlCATEGORIE.Parent.Width And Me.pnlCATEGORIE.Height <= Me.pnlCATEGORIE.Parent.Height Then
                         'solo orizzontale
-                        Me.pnlCATEGORIE.ScrollType = clsScroller.ScrollTypeDef.ScrollOrizontal
+                        Me.pnlCATEGORIE.ScrollType = clsScroller.ScrollTypeDef.Horizontal
                     ElseIf Me.pnlCATEGORIE.Width <= Me.pnlCATEGORIE.Parent.Width And Me.pnlCATEGORIE.Height <= Me.pnlCATEGORIE.Parent.Height Then
                         'Nessuno scroll
-                        Me.pnlCATEGORIE.ScrollType = clsScroller.ScrollTypeDef.NoScroll
+                        Me.pnlCATEGORIE.ScrollType = clsScroller.ScrollTypeDef.None
                     End If
                 End If
 

@@ -504,7 +504,7 @@ Public Class usrTastieraORDINE
     End Sub
 
     Private Sub CaptureRigaDocumentoSelected(ByVal oUsrViewRigaScontrino As usrViewRigaScontrino)
-        If Not oUsrViewRigaScontrino Is Nothing AndAlso Not oUsrViewRigaScontrino.RigaScontrino Is Nothing AndAlso Not oUsrViewRigaScontrino.RigaScontrino.Articolo Is Nothing AndAlso oUsrViewRigaScontrino.SelectedMode <> usrViewRigaScontrino.DefSelectedMode.No Then
+        If Not oUsrViewRigaScontrino Is Nothing AndAlso Not oUsrViewRigaScontrino.RigaScontrino Is Nothing AndAlso Not oUsrViewRigaScontrino.RigaScontrino.Articolo Is Nothing AndAlso oUsrViewRigaScontrino.SelectedMode <> usrViewRigaScontrino.DefSelectionCol.Unselected Then
             ' The variant panel is reassigned only when article, group or row number differ, so
             ' reselecting the same line keeps its state.
             If usrVarianti.Articolo Is Nothing OrElse usrVarianti.Articolo.IdArticolo <> oUsrViewRigaScontrino.RigaScontrino.Articolo.IdArticolo OrElse usrVarianti.IdGruppo <> oUsrViewRigaScontrino.RigaScontrino.IdGruppo OrElse usrVarianti.NumRiga <> oUsrViewRigaScontrino.RigaScontrino.NumRiga Then
@@ -617,7 +617,7 @@ Public Class usrTastieraORDINE
                 ' Existing sub-rows for this variant article are removed before adding, so each
                 ' variant article has at most one sub-row per line. Sostitutiva adds quantity 1,
                 ' NonPrendoDaItem adds quantity -1, and Nessuna only removes.
-                Case clsVarianteArticolo.DefTipoVariante.Sostitutiva
+                Case clsVarianteArticolo.DefTipoVariante.InAggiunta
                     If oRigheVarianti.Count > 0 Then
                         For Each oRigaVariante As clsRigaDocumento In oRigheVarianti
                             DocumentoOrdine.RemoveVariante(oRigaVariante.IdGruppo, oRigaVariante.NumRiga, oRigaVariante.SubRiga)
@@ -625,7 +625,7 @@ Public Class usrTastieraORDINE
                     End If
 
                     DocumentoOrdine.AggiungiVariante(oRiga.IdGruppo, oRiga.NumRiga, oVariante, 1)
-                Case clsVarianteArticolo.DefTipoVariante.NonPrendoDaItem
+                Case clsVarianteArticolo.DefTipoVariante.InRimozione
                     If oRigheVarianti.Count > 0 Then
                         For Each oRigaVariante As clsRigaDocumento In oRigheVarianti
                             DocumentoOrdine.RemoveVariante(oRigaVariante.IdGruppo, oRigaVariante.NumRiga, oRigaVariante.SubRiga)
@@ -633,7 +633,7 @@ Public Class usrTastieraORDINE
                     End If
 
                     DocumentoOrdine.AggiungiVariante(oRiga.IdGruppo, oRiga.NumRiga, oVariante, -1)
-                Case clsVarianteArticolo.DefTipoVariante.Nessuna
+                Case clsVarianteArticolo.DefTipoVariante.NonDefinito
                     If oRigheVarianti.Count > 0 Then
                         For Each oRigaVariante As clsRigaDocumento In oRigheVarianti
                             DocumentoOrdine.RemoveVariante(oRigaVariante.IdGruppo, oRigaVariante.NumRiga, oRigaVariante.SubRiga)

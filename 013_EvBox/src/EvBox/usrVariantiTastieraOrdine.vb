@@ -436,7 +436,7 @@ Public Class usrVariantiTastieraOrdine
                                 End If
 
                                 If Not oVariante Is Nothing Then
-                                    RaiseEvent VarianteClicked(oVariante, clsVarianteArticolo.DefTipoVariante.Aggiungi)
+                                    RaiseEvent VarianteClicked(oVariante, clsVarianteArticolo.DefTipoVariante.InAggiunta)
                                 End If
                             ElseIf dgvVarianti.Rows(e.RowIndex).Cells(1).Value = 2 Then
                                 Me.dgvVarianti.Rows(e.RowIndex).Cells(1).Value = 1
@@ -448,13 +448,13 @@ Public Class usrVariantiTastieraOrdine
                                 End If
 
                                 If Not oVariante Is Nothing Then
-                                    RaiseEvent VarianteClicked(oVariante, clsVarianteArticolo.DefTipoVariante.Aggiungi)
+                                    RaiseEvent VarianteClicked(oVariante, clsVarianteArticolo.DefTipoVariante.InAggiunta)
                                 End If
                             Else
                                 Me.dgvVarianti.Rows(e.RowIndex).Cells(1).Value = 0 '-- Implicitamente la imposta come non a pagamento
                                 Me.dgvVarianti.Rows(e.RowIndex).Cells(5).Value = 0
                                 If Not oVariante Is Nothing Then
-                                    RaiseEvent VarianteClicked(oVariante, clsVarianteArticolo.DefTipoVariante.Annulla)
+                                    RaiseEvent VarianteClicked(oVariante, clsVarianteArticolo.DefTipoVariante.NonDefinito)
                                 End If
                             End If
                             Call ImpostaImmagineRigaAddRemove(e.RowIndex)
@@ -464,19 +464,19 @@ Public Class usrVariantiTastieraOrdine
                                 Me.dgvVarianti.Rows(e.RowIndex).Cells(5).Value = 0 '-- Implicitamente la imposta come non a pagamento
 
                                 If Not oVariante Is Nothing Then
-                                    RaiseEvent VarianteClicked(oVariante, clsVarianteArticolo.DefTipoVariante.Rimuovi)
+                                    RaiseEvent VarianteClicked(oVariante, clsVarianteArticolo.DefTipoVariante.InRimozione)
                                 End If
                             ElseIf dgvVarianti.Rows(e.RowIndex).Cells(1).Value = 1 Then
                                 Me.dgvVarianti.Rows(e.RowIndex).Cells(1).Value = 2
                                 Me.dgvVarianti.Rows(e.RowIndex).Cells(5).Value = 0 '-- Implicitamente la imposta come non a pagamento
                                 If Not oVariante Is Nothing Then
-                                    RaiseEvent VarianteClicked(oVariante, clsVarianteArticolo.DefTipoVariante.Rimuovi)
+                                    RaiseEvent VarianteClicked(oVariante, clsVarianteArticolo.DefTipoVariante.InRimozione)
                                 End If
                             Else
                                 Me.dgvVarianti.Rows(e.RowIndex).Cells(1).Value = 0 '-- Implicitamente la imposta come non a pagamento
                                 Me.dgvVarianti.Rows(e.RowIndex).Cells(5).Value = 0
                                 If Not oVariante Is Nothing Then
-                                    RaiseEvent VarianteClicked(oVariante, clsVarianteArticolo.DefTipoVariante.Annulla)
+                                    RaiseEvent VarianteClicked(oVariante, clsVarianteArticolo.DefTipoVariante.NonDefinito)
                                 End If
                             End If
                             Call ImpostaImmagineRigaAddRemove(e.RowIndex)

@@ -448,7 +448,7 @@ Public Class usrViewScontrino
     Public Sub ScrollViewRigaScontrinoSelected()
         If PanelContainer.Controls.Count > 0 Then
             For Each oViewRigaScontrino As usrViewRigaScontrino In PanelContainer.Controls
-                If oViewRigaScontrino.SelectedMode <> usrViewRigaScontrino.eUsrViewRigaScontrinoSelected.NONE Then
+                If oViewRigaScontrino.SelectedMode <> usrViewRigaScontrino.DefSelectionCol.Unselected Then
                     PanelScrollContainer.ScrollControlIntoView(oViewRigaScontrino)
                     Exit For
                 End If
@@ -463,7 +463,7 @@ Public Class usrViewScontrino
     Public Sub UnselectAll()
         ViewRigaScontrinoSelected = Nothing
         For Each oViewRigaScontrino As usrViewRigaScontrino In PanelContainer.Controls
-            If oViewRigaScontrino.SelectedMode <> usrViewRigaScontrino.eUsrViewRigaScontrinoSelected.NONE Then
+            If oViewRigaScontrino.SelectedMode <> usrViewRigaScontrino.DefSelectionCol.Unselected Then
                 oViewRigaScontrino.UnSelectViewRigaScontrino(True)
             End If
         Next

@@ -137,15 +137,15 @@ Public Class clsStampaOrdine
                         ' Among fiscal printers, only the two models listed print; the others are
                         ' skipped.
                         Select Case oItem.Printer.Tipo
-                            Case TipoStampante.StampanteGrafica
-                            Case TipoStampante.StampanteFiscaleSuPc
-                            Case TipoStampante.StampanteFiscale
+                            Case TipoStampante.WindowsNormaleLocale
+                            Case TipoStampante.FiscaleRete
+                            Case TipoStampante.Fiscale
                                 Select Case oItem.Printer.Modello
                                     Case "EPSON T90 F", "EPSON T90 F V.1" 'Stampante fiscale con stampante integrata
                                         'Epson 
                                         lRet = StampaOrdine_PrinterFiscale(Documento.Documento, oItem, oRigaCoperto, oItem.Printer.Nome, lPreConto)
                                 End Select
-                            Case TipoStampante.StampanteNonFiscale, TipoStampante.StampanteNonFiscaleDiTesto
+                            Case TipoStampante.NonFiscaleRete, TipoStampante.NonFiscaleSeriale
                                 ' lCambiaStatoRighe = False, so a reprint on a non-fiscal printer
                                 ' leaves line states alone. The fiscal routine has no such switch
                                 ' and still advances lines in 15 and 21.
@@ -370,18 +370,18 @@ Public Class clsStampaOrdine
                                 oWait.Show()
                                 System.Windows.Forms.Application.DoEvents()
                                 Select Case oItem.Printer.Tipo
-                                    Case TipoStampante.StampanteFiscale
+                                    Case TipoStampante.Fiscale
                                         lRet2 = StampaOrdine_PrinterFiscale(Documento.Documento, oItem, oRigaCoperto, oItem.Printer.Nome, False)
-                                    Case TipoStampante.StampanteNonFiscale
+                                    Case TipoStampante.NonFiscaleRete
                                         ' lCambiaStatoRighe is False for the summary printer, so
                                         ' only the category printers advance line states while
                                         ' printing. The fiscal path has no such switch and
                                         ' advances states on every printer that uses it.
                                         lRet2 = StampaOrdine_PrinterNonFiscale(Documento.Documento, oItem, oRigaCoperto, oItem.Printer.Nome, False, oItem.Printer.IdPrint <> nIdStampanteOrdineRiepilogativo)
-                                    Case TipoStampante.StampanteNonFiscaleDiTesto
+                                    Case TipoStampante.NonFiscaleSeriale
                                         lRet2 = StampaOrdine_PrinterNonFiscale(Documento.Documento, oItem, oRigaCoperto, oItem.Printer.Nome, False, oItem.Printer.IdPrint <> nIdStampanteOrdineRiepilogativo)
-                                    Case TipoStampante.StampanteGrafica
-                                    Case TipoStampante.StampanteFiscaleSuPc
+                                    Case TipoStampante.WindowsNormaleLocale
+                                    Case TipoStampante.FiscaleRete
                                 End Select
 
                                 'STAMPA COPIE ORDINI
@@ -394,14 +394,14 @@ Public Class clsStampaOrdine
                                             stampaCopia.RigheDaStampare = oItem.RigheDaStampare
 
                                             Select Case stampaCopia.Printer.Tipo
-                                                Case TipoStampante.StampanteFiscale
+                                                Case TipoStampante.Fiscale
                                                     lRet2 = StampaOrdine_PrinterFiscale(Documento.Documento, stampaCopia, oRigaCoperto, stampaCopia.Printer.Nome, False)
-                                                Case TipoStampante.StampanteNonFiscale
+                                                Case TipoStampante.NonFiscaleRete
                                                     lRet2 = StampaOrdine_PrinterNonFiscale(Documento.Documento, stampaCopia, oRigaCoperto, stampaCopia.Printer.Nome, False, False)
-                                                Case TipoStampante.StampanteNonFiscaleDiTesto
+                                                Case TipoStampante.NonFiscaleSeriale
                                                     lRet2 = StampaOrdine_PrinterNonFiscale(Documento.Documento, stampaCopia, oRigaCoperto, stampaCopia.Printer.Nome, False, False)
-                                                Case TipoStampante.StampanteGrafica
-                                                Case TipoStampante.StampanteFiscaleSuPc
+                                                Case TipoStampante.WindowsNormaleLocale
+                                                Case TipoStampante.FiscaleRete
                                             End Select
                                         Next
                                     End If
@@ -617,7 +617,7 @@ Public Class clsStampaOrdine
                         If oRigaDocumento.SubRiga > 0 Then
                             StringaInLavorazione = "".PadRight(8)
                             If oRigaDocumento1.Articolo.Varianti.Contains(oRigaDocumento.Articolo.IdArticolo.ToString) Then
-                                If CType(oRigaDocumento1.Articolo.Varianti(oRigaDocumento.Articolo.IdArticolo.ToString), ClassiArticolo.ClassiArticoli.clsVarianteArticolo).TipoVariante = ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.Aggiunta Then
+                                If CType(oRigaDocumento1.Articolo.Varianti(oRigaDocumento.Articolo.IdArticolo.ToString), ClassiArticolo.ClassiArticoli.clsVarianteArticolo).TipoVariante = ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.InAggiunta Then
                                     StringaInLavorazione &= "+"
                                 Else
                                     StringaInLavorazione &= "-"
@@ -840,7 +840,7 @@ Public Class clsStampaOrdine
                             ' the amount.
                             If oRigaDocumento.Qta <> 1 Or oRigaDocumento.ScalaUdm.Sigla <> "NR" Then
                                 If oRigaDocumento1.Articolo.Varianti.Contains(oRigaDocumento.Articolo.IdArticolo.ToString) Then
-                                    If CType(oRigaDocumento1.Articolo.Varianti(oRigaDocumento.Articolo.IdArticolo.ToString), ClassiArticolo.ClassiArticoli.clsVarianteArticolo).TipoVariante = ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.Aggiunta Then
+                                    If CType(oRigaDocumento1.Articolo.Varianti(oRigaDocumento.Articolo.IdArticolo.ToString), ClassiArticolo.ClassiArticoli.clsVarianteArticolo).TipoVariante = ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.InAggiunta Then
                                         StringaInLavorazione = " + "
                                     Else
                                         StringaInLavorazione = " - "
@@ -1014,7 +1014,7 @@ Public Class clsStampaOrdine
             oPrinterFiscale.CloseComPort()
         End If
         oPrinterFiscale = Nothing
-        If oStandardPrinter.Tipo = TipoStampante.StampanteFiscale Then
+        If oStandardPrinter.Tipo = TipoStampante.Fiscale Then
             Select Case oStandardPrinter.Modello
                 Case "CUSTOM KUBE F", "CUSTOM KUBE F WIN7GREATER", "CUSTOM KUBE F ROMANIA", "EPSON T90 F", "EPSON T90 F V.1", "DEMO FISCALE"
                     Dim nBaudRate As Integer = 9600
@@ -1542,14 +1542,14 @@ Public Class clsStampaOrdine
         StampaOrdine_PrinterNonFiscale = True
         Dim oPrinter As Printers.IPrinterNonFiscale = Nothing
         Select Case oItem.Printer.Tipo
-            Case TipoStampante.StampanteNonFiscale
+            Case TipoStampante.NonFiscaleRete
                 Select Case oItem.Printer.Modello
                     Case "CUSTOM KUBE RETE"
                         oPrinter = InitStampanteOrdineCustomKubeEth(oItem.Printer.Parametri)
                     Case "DEMO NON FISCALE"
                         oPrinter = New Printers.clsPrinterNonFiscaleVideo
                 End Select
-            Case TipoStampante.StampanteNonFiscaleDiTesto
+            Case TipoStampante.NonFiscaleSeriale
                 Select Case oItem.Printer.Modello
                     Case "CUSTOM KUBE"
                         oPrinter = InitStampanteOrdineCustomKube(oItem.Printer.Parametri)
@@ -2849,7 +2849,7 @@ Public Class clsStampaOrdine
                         If oRigaDocumento.SubRiga > 0 Then
                             StringaInLavorazione = "".PadRight(8)
                             If oRigaDocumento1.Articolo.Varianti.Contains(oRigaDocumento.Articolo.IdArticolo.ToString) Then
-                                If CType(oRigaDocumento1.Articolo.Varianti(oRigaDocumento.Articolo.IdArticolo.ToString), ClassiArticolo.ClassiArticoli.clsVarianteArticolo).TipoVariante = ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.Aggiunta Then
+                                If CType(oRigaDocumento1.Articolo.Varianti(oRigaDocumento.Articolo.IdArticolo.ToString), ClassiArticolo.ClassiArticoli.clsVarianteArticolo).TipoVariante = ClassiArticolo.ClassiArticoli.clsVarianteArticolo.DefTipoVariante.InAggiunta Then
                                     StringaInLavorazione &= "+"
                                 Else
                                     StringaInLavorazione &= "-"

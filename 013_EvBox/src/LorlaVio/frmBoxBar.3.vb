@@ -121,13 +121,13 @@ Partial Public Class frmBoxBar
                     sKey = sUniqueIdTipoCard
                 Else
 
-                    oColM.Add(New ClassiInterfaccia.frmBoxMenu.BoxMsgBoxOptionMenu(GetTranslation("MENU_ABBANDONA", "Abbandona"), "EXIT"))
+                    oColM.Add(New ClassiInterfaccia.frmBoxMenu.BoxMsgBoxOptionMenu(ClassiInterfaccia.clsCulturMessages.Translate("Abbandona"), "EXIT"))
 
                     Dim oFrm As New ClassiInterfaccia.frmBoxMenu
 
                     sKey = oFrm.MsgBoxMenu(False,
-                                           GetTranslation("CARTE_COUPONS_CARD_COUPONS_TYPE_SELECT_TITLE", "Carte/Coupons"),
-                                           GetTranslation("CARTE_COUPONS_CARD_COUPONS_TYPE_SELECT_SUBTITLE", "Selezionare il tipo di card o coupon"),
+                                           ClassiInterfaccia.clsCulturMessages.Translate("Carte/Coupons"),
+                                           ClassiInterfaccia.clsCulturMessages.Translate("Selezionare il tipo di card o coupon"),
                                            oColM,
                                            True,
                                            New Font("Tahoma", 12, FontStyle.Bold),
@@ -168,7 +168,7 @@ Partial Public Class frmBoxBar
                             Dim oCards As New clsCardsDocumento
 
                             Dim oCard As New clsCard(oTipoCard.IdTipoCard, oRes.CardCode, Connection)
-                            oCard.Status = clsCard.DefCardStatus.OK
+                            oCard.Status = clsCard.DefCardStatus.Checked
 
                             oCards.IdDoc = Me.Documento.IdDoc
                             oCards.AddCard(oCard)
@@ -374,10 +374,10 @@ Partial Public Class frmBoxBar
         ElseIf Not ClientPC.Sessione Is Nothing Then
             '===============
 
-            If ClientPC.Sessione.Stato = enumStatoSessioni.InLavorazione Then
+            If ClientPC.Sessione.Stato = ClasseOperatore.clsOperatore.TypeStatoOperatore.Login Then
                 ' If the session cannot be moved to InPausa, the pause is abandoned and nothing is
                 ' locked.
-                If ClientPC.Sessione.UpdateStato(enumStatoSessioni.InPausa) = True Then
+                If ClientPC.Sessione.UpdateStato(ClasseOperatore.clsOperatore.TypeStatoOperatore.Pause) = True Then
                 Else
 
                     Exit Sub
@@ -406,7 +406,7 @@ Partial Public Class frmBoxBar
 
                 My.Application.DoEvents()
 
-            ElseIf ClientPC.Sessione.Stato = enumStatoSessioni.InPausa Then
+            ElseIf ClientPC.Sessione.Stato = ClasseOperatore.clsOperatore.TypeStatoOperatore.Pause Then
 
                 CloseBadgeReader()
                 StopTimerPausaAutomatica()
@@ -416,7 +416,7 @@ Partial Public Class frmBoxBar
                 If oFrm.ShowDialog() = DialogResult.OK Then
                     ' With a good login but a failed session update, the overlay stays up and the
                     ' reader and auto-pause timer stay stopped.
-                    If ClientPC.Sessione.UpdateStato(enumStatoSessioni.InLavorazione) = True Then
+                    If ClientPC.Sessione.UpdateStato(ClasseOperatore.clsOperatore.TypeStatoOperatore.Login) = True Then
                         pnlMAIN.Enabled = True
 
                         EnableDisablePanelMenuTop(True)

@@ -156,7 +156,7 @@ Partial Public Class frmBoxBar
                                         oListaFigli.RemoveAt(oListaFigli.IndexOfKey(oADD.IdVendPrec))
                                         oListaFigli.Add(oADD.IdVendPrec, oADD) 'come chiave do sempre idvend
 
-                                        lOk = AggiungiRigaDocumentoGruppo(oArticolo, oRs.Fields("qta").Value, oADD.IdTipoListino, oADD.IdGruppoScontrino, oADD.NumRigaScontrino, oADD.SubRiga)
+                                        lOk = AggiungiRigaDocumentoGruppo(oArticolo, oRs.Fields("qta").Value, oADD.IdTipoListino, oADD.IdGruppoScontrino, oADD.NumRigaScontrino, oADD.SubRiga, 0, Nothing)
                                         If Not lOk Then
                                             BoxMsgBox.Message("Impossibile aggiungere la riga" + vbCrLf + oArticolo.Descr, MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
                                         Else
@@ -309,14 +309,14 @@ Partial Public Class frmBoxBar
                                         End If
                                         BackGroundMessagePrinterError(lOk, "")
                                     Catch ex As Exception
-                                        If Not oExternDoc Is Nothing Then oExternDoc.Stato = ReflectorStatusDef.rsStatoErrore
+                                        If Not oExternDoc Is Nothing Then oExternDoc.Stato = ReflectorStatusDef.Errore_Generico
                                         oForm.Message = "Errore Verifica stampante..."
                                         oForm.Refresh()
                                         My.Application.DoEvents()
                                         DebugVenditeEsterne("TimerVenditeEsterne ERROR verifica stampante", ex)
                                     End Try
                                 Else
-                                    If Not oExternDoc Is Nothing Then oExternDoc.Stato = ReflectorStatusDef.rsStatoErrore
+                                    If Not oExternDoc Is Nothing Then oExternDoc.Stato = ReflectorStatusDef.Errore_Generico
                                     oForm.Message = "Errore Creazione Scontrino..."
                                     oForm.Refresh()
                                     My.Application.DoEvents()
@@ -370,7 +370,7 @@ Partial Public Class frmBoxBar
                                             Me.Documento.AddRiga(oRig)
                                         Catch ex As Exception
                                             lOk = False
-                                            oExternDoc.Stato = ReflectorStatusDef.rsStatoErrore
+                                            oExternDoc.Stato = ReflectorStatusDef.Errore_Generico
                                             oForm.Message = "Errore Creazione Righe Scontrino..."
                                             oForm.Refresh()
                                             My.Application.DoEvents()
@@ -405,7 +405,7 @@ Partial Public Class frmBoxBar
                                         DebugVenditeEsterne("TimerVenditeEsterne ERROR SaveDocumento", ex)
                                     End Try
                                     If Not lOk Then
-                                        oExternDoc.Stato = ReflectorStatusDef.rsStatoErrore
+                                        oExternDoc.Stato = ReflectorStatusDef.Errore_Generico
                                         oForm.Message = "Errore nel Salvataggio Scontrino..."
                                         oForm.Refresh()
                                         My.Application.DoEvents()
@@ -427,7 +427,7 @@ Partial Public Class frmBoxBar
                                     End Try
 
                                     If Not lOk Then
-                                        oExternDoc.Stato = ReflectorStatusDef.rsStatoErrore
+                                        oExternDoc.Stato = ReflectorStatusDef.Errore_Generico
                                         oForm.Message = "Errore nel Salvataggio Contatori..."
                                         oForm.Refresh()
                                         My.Application.DoEvents()
@@ -447,7 +447,7 @@ Partial Public Class frmBoxBar
                                         AssegnaNuovoPagamento(clsModPag.GetFirstCashModPag(Connection), Me.Documento.Importo)
                                     Catch ex As Exception
                                         lOk = False
-                                        oExternDoc.Stato = ReflectorStatusDef.rsStatoErrore
+                                        oExternDoc.Stato = ReflectorStatusDef.Errore_Generico
                                         oForm.Message = "Errore Assegnazione Pagamento Contanti..."
                                         oForm.Refresh()
                                         My.Application.DoEvents()
@@ -464,7 +464,7 @@ Partial Public Class frmBoxBar
                                     Try
                                         lOk = StampaScontrino()
                                         If lOk Then
-                                            oExternDoc.Stato = ReflectorStatusDef.rsStampaDocumentoCompletata
+                                            oExternDoc.Stato = ReflectorStatusDef.Elaborato
                                             ' Only the first request row with a matching RowNum
                                             ' receives each IdVend; request rows without a match
                                             ' keep theirs.
@@ -483,7 +483,7 @@ Partial Public Class frmBoxBar
                                         End If
                                     Catch ex As Exception
                                         lOk = False
-                                        oExternDoc.Stato = ReflectorStatusDef.rsStatoErrore
+                                        oExternDoc.Stato = ReflectorStatusDef.Errore_Generico
                                         DebugVenditeEsterne("TimerVenditeEsterne ERROR StampaScontrino", ex)
                                     End Try
                                 End If

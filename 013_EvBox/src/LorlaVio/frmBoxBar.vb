@@ -466,7 +466,7 @@ Partial Public Class frmBoxBar
                                         End If
 
                                         If Not oFunzArt.Instance Is Nothing Then
-                                            If oFunzArt.Instance.ActionImplemented(IFunzioneArticoloActions.ExecuteOnArticoloImporting) Then
+                                            If oFunzArt.Instance.ActionImplemented(IFunzioneArticoloActions.ArticoloImportingImplemented) Then
                                                 If oFunzArt.Instance.ExecuteOnArticoloImporting(Me.Connection, oDocumento, oRigaDoc, Me.cExecuteArticoloPressedError) Then
                                                     oListFunzioni.Add(oFunzArt.IdFunzione, oFunzArt)
                                                 End If

@@ -14,14 +14,14 @@ Partial Public Class frmCalculator
         nPrezzoAlKg = PrezzoAlKg
         If oUsrCalc IsNot Nothing Then
             ' Verifico la modalità con cui è stato richiamato la linvcazione della calcolatrice
-            If oUsrCalc.TypeOfUse = usrCalculator.DefCalcTypeOfUse.CalcUseCurrency Then
+            If oUsrCalc.CalcTypeOfUse = usrCalculator.DefCalcTypeOfUse.CalcUseCurrency Then
                 TipoValore = DefTipoValoreCalc.Currency
                 ' This must follow the TipoValore assignment, because the setter writes its own
                 ' label first.
                 btnIMAGE.Text = "Valore " & oUsrCalc.Symbol
                 Symbol = oUsrCalc.Symbol
                 CaptureTotalCalcChanged(oUsrCalc.CalcValue)
-            ElseIf oUsrCalc.TypeOfUse = usrCalculator.DefCalcTypeOfUse.CalcUseQuantity Then
+            ElseIf oUsrCalc.CalcTypeOfUse = usrCalculator.DefCalcTypeOfUse.CalcUseQuantity Then
                 ' If ScalaUdmAssigned is Nothing, the type stays Quantity and the display is not
                 ' filled.
                 If oUsrCalc.ScalaUdmAssigned IsNot Nothing Then

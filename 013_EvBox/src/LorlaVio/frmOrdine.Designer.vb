@@ -82,10 +82,10 @@ Partial Class frmOrdine
         clsScroller5.DestinationPoint = New System.Drawing.Point(0, 0)
         clsScroller5.IsComplexControlInside = False
         clsScroller5.LastPoint = New System.Drawing.Point(0, 0)
-        clsScroller5.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.ScrollVertical
+        clsScroller5.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Vertical
         clsScroller5.Tollerance = 10.0!
         Me.pnlRigheOrdine.Scroller = clsScroller5
-        Me.pnlRigheOrdine.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.ScrollVertical
+        Me.pnlRigheOrdine.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Vertical
         Me.pnlRigheOrdine.Size = New System.Drawing.Size(50, 50)
         Me.pnlRigheOrdine.TabIndex = 0
         Me.pnlRigheOrdine.TouchScroll = True
@@ -108,10 +108,10 @@ Partial Class frmOrdine
         clsScroller6.DestinationPoint = New System.Drawing.Point(0, 0)
         clsScroller6.IsComplexControlInside = False
         clsScroller6.LastPoint = New System.Drawing.Point(0, 0)
-        clsScroller6.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.ScrollVertical
+        clsScroller6.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Vertical
         clsScroller6.Tollerance = 10.0!
         Me.pnlGruppi.Scroller = clsScroller6
-        Me.pnlGruppi.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.ScrollVertical
+        Me.pnlGruppi.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Vertical
         Me.pnlGruppi.Size = New System.Drawing.Size(40, 40)
         Me.pnlGruppi.TabIndex = 0
         Me.pnlGruppi.TouchScroll = True

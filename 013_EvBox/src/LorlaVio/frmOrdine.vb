@@ -871,7 +871,7 @@ Public Class frmOrdine
                         My.Application.DoEvents()
                     End If
                     Dim oUbicazione As clsUbicazioneInVendita = Nothing
-                    oUbicazione = New clsUbicazioneInVendita([oR].Fields("idriga").Value, Me.Connection)
+                    oUbicazione = New clsUbicazioneInVendita(CLng([oR].Fields("idriga").Value), Me.Connection)
                     UbicazioniInVendita.Add(oUbicazione)
                     ' Names are appended while the caption stays under 15 characters. A name that
                     ' does not fit adds "..." unless the caption already ends with it, and the

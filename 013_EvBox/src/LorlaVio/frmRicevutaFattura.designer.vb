@@ -109,7 +109,7 @@ Partial Class frmRicevutaFattura
         Me.pnlItemVendite.Margin = New System.Windows.Forms.Padding(0)
         Me.pnlItemVendite.MinimumSize = New System.Drawing.Size(50, 50)
         Me.pnlItemVendite.Name = "pnlItemVendite"
-        Me.pnlItemVendite.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Autoscroll
+        Me.pnlItemVendite.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Vertical
         Me.pnlItemVendite.Size = New System.Drawing.Size(50, 50)
         Me.pnlItemVendite.TabIndex = 3
         Me.pnlItemVendite.TouchScroll = True
@@ -129,7 +129,7 @@ Partial Class frmRicevutaFattura
         Me.pnlItemRicevuta.Margin = New System.Windows.Forms.Padding(0)
         Me.pnlItemRicevuta.MinimumSize = New System.Drawing.Size(50, 50)
         Me.pnlItemRicevuta.Name = "pnlItemRicevuta"
-        Me.pnlItemRicevuta.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Autoscroll
+        Me.pnlItemRicevuta.ScrollType = ClassiInterfaccia.clsScroller.ScrollTypeDef.Vertical
         Me.pnlItemRicevuta.Size = New System.Drawing.Size(50, 50)
         Me.pnlItemRicevuta.TabIndex = 10
         Me.pnlItemRicevuta.TouchScroll = True

@@ -209,7 +209,7 @@ Partial Public Class frmRicevutaFattura
     Try
 
       If oClientPc.ProprietaGenerali.GetProprieta("NUMERI_FATTURA_MANUALI", "ABILITATO") = "ABILITATO" Then
-        Dim nProgressivo As Long = ClassiArticolo.ClassiArticoli.clsProgressivoDocumento.GetProgressivoDocumentoReadOnly(Connection, ClassiArticolo.ClassiArticoli.clsDocumento.enumTipiProgressivo.FATTURE, 0)
+        Dim nProgressivo As Long = ClassiArticolo.ClassiArticoli.clsProgressivoDocumento.GetProgressivoDocumentoReadOnly(Connection, ClassiArticolo.ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA, 0)
         Dim sTesto As String = String.Concat("Fatt.N.", nProgressivo.ToString().Trim())
         ' Assigning 0 runs the property setter, which already sets the same label text.
         NUM_FATTURA_MANUALE = 0
@@ -243,7 +243,7 @@ Partial Public Class frmRicevutaFattura
 
         If oClientPc.ProprietaGenerali.GetProprieta("NUMERI_FATTURA_MANUALI", "ABILITATO") = "ABILITATO" Then
           Try
-            nProgressivo = ClassiArticolo.ClassiArticoli.clsProgressivoDocumento.GetProgressivoDocumentoReadOnly(Connection, ClassiArticolo.ClassiArticoli.clsDocumento.enumTipiProgressivo.FATTURE, 0)
+            nProgressivo = ClassiArticolo.ClassiArticoli.clsProgressivoDocumento.GetProgressivoDocumentoReadOnly(Connection, ClassiArticolo.ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA, 0)
             oText = String.Concat("Fatt.N.", nProgressivo.ToString().Trim())
           Catch ex As Exception
 
@@ -258,7 +258,7 @@ Partial Public Class frmRicevutaFattura
 
       Else
         Try
-          nProgressivo = ClassiArticolo.ClassiArticoli.clsProgressivoDocumento.GetProgressivoDocumentoReadOnly(Connection, ClassiArticolo.ClassiArticoli.clsDocumento.enumTipiProgressivo.FATTURE, 0)
+          nProgressivo = ClassiArticolo.ClassiArticoli.clsProgressivoDocumento.GetProgressivoDocumentoReadOnly(Connection, ClassiArticolo.ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA, 0)
           If nNUM_FATTURA_MANUALE = nProgressivo Then
             oText = String.Concat("Fatt.N.", nProgressivo.ToString().Trim()) : nNUM_FATTURA_MANUALE = 0
           Else

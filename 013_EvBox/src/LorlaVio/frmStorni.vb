@@ -130,7 +130,7 @@ Partial Public Class frmStorni
                     Dim oParams As clsParameters = Nothing
 
                     oParams = New clsParameters
-                    oSQL = New Text.StringBuilder
+                    oSQL = New System.Text.StringBuilder
 
                     oSQL.Append("UPDATE VENDITE SET ")
                     oSQL.Append(" IDCAUSALE_MAG = 6,")

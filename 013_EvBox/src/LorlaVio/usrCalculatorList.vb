@@ -146,7 +146,7 @@ Partial Public Class usrCalculatorList
     Private Sub CaptureCalcTotalChanged(ByVal Value As Decimal)
         If Me.Visible Then
             ' Reads the calculator's Total rather than the Value passed in.
-            lblTotal.Text = oLinkeCalculator.Total
+            lblTotal.Text = oLinkeCalculator.Total(False)
             If pnlROWS.Controls.Count = 0 Then DrawLines()
         End If
     End Sub
@@ -177,7 +177,7 @@ Partial Public Class usrCalculatorList
         Dim oLabel As Windows.Forms.Label
 
         If Not oLinkeCalculator Is Nothing Then
-            lblTotal.Text = oLinkeCalculator.Total
+            lblTotal.Text = oLinkeCalculator.Total(False)
 
             ' Rows are added in CalcRows order, and each BringToFront keeps the first row at the
             ' top.

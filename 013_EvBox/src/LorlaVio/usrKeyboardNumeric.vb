@@ -17,7 +17,7 @@ Public Class usrKeyboardNumeric
 
     Private Sub InitHandlers()
         ' Every child control must be a usrTasto; adding any other control makes this loop throw.
-        For Each oT As usrTasto In Me.Controls
+        For Each oT As ClassiInterfaccia.usrTasto In Me.Controls
             AddHandler oT.Pressed, AddressOf CaptureButtonPressed
         Next
 

@@ -213,8 +213,9 @@ namespace Tests.Borsellino
             int nIdPag = 0;
             foreach (decimal nImporto in new[] { 4m, 100m })
             {
-                int nIdDoc = Convert.ToInt32(((System.Data.DataTable)oEvo.ExecuteQuery("select nvl(max(iddoc), 0) + 1 as id from documenti")).Rows[0]["id"]);
-                nIdPag = Convert.ToInt32(((System.Data.DataTable)oEvo.ExecuteQuery("select nvl(max(idpag), 0) + 1 as id from pagamenti")).Rows[0]["id"]);
+                // ids from the sequences the till takes them from, so that no later document collides
+                int nIdDoc = Convert.ToInt32(((System.Data.DataTable)oEvo.ExecuteQuery("select SEQ_IDDOC.NEXTVAL as id from dual")).Rows[0]["id"]);
+                nIdPag = Convert.ToInt32(((System.Data.DataTable)oEvo.ExecuteQuery("select SEQ_IDPAG.NEXTVAL as id from dual")).Rows[0]["id"]);
                 oEvo.ExecuteNonQuery("insert into documenti (iddoc, idtip_doc, importo, perc_sconto, val_sconto, importo_scontato) values (:pId, 10, :pImp, 0, 0, :pImp)", new clsParameters(":pId", nIdDoc) { new clsParameter(":pImp", nImporto) }, true);
                 oEvo.ExecuteNonQuery("insert into pagamenti (idpag, iddoc, idscad, importo, data_pagamento) values (:pId, :pDoc, 1, :pImp, sysdate)", new clsParameters(":pId", nIdPag) { new clsParameter(":pDoc", nIdDoc), new clsParameter(":pImp", nImporto) }, true);
                 Assert.True(oTessera.InizioEmissioneEvolution(clsDriverTessera.IdNegozio));
@@ -270,6 +271,7 @@ namespace Tests.Borsellino
             ((daReport.DaPrintDocument)oPreview.Document).PdfFileName = cPdf;
             Assert.True(new System.IO.FileInfo(cPdf).Length > 0);
             System.IO.File.Delete(cPdf);
+            oPreview.Dispose();
         }
 
         [Fact]

@@ -39,7 +39,7 @@ Namespace ClassiArticoli.FunzioniArticoli
     End Interface
 
     ''' <summary>
-    ''' Members after SetupImplemented take the next values, 2 to 7, so appending keeps existing
+    ''' Members after SetupImplemented take the next values, 2 to 8, so appending keeps existing
     ''' values but inserting a member shifts every later one.
     ''' </summary>
     Public Enum IFunzioneArticoloActions
@@ -51,6 +51,7 @@ Namespace ClassiArticoli.FunzioniArticoli
         PrintNonFiscalDocumentImplemented
         ArticoloAddedImplemented
         PrintNonFiscalDocumentImplementedAndSave
+        ArticoloImportingImplemented
     End Enum
 
 End Namespace

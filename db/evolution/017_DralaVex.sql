@@ -1,0 +1,7 @@
+-- 017 DralaVex: the keyboard chosen per branch and zone (frmTastiereFilialiZone); no start code creates it.
+CREATE TABLE TASTIERE_FILIALI (
+  IDANAGRAFICA NUMBER NOT NULL,
+  IDZONA NUMBER NOT NULL,
+  IDTASTIERA NUMBER,
+  CONSTRAINT PK_TASTIERE_FILIALI PRIMARY KEY (IDANAGRAFICA, IDZONA)
+);
