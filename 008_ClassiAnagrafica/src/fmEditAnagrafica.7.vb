@@ -52,7 +52,7 @@ Partial Public Class fmEditAnagrafica
                             Dim Prop As ClassiArticoli.clsProprietaBase = Nothing
                             Prop = New ClassiArticoli.clsProprietaBase("PROPRIETA_ANAGRAFICA", "", 0, nome)
 
-                            Dim EditValoreProprieta As New usrEditValoreProprieta
+                            Dim EditValoreProprieta As New ClassiArticolo.usrEditValoreProprieta
                             EditValoreProprieta.Proprieta = Prop
                             EditValoreProprieta.DescVisible = True
                             EditValoreProprieta.ControlEditVisible = False
@@ -66,7 +66,7 @@ Partial Public Class fmEditAnagrafica
                             cell.MaxCol = ColIdx
                             GridModello.Controls.Add(cell)
 
-                            EditValoreProprieta = New usrEditValoreProprieta
+                            EditValoreProprieta = New ClassiArticolo.usrEditValoreProprieta
                             EditValoreProprieta.Proprieta = Prop
                             EditValoreProprieta.DescVisible = False
                             EditValoreProprieta.ControlEditVisible = True
@@ -179,7 +179,7 @@ Partial Public Class fmEditAnagrafica
                             If prop.FlagRiproponi Then
                             End If
 
-                            Dim EditValoreProprieta As New usrEditValoreProprieta
+                            Dim EditValoreProprieta As New ClassiArticolo.usrEditValoreProprieta
 
                             EditValoreProprieta.Font = New Font("Tahoma", 8, FontStyle.Bold)
                             EditValoreProprieta.Proprieta = Nothing
@@ -217,7 +217,7 @@ Partial Public Class fmEditAnagrafica
                                     ' cast and are skipped.
                                     Try
                                         If cellCtrl.CellValue IsNot Nothing Then
-                                            Dim EditValoreProprieta As usrEditValoreProprieta = DirectCast(cellCtrl.CellValue, usrEditValoreProprieta)
+                                            Dim EditValoreProprieta As ClassiArticolo.usrEditValoreProprieta = DirectCast(cellCtrl.CellValue, ClassiArticolo.usrEditValoreProprieta)
                                             If EditValoreProprieta.FlowDirection = FlowDirection.LeftToRight Then
                                                 If EditValoreProprieta.DescVisible AndAlso EditValoreProprieta.lblDescrizione.Width > wAreaDesc Then
                                                     wAreaDesc = EditValoreProprieta.lblDescrizione.Width
@@ -235,7 +235,7 @@ Partial Public Class fmEditAnagrafica
                                     If cellCtrl.MinCol = ColIdx Then
                                         Try
                                             If cellCtrl.CellValue IsNot Nothing Then
-                                                Dim EditValoreProprieta As usrEditValoreProprieta = DirectCast(cellCtrl.CellValue, usrEditValoreProprieta)
+                                                Dim EditValoreProprieta As ClassiArticolo.usrEditValoreProprieta = DirectCast(cellCtrl.CellValue, ClassiArticolo.usrEditValoreProprieta)
                                                 If EditValoreProprieta.FlowDirection = FlowDirection.LeftToRight Then
                                                     If EditValoreProprieta.DescVisible Then
                                                         EditValoreProprieta.AdjustSize(True, wAreaDesc)

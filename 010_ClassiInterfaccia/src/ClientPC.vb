@@ -208,6 +208,7 @@ Imports System.Security.Cryptography
         NetworkIPAddress = 3
         NetworkMacAddress = 4
         UserName = 5
+        OnlyReferenceName = 6
     End Enum
 
     Public Property ClientCrypted() As Boolean
@@ -226,7 +227,7 @@ Imports System.Security.Cryptography
         Select Case Me.ClientRefMode
             Case ClientReferenceMode.NoReference
                 cValue = ""
-            Case ClientReferenceMode.MachineName
+            Case ClientReferenceMode.MachineName, ClientReferenceMode.OnlyReferenceName
                 cValue = System.Environment.MachineName
             Case ClientReferenceMode.HardDiskSerialNumber
                 cValue = GetHardDiskSerialNumber()
@@ -402,6 +403,9 @@ Imports System.Security.Cryptography
                 End While
                 oRs.Close()
             Else
+                ' A mode set through TypeClientRefMode alone (OnlyReferenceName) takes this
+                ' workstation's reference name here; a reference already given stays as it is.
+                If Trim(ClientREF) = "" Then SetClientReference(TypeClientRefMode)
                 Dim cQuery As String = "select"
                 cQuery = cQuery & " idpostazione, descr"
                 cQuery = cQuery & " from postazioni"

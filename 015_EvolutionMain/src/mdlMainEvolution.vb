@@ -81,7 +81,7 @@ Public Module mdlMainEvolution
             Try
                 bOpenedDB = oConnectionOracle.Open
             Catch ex As Exception
-                If clsIsOS64bit.ISErrorIConnection3264bit(ex) Then
+                If EvBox.clsIsOS64bit.ISErrorIConnection3264bit(ex) Then
                     BoxMsgBox.Message("Versione client oracle a 64bit.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
                 End If
             End Try

@@ -319,7 +319,7 @@ Public Class frmEFConfig
                         Dim oSQL As New StringBuilder()
                         ' Keyed only on TABELLA, so every EF_CODICI row with that TABELLA receives
                         ' the same values.
-                        oSQL.Append("UPDATE EF_CODICI SET CODICE = : pCODICE, DESCR = :pDESCR WHERE TABELLA = :pTABELLA")
+                        oSQL.Append("UPDATE EF_CODICI SET CODICE = :pCODICE, DESCR = :pDESCR WHERE TABELLA = :pTABELLA")
                         Dim oParameters As New Priradex.Data.clsParameters()
                         oParameters.Add(":pTABELLA", cTabName)
                         oParameters.Add(":pCODICE", cValue)

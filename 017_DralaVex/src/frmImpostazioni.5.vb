@@ -115,14 +115,14 @@ Partial Public Class frmImpostazioni
         C.HeaderText = ""
         C.Visible = False
         C.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-        C.Width = 0
+        C.Width = C.MinimumWidth
         dgvIndirizzo.Columns.Add(C)
         C = New System.Windows.Forms.DataGridViewTextBoxColumn()
         C.DataPropertyName = "IDLOCALITA"
         C.HeaderText = ""
         C.Visible = False
         C.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-        C.Width = 0
+        C.Width = C.MinimumWidth
         dgvIndirizzo.Columns.Add(C)
         C = New DataGridViewTextBoxColumn()
         C.DataPropertyName = "INDIRIZZO"
@@ -152,7 +152,7 @@ Partial Public Class frmImpostazioni
         C.HeaderText = ""
         C.Visible = False
         C.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-        C.Width = 0
+        C.Width = C.MinimumWidth
         dgvIndirizzo.Columns.Add(C)
 
         C = New DataGridViewTextBoxColumn()
@@ -160,7 +160,7 @@ Partial Public Class frmImpostazioni
         C.HeaderText = ""
         C.Visible = False
         C.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-        C.Width = 0
+        C.Width = C.MinimumWidth
         dgvIndirizzo.Columns.Add(C)
 
     End Sub
@@ -228,14 +228,14 @@ Partial Public Class frmImpostazioni
         C.HeaderText = ""
         C.Visible = False
         C.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-        C.Width = 0
+        C.Width = C.MinimumWidth
         dgvLocalita.Columns.Add(C)
         C = New DataGridViewTextBoxColumn()
         C.DataPropertyName = "IDPROVINCIA"
         C.HeaderText = ""
         C.Visible = False
         C.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-        C.Width = 0
+        C.Width = C.MinimumWidth
         dgvLocalita.Columns.Add(C)
         C = New DataGridViewTextBoxColumn()
         C.DataPropertyName = "DESCR"
@@ -257,7 +257,7 @@ Partial Public Class frmImpostazioni
         C.HeaderText = ""
         C.Visible = False
         C.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-        C.Width = 0
+        C.Width = C.MinimumWidth
         dgvLocalita.Columns.Add(C)
 
         C = New DataGridViewTextBoxColumn()
@@ -265,7 +265,7 @@ Partial Public Class frmImpostazioni
         C.HeaderText = ""
         C.Visible = False
         C.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-        C.Width = 0
+        C.Width = C.MinimumWidth
         dgvLocalita.Columns.Add(C)
     End Sub
 
@@ -405,7 +405,7 @@ Partial Public Class frmImpostazioni
         C.HeaderText = ""
         C.Visible = False
         C.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-        C.Width = 0
+        C.Width = C.MinimumWidth
         dgvNazione.Columns.Add(C)
         C = New DataGridViewTextBoxColumn()
         C.DataPropertyName = "DESCR"
@@ -474,7 +474,7 @@ Partial Public Class frmImpostazioni
         C.HeaderText = ""
         C.Visible = False
         C.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-        C.Width = 0
+        C.Width = C.MinimumWidth
         dgvPROVINCIA.Columns.Add(C)
         C = New DataGridViewTextBoxColumn()
         C.DataPropertyName = "SIGLA"

@@ -52,6 +52,16 @@ Public Class DbTests
         other.SetClientReference(ClientPC.ClientReferenceMode.NetworkMacAddress)
         Assert.False(other.Login())
         Assert.Equal(0L, other.ClientID)
+
+        ' 015: the workstation registered by its plain reference name (the machine name), not hashed.
+        oConn.ExecuteNonQuery("insert into POSTAZIONI (IDPOSTAZIONE, DESCR, STRINGID) values (9010, 'Nome 010', :pREF)", New clsParameters(":pREF", Environment.MachineName))
+        Try
+            Dim byName As New ClientPC(oConn) With {.ClientCrypted = False, .TypeClientRefMode = ClientPC.ClientReferenceMode.OnlyReferenceName}
+            Assert.True(byName.Login())
+            Assert.Equal(Environment.MachineName, Query("select STRINGID from POSTAZIONI where IDPOSTAZIONE = " & byName.ClientID).Fields("STRINGID").Value, ignoreCase:=True)
+        Finally
+            oConn.ExecuteNonQuery("delete from POSTAZIONI where IDPOSTAZIONE = 9010")
+        End Try
     End Sub
 
     <Fact>

@@ -97,7 +97,7 @@ Partial Class usrEditValoreProprieta
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents lblDescrizione As ClassiInterfaccia.clsLabel
+    Public WithEvents lblDescrizione As ClassiInterfaccia.clsLabel
     Friend WithEvents txtNumero As ClassiInterfaccia.clsTextBoxNumber
     Friend WithEvents txtString As System.Windows.Forms.TextBox
     Friend WithEvents dtValue As System.Windows.Forms.DateTimePicker
