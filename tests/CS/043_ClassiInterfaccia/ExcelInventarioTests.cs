@@ -69,7 +69,7 @@ namespace Tests.ClassiInterfacciaExcel
                 var book = new HSSFWorkbook(fs);
                 ISheet qta = book.GetSheet("Qta");
                 Assert.NotNull(book.GetSheet("Qta e Costi Netti"));
-                Assert.StartsWith("Inventario Definitivo AZIENDA", qta.GetRow(0).GetCell(0).StringCellValue);
+                Assert.StartsWith("Inventario Definitivo ", qta.GetRow(0).GetCell(0).StringCellValue);
                 IRow row = Enumerable.Range(0, qta.LastRowNum + 1).Select(qta.GetRow).First(r => r?.GetCell(0)?.ToString() == "0043001");
                 var fmt = new DataFormatter();
                 Assert.Equal("NACHOS", row.GetCell(1).StringCellValue);

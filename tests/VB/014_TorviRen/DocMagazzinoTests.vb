@@ -1,0 +1,166 @@
+Imports System.Windows.Forms
+Imports Priradex.Data
+Imports ClassiArticolo.ClassiArticoli
+Imports TorviRen
+
+''' <summary>Goods in, goods out and supplier orders through the document editor (frmDocMagazzino) and its savers.</summary>
+<Collection("WinForms")>
+Public Class DocMagazzinoTests
+
+    ''' <summary>Answers every message box with answer and closes the PDF preview the savers open.</summary>
+    Friend Shared Function Answer(nAnswer As DialogResult, Optional messages As List(Of String) = Nothing) As Timer
+        Dim tmr = Ui012.AnswerBoxes(nAnswer, messages)
+        AddHandler tmr.Tick, Sub()
+                                 For Each f In Application.OpenForms.OfType(Of Form).Where(Function(x) x.Visible AndAlso x.GetType.Name = "MainForm").ToList
+                                     f.Close()
+                                 Next
+                             End Sub
+        Return tmr
+    End Function
+
+    ''' <summary>A supplier order (38) of 4 x article 9101 from supplier 1, the article moving on causal types 1 (in) / 2 (out).</summary>
+    Friend Shared Function OrdineDiProva(oConn As IConnection) As clsDocumento
+        Db009.ArticoloDiProva(oConn)
+        oConn.ExecuteNonQuery("delete from ARTICOLI_TIPO_CAUSALE where IDARTICOLO = 9101")
+        oConn.ExecuteNonQuery("insert into ARTICOLI_TIPO_CAUSALE (IDARTICOLO, TIPO_MOVIMENTO, IDTIPO_CAUSALE) values (9101, 'E', 1)")
+        oConn.ExecuteNonQuery("insert into ARTICOLI_TIPO_CAUSALE (IDARTICOLO, TIPO_MOVIMENTO, IDTIPO_CAUSALE) values (9101, 'U', 2)")
+        Dim oDoc As New clsDocumento(oConn)
+        oDoc.TipoDocumento = New clsTipoDocumento(clsDocumento.DefTipiDocumento.OrdineFornitore, oConn)
+        oDoc.Mittente = New clsAnagrafica(1, oConn)
+        oDoc.Destinatario = New clsAnagrafica(1, oConn)
+        oDoc.DestinatarioMerce = oDoc.Destinatario
+        oDoc.Valuta = clsValuta.GetValutaDefault(oConn)
+        oDoc.AddRiga(New clsArticolo(9101, oConn), 4, 0)
+        Assert.True(oDoc.SaveDocumento())
+        Return oDoc
+    End Function
+
+    ''' <summary>The editor as BollaDiEntrataMerce / BollaDiUscitaMerce set it up, rows taken from the order.</summary>
+    Private Shared Function Editor(oConn As IConnection, nTipo As clsDocumento.DefTipiDocumento, nIdOrdine As Long, oSaver As frmDocMagazzino.ISaverProvider) As frmDocMagazzino
+        Dim ofrm As New frmDocMagazzino(oConn)
+        Dim oDoc As New clsDocumento(0, oConn)
+        oDoc.TipoDocumento = New clsTipoDocumento(nTipo, oConn)
+        oDoc.IdTipoListinoDefault = clsTipoListino.DefTipiListino.Listino_Acquisto
+        oDoc.Mittente = New clsAnagrafica(1, oConn)
+        oDoc.Destinatario = New clsAnagrafica(1, oConn)
+        oDoc.DestinatarioMerce = oDoc.Destinatario
+        oDoc.Valuta = clsValuta.GetValutaDefault(oConn)
+        ofrm.Documento = oDoc
+        If nIdOrdine > 0 Then ofrm.ImportArticoliDaAltroDocumento(nIdOrdine, True)
+        ofrm.SaverProvider = oSaver
+        ofrm.SetDataProposta(Nothing)
+        ofrm.Show()
+        Application.DoEvents()
+        Return ofrm
+    End Function
+
+    Friend Shared Function Ctl(f As Control, cName As String) As Control
+        Return Ui012.Find(Of Control)(f, Function(c) c.Name = cName)
+    End Function
+
+    Private Shared Function LastDoc(oConn As IConnection, nTipo As Long) As Long
+        Return CLng(Db009.Scalar(oConn, "select NVL(MAX(IDDOC),0) from DOCUMENTI where IDTIP_DOC = :pT", New clsParameters(":pT", nTipo)))
+    End Function
+
+    <Fact>
+    Public Sub GoodsInNoteSavesTheOrderRowsImportedIntoTheEditor()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim oOrdine = OrdineDiProva(oConn)
+        Dim nBefore = LastDoc(oConn, 22)
+        Dim msgs As New List(Of String)
+        Dim tmr = Answer(DialogResult.Yes, msgs)
+        Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.Bolla_Di_Entrata_Merce, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderEntrataMerce)
+            Ctl(ofrm, "txtNUM_DOC").Text = "B-014"
+            Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+            tmr.Stop()
+            Assert.True(ofrm.DialogResult = DialogResult.OK, String.Join(" | ", msgs))
+        End Using
+        Dim nNew = LastDoc(oConn, 22)
+        Assert.True(nNew > nBefore, String.Join(" | ", msgs))
+        Assert.Equal(4D, CDec(Db009.Scalar(oConn, "select SUM(QTA) from VENDITE where IDDOC = :pD and IDARTICOLO = 9101", New clsParameters(":pD", nNew))))
+        oConn.Close()
+    End Sub
+
+    <Fact>
+    Public Sub GoodsInNoteWithoutValidRowsIsNotSaved()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim nBefore = LastDoc(oConn, 22)
+        Dim msgs As New List(Of String)
+        Dim tmr = Answer(DialogResult.Yes, msgs)
+        Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.Bolla_Di_Entrata_Merce, 0, New MdlDocEntrataUscita.clsSaverProviderEntrataMerce)
+            Ctl(ofrm, "txtNUM_DOC").Text = "B-015"
+            Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+            tmr.Stop()
+            Assert.NotEqual(DialogResult.OK, ofrm.DialogResult)
+        End Using
+        Assert.Equal(nBefore, LastDoc(oConn, 22))
+        Assert.True(msgs.Contains("Nessuna riga valida da salvare."), String.Join(" | ", msgs))
+        oConn.Close()
+    End Sub
+
+    ''' <summary>Goods out refuses an article short of stock, and a transfer (32) whose sender is the recipient.</summary>
+    <Fact>
+    Public Sub GoodsOutNoteRefusesMissingStockAndATransferToItself()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim oOrdine = OrdineDiProva(oConn)
+        oConn.ExecuteNonQuery("delete from GIACENZE where IDARTICOLO = 9101")
+        Dim nBefore = LastDoc(oConn, 26)
+        Dim msgs As New List(Of String)
+        Dim tmr = Answer(DialogResult.Yes, msgs)
+        Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.BollaDiUscita, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderUscitaMerce)
+            Ctl(ofrm, "txtNUM_DOC").Text = "U-014"
+            Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+            Assert.NotEqual(DialogResult.OK, ofrm.DialogResult)
+        End Using
+        Assert.Equal(nBefore, LastDoc(oConn, 26))
+        Assert.True(msgs.Any(Function(m) m.Contains("ha una giacenza di 0")), String.Join(" | ", msgs))
+        msgs.Clear()
+        Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.DOC_TRASFERIMENTO, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderUscitaMerce)
+            Ctl(ofrm, "txtNUM_DOC").Text = "U-015"
+            Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+            Assert.NotEqual(DialogResult.OK, ofrm.DialogResult)
+        End Using
+        tmr.Stop()
+        Assert.Contains("Attenzione !!! Mittente e Destinatario incompatibile con il tipo documento.", msgs)
+        oConn.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SupplierOrderIsSavedThroughItsSaver()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim oOrdine = OrdineDiProva(oConn)
+        Dim nBefore = LastDoc(oConn, 38)
+        Dim msgs As New List(Of String)
+        Dim tmr = Answer(DialogResult.Yes, msgs)
+        Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.OrdineFornitore, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderOrdineFornitore)
+            Ctl(ofrm, "txtNUM_DOC").Text = "O-014"
+            Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+            tmr.Stop()
+            Assert.True(ofrm.DialogResult = DialogResult.OK, String.Join(" | ", msgs))
+        End Using
+        Dim nNew = LastDoc(oConn, 38)
+        Assert.True(nNew > nBefore, String.Join(" | ", msgs))
+        Assert.Equal(4D, CDec(Db009.Scalar(oConn, "select SUM(QTA) from VENDITE where IDDOC = :pD", New clsParameters(":pD", nNew))))
+        oConn.Close()
+    End Sub
+
+    ''' <summary>Next inventory date (head office): a past date needs confirming; No keeps the dialog open.</summary>
+    <Fact>
+    Public Sub NextInventoryDateInThePastNeedsConfirming()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Using f As New frmDataInventario(oConn, True)
+            f.Show()
+            Dim dt = DirectCast(Ctl(f, "dtInventario"), DateTimePicker)
+            dt.Value = Today.AddDays(-3)
+            Dim tmr = Answer(DialogResult.No)
+            DirectCast(Ctl(f, "btnOK"), Button).PerformClick()
+            tmr.Stop()
+            Assert.Equal(DialogResult.None, f.DialogResult)
+            dt.Value = Today.AddDays(7)
+            DirectCast(Ctl(f, "btnOK"), Button).PerformClick()
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+            Assert.Equal(Today.AddDays(7), f.DataInventario.Date)
+        End Using
+        oConn.Close()
+    End Sub
+End Class
