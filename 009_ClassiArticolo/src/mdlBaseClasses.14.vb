@@ -357,6 +357,8 @@ Partial Public Module mdlBaseClasses
                 ' code per article for each IDANAGRAFICA value.
                 sQuery += " IDANAGRAFICA NUMBER DEFAULT 0 NOT NULL ,"
                 sQuery += " COD_EXTERN VARCHAR2(30) NOT NULL,"
+                sQuery += " COD_CATALOGO VARCHAR2(30),"
+                sQuery += " BAR_CODE VARCHAR2(100),"
                 sQuery += " PRIMARY KEY (IDARTICOLO, IDANAGRAFICA))"
                 oConnection.ExecuteNonQuery(sQuery, False)
             End If

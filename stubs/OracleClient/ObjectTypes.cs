@@ -32,9 +32,11 @@ namespace System.Data.OracleClient
         }
 
         /// <summary>The SQL with object types and table functions as above; types(schema or null) gives the types
-        /// of a schema by upper-case name, tableFunction(schema or null, name) the type a table function returns.</summary>
-        internal static string Translate(string sql, Func<string, IDictionary<string, OraType>> types, Func<string, string, string> tableFunction)
+        /// of a schema by upper-case name, tableFunction(schema or null, name) the type a table function returns;
+        /// readsTableFunction tells whether a statement (no CREATE) reads one.</summary>
+        internal static string Translate(string sql, Func<string, IDictionary<string, OraType>> types, Func<string, string, string> tableFunction, out bool readsTableFunction)
         {
+            readsTableFunction = false;
             if (string.IsNullOrEmpty(sql) || !Quick.IsMatch(sql)) return sql;
             var literals = new List<string>();
             var sb = new StringBuilder();
@@ -62,7 +64,11 @@ namespace System.Data.OracleClient
             if (f.Success && known.TryGetValue(f.Groups["type"].Value.ToUpperInvariant(), out OraType returned) && returned.Element != null)
                 s = Function(f, known, types, tableFunction);
             else
-                s = Tables(s, null, null, types, tableFunction, null);
+            {
+                string read = Tables(s, null, null, types, tableFunction, null);
+                readsTableFunction = read != s && !Regex.IsMatch(s, @"^\s*CREATE\b", Options);
+                s = read;
+            }
             return unmasked(s);
         }
 

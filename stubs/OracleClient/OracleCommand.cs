@@ -66,6 +66,7 @@ namespace System.Data.OracleClient
     {
         private static readonly Regex Returning = new Regex(@"\s+returning\s+(.+?)\s+into\s+([:@]?\w+(?:\s*,\s*[:@]?\w+)*)\s*;?\s*$", RegexOptions.IgnoreCase | RegexOptions.Singleline);
         private static readonly Regex Ddl = new Regex(@"^\s*(?:CREATE|ALTER|DROP|RENAME)\b", RegexOptions.IgnoreCase);
+        private static readonly Regex UpdateTable = new Regex(@"^\s*UPDATE\s+([\w.$#]+(?:\s+(?!SET\b)\w+)?)\s+SET\b", RegexOptions.IgnoreCase);
         private static readonly Regex ForUpdate = new Regex(@"^\s*select\s+(.+?)\s+from\s+(.+?)\s+where\s+(.+?)\s+for\s+update\s*;?\s*$", RegexOptions.IgnoreCase | RegexOptions.Singleline);
 
         public OracleCommand(string sql, OracleConnection connection) : this(sql, connection, null) { }
@@ -107,9 +108,20 @@ namespace System.Data.OracleClient
             var m = Returning.Match(sql);
             if (m.Success && m.Index > 0)
             {
-                // RETURNING c INTO :p  ->  RETURNING c, read as a result row.
+                // RETURNING c INTO :p  ->  RETURNING c, read as a result row. MariaDB has no UPDATE .. RETURNING:
+                // the update runs, then c is read back from the rows of the update's own WHERE.
                 var targets = m.Groups[2].Value.Split(',').Select(t => t.Trim().TrimStart(':', '@')).ToArray();
-                using (var cmd = Create(sql.Substring(0, m.Index) + " RETURNING " + m.Groups[1].Value))
+                string statement = sql.Substring(0, m.Index);
+                var update = UpdateTable.Match(statement);
+                int updated = -1;
+                if (update.Success)
+                {
+                    using (var cmd = Create(statement)) updated = cmd.ExecuteNonQuery();
+                    int where = OwnWhere(statement);
+                    statement = "SELECT " + m.Groups[1].Value + " FROM " + update.Groups[1].Value + (where < 0 ? "" : " " + statement.Substring(where));
+                }
+                else statement += " RETURNING " + m.Groups[1].Value;
+                using (var cmd = Create(statement))
                 using (var reader = cmd.ExecuteReader())
                 {
                     int rows = 0;
@@ -119,7 +131,7 @@ namespace System.Data.OracleClient
                         for (int i = 0; i < targets.Length && i < reader.FieldCount; i++)
                             Parameters[targets[i]].Value = Oracle(reader.GetValue(i));
                     }
-                    return rows;
+                    return update.Success ? updated : rows;
                 }
             }
             using (var cmd = Create(sql))
@@ -238,8 +250,11 @@ namespace System.Data.OracleClient
                 sb.Append(s);
             }
             var dates = new HashSet<string>(Parameters.Where(p => p.Value is DateTime).Select(p => p.BareName), StringComparer.OrdinalIgnoreCase);
-            string typed = ObjectTypes.Translate(sb.ToString(), Types, TableFunction);
-            return SqlRewrite.Translate(OuterJoin.Translate(typed), dates, name => Connection.IsDateColumn(name, Transaction?.Inner), IndexTable);
+            string typed = ObjectTypes.Translate(sb.ToString(), Types, TableFunction, out bool readsTableFunction);
+            string translated = SqlRewrite.Translate(OuterJoin.Translate(typed), dates, name => Connection.IsDateColumn(name, Transaction?.Inner), IndexTable);
+            // MariaDB 10.11 loses the column of a derived table merged into a correlated subquery (as in the queries of
+            // 009's stock simulation functions): a statement reading a table function runs with derived tables materialized
+            return readsTableFunction ? "SET STATEMENT optimizer_switch='derived_merge=off' FOR " + translated : translated;
         }
 
         // The object types of a schema (null: this one) by name (ObjectTypes).
@@ -299,6 +314,26 @@ namespace System.Data.OracleClient
                 i = start = end;
             }
             if (start < sql.Length) yield return (sql.Substring(start), false);
+        }
+
+        // Where the statement's own WHERE starts (outside parentheses and literals), -1 when it has none.
+        private static int OwnWhere(string sql)
+        {
+            int pos = 0, depth = 0;
+            foreach (var (text, literal) in Segments(sql))
+            {
+                for (int i = 0; !literal && i < text.Length; i++)
+                {
+                    if (text[i] == '(') depth++;
+                    else if (text[i] == ')') depth--;
+                    else if (depth == 0 && string.Compare(text, i, "WHERE", 0, 5, StringComparison.OrdinalIgnoreCase) == 0
+                        && (i == 0 || !char.IsLetterOrDigit(text[i - 1]) && text[i - 1] != '_')
+                        && (i + 5 == text.Length || !char.IsLetterOrDigit(text[i + 5]) && text[i + 5] != '_'))
+                        return pos + i;
+                }
+                pos += text.Length;
+            }
+            return -1;
         }
 
         private static bool At(string s, int i, string what) => string.CompareOrdinal(s, i, what, 0, what.Length) == 0;

@@ -44,6 +44,7 @@ namespace System.Data.OracleClient
         private static readonly Regex Times = new Regex(@"\G\s*[*/]\s*");
         private static readonly Regex Number = new Regex(@"\G(?:\d+(?:\.\d*)?|\.\d+)(?![\w.])");
         private static readonly Regex Bind = new Regex(@"\G[@:](\w+)(?![\w.(])");
+        private static readonly Regex OrderKeys = new Regex(@"\bFROM\b|\bORDER\s+BY\b|(?<set>\b(?:UNION|MINUS|INTERSECT|EXCEPT)\b)", Options);
         private static readonly Regex Trigger = new Regex(@"^(\s*CREATE\s+(?:OR\s+REPLACE\s+)?TRIGGER\s+)([\w.$#]+)(\s+(?:BEFORE|AFTER)\s+)(.+?)(\s+ON\s+[\w.$#]+\s+FOR\s+EACH\s+ROW\b)(.*)$", Options);
         private static readonly Regex TriggerEvent = new Regex(@"^(INSERT|UPDATE|DELETE)(?:\s+OF\s+(.+))?$", Options);
 
@@ -130,11 +131,41 @@ namespace System.Data.OracleClient
                 ? m.Value
                 : "TRUNC(" + m.Groups["left"].Value + ")" + (m.Groups["not"].Success ? " <> " : " = ") + "TRUNC(" + m.Groups["right"].Value + ")");
 
+            s = OrderBySelectItems(s);
             s = DateArithmetic(s, new Dates { Binds = dateBinds, Column = dateColumn });
             for (Match m = Pivot.Match(s); m.Success; m = Pivot.Match(s, m.Index + 1))
                 s = PivotQuery(s, m);
             s = SplitTrigger(s);
             return Masked.Replace(s, m => literals[int.Parse(m.Groups[1].Value)]);
+        }
+
+        // SELECT t.c, .. FROM .. ORDER BY f(c): Oracle takes a bare name in ORDER BY for the select item of that
+        // name, MariaDB refuses it inside an expression when two tables of the FROM have it: the name gets the
+        // item's table (the statement's own SELECT only, not one of a UNION)
+        private static string OrderBySelectItems(string s)
+        {
+            Match select = Regex.Match(s, @"^\s*SELECT\s+(?:DISTINCT\s+)?", Options);
+            if (!select.Success) return s;
+            var keys = new List<Match>();
+            int depth = 0, at = 0;
+            foreach (Match k in OrderKeys.Matches(s))
+            {
+                for (; at < k.Index; at++) depth += s[at] == '(' ? 1 : s[at] == ')' ? -1 : 0;
+                if (depth == 0) keys.Add(k);
+            }
+            Match from = keys.FirstOrDefault(k => k.Value.StartsWith("F", StringComparison.OrdinalIgnoreCase));
+            Match order = keys.LastOrDefault(k => k.Value.StartsWith("O", StringComparison.OrdinalIgnoreCase));
+            if (from == null || order == null || order.Index < from.Index || keys.Any(k => k.Groups["set"].Success)) return s;
+            var items = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
+            foreach (string item in Arguments("(" + s.Substring(select.Length, from.Index - select.Length) + ")"))
+            {
+                Match q = Regex.Match(item, @"^([A-Z_][\w$#]*)\.([A-Z_][\w$#]*)(?:\s+(?:AS\s+)?\2)?$", Options);
+                if (q.Success) items[q.Groups[2].Value] = items.ContainsKey(q.Groups[2].Value) ? null : q.Groups[1].Value + "." + q.Groups[2].Value;
+            }
+            if (items.Count == 0) return s;
+            int start = order.Index + order.Length;
+            return s.Substring(0, start) + Regex.Replace(s.Substring(start), @"(?<![\w$#.@:""])[A-Z_][\w$#]*(?![\w$#]|\s*[.(])",
+                m => items.TryGetValue(m.Value, out string column) && column != null ? column : m.Value, Options);
         }
 
         // date + n, date - n (n in days: a number, a bind, numbers and binds in parentheses, a column that is no date,

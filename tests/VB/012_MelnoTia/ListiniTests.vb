@@ -61,6 +61,17 @@ Public Class ListiniTests
         oConn.Close()
     End Sub
 
+    ''' <summary>The price-list types are listed, sale (0) and purchase (1) first.</summary>
+    <Fact>
+    Public Sub PriceListTypesAreListedBaseTypesFirst()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Using f As New frmEditTipoListino(oConn)
+            Dim oIds = Ui012.Find(Of DataGridView)(f, Function(g) g.Name = "dgvTipoListino").Rows.Cast(Of DataGridViewRow).Select(Function(r) CLng(r.Cells(1).Value))
+            Assert.Equal({0L, 1L}, oIds.Take(2))
+        End Using
+        oConn.Close()
+    End Sub
+
     <Fact>
     Public Sub UsualSupplierOfABranchIsSaved()
         Dim oConn As IConnection = Db009.OpenChecked()

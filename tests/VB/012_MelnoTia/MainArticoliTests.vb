@@ -58,6 +58,7 @@ Public Class MainArticoliTests
             Function() New frmPromozioni(oConn), Function() New frmSelectFilialiArticolo(oConn, oArt),
             Function() New frmSelectTipoListino(oConn),
             Function() New frmTipoListino(oConn), Function() New frmValiditaOggetto(), Function() New frmVariantiArticolo(oConn),
+            Function() New libMultiCalendLISTINO.frmEditPrezziArticolo(oConn, 9101),
             Function() New frmCombinazioniProprietaArticolo(oConn, New List(Of clsNomeProprietaBase), 9101)}
         Dim tmr = Ui012.AnswerBoxes(DialogResult.OK)
         Dim errs As New List(Of String)

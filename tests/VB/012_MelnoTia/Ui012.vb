@@ -13,9 +13,14 @@ Public Module Ui012
         Return Nothing
     End Function
 
-    ''' <summary>Answers every message box the job raises with the button giving answer; their texts go to messages.</summary>
+    Private tmrLast As Timer
+
+    ''' <summary>Answers every message box the job raises with the button giving answer; their texts go to messages.
+    ''' The answerer of an earlier test, left running when that test failed, stops here.</summary>
     Public Function AnswerBoxes(answer As DialogResult, Optional messages As List(Of String) = Nothing) As Timer
+        If tmrLast IsNot Nothing Then tmrLast.Stop()
         Dim tmr As New Timer With {.Interval = 100}
+        tmrLast = tmr
         AddHandler tmr.Tick, Sub()
                                  For Each f In Application.OpenForms.OfType(Of ClassiInterfaccia.frmMsgBoxInternal).Where(Function(x) x.Visible).ToList
                                      If messages IsNot Nothing Then messages.Add(Find(Of Label)(f, Function(l) l.Name = "lblMessage").Text)
