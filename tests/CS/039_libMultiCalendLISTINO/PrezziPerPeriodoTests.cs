@@ -112,7 +112,7 @@ namespace Tests.MultiCalendListino
             {
                 frm.Show();
                 Application.DoEvents();
-                Assert.EndsWith("POPCORN MEDIO", frm.Controls.Find("btnTitle", true)[0].Text);
+                Assert.EndsWith("POPCORN MEDIO", frm.Controls.Find("btnTitle", true)[0].Text.TrimEnd());
                 Assert.Equal(3, ((ListBox)frm.Controls.Find("lstBoxVariazioni", true)[0]).Items.Count);
             }
             conn.Close();

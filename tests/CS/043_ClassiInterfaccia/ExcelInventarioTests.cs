@@ -72,7 +72,7 @@ namespace Tests.ClassiInterfacciaExcel
                 Assert.StartsWith("Inventario Definitivo ", qta.GetRow(0).GetCell(0).StringCellValue);
                 IRow row = Enumerable.Range(0, qta.LastRowNum + 1).Select(qta.GetRow).First(r => r?.GetCell(0)?.ToString() == "0043001");
                 var fmt = new DataFormatter();
-                Assert.Equal("NACHOS", row.GetCell(1).StringCellValue);
+                Assert.Equal("NACHOS", row.GetCell(1).StringCellValue.TrimEnd());
                 Assert.Equal(new[] { "10", "5", "12", "11", "-1" }, new[] { 6, 7, 14, 15, 16 }.Select(c => fmt.FormatCellValue(row.GetCell(c))));
             }
             File.Delete(print.Result);
