@@ -274,6 +274,278 @@ namespace Tests.Borsellino
             oPreview.Dispose();
         }
 
+        private static T Field<T>(object oForm, string cName)
+        {
+            return (T)oForm.GetType().GetField(cName, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(oForm);
+        }
+
+        /// <summary>Runs a form's private click handler, as the button does.</summary>
+        private static void Click(object oForm, string cHandler)
+        {
+            oForm.GetType().GetMethod(cHandler, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(oForm, new object[] { oForm, EventArgs.Empty });
+        }
+
+        /// <summary>Pumps the window messages until the condition holds (10 s at most); the caller asserts.</summary>
+        private static void WaitFor(Func<bool> Condition)
+        {
+            for (int i = 0; i < 500 && !Condition(); i++)
+            {
+                Application.DoEvents();
+                System.Threading.Thread.Sleep(20);
+            }
+        }
+
+        private static void SelectRow(DataGridView oGrid, string cColumn, string cValue)
+        {
+            int nColumn = oGrid.Columns.Cast<DataGridViewColumn>().First(c => c.DataPropertyName.ToUpper() == cColumn).Index;
+            oGrid.CurrentCell = oGrid.Rows.Cast<DataGridViewRow>().First(r => r.Cells[nColumn].Value.ToString() == cValue).Cells[nColumn];
+        }
+
+        [Fact]
+        public void CardSearchFindsTheCardListsItsUsesVoidsTheLastAndSetsItsBalance()
+        {
+            clsDriverTessera.LocalOracleUser = "CINEMA";
+            Assert.True(clsDriverTessera.InitDriver(null, 0), clsDriverTessera.ErrorBorsellino);
+            IConnection oConn = clsDriverTessera.Connection;
+            IConnection oCinema = Open("cinema");
+            clsTessera oTessera = NewCard(oConn, "S", 20m);
+            Assert.True(oTessera.UpdateScadenza(DateTime.Now.AddYears(1)));
+            Assert.True(oTessera.UpdateEnable(true));
+            // a ticket (7.50), a top-up of 5.00, another ticket: 10.00 left; the first use is older than the top-up
+            int[] aUsi = new int[2];
+            for (int i = 0; i < 2; i++)
+            {
+                if (i == 1) Assert.NotNull(clsRicarica.Create(oConn, oTessera, "V", 5m, 0, false));
+                Assert.True(oTessera.InizioEmissione(clsDriverTessera.IdNegozio));
+                Assert.True(oTessera.VenditaBiglietto(oCinema, 42, clsDriverTessera.IdNegozio));
+                oTessera.FineEmissione();
+                aUsi[i] = clsTessera.GetMaxIdOperazione(oConn, oTessera.IdTessera, 1);
+            }
+            oCinema.Close();
+            Assert.Equal(10m, clsTessera.GetSaldoTessera(oConn, oTessera.IdTessera, 1));
+
+            frmTessere oSearch = new frmTessere(oConn);
+            EventHandler oIdle = null;
+            // a dialog still open after 20 s is closed, so that a failure leaves none behind
+            Timer oGuard = new Timer() { Interval = 20000 };
+            oGuard.Tick += (s, e) => { foreach (Form oForm in Application.OpenForms.Cast<Form>().Where(f => f.Modal).ToList()) oForm.Close(); };
+            try
+            {
+                oGuard.Start();
+                oSearch.Show();
+                // search by card number and shop of use: the card's sale and its two uses
+                CheckedListBox lstProperties = Field<CheckedListBox>(oSearch, "lstProperties");
+                foreach (int nItem in new[] { 0, 15 })
+                {
+                    lstProperties.SetItemChecked(nItem, true);
+                    lstProperties.SelectedIndex = nItem;
+                }
+                Panel pnlValues = Field<Panel>(oSearch, "pnlValues");
+                pnlValues.Controls.Find("txtINIZIO", true).OfType<TextBox>().Single().Text = oTessera.IdTessera;
+                pnlValues.Controls.Find("cmbINIZIO", true).OfType<ComboBox>().Single().SelectedIndex = 0;
+                Label lblEmptySearch = Field<Label>(oSearch, "lblEmptySearch");
+                Click(oSearch, "btnSearch_Click");
+                WaitFor(() => lblEmptySearch.Text == "Risultati della ricerca");
+                Assert.Equal("Risultati della ricerca", lblEmptySearch.Text);
+                DataGridView dgvTessere = Field<DataGridView>(oSearch, "dgvTessere");
+                int nTipo = dgvTessere.Columns.Cast<DataGridViewColumn>().First(c => c.DataPropertyName == "TIPO_OPERAZIONE").Index;
+                Assert.Equal(new[] { "UTILIZZO ACCORPATO", "UTILIZZO ACCORPATO", "VENDITA" }, dgvTessere.Rows.Cast<DataGridViewRow>().Select(r => r.Cells[nTipo].Value.ToString()).OrderBy(s => s));
+
+                // all its uses: voiding the one before the top-up is refused, the last one is voided
+                string cMessaggio = null;
+                int nStep = 0;
+                oIdle = (s, e) =>
+                {
+                    frmMessage oBox = Application.OpenForms.OfType<frmMessage>().FirstOrDefault();
+                    if (oBox != null) { cMessaggio = Field<Label>(oBox, "lblText").Text; oBox.DialogResult = DialogResult.OK; return; }
+                    frmDettaglioUtilizzi oUsi = Application.OpenForms.OfType<frmDettaglioUtilizzi>().FirstOrDefault();
+                    DataGridView dgvUtilizzi = oUsi == null ? null : Field<DataGridView>(oUsi, "dgvUtilizzi");
+                    if (dgvUtilizzi == null || dgvUtilizzi.Rows.Count < 2 || nStep > 1) return;
+                    SelectRow(dgvUtilizzi, "IDOPERAZIONE", aUsi[nStep].ToString());
+                    nStep++;
+                    Click(oUsi, "btnStorno_Click");
+                };
+                Application.Idle += oIdle;
+                SelectRow(dgvTessere, "TIPO_OPERAZIONE", "VENDITA");
+                Click(oSearch, "btnAllutilizziTessera_Click");
+                Application.Idle -= oIdle;
+                Assert.Equal(2, nStep);
+                Assert.Equal("Dopo questo utilizzo la tessera è stata ricaricata. Impossibile procedere.", cMessaggio);
+                Assert.Equal(17.5m, clsTessera.GetSaldoTessera(oConn, oTessera.IdTessera, 1));
+
+                // the balance set by hand, then the search runs again
+                oIdle = (s, e) =>
+                {
+                    frmCambioSaldo oCambio = Application.OpenForms.OfType<frmCambioSaldo>().FirstOrDefault();
+                    if (oCambio == null) return;
+                    Application.Idle -= oIdle;
+                    oCambio.NuovoSaldo = 3m;
+                    Click(oCambio, "btnOK_Click");
+                };
+                Application.Idle += oIdle;
+                Click(oSearch, "btnChangeSaldo_Click");
+                Assert.Equal(3m, clsTessera.GetSaldoTessera(oConn, oTessera.IdTessera, 1));
+                WaitFor(() => lblEmptySearch.Text == "Risultati della ricerca");
+                Assert.Equal("Risultati della ricerca", lblEmptySearch.Text);
+
+                // the card chosen from the results goes back to the caller
+                SelectRow(dgvTessere, "TIPO_OPERAZIONE", "VENDITA");
+                Click(oSearch, "btnOperazioniTessera_Click");
+                Assert.Equal(DialogResult.Abort, oSearch.DialogResult);
+                Assert.Equal(oTessera.IdTessera, oSearch.TesseraSelectedResult.IdTessera);
+            }
+            finally
+            {
+                oGuard.Dispose();
+                Application.Idle -= oIdle;
+                oSearch.Close();
+            }
+        }
+
+        [Fact]
+        public void CardWindowShowsTheCardReadAtTheDeskAndListsItsUses()
+        {
+            clsDriverTessera.LocalOracleUser = "CINEMA";
+            Assert.True(clsDriverTessera.InitDriver(null, 0), clsDriverTessera.ErrorBorsellino);
+            IConnection oConn = clsDriverTessera.Connection;
+            clsTessera oTessera = NewCard(oConn, "W", 10m);
+            Assert.True(oTessera.UpdateScadenza(DateTime.Now.AddYears(1)));
+            Assert.True(oTessera.UpdateEnable(true));
+            IConnection oCinema = Open("cinema");
+            Assert.True(oTessera.InizioEmissione(clsDriverTessera.IdNegozio));
+            Assert.True(oTessera.VenditaBiglietto(oCinema, 42, clsDriverTessera.IdNegozio));
+            oTessera.FineEmissione();
+            oCinema.Close();
+
+            // the card the desk has read (the reading itself: CardIsSoldToppedUpSpentAndReadByTheManualReader)
+            clsDriverTessera.PollingCard = false;
+            clsDriverTessera.Tessera = new clsTessera(oConn, oTessera.IdTessera, 1);
+            Assert.True(clsDriverTessera.Tessera.Load());
+            frmSingolaTessera oWindow = null;
+            EventHandler oIdle = null;
+            Timer oGuard = new Timer() { Interval = 20000 };
+            oGuard.Tick += (s, e) => { foreach (Form oForm in Application.OpenForms.Cast<Form>().Where(f => f.Modal).ToList()) oForm.Close(); };
+            try
+            {
+                oGuard.Start();
+                oWindow = new frmSingolaTessera();
+                oWindow.Show();
+                usrNumTessera oNumero = Field<usrNumTessera>(oWindow, "usrNumTessera");
+                WaitFor(() => Field<Label>(oNumero, "lblNumero").Text == oTessera.IdTessera);
+                Assert.Equal(oTessera.IdTessera, Field<Label>(oNumero, "lblNumero").Text);
+                Assert.Equal((2.5m).ToString("###,###,##0.00") + " €", Field<Label>(oNumero, "lblSaldo").Text);
+
+                // its uses: the ticket charged to it
+                int nRighe = -1;
+                oIdle = (s, e) =>
+                {
+                    frmDettaglioUtilizzi oUsi = Application.OpenForms.OfType<frmDettaglioUtilizzi>().FirstOrDefault();
+                    DataGridView dgvUtilizzi = oUsi == null ? null : Field<DataGridView>(oUsi, "dgvUtilizzi");
+                    if (dgvUtilizzi == null || dgvUtilizzi.Rows.Count == 0) return;
+                    nRighe = dgvUtilizzi.Rows.Count;
+                    oUsi.DialogResult = DialogResult.Abort;
+                };
+                Application.Idle += oIdle;
+                Click(oWindow, "btnDettagli_Click");
+                Assert.Equal(1, nRighe);
+            }
+            finally
+            {
+                oGuard.Dispose();
+                Application.Idle -= oIdle;
+                if (oWindow != null) Click(oWindow, "btnExit_Click");
+                foreach (Form oForm in Application.OpenForms.OfType<frmTransparentBack>().ToList()) oForm.Close();
+            }
+        }
+
+        [Fact]
+        public void CircuitIsAddedOnceAndDeletedFromItsAdminScreen()
+        {
+            IConnection oConn = Open("borsellino");
+            Func<string, string> Descrizione = c => oConn.ExecuteQuery("select descrizione from b_circuito where codice_circuito = :c", new clsParameters(":c", c)).Rows.Cast<System.Data.DataRow>().Select(r => r[0].ToString()).FirstOrDefault();
+            string cCodice = "T" + "0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZ".First(c => Descrizione("T" + c) == null);
+            string cDescr = "Circuito " + DateTime.Now.ToString("HHmmssfff");
+            frmCircuito oForm = new frmCircuito(oConn, true);
+            var aMessaggi = new System.Collections.Generic.List<string>();
+            EventHandler oIdle = (s, e) =>
+            {
+                frmMessage oBox = Application.OpenForms.OfType<frmMessage>().FirstOrDefault();
+                if (oBox == null) return;
+                aMessaggi.Add(Field<Label>(oBox, "lblText").Text);
+                oBox.DialogResult = aMessaggi.Last().EndsWith("?") ? DialogResult.Yes : DialogResult.OK;
+            };
+            Application.Idle += oIdle;
+            try
+            {
+                oForm.Show();
+                // added, then the same code again: refused
+                foreach (string cTesto in new[] { cDescr, cDescr + " bis" })
+                {
+                    Click(oForm, "btnADD_Click");
+                    Field<TextBox>(oForm, "txtCodice").Text = cCodice;
+                    Field<TextBox>(oForm, "txtDescr").Text = cTesto;
+                    Click(oForm, "btnSAV_Click");
+                }
+                Assert.Equal(new[] { "Codice Circuito Duplicato." }, aMessaggi);
+                Assert.Equal(cDescr, Descrizione(cCodice));
+
+                // the refused entry discarded, then the circuit chosen in the list and deleted
+                Click(oForm, "btnDEL_Click");
+                DataGridView dgvCircuiti = Field<DataGridView>(oForm, "dgvCircuiti");
+                SelectRow(dgvCircuiti, "CODICE_CIRCUITO", cCodice);
+                Click(oForm, "btnDEL_Click");
+                Assert.Equal("Eliminare il circuito selezionato ?", aMessaggi.Last());
+                Assert.Null(Descrizione(cCodice));
+            }
+            finally
+            {
+                Application.Idle -= oIdle;
+                oForm.Close();
+                oConn.Close();
+            }
+        }
+
+        [Fact]
+        public void CardTypeNeedsADescriptionIsAddedAndDeletedFromItsAdminScreen()
+        {
+            IConnection oConn = Open("borsellino");
+            string cDescr = "Tipo " + DateTime.Now.ToString("HHmmssfff");
+            Func<int> Righe = () => oConn.ExecuteQuery("select idtipo from b_tipo_tessera where descrizione = :d", new clsParameters(":d", cDescr)).Rows.Count;
+            frmTipoTessera oForm = new frmTipoTessera(oConn, true);
+            var aMessaggi = new System.Collections.Generic.List<string>();
+            EventHandler oIdle = (s, e) =>
+            {
+                frmMessage oBox = Application.OpenForms.OfType<frmMessage>().FirstOrDefault();
+                if (oBox == null) return;
+                aMessaggi.Add(Field<Label>(oBox, "lblText").Text);
+                oBox.DialogResult = aMessaggi.Last().EndsWith("?") ? DialogResult.Yes : DialogResult.OK;
+            };
+            Application.Idle += oIdle;
+            try
+            {
+                oForm.Show();
+                Click(oForm, "btnADD_Click");
+                Field<ComboBox>(oForm, "cmbCIRCUITO").SelectedIndex = 0;
+                Field<TextBox>(oForm, "txtTipology").Text = "TST";
+                Click(oForm, "btnSAV_Click");
+                Assert.Equal(new[] { "Indicare la Descrizione della tipologia di tessera." }, aMessaggi);
+                Field<TextBox>(oForm, "txtDescr").Text = cDescr;
+                Click(oForm, "btnSAV_Click");
+                Assert.Equal(1, Righe());
+
+                SelectRow(Field<DataGridView>(oForm, "dgvTIPO_TESSERA"), "DESCRIZIONE", cDescr);
+                Click(oForm, "btnDEL_Click");
+                Assert.EndsWith(cDescr + " ?", aMessaggi.Last());
+                Assert.Equal(0, Righe());
+            }
+            finally
+            {
+                Application.Idle -= oIdle;
+                oForm.Close();
+                oConn.Close();
+            }
+        }
+
         [Fact]
         public void ReaderFocusIsHandedOffOverTheLoopback()
         {

@@ -103,6 +103,113 @@ namespace Tests.Seals
         }
 
         [Fact]
+        public void InvoiceTicket_IsSealedOnceAndVoided()
+        {
+            OracleLib db = Db();
+            string sold = NewSale(db);
+            using (new SealsServerProcess(false))
+            {
+                Assert.Equal("001CASSA001009000" + sold, SealsServerProcess.Ask("001CASSA001009" + sold, confirmation: "001CASSA001009000"));
+                Assert.Equal("V", Seals(db, sold, 1).Single()["tipo"]);
+                Assert.Equal("001CASSA001009001" + sold, SealsServerProcess.Ask("001CASSA001009" + sold));
+                Assert.Equal("001CASSA001010000" + sold, SealsServerProcess.Ask("001CASSA001010" + sold, confirmation: "001CASSA001010000"));
+                Assert.Equal(new object[] { "V", "A" }, Seals(db, sold, 2).Select(r => r["tipo"]).ToArray());
+            }
+        }
+
+        [Fact]
+        public void Reader_TakenByADeskSealsNothingUntilItIsHookedBack()
+        {
+            OracleLib db = Db();
+            string sale = NewSale(db);
+            using (new SealsServerProcess(false))
+            {
+                Assert.Equal("001CASSA0019990000", SealsServerProcess.Ask("001CASSA001999"));
+                Assert.Equal("001CASSA001999001", SealsServerProcess.Ask("001CASSA001999"));
+                Assert.Equal("", SealsServerProcess.Ask("001CASSA001001" + sale));
+                Assert.Empty(Seals(db, sale, 0));
+                Assert.Equal("001CASSA0019980000", SealsServerProcess.Ask("001CASSA001998"));
+                Assert.Equal("001CASSA001998001", SealsServerProcess.Ask("001CASSA001998"));
+                Assert.Equal("001CASSA001001000" + sale, SealsServerProcess.Ask("001CASSA001001" + sale, confirmation: "001CASSA001001000"));
+                Assert.Equal("V", Seals(db, sale, 1).Single()["tipo"]);
+            }
+        }
+
+        /// <summary>
+        /// A subscription/voucher sold at the box office under a fresh IDVEND (with its transaction row);
+        /// its tex id is its IDVEND, its code "AB" and the IDVEND's last 6 digits.
+        /// </summary>
+        static string NewSubscription(OracleLib db, string turno = "L")
+        {
+            string id = NewSale(db);
+            db.connCinema.ExecuteNonQuery("insert into smart_tessere (idvend, idtex, tipo_turno, numero_eventi, validita, codice_abbonamento, cf_organizzatore, num_prog_abb, rateo, iva_rateo, rateo_imp_intr, causale_or, corrispettivotitolo, corrispettivoprevendita, ivatitolo, ivaprevendita, tipo_titolo, data_emi, tipo_iva) values (:id, :id, :turno, 5, sysdate + 90, :code, '01234567890', :id, 6, 0.55, 0, ' ', 30, 0, 2.73, 0, 'A1', sysdate, 'N')", new clsParameters(":id", long.Parse(id)) { new clsParameter(":turno", turno), new clsParameter(":code", "AB" + id.Substring(2)) }, true);
+            return id;
+        }
+
+        [Fact]
+        public void SubscriptionAndVoucher_AreSealedOnceAndVoided()
+        {
+            OracleLib db = Db();
+            using (new SealsServerProcess(false))
+                foreach (var codes in new[] { new[] { "005", "006" }, new[] { "007", "008" } })
+                {
+                    string sold = NewSubscription(db);
+                    Assert.Equal("001CASSA001" + codes[0] + "000" + sold, SealsServerProcess.Ask("001CASSA001" + codes[0] + sold, confirmation: "001CASSA001" + codes[0] + "000"));
+                    Assert.Equal("V", Seals(db, sold, 1).Single()["tipo"]);
+                    Assert.Equal("001CASSA001" + codes[0] + "001" + sold, SealsServerProcess.Ask("001CASSA001" + codes[0] + sold));
+                    Assert.Equal("001CASSA001" + codes[1] + "000" + sold, SealsServerProcess.Ask("001CASSA001" + codes[1] + sold, confirmation: "001CASSA001" + codes[1] + "000"));
+                    Assert.Equal(new object[] { "V", "A" }, Seals(db, sold, 2).Select(r => r["tipo"]).ToArray());
+                }
+        }
+
+        [Fact]
+        public void TicketOnASubscription_IsSealedOnceAndVoided()
+        {
+            OracleLib db = Db();
+            string tex = NewSubscription(db), sold = NewSale(db);
+            string data = sold + tex.Substring(2) + "AB" + tex.Substring(2);
+            using (new SealsServerProcess(false))
+            {
+                Assert.Equal("001CASSA001003000" + sold, SealsServerProcess.Ask("001CASSA001003" + data, confirmation: "001CASSA001003000"));
+                Assert.Equal("V", Seals(db, sold, 1).Single()["tipo"]);
+                Assert.Equal("001CASSA001003001" + sold, SealsServerProcess.Ask("001CASSA001003" + sold + tex.Substring(2) + "AB999999"));
+                Assert.Equal("001CASSA001004000" + sold, SealsServerProcess.Ask("001CASSA001004" + data, confirmation: "001CASSA001004000"));
+                Assert.Equal(new object[] { "V", "A" }, Seals(db, sold, 2).Select(r => r["tipo"]).ToArray());
+            }
+        }
+
+        [Fact]
+        public void FixedShiftTickets_GoToTheLtaUnderTheSubscriptionsSealAndAreVoidedWithIt()
+        {
+            OracleLib db = Db();
+            string tex = NewSubscription(db, "F");
+            var sold = new System.Collections.Generic.List<string>();
+            using (new SealsServerProcess(false))
+            {
+                Assert.Equal("001CASSA001005000" + tex, SealsServerProcess.Ask("001CASSA001005" + tex, confirmation: "001CASSA001005000"));
+                object seal = Seals(db, tex, 1)[0]["sigillo"];
+                // its 5 events, each a ticket with no seal of its own; voiding the subscription waits for all 5
+                for (int i = 0; i < 5; i++)
+                {
+                    if (i == 1) Assert.Equal("001CASSA001006001" + tex, SealsServerProcess.Ask("001CASSA001006" + tex));
+                    sold.Add(NewSale(db));
+                    string data = sold[i] + tex.Substring(2) + "AB" + tex.Substring(2);
+                    Assert.Equal("001CASSA001011000" + sold[i], SealsServerProcess.Ask("001CASSA001011" + data, confirmation: "001CASSA001011000"));
+                    Assert.Empty(Seals(db, sold[i], 0));
+                    if (i == 0) Assert.Equal("001CASSA001004001" + sold[i], SealsServerProcess.Ask("001CASSA001004" + data));
+                }
+                Assert.Equal("001CASSA001006000" + tex, SealsServerProcess.Ask("001CASSA001006" + tex, confirmation: "001CASSA001006000"));
+                Assert.Equal("001CASSA001666000", SealsServerProcess.Ask("001CASSA001666"));
+                foreach (string id in sold)
+                {
+                    DataRow lta = db.connWtic.ExecuteQuery("select stato_titolo, sigillo from lta where idvend = :id", new clsParameters(":id", long.Parse(id))).Rows[0];
+                    Assert.Equal(seal, lta["sigillo"]);
+                    Assert.Equal("AT", lta["stato_titolo"]);
+                }
+            }
+        }
+
+        [Fact]
         public void AdminGrid_ShowsEachSettingsTable()
         {
             OracleLib db = Db();
