@@ -66,15 +66,25 @@ Public Class usrCircleMenu
     End Property
 
     ''' <summary>
-    ''' The menu a workstation starts in (PROPRIETA_GENERALI ROOT_MENU_EVMAIN, a menu key such as
-    ''' 12_MAGAZZINO); none means the main menu.
+    ''' The connection on which the options' alerts are read: an option whose key, without its number
+    ''' prefix, is a MENU_ITEM_CODE of EVO_MENU_ITEMS_BLINK (written by 009's schema check) blinks with
+    ''' DESCR_QUERY while the row's QUERY returns rows.
     ''' </summary>
     Public Sub SetConnection(ByVal Connection As IConnection)
         oConnection = Connection
+    End Sub
+
+    Private Sub CheckBlink(ByVal SingleOption As clsCircleMenuSingleOption)
+        If oConnection Is Nothing Then Exit Sub
         Try
-            Dim oRs As IRecordSet = oConnection.ExecuteQuery("select VALORE from PROPRIETA_GENERALI where PROPRIETA = :pPROPRIETA", New clsParameters(":pPROPRIETA", "ROOT_MENU_EVMAIN"))
-            If Not oRs.EOF AndAlso Not oRs.Fields("valore").IsNull Then
-                RootMenu = oRs.Fields("valore").Value.ToString
+            Dim cCode As String = SingleOption.Key.Substring(SingleOption.Key.IndexOf("_") + 1)
+            Dim oRs As IRecordSet = oConnection.ExecuteQuery("SELECT DESCR_QUERY, QUERY FROM EVO_MENU_ITEMS_BLINK WHERE MENU_ITEM_CODE = :pMENU_ITEM_CODE", New clsParameters(":pMENU_ITEM_CODE", cCode))
+            If Not oRs.EOF AndAlso Not oRs.Fields("QUERY").IsNull Then
+                Dim cDescr As String = oRs.Fields("DESCR_QUERY").Value.ToString
+                Dim oRsQuery As IRecordSet = oConnection.ExecuteQuery(System.Text.Encoding.UTF8.GetString(CType(oRs.Fields("QUERY").Value, Byte())))
+                SingleOption.Blink = Not oRsQuery.EOF
+                SingleOption.BlinkText = cDescr
+                oRsQuery.Close()
             End If
             oRs.Close()
         Catch ex As Exception
@@ -83,6 +93,7 @@ Public Class usrCircleMenu
     End Sub
 
     Public Sub AddOption(ByVal SingleOption As clsCircleMenuSingleOption)
+        CheckBlink(SingleOption)
         oOptions(SingleOption.Key) = SingleOption
         Disponi()
     End Sub

@@ -125,6 +125,14 @@ Partial Public Class frmImpostazioni
 				Connection.ExecuteNonQuery(sQuery, )
 			End If
 
+			'*********FASCE TIPO LISTINO BOX ************
+			sQuery = "delete from PROPRIETA_GENERALI WHERE PROPRIETA = 'FASCE_TIPO_LISTINO_BOX'"
+			Connection.ExecuteNonQuery(sQuery)
+			For Each Item As clsListViewItemFasciaTipoListino In lstTipoListinoBox.Items
+				Connection.ExecuteNonQuery("insert into PROPRIETA_GENERALI (PROPRIETA, VALORE) VALUES ('FASCE_TIPO_LISTINO_BOX', :pVALORE)",
+				                           New clsParameters(":pVALORE", CreateStringFasciaToSave(Item.Fascia)))
+			Next
+
 			'*********FASCE TIPO LISTINO ORDINI ************
 			sQuery = "delete from PROPRIETA_GENERALI WHERE PROPRIETA = 'FASCE_TIPO_LISTINO_ORDINI'"
 			Connection.ExecuteNonQuery(sQuery)

@@ -187,6 +187,8 @@ Public Class frmTastiereFilialiZone
         sb.Append(" AND")
         sb.Append(" FILIALI_ZONE.IDANAGRAFICA = ANAGRAFICA.IDANAGRAFICA")
         sb.Append(" AND")
+        sb.Append(" FILIALI_ZONE.IDZONA = ZONE_LOCALE.IDZONA")
+        sb.Append(" AND")
         sb.Append(" NVL(NVL(TASTIERE_FILIALI.IDTASTIERA, FILIALI_ZONE.IDTASTIERA),0) = TASTIERE.IDTASTIERA")
         sb.Append(" ORDER BY")
         sb.Append(" ANAGRAFICA.DESCR,")

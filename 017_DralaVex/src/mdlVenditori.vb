@@ -22,6 +22,9 @@ Public Module mdlVenditori
 
         FormEditVenditori.dgvEdit.Rows.Clear()
         FormEditVenditori.dgvEdit.Columns.Clear()
+        ' The new-row placeholder is added back once all columns stand: Mono's grid sizes an
+        ' AllCells column over that row before giving it the new column's cell.
+        FormEditVenditori.dgvEdit.AllowUserToAddRows = False
 
         'ID
         Dim ColIdVenditore As New DataGridViewTextBoxColumn
@@ -70,6 +73,7 @@ Public Module mdlVenditori
         ColCodiceEsteso.HeaderText = "Codice Esteso"
         ColCodiceEsteso.AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
         FormEditVenditori.dgvEdit.Columns.Add(ColCodiceEsteso)
+        FormEditVenditori.dgvEdit.AllowUserToAddRows = True
 
         Try
             Dim StrSql As String = "select * from venditori order by cognome, nome"

@@ -237,7 +237,7 @@ namespace System.Data.OracleClient
         private string Translate(string sql)
         {
             var names = new HashSet<string>(Parameters.Select(p => p.BareName), StringComparer.OrdinalIgnoreCase);
-            var code = new Regex(@"(?<![\w:]):(\w+)");
+            var code = new Regex(@"(?<![\w:]):\s*(\w+)"); // Oracle also takes a bind written ": name"
             var sb = new StringBuilder();
             foreach (var (text, literal) in Segments(sql))
             {

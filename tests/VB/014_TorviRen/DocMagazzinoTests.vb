@@ -7,11 +7,11 @@ Imports TorviRen
 <Collection("WinForms")>
 Public Class DocMagazzinoTests
 
-    ''' <summary>Answers every message box with answer and closes the PDF preview the savers open.</summary>
+    ''' <summary>Answers every message box with answer and closes the PDF and print previews the savers open.</summary>
     Friend Shared Function Answer(nAnswer As DialogResult, Optional messages As List(Of String) = Nothing) As Timer
         Dim tmr = Ui012.AnswerBoxes(nAnswer, messages)
         AddHandler tmr.Tick, Sub()
-                                 For Each f In Application.OpenForms.OfType(Of Form).Where(Function(x) x.Visible AndAlso x.GetType.Name = "MainForm").ToList
+                                 For Each f In Application.OpenForms.OfType(Of Form).Where(Function(x) x.Visible AndAlso (x.GetType.Name = "MainForm" OrElse TypeOf x Is PrintPreviewDialog)).ToList
                                      f.Close()
                                  Next
                              End Sub
@@ -68,16 +68,23 @@ Public Class DocMagazzinoTests
         Dim oOrdine = OrdineDiProva(oConn)
         Dim nBefore = LastDoc(oConn, 22)
         Dim msgs As New List(Of String)
+        Dim nStock = New clsArticolo(9101, oConn).GetGiacenza(1, 2)
         Dim tmr = Answer(DialogResult.Yes, msgs)
-        Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.Bolla_Di_Entrata_Merce, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderEntrataMerce)
-            Ctl(ofrm, "txtNUM_DOC").Text = "B-014"
-            Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+        Try
+            Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.Bolla_Di_Entrata_Merce, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderEntrataMerce)
+                Ctl(ofrm, "txtNUM_DOC").Text = "B-014"
+                Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+                Assert.True(ofrm.DialogResult = DialogResult.OK, String.Join(" | ", msgs))
+            End Using
+        Finally
             tmr.Stop()
-            Assert.True(ofrm.DialogResult = DialogResult.OK, String.Join(" | ", msgs))
-        End Using
+        End Try
         Dim nNew = LastDoc(oConn, 22)
         Assert.True(nNew > nBefore, String.Join(" | ", msgs))
         Assert.Equal(4D, CDec(Db009.Scalar(oConn, "select SUM(QTA) from VENDITE where IDDOC = :pD and IDARTICOLO = 9101", New clsParameters(":pD", nNew))))
+        ' the note's row moved the goods into the company's stock (TRG_VENDITE -> MOVIMENTI 'E' -> GIACENZE)
+        Assert.Equal(1D, CDec(Db009.Scalar(oConn, "select COUNT(*) from MOVIMENTI M, VENDITE V where M.IDVEND = V.IDVEND and V.IDDOC = :pD and M.TIPO = 'E'", New clsParameters(":pD", nNew))))
+        Assert.Equal(nStock + 4D, New clsArticolo(9101, oConn).GetGiacenza(1, 2))
         oConn.Close()
     End Sub
 
@@ -87,14 +94,43 @@ Public Class DocMagazzinoTests
         Dim nBefore = LastDoc(oConn, 22)
         Dim msgs As New List(Of String)
         Dim tmr = Answer(DialogResult.Yes, msgs)
-        Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.Bolla_Di_Entrata_Merce, 0, New MdlDocEntrataUscita.clsSaverProviderEntrataMerce)
-            Ctl(ofrm, "txtNUM_DOC").Text = "B-015"
-            Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+        Try
+            Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.Bolla_Di_Entrata_Merce, 0, New MdlDocEntrataUscita.clsSaverProviderEntrataMerce)
+                Ctl(ofrm, "txtNUM_DOC").Text = "B-015"
+                Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+                Assert.NotEqual(DialogResult.OK, ofrm.DialogResult)
+            End Using
+        Finally
             tmr.Stop()
-            Assert.NotEqual(DialogResult.OK, ofrm.DialogResult)
-        End Using
+        End Try
         Assert.Equal(nBefore, LastDoc(oConn, 22))
         Assert.True(msgs.Contains("Nessuna riga valida da salvare."), String.Join(" | ", msgs))
+        oConn.Close()
+    End Sub
+
+    ''' <summary>Goods out of what the company has in stock: saved, an outgoing movement per row, the stock goes down.</summary>
+    <Fact>
+    Public Sub GoodsOutNoteTakesTheGoodsFromStock()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim oOrdine = OrdineDiProva(oConn)
+        oConn.ExecuteNonQuery("delete from GIACENZE where IDARTICOLO = 9101")
+        oConn.ExecuteNonQuery("insert into GIACENZE (IDARTICOLO, IDSERIALE, IDANAGRAFICA, IDCAT_GIACENZA, QTA, IDSTATO, INIZIO_GIACENZA) values (9101, 0, 1, 2, 10, 1, SYSDATE - 1)")
+        Dim nBefore = LastDoc(oConn, 26)
+        Dim msgs As New List(Of String)
+        Dim tmr = Answer(DialogResult.Yes, msgs)
+        Try
+            Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.BollaDiUscita, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderUscitaMerce)
+                Ctl(ofrm, "txtNUM_DOC").Text = "U-016"
+                Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+                Assert.True(ofrm.DialogResult = DialogResult.OK, String.Join(" | ", msgs))
+            End Using
+        Finally
+            tmr.Stop()
+        End Try
+        Dim nNew = LastDoc(oConn, 26)
+        Assert.True(nNew > nBefore, String.Join(" | ", msgs))
+        Assert.Equal(4D, CDec(Db009.Scalar(oConn, "select SUM(M.QTA) from MOVIMENTI M, VENDITE V where M.IDVEND = V.IDVEND and V.IDDOC = :pD and M.TIPO = 'U'", New clsParameters(":pD", nNew))))
+        Assert.Equal(6D, New clsArticolo(9101, oConn).GetGiacenza(1, 2))
         oConn.Close()
     End Sub
 
@@ -107,20 +143,23 @@ Public Class DocMagazzinoTests
         Dim nBefore = LastDoc(oConn, 26)
         Dim msgs As New List(Of String)
         Dim tmr = Answer(DialogResult.Yes, msgs)
-        Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.BollaDiUscita, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderUscitaMerce)
-            Ctl(ofrm, "txtNUM_DOC").Text = "U-014"
-            Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
-            Assert.NotEqual(DialogResult.OK, ofrm.DialogResult)
-        End Using
-        Assert.Equal(nBefore, LastDoc(oConn, 26))
-        Assert.True(msgs.Any(Function(m) m.Contains("ha una giacenza di 0")), String.Join(" | ", msgs))
-        msgs.Clear()
-        Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.DOC_TRASFERIMENTO, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderUscitaMerce)
-            Ctl(ofrm, "txtNUM_DOC").Text = "U-015"
-            Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
-            Assert.NotEqual(DialogResult.OK, ofrm.DialogResult)
-        End Using
-        tmr.Stop()
+        Try
+            Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.BollaDiUscita, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderUscitaMerce)
+                Ctl(ofrm, "txtNUM_DOC").Text = "U-014"
+                Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+                Assert.NotEqual(DialogResult.OK, ofrm.DialogResult)
+            End Using
+            Assert.Equal(nBefore, LastDoc(oConn, 26))
+            Assert.True(msgs.Any(Function(m) m.Contains("ha una giacenza di 0")), String.Join(" | ", msgs))
+            msgs.Clear()
+            Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.DOC_TRASFERIMENTO, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderUscitaMerce)
+                Ctl(ofrm, "txtNUM_DOC").Text = "U-015"
+                Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+                Assert.NotEqual(DialogResult.OK, ofrm.DialogResult)
+            End Using
+        Finally
+            tmr.Stop()
+        End Try
         Assert.Contains("Attenzione !!! Mittente e Destinatario incompatibile con il tipo documento.", msgs)
         oConn.Close()
     End Sub
@@ -132,12 +171,15 @@ Public Class DocMagazzinoTests
         Dim nBefore = LastDoc(oConn, 38)
         Dim msgs As New List(Of String)
         Dim tmr = Answer(DialogResult.Yes, msgs)
-        Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.OrdineFornitore, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderOrdineFornitore)
-            Ctl(ofrm, "txtNUM_DOC").Text = "O-014"
-            Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+        Try
+            Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.OrdineFornitore, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderOrdineFornitore)
+                Ctl(ofrm, "txtNUM_DOC").Text = "O-014"
+                Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+                Assert.True(ofrm.DialogResult = DialogResult.OK, String.Join(" | ", msgs))
+            End Using
+        Finally
             tmr.Stop()
-            Assert.True(ofrm.DialogResult = DialogResult.OK, String.Join(" | ", msgs))
-        End Using
+        End Try
         Dim nNew = LastDoc(oConn, 38)
         Assert.True(nNew > nBefore, String.Join(" | ", msgs))
         Assert.Equal(4D, CDec(Db009.Scalar(oConn, "select SUM(QTA) from VENDITE where IDDOC = :pD", New clsParameters(":pD", nNew))))
@@ -153,8 +195,11 @@ Public Class DocMagazzinoTests
             Dim dt = DirectCast(Ctl(f, "dtInventario"), DateTimePicker)
             dt.Value = Today.AddDays(-3)
             Dim tmr = Answer(DialogResult.No)
-            DirectCast(Ctl(f, "btnOK"), Button).PerformClick()
-            tmr.Stop()
+            Try
+                DirectCast(Ctl(f, "btnOK"), Button).PerformClick()
+            Finally
+                tmr.Stop()
+            End Try
             Assert.Equal(DialogResult.None, f.DialogResult)
             dt.Value = Today.AddDays(7)
             DirectCast(Ctl(f, "btnOK"), Button).PerformClick()

@@ -17,6 +17,8 @@ Public Class MagazzinoTests
             Function() New frmStoricizza(oConn, True), Function() New frmDataInventario(oConn, True),
             Function() New frmListaDocumentiMagazzino(oConn, clsDocumento.DefTipiDocumento.Bolla_Di_Entrata_Merce, Date.MinValue, False, False, Nothing),
             Function() New frmListaDocumentiMagazzino(oConn, clsDocumento.DefTipiDocumento.BollaDiUscita, Date.MinValue, False, False, Nothing),
+            Function() New frmListaDocumentiMagazzino(oConn, clsDocumento.DefTipiDocumento.FattureDaPagare, Date.MinValue, False, True, Nothing),
+            Function() New frmListaDocumentiMagazzino(oConn, clsDocumento.DefTipiDocumento.NotaDiCreditoAccredito, Date.MinValue, False, True, Nothing),
             Function() New frmScaricoVendite(oConn, Today, False),
             Function() New frmOpzioniInventarioProvvisorioAperto(oConn, clsDocumento.DefTipiDocumento.Bolla_Di_Entrata_Merce),
             Function() New frmDocMagazzino(oConn)}

@@ -1,0 +1,302 @@
+Imports System.Drawing
+Imports System.Windows.Forms
+Imports ClassiArticolo.ClassiArticoli
+Imports ClassiInterfaccia
+Imports EvolutionMain
+Imports Priradex.Data
+
+''' <summary>
+''' 015's launcher: its start as the README runs it (a child process on the test's display), then the round
+''' menu's entries chosen with the mouse on frmEvolutionMain as StartEvolutiuon opens it; each screen an
+''' entry opens is closed as soon as it shows, as a user leaving it at once.
+''' </summary>
+Public Class EvolutionMainTests
+    Implements IDisposable
+
+    Private ReadOnly oConn As Priradex.Data.oracle.CConnectionOracle = TestDb.Open()
+    Private ReadOnly aOpened As New List(Of Form)
+    Private ReadOnly aMessages As New List(Of String)
+    Private ReadOnly tmrClose As New Timer With {.Interval = 150}
+    Private tmrBoxes As Timer
+    Private oMain As frmEvolutionMain
+
+    Public Sub New()
+        ' every screen but the launcher's own and the message boxes is kept and closed once shown
+        AddHandler tmrClose.Tick, Sub()
+                                      For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.Opacity > 0 AndAlso Not TypeOf x Is frmEvolutionMain AndAlso Not TypeOf x Is frmMsgBoxInternal AndAlso Not TypeOf x Is frmWaitMessage AndAlso Not TypeOf x Is frmProgressBar).ToList
+                                          If Not aOpened.Contains(f) Then aOpened.Add(f)
+                                          f.Close()
+                                      Next
+                                  End Sub
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        tmrClose.Dispose()
+        If tmrBoxes IsNot Nothing Then tmrBoxes.Stop()
+        If oMain IsNot Nothing Then oMain.Dispose()
+        If clsEvWorking.IdWork > 0 Then clsEvWorking.CloseWork(oConn)
+        clsEvWorking.ResetWork()
+        clsCulturMessages.SetCulturCode("it-IT", oConn)
+        oConn.Close()
+    End Sub
+
+    ''' <summary>The launcher as StartEvolutiuon hands it over: workstation logged in, work session open, window activated.</summary>
+    Private Function OpenMain() As frmEvolutionMain
+        Dim oClientPC As New ClientPC(oConn) With {.ClientCrypted = False, .TypeClientRefMode = ClientPC.ClientReferenceMode.OnlyReferenceName}
+        Assert.True(oClientPC.Login())
+        clsEvWorking.OpenWork(oConn, oClientPC.ClientID, 0)
+        oMain = New frmEvolutionMain(Nothing, oConn, 0, "evolution") With {.ClientPC = oClientPC}
+        oMain.Show()
+        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(oMain, {EventArgs.Empty})
+        Return oMain
+    End Function
+
+    Private Function Menu() As usrCircleMenu
+        Return Ui012.Find(Of usrCircleMenu)(oMain)
+    End Function
+
+    ''' <summary>Clicks the option with key cKey once the menu's options stand on their circle.</summary>
+    Private Sub Choose(cKey As String)
+        Dim oMenu = Menu()
+        Dim dEnd = Date.Now.AddSeconds(5)
+        Do While CInt(Ui012.Field(oMenu, "nPasso")) < 15 AndAlso Date.Now < dEnd
+            Application.DoEvents()
+        Loop
+        Dim oOpt As clsCircleMenuSingleOption = If(oMenu.OptionParent IsNot Nothing AndAlso oMenu.OptionParent.Key = cKey, oMenu.OptionParent, CType(oMenu.Options(cKey), clsCircleMenuSingleOption))
+        Assert.NotNull(oOpt)
+        Dim p As New Point(oOpt.Area.X + oOpt.Area.Width \ 2, oOpt.Area.Y + oOpt.Area.Height \ 2)
+        Ui012.Invoke(oMenu, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0))
+    End Sub
+
+    Private Sub Pump(nMs As Integer)
+        Dim dEnd = Date.Now.AddMilliseconds(nMs)
+        Do While Date.Now < dEnd
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    Private Sub SetProprieta(cName As String, cValue As String)
+        oConn.ExecuteNonQuery("delete from PROPRIETA_GENERALI where PROPRIETA = :pP", New clsParameters(":pP", cName))
+        If cValue IsNot Nothing Then
+            Dim oPars As New clsParameters(":pP", cName)
+            oPars.Add(":pV", cValue)
+            oConn.ExecuteNonQuery("insert into PROPRIETA_GENERALI (PROPRIETA, VALORE) values (:pP, :pV)", oPars)
+        End If
+    End Sub
+
+    Private Function Proprieta(cName As String) As String
+        Dim rs As IRecordSet = oConn.ExecuteQuery("select VALORE from PROPRIETA_GENERALI where PROPRIETA = :pP", New clsParameters(":pP", cName))
+        Return If(rs.EOF, Nothing, rs.Fields("VALORE").Value.ToString)
+    End Function
+
+    ''' <summary>Activates the launcher's window and clicks dy from its centre (where the round menu stands) until until() holds.</summary>
+    Private Shared Function ClickMenu(p As Process, w As IntPtr, dy As Integer, until As Func(Of Boolean)) As Boolean
+        ' the menu is built once the window is activated and its options have come out from the centre
+        For i = 1 To 10
+            XDisplay.Activate(w)
+            Threading.Thread.Sleep(2000)
+            XDisplay.Click(w, 0, dy)
+            Threading.Thread.Sleep(3000)
+            If until() Then Return True
+        Next
+        Return False
+    End Function
+
+    <Fact>
+    Public Sub StartShowsTheRoundMenuAndItsCentreExits()
+        Dim p = XDisplay.StartProgram(XDisplay.ProgramPath("015_EvolutionMain", "EvolutionMain.exe"))
+        Try
+            Dim w = XDisplay.WaitWindow(p, Function(n) n = "Evolution", 120, True)
+            Assert.NotEqual(IntPtr.Zero, w)
+            Assert.True(ClickMenu(p, w, 0, Function() p.HasExited))
+            Assert.Equal(0, p.ExitCode)
+        Finally
+            If Not p.HasExited Then p.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheTillEntryRunsTheTillAndComesBackToTheMenu()
+        Dim p = XDisplay.StartProgram(XDisplay.ProgramPath("015_EvolutionMain", "EvolutionMain.exe"))
+        Try
+            Dim w = XDisplay.WaitWindow(p, Function(n) n = "Evolution", 120, True)
+            Assert.NotEqual(IntPtr.Zero, w)
+            ' 01_CASSA stands at the top of the circle (radius 350 less half an image, a line and a margin)
+            Dim wEsci As IntPtr
+            Assert.True(ClickMenu(p, w, -292, Function()
+                                                    wEsci = XDisplay.WaitWindow(p, Function(n) n = "ESCI", 1)
+                                                    Return wEsci <> IntPtr.Zero
+                                                End Function))
+            Threading.Thread.Sleep(2000)
+            XDisplay.Click(wEsci)
+            ' "Chiudere l'applicazione ?" Si: the till ends and the launcher's menu is back
+            Dim wSi = XDisplay.WaitWindow(p, Function(n) n = "&Si", 30)
+            Assert.NotEqual(IntPtr.Zero, wSi)
+            XDisplay.Click(wSi)
+            Assert.True(ClickMenu(p, w, 0, Function() p.HasExited))
+            Assert.Equal(0, p.ExitCode)
+        Finally
+            If Not p.HasExited Then p.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AWorkstationNotRegisteredIsOfferedToRegiaOrStopsTheStart()
+        Dim p = XDisplay.StartProgram(XDisplay.ProgramPath("015_EvolutionMain", "EvolutionMain.exe"), Nothing, "t015nopc")
+        Try
+            Assert.NotEqual(IntPtr.Zero, XDisplay.WaitWindow(p, Function(n) n.StartsWith("Postazione non abilitata."), 120))
+            Dim wNo = XDisplay.WaitWindow(p, Function(n) n = "&No", 10)
+            Threading.Thread.Sleep(1000)
+            XDisplay.Click(wNo)
+            ' refused: no launcher, the program ends
+            Assert.Equal(IntPtr.Zero, XDisplay.WaitWindow(p, Function(n) n = "Evolution", 60, True))
+            Assert.True(p.HasExited)
+        Finally
+            If Not p.HasExited Then p.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WithOperatorLoginAWrongPasswordIsRefusedAndTheRightOneOpensTheLauncher()
+        Dim cLogin = Proprieta("LOGIN_EVMAIN")
+        SetProprieta("LOGIN_EVMAIN", "ABILITATO")
+        Dim p As Process = Nothing
+        Try
+            p = XDisplay.StartProgram(XDisplay.ProgramPath("015_EvolutionMain", "EvolutionMain.exe"))
+            Dim wLogin = XDisplay.WaitWindow(p, Function(n) n = "Login", 120)
+            Assert.NotEqual(IntPtr.Zero, wLogin)
+            Threading.Thread.Sleep(2000)
+            XDisplay.Type(wLogin, "admin" & vbTab & "sbagliata" & vbCr)
+            Assert.NotEqual(IntPtr.Zero, XDisplay.WaitWindow(p, Function(n) n = "Accesso negato.", 30))
+            XDisplay.Type(wLogin, New String(vbBack, 12) & "admin" & vbCr)
+            Dim w = XDisplay.WaitWindow(p, Function(n) n = "Evolution", 60, True)
+            Assert.NotEqual(IntPtr.Zero, w)
+            Assert.True(ClickMenu(p, w, 0, Function() p.HasExited))
+        Finally
+            If p IsNot Nothing AndAlso Not p.HasExited Then p.Kill()
+            SetProprieta("LOGIN_EVMAIN", cLogin)
+        End Try
+    End Sub
+
+    <Theory>
+    <InlineData("", "11_TASTIERE", "frmListaTastiere", "ROOT")>
+    <InlineData("03_REGIA", "01_IMPOSTAZIONI_GENERALI", "frmImpostazioni", "03_REGIA")>
+    <InlineData("03_REGIA", "02_TASTIERE", "frmListaTastiere", "03_REGIA")>
+    <InlineData("03_REGIA", "03_STAMPANTI", "frmStampanti", "03_REGIA")>
+    <InlineData("03_REGIA", "04_REGIA_POSTAZIONI", "frmPostazioni", "03_REGIA")>
+    <InlineData("03_REGIA", "05_REGIA_SALE", "frmMenuCostruzioneSale", "03_REGIA")>
+    <InlineData("03_REGIA", "06_REGIA_PROMOZIONI", "frmRegiaEvBoxCassaCinema", "03_REGIA")>
+    <InlineData("03_REGIA", "07_VENDITORI", "frmEditTable", "03_REGIA")>
+    <InlineData("03_REGIA", "08_FUNZIONI_EXTERNAL", "frmBoxMenu", "03_REGIA")>
+    <InlineData("03_REGIA", "09_WEB_UPDATE", "", "03_REGIA")>
+    <InlineData("12_MAGAZZINO", "01_CODIFICA_ARTICOLI", "frmMainArticoli", "12_MAGAZZINO")>
+    <InlineData("12_MAGAZZINO", "02_CODIFICA_ANAGRAFICA", "frmAnagrafica", "12_MAGAZZINO")>
+    <InlineData("12_MAGAZZINO", "03_INVENTARIO", "frmListaDocumentiMagazzino(DocSottoscortaAnteprima)", "12_MAGAZZINO")>
+    <InlineData("12_MAGAZZINO", "04_SCARICO_MERCE_VENDUTA", "frmScaricoVendite", "12_MAGAZZINO")>
+    <InlineData("12_MAGAZZINO", "12_ORDINE_FORNITORE", "frmListaDocumentiMagazzino(OrdV_PAGATO_IN_NEGOZIO)", "12_MAGAZZINO")>
+    <InlineData("12_MAGAZZINO", "05_ENTRATA_MERCE", "frmListaDocumentiMagazzino(Carico)", "12_MAGAZZINO")>
+    <InlineData("12_MAGAZZINO", "06_USCITA_MERCE", "frmBoxMenu", "12_MAGAZZINO")>
+    <InlineData("12_MAGAZZINO", "08_OTTIMIZZAZIONE_ARCHIVI", "frmStoricizza", "12_MAGAZZINO")>
+    <InlineData("12_MAGAZZINO", "09_RICONOSCIMENTO", "frmGetBarCode", "12_MAGAZZINO")>
+    <InlineData("12_MAGAZZINO", "11_LISTINI", "frmGridLiistini", "12_MAGAZZINO")>
+    <InlineData("12_MAGAZZINO", "12_FATTURE_NCC", "frmBoxMenu,frmListaDocumentiMagazzino(FattureDaPagare)", "12_MAGAZZINO")>
+    <InlineData("08_LINGUE", "99_TRANSLATE", "frmTranslate", "08_LINGUE")>
+    Public Sub MenuEntryOpensItsScreenAndComesBack(cMenu As String, cKey As String, cScreen As String, cBackTo As String)
+        OpenMain()
+        tmrBoxes = Ui012.AnswerBoxes(DialogResult.No, aMessages)
+        tmrClose.Start()
+        Try
+            If cMenu <> "" Then Choose(cMenu)
+            Choose(cKey)
+        Finally
+            tmrClose.Stop()
+            tmrBoxes.Stop()
+        End Try
+        ' a document list tells its kind of document
+        Dim cOpened As String = String.Join(",", aOpened.Select(Function(f) f.GetType.Name & If(TypeOf f Is TorviRen.frmListaDocumentiMagazzino, "(" & Ui012.Field(f, "nIdTipDoc").ToString & ")", "")).Distinct)
+        Assert.True(cOpened = cScreen, cOpened & " | " & String.Join(" | ", aOpened.Select(Function(f) f.Text)) & " | " & String.Join(" | ", aMessages))
+        Assert.True(oMain.Visible)
+        Assert.Equal(cBackTo, Menu().CurrentMenuOption)
+    End Sub
+
+    <Fact>
+    Public Sub OperatorsOpenOnTheCinemaSchemaOrOnTheMainOne()
+        OpenMain()
+        tmrBoxes = Ui012.AnswerBoxes(DialogResult.No, aMessages)
+        tmrClose.Start()
+        Try
+            Choose("02_OPERATORI")
+            ' without a cinema schema the main connection is handed on
+            CType(Ui012.Field(oMain, "oThreadExistCinema"), Threading.Thread).Join()
+            oMain.GetType.GetField("lExistCinema", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(oMain, False)
+            Choose("02_OPERATORI")
+            Choose("11_TASTIERE")
+        Finally
+            tmrClose.Stop()
+            tmrBoxes.Stop()
+        End Try
+        Dim aGestione = aOpened.OfType(Of GestioneOperatori.frmMainGestioneOperatori).ToList
+        Assert.Equal(2, aGestione.Count)
+        Dim oCinema As IConnection = Ui012.Field(aGestione(0), "Conn")
+        Assert.Contains("user=cinema", oCinema.ConnectionString)
+        Assert.Same(oConn, Ui012.Field(aGestione(1), "Conn"))
+        ' the main connection, closed after operators, serves the next entry
+        Assert.IsType(Of DralaVex.frmListaTastiere)(aOpened.Last)
+        Assert.Equal("ROOT", Menu().CurrentMenuOption)
+    End Sub
+
+    <Fact>
+    Public Sub ALanguageEntrySetsTheCultureAndRebuildsTheMainMenu()
+        OpenMain()
+        Choose("08_LINGUE")
+        Assert.Equal("English", CType(Menu().Options("02_INGLESE"), clsCircleMenuSingleOption).Desc)
+        Choose("02_INGLESE")
+        Assert.Equal("en-US", clsCulturMessages.CulturName)
+        Assert.Equal("ROOT", Menu().CurrentMenuOption)
+        Choose("EXIT")
+        Assert.Equal(DialogResult.OK, oMain.DialogResult)
+    End Sub
+
+    <Fact>
+    Public Sub BranchesNeedPropagationAndABranchWhoseAliasConnects()
+        Dim cFlag = Proprieta("FLG_PROPAGAZIONE")
+        Dim nId As Long = CLng(CType(oConn.ExecuteQuery("select max(IDANAGRAFICA) as ID from ANAGRAFICA where IDANAGRAFICA not in (select IDANAGRAFICA from FILIALI)"), IRecordSet).Fields("ID").Value)
+        Dim cAlias As String = "t015" & Guid.NewGuid.ToString("N").Substring(0, 6)
+        Environment.SetEnvironmentVariable("EV_DB_SCHEMA_" & cAlias.ToUpper, "t015_nessuna")
+        OpenMain()
+        tmrBoxes = Ui012.AnswerBoxes(DialogResult.OK, aMessages)
+        Try
+            SetProprieta("FLG_PROPAGAZIONE", "DISABILITATO")
+            Choose("12_MAGAZZINO")
+            Choose("10_FILIALI")
+            Pump(300)
+            SetProprieta("FLG_PROPAGAZIONE", "ABILITATO")
+            Dim oPars As New clsParameters(":pID", nId)
+            oPars.Add(":pTNS", cAlias)
+            oConn.ExecuteNonQuery("insert into FILIALI (IDANAGRAFICA, TNS_NAME, ENABLED) values (:pID, :pTNS, 1)", oPars)
+            Choose("10_FILIALI")
+            Assert.Equal("10_FILIALI", Menu().CurrentMenuOption)
+            Dim cDescr As String = CType(oConn.ExecuteQuery("select DESCR from ANAGRAFICA where IDANAGRAFICA = :pID", New clsParameters(":pID", nId)), IRecordSet).Fields("DESCR").Value.ToString
+            Dim tmrBranch As New Timer With {.Interval = 100}
+            AddHandler tmrBranch.Tick, Sub()
+                                           Dim f = Application.OpenForms.OfType(Of frmBoxMenu).FirstOrDefault(Function(x) x.Visible)
+                                           If f Is Nothing Then Return
+                                           tmrBranch.Stop()
+                                           Ui012.Find(Of clsBoxButton)(f, Function(b) b.Text = cDescr).PerformClick()
+                                       End Sub
+            tmrBranch.Start()
+            Try
+                Choose("03_INVENTARI_FILIALI")
+            Finally
+                tmrBranch.Stop()
+            End Try
+        Finally
+            tmrBoxes.Stop()
+            oConn.ExecuteNonQuery("delete from FILIALI where TNS_NAME = :pTNS", New clsParameters(":pTNS", cAlias))
+            SetProprieta("FLG_PROPAGAZIONE", cFlag)
+        End Try
+        Assert.Equal({"Funzione non abilitata.", "Errore di connessione."}, aMessages)
+        Assert.Equal("10_FILIALI", Menu().CurrentMenuOption)
+    End Sub
+End Class

@@ -1,0 +1,54 @@
+Imports System.Windows.Forms
+Imports Priradex.Data
+
+''' <summary>017's workstations (frmPostazioni): a new till with its keyboard, cash drawer and receipt printer, and the checks before the save.</summary>
+<Collection("DralaVex")>
+Public Class WorkstationsTests
+
+    <Fact> Public Sub NewTillSavesKeyboardAndReceiptPrinter()
+        Dim oSeed = Db009.OpenChecked()
+        Dim aClean = {"delete from POSTAZIONI_TIPDOC_STAMPANTI where IDPOSTAZIONE in (select IDPOSTAZIONE from POSTAZIONI where DESCR = 'CASSA 017')",
+                      "delete from TASTIERE_POSTAZIONI where IDPOSTAZIONE in (select IDPOSTAZIONE from POSTAZIONI where DESCR = 'CASSA 017')",
+                      "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE in (select IDPOSTAZIONE from POSTAZIONI where DESCR = 'CASSA 017')",
+                      "delete from POSTAZIONI where DESCR = 'CASSA 017'",
+                      "delete from STAMPANTI where IDPRINT = 9171", "delete from TASTIERE where IDTASTIERA = 9172", "delete from ZONE_LOCALE where IDZONA = 9173"}
+        For Each cSql In aClean.Concat({"insert into STAMPANTI (IDPRINT, NOME, TIPO, MODELLO, PARAMETRI) values (9171, 'STAMPANTE 017', 'FS', 'DEMO FISCALE', '')",
+                          "insert into TASTIERE (IDTASTIERA, DESCR, TIPO) values (9172, 'PROVA017 CASSA', 0)",
+                          "insert into ZONE_LOCALE (IDZONA, DESCR) values (9173, 'ZONA 017')"})
+            oSeed.ExecuteNonQuery(cSql)
+        Next
+        oSeed.Close()
+        Dim msgs = SettingsTests.Drive(Function(c) New DralaVex.frmPostazioni(c),
+            Sub(f, c)
+                Ui017.Click(f, "btnNew")
+                Ui017.Click(f, "btnSaveCassa")
+                SettingsTests.Ctl(Of TextBox)(f, "txtDESCR").Text = "CASSA 017"
+                Dim cmbTipo = SettingsTests.Ctl(Of ComboBox)(f, "cmbTipoIdentificativo")
+                cmbTipo.SelectedIndex = 0
+                SettingsTests.Ctl(Of TextBox)(f, "txtIDSecurity").Text = "PC017"
+                Dim cmbZona = SettingsTests.Ctl(Of ComboBox)(f, "cmbZona")
+                cmbZona.SelectedItem = cmbZona.Items.Cast(Of ClassiInterfaccia.clsItemComboStandard).First(Function(i) i.Id.ToString = "9173")
+                Dim cmbTas = SettingsTests.Ctl(Of ComboBox)(f, "cmbTastiere")
+                cmbTas.SelectedItem = cmbTas.Items.Cast(Of Object).First(Function(i) CLng(i.ID) = 9172)
+                Dim cmbCash = SettingsTests.Ctl(Of ComboBox)(f, "cmbCashDrawer")
+                cmbCash.SelectedItem = cmbCash.Items.Cast(Of ClassiInterfaccia.clsItemComboStandard).First(Function(i) i.Id.ToString = "IBM_CASH_DRAWER")
+                SettingsTests.Ctl(Of CheckBox)(f, "chkTipDocSCONTRINO").Checked = True
+                Dim cmbPrn = SettingsTests.Ctl(Of ComboBox)(f, "cmbPrinterSCONTRINO")
+                cmbPrn.SelectedItem = Nothing
+                Ui017.Click(f, "btnSaveCassa")
+                Assert.Null(Db009.Scalar(c, "select IDPOSTAZIONE from POSTAZIONI where DESCR = 'CASSA 017'"))
+                cmbPrn.SelectedItem = cmbPrn.Items.Cast(Of Printers.mdlPrintDef.clsPrinter).First(Function(p) p.IdPrint = 9171)
+                Ui017.Click(f, "btnSaveCassa")
+                Dim par As New clsParameters(":pID", Db009.Scalar(c, "select IDPOSTAZIONE from POSTAZIONI where DESCR = 'CASSA 017'"))
+                Assert.Equal(9172D, Db009.Scalar(c, "select IDTASTIERA from TASTIERE_POSTAZIONI where IDPOSTAZIONE = :pID", par))
+                Assert.Equal("IBM_CASH_DRAWER:COM=4;BAUDRATE=9600;PARITY=NONE;STOPBITS=ONE;DATABITS=8;",
+                             Db009.Scalar(c, "select VALORE from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'CASH_DRAWER'", par))
+                Assert.Equal(9171D, Db009.Scalar(c, "select IDPRINT from POSTAZIONI_TIPDOC_STAMPANTI where IDPOSTAZIONE = :pID and IDTIP_DOC = " &
+                                                 CLng(ClassiArticolo.ClassiArticoli.clsDocumento.DefTipiDocumento.SCONTR), par))
+                For Each cSql In aClean
+                    c.ExecuteNonQuery(cSql)
+                Next
+            End Sub)
+        Assert.Equal({"Inserire la descrizione della cassa", "Selezionare una stampante per gli Scontrini fiscali."}, msgs.ToArray)
+    End Sub
+End Class
