@@ -13,6 +13,7 @@ Partial Public Module mdlBaseClasses
         Dim sSQL As String = ""
         Dim oRecordSet As IRecordSet = Nothing
         Dim bCreateInventarioProvvisorio As Boolean = False
+        Dim bSeedModalita As Boolean = False
 
         '*** 20200215 - CONTROLLO ESISTENZA VISTA
         sSQL = "select "
@@ -385,14 +386,7 @@ Partial Public Module mdlBaseClasses
             sSQL = sSQL & " )"
 
             oConnection.ExecuteNonQuery(sSQL)
-
-            ' Seeds one row for every inventory id already in INVENTARIO or
-            ' INVENTARIO_PROVVISORIO. The outer DISTINCT turns an id found in both tables into a
-            ' single row, as the primary key on IDINVENTARIO requires. MINUS skips ids already
-            ' present in INV_MODALITA.
-            sSQL = "INSERT INTO INV_MODALITA (IDINVENTARIO, MODALITA) SELECT IDINVENTARIO, 'ABILTATO' AS MODALITA FROM (SELECT DISTINCT IDINVENTARIO FROM (SELECT DISTINCT IDINVENTARIO FROM INVENTARIO UNION ALL SELECT DISTINCT IDINVENTARIO FROM INVENTARIO_PROVVISORIO) MINUS SELECT IDINVENTARIO FROM INV_MODALITA)"
-
-            oConnection.ExecuteNonQuery(sSQL)
+            bSeedModalita = True
         End If
         oRecordSet.Close()
 
@@ -884,6 +878,16 @@ Partial Public Module mdlBaseClasses
             oRecordSet.MoveNext()
         Loop
         oRecordSet.Close()
+
+        If bSeedModalita Then
+            ' Once both inventory tables exist, seeds one row for every inventory id already in INVENTARIO or
+            ' INVENTARIO_PROVVISORIO. The outer DISTINCT turns an id found in both tables into a
+            ' single row, as the primary key on IDINVENTARIO requires. MINUS skips ids already
+            ' present in INV_MODALITA.
+            sSQL = "INSERT INTO INV_MODALITA (IDINVENTARIO, MODALITA) SELECT IDINVENTARIO, 'ABILTATO' AS MODALITA FROM (SELECT DISTINCT IDINVENTARIO FROM (SELECT DISTINCT IDINVENTARIO FROM INVENTARIO UNION ALL SELECT DISTINCT IDINVENTARIO FROM INVENTARIO_PROVVISORIO) MINUS SELECT IDINVENTARIO FROM INV_MODALITA)"
+
+            oConnection.ExecuteNonQuery(sSQL)
+        End If
 
         '*** BACK_INVENTARIO_PROVVISORIO
         '*** 20170427

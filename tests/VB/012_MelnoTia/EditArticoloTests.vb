@@ -1,5 +1,6 @@
 Imports System.Windows.Forms
 Imports Priradex.Data
+Imports ClassiArticolo
 Imports ClassiArticolo.ClassiArticoli
 Imports MelnoTia
 
@@ -61,6 +62,66 @@ Public Class EditArticoloTests
             End Using
         Next
         Assert.Equal(0D, Db009.Scalar(oConn, "select count(*) from ARTICOLI where DESCR = 'CHINOTTO'"))
+        oConn.Close()
+    End Sub
+
+    ''' <summary>A component dragged onto the bill of materials (frmDistintaBase, as the article editor opens it) with its
+    ''' quantity is saved; the expanded bill the inventory reads gets it, and the bill is the article's from now on.</summary>
+    <Fact>
+    Public Sub BillOfMaterialsIsSavedAndExpanded()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        oConn.ExecuteNonQuery("delete from DISTINTA_BASE where IDARTICOLO_PADRE = 9101")
+        Dim msgs As New List(Of String)
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.Yes, msgs)
+        Try
+            Using f As New frmDistintaBase(oConn, New clsArticolo(9101, oConn))
+                f.Show()
+                Application.DoEvents()
+                Ui012.Invoke(f, "frmDistintaBase_Activated", f, EventArgs.Empty) ' loads the article's bill, as the first activation does
+                Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) b.Name = "btnModificaDistinta").PerformClick()
+                Dim oNode As New clsNodeTreeViewItem(9104, "LIMONE") With {.TypeOfItem = clsNodeTreeViewItem.DefTypeOfItem.Articolo, .Articolo = New clsArticolo(9104, oConn)}
+                Dim oGrid = Ui012.Find(Of DataGridView)(f, Function(g) g.Name = "dgvComponenti")
+                Ui012.Invoke(f, "dgvComponenti_DragDrop", oGrid, New DragEventArgs(New DataObject(oNode), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+                oGrid.Rows(0).Cells(oGrid.Columns.Cast(Of DataGridViewColumn).Single(Function(c) c.DataPropertyName = "QTA").Index).Value = 0.5D
+                Ui012.Find(Of clsDateTimePikerValidita)(f, Function(d) d.Name = "dtFINE").TipoValore = TipoValoreData.Indefinito ' no end, as the user picks it
+                Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) b.Name = "btnSalva").PerformClick()
+                Assert.True(f.DialogResult = DialogResult.OK, String.Join("|", msgs))
+            End Using
+        Finally
+            tmr.Stop()
+        End Try
+        Dim nIdDistinta = Db009.Scalar(oConn, "select IDDISTINTA from DISTINTA_BASE where IDARTICOLO_PADRE = 9101 and IDARTICOLO = 9104 and QTA = 0.5")
+        Assert.NotNull(nIdDistinta)
+        Assert.Equal(CDec(nIdDistinta), CDec(Db009.Scalar(oConn, "select F_IDDISTINTA_ARTICOLO(9101, SYSDATE) from DUAL")))
+        Assert.Equal(0.5D, CDec(Db009.Scalar(oConn, "select QTA from DISTINTA_BASE_ESPANSA where IDDISTINTA = :pID and IDARTICOLO_PADRE = 9101 and IDARTICOLO = 9104", New clsParameters(":pID", nIdDistinta))))
+        oConn.ExecuteNonQuery("delete from DISTINTA_BASE where IDARTICOLO_PADRE = 9101")
+        oConn.Close()
+    End Sub
+
+    ''' <summary>Cost detail (frmDettaglioCogsArticolo, from the article editor): the sale price with the current purchase
+    ''' cost and the cost's share of the net price.</summary>
+    <Fact>
+    Public Sub CostDetailGivesTheCostShareOfTheNetPrice()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        For Each cSql In {"delete from LISTINO where IDLISTINO = 9106",
+                          "insert into LISTINI_ARTICOLI (IDLISTINO, IDARTICOLO, IDANAGRAFICA, IDTIPO_LISTINO, IDVARIANTE, IDVALUTA) values (9106, 9101, 0, 1, 0, 'EUR')",
+                          "insert into LISTINO (IDPREZZO, IDLISTINO, IDSTATO, IDIVA, IMPORTO, IMPONIBILE, VAL_IVA, ARROTONDAMENTO, PREZZO_VARIABILE, QTA_MIN, QTA_MAX, QTA_UNI, INIZIO_IDPREZZO) values (9107, 9106, 0, 1, 1.22, 1, 0.22, 2, 0, 0, 0, 1, TO_DATE('01-01-2020','DD-MM-YYYY'))"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Using f As New frmDettaglioCogsArticolo(oConn, New clsArticolo(9101, oConn, True), 0, 0)
+            f.Show()
+            Dim oGrid = Ui012.Find(Of DataGridView)(f, Function(g) g.Name = "dgvRows")
+            Dim tEnd = Now.AddSeconds(10)
+            Do While oGrid.Rows.Count = 0 AndAlso Now < tEnd
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            Loop
+            Dim oRow = oGrid.Rows(0)
+            Assert.Equal("2.05|1|48.78 %", String.Join("|", CDec(oRow.Cells("PREZZO_NETTO").Value), CDec(oRow.Cells("COSTO").Value), oRow.Cells("COGS").Value).Replace(",", "."))
+        End Using
+        oConn.ExecuteNonQuery("delete from LISTINO where IDLISTINO = 9106")
         oConn.Close()
     End Sub
 

@@ -78,4 +78,32 @@ Public Class MainArticoliTests
         Assert.Empty(errs)
     End Sub
 
+    ''' <summary>Courtesy receipts, "Associazione": the grid of articles by receipt model; enabling a model for an article links them.</summary>
+    <Fact>
+    Public Sub CourtesyReceiptModelIsLinkedToAnArticle()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        For Each cSql In {"delete from ARTICOLI_SCONTRINI_CORTESIA where IDARTICOLO = 9101 or IDCORTESIA = 9120", "delete from MODELLI_SCONTRINI_CORTESIA where IDCORTESIA = 9120",
+                          "insert into MODELLI_SCONTRINI_CORTESIA (IDCORTESIA, DESCR) values (9120, 'CORTESIA REGALO')"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 For Each g In Application.OpenForms.OfType(Of ClassiInterfaccia.frmGridEditDataTable).Where(Function(x) x.Visible).ToList
+                                     g.TableData.Select("IDARTICOLO = 9101")(0)("CORTESIA_9120") = "ABILITATO"
+                                     Ui012.Find(Of Button)(g, Function(b) b.Name = "btnOK").PerformClick()
+                                 Next
+                             End Sub
+        Try
+            tmr.Start()
+            Using f As New frmMainArticoli(oConn)
+                Ui012.Invoke(f, "LinkScontriniCortesiaArticoli")
+            End Using
+        Finally
+            tmr.Stop()
+        End Try
+        Assert.Equal(1D, Db009.Scalar(oConn, "select count(*) from ARTICOLI_SCONTRINI_CORTESIA where IDARTICOLO = 9101 and IDCORTESIA = 9120"))
+        oConn.Close()
+    End Sub
+
 End Class

@@ -71,4 +71,31 @@ Public Class PromozioniScontiTests
         oConn.Close()
     End Sub
 
+    ''' <summary>The operator login that guards promotions and discount codes: a wrong password is refused on the form, an
+    ''' operator whose group holds EDIT_PROMOZIONI gets in.</summary>
+    <Fact>
+    Public Sub OperatorWithThePermissionLogsIn()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        For Each cSql In {"delete from PWD_OPERATORI where IDOPERATORE = 9140", "delete from GRUPPI_OPERATORI_LINK where IDOPERATORE = 9140",
+                          "delete from OPERAZIONI_ABILITATE_GRUPPI where IDGRUPPO = 9141", "delete from OPERATORI where IDOPERATORE = 9140",
+                          "insert into OPERATORI (IDOPERATORE, LOGIN, PASSWORD, NOME, IDSTATO_RIGA) values (9140, 't012', 'segreta', 'CASSIERE PROMO', 0)",
+                          "insert into PWD_OPERATORI (IDOPERATORE, PASSWORD, DATA_INS) values (9140, UPPER(MD5('segreta')), SYSDATE)",
+                          "insert into GRUPPI_OPERATORI_LINK (IDGRUPPO, IDOPERATORE) values (9141, 9140)",
+                          "insert into OPERAZIONI_ABILITATE_GRUPPI (IDOPERAZIONE, IDGRUPPO) values ('EDIT_PROMOZIONI', 9141)"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Using f As New frmLoginUserMelnoTia(oConn, "EDIT_PROMOZIONI")
+            f.Show()
+            Application.DoEvents()
+            For Each cPsw In {"sbagliata", "segreta"}
+                Ui012.Find(Of TextBox)(f, Function(t) t.Name = "txtLOGIN").Text = "t012"
+                Ui012.Find(Of TextBox)(f, Function(t) t.Name = "txtPASSWORD").Text = cPsw
+                Press(f, "btnOK")
+                Assert.Equal(If(cPsw = "segreta", DialogResult.OK, DialogResult.None), f.DialogResult)
+            Next
+            Assert.Equal(9140L, f.Operatore.IdOperatore)
+        End Using
+        oConn.Close()
+    End Sub
+
 End Class
