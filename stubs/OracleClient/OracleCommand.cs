@@ -247,6 +247,8 @@ namespace System.Data.OracleClient
                 s = Regex.Replace(s, @"\bempty_[bc]lob\s*\(\s*\)", "''", RegexOptions.IgnoreCase);
                 // LEFT and RIGHT are reserved in MariaDB: as a column name (no function call, no join) they are quoted
                 s = Regex.Replace(s, @"(?<![\w$#@:""])\b(LEFT|RIGHT)\b(?!\s*\()(?!\s+(?:OUTER\s+)?JOIN\b)", "\"$1\"", RegexOptions.IgnoreCase);
+                // DELETE FROM t alias WHERE ..: MariaDB 10.11 takes a table alias only in its multi-table form DELETE FROM alias USING t alias
+                if (sb.Length == 0) s = Regex.Replace(s, @"^(\s*DELETE\s+FROM\s+)([\w.$#]+)\s+(?!WHERE\b)(\w+)(?=\s+WHERE\b)", "$1$3 USING $2 $3", RegexOptions.IgnoreCase);
                 sb.Append(s);
             }
             var dates = new HashSet<string>(Parameters.Where(p => p.Value is DateTime).Select(p => p.BareName), StringComparer.OrdinalIgnoreCase);

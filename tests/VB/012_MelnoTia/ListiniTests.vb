@@ -31,7 +31,7 @@ Public Class ListiniTests
             Ui012.Invoke(f, "OpenEdit", oPrezzo)
             CType(Ui012.Field(f, "dtTermin"), clsDateTimePikerValidita).TipoValore = TipoValoreData.Immediato
             Assert.True(Ui012.Invoke(f, "SetEdit"), String.Join("|", msgs))
-            Dim oNuovo = Rows(f).Single(Function(r) r.Cells("IDPREZZO").Value = -1)
+            Dim oNuovo = Rows(f).First(Function(r) r.Cells("IDPREZZO").Value = -1) ' the head office's row comes before the branches'
             Ui012.Invoke(f, "OpenEdit", oNuovo)
             CType(Ui012.Field(f, "oTxtPrezzo"), TextBox).Text = "3,00"
             Assert.True(Ui012.Invoke(f, "SetEdit"))

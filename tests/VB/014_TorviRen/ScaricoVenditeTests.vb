@@ -73,7 +73,8 @@ Public Class ScaricoVenditeTests
         Dim msgs As New List(Of String)
         Dim tmr = DocMagazzinoTests.Answer(DialogResult.OK, msgs)
         Try
-            oConn.ExecuteNonQuery("update PROPRIETA_GENERALI set VALORE = 'DISABILITATO' where PROPRIETA = 'FLG_SCARICO_VENDITE'")
+            oConn.ExecuteNonQuery("delete from PROPRIETA_GENERALI where PROPRIETA = 'FLG_SCARICO_VENDITE'")
+            oConn.ExecuteNonQuery("insert into PROPRIETA_GENERALI (PROPRIETA, VALORE) values ('FLG_SCARICO_VENDITE', 'DISABILITATO')")
             Assert.False(MdlDocEntrataUscita.ScaricoVendite(oConn, True, Today, False))
         Finally
             tmr.Stop()

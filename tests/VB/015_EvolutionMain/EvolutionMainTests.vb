@@ -299,4 +299,160 @@ Public Class EvolutionMainTests
         Assert.Equal({"Funzione non abilitata.", "Errore di connessione."}, aMessages)
         Assert.Equal("10_FILIALI", Menu().CurrentMenuOption)
     End Sub
+
+    ''' <summary>Opens the branch menu on the launcher; the timer returned picks the branch FILIALE (db/) in the list and
+    ''' keeps and closes any other screen but the one named by cKeep.</summary>
+    Private Function OpenBranchMenu(Optional cKeep As String = "") As Timer
+        Environment.SetEnvironmentVariable("EV_DB_SCHEMA_FILIALE", "filiale")
+        OpenMain()
+        Choose("12_MAGAZZINO")
+        Choose("10_FILIALI")
+        Dim tmrBranch As New Timer With {.Interval = 100}
+        AddHandler tmrBranch.Tick, Sub()
+                                       For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.Opacity > 0 AndAlso x.Name <> cKeep AndAlso Not TypeOf x Is frmEvolutionMain AndAlso Not TypeOf x Is frmMsgBoxInternal AndAlso Not TypeOf x Is frmWaitMessage).ToList
+                                           Dim b = Ui012.Find(Of clsBoxButton)(f, Function(x) x.Text = "FILIALE")
+                                           If TypeOf f Is frmBoxMenu AndAlso b IsNot Nothing Then
+                                               b.PerformClick()
+                                           Else
+                                               If Not aOpened.Contains(f) Then aOpened.Add(f)
+                                               f.Close()
+                                           End If
+                                       Next
+                                   End Sub
+        tmrBranch.Start()
+        Return tmrBranch
+    End Function
+
+    ''' <summary>Each branch entry: the branch is chosen in the list and the screen opens on its data (cOn: the alias the
+    ''' screen's connection names; the keyboards per zone are the head office's).</summary>
+    <Theory>
+    <InlineData("03_INVENTARI_FILIALI", "frmListaDocumentiMagazzino", "FILIALE")>
+    <InlineData("04_ENTRATE_MERCE_FILIALI", "frmListaDocumentiMagazzino", "FILIALE")>
+    <InlineData("05_USCITE_MERCE_FILIALI", "frmBoxMenu", "")>
+    <InlineData("06_STORNI_FILIALI", "frmLoginUser", "FILIALE")>
+    <InlineData("07_FILIALI_TASTIERE", "frmTastiereFilialiZone", "evolution")>
+    <InlineData("08_ORDINI_FILIALI", "frmListaDocumentiMagazzino", "FILIALE")>
+    Public Sub BranchEntryOpensItsScreenOnTheBranch(cKey As String, cScreen As String, cOn As String)
+        Dim cFlag = Proprieta("FLG_PROPAGAZIONE")
+        SetProprieta("FLG_PROPAGAZIONE", "ABILITATO")
+        tmrBoxes = Ui012.AnswerBoxes(DialogResult.No, aMessages)
+        Dim tmrBranch As Timer = Nothing
+        Try
+            tmrBranch = OpenBranchMenu()
+            Choose(cKey)
+        Finally
+            If tmrBranch IsNot Nothing Then tmrBranch.Stop()
+            tmrBoxes.Stop()
+            SetProprieta("FLG_PROPAGAZIONE", cFlag)
+        End Try
+        Dim cOpened As String = String.Join(",", aOpened.Select(Function(f) f.GetType.Name).Distinct)
+        Assert.True(cOpened = cScreen, cOpened & " | " & String.Join(" | ", aMessages))
+        Assert.Equal("10_FILIALI", Menu().CurrentMenuOption)
+        If cOn = "" Then Return
+        Dim oConnBranch As IConnection = aOpened.Select(Function(f) f.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Where(Function(x) GetType(IConnection).IsAssignableFrom(x.FieldType)).Select(Function(x) CType(x.GetValue(f), IConnection)).FirstOrDefault(Function(c) c IsNot Nothing)).First
+        Assert.Contains("data source=" & cOn, oConnBranch.ConnectionString)
+    End Sub
+
+    ''' <summary>Propagation from the branch menu: the branch FILIALE is ticked and started; a head-office row reaches it.</summary>
+    <Fact>
+    Public Sub PropagationCopiesTheHeadOfficeToTheBranch()
+        Dim cFlag = Proprieta("FLG_PROPAGAZIONE")
+        SetProprieta("FLG_PROPAGAZIONE", "ABILITATO")
+        Dim cDescr = "T015 " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim nIdIva = CLng(CType(oConn.ExecuteQuery("select nvl(max(IDIVA), 0) + 1 as ID from IVA"), IRecordSet).Fields("ID").Value)
+        Dim oPars As New clsParameters(":pID", nIdIva)
+        oPars.Add(":pD", cDescr)
+        oConn.ExecuteNonQuery("insert into IVA (IDIVA, DESCR, PERC) values (:pID, :pD, 4)", oPars)
+        Dim oBranch = TestDb.Open("filiale")
+        ' the discount codes reach the branch anew: their update compares DATA_INS, which rows of other tests leave null
+        oBranch.ExecuteNonQuery("delete from CODICI_SCONTO")
+        oBranch.ExecuteNonQuery("delete from DECODE_FILIALE where TABLE_NAME = 'CODICI_SCONTO'")
+        tmrBoxes = Ui012.AnswerBoxes(DialogResult.No, aMessages)
+        Dim tmrBranch As Timer = Nothing
+        Dim tmrRun As New Timer With {.Interval = 200}
+        Dim lStarted As Boolean = False
+        AddHandler tmrRun.Tick, Sub()
+                                    Dim f = Application.OpenForms.OfType(Of ClassiArticolo.frmPropagazioneGenerale).FirstOrDefault(Function(x) x.Visible)
+                                    If f Is Nothing Then Return
+                                    Dim oRow = Ui012.Find(Of Control)(f, Function(c) c.GetType.Name = "usrProgressPropagazione" AndAlso Ui012.Invoke(c, "get_IdFiliale").ToString = "15")
+                                    If Not lStarted Then
+                                        Ui012.Invoke(oRow, "SetPropagazioneChecked", True)
+                                        lStarted = True
+                                        Ui012.Find(Of clsBoxButton)(f, Function(b) b.Name = "btnPropaga").PerformClick()
+                                    ElseIf CType(Ui012.Field(f, "oThreadPool"), SortedList).Values.Cast(Of Threading.Thread).All(Function(t) Not t.IsAlive) Then
+                                        ' Chiudi comes back while the branch still starts: the user waits for its end
+                                        Ui012.Find(Of clsBoxButton)(f, Function(b) b.Name = "btnEXIT").PerformClick()
+                                    End If
+                                End Sub
+        Try
+            tmrBranch = OpenBranchMenu("frmPropagazioneGenerale")
+            tmrRun.Start()
+            Choose("01_PROPAGAZIONE")
+            Assert.Equal(cDescr, CType(oBranch.ExecuteQuery("select DESCR from IVA where IDIVA = (select IDFILIALE from DECODE_FILIALE where TABLE_NAME = 'IVA' and COLUMN_NAME = 'IDIVA' and IDSOURCE = :pID)", New clsParameters(":pID", nIdIva)), IRecordSet).Fields("DESCR").Value)
+        Finally
+            tmrRun.Stop()
+            If tmrBranch IsNot Nothing Then tmrBranch.Stop()
+            tmrBoxes.Stop()
+            oConn.ExecuteNonQuery("delete from IVA where IDIVA = :pID", New clsParameters(":pID", nIdIva))
+            oBranch.ExecuteNonQuery("delete from IVA where DESCR = :pD", New clsParameters(":pD", cDescr))
+            oBranch.Close()
+            ' the run's log, written next to the program (here the test host)
+            For Each cLog In IO.Directory.GetFiles(IO.Path.GetDirectoryName(Reflection.Assembly.GetEntryAssembly.Location), "FILIALE_*.log")
+                IO.File.Delete(cLog)
+            Next
+            SetProprieta("FLG_PROPAGAZIONE", cFlag)
+        End Try
+        Assert.Equal("10_FILIALI", Menu().CurrentMenuOption)
+    End Sub
+
+    ''' <summary>Inventory date: leaving the date and dropping the lock drops it at the head office and on the branch.</summary>
+    <Fact>
+    Public Sub DroppingTheInventoryDateLockReachesTheBranch()
+        Dim cFlag = Proprieta("FLG_PROPAGAZIONE"), cLock = Proprieta("INVENTARIO_DATA_LOCK")
+        SetProprieta("FLG_PROPAGAZIONE", "ABILITATO")
+        SetProprieta("INVENTARIO_DATA_LOCK", "01/01/2020")
+        Dim oBranch = TestDb.Open("filiale")
+        oBranch.ExecuteNonQuery("delete from PROPRIETA_GENERALI where PROPRIETA = 'INVENTARIO_DATA_LOCK'")
+        oBranch.ExecuteNonQuery("insert into PROPRIETA_GENERALI (PROPRIETA, VALORE) values ('INVENTARIO_DATA_LOCK', '01/01/2020')")
+        tmrBoxes = Ui012.AnswerBoxes(DialogResult.Yes, aMessages)
+        Dim tmrBranch As Timer = Nothing
+        Try
+            tmrBranch = OpenBranchMenu()
+            Choose("02_DATA_INVENTARIO")
+            Assert.Equal({"Eliminare il vincolo della data minima dell'inventario ?"}, aMessages)
+            Assert.Null(Proprieta("INVENTARIO_DATA_LOCK"))
+            Assert.True(CType(oBranch.ExecuteQuery("select * from PROPRIETA_GENERALI where PROPRIETA = 'INVENTARIO_DATA_LOCK'"), IRecordSet).EOF)
+        Finally
+            If tmrBranch IsNot Nothing Then tmrBranch.Stop()
+            tmrBoxes.Stop()
+            oBranch.Close()
+            SetProprieta("FLG_PROPAGAZIONE", cFlag)
+            SetProprieta("INVENTARIO_DATA_LOCK", cLock)
+        End Try
+        Assert.Equal("frmDataInventario", aOpened.Single.GetType.Name)
+    End Sub
+
+    ''' <summary>Inventory mode: confirmed twice, the mode offered replaces the current one.</summary>
+    <Fact>
+    Public Sub TheInventoryModeIsSwitched()
+        Dim aNames = {"FLG_PROPAGAZIONE", "INVENTARIO_PROPONI_QTA_ATTESA", "INVENTARIO_PROPONI_QTA_ATTESA_SI", "INVENTARIO_PROPONI_QTA_ATTESA_NO"}
+        Dim aOld = aNames.Select(Function(n) Proprieta(n)).ToArray
+        For Each a In {({"FLG_PROPAGAZIONE", "ABILITATO"}), ({"INVENTARIO_PROPONI_QTA_ATTESA", "ABILITATO"}), ({"INVENTARIO_PROPONI_QTA_ATTESA_SI", "Quantita attesa"}), ({"INVENTARIO_PROPONI_QTA_ATTESA_NO", "Conta libera"})}
+            SetProprieta(a(0), a(1))
+        Next
+        tmrBoxes = Ui012.AnswerBoxes(DialogResult.Yes, aMessages)
+        Dim tmrBranch As Timer = Nothing
+        Try
+            tmrBranch = OpenBranchMenu()
+            Choose("02_MODALITA_INVENTARI_FILIALI")
+            Assert.Equal("DISABILITATO", Proprieta("INVENTARIO_PROPONI_QTA_ATTESA"))
+        Finally
+            If tmrBranch IsNot Nothing Then tmrBranch.Stop()
+            tmrBoxes.Stop()
+            For i = 0 To aNames.Length - 1
+                SetProprieta(aNames(i), aOld(i))
+            Next
+        End Try
+        Assert.Equal({"Modalità inventario:" & vbCrLf & "Quantita attesa" & vbCrLf & "Modificarla ?", "Passare alla Modalità inventario:" & vbCrLf & "Conta libera" & vbCrLf & "?"}, aMessages)
+    End Sub
 End Class
