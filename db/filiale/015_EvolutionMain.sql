@@ -61,3 +61,21 @@ DELIMITER ;
 -- the branch keeps provisional supplier orders, which the head office confirms (015 08_ORDINI_FILIALI)
 INSERT INTO PROPRIETA_GENERALI (PROPRIETA, VALORE, INSERTED, UPDATED) VALUES ('FLG_ORDINI_PROVVISORI', 'ABILITATO', SYSDATE, SYSDATE);
 COMMIT;
+
+-- the branch's own base rows (document types, causals, stock types, units, currencies) as a new install
+-- holds them: the head office's, into each of these tables that is still empty
+DELIMITER /
+DECLARE
+  cCols VARCHAR2(4000);
+BEGIN
+  FOR r IN (SELECT TABLE_NAME FROM information_schema.TABLES WHERE TABLE_SCHEMA = DATABASE() AND TABLE_TYPE = 'BASE TABLE'
+              AND UPPER(TABLE_NAME) IN ('TIPO_DOCUMENTO', 'CAUSALI', 'TIPO_CAUSALE', 'TIPO_GIACENZA', 'UDM', 'SCALA_UDM', 'VALUTA')) LOOP
+    SELECT GROUP_CONCAT(CONCAT('"', c.COLUMN_NAME, '"')) INTO cCols FROM information_schema.COLUMNS c
+      WHERE c.TABLE_SCHEMA = DATABASE() AND c.TABLE_NAME = r.TABLE_NAME
+        AND EXISTS (SELECT 1 FROM information_schema.COLUMNS e WHERE e.TABLE_SCHEMA = 'evolution' AND e.TABLE_NAME = c.TABLE_NAME AND e.COLUMN_NAME = c.COLUMN_NAME);
+    EXECUTE IMMEDIATE 'INSERT INTO ' || r.TABLE_NAME || ' (' || cCols || ') SELECT ' || cCols || ' FROM evolution.' || r.TABLE_NAME
+      || ' WHERE NOT EXISTS (SELECT 1 FROM ' || r.TABLE_NAME || ')';
+  END LOOP;
+END;
+/
+DELIMITER ;

@@ -32,7 +32,7 @@ Partial Public Class frmBoxBar
     ''' The first activation does the one-time setup and exits. Every later activation only takes
     ''' control of the purse, reopens the badge reader and restarts the timers.
     ''' </summary>
-    Private Sub frmBoxBar_Activated(sender As Object, e As EventArgs)
+    Private Sub frmBoxBar_Activated(sender As Object, e As EventArgs) Handles Me.Activated
 
         WriteLogControlloBorsellino(Date.Now.ToLongTimeString & " frmBoxBar_Activated." & vbCrLf)
 
@@ -499,19 +499,35 @@ Partial Public Class frmBoxBar
     ''' Apertura del Badge Reader
     ''' </summary>
     Private Sub OpenBadgeReader()
-
-        Exit Sub
-
+        If Not oBadgeReaderCom Is Nothing Then
+            ' Closing first removes any earlier handler so it is never attached twice.
+            CloseBadgeReader()
+            oBadgeReaderCom.OpenPort()
+            oDelegateBadgeReaderComDataReceived = AddressOf CaptureBadgeReaderDataReceived
+            AddHandler oBadgeReaderCom.DataReceived, oDelegateBadgeReaderComDataReceived
+        End If
     End Sub
 
     Private Sub CloseBadgeReader()
-
-        Exit Sub
-
+        If Not oBadgeReaderCom Is Nothing Then
+            If Not oDelegateBadgeReaderComDataReceived Is Nothing Then
+                RemoveHandler oBadgeReaderCom.DataReceived, oDelegateBadgeReaderComDataReceived
+                oDelegateBadgeReaderComDataReceived = Nothing
+            End If
+            oBadgeReaderCom.ClosePort()
+        End If
     End Sub
 
-
+    ''' <summary>
+    ''' The reader raises this on the serial port's thread: the code read goes to CheckCardNumber
+    ''' on the UI thread.
+    ''' </summary>
     Private Sub CaptureBadgeReaderDataReceived(Text As String)
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New HardwareInterfaces.clsBadgeReaderCom.DelegateDataReceived(AddressOf CaptureBadgeReaderDataReceived), Text)
+        Else
+            CheckCardNumber(Text)
+        End If
     End Sub
 
     ''' <summary>

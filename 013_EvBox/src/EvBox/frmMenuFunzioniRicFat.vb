@@ -336,7 +336,60 @@ Public Class frmMenuFunzioniRicFat
 
     End Sub
 
+    ''' <summary>
+    ''' Prints again an issued receipt or invoice, by document number, on a printer of its kind.
+    ''' Nothing in the database changes.
+    ''' </summary>
     Private Sub btnRistampaRicevuteFatture_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRistampaRicevuteFatture.Click
+
+        Dim frmgetNum As New frmNumeroIntero
+        Dim nIdDoc As Long = 0
+
+        Me.Hide()
+
+        Try
+            frmgetNum.MaxNumber = 0
+            frmgetNum.TopMost = True
+            frmgetNum.TextForm = "Numero Documento"
+            If frmgetNum.ShowDialog() = DialogResult.OK Then
+                nIdDoc = frmgetNum.Numero
+            End If
+            frmgetNum.Close()
+            frmgetNum.Dispose()
+
+            If nIdDoc > 0 Then
+                Dim oPars As New clsParameters(":pIDDOC", nIdDoc)
+                oPars.Add(":pRICEVUTA", CLng(clsDocumento.DefTipiDocumento.DocumentoRICEVUTA_FISCALE))
+                oPars.Add(":pFATTURA", CLng(clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA))
+                Dim rsDoc As IRecordSet = Me.oConnection.ExecuteQuery("select IDTIP_DOC from V_DOCUMENTI where IDDOC = :pIDDOC and IDTIP_DOC in (:pRICEVUTA, :pFATTURA)", oPars)
+
+                If Not rsDoc.EOF Then
+                    Dim oPrinterSelected As Object = Me.MenuGetIdPrinter(IIf(CLng(rsDoc.Fields("IDTIP_DOC").Value) = CLng(clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA), "FATTURE", "RICEVUTE"))
+                    If oPrinterSelected IsNot Nothing Then
+                        Select Case oPrinterSelected.Modello
+                            Case "EPSON IMPATTO"
+                                StampaRicevutaFattura_EpsonSerialeImpatto(nIdDoc, oPrinterSelected)
+                            Case "CUSTOM KUBE RETE"
+                                StampaRicevutaFattura_CustomKubeRete(nIdDoc, oPrinterSelected)
+                            Case "CUSTOM KUBE"
+                                StampaRicevutaFattura_CustomKubeSeriale(nIdDoc, oPrinterSelected)
+                            Case "EPSON TM-L90P"
+                                StampaRicevutaFattura_EpsonTML90Seriale(nIdDoc, oPrinterSelected)
+                            Case "DEMO NON FISCALE"
+                                StampaRicevutaFattura_DemoNonFiscale(nIdDoc, oPrinterSelected)
+                        End Select
+                    End If
+                Else
+                    BoxMsgBox.Message("Documento non trovato.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
+                End If
+                rsDoc.Close()
+            End If
+
+        Catch ex As Exception
+        End Try
+
+        Me.Show()
+
     End Sub
 
 #End Region
@@ -461,8 +514,20 @@ Public Class frmMenuFunzioniRicFat
 
     End Function
 
-    Private Function GetNomiTavoli() As String
-        Return ""
+    Private Function GetNomiTavoli(ByVal nIdDoc As Long) As String
+        ' The tables of the orders the document was billed from: its rows point at the order rows
+        ' (IDVEND_PREC), an order is the booking (IDPRENOTA) of its tables. Names by table id, "T1,T2".
+        Dim sToReturn As String = ""
+        Try
+            Dim oRec As IRecordSet = Me.oConnection.ExecuteQuery("select distinct U.IDUBICAZIONE, U.NOME from VENDITE V, VENDITE O, V_OCCUPAZIONE OC, UBICAZIONE U where V.IDDOC = :pIDDOC and O.IDVEND = V.IDVEND_PREC and OC.IDPRENOTA = O.IDDOC and U.IDUBICAZIONE = OC.IDUBICAZIONE order by U.IDUBICAZIONE", New clsParameters(":pIDDOC", nIdDoc))
+            While Not oRec.EOF
+                sToReturn &= If(sToReturn = "", "", ",") & oRec.Fields("NOME").Value.ToString
+                oRec.MoveNext()
+            End While
+            oRec.Close()
+        Catch ex As Exception
+        End Try
+        Return sToReturn
     End Function
 
     Function StampaRicevutaFattura_CustomKubeRete(ByVal nIdDoc As Long,
@@ -526,7 +591,7 @@ Public Class frmMenuFunzioniRicFat
                 oBill.header.Cameriere = ""
             End If
 
-            oBill.header.Tavolo = Me.GetNomiTavoli()
+            oBill.header.Tavolo = Me.GetNomiTavoli(nIdDoc)
 
             oBill.emittente.Denominazione = oDocumento.Mittente.Descr
             oBill.emittente.Indirizzo = oDocumento.Mittente.Indirizzo.Trim() + " " + oDocumento.Mittente.Civico
@@ -866,7 +931,7 @@ Public Class frmMenuFunzioniRicFat
             oBill.header.Cassa = Me.oClientPC.Descr
             oBill.header.Cameriere = ""
 
-            oBill.header.Tavolo = Me.GetNomiTavoli()
+            oBill.header.Tavolo = Me.GetNomiTavoli(nIdDoc)
 
             oBill.emittente.Denominazione = oDocumento.Mittente.Descr
             oBill.emittente.Indirizzo = oDocumento.Mittente.Indirizzo.Trim() + " " + oDocumento.Mittente.Civico
@@ -1153,7 +1218,7 @@ Public Class frmMenuFunzioniRicFat
 
             oBill.header.Cassa = ""
             oBill.header.Cameriere = ""
-            oBill.header.Tavolo = Me.GetNomiTavoli()
+            oBill.header.Tavolo = Me.GetNomiTavoli(nIdDoc)
 
             oBill.emittente.Denominazione = oDocumento.Mittente.Descr
             oBill.emittente.Indirizzo = oDocumento.Mittente.Indirizzo.Trim() + " " + oDocumento.Mittente.Civico
@@ -1458,7 +1523,7 @@ Public Class frmMenuFunzioniRicFat
 
             oBill.header.Cassa = ""
             oBill.header.Cameriere = ""
-            oBill.header.Tavolo = Me.GetNomiTavoli()
+            oBill.header.Tavolo = Me.GetNomiTavoli(nIdDoc)
 
             oBill.emittente.Denominazione = oDocumento.Mittente.Descr
             oBill.emittente.Indirizzo = oDocumento.Mittente.Indirizzo.Trim() + " " + oDocumento.Mittente.Civico
@@ -1639,7 +1704,7 @@ Public Class frmMenuFunzioniRicFat
 
             oBill.header.Cassa = ""
             oBill.header.Cameriere = ""
-            oBill.header.Tavolo = Me.GetNomiTavoli()
+            oBill.header.Tavolo = Me.GetNomiTavoli(nIdDoc)
 
             oBill.emittente.Denominazione = oDocumento.Mittente.Descr
             oBill.emittente.Indirizzo = oDocumento.Mittente.Indirizzo.Trim() + " " + oDocumento.Mittente.Civico

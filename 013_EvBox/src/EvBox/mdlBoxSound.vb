@@ -24,8 +24,11 @@ Namespace EvBox
                     If Async Then
                         oPlayer.Play()
                     Else
-                        oPlayer.PlaySync()
-                        oPlayer.Dispose()
+                        ' Played on its own thread and awaited for a bounded time: without a sound
+                        ' device Mono's PlaySync never returns.
+                        Dim oThread As New Threading.Thread(Sub() oPlayer.PlaySync()) With {.IsBackground = True}
+                        oThread.Start()
+                        If oThread.Join(5000) Then oPlayer.Dispose()
                     End If
                 Catch ex As Exception
                     ' No sound device or an unreadable wav: the till goes on silently.

@@ -1,0 +1,185 @@
+Imports System.Windows.Forms
+Imports Priradex.Data
+Imports ClassiArticolo
+Imports ClassiArticolo.ClassiArticoli
+Imports MelnoTia
+
+''' <summary>Jobs of the article editor (frmEditArticolo): stock, branches, other contents, gallery, on article 9502.</summary>
+<Collection("WinForms")>
+Public Class ArticoliJobsBTests
+
+    ''' <summary>Category 9501 holding article 9502 (stock managed when lGiacenza), with nothing linked to it.</summary>
+    Private Shared Function Articolo(lGiacenza As Boolean) As IConnection
+        Dim oConn As IConnection = Db009.OpenChecked()
+        oConn.ExecuteNonQuery("delete from LISTINO where IDLISTINO in (select IDLISTINO from LISTINI_ARTICOLI where IDARTICOLO = 9502)")
+        For Each cSql In {"LISTINI_ARTICOLI", "ARTICOLI_TIPO_CAUSALE", "ARTICOLI_FLAGS_GIACENZA", "PROPRIETA_ARTICOLI", "MOVIMENTI", "GIACENZE", "ARTICOLI_FILIALI", "GALLERIA_ARTICOLI", "CONTENUTI_ARTICOLI", "CONTENUTI_ARTCAT_ORDINE", "ARTICOLI"}
+            oConn.ExecuteNonQuery("delete from " & cSql & " where IDARTICOLO = 9502")
+        Next
+        oConn.ExecuteNonQuery("delete from CATEGORIA_ARTICOLI where IDCATEGORIA = 9501")
+        oConn.ExecuteNonQuery("insert into CATEGORIA_ARTICOLI (IDCATEGORIA, DESCR, IDCATEGORIA_PADRE, IDMODELLO_ARTICOLO, IDMODELLO_LISTINO) values (9501, 'SNACK', 0, 0, 0)")
+        oConn.ExecuteNonQuery("insert into ARTICOLI (IDARTICOLO, DESCR, NOME, CODICE, IDUDM, SCALA_UDM, IDCATEGORIA, IDTIPO_GIACENZA, IDSTATO, VENDIBILE, DECIMALI, IDMODELLO_ARTICOLO, IDMODELLO_LISTINO) values (9502, 'PATATINE', 'PATATINE 50G', 'PAT50', 1, 0, 9501, :pGIAC, 0, 0, 0, 0, 0)", New clsParameters(":pGIAC", IIf(lGiacenza, 1, 0)))
+        Return oConn
+    End Function
+
+    ''' <summary>Acts once on each dialog of the named types as it shows (the editor opens them modally).</summary>
+    Private Shared Function WhenShown(acts As Dictionary(Of String, Action(Of Form))) As Timer
+        Dim done As New List(Of Form)
+        Dim tmr As New Timer With {.Interval = 150}
+        AddHandler tmr.Tick, Sub()
+                                 For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso acts.ContainsKey(x.GetType.Name) AndAlso Not done.Contains(x)).ToList
+                                     done.Add(f)
+                                     acts(f.GetType.Name)(f)
+                                 Next
+                             End Sub
+        tmr.Start()
+        Return tmr
+    End Function
+
+    Private Shared Sub Click(f As Control, cName As String)
+        Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) b.Name = cName).PerformClick()
+    End Sub
+
+    ''' <summary>Stock: the editor shows what is in stock after a load and an unload, and its button lists both movements
+    ''' (amounts as the Italian culture the program runs in writes them).</summary>
+    <Fact>
+    Public Sub StockShowsTheBalanceAndTheMovements()
+        Dim oConn = Articolo(True)
+        oConn.ExecuteNonQuery("insert into MOVIMENTI (IDMOV, IDARTICOLO, IDANAGRAFICA, IDCAT_GIACENZA, IDUDM, SCALA_UDM, QTA, TIPO) values (0, 9502, 1, 2, 1, 0, 10, 'E')")
+        oConn.ExecuteNonQuery("insert into MOVIMENTI (IDMOV, IDARTICOLO, IDANAGRAFICA, IDCAT_GIACENZA, IDUDM, SCALA_UDM, QTA, TIPO) values (0, 9502, 1, 2, 1, 0, 4, 'U')")
+        Dim cRows As New List(Of String)
+        Dim oCulture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
+        Dim tmr = WhenShown(New Dictionary(Of String, Action(Of Form)) From {
+            {"frmGiacenze", Sub(g)
+                                cRows = (From i As ListViewItem In Ui012.Find(Of ListView)(g).Items Select i.SubItems(2).Text & " " & i.SubItems(3).Text).ToList
+                                Click(g, "btnExit")
+                            End Sub}})
+        Try
+            Using f As New frmEditArticolo(9502, oConn)
+                f.Show()
+                Application.DoEvents()
+                Assert.Equal(6D, Ui012.Find(Of ClassiInterfaccia.clsTextBoxNumber)(f, Function(t) t.Name = "txtGiacenza").Number)
+                Click(f, "btnGiacenza")
+            End Using
+        Finally
+            tmr.Stop()
+            Threading.Thread.CurrentThread.CurrentCulture = oCulture
+        End Try
+        Assert.Equal({"ENTRATA 10", "USCITA 4"}, cRows.ToArray)
+        oConn.ExecuteNonQuery("delete from MOVIMENTI where IDARTICOLO = 9502")
+        oConn.ExecuteNonQuery("delete from GIACENZE where IDARTICOLO = 9502")
+        oConn.Close()
+    End Sub
+
+    ''' <summary>Branches: a right click on "Vendibile" picks the branches selling the article; the save keeps the one ticked.</summary>
+    <Fact>
+    Public Sub BranchesPickedAreSaved()
+        Dim oConn = Articolo(False)
+        oConn.ExecuteNonQuery("delete from ANAGRAFICA where IDANAGRAFICA in (9504, 9505)")
+        oConn.ExecuteNonQuery("delete from CATEGORIA_ANAGRAFICA where IDCATEGORIA = 9503")
+        oConn.ExecuteNonQuery("insert into CATEGORIA_ANAGRAFICA (IDCATEGORIA, DESCR, TIPO_ANAGRAFICA, IDMODELLO) values (9503, 'FILIALI', 'AZ', 0)")
+        oConn.ExecuteNonQuery("insert into ANAGRAFICA (IDANAGRAFICA, DESCR, IDCATEGORIA, IDANAGRAFICA_SUPERIORE, IDSTATO) values (9504, 'FILIALE NORD', 9503, 1, 0)")
+        oConn.ExecuteNonQuery("insert into ANAGRAFICA (IDANAGRAFICA, DESCR, IDCATEGORIA, IDANAGRAFICA_SUPERIORE, IDSTATO) values (9505, 'FILIALE SUD', 9503, 1, 0)")
+        Dim msgs As New List(Of String)
+        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.No, msgs)
+        Dim tmr = WhenShown(New Dictionary(Of String, Action(Of Form)) From {
+            {"frmSelectFilialiArticolo", Sub(s)
+                                             Dim chk = Ui012.Find(Of CheckedListBox)(s)
+                                             chk.SetItemChecked(chk.Items.Cast(Of ClassiInterfaccia.clsItemComboStandard).ToList.FindIndex(Function(i) CLng(i.Id) = 9505), True)
+                                             Click(s, "btnOK")
+                                         End Sub}})
+        Try
+            Using f As New frmEditArticolo(9502, oConn)
+                f.Show()
+                Application.DoEvents()
+                Ui012.Invoke(f, "chkVendibile_MouseDown", f, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))
+                Click(f, "btnSAVE")
+                Assert.True(f.DialogResult = DialogResult.OK, String.Join("|", msgs))
+            End Using
+            Assert.Equal(1D, CDec(Db009.Scalar(oConn, "select count(*) from ARTICOLI_FILIALI where IDARTICOLO = 9502")))
+            Assert.Equal(9505D, CDec(Db009.Scalar(oConn, "select IDANAGRAFICA from ARTICOLI_FILIALI where IDARTICOLO = 9502")))
+        Finally
+            tmr.Stop()
+            tmrBox.Stop()
+            oConn.ExecuteNonQuery("delete from ARTICOLI_FILIALI where IDARTICOLO = 9502")
+            oConn.ExecuteNonQuery("delete from ANAGRAFICA where IDANAGRAFICA in (9504, 9505)")
+            oConn.ExecuteNonQuery("delete from CATEGORIA_ANAGRAFICA where IDCATEGORIA = 9503")
+            oConn.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Gallery: an image dropped into the gallery (from the editor's menu) is stored with the article and reads back.</summary>
+    <Fact>
+    Public Sub GalleryImageIsSavedWithTheArticle()
+        Dim oConn = Articolo(False)
+        Dim msgs As New List(Of String)
+        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.No, msgs)
+        Dim tmr = WhenShown(New Dictionary(Of String, Action(Of Form)) From {
+            {"frmBoxMenu", Sub(m) Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(m, Function(b) "GALLERIA".Equals(b.Tag)).PerformClick()},
+            {"frmGalleriaArticolo", Sub(g)
+                                        Dim pnl = Ui012.Find(Of Panel)(g, Function(p) p.Name = "pnlImages")
+                                        Dim bmp As New Drawing.Bitmap(16, 16)
+                                        Drawing.Graphics.FromImage(bmp).Clear(Drawing.Color.Red)
+                                        Ui012.Invoke(g, "CaptureDragDrop", pnl, New DragEventArgs(New DataObject(DataFormats.Bitmap, bmp), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+                                        Click(g, "btnChiudi")
+                                    End Sub}})
+        Try
+            Using f As New frmEditArticolo(9502, oConn)
+                f.Show()
+                Application.DoEvents()
+                Click(f, "btnGalleria")
+                Click(f, "btnSAVE")
+                Assert.True(f.DialogResult = DialogResult.OK, String.Join("|", msgs))
+            End Using
+        Finally
+            tmr.Stop()
+            tmrBox.Stop()
+        End Try
+        Assert.Equal(1D, CDec(Db009.Scalar(oConn, "select count(*) from GALLERIA_ARTICOLI where IDARTICOLO = 9502 and INDICE = 1 and IMMAGINE is not null")))
+        Using g As New frmGalleriaArticolo(oConn, 9502, Nothing) ' reads the stored JPEG back
+            Assert.Equal(1, g.ListImageGallery.Count)
+        End Using
+        oConn.ExecuteNonQuery("delete from GALLERIA_ARTICOLI where IDARTICOLO = 9502")
+        oConn.Close()
+    End Sub
+
+    ''' <summary>Other contents: a file dropped into a content category, with its type picked, is stored with its bytes and listed for the article.</summary>
+    <Fact>
+    Public Sub ContentFileIsStoredInItsCategory()
+        Dim oConn = Articolo(False)
+        oConn.ExecuteNonQuery("delete from CATCONT_ARTICOLI where IDCAT_CONTENUTO = 9506")
+        oConn.ExecuteNonQuery("delete from TIPCONT_ARTICOLI where IDTIP_CONTENUTO = 9507")
+        oConn.ExecuteNonQuery("insert into CATCONT_ARTICOLI (IDCAT_CONTENUTO, DESCR) values (9506, 'SCHEDE')")
+        oConn.ExecuteNonQuery("insert into TIPCONT_ARTICOLI (IDTIP_CONTENUTO, DESCR) values (9507, 'SCHEDA TECNICA')")
+        Dim cFile = IO.Path.Combine(IO.Path.GetTempPath, "scheda9502.txt")
+        IO.File.WriteAllText(cFile, "sale, olio")
+        Dim msgs As New List(Of String)
+        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.OK, msgs)
+        Dim tmr = WhenShown(New Dictionary(Of String, Action(Of Form)) From {
+            {"frmBoxMenu", Sub(m) Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(m, Function(b) "9507".Equals(b.Tag)).PerformClick()}})
+        Try
+            Using f As New frmAltriContenutiArticolo(oConn, 9502)
+                f.Show()
+                Application.DoEvents()
+                Dim pnl = Ui012.Find(Of FlowLayoutPanel)(f, Function(p) p.Name = "pnlCategorie")
+                Dim oCat = pnl.Controls.OfType(Of frmAltriContenutiArticolo.clsItemContenuto).Single(Function(c) c.Categoria.IdCategoriaContenuto = 9506)
+                Ui012.Invoke(f, "CaptureMouseDoubleClick", oCat, EventArgs.Empty)
+                Ui012.Invoke(f, "CaptureDragDrop", pnl, New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {cFile}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+            End Using
+        Finally
+            tmr.Stop()
+            tmrBox.Stop()
+            IO.File.Delete(cFile)
+        End Try
+        Assert.Empty(msgs)
+        Dim oList = clsContenutoArticolo.LoadContenutiArticolo(9502, oConn)
+        Assert.Equal("9506 9507 text/plain", String.Join("|", oList.Select(Function(c) c.CategoriaContenuto.IdCategoriaContenuto & " " & c.TipoContenuto.IdTipoContenuto & " " & c.ContentType.ContentType)))
+        Assert.Equal("sale, olio", Text.Encoding.UTF8.GetString(clsContenutoArticolo.LeggiContenuto(oList(0).IdContenuto, oConn)))
+        oConn.ExecuteNonQuery("delete from CONTENUTI_ARTICOLI where IDARTICOLO = 9502")
+        oConn.ExecuteNonQuery("delete from CONTENUTI_ARTCAT_ORDINE where IDARTICOLO = 9502")
+        oConn.ExecuteNonQuery("delete from CATCONT_ARTICOLI where IDCAT_CONTENUTO = 9506")
+        oConn.ExecuteNonQuery("delete from TIPCONT_ARTICOLI where IDTIP_CONTENUTO = 9507")
+        oConn.Close()
+    End Sub
+
+End Class

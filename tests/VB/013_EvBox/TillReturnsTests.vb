@@ -1,0 +1,92 @@
+Imports System.Windows.Forms
+Imports Priradex.Data
+Imports ClassiArticolo.ClassiArticoli
+Imports EvBox
+
+''' <summary>Returns (frmStorni) as the till opens it: a receipt found by its number, voided whole or refused.</summary>
+<Collection("WinForms")>
+Public Class TillReturnsTests
+
+    ''' <summary>A receipt of two articles of this workstation and operator 1.</summary>
+    Friend Shared Function Scontrino(oConn As IConnection, oPc As ClassiInterfaccia.ClientPC) As Long
+        Db009.ArticoloDiProva(oConn)
+        Dim oDoc As New clsDocumento(oConn)
+        oDoc.TipoDocumento = New clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE, oConn)
+        oDoc.Mittente = New clsAnagrafica(1, oConn)
+        oDoc.Destinatario = New clsAnagrafica(2, oConn)
+        oDoc.DestinatarioMerce = oDoc.Destinatario
+        oDoc.Valuta = clsValuta.GetValutaDefault(oConn)
+        oDoc.IdPostazione = oPc.ClientID
+        oDoc.IdOperatore = 1
+        oDoc.AddRiga(New clsArticolo(9101, oConn), 1, 0)
+        oDoc.AddRiga(New clsArticolo(9101, oConn), 1, 0)
+        Assert.True(oDoc.SaveDocumento())
+        Return oDoc.IdDoc
+    End Function
+
+    ''' <summary>Opens the returns screen and finds the document by number, as typed on its number panel.</summary>
+    Private Function Storni(oConn As IConnection, oPc As ClassiInterfaccia.ClientPC, nIdDoc As Long) As frmStorni
+        Dim oOp As New clsOperatoreBox(1, oConn)
+        Dim f As New frmStorni(oConn, oPc, oOp, New Printers.clsPrinterFiscaleVideo(oConn, 0), oOp, Nothing)
+        f.Show()
+        TillMenu013.Attendi(Function() False, 1)
+        Ui012.Invoke(f, "ShowNumeroDoc")
+        For Each c In nIdDoc.ToString & vbCr
+            Ui012.Invoke(f, "frmStorni_KeyPress", f, New KeyPressEventArgs(c))
+        Next
+        Assert.Equal(nIdDoc, CLng(Ui012.Field(f, "nIdDocCorrente")))
+        Return f
+    End Function
+
+    Private Function Stato(oConn As IConnection, nIdDoc As Long) As String
+        Return Db009.Scalar(oConn, "select IDSTATO || '/' || (select count(*) from STORNI_AUTORIZZATI s where s.IDDOC = d.IDDOC) from DOCUMENTI d where IDDOC = :pIDDOC", New clsParameters(":pIDDOC", nIdDoc)).ToString
+    End Function
+
+    <Fact>
+    Public Sub VoidingTheWholeReceiptAnnulsItAndRecordsWhoDidIt()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim oPc = TillMenu013.Postazione(oConn)
+        Dim nIdDoc = Scontrino(oConn, oPc)
+        Dim messages As New List(Of String)
+        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.Yes, messages)
+        Dim lines As New List(Of String)
+        Dim tmr = TillMenu013.Dialoghi(lines, cNota:="Cliente insoddisfatto")
+        Try
+            Using f = Storni(oConn, oPc, nIdDoc)
+                Ui012.Invoke(f, "btnStorno_Click", f, EventArgs.Empty)
+                Assert.Contains(messages, Function(m) m.Contains(nIdDoc.ToString))
+                Assert.Equal("1/1", Stato(oConn, nIdDoc))
+                Assert.Equal(0L, CLng(Db009.Scalar(oConn, "select count(*) from SCADENZE where IDDOC = :pIDDOC and IDSTATO = 0", New clsParameters(":pIDDOC", nIdDoc))))
+            End Using
+        Finally
+            tmr.Stop()
+            tmrBox.Stop()
+            oConn.Close()
+        End Try
+    End Sub
+
+    ''' <summary>No reason given, or a partial void with no row chosen: the receipt stays as it was.</summary>
+    <Fact>
+    Public Sub WithoutAReasonOrARowNothingIsVoided()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim oPc = TillMenu013.Postazione(oConn)
+        Dim nIdDoc = Scontrino(oConn, oPc)
+        Dim messages As New List(Of String)
+        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.Yes, messages)
+        Dim tmr = TillMenu013.Dialoghi(New List(Of String), cNota:=" ")
+        Try
+            Using f = Storni(oConn, oPc, nIdDoc)
+                Ui012.Invoke(f, "btnStorno_Click", f, EventArgs.Empty)
+                Assert.Equal("0/0", Stato(oConn, nIdDoc))
+                Ui012.Invoke(f, "btnStornoVendita_Click", f, EventArgs.Empty)
+                Assert.Contains("Selezionare una riga del documento.", messages)
+                Assert.Equal("0/0", Stato(oConn, nIdDoc))
+            End Using
+        Finally
+            tmr.Stop()
+            tmrBox.Stop()
+            oConn.Close()
+        End Try
+    End Sub
+
+End Class
