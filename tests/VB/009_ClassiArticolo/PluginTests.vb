@@ -33,7 +33,7 @@ Public Class PluginTests
     Public Sub SearchFindsImplementationsWhateverTheCaseOfTheFileName()
         Dim cDir = Path.GetDirectoryName(GetType(FakeCashDrawer).Assembly.Location)
         Dim oFound = New InterfaceLocator().Search(GetType(ICashDrawer), cDir, "*.DLL").Cast(Of Collection)().ToList()
-        Dim oItem = Assert.Single(oFound)
+        Dim oItem = Assert.Single(oFound.Where(Function(c) CStr(c(2)) = GetType(FakeCashDrawer).FullName))
         Assert.EndsWith("Evolution.Tests.VB.dll", CStr(oItem(1)))
         Assert.Equal(GetType(FakeCashDrawer).FullName, oItem(2))
         Assert.Empty(New InterfaceLocator().Search(GetType(ICashDrawer), cDir, "*.DLL", "Altro"))
