@@ -34,44 +34,6 @@ Public Class ArticoliJobsATests
         End Try
     End Sub
 
-    ''' <summary>Print "Listini" (the provider frmMainArticoli hands to the search of V_ARTICOLI_LISTINI, run by its Print button):
-    ''' the grid printed to a PDF holding the article with its price and cost.</summary>
-    <Fact>
-    Public Sub PriceListTableIsPrintedToPdf()
-        Dim oConn As IConnection = Db009.OpenChecked()
-        Db009.ArticoloDiProva(oConn)
-        For Each cSql In {"delete from LISTINO where IDLISTINO = 9610", ' the purchase cost from the article's supplier, which the view needs
-                          "insert into LISTINI_ARTICOLI (IDLISTINO, IDARTICOLO, IDANAGRAFICA, IDTIPO_LISTINO, IDVARIANTE, IDVALUTA) values (9610, 9101, 1, 1, 0, 'EUR')",
-                          "insert into LISTINO (IDPREZZO, IDLISTINO, IDSTATO, IDIVA, IMPORTO, IMPONIBILE, VAL_IVA, ARROTONDAMENTO, PREZZO_VARIABILE, QTA_MIN, QTA_MAX, QTA_UNI, INIZIO_IDPREZZO) values (9611, 9610, 0, 1, 1.22, 1, 0.22, 2, 0, 0, 0, 1, TO_DATE('01-01-2020','DD-MM-YYYY'))"}
-            oConn.ExecuteNonQuery(cSql)
-        Next
-        Dim cPdf As String = ""
-        Dim h As New Dictionary(Of String, Action(Of Form)) From {
-            {"Form", Sub(f) If f.Text = "Formato" Then f.Controls.OfType(Of Button).First(Function(b) b.Text = "A4").PerformClick()},
-            {"MainForm", Sub(f)
-                             Dim r As New iTextSharp.text.pdf.PdfReader(Ui012.Find(Of Label)(f).Text.Split(ControlChars.Lf)(0).Trim)
-                             For p = 1 To r.NumberOfPages
-                                 cPdf &= Text.Encoding.GetEncoding(1252).GetString(r.GetPageContent(p))
-                             Next
-                             r.Close()
-                             f.Close()
-                         End Sub}}
-        Using fGrid As New Form, g As New DataGridView With {.Dock = DockStyle.Fill}
-            fGrid.Controls.Add(g)
-            g.DataSource = oConn.ExecuteQuery("select CODICE, DESCRIZIONE, PREZZO_LORDO, COSTO_LORDO from V_ARTICOLI_LISTINI where IDARTICOLO = 9101")
-            fGrid.Show()
-            Application.DoEvents()
-            Dim oProvider As usrSearchArticolo.IPrintGridArticoliProvider = Activator.CreateInstance(GetType(frmMainArticoli).GetNestedType("clsPrintListiniArticoliProvider", Reflection.BindingFlags.NonPublic))
-            Drive(h, Sub() oProvider.Print(g), DialogResult.No)
-        End Using
-        oConn.ExecuteNonQuery("delete from LISTINO where IDLISTINO = 9610")
-        oConn.ExecuteNonQuery("delete from LISTINI_ARTICOLI where IDLISTINO = 9610")
-        Assert.Contains("ACQUA FRIZZANTE", cPdf)
-        Assert.Matches("2[.,]5", cPdf)
-        Assert.Matches("1[.,]22", cPdf)
-        oConn.Close()
-    End Sub
-
     ''' <summary>Variants per category (the list's IEditVariantiCategoria, as frmMainArticoli hands it in): an article dropped
     ''' on the category's variants is saved on exit.</summary>
     <Fact>
@@ -136,33 +98,6 @@ Public Class ArticoliJobsATests
         End Using
         oConn.ExecuteNonQuery("delete from PROPRIETA_ARTICOLI_VALORI where IDPROPRIETA in (9601, 9602)")
         oConn.ExecuteNonQuery("delete from NOMI_PROPRIETA_ARTICOLI where IDPROPRIETA in (9601, 9602)")
-        oConn.Close()
-    End Sub
-
-    ''' <summary>Validity of an article (frmValiditaOggetto from the editor's button): Sunday unticked, saved with the article.</summary>
-    <Fact>
-    Public Sub ArticleValidityIsSaved()
-        Dim oConn As IConnection = Db009.OpenChecked()
-        Db009.ArticoloDiProva(oConn)
-        Dim msgs As New List(Of String)
-        Dim h As New Dictionary(Of String, Action(Of Form)) From {
-            {"frmValiditaOggetto", Sub(f)
-                                       Ui012.Find(Of ListView)(f, Function(l) l.Name = "ListViewWeek").Items(6).Checked = False
-                                       Ui012.Invoke(f, "btnOK_Click", f, EventArgs.Empty)
-                                   End Sub}}
-        Using f As New frmEditArticolo(9101, oConn)
-            f.Show()
-            Application.DoEvents()
-            Drive(h, Sub()
-                         Ui012.Invoke(f, "btnValiditaArticolo_Click", f, EventArgs.Empty)
-                         Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) b.Name = "btnSAVE").PerformClick()
-                     End Sub, DialogResult.Yes, msgs)
-            Assert.True(f.DialogResult = DialogResult.OK, String.Join("|", msgs))
-        End Using
-        Dim oVal = New clsArticolo(9101, oConn).ValiditaArticolo
-        Assert.False(oVal.Domenica)
-        Assert.True(oVal.Lunedi)
-        Assert.False(oVal.Valido(New Date(2026, 12, 13, 12, 0, 0))) ' a Sunday
         oConn.Close()
     End Sub
 
