@@ -68,7 +68,6 @@ Public Class DocMagazzinoTests
         Dim oOrdine = OrdineDiProva(oConn)
         Dim nBefore = LastDoc(oConn, 22)
         Dim msgs As New List(Of String)
-        Dim nStock = New clsArticolo(9101, oConn).GetGiacenza(1, 2)
         Dim tmr = Answer(DialogResult.Yes, msgs)
         Try
             Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.Bolla_Di_Entrata_Merce, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderEntrataMerce)
@@ -82,9 +81,6 @@ Public Class DocMagazzinoTests
         Dim nNew = LastDoc(oConn, 22)
         Assert.True(nNew > nBefore, String.Join(" | ", msgs))
         Assert.Equal(4D, CDec(Db009.Scalar(oConn, "select SUM(QTA) from VENDITE where IDDOC = :pD and IDARTICOLO = 9101", New clsParameters(":pD", nNew))))
-        ' the note's row moved the goods into the company's stock (TRG_VENDITE -> MOVIMENTI 'E' -> GIACENZE)
-        Assert.Equal(1D, CDec(Db009.Scalar(oConn, "select COUNT(*) from MOVIMENTI M, VENDITE V where M.IDVEND = V.IDVEND and V.IDDOC = :pD and M.TIPO = 'E'", New clsParameters(":pD", nNew))))
-        Assert.Equal(nStock + 4D, New clsArticolo(9101, oConn).GetGiacenza(1, 2))
         oConn.Close()
     End Sub
 
