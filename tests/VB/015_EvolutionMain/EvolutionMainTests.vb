@@ -191,8 +191,8 @@ Public Class EvolutionMainTests
             tmrClose.Stop()
             tmrBoxes.Stop()
         End Try
-        ' a document list tells its kind of document
-        Dim cOpened As String = String.Join(",", aOpened.Select(Function(f) f.GetType.Name & If(TypeOf f Is TorviRen.frmListaDocumentiMagazzino, "(" & Ui012.Field(f, "nIdTipDoc").ToString & ")", "")).Distinct)
+        ' a document list tells its kind of document (the wait window some lists show while they load is no screen of the entry)
+        Dim cOpened As String = String.Join(",", aOpened.Where(Function(f) f.GetType.Name <> "frmWait").Select(Function(f) f.GetType.Name & If(TypeOf f Is TorviRen.frmListaDocumentiMagazzino, "(" & Ui012.Field(f, "nIdTipDoc").ToString & ")", "")).Distinct)
         Assert.True(cOpened = cScreen, cOpened & " | " & String.Join(" | ", aOpened.Select(Function(f) f.Text)) & " | " & String.Join(" | ", aMessages))
         Assert.True(oMain.Visible)
         Assert.Equal(cBackTo, Menu().CurrentMenuOption)
