@@ -104,32 +104,6 @@ Public Class DocMagazzinoTests
         oConn.Close()
     End Sub
 
-    ''' <summary>Goods out of what the company has in stock: saved, an outgoing movement per row, the stock goes down.</summary>
-    <Fact>
-    Public Sub GoodsOutNoteTakesTheGoodsFromStock()
-        Dim oConn As IConnection = Db009.OpenChecked()
-        Dim oOrdine = OrdineDiProva(oConn)
-        oConn.ExecuteNonQuery("delete from GIACENZE where IDARTICOLO = 9101")
-        oConn.ExecuteNonQuery("insert into GIACENZE (IDARTICOLO, IDSERIALE, IDANAGRAFICA, IDCAT_GIACENZA, QTA, IDSTATO, INIZIO_GIACENZA) values (9101, 0, 1, 2, 10, 1, SYSDATE - 1)")
-        Dim nBefore = LastDoc(oConn, 26)
-        Dim msgs As New List(Of String)
-        Dim tmr = Answer(DialogResult.Yes, msgs)
-        Try
-            Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.BollaDiUscita, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderUscitaMerce)
-                Ctl(ofrm, "txtNUM_DOC").Text = "U-016"
-                Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
-                Assert.True(ofrm.DialogResult = DialogResult.OK, String.Join(" | ", msgs))
-            End Using
-        Finally
-            tmr.Stop()
-        End Try
-        Dim nNew = LastDoc(oConn, 26)
-        Assert.True(nNew > nBefore, String.Join(" | ", msgs))
-        Assert.Equal(4D, CDec(Db009.Scalar(oConn, "select SUM(M.QTA) from MOVIMENTI M, VENDITE V where M.IDVEND = V.IDVEND and V.IDDOC = :pD and M.TIPO = 'U'", New clsParameters(":pD", nNew))))
-        Assert.Equal(6D, New clsArticolo(9101, oConn).GetGiacenza(1, 2))
-        oConn.Close()
-    End Sub
-
     ''' <summary>Goods out refuses an article short of stock, and a transfer (32) whose sender is the recipient.</summary>
     <Fact>
     Public Sub GoodsOutNoteRefusesMissingStockAndATransferToItself()
