@@ -177,7 +177,9 @@ Public Class GestioneOperatoriTests
             Ctl(Of NumericUpDown)(f, "numAvviso").Value = 7
             Ctl(Of CheckBox)(f, "chkGerarchia").Checked = True
             ' hierarchy: the child group gets the parent group as its upper group
-            WhenShown(Of frmGerarchie)(Sub(g)
+            ' the form fills its grid on Shown (with DoEvents): act once it is filled and enabled
+            WhenShown(Function(x) TypeOf x Is frmGerarchie AndAlso Ctl(Of DataGridView)(x, "dgvGruppi").Enabled AndAlso Ctl(Of DataGridView)(x, "dgvGruppi").Rows.Count > 0,
+                      Sub(g)
                                            Dim dgv = Ctl(Of DataGridView)(g, "dgvGruppi")
                                            dgv.Rows.Cast(Of DataGridViewRow).Single(Function(r) CLng(r.Cells("IDGRUPPO").Value) = oFiglio.IdGruppo).Selected = True
                                            Dim cmb = Ctl(Of ComboBox)(g, "cmbGruppo")
