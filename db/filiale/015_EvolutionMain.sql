@@ -79,3 +79,17 @@ BEGIN
 END;
 /
 DELIMITER ;
+
+-- the branch's own operator (a branch runs its own till and operators; the propagation brings none), who
+-- logs in for the branch returns (06_STORNI_FILIALI, operation STORNO_CASSA_BAR): admin/admin in the
+-- SUPERUSER group, as at the head office. The group grants ALL, and the return by name for the
+-- operations view that the schema check makes on a branch (it lists the operations granted as they are).
+INSERT INTO OPERATORI (IDOPERATORE, LOGIN, PASSWORD, NOME, COGNOME, IDSTATO_RIGA) VALUES (1, 'admin', 'admin', 'Amministratore', 'Filiale', 0);
+CREATE TABLE OPERAZIONI (IDOPERAZIONE VARCHAR2(50) NOT NULL PRIMARY KEY, DESCRIZIONE VARCHAR2(100) NOT NULL);
+INSERT INTO OPERAZIONI (IDOPERAZIONE, DESCRIZIONE) VALUES ('ALL', 'Tutte le Operazioni');
+INSERT INTO OPERAZIONI (IDOPERAZIONE, DESCRIZIONE) VALUES ('STORNO_CASSA_BAR', 'Storno Cassa Bar');
+INSERT INTO GRUPPI_OPERATORI (IDGRUPPO, NOME) VALUES (2, 'SUPERUSER');
+INSERT INTO GRUPPI_OPERATORI_LINK (IDGRUPPO, IDOPERATORE) VALUES (2, 1);
+INSERT INTO OPERAZIONI_ABILITATE_GRUPPI (IDOPERAZIONE, IDGRUPPO) VALUES ('ALL', 2);
+INSERT INTO OPERAZIONI_ABILITATE_GRUPPI (IDOPERAZIONE, IDGRUPPO) VALUES ('STORNO_CASSA_BAR', 2);
+COMMIT;

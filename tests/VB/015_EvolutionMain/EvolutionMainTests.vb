@@ -157,6 +157,28 @@ Public Class EvolutionMainTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub WithOperatorLoginAWrongPasswordIsRefusedAndTheRightOneOpensTheLauncher()
+        Dim cLogin = Proprieta("LOGIN_EVMAIN")
+        SetProprieta("LOGIN_EVMAIN", "ABILITATO")
+        Dim p As Process = Nothing
+        Try
+            p = XDisplay.StartProgram(XDisplay.ProgramPath("015_EvolutionMain", "EvolutionMain.exe"))
+            Dim wLogin = XDisplay.WaitWindow(p, Function(n) n = "Login", 120)
+            Assert.NotEqual(IntPtr.Zero, wLogin)
+            Threading.Thread.Sleep(2000)
+            XDisplay.Type(wLogin, "admin" & vbTab & "sbagliata" & vbCr)
+            Assert.NotEqual(IntPtr.Zero, XDisplay.WaitWindow(p, Function(n) n = "Accesso negato.", 30))
+            XDisplay.Type(wLogin, New String(vbBack, 12) & "admin" & vbCr)
+            Dim w = XDisplay.WaitWindow(p, Function(n) n = "Evolution", 60, True)
+            Assert.NotEqual(IntPtr.Zero, w)
+            Assert.True(ClickMenu(p, w, 0, Function() p.HasExited))
+        Finally
+            If p IsNot Nothing AndAlso Not p.HasExited Then p.Kill()
+            SetProprieta("LOGIN_EVMAIN", cLogin)
+        End Try
+    End Sub
+
     <Theory>
     <InlineData("", "11_TASTIERE", "frmListaTastiere", "ROOT")>
     <InlineData("03_REGIA", "01_IMPOSTAZIONI_GENERALI", "frmImpostazioni", "03_REGIA")>
@@ -167,7 +189,6 @@ Public Class EvolutionMainTests
     <InlineData("03_REGIA", "06_REGIA_PROMOZIONI", "frmRegiaEvBoxCassaCinema", "03_REGIA")>
     <InlineData("03_REGIA", "07_VENDITORI", "frmEditTable", "03_REGIA")>
     <InlineData("03_REGIA", "08_FUNZIONI_EXTERNAL", "frmBoxMenu", "03_REGIA")>
-    <InlineData("03_REGIA", "09_WEB_UPDATE", "", "03_REGIA")>
     <InlineData("12_MAGAZZINO", "01_CODIFICA_ARTICOLI", "frmMainArticoli", "12_MAGAZZINO")>
     <InlineData("12_MAGAZZINO", "02_CODIFICA_ANAGRAFICA", "frmAnagrafica", "12_MAGAZZINO")>
     <InlineData("12_MAGAZZINO", "03_INVENTARIO", "frmListaDocumentiMagazzino(DocSottoscortaAnteprima)", "12_MAGAZZINO")>
@@ -179,7 +200,6 @@ Public Class EvolutionMainTests
     <InlineData("12_MAGAZZINO", "09_RICONOSCIMENTO", "frmGetBarCode", "12_MAGAZZINO")>
     <InlineData("12_MAGAZZINO", "11_LISTINI", "frmGridLiistini", "12_MAGAZZINO")>
     <InlineData("12_MAGAZZINO", "12_FATTURE_NCC", "frmBoxMenu,frmListaDocumentiMagazzino(FattureDaPagare)", "12_MAGAZZINO")>
-    <InlineData("08_LINGUE", "99_TRANSLATE", "frmTranslate", "08_LINGUE")>
     Public Sub MenuEntryOpensItsScreenAndComesBack(cMenu As String, cKey As String, cScreen As String, cBackTo As String)
         OpenMain()
         tmrBoxes = Ui012.AnswerBoxes(DialogResult.No, aMessages)
@@ -191,11 +211,38 @@ Public Class EvolutionMainTests
             tmrClose.Stop()
             tmrBoxes.Stop()
         End Try
-        ' a document list tells its kind of document (the wait window some lists show while they load is no screen of the entry)
-        Dim cOpened As String = String.Join(",", aOpened.Where(Function(f) f.GetType.Name <> "frmWait").Select(Function(f) f.GetType.Name & If(TypeOf f Is TorviRen.frmListaDocumentiMagazzino, "(" & Ui012.Field(f, "nIdTipDoc").ToString & ")", "")).Distinct)
+        ' a document list tells its kind of document, by number: the kinds have several names (the wait window some lists
+        ' show while they load is no screen of the entry)
+        Dim cOpened As String = String.Join(",", aOpened.Where(Function(f) f.GetType.Name <> "frmWait").Select(Function(f) f.GetType.Name & If(TypeOf f Is TorviRen.frmListaDocumentiMagazzino, "(" & CLng(Ui012.Field(f, "nIdTipDoc")) & ")", "")).Distinct)
+        cScreen = System.Text.RegularExpressions.Regex.Replace(cScreen, "\((\w+)\)", Function(m) "(" & CLng([Enum].Parse(GetType(clsDocumento.DefTipiDocumento), m.Groups(1).Value)) & ")")
         Assert.True(cOpened = cScreen, cOpened & " | " & String.Join(" | ", aOpened.Select(Function(f) f.Text)) & " | " & String.Join(" | ", aMessages))
         Assert.True(oMain.Visible)
         Assert.Equal(cBackTo, Menu().CurrentMenuOption)
+    End Sub
+
+    ''' <summary>Web update: the plug-in stored in the database (SetupDll) is written next to the program, loaded and
+    ''' run on the launcher's connection.</summary>
+    <Fact>
+    Public Sub TheWebUpdateEntryRunsThePlugInStoredInTheDatabase()
+        Dim cDll = Path.Combine(Path.GetTempPath(), "t015_webupdate.dll")
+        Dim cWritten = Path.Combine(Path.GetDirectoryName(GetType(clsWebUpdateDllProvider).Assembly.Location), "t015_webupdate.dll")
+        File.Copy(GetType(WebUpdate015).Assembly.Location, cDll, True)
+        WebUpdate015.Updated.Clear()
+        Try
+            Assert.True(clsWebUpdateDllProvider.SetupDll(oConn, cDll, True))
+            OpenMain()
+            Choose("03_REGIA")
+            Choose("09_WEB_UPDATE")
+            Assert.Same(oConn, WebUpdate015.Updated.Single)
+            Assert.True(File.Exists(cWritten))
+            Assert.Equal("03_REGIA", Menu().CurrentMenuOption)
+        Finally
+            ' no later program or test finds the plug-in
+            oConn.ExecuteNonQuery("delete from WEBUPDATE_DLL")
+            CType(GetType(clsWebUpdateDllProvider).GetField("oModules", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing), SortedList).Clear()
+            File.Delete(cDll)
+            File.Delete(cWritten)
+        End Try
     End Sub
 
     <Fact>
@@ -224,16 +271,60 @@ Public Class EvolutionMainTests
         Assert.Equal("ROOT", Menu().CurrentMenuOption)
     End Sub
 
-    <Fact>
-    Public Sub ALanguageEntrySetsTheCultureAndRebuildsTheMainMenu()
+    ''' <summary>Each language entry, labelled in its own language, sets its culture and rebuilds the main menu.</summary>
+    <Theory>
+    <InlineData("01_ITALIANO", "it-IT", "Italiano")>
+    <InlineData("02_INGLESE", "en-US", "English")>
+    <InlineData("03_FRANCESE", "fr-FR", "Français")>
+    <InlineData("04_TEDESCO", "de-DE", "Deutsch")>
+    <InlineData("05_SPAGNOLO", "es-ES", "Español")>
+    <InlineData("06_PORTOGHESE", "pt-PT", "Português")>
+    <InlineData("07_BRASILIANO", "pt-BR", "Português")>
+    Public Sub ALanguageEntrySetsTheCultureAndRebuildsTheMainMenu(cKey As String, cCulture As String, cDesc As String)
+        clsCulturMessages.SetCulturCode(If(cCulture = "it-IT", "en-US", "it-IT"), oConn)
         OpenMain()
         Choose("08_LINGUE")
-        Assert.Equal("English", CType(Menu().Options("02_INGLESE"), clsCircleMenuSingleOption).Desc)
-        Choose("02_INGLESE")
-        Assert.Equal("en-US", clsCulturMessages.CulturName)
+        Assert.Equal(cDesc, CType(Menu().Options(cKey), clsCircleMenuSingleOption).Desc)
+        Choose(cKey)
+        Assert.Equal(cCulture, clsCulturMessages.CulturName)
         Assert.Equal("ROOT", Menu().CurrentMenuOption)
         Choose("EXIT")
         Assert.Equal(DialogResult.OK, oMain.DialogResult)
+    End Sub
+
+    ''' <summary>The translation grid: a message's English text typed in its cell is saved to APP_MESSAGES.</summary>
+    <Fact>
+    Public Sub TheTranslationGridSavesATranslation()
+        Dim cKey = "T015 " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        oConn.ExecuteNonQuery("insert into APP_MESSAGES (DESC_IT_IT) values (:pK)", New clsParameters(":pK", cKey))
+        Dim lSaved As Boolean = False
+        Dim tmrRun As New Timer With {.Interval = 200}
+        AddHandler tmrRun.Tick, Sub()
+                                    Dim f = Application.OpenForms.OfType(Of frmTranslate).FirstOrDefault(Function(x) x.Visible)
+                                    If f Is Nothing Then Return
+                                    ' activated as a window manager does; the grid fills once
+                                    Ui012.Invoke(f, "OnActivated", EventArgs.Empty)
+                                    Dim dgv = Ui012.Find(Of DataGridView)(f, Function(x) x.Name = "dgvLingue")
+                                    Dim oRow = dgv.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) cKey.Equals(r.Cells(0).Value))
+                                    If Not dgv.Enabled OrElse oRow Is Nothing OrElse lSaved Then Return
+                                    lSaved = True
+                                    Dim nCol = dgv.Columns.Cast(Of DataGridViewColumn).Single(Function(c) c.DataPropertyName = "DESC_EN_US").Index
+                                    Ui012.Invoke(f, "dgvLingue_CellClick", dgv, New DataGridViewCellEventArgs(nCol, oRow.Index))
+                                    Ui012.Find(Of TextBox)(f, Function(x) x.Name = "txtEdit").Text = cKey & " EN"
+                                    Ui012.Invoke(f, "btnSave_Click", f, EventArgs.Empty)
+                                End Sub
+        OpenMain()
+        Try
+            Choose("08_LINGUE")
+            tmrRun.Start()
+            Choose("99_TRANSLATE")
+            Assert.True(lSaved)
+            Assert.Equal(cKey & " EN", CType(oConn.ExecuteQuery("select DESC_EN_US from APP_MESSAGES where DESC_IT_IT = :pK", New clsParameters(":pK", cKey)), IRecordSet).Fields("DESC_EN_US").Value)
+            Assert.Equal("08_LINGUE", Menu().CurrentMenuOption)
+        Finally
+            tmrRun.Stop()
+            oConn.ExecuteNonQuery("delete from APP_MESSAGES where DESC_IT_IT = :pK", New clsParameters(":pK", cKey))
+        End Try
     End Sub
 
     <Fact>
@@ -279,7 +370,7 @@ Public Class EvolutionMainTests
     End Sub
 
     ''' <summary>Opens the branch menu on the launcher; the timer returned picks the branch FILIALE (db/) in the list and
-    ''' keeps and closes any other screen but the one named by cKeep.</summary>
+    ''' keeps and closes any other screen but those named in cKeep (comma-separated).</summary>
     Private Function OpenBranchMenu(Optional cKeep As String = "") As Timer
         Environment.SetEnvironmentVariable("EV_DB_SCHEMA_FILIALE", "filiale")
         OpenMain()
@@ -287,7 +378,7 @@ Public Class EvolutionMainTests
         Choose("10_FILIALI")
         Dim tmrBranch As New Timer With {.Interval = 100}
         AddHandler tmrBranch.Tick, Sub()
-                                       For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.Opacity > 0 AndAlso x.Name <> cKeep AndAlso Not TypeOf x Is frmEvolutionMain AndAlso Not TypeOf x Is frmMsgBoxInternal AndAlso Not TypeOf x Is frmWaitMessage).ToList
+                                       For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.Opacity > 0 AndAlso Not cKeep.Split(","c).Contains(x.Name) AndAlso Not TypeOf x Is frmEvolutionMain AndAlso Not TypeOf x Is frmMsgBoxInternal AndAlso Not TypeOf x Is frmWaitMessage).ToList
                                            Dim b = Ui012.Find(Of clsBoxButton)(f, Function(x) x.Text = "FILIALE")
                                            If TypeOf f Is frmBoxMenu AndAlso b IsNot Nothing Then
                                                b.PerformClick()
@@ -307,7 +398,6 @@ Public Class EvolutionMainTests
     <InlineData("03_INVENTARI_FILIALI", "frmListaDocumentiMagazzino", "FILIALE")>
     <InlineData("04_ENTRATE_MERCE_FILIALI", "frmListaDocumentiMagazzino", "FILIALE")>
     <InlineData("05_USCITE_MERCE_FILIALI", "frmBoxMenu", "")>
-    <InlineData("06_STORNI_FILIALI", "frmLoginUser", "FILIALE")>
     <InlineData("07_FILIALI_TASTIERE", "frmTastiereFilialiZone", "evolution")>
     <InlineData("08_ORDINI_FILIALI", "frmListaDocumentiMagazzino", "FILIALE")>
     Public Sub BranchEntryOpensItsScreenOnTheBranch(cKey As String, cScreen As String, cOn As String)
@@ -329,6 +419,56 @@ Public Class EvolutionMainTests
         If cOn = "" Then Return
         Dim oConnBranch As IConnection = aOpened.Select(Function(f) f.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Where(Function(x) GetType(IConnection).IsAssignableFrom(x.FieldType)).Select(Function(x) CType(x.GetValue(f), IConnection)).FirstOrDefault(Function(c) c IsNot Nothing)).First
         Assert.Contains("data source=" & cOn, oConnBranch.ConnectionString)
+    End Sub
+
+    ''' <summary>Branch returns: the branch's own operator logs in on the branch (a wrong password is refused), then the
+    ''' returns screen opens on the branch's documents, that operator authorising, and comes back to the branch menu.</summary>
+    <Fact>
+    Public Sub BranchReturnsLogInOnTheBranchAndOpenItsReturns()
+        Dim cFlag = Proprieta("FLG_PROPAGAZIONE")
+        SetProprieta("FLG_PROPAGAZIONE", "ABILITATO")
+        tmrBoxes = Ui012.AnswerBoxes(DialogResult.No, aMessages)
+        Dim aHelp As New List(Of String)
+        Dim oStorni As EvBox.frmStorni = Nothing
+        Dim cOn As String = "", cOperatore As String = ""
+        Dim tmrBranch As Timer = Nothing
+        Dim tmrRun As New Timer With {.Interval = 200}
+        AddHandler tmrRun.Tick, Sub()
+                                    Dim fLogin = Application.OpenForms.OfType(Of EvBox.frmLoginUser).FirstOrDefault(Function(x) x.Visible AndAlso x.DialogResult = DialogResult.None)
+                                    If fLogin IsNot Nothing AndAlso aHelp.Count = 0 Then
+                                        ' activated as a window manager does: the login by name and password is offered
+                                        Ui012.Invoke(fLogin, "OnActivated", EventArgs.Empty)
+                                        For Each cPsw In {"sbagliata", "admin"}
+                                            Ui012.Find(Of TextBox)(fLogin, Function(t) t.Name = "txtLOGIN").Text = "admin"
+                                            Ui012.Find(Of TextBox)(fLogin, Function(t) t.Name = "txtPASSWORD").Text = cPsw
+                                            Ui012.Invoke(fLogin, "btnOK_Click", fLogin, EventArgs.Empty)
+                                            aHelp.Add(Ui012.Find(Of Label)(fLogin, Function(l) l.Name = "lblHelp").Text)
+                                        Next
+                                    End If
+                                    Dim fStorni = Application.OpenForms.OfType(Of EvBox.frmStorni).FirstOrDefault(Function(x) x.Visible)
+                                    If fStorni IsNot Nothing AndAlso oStorni Is Nothing Then
+                                        oStorni = fStorni
+                                        cOn = fStorni.Connection.ConnectionString
+                                        cOperatore = CType(Ui012.Field(fStorni, "oOperatoreAutorizzato"), EvBox.clsOperatoreBox).Descrizione
+                                        Ui012.Invoke(fStorni, "OnActivated", EventArgs.Empty)
+                                        Ui012.Invoke(fStorni, "btnExit_Click", fStorni, EventArgs.Empty)
+                                    End If
+                                End Sub
+        Try
+            tmrBranch = OpenBranchMenu("frmLoginUser,frmStorni")
+            tmrRun.Start()
+            Choose("06_STORNI_FILIALI")
+        Finally
+            tmrRun.Stop()
+            If tmrBranch IsNot Nothing Then tmrBranch.Stop()
+            tmrBoxes.Stop()
+            SetProprieta("FLG_PROPAGAZIONE", cFlag)
+        End Try
+        Assert.Equal({"Accesso negato.", ""}, aHelp)
+        Assert.NotNull(oStorni)
+        Assert.Contains("data source=FILIALE", cOn)
+        Assert.Equal("Filiale Amministratore", cOperatore)
+        Assert.Equal("10_FILIALI", Menu().CurrentMenuOption)
     End Sub
 
     ''' <summary>Propagation from the branch menu: the branch FILIALE is ticked and started; a head-office row reaches it.</summary>
@@ -433,4 +573,23 @@ Public Class EvolutionMainTests
         End Try
         Assert.Equal({"Modalità inventario:" & vbCrLf & "Quantita attesa" & vbCrLf & "Modificarla ?", "Passare alla Modalità inventario:" & vbCrLf & "Conta libera" & vbCrLf & "?"}, aMessages)
     End Sub
+End Class
+
+''' <summary>A web update plug-in (009 IWebUpdate) as a DLL brings it: it keeps the connections it updates on.</summary>
+Public Class WebUpdate015
+    Implements IWebUpdate
+    Public Shared ReadOnly Updated As New List(Of IConnection)
+
+    Public Function Setup(Connection As IConnection) As Boolean Implements IWebUpdate.Setup
+        Return True
+    End Function
+
+    Public Function Descr() As String Implements IWebUpdate.Descr
+        Return "T015 web update"
+    End Function
+
+    Public Function UpdateWeb(Connection As IConnection) As Boolean Implements IWebUpdate.UpdateWeb
+        Updated.Add(Connection)
+        Return True
+    End Function
 End Class
