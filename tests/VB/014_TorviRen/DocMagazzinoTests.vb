@@ -18,6 +18,22 @@ Public Class DocMagazzinoTests
         Return tmr
     End Function
 
+    ''' <summary>A connection as a warehouse start has it: the process-wide article cache off and empty (012's count
+    ''' screen and 013's till turn it on, and it would hand out articles as an earlier test left them).</summary>
+    Friend Shared Function Apri() As IConnection
+        clsOptimizeArticoli.Reset()
+        clsOptimizeArticoli.OptimizeArticoli = False
+        Return Db009.OpenChecked()
+    End Function
+
+    ''' <summary>Closes a test's connection however the test ended (a failed save leaves no transaction open) and
+    ''' leaves the article cache as a start has it.</summary>
+    Friend Shared Sub Chiudi(oConn As IConnection)
+        oConn.Close()
+        clsOptimizeArticoli.Reset()
+        clsOptimizeArticoli.OptimizeArticoli = False
+    End Sub
+
     ''' <summary>A supplier order (38) of 4 x article 9101 from supplier 1, the article moving on causal types 1 (in) / 2 (out).</summary>
     Friend Shared Function OrdineDiProva(oConn As IConnection) As clsDocumento
         Db009.ArticoloDiProva(oConn)
@@ -64,118 +80,166 @@ Public Class DocMagazzinoTests
 
     <Fact>
     Public Sub GoodsInNoteSavesTheOrderRowsImportedIntoTheEditor()
-        Dim oConn As IConnection = Db009.OpenChecked()
-        Dim oOrdine = OrdineDiProva(oConn)
-        Dim nBefore = LastDoc(oConn, 22)
-        Dim msgs As New List(Of String)
-        Dim tmr = Answer(DialogResult.Yes, msgs)
+        Dim oConn As IConnection = Apri()
         Try
-            Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.Bolla_Di_Entrata_Merce, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderEntrataMerce)
-                Ctl(ofrm, "txtNUM_DOC").Text = "B-014"
-                Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
-                Assert.True(ofrm.DialogResult = DialogResult.OK, String.Join(" | ", msgs))
-            End Using
+            Dim oOrdine = OrdineDiProva(oConn)
+            Dim nBefore = LastDoc(oConn, 22)
+            Dim msgs As New List(Of String)
+            Dim nStock = New clsArticolo(9101, oConn).GetGiacenza(1, 2)
+            Dim tmr = Answer(DialogResult.Yes, msgs)
+            Try
+                Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.Bolla_Di_Entrata_Merce, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderEntrataMerce)
+                    Ctl(ofrm, "txtNUM_DOC").Text = "B-014"
+                    Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+                    Assert.True(ofrm.DialogResult = DialogResult.OK, String.Join(" | ", msgs))
+                End Using
+            Finally
+                tmr.Stop()
+            End Try
+            Dim nNew = LastDoc(oConn, 22)
+            Assert.True(nNew > nBefore, String.Join(" | ", msgs))
+            Assert.Equal(4D, CDec(Db009.Scalar(oConn, "select SUM(QTA) from VENDITE where IDDOC = :pD and IDARTICOLO = 9101", New clsParameters(":pD", nNew))))
+            ' the note's row moved the goods into the company's stock (TRG_VENDITE -> MOVIMENTI 'E' -> GIACENZE)
+            Assert.Equal(1D, CDec(Db009.Scalar(oConn, "select COUNT(*) from MOVIMENTI M, VENDITE V where M.IDVEND = V.IDVEND and V.IDDOC = :pD and M.TIPO = 'E'", New clsParameters(":pD", nNew))))
+            Assert.Equal(nStock + 4D, New clsArticolo(9101, oConn).GetGiacenza(1, 2))
         Finally
-            tmr.Stop()
+            Chiudi(oConn)
         End Try
-        Dim nNew = LastDoc(oConn, 22)
-        Assert.True(nNew > nBefore, String.Join(" | ", msgs))
-        Assert.Equal(4D, CDec(Db009.Scalar(oConn, "select SUM(QTA) from VENDITE where IDDOC = :pD and IDARTICOLO = 9101", New clsParameters(":pD", nNew))))
-        oConn.Close()
     End Sub
 
     <Fact>
     Public Sub GoodsInNoteWithoutValidRowsIsNotSaved()
-        Dim oConn As IConnection = Db009.OpenChecked()
-        Dim nBefore = LastDoc(oConn, 22)
-        Dim msgs As New List(Of String)
-        Dim tmr = Answer(DialogResult.Yes, msgs)
+        Dim oConn As IConnection = Apri()
         Try
-            Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.Bolla_Di_Entrata_Merce, 0, New MdlDocEntrataUscita.clsSaverProviderEntrataMerce)
-                Ctl(ofrm, "txtNUM_DOC").Text = "B-015"
-                Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
-                Assert.NotEqual(DialogResult.OK, ofrm.DialogResult)
-            End Using
+            Dim nBefore = LastDoc(oConn, 22)
+            Dim msgs As New List(Of String)
+            Dim tmr = Answer(DialogResult.Yes, msgs)
+            Try
+                Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.Bolla_Di_Entrata_Merce, 0, New MdlDocEntrataUscita.clsSaverProviderEntrataMerce)
+                    Ctl(ofrm, "txtNUM_DOC").Text = "B-015"
+                    Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+                    Assert.NotEqual(DialogResult.OK, ofrm.DialogResult)
+                End Using
+            Finally
+                tmr.Stop()
+            End Try
+            Assert.Equal(nBefore, LastDoc(oConn, 22))
+            Assert.True(msgs.Contains("Nessuna riga valida da salvare."), String.Join(" | ", msgs))
         Finally
-            tmr.Stop()
+            Chiudi(oConn)
         End Try
-        Assert.Equal(nBefore, LastDoc(oConn, 22))
-        Assert.True(msgs.Contains("Nessuna riga valida da salvare."), String.Join(" | ", msgs))
-        oConn.Close()
+    End Sub
+
+    ''' <summary>Goods out of what the company has in stock: saved, an outgoing movement per row, the stock goes down.</summary>
+    <Fact>
+    Public Sub GoodsOutNoteTakesTheGoodsFromStock()
+        Dim oConn As IConnection = Apri()
+        Try
+            Dim oOrdine = OrdineDiProva(oConn)
+            oConn.ExecuteNonQuery("delete from GIACENZE where IDARTICOLO = 9101")
+            oConn.ExecuteNonQuery("insert into GIACENZE (IDARTICOLO, IDSERIALE, IDANAGRAFICA, IDCAT_GIACENZA, QTA, IDSTATO, INIZIO_GIACENZA) values (9101, 0, 1, 2, 10, 1, SYSDATE - 1)")
+            Dim nBefore = LastDoc(oConn, 26)
+            Dim msgs As New List(Of String)
+            Dim tmr = Answer(DialogResult.Yes, msgs)
+            Try
+                Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.BollaDiUscita, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderUscitaMerce)
+                    Ctl(ofrm, "txtNUM_DOC").Text = "U-016"
+                    Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+                    Assert.True(ofrm.DialogResult = DialogResult.OK, String.Join(" | ", msgs))
+                End Using
+            Finally
+                tmr.Stop()
+            End Try
+            Dim nNew = LastDoc(oConn, 26)
+            Assert.True(nNew > nBefore, String.Join(" | ", msgs))
+            Assert.Equal(4D, CDec(Db009.Scalar(oConn, "select SUM(M.QTA) from MOVIMENTI M, VENDITE V where M.IDVEND = V.IDVEND and V.IDDOC = :pD and M.TIPO = 'U'", New clsParameters(":pD", nNew))))
+            Assert.Equal(6D, New clsArticolo(9101, oConn).GetGiacenza(1, 2))
+        Finally
+            Chiudi(oConn)
+        End Try
     End Sub
 
     ''' <summary>Goods out refuses an article short of stock, and a transfer (32) whose sender is the recipient.</summary>
     <Fact>
     Public Sub GoodsOutNoteRefusesMissingStockAndATransferToItself()
-        Dim oConn As IConnection = Db009.OpenChecked()
-        Dim oOrdine = OrdineDiProva(oConn)
-        oConn.ExecuteNonQuery("delete from GIACENZE where IDARTICOLO = 9101")
-        Dim nBefore = LastDoc(oConn, 26)
-        Dim msgs As New List(Of String)
-        Dim tmr = Answer(DialogResult.Yes, msgs)
+        Dim oConn As IConnection = Apri()
         Try
-            Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.BollaDiUscita, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderUscitaMerce)
-                Ctl(ofrm, "txtNUM_DOC").Text = "U-014"
-                Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
-                Assert.NotEqual(DialogResult.OK, ofrm.DialogResult)
-            End Using
-            Assert.Equal(nBefore, LastDoc(oConn, 26))
-            Assert.True(msgs.Any(Function(m) m.Contains("ha una giacenza di 0")), String.Join(" | ", msgs))
-            msgs.Clear()
-            Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.DOC_TRASFERIMENTO, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderUscitaMerce)
-                Ctl(ofrm, "txtNUM_DOC").Text = "U-015"
-                Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
-                Assert.NotEqual(DialogResult.OK, ofrm.DialogResult)
-            End Using
+            Dim oOrdine = OrdineDiProva(oConn)
+            oConn.ExecuteNonQuery("delete from GIACENZE where IDARTICOLO = 9101")
+            Dim nBefore = LastDoc(oConn, 26)
+            Dim msgs As New List(Of String)
+            Dim tmr = Answer(DialogResult.Yes, msgs)
+            Try
+                Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.BollaDiUscita, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderUscitaMerce)
+                    Ctl(ofrm, "txtNUM_DOC").Text = "U-014"
+                    Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+                    Assert.NotEqual(DialogResult.OK, ofrm.DialogResult)
+                End Using
+                Assert.Equal(nBefore, LastDoc(oConn, 26))
+                Assert.True(msgs.Any(Function(m) m.Contains("ha una giacenza di 0")), String.Join(" | ", msgs))
+                msgs.Clear()
+                Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.DOC_TRASFERIMENTO, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderUscitaMerce)
+                    Ctl(ofrm, "txtNUM_DOC").Text = "U-015"
+                    Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+                    Assert.NotEqual(DialogResult.OK, ofrm.DialogResult)
+                End Using
+            Finally
+                tmr.Stop()
+            End Try
+            Assert.Contains("Attenzione !!! Mittente e Destinatario incompatibile con il tipo documento.", msgs)
         Finally
-            tmr.Stop()
+            Chiudi(oConn)
         End Try
-        Assert.Contains("Attenzione !!! Mittente e Destinatario incompatibile con il tipo documento.", msgs)
-        oConn.Close()
     End Sub
 
     <Fact>
     Public Sub SupplierOrderIsSavedThroughItsSaver()
-        Dim oConn As IConnection = Db009.OpenChecked()
-        Dim oOrdine = OrdineDiProva(oConn)
-        Dim nBefore = LastDoc(oConn, 38)
-        Dim msgs As New List(Of String)
-        Dim tmr = Answer(DialogResult.Yes, msgs)
+        Dim oConn As IConnection = Apri()
         Try
-            Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.OrdineFornitore, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderOrdineFornitore)
-                Ctl(ofrm, "txtNUM_DOC").Text = "O-014"
-                Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
-                Assert.True(ofrm.DialogResult = DialogResult.OK, String.Join(" | ", msgs))
-            End Using
+            Dim oOrdine = OrdineDiProva(oConn)
+            Dim nBefore = LastDoc(oConn, 38)
+            Dim msgs As New List(Of String)
+            Dim tmr = Answer(DialogResult.Yes, msgs)
+            Try
+                Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.OrdineFornitore, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderOrdineFornitore)
+                    Ctl(ofrm, "txtNUM_DOC").Text = "O-014"
+                    Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+                    Assert.True(ofrm.DialogResult = DialogResult.OK, String.Join(" | ", msgs))
+                End Using
+            Finally
+                tmr.Stop()
+            End Try
+            Dim nNew = LastDoc(oConn, 38)
+            Assert.True(nNew > nBefore, String.Join(" | ", msgs))
+            Assert.Equal(4D, CDec(Db009.Scalar(oConn, "select SUM(QTA) from VENDITE where IDDOC = :pD", New clsParameters(":pD", nNew))))
         Finally
-            tmr.Stop()
+            Chiudi(oConn)
         End Try
-        Dim nNew = LastDoc(oConn, 38)
-        Assert.True(nNew > nBefore, String.Join(" | ", msgs))
-        Assert.Equal(4D, CDec(Db009.Scalar(oConn, "select SUM(QTA) from VENDITE where IDDOC = :pD", New clsParameters(":pD", nNew))))
-        oConn.Close()
     End Sub
 
     ''' <summary>Next inventory date (head office): a past date needs confirming; No keeps the dialog open.</summary>
     <Fact>
     Public Sub NextInventoryDateInThePastNeedsConfirming()
-        Dim oConn As IConnection = Db009.OpenChecked()
-        Using f As New frmDataInventario(oConn, True)
-            f.Show()
-            Dim dt = DirectCast(Ctl(f, "dtInventario"), DateTimePicker)
-            dt.Value = Today.AddDays(-3)
-            Dim tmr = Answer(DialogResult.No)
-            Try
+        Dim oConn As IConnection = Apri()
+        Try
+            Using f As New frmDataInventario(oConn, True)
+                f.Show()
+                Dim dt = DirectCast(Ctl(f, "dtInventario"), DateTimePicker)
+                dt.Value = Today.AddDays(-3)
+                Dim tmr = Answer(DialogResult.No)
+                Try
+                    DirectCast(Ctl(f, "btnOK"), Button).PerformClick()
+                Finally
+                    tmr.Stop()
+                End Try
+                Assert.Equal(DialogResult.None, f.DialogResult)
+                dt.Value = Today.AddDays(7)
                 DirectCast(Ctl(f, "btnOK"), Button).PerformClick()
-            Finally
-                tmr.Stop()
-            End Try
-            Assert.Equal(DialogResult.None, f.DialogResult)
-            dt.Value = Today.AddDays(7)
-            DirectCast(Ctl(f, "btnOK"), Button).PerformClick()
-            Assert.Equal(DialogResult.OK, f.DialogResult)
-            Assert.Equal(Today.AddDays(7), f.DataInventario.Date)
-        End Using
-        oConn.Close()
+                Assert.Equal(DialogResult.OK, f.DialogResult)
+                Assert.Equal(Today.AddDays(7), f.DataInventario.Date)
+            End Using
+        Finally
+            Chiudi(oConn)
+        End Try
     End Sub
 End Class

@@ -39,6 +39,13 @@ Public NotInheritable Class XDisplay
     <DllImport("libXtst.so.6")> Private Shared Function XTestFakeButtonEvent(d As IntPtr, button As UInteger, isPress As Integer, delay As IntPtr) As Integer
     End Function
 
+    <DllImport("libX11.so.6")> Private Shared Function XSetErrorHandler(h As XErrorHandler) As IntPtr
+    End Function
+    Private Delegate Function XErrorHandler(d As IntPtr, e As IntPtr) As Integer
+
+    ' a window of the child can go between listing it and reading its name: Xlib's own handler would end the test run
+    Private Shared ReadOnly oIgnoreErrors As XErrorHandler = Function(d, e) 0
+    Private Shared ReadOnly pOldHandler As IntPtr = XSetErrorHandler(oIgnoreErrors)
     Private Shared ReadOnly oDisplay As IntPtr = XOpenDisplay(IntPtr.Zero)
     ' the windows that stood before the child started (the test's own among them) are not the child's
     Private Shared aBefore As New HashSet(Of IntPtr)

@@ -1,0 +1,259 @@
+Imports System.Windows.Forms
+Imports Priradex.Data
+Imports ClassiArticolo.ClassiArticoli
+Imports TorviRen
+
+''' <summary>The legacy supplier order (frmDocMag + mdlDocMovimentiMagazzino.clsSaverProviderOrdineFornitore),
+''' also to another branch, which the branch web app (stubs/WebAppFiliali at WBS_CORPORATE) must accept.</summary>
+<Collection("WinForms")>
+Public Class OrdineFornitoreFilialeTests
+
+    Private Shared oWebApp As Process
+    Private Shared cWebApp As String
+
+    ''' <summary>Branch 9140 (dwh id 140) with article 9101 known there as 99101; this shop is dwh id nMioId. The branch
+    ''' web app is one of the test's own (stubs/WebAppFiliali on a free port), empty as the new database: the shared
+    ''' one keeps the orders it took by bar code, which a new database's document ids give again.</summary>
+    Private Shared Sub Filiale(oConn As IConnection, nMioId As Long)
+        If oWebApp Is Nothing Then
+            Dim cRoot = IO.Path.GetDirectoryName(GetType(OrdineFornitoreFilialeTests).Assembly.Location)
+            Do Until IO.File.Exists(IO.Path.Combine(cRoot, "stubs/WebAppFiliali/server.py"))
+                cRoot = IO.Path.GetDirectoryName(cRoot)
+            Loop
+            Dim oPort As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            oPort.Start()
+            Dim nPort = CType(oPort.LocalEndpoint, Net.IPEndPoint).Port
+            oPort.Stop()
+            oWebApp = Process.Start("bash", "-c ""exec python3 '" & IO.Path.Combine(cRoot, "stubs/WebAppFiliali/server.py") & "' " & nPort & " 2>/dev/null""")
+            cWebApp = "http://127.0.0.1:" & nPort & "/WebAppFiliali/"
+            Dim t = Date.Now
+            Do
+                Try
+                    Using c As New Net.Sockets.TcpClient("127.0.0.1", nPort)
+                    End Using
+                    Exit Do
+                Catch ex As Net.Sockets.SocketException
+                    Threading.Thread.Sleep(100)
+                End Try
+            Loop Until (Date.Now - t).TotalSeconds > 10
+        End If
+        For Each cSql In {"delete from ANAGRAFICA_IS_FILIALE where IDANAGRAFICA = 9140", "delete from DECODE_FILIALE where IDFILIALE in (9140, 9101)",
+                          "delete from MIO_IDFILIALE", "delete from ANAGRAFICA where IDANAGRAFICA = 9140",
+                          "insert into ANAGRAFICA (IDANAGRAFICA, DESCR, RAG_SOC, IDNAZ, IDVALUTA, IDTIPO_LISTINO, IDSTATO) values (9140, 'FILIALE PROVA', 'FILIALE PROVA', 'IT', 'EUR', 1, 0)",
+                          "insert into ANAGRAFICA_IS_FILIALE (IDANAGRAFICA) values (9140)",
+                          "insert into DECODE_FILIALE (TABLE_NAME, COLUMN_NAME, IDSOURCE, IDFILIALE) values ('ANAGRAFICA', 'IDANAGRAFICA', 140, 9140)",
+                          "insert into DECODE_FILIALE (TABLE_NAME, COLUMN_NAME, IDSOURCE, IDFILIALE) values ('ARTICOLI', 'IDARTICOLO', 99101, 9101)"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        oConn.ExecuteNonQuery("update PROPRIETA_GENERALI set VALORE = :pU where PROPRIETA = 'WBS_CORPORATE'", New clsParameters(":pU", cWebApp))
+        oConn.ExecuteNonQuery("insert into MIO_IDFILIALE (IDFILIALE_DWH) values (:pId)", New clsParameters(":pId", nMioId))
+    End Sub
+
+    ''' <summary>Undoes Filiale: no dwh id of this shop, the shared web app's address, the test's web app ended.</summary>
+    Private Shared Sub FineFiliale(oConn As IConnection)
+        oConn.ExecuteNonQuery("delete from MIO_IDFILIALE")
+        oConn.ExecuteNonQuery("update PROPRIETA_GENERALI set VALORE = 'http://127.0.0.1:8042/WebAppFiliali/' where PROPRIETA = 'WBS_CORPORATE'")
+        If oWebApp IsNot Nothing Then
+            oWebApp.Kill()
+            oWebApp.WaitForExit()
+            oWebApp = Nothing
+        End If
+    End Sub
+
+    ''' <summary>An order of 4 x 9101 to nIdDest as OrdineFornitore sets the editor up, saved through its saver.</summary>
+    Private Shared Function Salva(oConn As IConnection, nIdDest As Long, msgs As List(Of String)) As Boolean
+        ' the recipient's purchase price of 9101 (2.50, VAT 1), which the editor's row takes
+        Db009.ArticoloDiProva(oConn)
+        Dim nIdListino = 9144 + If(nIdDest = 3, 0, 2)
+        Dim oPar As New clsParameters
+        oPar.Add(":pL", nIdListino)
+        oPar.Add(":pA", nIdDest)
+        oConn.ExecuteNonQuery("insert into LISTINI_ARTICOLI (IDLISTINO, IDARTICOLO, IDANAGRAFICA, IDTIPO_LISTINO, IDVARIANTE, IDVALUTA) values (:pL, 9101, :pA, 1, 0, 'EUR')", oPar)
+        oConn.ExecuteNonQuery("delete from LISTINO where IDLISTINO = :pL", New clsParameters(":pL", nIdListino))
+        oConn.ExecuteNonQuery("insert into LISTINO (IDPREZZO, IDLISTINO, IDSTATO, IDIVA, IMPORTO, IMPONIBILE, VAL_IVA, ARROTONDAMENTO, PREZZO_VARIABILE, QTA_MIN, QTA_MAX, QTA_UNI, INIZIO_IDPREZZO) values (:pL + 1, :pL, 0, 1, 2.5, 2.05, 0.45, 2, 0, 0, 0, 1, TO_DATE('01-01-2020','DD-MM-YYYY'))", New clsParameters(":pL", nIdListino))
+        Dim bOk As Boolean
+        Dim tmr = DocMagazzinoTests.Answer(DialogResult.No, msgs)
+        Try
+            Using ofrm As New frmDocMag(oConn, New ClassiInterfaccia.ClientPC(oConn))
+                Dim oDoc As New clsDocumento(0, oConn)
+                oDoc.TipoDocumento = New clsTipoDocumento(38, oConn)
+                oDoc.IdTipoListinoDefault = 1
+                oDoc.Mittente = New clsAnagrafica(1, oConn)
+                oDoc.Valuta = clsValuta.GetValutaDefault(oConn)
+                oDoc.DataIns = CDate(Db009.Scalar(oConn, "select SYSDATE from DUAL"))
+                oDoc.DataDocumento = oDoc.DataIns
+                ofrm.Documento = oDoc
+                ofrm.SaverProvider = New mdlDocMovimentiMagazzino.clsSaverProviderOrdineFornitore
+                ofrm.SetBarCodeRiferimento("Automatico")
+                Ui012.Invoke(ofrm, "InitForm")
+                ' the recipient as SelezionaAnagrafica takes it for type 38
+                oDoc.Destinatario = New clsAnagrafica(nIdDest, oConn)
+                oDoc.DestinatarioMerce = oDoc.Destinatario
+                GetType(frmDocMag).GetProperty("AnagraficaArticoli", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(ofrm, oDoc.Destinatario)
+                ofrm.MitDestIsFiliale = clsAnagrafica.CheckIdAnagraficaIsFiliale(nIdDest, oConn)
+                Ui012.Invoke(ofrm, "InsertArticoloDirect", 9101L, 0L, 1L, 0L, 4D, 0D, 2.5D, 1L, 0D, 0D)
+                bOk = CBool(Ui012.Invoke(ofrm, "Save"))
+            End Using
+        Finally
+            tmr.Stop()
+        End Try
+        Return bOk
+    End Function
+
+    Private Shared Function LastOrder(oConn As IConnection, nIdDest As Long) As Long
+        Return CLng(Db009.Scalar(oConn, "select NVL(MAX(IDDOC),0) from DOCUMENTI where IDTIP_DOC = 38 and IDDEST = :pD", New clsParameters(":pD", nIdDest)))
+    End Function
+
+    <Fact>
+    Public Sub LegacySupplierOrderIsSaved()
+        Dim oConn As IConnection = DocMagazzinoTests.Apri()
+        Try
+            Dim nBefore = LastOrder(oConn, 3)
+            Dim msgs As New List(Of String)
+            Assert.True(Salva(oConn, 3, msgs), String.Join(" | ", msgs))
+            Dim nNew = LastOrder(oConn, 3)
+            Assert.True(nNew > nBefore)
+            Assert.Equal(4D, CDec(Db009.Scalar(oConn, "select SUM(QTA) from VENDITE where IDDOC = :pD and IDARTICOLO = 9101", New clsParameters(":pD", nNew))))
+        Finally
+            DocMagazzinoTests.Chiudi(oConn)
+        End Try
+    End Sub
+
+    ''' <summary>An order to another branch is saved once its web app has taken it; refused by it, nothing is saved.</summary>
+    <Fact>
+    Public Sub OrderToABranchGoesThroughTheBranchWebApp()
+        Dim oConn As IConnection = DocMagazzinoTests.Apri()
+        Try
+            Try
+                Filiale(oConn, 77)
+                Dim nBefore = LastOrder(oConn, 9140)
+                Dim msgs As New List(Of String)
+                Assert.True(Salva(oConn, 9140, msgs), String.Join(" | ", msgs))
+                Assert.True(LastOrder(oConn, 9140) > nBefore)
+
+                ' the web app refuses an order whose sender is the branch it goes to
+                Filiale(oConn, 140)
+                nBefore = LastOrder(oConn, 9140)
+                msgs.Clear()
+                Assert.False(Salva(oConn, 9140, msgs))
+                Assert.Equal(nBefore, LastOrder(oConn, 9140))
+                Assert.Contains("Filiale mittente e destinataria coincidono.", msgs)
+
+                ' an article the branch does not know is refused before the call
+                oConn.ExecuteNonQuery("delete from DECODE_FILIALE where IDFILIALE = 9101")
+                msgs.Clear()
+                Assert.False(Salva(oConn, 9140, msgs))
+                Assert.True(msgs.Any(Function(m) m.Contains("impossibile decodificare")), String.Join(" | ", msgs))
+            Finally
+                FineFiliale(oConn)
+            End Try
+        Finally
+            DocMagazzinoTests.Chiudi(oConn)
+        End Try
+    End Sub
+    ''' <summary>Goods out (32) to a branch against its customer order: saved once the branch web app has confirmed the order.</summary>
+    <Fact>
+    Public Sub GoodsOutForABranchOrderIsConfirmedToItsWebApp()
+        Dim oConn As IConnection = DocMagazzinoTests.Apri()
+        Try
+            Try
+                Filiale(oConn, 77)
+                Db009.ArticoloDiProva(oConn)
+                oConn.ExecuteNonQuery("delete from ARTICOLI_TIPO_CAUSALE where IDARTICOLO = 9101")
+                oConn.ExecuteNonQuery("insert into ARTICOLI_TIPO_CAUSALE (IDARTICOLO, TIPO_MOVIMENTO, IDTIPO_CAUSALE) values (9101, 'U', 2)")
+                oConn.ExecuteNonQuery("delete from GIACENZE where IDARTICOLO = 9101")
+                oConn.ExecuteNonQuery("insert into GIACENZE (IDARTICOLO, IDSERIALE, IDANAGRAFICA, IDCAT_GIACENZA, QTA, IDSTATO, INIZIO_GIACENZA) values (9101, 0, 1, 2, 10, 1, SYSDATE - 1)")
+                Dim oOrdine As New clsDocumento(oConn)
+                oOrdine.TipoDocumento = New clsTipoDocumento(16, oConn)
+                oOrdine.Mittente = New clsAnagrafica(9140, oConn)
+                oOrdine.Destinatario = New clsAnagrafica(1, oConn)
+                oOrdine.DestinatarioMerce = oOrdine.Destinatario
+                oOrdine.Valuta = clsValuta.GetValutaDefault(oConn)
+                oOrdine.AddRiga(New clsArticolo(9101, oConn), 4, 0)
+                Assert.True(oOrdine.SaveDocumento())
+                Dim nBefore = CLng(Db009.Scalar(oConn, "select NVL(MAX(IDDOC),0) from DOCUMENTI where IDTIP_DOC = 32"))
+                Dim msgs As New List(Of String)
+                Dim bOk As Boolean
+                Dim tmr = DocMagazzinoTests.Answer(DialogResult.No, msgs)
+                Try
+                    Using ofrm As New frmDocMag(oConn, New ClassiInterfaccia.ClientPC(oConn))
+                        Dim oDoc As New clsDocumento(0, oConn)
+                        oDoc.TipoDocumento = New clsTipoDocumento(32, oConn)
+                        oDoc.Mittente = New clsAnagrafica(1, oConn)
+                        oDoc.IdCategoriaMittente = 2
+                        oDoc.Valuta = clsValuta.GetValutaDefault(oConn)
+                        oDoc.DataIns = CDate(Db009.Scalar(oConn, "select SYSDATE from DUAL"))
+                        oDoc.DataDocumento = oDoc.DataIns
+                        oDoc.IdDocPrec = oOrdine.IdDoc
+                        ofrm.Documento = oDoc
+                        ofrm.SaverProvider = New mdlDocMovimentiMagazzino.clsSaverProviderBollaDiUscita
+                        ofrm.SetBarCodeRiferimento("Automatico")
+                        Ui012.Invoke(ofrm, "InitForm")
+                        oDoc.Destinatario = New clsAnagrafica(9140, oConn)
+                        oDoc.DestinatarioMerce = oDoc.Destinatario
+                        ofrm.MitDestIsFiliale = True
+                        Ui012.Invoke(ofrm, "InsertArticoloDirect", 9101L, 0L, 1L, 0L, 4D, 0D, 2.5D, 1L, 0D, 0D)
+                        bOk = CBool(Ui012.Invoke(ofrm, "Save"))
+                    End Using
+                Finally
+                    tmr.Stop()
+                End Try
+                Assert.True(bOk, String.Join(" | ", msgs))
+                Assert.True(CLng(Db009.Scalar(oConn, "select NVL(MAX(IDDOC),0) from DOCUMENTI where IDTIP_DOC = 32")) > nBefore)
+                Assert.Equal(6D, New clsArticolo(9101, oConn).GetGiacenza(1, 2))
+            Finally
+                FineFiliale(oConn)
+            End Try
+        Finally
+            DocMagazzinoTests.Chiudi(oConn)
+        End Try
+    End Sub
+    ''' <summary>Cancelling an order to a branch (OrdineFornitore, list -> cancel): the branch web app must drop it too;
+    ''' an order it does not hold stays valid.</summary>
+    <Fact>
+    Public Sub CancellingABranchOrderGoesThroughTheBranchWebApp()
+        Dim oConn As IConnection = DocMagazzinoTests.Apri()
+        Try
+            Try
+                Filiale(oConn, 77)
+                Dim msgs As New List(Of String)
+                Assert.True(Salva(oConn, 9140, msgs), String.Join(" | ", msgs))
+                Dim nTaken = LastOrder(oConn, 9140)
+                ' one the web app never took: saved while WBS_CORPORATE was blank
+                oConn.ExecuteNonQuery("update PROPRIETA_GENERALI set VALORE = NULL where PROPRIETA = 'WBS_CORPORATE'")
+                Assert.True(Salva(oConn, 9140, msgs), String.Join(" | ", msgs))
+                Dim nUnknown = LastOrder(oConn, 9140)
+                oConn.ExecuteNonQuery("update PROPRIETA_GENERALI set VALORE = :pU where PROPRIETA = 'WBS_CORPORATE'", New clsParameters(":pU", cWebApp))
+                For Each nIdDoc In {nTaken, nUnknown}
+                    msgs.Clear()
+                    Dim nList = 0
+                    Dim tmr = DocMagazzinoTests.Answer(DialogResult.Yes, msgs)
+                    AddHandler tmr.Tick, Sub()
+                                             For Each f In Application.OpenForms.OfType(Of frmListaDocumentiMagazzino).Where(Function(x) x.Visible).ToList
+                                                 nList += 1
+                                                 If nList = 1 Then f.IdDocSelectedDelete = nIdDoc
+                                                 f.DialogResult = If(nList = 1, DialogResult.OK, DialogResult.Cancel)
+                                             Next
+                                         End Sub
+                    Try
+                        mdlDocMovimentiMagazzino.OrdineFornitore(oConn, New ClassiInterfaccia.ClientPC(oConn))
+                    Finally
+                        tmr.Stop()
+                    End Try
+                    Dim nStato = CLng(Db009.Scalar(oConn, "select IDSTATO from DOCUMENTI where IDDOC = :pD", New clsParameters(":pD", nIdDoc)))
+                    If nIdDoc = nTaken Then
+                        Assert.True(msgs.Contains("Annullo dell'ordine fornitore terminata con successo."), String.Join(" | ", msgs))
+                        Assert.Equal(1L, nStato)
+                    Else
+                        Assert.True(msgs.Contains("Annullamento non eseguito."), String.Join(" | ", msgs))
+                        Assert.Equal(0L, nStato)
+                    End If
+                Next
+            Finally
+                FineFiliale(oConn)
+            End Try
+        Finally
+            DocMagazzinoTests.Chiudi(oConn)
+        End Try
+    End Sub
+End Class
