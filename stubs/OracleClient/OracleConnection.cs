@@ -55,7 +55,8 @@ namespace System.Data.OracleClient
 
         public OracleTransaction BeginTransaction()
         {
-            return new OracleTransaction(this, Inner.BeginTransaction());
+            // Oracle's isolation: a reader never waits for a writer, and a locking read keeps only the rows it matched
+            return new OracleTransaction(this, Inner.BeginTransaction(IsolationLevel.ReadCommitted));
         }
 
         // Whether the schema holds a column of this name as a date in every table and view that has one (the

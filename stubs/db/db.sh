@@ -28,12 +28,12 @@ launch() {
       --skip-test-db --lower-case-table-names=1 >"$run/install.log" 2>&1 || { cat "$run/install.log" >&2; exit 1; }
   fi
   # EMPTY_STRING_IS_NULL, NO_BACKSLASH_ESCAPES: Oracle takes '' as NULL and a backslash as a plain character;
-  # collation utf8mb4_bin: Oracle compares case-sensitively;
+  # collation utf8mb4_bin: Oracle compares case-sensitively; READ-COMMITTED: Oracle's isolation (readers never wait);
   # secure_file_priv, UMASK: LOAD_FILE of the data folder only (USER_OBJECTS reads the time of a view from its .frm)
   UMASK=0664 nohup setsid mariadbd --no-defaults --user=root --datadir="$data" --socket="$sock" --pid-file="$run/mariadbd.pid" \
     --bind-address=127.0.0.1 --port="$port" --skip-name-resolve --lower-case-table-names=1 \
     --sql-mode=ORACLE,EMPTY_STRING_IS_NULL,NO_BACKSLASH_ESCAPES --character-set-server=utf8mb4 --collation-server=utf8mb4_bin \
-    --log-bin-trust-function-creators=1 --max-sp-recursion-depth=255 --explicit-defaults-for-timestamp=1 --max-allowed-packet=1G \
+    --transaction-isolation=READ-COMMITTED --log-bin-trust-function-creators=1 --max-sp-recursion-depth=255 --explicit-defaults-for-timestamp=1 --max-allowed-packet=1G \
     --secure-file-priv="$data" --innodb-flush-log-at-trx-commit=2 --log-error="$run/error.log" \
     </dev/null >/dev/null 2>&1 9>&- &
   local pid=$!
