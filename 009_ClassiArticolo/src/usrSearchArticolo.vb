@@ -56,7 +56,7 @@ Partial Public Class usrSearchArticolo
     ''' </summary>
     Dim Connection As IConnection
 
-    Public FieldFilterName As String
+    Public FieldFilterName As String = ""
     ''' <summary>
     ''' The name FiledFilterValue is spelled this way; renaming it breaks every caller that assigns
     ''' it.
@@ -105,7 +105,7 @@ Partial Public Class usrSearchArticolo
     Private oColumnsFormats As SortedList
     Private oColumnsRenames As SortedList
 
-    Public BarCodeToSearch As String
+    Public BarCodeToSearch As String = ""
 
     Private oPrintGridArticoliProvider As usrSearchArticolo.IPrintGridArticoliProvider
     Private lGridPrinted As Boolean

@@ -73,9 +73,9 @@ Partial Public Class frmEditArticolo
             Dim oRs As IRecordSet = Connection.ExecuteQuery(cSql)
             If Not (oRs.EOF) Then
                 If Not (oRs.Fields("idlistino").IsNull) Then
-                    ' Returns the sequence value plus one, so a nextval of 41 gives 42. Returns 1
-                    ' when no row or a null comes back, and 0 when the query throws.
-                    lReturn = CLng(oRs.Fields("idlistino").Value + 1)
+                    ' Returns the sequence value. Returns 1 when no row or a null comes back, and 0
+                    ' when the query throws.
+                    lReturn = CLng(oRs.Fields("idlistino").Value)
                 Else
                     lReturn = 1
                 End If

@@ -10,7 +10,7 @@ Public Class ArticoliJobsBTests
 
     ''' <summary>Category 9501 holding article 9502 (stock managed when lGiacenza), with nothing linked to it.</summary>
     Private Shared Function Articolo(lGiacenza As Boolean) As IConnection
-        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim oConn As IConnection = Ui012.OpenAsManager()
         oConn.ExecuteNonQuery("delete from LISTINO where IDLISTINO in (select IDLISTINO from LISTINI_ARTICOLI where IDARTICOLO = 9502)")
         For Each cSql In {"LISTINI_ARTICOLI", "ARTICOLI_TIPO_CAUSALE", "ARTICOLI_FLAGS_GIACENZA", "PROPRIETA_ARTICOLI", "MOVIMENTI", "GIACENZE", "ARTICOLI_FILIALI", "GALLERIA_ARTICOLI", "CONTENUTI_ARTICOLI", "CONTENUTI_ARTCAT_ORDINE", "ARTICOLI"}
             oConn.ExecuteNonQuery("delete from " & cSql & " where IDARTICOLO = 9502")
@@ -26,6 +26,7 @@ Public Class ArticoliJobsBTests
         Dim done As New List(Of Form)
         Dim tmr As New Timer With {.Interval = 150}
         AddHandler tmr.Tick, Sub()
+                                 If Ui012.InsideDoEvents() Then Exit Sub ' a form still filling is not driven yet
                                  For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso acts.ContainsKey(x.GetType.Name) AndAlso Not done.Contains(x)).ToList
                                      done.Add(f)
                                      acts(f.GetType.Name)(f)
@@ -68,6 +69,78 @@ Public Class ArticoliJobsBTests
         Assert.Equal({"ENTRATA 10", "USCITA 4"}, cRows.ToArray)
         oConn.ExecuteNonQuery("delete from MOVIMENTI where IDARTICOLO = 9502")
         oConn.ExecuteNonQuery("delete from GIACENZE where IDARTICOLO = 9502")
+        oConn.Close()
+    End Sub
+
+    ''' <summary>Branches: a right click on "Vendibile" picks the branches selling the article; the save keeps the one ticked.</summary>
+    <Fact>
+    Public Sub BranchesPickedAreSaved()
+        Dim oConn = Articolo(False)
+        oConn.ExecuteNonQuery("delete from ANAGRAFICA where IDANAGRAFICA in (9504, 9505)")
+        oConn.ExecuteNonQuery("delete from CATEGORIA_ANAGRAFICA where IDCATEGORIA = 9503")
+        oConn.ExecuteNonQuery("insert into CATEGORIA_ANAGRAFICA (IDCATEGORIA, DESCR, TIPO_ANAGRAFICA, IDMODELLO) values (9503, 'FILIALI', 'AZ', 0)")
+        oConn.ExecuteNonQuery("insert into ANAGRAFICA (IDANAGRAFICA, DESCR, IDCATEGORIA, IDANAGRAFICA_SUPERIORE, IDSTATO) values (9504, 'FILIALE NORD', 9503, 1, 0)")
+        oConn.ExecuteNonQuery("insert into ANAGRAFICA (IDANAGRAFICA, DESCR, IDCATEGORIA, IDANAGRAFICA_SUPERIORE, IDSTATO) values (9505, 'FILIALE SUD', 9503, 1, 0)")
+        Dim msgs As New List(Of String)
+        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.No, msgs)
+        Dim tmr = WhenShown(New Dictionary(Of String, Action(Of Form)) From {
+            {"frmSelectFilialiArticolo", Sub(s)
+                                             Dim chk = Ui012.Find(Of CheckedListBox)(s)
+                                             chk.SetItemChecked(chk.Items.Cast(Of ClassiInterfaccia.clsItemComboStandard).ToList.FindIndex(Function(i) CLng(i.Id) = 9505), True)
+                                             Click(s, "btnOK")
+                                         End Sub}})
+        Try
+            Using f As New frmEditArticolo(9502, oConn)
+                f.Show()
+                Application.DoEvents()
+                Ui012.Invoke(f, "chkVendibile_MouseDown", f, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))
+                Click(f, "btnSAVE")
+                Assert.True(f.DialogResult = DialogResult.OK, String.Join("|", msgs))
+            End Using
+            Assert.Equal(1D, CDec(Db009.Scalar(oConn, "select count(*) from ARTICOLI_FILIALI where IDARTICOLO = 9502")))
+            Assert.Equal(9505D, CDec(Db009.Scalar(oConn, "select IDANAGRAFICA from ARTICOLI_FILIALI where IDARTICOLO = 9502")))
+        Finally
+            tmr.Stop()
+            tmrBox.Stop()
+            oConn.ExecuteNonQuery("delete from ARTICOLI_FILIALI where IDARTICOLO = 9502")
+            oConn.ExecuteNonQuery("delete from ANAGRAFICA where IDANAGRAFICA in (9504, 9505)")
+            oConn.ExecuteNonQuery("delete from CATEGORIA_ANAGRAFICA where IDCATEGORIA = 9503")
+            oConn.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Gallery: an image dropped into the gallery (from the editor's menu) is stored with the article and reads back.</summary>
+    <Fact>
+    Public Sub GalleryImageIsSavedWithTheArticle()
+        Dim oConn = Articolo(False)
+        Dim msgs As New List(Of String)
+        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.No, msgs)
+        Dim tmr = WhenShown(New Dictionary(Of String, Action(Of Form)) From {
+            {"frmBoxMenu", Sub(m) Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(m, Function(b) "GALLERIA".Equals(b.Tag)).PerformClick()},
+            {"frmGalleriaArticolo", Sub(g)
+                                        Dim pnl = Ui012.Find(Of Panel)(g, Function(p) p.Name = "pnlImages")
+                                        Dim bmp As New Drawing.Bitmap(16, 16)
+                                        Drawing.Graphics.FromImage(bmp).Clear(Drawing.Color.Red)
+                                        Ui012.Invoke(g, "CaptureDragDrop", pnl, New DragEventArgs(New DataObject(DataFormats.Bitmap, bmp), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+                                        Click(g, "btnChiudi")
+                                    End Sub}})
+        Try
+            Using f As New frmEditArticolo(9502, oConn)
+                f.Show()
+                Application.DoEvents()
+                Click(f, "btnGalleria")
+                Click(f, "btnSAVE")
+                Assert.True(f.DialogResult = DialogResult.OK, String.Join("|", msgs))
+            End Using
+        Finally
+            tmr.Stop()
+            tmrBox.Stop()
+        End Try
+        Assert.Equal(1D, CDec(Db009.Scalar(oConn, "select count(*) from GALLERIA_ARTICOLI where IDARTICOLO = 9502 and INDICE = 1 and IMMAGINE is not null")))
+        Using g As New frmGalleriaArticolo(oConn, 9502, Nothing) ' reads the stored JPEG back
+            Assert.Equal(1, g.ListImageGallery.Count)
+        End Using
+        oConn.ExecuteNonQuery("delete from GALLERIA_ARTICOLI where IDARTICOLO = 9502")
         oConn.Close()
     End Sub
 

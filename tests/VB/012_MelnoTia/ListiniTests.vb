@@ -15,6 +15,41 @@ Public Class ListiniTests
     End Function
 
     <Fact>
+    Public Sub ClosingAPriceAndEnteringTheNextOneIsSaved()
+        Dim oCulture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT") ' amounts typed with a decimal comma
+        Dim oConn As IConnection = Ui012.OpenAsManager()
+        Db009.ArticoloDiProva(oConn)
+        Dim msgs As New List(Of String)
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs)
+        Try
+            Using f As New frmGridLiistini(oConn, 0, -1, -1, 9101)
+                f.Show()
+                Application.DoEvents()
+                Dim oPrezzo = Rows(f).Single(Function(r) r.Cells("IDPREZZO").Value = 9103)
+                Assert.Equal(2.5D, CDec(oPrezzo.Cells("IMPORTO").Value))
+                ' the current price ends now ("Fino ad ora"), which opens a row for the next one
+                Ui012.Invoke(f, "OpenEdit", oPrezzo)
+                CType(Ui012.Field(f, "dtTermin"), clsDateTimePikerValidita).TipoValore = TipoValoreData.Immediato
+                Assert.True(Ui012.Invoke(f, "SetEdit"), String.Join("|", msgs))
+                Dim oNuovo = Rows(f).First(Function(r) r.Cells("IDPREZZO").Value = -1) ' the head office's row comes before the branches'
+                Ui012.Invoke(f, "OpenEdit", oNuovo)
+                CType(Ui012.Field(f, "oTxtPrezzo"), TextBox).Text = "3,00"
+                Assert.True(Ui012.Invoke(f, "SetEdit"))
+                Assert.True(Ui012.Invoke(f, "CheckDati"))
+                Assert.True(Ui012.Invoke(f, "SaveListini"), String.Join("|", msgs))
+            End Using
+        Finally
+            tmr.Stop()
+            Threading.Thread.CurrentThread.CurrentCulture = oCulture
+        End Try
+        Assert.NotNull(Db009.Scalar(oConn, "select FINE_IDPREZZO from LISTINO where IDPREZZO = 9103"))
+        ' the next price, in the same price list, from the second after: 3.00 of which 2.46 net at 22% VAT
+        Assert.Equal("3|2.46", Db009.Scalar(oConn, "select IMPORTO || '|' || IMPONIBILE from LISTINO where IDLISTINO = 9102 and FINE_IDPREZZO is null and INIZIO_IDPREZZO > (select FINE_IDPREZZO from LISTINO where IDPREZZO = 9103)"))
+        oConn.Close()
+    End Sub
+
+    <Fact>
     Public Sub OverlappingPricesAreRejected()
         Dim oConn As IConnection = Db009.OpenChecked()
         Db009.ArticoloDiProva(oConn)

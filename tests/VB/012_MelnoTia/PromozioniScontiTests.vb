@@ -76,6 +76,7 @@ Public Class PromozioniScontiTests
     <Fact>
     Public Sub OperatorWithThePermissionLogsIn()
         Dim oConn As IConnection = Db009.OpenChecked()
+        ClasseOperatore.clsOperatore.CheckDatabase(oConn, True) ' the operator tables, as the suite's start (015) makes them before any login
         For Each cSql In {"delete from PWD_OPERATORI where IDOPERATORE = 9140", "delete from GRUPPI_OPERATORI_LINK where IDOPERATORE = 9140",
                           "delete from OPERAZIONI_ABILITATE_GRUPPI where IDGRUPPO = 9141", "delete from OPERATORI where IDOPERATORE = 9140",
                           "insert into OPERATORI (IDOPERATORE, LOGIN, PASSWORD, NOME, IDSTATO_RIGA) values (9140, 't012', 'segreta', 'CASSIERE PROMO', 0)",
