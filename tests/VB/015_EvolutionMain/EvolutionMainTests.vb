@@ -171,7 +171,7 @@ Public Class EvolutionMainTests
             Assert.NotEqual(IntPtr.Zero, XDisplay.WaitWindow(p, Function(n) n = "Accesso negato.", 30))
             XDisplay.Type(wLogin, New String(vbBack, 12) & "admin" & vbCr)
             Dim w = XDisplay.WaitWindow(p, Function(n) n = "Evolution", 60, True)
-            Assert.NotEqual(IntPtr.Zero, w)
+            Assert.True(w <> IntPtr.Zero, "no launcher; windows: " & String.Join(" | ", XDisplay.Windows().Select(Function(kv) kv.Value)))
             Assert.True(ClickMenu(p, w, 0, Function() p.HasExited))
         Finally
             If p IsNot Nothing AndAlso Not p.HasExited Then p.Kill()
