@@ -243,6 +243,7 @@ namespace System.Data.OracleClient
             {
                 if (literal) { sb.Append(text); continue; }
                 string s = code.Replace(text, m => names.Contains(m.Groups[1].Value) ? "@" + m.Groups[1].Value : m.Value);
+                s = Regex.Replace(s, @"\b(\w+)\.(nextval|currval)@dblink_(\w+)", "$3.$1.$2", RegexOptions.IgnoreCase); // seq.nextval@dblink_x
                 s = Regex.Replace(s, @"\b(\w+)@dblink_(\w+)", "$2.$1", RegexOptions.IgnoreCase);
                 s = Regex.Replace(s, @"\bempty_[bc]lob\s*\(\s*\)", "''", RegexOptions.IgnoreCase);
                 // LEFT and RIGHT are reserved in MariaDB: as a column name (no function call, no join) they are quoted

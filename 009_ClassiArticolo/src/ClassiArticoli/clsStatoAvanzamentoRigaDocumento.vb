@@ -152,6 +152,7 @@ Public Class clsStatoAvanzamentoRigaDocumento
     RIO_PRONTO = Pronto
     rigaPronta = Pronto
     StatoDaConsegnare = Pronto
+    IN_CONSEGNA = Pronto
     CONSEGNATA = Consegnato
     EVASO = Consegnato
     ANNULLATO = Eliminato
@@ -164,7 +165,6 @@ Public Class clsStatoAvanzamentoRigaDocumento
     PARZ_EVASO = 31
     Parziale = 31
     CONSEGNATA_TUTTO_NEGATIVO = 32
-    IN_CONSEGNA = 33
     IN_DOCUMENTO_FINALE = 34
     GIACENZA_DA_ASSEGNARE = 35
     INSERTING_BY_CASSA = 36

@@ -37,8 +37,11 @@ Public Module TillMenu013
                                      ElseIf TypeOf f Is frmNote Then
                                          DirectCast(f, frmNote).Nota = cNota
                                          f.DialogResult = DialogResult.OK
-                                     ElseIf TypeOf f Is frmDataOra OrElse TypeOf f Is frmStampaGiornale Then
+                                     ElseIf TypeOf f Is frmDataOra Then
                                          f.DialogResult = DialogResult.OK
+                                     ElseIf TypeOf f Is frmStampaGiornale Then
+                                         ' from today to today, then print
+                                         Ui012.Invoke(f, "btnNEXT_Click", f, EventArgs.Empty)
                                      ElseIf TypeOf f Is frmIncassoOperatore Then
                                          ' from midnight to now
                                          If CInt(Ui012.Field(f, "nFase")) = 1 Then

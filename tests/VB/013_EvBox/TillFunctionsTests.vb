@@ -1,0 +1,300 @@
+Imports System.Windows.Forms
+Imports Priradex.Data
+Imports ClassiArticolo.ClassiArticoli
+Imports Printers.mdlPrintDef
+Imports EvBox
+
+''' <summary>The rest of the till's function menu (frmMenuFunzioni, as frmBoxBar.OpenMenuFunzioni builds it): cash drop and
+''' cash-machine withdrawal on the cinema session, reprint of the close, paper, order delivery, and the list of
+''' suspended receipts. Own data 9450..9499.</summary>
+<Collection("WinForms")>
+Public Class TillFunctionsTests
+
+    Private Shared Sub Exec(oConn As IConnection, ParamArray sqls() As String)
+        For Each cSql In sqls
+            oConn.ExecuteNonQuery(cSql)
+        Next
+    End Sub
+
+    ''' <summary>Cinema session 9451 of operator 1 on till 9452 with a float of 500.</summary>
+    Private Shared Sub Sessione(oConn As IConnection, pc As ClassiInterfaccia.ClientPC)
+        FineSessione(oConn)
+        Exec(oConn, "insert into MM_SESSIONI@dblink_cinema (IDSESSIONE, IDCASSA, IDOPERATORE, LOGIN, STATO, FONDO_CASSA_INIZIO) values (9451, 9452, 1, SYSDATE, 1, 500)")
+        pc.Sessione = New ClassiInterfaccia.clsSessioneBox(9451, oConn)
+    End Sub
+
+    Private Shared Sub FineSessione(oConn As IConnection)
+        Exec(oConn, "delete from MM_DROP@dblink_cinema where IDSESSIONE = 9451", "delete from MM_PRELIEVO_BANCOMAT@dblink_cinema where IDSESSIONE = 9451",
+             "delete from MM_SESSIONI@dblink_cinema where IDSESSIONE = 9451")
+    End Sub
+
+    ''' <summary>Types the amount on the withdrawal/drop dialog and confirms it.</summary>
+    Private Shared Function Importo(nImporto As Decimal) As Timer
+        Dim tmr As New Timer With {.Interval = 150}
+        AddHandler tmr.Tick, Sub()
+                                 For Each d In Application.OpenForms.OfType(Of frmPrelievoBANCOMAT).Where(Function(x) x.Visible).ToList
+                                     Dim oCalc As Object = Till013.TillCtl(d, "usrCalculator")
+                                     oCalc.SetValue(nImporto)
+                                     d.DialogResult = DialogResult.OK
+                                 Next
+                             End Sub
+        tmr.Start()
+        Return tmr
+    End Function
+
+    Private Shared Function Menu(oConn As IConnection, pc As ClassiInterfaccia.ClientPC, oStampanti As SortedList) As frmMenuFunzioni
+        Dim f As New frmMenuFunzioni(oStampanti, Nothing, oConn, New clsOperatoreBox(1, oConn), pc)
+        f.Show()
+        Ui012.Invoke(f, "OnActivated", EventArgs.Empty)
+        Return f
+    End Function
+
+    ''' <summary>DROP takes 150 of the 500 float: an MM_DROP row named DROP_n for the session, a slip showing 350 left. More than
+    ''' the float is refused and writes nothing.</summary>
+    <Fact>
+    Public Sub DropIsRecordedAndPrintedAndCannotExceedTheFloat()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = TillMenu013.Postazione(oConn)
+        Sessione(oConn, pc)
+        Dim nIdPrint = TillMenu013.Stampante(oConn, "DEMO FISCALE", TipoStampante.FiscaleSeriale)
+        Dim lines As New List(Of String), messages As New List(Of String)
+        Dim tmr = TillMenu013.Dialoghi(lines), tmrBox = Ui012.AnswerBoxes(DialogResult.OK, messages), tmrI = Importo(150D)
+        Dim cDrop = "select DROP_NAME || '|' || IMPORTO || '|' || STATO from MM_DROP@dblink_cinema where IDSESSIONE = 9451"
+        Try
+            Using f = Menu(oConn, pc, New SortedList From {{"FISCALE", nIdPrint}})
+                Ui012.Invoke(f, "btnDROP_Click", f, EventArgs.Empty)
+                Assert.Matches("^DROP_\d+\|150\|0$", Db009.Scalar(oConn, cDrop).ToString)
+                Dim cPaper = String.Join("|", lines).Replace(",", ".")
+                Assert.Contains("DROP", cPaper)
+                Assert.Matches("Fondo cassa +500\.00", cPaper)
+                Assert.Contains("350.00", cPaper)
+                Assert.Empty(messages)
+
+                f.Close()
+            End Using
+            tmrI.Stop()
+            tmrI = Importo(600D)
+            Exec(oConn, "delete from MM_DROP@dblink_cinema where IDSESSIONE = 9451")
+            Using f = Menu(oConn, pc, New SortedList From {{"FISCALE", nIdPrint}})
+                Ui012.Invoke(f, "btnDROP_Click", f, EventArgs.Empty)
+                Assert.Contains(messages, Function(m) m.Contains("Massimo prelievo"))
+                Assert.Null(Db009.Scalar(oConn, cDrop))
+                f.Close()
+            End Using
+        Finally
+            tmr.Stop() : tmrBox.Stop() : tmrI.Stop()
+            FineSessione(oConn)
+            oConn.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Prelievo BANCOMAT: 120 out of the drawer tied to the session's till (storage 9453 linked to the till's storage
+    ''' 9454, cash 9455 holding the float) lowers both the session's float and the drawer's cash, and is recorded.</summary>
+    <Fact>
+    Public Sub WithdrawalLowersTheFloatAndTheDrawer()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = TillMenu013.Postazione(oConn)
+        Sessione(oConn, pc)
+        Exec(oConn, "delete from MM_STORAGE_LINK@dblink_cinema where STORAGE_ID = 9454", "delete from MM_STORAGE_CASH_LINK@dblink_cinema where STORAGE_ID = 9453",
+             "delete from MM_STORAGE@dblink_cinema where STORAGE_ID in (9453, 9454)", "delete from MM_CASH@dblink_cinema where CASH_ID = 9455",
+             "insert into MM_STORAGE@dblink_cinema (STORAGE_ID, STORAGE_TYPE, DESCRIZIONE, EXTERNAL_ID) values (9454, 'CONCESSION_EVO', 'CASSA 9452', 9452)",
+             "insert into MM_STORAGE@dblink_cinema (STORAGE_ID, STORAGE_TYPE, DESCRIZIONE) values (9453, 'CASH_DRAWER', 'CASSETTO 9452')",
+             "insert into MM_STORAGE_LINK@dblink_cinema (STORAGE_ID, STORAGE_LINK_ID) values (9454, 9453)",
+             "insert into MM_STORAGE_CASH_LINK@dblink_cinema (STORAGE_ID, CASH_ID) values (9453, 9455)",
+             "insert into MM_CASH@dblink_cinema (CASH_ID, CASH_TYPE, VALORE) values (9455, 'CASH', 500)")
+        Dim nIdPrint = TillMenu013.Stampante(oConn, "DEMO FISCALE", TipoStampante.FiscaleSeriale)
+        Dim lines As New List(Of String), messages As New List(Of String)
+        Dim tmr = TillMenu013.Dialoghi(lines), tmrBox = Ui012.AnswerBoxes(DialogResult.OK, messages), tmrI = Importo(120D)
+        Try
+            Using f = Menu(oConn, pc, New SortedList From {{"FISCALE", nIdPrint}})
+                Ui012.Invoke(f, "btnPrelievoBancomat_Click", f, EventArgs.Empty)
+                f.Close()
+            End Using
+            Assert.Empty(messages)
+            Assert.Contains("PRELIEVO BANCOMAT", lines)
+            Assert.Equal("120|380|380", Db009.Scalar(oConn, "select P.IMPORTO || '|' || S.FONDO_CASSA_INIZIO || '|' || C.VALORE from MM_PRELIEVO_BANCOMAT@dblink_cinema P, MM_SESSIONI@dblink_cinema S, MM_CASH@dblink_cinema C where P.IDSESSIONE = 9451 and S.IDSESSIONE = 9451 and C.CASH_ID = 9455").ToString)
+        Finally
+            tmr.Stop() : tmrBox.Stop() : tmrI.Stop()
+            FineSessione(oConn)
+            oConn.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Reprint of the close on the Epson printer: today's period, and the day's fiscal report comes out again as a
+    ''' non-fiscal copy from the electronic journal.</summary>
+    <Fact>
+    Public Sub ReprintOfTheCloseCopiesTheDaysReport()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim cDir = IO.Path.Combine(IO.Path.GetTempPath(), "ev013_" & Guid.NewGuid().ToString("N"))
+        Environment.SetEnvironmentVariable("EV_EPSON_JOURNAL_DIR", cDir)
+        Dim oDef As New clsPrinter("Test 013 EPSON", TipoStampante.FiscaleSeriale, "EPSON T90 F", "COM=8;BAUDRATE=9600", oConn)
+        Assert.True(oDef.SaveStampante())
+        Dim oEpson = clsPrinter.InitStampanteStandard(New clsPrinter(oDef.IdPrint, oConn), oConn)
+        Assert.True(oEpson.Open())
+        Assert.True(oEpson.ChiusuraGiornata())
+        oEpson.CloseComPort()
+        Dim cJournal = IO.Path.Combine(cDir, "EpsonFPControl_COM8.journal")
+        Dim nPrima = IO.File.ReadAllLines(cJournal).Length
+        Dim messages As New List(Of String)
+        Dim tmr = TillMenu013.Dialoghi(New List(Of String)), tmrBox = Ui012.AnswerBoxes(DialogResult.OK, messages), tmrSys = Till013.CloseSystemBoxes(messages)
+        Try
+            Using f = Menu(oConn, TillMenu013.Postazione(oConn), New SortedList From {{"FISCALE", oDef.IdPrint}})
+                Ui012.Invoke(f, "btnRistampaChiusura_Click", f, EventArgs.Empty)
+                f.Close()
+            End Using
+            Dim oCopia = IO.File.ReadAllLines(cJournal).Skip(nPrima).Select(Function(l) l.Split("|"c)).ToList
+            Assert.Empty(messages)
+            Assert.Contains(oCopia, Function(r) r(1) = "N" AndAlso r(3).Trim = "RAPPORTO   FISCALE")
+        Finally
+            tmr.Stop() : tmrBox.Stop() : tmrSys.Stop()
+            oConn.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Allinea Carta on a network receipt printer (Custom Kube on IP:port): the paper is fed a page and cut.</summary>
+    <Fact>
+    Public Sub PaperAlignFeedsAndCutsOnTheReceiptPrinter()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim oListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        oListener.Start()
+        Dim nPort = DirectCast(oListener.LocalEndpoint, Net.IPEndPoint).Port
+        Dim oDef As New clsPrinter("Test 013 KUBE", TipoStampante.NonFiscaleRete, "CUSTOM KUBE RETE", "IP=127.0.0.1:" & nPort, oConn)
+        Assert.True(oDef.SaveStampante())
+        Dim nIdPrint = oDef.IdPrint
+        ' the printer: everything it is sent, until the cut; the status it is asked then finds the line closed
+        Dim tRead = Threading.Tasks.Task.Run(Function()
+                                                   Using c = oListener.AcceptTcpClient()
+                                                       Dim b(1023) As Byte, cGot = ""
+                                                       c.ReceiveTimeout = 10000
+                                                       Do Until cGot.Contains(Chr(&H1B) & "m")
+                                                           Dim n = c.GetStream.Read(b, 0, b.Length)
+                                                           If n = 0 Then Exit Do
+                                                           cGot &= Text.Encoding.Default.GetString(b, 0, n)
+                                                       Loop
+                                                       Return cGot
+                                                   End Using
+                                               End Function)
+        Try
+            Using f As New frmMenuFunzioniRicFat(New SortedList From {{"RICEVUTE", nIdPrint}}, Nothing, oConn, New clsOperatoreBox(1, oConn), TillMenu013.Postazione(oConn))
+                f.Show()
+                Ui012.Invoke(f, "btnAllineaCarta_Click", f, EventArgs.Empty)
+                f.Close()
+            End Using
+            Assert.True(tRead.Wait(10000))
+            ' feed to the end of the page (GS F8), then the partial cut (ESC m)
+            Assert.Matches("\x1D[^\x1B]{1,2}\x1Bm", tRead.Result)
+        Finally
+            oListener.Stop()
+            oConn.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Consegna ORDINI from the till's menu (orders to deliver, GENERA_COMANDE_SCONTRINO on): order 16 whose rows are
+    ''' ready is listed, chosen and confirmed, and its rows are delivered.</summary>
+    <Fact>
+    Public Sub OrderDeliveryMarksTheChosenOrderDelivered()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        Dim oOrd As New clsDocumento(oConn)
+        oOrd.TipoDocumento = New clsTipoDocumento(16, oConn)
+        oOrd.Mittente = New clsAnagrafica(1, oConn)
+        oOrd.Destinatario = New clsAnagrafica(2, oConn)
+        oOrd.DestinatarioMerce = oOrd.Destinatario
+        oOrd.Valuta = clsValuta.GetValutaDefault(oConn)
+        oOrd.AddRiga(New clsArticolo(9101, oConn), 2, 0)
+        Assert.True(oOrd.SaveDocumento())
+        Dim oPar As New clsParameters(":pIDDOC", oOrd.IdDoc)
+        oConn.ExecuteNonQuery("update VENDITE set IDSTATO_AVANZAMENTO = " & CLng(clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Pronto) & " where IDDOC = :pIDDOC", oPar)
+        Dim p As New clsParameters(":pID", pc.ClientID)
+        oConn.ExecuteNonQuery("delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'GENERA_COMANDE_SCONTRINO'", p)
+        oConn.ExecuteNonQuery("insert into POSTAZIONI_PROPRIETA (IDPOSTAZIONE, PROPRIETA, VALORE) values (:pID, 'GENERA_COMANDE_SCONTRINO', 'ABILITATO')", p)
+        Dim lListed As Boolean = False, nTicks As Integer = 0
+        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.OK)
+        Dim tmr As New Timer With {.Interval = 150}
+        AddHandler tmr.Tick, Sub()
+                                 For Each d In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible).ToList
+                                     If TypeOf d Is frmMenuFunzioni Then
+                                         ' the menu presses the requested key on its first activation; it is left if it does not
+                                         Ui012.Invoke(d, "OnActivated", EventArgs.Empty)
+                                         nTicks += 1
+                                         If nTicks > 20 AndAlso Not d.IsDisposed Then Ui012.Invoke(d, "btnEXIT_Click", d, EventArgs.Empty)
+                                     ElseIf TypeOf d Is frmOrdiniConsegnati Then
+                                         Dim g = Ui012.Find(Of DataGridView)(d, Function(x) x.Name = "dgvORDINI")
+                                         Dim r = g.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(x) x.Cells(2).Value.ToString = oOrd.IdDoc.ToString)
+                                         If r IsNot Nothing Then
+                                             lListed = True
+                                             g.ClearSelection() : r.Selected = True
+                                             Ui012.Invoke(d, "dgvORDINI_MouseClick", g, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+                                             Ui012.Invoke(d, "btnOrdineConsegnato_Click", d, EventArgs.Empty)
+                                         Else
+                                             d.DialogResult = DialogResult.Abort
+                                         End If
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Try
+            Dim f = Till013.Open(oConn, Till013.NewPc(oConn))
+            Try
+                Ui012.Invoke(f, "OpenMenuFunzioni", True, "FUNZ_SERVIZIO_CONSEGNA_ORDINI")
+            Finally
+                Till013.CloseTill(f)
+            End Try
+        Finally
+            tmr.Stop() : tmrBox.Stop()
+            oConn.ExecuteNonQuery("delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'GENERA_COMANDE_SCONTRINO'", p)
+        End Try
+        Assert.True(lListed)
+        Assert.Equal(CDec(clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Consegnato), Db009.Scalar(oConn, "select max(IDSTATO_AVANZAMENTO) from VENDITE where IDDOC = :pIDDOC", oPar))
+        Assert.Equal(CDec(clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Consegnato), Db009.Scalar(oConn, "select min(IDSTATO_AVANZAMENTO) from VENDITE where IDDOC = :pIDDOC", oPar))
+        oConn.Close()
+    End Sub
+
+    ''' <summary>A receipt put aside (FNZ_SOSPESO_SAVE) leaves the till empty; the list of suspended documents (frmListaDoc,
+    ''' FNZ_SOSPESO_LOAD) shows it, and choosing it brings its row back on the receipt.</summary>
+    <Fact>
+    Public Sub SuspendedReceiptIsListedAndResumed()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        Dim msgs As New List(Of String)
+        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.OK, msgs), tmrSys = Till013.CloseSystemBoxes(msgs)
+        Dim nIdDoc As Long = 0, lShown As Boolean = False, nTicks As Integer = 0
+        Dim tmr As New Timer With {.Interval = 150}
+        AddHandler tmr.Tick, Sub()
+                                 For Each d In Application.OpenForms.OfType(Of frmListaDoc).Where(Function(x) x.Visible).ToList
+                                     Ui012.Invoke(d, "OnActivated", EventArgs.Empty)
+                                     nTicks += 1
+                                     If nTicks > 40 Then d.DialogResult = DialogResult.Abort
+                                     If d.IdDocSelected > 0 Then
+                                         lShown = lShown OrElse d.IdDocSelected = nIdDoc
+                                         Ui012.Invoke(d, "LoadDocumento", nIdDoc)
+                                         Ui012.Invoke(d, "btnSelectDoc_Click", d, EventArgs.Empty)
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Try
+            Dim f = Till013.Open(oConn, pc)
+            Try
+                Till013.PressArticleKey(f)
+                Dim oSospeso = f.Documento
+                Ui012.Invoke(f, "SospesoSaveScontrino")
+                nIdDoc = oSospeso.IdDoc
+                Assert.True(nIdDoc > 0)
+                Assert.Equal(0, f.Documento.Righe.Count)
+                Ui012.Invoke(f, "SospesoSearchScontrino")
+                Till013.Pump(3)
+                Assert.True(lShown)
+                Assert.Equal(1, f.Documento.Righe.Count)
+                Assert.Equal(9101L, CType(f.Documento.Righe(1), clsRigaDocumento).Articolo.IdArticolo)
+            Finally
+                Till013.CloseTill(f)
+            End Try
+        Finally
+            tmr.Stop() : tmrBox.Stop() : tmrSys.Stop()
+        End Try
+        Assert.Empty(msgs)
+        oConn.Close()
+    End Sub
+
+End Class

@@ -1,0 +1,193 @@
+Imports System.Windows.Forms
+Imports Priradex.Data
+Imports ClassiArticolo.ClassiArticoli
+
+''' <summary>More of the till's CASSA sale (Till013's till and keyboard 9130): variants, the discount dialog, coupon
+''' payment, and the operator's change of password. Own data 9401..9499.</summary>
+<Collection("WinForms")>
+Public Class TillSaleExtrasTests
+
+    ''' <summary>Runs each tick's action on the visible forms of a type (by type name), as the cashier answers them.</summary>
+    Private Shared Function OnForm(cTypeName As String, act As Action(Of Form)) As Timer
+        Dim tmr As New Timer With {.Interval = 150}
+        AddHandler tmr.Tick, Sub()
+                                 For Each d In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.GetType.Name = cTypeName).ToList
+                                     act(d)
+                                 Next
+                             End Sub
+        tmr.Start()
+        Return tmr
+    End Function
+
+    Private Shared Sub Exec(oConn As IConnection, pc As ClassiInterfaccia.ClientPC, ParamArray sqls() As String)
+        Dim p As New clsParameters(":pID", pc.ClientID)
+        For Each cSql In sqls
+            If cSql.Contains(":pID") Then oConn.ExecuteNonQuery(cSql, p) Else oConn.ExecuteNonQuery(cSql)
+        Next
+    End Sub
+
+    ''' <summary>Article 9401 (2.00) with its variant 9402 (sellable, priced 0.50) on a key of keyboard 9130: the key opens
+    ''' the variant dialog, and the variant chosen there is added as the sub-row of the article.</summary>
+    <Fact>
+    Public Sub VariantChosenInDialogIsAddedAsSubRow()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        Dim cArt As String = "insert into ARTICOLI (IDARTICOLO, DESCR, NOME, CODICE, IDUDM, SCALA_UDM, IDCATEGORIA, IDTIPO_GIACENZA, IDSTATO, VENDIBILE, DECIMALI, IDMODELLO_ARTICOLO, IDMODELLO_LISTINO) values "
+        Dim cLis As String = "insert into LISTINO (IDPREZZO, IDLISTINO, IDSTATO, IDIVA, IMPORTO, IMPONIBILE, VAL_IVA, ARROTONDAMENTO, PREZZO_VARIABILE, QTA_MIN, QTA_MAX, QTA_UNI, INIZIO_IDPREZZO) values "
+        Exec(oConn, pc, "delete from LISTINO where IDLISTINO in (9403, 9405)", "delete from LISTINI_ARTICOLI where IDARTICOLO in (9401, 9402)",
+             "delete from ARTICOLI_VARIANTI where IDARTICOLO = 9401", "delete from ARTICOLI where IDARTICOLO in (9401, 9402)",
+             "delete from CATEGORIA_ARTICOLI where IDCATEGORIA = 9400",
+             "insert into CATEGORIA_ARTICOLI (IDCATEGORIA, DESCR, IDCATEGORIA_PADRE, IDMODELLO_ARTICOLO, IDMODELLO_LISTINO) values (9400, 'TE E AGGIUNTE', 0, 0, 0)",
+             cArt & "(9401, 'TE CALDO', 'TE CALDO', 'TE', 1, 0, 9400, 1, 0, 0, 0, 0, 0)",
+             cArt & "(9402, 'CON LIMONE', 'CON LIMONE', 'TELIM', 1, 0, 9400, 0, 0, 0, 0, 0, 0)",
+             "insert into LISTINI_ARTICOLI (IDLISTINO, IDARTICOLO, IDANAGRAFICA, IDTIPO_LISTINO, IDVARIANTE, IDVALUTA) values (9405, 9401, 0, 0, 0, 'EUR')",
+             "insert into LISTINI_ARTICOLI (IDLISTINO, IDARTICOLO, IDANAGRAFICA, IDTIPO_LISTINO, IDVARIANTE, IDVALUTA) values (9403, 9402, 0, 0, 0, 'EUR')",
+             cLis & "(9406, 9405, 0, 1, 2, 1.64, 0.36, 2, 0, 0, 0, 1, TO_DATE('01-01-2020','DD-MM-YYYY'))",
+             cLis & "(9404, 9403, 0, 1, 0.5, 0.41, 0.09, 2, 0, 0, 0, 1, TO_DATE('01-01-2020','DD-MM-YYYY'))",
+             "insert into ARTICOLI_VARIANTI (IDCATEGORIA, IDARTICOLO, IDVARIANTE, TIPO, DATA_INS) values (0, 9401, 9402, 0, SYSDATE)",
+             "insert into NODI_TASTIERA (IDTASTIERA, IDNODO, IDNODO_PADRE, DESCR, TIPO, IDARTICOLO, AUTOSIZE, BACKCOLOR, FORECOLOR, FONT_NAME, FONT_SIZE, FONT_BOLD, FONT_UNDERLINE, FONT_ITALIC, TEXT_ALIGN, IMAGE_ALIGN, TEXT_IMAGE_RELATION, TOP, LEFT, WIDTH, HEIGHT, BACKGROUND_IMAGE_LAYOUT, GRID_WIDTH, IMAGE_ENABLED) values (9130, 9401, 1, 'TE', 3, 9401, 0, -1250856, -16777216, 'DejaVu Sans', 9, 1, 0, 0, 32, 32, 0, 0, 80, 75, 40, 1, 0, 0)")
+        Dim msgs As New List(Of String)
+        Dim lShown As Boolean = False
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs)
+        ' The dialog loads its variants on its first activation (raised here as Till013.Open does for the till); it is
+        ' abandoned after 30 ticks so that a failure leaves no modal dialog open.
+        Dim nTicks As Integer = 0
+        Dim tmrV = OnForm("frmVariantiRigaVendita", Sub(d)
+                                                          Ui012.Invoke(d, "OnActivated", EventArgs.Empty)
+                                                          Dim b = Ui012.Find(Of EvBox.clsButtonVariantiRigaVendita)(d, Function(x) x.Articolo IsNot Nothing AndAlso x.Articolo.IdArticolo = 9402)
+                                                          If b IsNot Nothing Then lShown = True : Ui012.Invoke(b, "OnClick", EventArgs.Empty)
+                                                          nTicks += 1
+                                                          If nTicks > 30 Then d.DialogResult = DialogResult.Abort
+                                                      End Sub)
+        Try
+            Dim f = Till013.Open(oConn, pc)
+            Try
+                Dim k = Ui012.Find(Of ClassiArticolo.clsButtonNode)(f, Function(x) x.Node IsNot Nothing AndAlso x.Node.TypeOfNode = ClassiArticolo.clsNodeTastiera.DefTypeOfNodeTastiera.Articolo AndAlso x.Node.Articolo.IdArticolo = 9401)
+                Ui012.Invoke(k, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+                Till013.Pump(5)
+                Assert.True(lShown)
+                Assert.Equal(2, f.Documento.Righe.Count)
+                Dim rV As clsRigaDocumento = f.Documento.Righe(2)
+                Assert.Equal(9402L, rV.Articolo.IdArticolo)
+                Assert.Equal(1L, rV.SubRiga)
+                Assert.Equal(CType(f.Documento.Righe(1), clsRigaDocumento).NumRiga, rV.NumRiga)
+            Finally
+                Till013.CloseTill(f)
+            End Try
+        Finally
+            tmr.Stop() : tmrV.Stop()
+        End Try
+        Assert.Empty(msgs)
+        oConn.Close()
+    End Sub
+
+    ''' <summary>With PERC_MAX_SCONTO_DOCUMENTO 20 on the workstation, SCONTO opens the discount dialog (after the free
+    ''' discount is chosen where discount codes are offered); 10% there discounts the receipt by a tenth.</summary>
+    <Fact>
+    Public Sub DiscountDialogDiscountsTheReceipt()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        Exec(oConn, pc, "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'PERC_MAX_SCONTO_DOCUMENTO'",
+             "insert into POSTAZIONI_PROPRIETA (IDPOSTAZIONE, PROPRIETA, VALORE) values (:pID, 'PERC_MAX_SCONTO_DOCUMENTO', '20')")
+        Dim msgs As New List(Of String)
+        Dim lShown As Boolean = False
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs)
+        Dim tmrM = OnForm("frmBoxMenu", Sub(d) Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(d, Function(b) b.Text = "Sconto Libero").PerformClick())
+        Dim tmrS = OnForm("frmSconto", Sub(d)
+                                           lShown = True
+                                           Ui012.Invoke(Ui012.Find(Of EvBox.clsNumberButtonSconto)(d, Function(b) "10%".Equals(b.Tag)), "OnClick", EventArgs.Empty)
+                                           Ui012.Invoke(d, "btnOK_Click", Nothing, Nothing)
+                                       End Sub)
+        Try
+            Dim f = Till013.Open(oConn, Till013.NewPc(oConn))
+            Try
+                Till013.PressArticleKey(f)
+                Ui012.Invoke(Till013.TillCtl(f, "btnSconto"), "OnClick", EventArgs.Empty)
+                Till013.Pump(3)
+                Assert.True(lShown)
+                Assert.Equal(10D, f.Documento.PercSconto)
+                Assert.Equal(2.25D, f.Documento.ImportoScontato)
+            Finally
+                Till013.CloseTill(f)
+            End Try
+        Finally
+            tmr.Stop() : tmrM.Stop() : tmrS.Stop()
+            Exec(oConn, pc, "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'PERC_MAX_SCONTO_DOCUMENTO'")
+        End Try
+        Assert.Empty(msgs)
+        oConn.Close()
+    End Sub
+
+    ''' <summary>Paying with COUPON asks the coupon's number; coupon 9411 (1.00, not yet redeemed) pays part of the 2.50, cash
+    ''' the rest, and the receipt prints both payments. A coupon already redeemed is refused in the dialog.</summary>
+    <Fact>
+    Public Sub CouponPaysPartOfTheReceipt()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        Exec(oConn, pc, "delete from DOCUMENTI_COUPON where IDCOUPON in (9411, 9412)",
+             "insert into DOCUMENTI_COUPON (IDCOUPON, IDDOC_EMISSIONE, IMPORTO, DATA_INS) values (9411, 0, 1, SYSDATE)",
+             "insert into DOCUMENTI_COUPON (IDCOUPON, IDDOC_EMISSIONE, IDDOC_RITIRO, IMPORTO, DATA_INS, DATA_RIT) values (9412, 0, 1, 1, SYSDATE, SYSDATE)")
+        Dim msgs As New List(Of String), receipts As New List(Of String), helps As New List(Of String)
+        Dim cNumero As String = "9412"
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs), tmrR = Till013.ReadReceipts(receipts)
+        Dim tmrC = OnForm("frmNumCoupon", Sub(d)
+                                              CType(Till013.TillCtl(d, "lblNumCoupon"), Control).Text = cNumero
+                                              Ui012.Invoke(d, "frmNumCoupon_KeyDown", d, New KeyEventArgs(Keys.Enter))
+                                              If d.DialogResult = DialogResult.None Then helps.Add(CType(Till013.TillCtl(d, "lblHelp"), Control).Text) : cNumero = "9411"
+                                          End Sub)
+        Dim tmrM = OnForm("frmBoxMenu", Sub(d) Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(d, Function(b) b.Text = "Conferma").PerformClick())
+        Try
+            Dim f = Till013.Open(oConn, pc)
+            Try
+                Till013.PressArticleKey(f)
+                Till013.EmitAndChoose(f, "COUPON")
+                Dim nIdDoc As Long = f.Documento.IdDoc
+                Assert.Equal({"Buono ritirato precedentemente"}, helps)
+                Assert.Equal(1.5D, f.Documento.Saldo)
+                Till013.Choose(f, "CONTANTI CASSA")
+                Till013.Tender(f, 1.5D)
+                Assert.Equal(1, receipts.Count)
+                Assert.Matches("COUPON +1\.00", receipts(0))
+                Assert.Matches("CONTANTI CASSA +1\.50", receipts(0))
+                Assert.Equal(1D, Till013.Scalar(oConn, "select P.IMPORTO_PAGATO from PAGAMENTI P, SCADENZE S where S.IDDOC = :pIDDOC and P.IDSCAD = S.IDSCAD and P.IDMOD_PAG = 9143", nIdDoc))
+            Finally
+                Till013.CloseTill(f)
+            End Try
+        Finally
+            tmr.Stop() : tmrR.Stop() : tmrC.Stop() : tmrM.Stop()
+        End Try
+        Assert.Empty(msgs)
+        oConn.Close()
+    End Sub
+
+    ''' <summary>ChangePassword (asked at login when the password is due) opens the change form: a confirmation that differs
+    ''' is refused, a matching strong password is saved to PWD_OPERATORI for the operator.</summary>
+    <Fact>
+    Public Sub ChangePasswordSavesTheNewPassword()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        ClasseOperatore.clsOperatore.CheckDatabase(oConn, True)
+        For Each cSql In {"delete from PWD_OPERATORI where IDOPERATORE = 9401", "delete from OPERATORI where IDOPERATORE = 9401",
+                          "insert into OPERATORI (IDOPERATORE, LOGIN, PASSWORD, NOME, COGNOME, IDSTATO_RIGA) values (9401, 'cassa9401', 'vecchia', 'Anna', 'Cassa', 0)"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Dim msgs As New List(Of String), errors As New List(Of String)
+        Dim cCheck As String = "Nuova#2026y"
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs)
+        Dim tmrP = OnForm("frmLoginUserChangePsw", Sub(d)
+                                                       CType(Till013.TillCtl(d, "txtNewPassword"), TextBox).Text = "Nuova#2026x"
+                                                       CType(Till013.TillCtl(d, "txtCheckPassword"), TextBox).Text = cCheck
+                                                       Ui012.Invoke(d, "btnOK_Click", Nothing, Nothing)
+                                                       If d.DialogResult = DialogResult.None Then errors.Add(CType(Till013.TillCtl(d, "lblError"), Control).Text) : cCheck = "Nuova#2026x"
+                                                   End Sub)
+        Try
+            Assert.True(EvBox.clsOperatoreBox.ChangePassword(oConn, 9401))
+        Finally
+            tmr.Stop() : tmrP.Stop()
+        End Try
+        Assert.Equal(1, errors.Count)
+        Assert.NotEqual("", errors(0))
+        Assert.Equal(1D, Db009.Scalar(oConn, "select count(*) from PWD_OPERATORI where IDOPERATORE = 9401 and PASSWORD is not null"))
+        oConn.Close()
+    End Sub
+
+End Class
