@@ -7,11 +7,12 @@ Imports TorviRen
 <Collection("WinForms")>
 Public Class DocMagazzinoTests
 
-    ''' <summary>Answers every message box with answer and closes the PDF and print previews the savers open.</summary>
+    ''' <summary>Answers every message box with answer and closes the PDF and print previews the savers open (and the box a
+    ''' preview shows on a machine with no printer).</summary>
     Friend Shared Function Answer(nAnswer As DialogResult, Optional messages As List(Of String) = Nothing) As Timer
         Dim tmr = Ui012.AnswerBoxes(nAnswer, messages)
         AddHandler tmr.Tick, Sub()
-                                 For Each f In Application.OpenForms.OfType(Of Form).Where(Function(x) x.Visible AndAlso (x.GetType.Name = "MainForm" OrElse TypeOf x Is PrintPreviewDialog)).ToList
+                                 For Each f In Application.OpenForms.OfType(Of Form).Where(Function(x) x.Visible AndAlso (x.GetType.Name = "MainForm" OrElse x.GetType.Name = "MessageBoxForm" OrElse TypeOf x Is PrintPreviewDialog)).ToList
                                      f.Close()
                                  Next
                              End Sub
