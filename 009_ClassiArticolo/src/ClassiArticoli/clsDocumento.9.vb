@@ -112,8 +112,9 @@ Partial Public Class clsDocumento
         OrdineCaricoASupplier = DocumentoORDINE_FORNITORE
         OrdV_PAGATO_IN_NEGOZIO = DocumentoORDINE_FORNITORE
         Trasferimento = DocumentoTrasferimentoInterno
+        ' The invoice the till's bill emits and prints (013 frmRicevutaFattura).
+        FatturaDifferita = DocumentoFATTURA_IMMEDIATA
         ' Types of their own that only the other parts name.
-        FatturaDifferita = 64
         NotaCredito = 66
         NotaDiCreditoAccredito = 68
         Accredito = 70

@@ -539,10 +539,9 @@ Partial Public Class frmRicevutaFattura
 
                 If (oTimerMouseDownFattura Is Nothing) Then
 
-                    ' A System.Timers.Timer without a SynchronizingObject raises Elapsed on a
-                    ' thread-pool thread every 10 ms. Any control access in the handler must go
-                    ' through Invoke.
-                    oTimerMouseDownFattura = New Timers.Timer(10)
+                    ' Every 10 ms; Elapsed is raised on this form's thread, as the handler
+                    ' paints the button and opens the number dialog.
+                    oTimerMouseDownFattura = New Timers.Timer(10) With {.SynchronizingObject = Me}
 
                     btnAnagrafica.SetStartEffect(0, SECONDS_TIMER_FATTURA_MOUSE_DOWN)
 

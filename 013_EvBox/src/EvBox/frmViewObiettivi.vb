@@ -147,7 +147,8 @@ Public Class frmViewObiettivi
         ' Column 0 is hidden and holds the raw comparison Date. Delete reads it back from the
         ' selected row, so it must stay at index 0.
         oGrid.Columns(0).Visible = False
-        oGrid.Columns(0).Width = 0
+        ' The narrowest a column can be (0 is taken as the minimum; Mono refuses a width below it).
+        oGrid.Columns(0).Width = oGrid.Columns(0).MinimumWidth
         oGrid.Columns(1).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
         oGrid.Columns(1).HeaderText = "Data di Confronto"
         oGrid.Columns(2).HeaderText = "Obiettivo"

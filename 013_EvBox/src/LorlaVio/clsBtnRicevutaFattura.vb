@@ -38,8 +38,8 @@ Public Class clsBtnRicevutaFattura
                 oTimerEffect = Nothing
             End If
         Else
-            ' The 3 ms timer only repaints. The bar length comes from nCntEffectMouseDown.
-            oTimerEffect = New System.Timers.Timer(3)
+            ' The 3 ms timer only repaints, on the button's thread. The bar length comes from nCntEffectMouseDown.
+            oTimerEffect = New System.Timers.Timer(3) With {.SynchronizingObject = Me}
             AddHandler oTimerEffect.Elapsed, AddressOf CaptureTimerEffectElapsed
             oTimerEffect.Start()
         End If

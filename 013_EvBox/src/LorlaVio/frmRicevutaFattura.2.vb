@@ -44,6 +44,8 @@ Namespace EvBox
             End If
         End Sub
         Private Sub CaptureTimerMouseDownFatturaElapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
+            ' A tick queued before the timer was stopped and dropped finds no timer.
+            If oTimerMouseDownFattura Is Nothing Then Exit Sub
             ' While the start time is still Date.MinValue, the first tick records Now as the
             ' start. The hold is therefore measured from that tick, not from the press. MouseUp
             ' and MouseLeave reset it to Date.MinValue.

@@ -53,12 +53,13 @@ Public Class TillTablesTests
 
     Private Shared oDrivers As New List(Of Timer)
 
-    ''' <summary>Drives each window of type F once it shows, as the user would; StopDrivers ends them.</summary>
-    Friend Shared Sub WhenShown(Of F As Form)(act As Action(Of F))
+    ''' <summary>Drives each window of type F once it shows (given ready, once ready tells it has done its Shown work),
+    ''' as the user would; StopDrivers ends them.</summary>
+    Friend Shared Sub WhenShown(Of F As Form)(act As Action(Of F), Optional ready As Func(Of F, Boolean) = Nothing)
         Dim oDone As New HashSet(Of Form)
         Dim tmr As New Timer With {.Interval = 150}
         AddHandler tmr.Tick, Sub()
-                                 For Each oForm In Application.OpenForms.OfType(Of F).Where(Function(x) x.Visible AndAlso Not oDone.Contains(x)).ToList
+                                 For Each oForm In Application.OpenForms.OfType(Of F).Where(Function(x) x.Visible AndAlso Not oDone.Contains(x) AndAlso (ready Is Nothing OrElse ready(x))).ToList
                                      oDone.Add(oForm)
                                      act(oForm)
                                  Next
