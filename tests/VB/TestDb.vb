@@ -11,6 +11,10 @@ Public Module TestDb
         ' the article cache that the count screen and the till switch on would hand stale articles to the next test
         ClassiArticolo.ClassiArticoli.clsOptimizeArticoli.Reset()
         ClassiArticolo.ClassiArticoli.clsOptimizeArticoli.OptimizeArticoli = False
+        ' keyboard loading as a start has it: a till that closed its keyboard leaves the loaders stopped
+        ClassiArticolo.clsStopThreadTastiera.StopThreads = False
+        ClassiArticolo.clsFlagLoadOnlyRootTastiera.LoadOnlyRootTastiera = False
+        ClassiArticolo.clsFlagLoadOnlyRootTastiera.LoadOnlySingleNodeTastiera = False
         Dim oConn As New CConnectionOracle()
         oConn.Open("user=" & schema & ";password=" & schema & ";data source=" & schema)
         Return oConn

@@ -28,11 +28,12 @@ Public Class ListiniTests
                 Application.DoEvents()
                 Dim oPrezzo = Rows(f).Single(Function(r) r.Cells("IDPREZZO").Value = 9103)
                 Assert.Equal(2.5D, CDec(oPrezzo.Cells("IMPORTO").Value))
+                Dim nAnagrafica = oPrezzo.Cells("IDANAGRAFICA").Value
                 ' the current price ends now ("Fino ad ora"), which opens a row for the next one
                 Ui012.Invoke(f, "OpenEdit", oPrezzo)
                 CType(Ui012.Field(f, "dtTermin"), clsDateTimePikerValidita).TipoValore = TipoValoreData.Immediato
                 Assert.True(Ui012.Invoke(f, "SetEdit"), String.Join("|", msgs))
-                Dim oNuovo = Rows(f).First(Function(r) r.Cells("IDPREZZO").Value = -1) ' the head office's row comes before the branches'
+                Dim oNuovo = Rows(f).Single(Function(r) r.Cells("IDPREZZO").Value = -1 AndAlso Equals(r.Cells("IDANAGRAFICA").Value, nAnagrafica)) ' the head office's, not a branch's
                 Ui012.Invoke(f, "OpenEdit", oNuovo)
                 CType(Ui012.Field(f, "oTxtPrezzo"), TextBox).Text = "3,00"
                 Assert.True(Ui012.Invoke(f, "SetEdit"))
