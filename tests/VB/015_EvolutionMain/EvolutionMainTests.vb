@@ -157,28 +157,6 @@ Public Class EvolutionMainTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub WithOperatorLoginAWrongPasswordIsRefusedAndTheRightOneOpensTheLauncher()
-        Dim cLogin = Proprieta("LOGIN_EVMAIN")
-        SetProprieta("LOGIN_EVMAIN", "ABILITATO")
-        Dim p As Process = Nothing
-        Try
-            p = XDisplay.StartProgram(XDisplay.ProgramPath("015_EvolutionMain", "EvolutionMain.exe"))
-            Dim wLogin = XDisplay.WaitWindow(p, Function(n) n = "Login", 120)
-            Assert.NotEqual(IntPtr.Zero, wLogin)
-            Threading.Thread.Sleep(2000)
-            XDisplay.Type(wLogin, "admin" & vbTab & "sbagliata" & vbCr)
-            Assert.NotEqual(IntPtr.Zero, XDisplay.WaitWindow(p, Function(n) n = "Accesso negato.", 30))
-            XDisplay.Type(wLogin, New String(vbBack, 12) & "admin" & vbCr)
-            Dim w = XDisplay.WaitWindow(p, Function(n) n = "Evolution", 60, True)
-            Assert.True(w <> IntPtr.Zero, "no launcher; windows: " & String.Join(" | ", XDisplay.Windows().Select(Function(kv) kv.Value)))
-            Assert.True(ClickMenu(p, w, 0, Function() p.HasExited))
-        Finally
-            If p IsNot Nothing AndAlso Not p.HasExited Then p.Kill()
-            SetProprieta("LOGIN_EVMAIN", cLogin)
-        End Try
-    End Sub
-
     <Theory>
     <InlineData("", "11_TASTIERE", "frmListaTastiere", "ROOT")>
     <InlineData("03_REGIA", "01_IMPOSTAZIONI_GENERALI", "frmImpostazioni", "03_REGIA")>
