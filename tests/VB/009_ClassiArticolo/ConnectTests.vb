@@ -10,15 +10,6 @@ Public Class ConnectTests
 
     Private Shared ReadOnly cIni As String = Path.GetDirectoryName(GetType(frmConnect).Assembly.Location) & "\tnsevolution.ini"
 
-    Private Shared Function Find(Of C As Control)(root As Control, test As Func(Of C, Boolean)) As C
-        For Each ctl As Control In root.Controls
-            If TypeOf ctl Is C AndAlso test(DirectCast(ctl, C)) Then Return DirectCast(ctl, C)
-            Dim inner = Find(Of C)(ctl, test)
-            If inner IsNot Nothing Then Return inner
-        Next
-        Return Nothing
-    End Function
-
     ''' <summary>Clicks (as the mouse does) the button whose tag is cTns, then OK, once the dialog shows.</summary>
     Private Shared Sub ChooseWhenShown(cTns As String)
         Dim tmr As New Timer With {.Interval = 100}
@@ -26,9 +17,9 @@ Public Class ConnectTests
                                  Dim f = Application.OpenForms.OfType(Of frmConnect).FirstOrDefault(Function(x) x.Visible)
                                  If f Is Nothing Then Return
                                  tmr.Stop()
-                                 Dim btn = Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) CStr(b.Tag) = cTns)
+                                 Dim btn = Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) CStr(b.Tag) = cTns)
                                  GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(btn, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
-                                 Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) b.Name = "btnOK").PerformClick()
+                                 Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) b.Name = "btnOK").PerformClick()
                              End Sub
         tmr.Start()
     End Sub

@@ -9,27 +9,6 @@ Imports ClassiInterfaccia
 <Collection("WinForms")>
 Public Class DialogTests
 
-    ''' <summary>Runs act on the first visible form of type T once it is shown.</summary>
-    Private Shared Sub WhenShown(Of T As Form)(act As Action(Of T))
-        Dim tmr As New Timer With {.Interval = 100}
-        AddHandler tmr.Tick, Sub()
-                                 Dim f = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
-                                 If f Is Nothing Then Return
-                                 tmr.Stop()
-                                 act(f)
-                             End Sub
-        tmr.Start()
-    End Sub
-
-    Private Shared Function Find(Of C As Control)(root As Control, test As Func(Of C, Boolean)) As C
-        For Each ctl As Control In root.Controls
-            If TypeOf ctl Is C AndAlso test(DirectCast(ctl, C)) Then Return DirectCast(ctl, C)
-            Dim inner = Find(Of C)(ctl, test)
-            If inner IsNot Nothing Then Return inner
-        Next
-        Return Nothing
-    End Function
-
     Private Declare Function XOpenDisplay Lib "libX11" (name As IntPtr) As IntPtr
     Private Declare Function XDefaultRootWindow Lib "libX11" (display As IntPtr) As IntPtr
     Private Declare Function XInternAtom Lib "libX11" (display As IntPtr, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> name As String, onlyIfExists As Boolean) As IntPtr
@@ -55,7 +34,7 @@ Public Class DialogTests
             f.ButtonsFormEnabled = False
             f.Show()
             Application.DoEvents()
-            Dim header = Find(Of clsPanelTopForm)(f, Function(p) True)
+            Dim header = Ui012.Find(Of clsPanelTopForm)(f, Function(p) True)
             Assert.Equal("Anagrafica", header.TextCaption)
             Assert.False(header.ControlBoxButtonEnabled)
             Assert.True(f.HeaderVisible)
@@ -64,18 +43,18 @@ Public Class DialogTests
 
     <Fact>
     Public Sub MessageReturnsThePressedButton()
-        WhenShown(Of frmMsgBoxInternal)(Sub(f) Find(Of clsBoxButton)(f, Function(b) b.Visible AndAlso b.Text = "&No").PerformClick())
+        Db008.WhenShown(Of frmMsgBoxInternal)(Sub(f) Ui012.Find(Of clsBoxButton)(f, Function(b) b.Visible AndAlso b.Text = "&No").PerformClick())
         Assert.Equal(MsgBoxResult.No, BoxMsgBox.Message("Eliminare la riga?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, ContentAlignment.MiddleCenter))
-        WhenShown(Of frmMsgBoxInternal)(Sub(f) Find(Of clsBoxButton)(f, Function(b) b.Visible AndAlso b.DialogResult = DialogResult.OK).PerformClick())
+        Db008.WhenShown(Of frmMsgBoxInternal)(Sub(f) Ui012.Find(Of clsBoxButton)(f, Function(b) b.Visible AndAlso b.DialogResult = DialogResult.OK).PerformClick())
         Assert.Equal(MsgBoxResult.Ok, BoxMsgBox.Message(False, "Fatto", MsgBoxStyle.Information, Color.Black, Color.Red))
     End Sub
 
     <Fact>
     Public Sub MenuReturnsTheChosenOptionResult()
         Dim options As New Collection From {New frmBoxMenu.BoxMsgBoxOptionMenu("Prima", "A"), New frmBoxMenu.BoxMsgBoxOptionMenu("Seconda", "B")}
-        WhenShown(Of frmBoxMenu)(Sub(f) Find(Of clsBoxButton)(f, Function(b) b.Text = "Seconda").PerformClick())
+        Db008.WhenShown(Of frmBoxMenu)(Sub(f) Ui012.Find(Of clsBoxButton)(f, Function(b) b.Text = "Seconda").PerformClick())
         Assert.Equal("B", BoxMsgBox.MessageMenuFreeResult("Menu", "Scegliere", options, True, New Font("Tahoma", 12)))
-        WhenShown(Of frmBoxMenu)(Sub(f) f.Close())
+        Db008.WhenShown(Of frmBoxMenu)(Sub(f) f.Close())
         Assert.Equal("", BoxMsgBox.MessageMenuFreeResult(False, "Menu", "Scegliere", options))
     End Sub
 
@@ -91,7 +70,7 @@ Public Class DialogTests
             progress.Show()
             Assert.NotNull(progress.InfoImage)
         End Using
-        WhenShown(Of frmEvInputBox)(Sub(f) Find(Of clsBoxButton)(f, Function(b) b.DialogResult = DialogResult.OK).PerformClick())
+        Db008.WhenShown(Of frmEvInputBox)(Sub(f) Ui012.Find(Of clsBoxButton)(f, Function(b) b.DialogResult = DialogResult.OK).PerformClick())
         Assert.Equal("12,50", frmEvInputBox.GetInputValue("Prezzo", "Nuovo prezzo", "12,50", False))
     End Sub
 
@@ -103,7 +82,7 @@ Public Class DialogTests
             f.Show()
             ActivateWithoutWindowManager(f)
             kb.Mask = usrStandardKeyboard.EnumMaskKeyboard.IntNumber
-            Dim key = Function(v As String) Find(Of clsTastoStandard)(kb, Function(k) k.Value = v)
+            Dim key = Function(v As String) Ui012.Find(Of clsTastoStandard)(kb, Function(k) k.Value = v)
             Assert.False(key("a").Enabled)
             Assert.True(key("00").Enabled)
             txt.Focus()

@@ -9,21 +9,13 @@ Imports CostruzioneSale
 <Collection("Db009")>
 Public Class CostruzioneSaleTests
 
-    Private Shared Function Find(Of C As Control)(root As Control, cName As String) As C
-        Return DirectCast(root.Controls.Find(cName, True).First, C)
-    End Function
-
-    Private Shared Sub Click(o As Object, cHandler As String)
-        o.GetType.GetMethod(cHandler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(o, {Nothing, EventArgs.Empty})
-    End Sub
-
     ''' <summary>Runs act on each dialog of type F once it is shown, and answers message boxes with answer.</summary>
     Private Shared Function OnShown(Of F As Form)(act As Action(Of F), Optional answer As DialogResult = DialogResult.Yes, Optional messages As List(Of String) = Nothing) As Timer
         Dim tmr As New Timer With {.Interval = 200}
         AddHandler tmr.Tick, Sub()
                                  For Each frm In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible).ToList
                                      If TypeOf frm Is ClassiInterfaccia.frmMsgBoxInternal Then
-                                         If messages IsNot Nothing Then messages.Add(Find(Of Label)(frm, "lblMessage").Text)
+                                         If messages IsNot Nothing Then messages.Add(Db008.Ctl(Of Label)(frm, "lblMessage").Text)
                                          Dim btn = AllButtons(frm).FirstOrDefault(Function(x) x.Visible AndAlso x.DialogResult = answer)
                                          If btn Is Nothing Then btn = AllButtons(frm).First(Function(x) x.Visible)
                                          btn.PerformClick()
@@ -64,14 +56,14 @@ Public Class CostruzioneSaleTests
         Dim oConn = Seed()
         Dim oFrm As New frmTipoUbicazione(oConn)
         oFrm.Show()
-        Dim oList = Find(Of ListView)(oFrm, "ListViewTipiUbicazione")
+        Dim oList = Db008.Ctl(Of ListView)(oFrm, "ListViewTipiUbicazione")
 
         ' new: the layout designer opens on a blank type and its description is confirmed
         Dim tmr = OnShown(Of frmLayoutTipoUbicazione)(Sub(f)
-                                                            Find(Of TextBox)(f, "txtDescr").Text = "T011 BANCO"
-                                                            Click(f, "btnSAVE_Click")
+                                                            Db008.Ctl(Of TextBox)(f, "txtDescr").Text = "T011 BANCO"
+                                                            Ui012.Invoke(f, "btnSAVE_Click", Nothing, EventArgs.Empty)
                                                         End Sub)
-        Click(oFrm, "btnNew_Click")
+        Ui012.Invoke(oFrm, "btnNew_Click", Nothing, EventArgs.Empty)
         tmr.Stop()
         Dim nId = IdTipo(oConn, "T011 BANCO")
         Assert.NotNull(nId)
@@ -82,11 +74,11 @@ Public Class CostruzioneSaleTests
         ' edit keeps the id
         SelectTipo(oList, "T011 BANCO")
         tmr = OnShown(Of frmLayoutTipoUbicazione)(Sub(f)
-                                                       Assert.Equal("T011 BANCO", Find(Of TextBox)(f, "txtDescr").Text)
-                                                       Find(Of TextBox)(f, "txtDescr").Text = "T011 BANCONE"
-                                                       Click(f, "btnSAVE_Click")
+                                                       Assert.Equal("T011 BANCO", Db008.Ctl(Of TextBox)(f, "txtDescr").Text)
+                                                       Db008.Ctl(Of TextBox)(f, "txtDescr").Text = "T011 BANCONE"
+                                                       Ui012.Invoke(f, "btnSAVE_Click", Nothing, EventArgs.Empty)
                                                    End Sub)
-        Click(oFrm, "btnEdit_Click")
+        Ui012.Invoke(oFrm, "btnEdit_Click", Nothing, EventArgs.Empty)
         tmr.Stop()
         Assert.Equal(nId, IdTipo(oConn, "T011 BANCONE"))
 
@@ -95,11 +87,11 @@ Public Class CostruzioneSaleTests
         SelectTipo(oList, "T011 BANCONE")
         Dim oMsg As New List(Of String)
         tmr = OnShown(Of Form)(Sub(f) Return, DialogResult.Yes, oMsg)
-        Click(oFrm, "btnDelete_Click")
+        Ui012.Invoke(oFrm, "btnDelete_Click", Nothing, EventArgs.Empty)
         Assert.Contains("utilizzato", oMsg.Single())
         Assert.Equal(nId, IdTipo(oConn, "T011 BANCONE"))
         oConn.ExecuteNonQuery("delete from UBICAZIONE where NOME = 'P011 USO'")
-        Click(oFrm, "btnDelete_Click")
+        Ui012.Invoke(oFrm, "btnDelete_Click", Nothing, EventArgs.Empty)
         tmr.Stop()
         Assert.Null(IdTipo(oConn, "T011 BANCONE"))
         Assert.Equal(0D, Db009.Scalar(oConn, "select count(*) from TIPO_UBICAZIONE_LAYOUT where IDTIPO_UBICAZIONE = " & nId))
@@ -116,19 +108,19 @@ Public Class CostruzioneSaleTests
         oConn.ExecuteNonQuery("insert into TIPO_UBICAZIONE_ARTICOLI (IDTIPO_UBICAZIONE, DSC_UBICAZIONE, IDARTICOLO, DSC_ARTICOLO, MIN, MAX, SHARED, ORDINE) values (" & nId & ", 'T011 TAVOLO', 9101, 'COPERTO', 1, 1, 1, 1)")
         Dim oFrm As New frmTipoUbicazione(oConn)
         oFrm.Show()
-        SelectTipo(Find(Of ListView)(oFrm, "ListViewTipiUbicazione"), "T011 TAVOLO")
+        SelectTipo(Db008.Ctl(Of ListView)(oFrm, "ListViewTipiUbicazione"), "T011 TAVOLO")
 
         ' the group and its article show; the group is taken away and the list confirmed
         Dim nGruppi As Integer = -1, nArt As Integer = -1
         Dim tmr = OnShown(Of frmTipoUbicazioneArticoli)(Sub(f)
-                                                             Dim dgvGruppi = Find(Of DataGridView)(f, "dgvGruppi")
+                                                             Dim dgvGruppi = Db008.Ctl(Of DataGridView)(f, "dgvGruppi")
                                                              nGruppi = dgvGruppi.Rows.Count
                                                              dgvGruppi.Rows(0).Selected = True
-                                                             nArt = Find(Of DataGridView)(f, "dgvArt").Rows.Count
-                                                             Click(f, "btnGrpDEL_Click")
-                                                             Click(f, "btnOK_Click")
+                                                             nArt = Db008.Ctl(Of DataGridView)(f, "dgvArt").Rows.Count
+                                                             Ui012.Invoke(f, "btnGrpDEL_Click", Nothing, EventArgs.Empty)
+                                                             Ui012.Invoke(f, "btnOK_Click", Nothing, EventArgs.Empty)
                                                          End Sub)
-        Click(oFrm, "btnARTICOLI_Click")
+        Ui012.Invoke(oFrm, "btnARTICOLI_Click", Nothing, EventArgs.Empty)
         tmr.Stop()
         Assert.Equal(1, nGruppi)
         Assert.Equal(1, nArt)
@@ -147,27 +139,27 @@ Public Class CostruzioneSaleTests
 
         ' Aggiungi: the type is picked, then three names P011-1..3 are made from a prefix and a number
         Dim tmrTipo = OnShown(Of frmSelectTipoUbicazione)(Sub(f)
-                                                               SelectTipo(Find(Of ListView)(f, "ListViewTipiUbicazione"), "T011 SALA")
-                                                               Click(f, "btnOK_Click")
+                                                               SelectTipo(Db008.Ctl(Of ListView)(f, "ListViewTipiUbicazione"), "T011 SALA")
+                                                               Ui012.Invoke(f, "btnOK_Click", Nothing, EventArgs.Empty)
                                                            End Sub)
         Dim lNomi As New List(Of String)
         Dim tmrNum = OnShown(Of frmNumUbicazioni)(Sub(f)
-                                                       Find(Of NumericUpDown)(f, "txtQuantita").Value = 3
-                                                       Find(Of CheckBox)(f, "chkNUMERI").Checked = True
-                                                       Find(Of TextBox)(f, "txtNomePrefisso").Text = "P011-"
-                                                       Find(Of NumericUpDown)(f, "NumUpDnNumeriINIZIO").Value = 1
-                                                       Click(f, "btnOk_Click")
-                                                       lNomi.AddRange(Find(Of ListBox)(f, "ListBoxNomi").Items.Cast(Of String))
-                                                       Click(f, "btnSave_Click")
+                                                       Db008.Ctl(Of NumericUpDown)(f, "txtQuantita").Value = 3
+                                                       Db008.Ctl(Of CheckBox)(f, "chkNUMERI").Checked = True
+                                                       Db008.Ctl(Of TextBox)(f, "txtNomePrefisso").Text = "P011-"
+                                                       Db008.Ctl(Of NumericUpDown)(f, "NumUpDnNumeriINIZIO").Value = 1
+                                                       Ui012.Invoke(f, "btnOk_Click", Nothing, EventArgs.Empty)
+                                                       lNomi.AddRange(Db008.Ctl(Of ListBox)(f, "ListBoxNomi").Items.Cast(Of String))
+                                                       Ui012.Invoke(f, "btnSave_Click", Nothing, EventArgs.Empty)
                                                    End Sub)
-        Click(oFrm, "btnADD_Click")
+        Ui012.Invoke(oFrm, "btnADD_Click", Nothing, EventArgs.Empty)
         tmrTipo.Stop()
         tmrNum.Stop()
         Assert.Equal({"P011-1", "P011-2", "P011-3"}, lNomi)
 
         Dim oMsg As New List(Of String)
         Dim tmr = OnShown(Of Form)(Sub(f) Return, DialogResult.OK, oMsg)
-        Click(oFrm, "btnSAVE_Click")
+        Ui012.Invoke(oFrm, "btnSAVE_Click", Nothing, EventArgs.Empty)
         tmr.Stop()
         Assert.Contains("successo", oMsg.Single())
         Dim rs As IRecordSet = oConn.ExecuteQuery("select NOME from UBICAZIONE where IDPARENT = " & nRoot & " and NOME like 'P011%' order by ORDINE")

@@ -32,6 +32,16 @@ Public Class ArticoliJobsATests
         End Try
     End Sub
 
+    ''' <summary>Runs the print of frmMainArticoli's print menu named cItem, driving its screens with h.</summary>
+    Private Shared Sub FromPrintMenu(oConn As IConnection, cItem As String, h As Dictionary(Of String, Func(Of Form, Boolean)))
+        Using f As New frmMainArticoli(oConn)
+            f.Show()
+            Application.DoEvents()
+            Dim oPrint As ToolStripDropDownButton = Ui012.Find(Of ToolStrip)(f, Function(t) t.Items.ContainsKey("ToolStripDropDownButtonPrint")).Items("ToolStripDropDownButtonPrint")
+            Drive(h, Sub() oPrint.DropDownItems(cItem).PerformClick(), DialogResult.No)
+        End Using
+    End Sub
+
     ''' <summary>Tabular print "Articoli e listini" (frmMainArticoli's print menu opens the search of V_ARTICOLI_LISTINI with
     ''' its print provider; its Print button): the grid printed to a PDF holding the article with its price and cost.</summary>
     <Fact>
@@ -72,12 +82,7 @@ Public Class ArticoliJobsATests
                              Return True
                          End Function}}
         Try
-            Using f As New frmMainArticoli(oConn)
-                f.Show()
-                Application.DoEvents()
-                Dim oPrint As ToolStripDropDownButton = Ui012.Find(Of ToolStrip)(f, Function(t) t.Items.ContainsKey("ToolStripDropDownButtonPrint")).Items("ToolStripDropDownButtonPrint")
-                Drive(h, Sub() oPrint.DropDownItems("btnPrintV_ARTICOLI_LISTINI").PerformClick(), DialogResult.No)
-            End Using
+            FromPrintMenu(oConn, "btnPrintV_ARTICOLI_LISTINI", h)
         Finally
             oConn.ExecuteNonQuery("delete from LISTINO where IDLISTINO = 9610")
             oConn.ExecuteNonQuery("delete from LISTINI_ARTICOLI where IDLISTINO = 9610")
@@ -86,6 +91,38 @@ Public Class ArticoliJobsATests
         Assert.Contains("ACQUA FRIZZANTE", cPdf)
         Assert.Matches("2[.,]5", cPdf)
         Assert.Matches("1[.,]22", cPdf)
+    End Sub
+
+    ''' <summary>Tabular print "Articoli in vendita e Giacenze" on a new database (the view as db/ ships it): a sellable
+    ''' article with its sale price and its stock in the sale warehouse.</summary>
+    <Fact>
+    Public Sub SaleAndStockTableListsTheArticleWithPriceAndStock()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        For Each cSql In {"delete from ARTICOLI_TIPO_CAUSALE where IDARTICOLO = 9101", "delete from GIACENZE where IDARTICOLO = 9101",
+                          "insert into ARTICOLI_TIPO_CAUSALE (IDARTICOLO, TIPO_MOVIMENTO, IDTIPO_CAUSALE) values (9101, 'U', 2)",
+                          "insert into GIACENZE (IDGIACENZA, IDARTICOLO, IDANAGRAFICA, IDCAT_GIACENZA, QTA, IDMOV_ENT, IDMOV_USC, IDSTATO) values (9620, 9101, 1, 2, 7, 0, 0, 1)"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Dim oValues As Object() = Nothing
+        Dim h As New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmRicercaArticolo", Function(f)
+                                       Dim oRow = Ui012.Find(Of DataGridView)(f, Function(x) x.Name = "dgvRow").Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) "ACQ50".Equals(r.Cells("CODICE").Value))
+                                       If oRow Is Nothing Then Return False ' still loading
+                                       oValues = {oRow.Cells("PREZZO_SCONTATO").Value, oRow.Cells("QTA").Value, oRow.Cells("MAGAZZINO").Value}
+                                       f.Close()
+                                       Return True
+                                   End Function}}
+        Try
+            FromPrintMenu(oConn, "btnV_RICERCA_ARTICOLI_VENDITA", h)
+        Finally
+            oConn.ExecuteNonQuery("delete from GIACENZE where IDARTICOLO = 9101")
+            oConn.ExecuteNonQuery("delete from ARTICOLI_TIPO_CAUSALE where IDARTICOLO = 9101")
+            oConn.Close()
+        End Try
+        Assert.NotNull(oValues)
+        Assert.Equal({2.5, 7.0}, {CDbl(oValues(0)), CDbl(oValues(1))})
+        Assert.Equal("MAGAZZINO", oValues(2))
     End Sub
 
     ''' <summary>Variants per category (the list's IEditVariantiCategoria, as frmMainArticoli hands it in): an article dropped
@@ -159,7 +196,7 @@ Public Class ArticoliJobsATests
     ''' <summary>Validity of an article (frmValiditaOggetto from the editor's button): Sunday unticked, saved with the article.</summary>
     <Fact>
     Public Sub ArticleValidityIsSaved()
-        Dim oConn As IConnection = Ui012.OpenAsManager()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Db009.ArticoloDiProva(oConn)
         For Each cSql In {"delete from ARTICOLI_TIPO_CAUSALE where IDARTICOLO = 9101", ' its stock is loaded and unloaded, as its save requires
                           "insert into ARTICOLI_TIPO_CAUSALE (IDARTICOLO, TIPO_MOVIMENTO, IDTIPO_CAUSALE) values (9101, 'E', 1)",

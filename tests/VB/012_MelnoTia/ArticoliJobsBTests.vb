@@ -10,7 +10,7 @@ Public Class ArticoliJobsBTests
 
     ''' <summary>Category 9501 holding article 9502 (stock managed when lGiacenza), with nothing linked to it.</summary>
     Private Shared Function Articolo(lGiacenza As Boolean) As IConnection
-        Dim oConn As IConnection = Ui012.OpenAsManager()
+        Dim oConn As IConnection = Db009.OpenChecked()
         oConn.ExecuteNonQuery("delete from LISTINO where IDLISTINO in (select IDLISTINO from LISTINI_ARTICOLI where IDARTICOLO = 9502)")
         For Each cSql In {"LISTINI_ARTICOLI", "ARTICOLI_TIPO_CAUSALE", "ARTICOLI_FLAGS_GIACENZA", "PROPRIETA_ARTICOLI", "MOVIMENTI", "GIACENZE", "ARTICOLI_FILIALI", "GALLERIA_ARTICOLI", "CONTENUTI_ARTICOLI", "CONTENUTI_ARTCAT_ORDINE", "ARTICOLI"}
             oConn.ExecuteNonQuery("delete from " & cSql & " where IDARTICOLO = 9502")

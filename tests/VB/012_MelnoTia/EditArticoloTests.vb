@@ -31,7 +31,7 @@ Public Class EditArticoloTests
 
     <Fact>
     Public Sub NewArticleIsSavedAndReloads()
-        Dim oConn As IConnection = Ui012.OpenAsManager()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Db009.ArticoloDiProva(oConn)
         oConn.ExecuteNonQuery("delete from ARTICOLI where DESCR like 'ARANCIATA%'")
         Dim msgs As New List(Of String)
@@ -50,7 +50,7 @@ Public Class EditArticoloTests
     ''' <summary>An existing code blocks the save; a missing one is asked about, and "No" keeps the form open.</summary>
     <Fact>
     Public Sub DuplicateOrRefusedEmptyCodeIsNotSaved()
-        Dim oConn As IConnection = Ui012.OpenAsManager()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Db009.ArticoloDiProva(oConn)
         oConn.ExecuteNonQuery("delete from ARTICOLI where DESCR like 'CHINOTTO%'")
         For Each cCodice In {"ACQ50", ""}
@@ -69,7 +69,7 @@ Public Class EditArticoloTests
     ''' quantity is saved; the expanded bill the inventory reads gets it, and the bill is the article's from now on.</summary>
     <Fact>
     Public Sub BillOfMaterialsIsSavedAndExpanded()
-        Dim oConn As IConnection = Ui012.OpenAsManager()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Db009.ArticoloDiProva(oConn)
         oConn.ExecuteNonQuery("delete from DISTINTA_BASE where IDARTICOLO_PADRE = 9101")
         Dim msgs As New List(Of String)
@@ -103,7 +103,7 @@ Public Class EditArticoloTests
     ''' cost and the cost's share of the net price.</summary>
     <Fact>
     Public Sub CostDetailGivesTheCostShareOfTheNetPrice()
-        Dim oConn As IConnection = Ui012.OpenAsManager()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Db009.ArticoloDiProva(oConn)
         For Each cSql In {"delete from LISTINO where IDLISTINO = 9106",
                           "insert into LISTINI_ARTICOLI (IDLISTINO, IDARTICOLO, IDANAGRAFICA, IDTIPO_LISTINO, IDVARIANTE, IDVALUTA) values (9106, 9101, 0, 1, 0, 'EUR')",

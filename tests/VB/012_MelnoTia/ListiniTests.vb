@@ -18,7 +18,7 @@ Public Class ListiniTests
     Public Sub ClosingAPriceAndEnteringTheNextOneIsSaved()
         Dim oCulture = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT") ' amounts typed with a decimal comma
-        Dim oConn As IConnection = Ui012.OpenAsManager()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Db009.ArticoloDiProva(oConn)
         Dim msgs As New List(Of String)
         Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs)

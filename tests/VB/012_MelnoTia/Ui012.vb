@@ -13,15 +13,6 @@ Public Module Ui012
         Return Nothing
     End Function
 
-    ''' <summary>A connection as the article manager leaves the process when it opens: the process-wide article cache off
-    ''' and empty (frmMainArticoli turns it off; 012's count screen and 013's till turn it on, and it would hand out
-    ''' articles as an earlier test left them).</summary>
-    Public Function OpenAsManager() As IConnection
-        ClassiArticolo.ClassiArticoli.clsOptimizeArticoli.Reset()
-        ClassiArticolo.ClassiArticoli.clsOptimizeArticoli.OptimizeArticoli = False
-        Return Db009.OpenChecked()
-    End Function
-
     ''' <summary>True while the UI thread pumps messages from inside a form's own work (a Load/Shown that calls DoEvents
     ''' while it fills): a timer driving a dialog waits until the form has finished.</summary>
     Public Function InsideDoEvents() As Boolean

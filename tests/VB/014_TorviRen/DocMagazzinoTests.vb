@@ -19,22 +19,6 @@ Public Class DocMagazzinoTests
         Return tmr
     End Function
 
-    ''' <summary>A connection as a warehouse start has it: the process-wide article cache off and empty (012's count
-    ''' screen and 013's till turn it on, and it would hand out articles as an earlier test left them).</summary>
-    Friend Shared Function Apri() As IConnection
-        clsOptimizeArticoli.Reset()
-        clsOptimizeArticoli.OptimizeArticoli = False
-        Return Db009.OpenChecked()
-    End Function
-
-    ''' <summary>Closes a test's connection however the test ended (a failed save leaves no transaction open) and
-    ''' leaves the article cache as a start has it.</summary>
-    Friend Shared Sub Chiudi(oConn As IConnection)
-        oConn.Close()
-        clsOptimizeArticoli.Reset()
-        clsOptimizeArticoli.OptimizeArticoli = False
-    End Sub
-
     ''' <summary>A supplier order (38) of 4 x article 9101 from supplier 1, the article moving on causal types 1 (in) / 2 (out).</summary>
     Friend Shared Function OrdineDiProva(oConn As IConnection) As clsDocumento
         Db009.ArticoloDiProva(oConn)
@@ -81,7 +65,7 @@ Public Class DocMagazzinoTests
 
     <Fact>
     Public Sub GoodsInNoteSavesTheOrderRowsImportedIntoTheEditor()
-        Dim oConn As IConnection = Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Dim oOrdine = OrdineDiProva(oConn)
             Dim nBefore = LastDoc(oConn, 22)
@@ -104,13 +88,13 @@ Public Class DocMagazzinoTests
             Assert.Equal(1D, CDec(Db009.Scalar(oConn, "select COUNT(*) from MOVIMENTI M, VENDITE V where M.IDVEND = V.IDVEND and V.IDDOC = :pD and M.TIPO = 'E'", New clsParameters(":pD", nNew))))
             Assert.Equal(nStock + 4D, New clsArticolo(9101, oConn).GetGiacenza(1, 2))
         Finally
-            Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
 
     <Fact>
     Public Sub GoodsInNoteWithoutValidRowsIsNotSaved()
-        Dim oConn As IConnection = Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Dim nBefore = LastDoc(oConn, 22)
             Dim msgs As New List(Of String)
@@ -127,14 +111,14 @@ Public Class DocMagazzinoTests
             Assert.Equal(nBefore, LastDoc(oConn, 22))
             Assert.True(msgs.Contains("Nessuna riga valida da salvare."), String.Join(" | ", msgs))
         Finally
-            Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
 
     ''' <summary>Goods out of what the company has in stock: saved, an outgoing movement per row, the stock goes down.</summary>
     <Fact>
     Public Sub GoodsOutNoteTakesTheGoodsFromStock()
-        Dim oConn As IConnection = Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Dim oOrdine = OrdineDiProva(oConn)
             oConn.ExecuteNonQuery("delete from GIACENZE where IDARTICOLO = 9101")
@@ -156,14 +140,14 @@ Public Class DocMagazzinoTests
             Assert.Equal(4D, CDec(Db009.Scalar(oConn, "select SUM(M.QTA) from MOVIMENTI M, VENDITE V where M.IDVEND = V.IDVEND and V.IDDOC = :pD and M.TIPO = 'U'", New clsParameters(":pD", nNew))))
             Assert.Equal(6D, New clsArticolo(9101, oConn).GetGiacenza(1, 2))
         Finally
-            Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
 
     ''' <summary>Goods out refuses an article short of stock, and a transfer (32) whose sender is the recipient.</summary>
     <Fact>
     Public Sub GoodsOutNoteRefusesMissingStockAndATransferToItself()
-        Dim oConn As IConnection = Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Dim oOrdine = OrdineDiProva(oConn)
             oConn.ExecuteNonQuery("delete from GIACENZE where IDARTICOLO = 9101")
@@ -189,13 +173,13 @@ Public Class DocMagazzinoTests
             End Try
             Assert.Contains("Attenzione !!! Mittente e Destinatario incompatibile con il tipo documento.", msgs)
         Finally
-            Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
 
     <Fact>
     Public Sub SupplierOrderIsSavedThroughItsSaver()
-        Dim oConn As IConnection = Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Dim oOrdine = OrdineDiProva(oConn)
             Dim nBefore = LastDoc(oConn, 38)
@@ -214,14 +198,14 @@ Public Class DocMagazzinoTests
             Assert.True(nNew > nBefore, String.Join(" | ", msgs))
             Assert.Equal(4D, CDec(Db009.Scalar(oConn, "select SUM(QTA) from VENDITE where IDDOC = :pD", New clsParameters(":pD", nNew))))
         Finally
-            Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
 
     ''' <summary>Next inventory date (head office): a past date needs confirming; No keeps the dialog open.</summary>
     <Fact>
     Public Sub NextInventoryDateInThePastNeedsConfirming()
-        Dim oConn As IConnection = Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Using f As New frmDataInventario(oConn, True)
                 f.Show()
@@ -240,7 +224,7 @@ Public Class DocMagazzinoTests
                 Assert.Equal(Today.AddDays(7), f.DataInventario.Date)
             End Using
         Finally
-            Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
 End Class

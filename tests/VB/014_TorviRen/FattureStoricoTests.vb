@@ -42,7 +42,7 @@ Public Class FattureStoricoTests
 
     <Fact>
     Public Sub InvoicesAndCreditNotesAreListedByTheirType()
-        Dim oConn As IConnection = DocMagazzinoTests.Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Dim nFattura = Documento(oConn, clsDocumento.DefTipiDocumento.FattureDaPagare).IdDoc
             Dim nNota = Documento(oConn, clsDocumento.DefTipiDocumento.NotaDiCreditoAccredito).IdDoc
@@ -63,14 +63,14 @@ Public Class FattureStoricoTests
                 Assert.Equal(cScelta <> "Fatture", listed.Contains(nNota.ToString))
             Next
         Finally
-            DocMagazzinoTests.Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
 
     ''' <summary>With FILIALI_MULTI_MAGAZZINO on, a new supplier order asks for the branch that orders: giving up ends the job.</summary>
     <Fact>
     Public Sub MultiWarehouseOrderIsMadeByTheChosenBranch()
-        Dim oConn As IConnection = DocMagazzinoTests.Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             For Each cSql In {"delete from FILIALI where IDANAGRAFICA = 9150", "delete from ANAGRAFICA where IDANAGRAFICA = 9150",
                               "insert into ANAGRAFICA (IDANAGRAFICA, DESCR, RAG_SOC, IDNAZ, IDVALUTA, IDTIPO_LISTINO, IDSTATO) values (9150, 'MAGAZZINO PROVA', 'MAGAZZINO PROVA', 'IT', 'EUR', 1, 0)",
@@ -117,7 +117,7 @@ Public Class FattureStoricoTests
             End Try
             Assert.Equal({9150L}, mittenti)
         Finally
-            DocMagazzinoTests.Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
 
@@ -148,7 +148,7 @@ Public Class FattureStoricoTests
 
     <Fact>
     Public Sub ArchiveMovesOnlyOldDocumentsToHistory()
-        Dim oConn As IConnection = DocMagazzinoTests.Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Dim nOggi = Documento(oConn, 10).IdDoc
             Dim nVecchio As Long
@@ -162,14 +162,14 @@ Public Class FattureStoricoTests
             Assert.Equal(1L, Conta(oConn, "DOCUMENTI", nOggi))
             Assert.Equal(1L, Conta(oConn, "VENDITE", nOggi))
         Finally
-            DocMagazzinoTests.Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
 
     ''' <summary>A payment already in the history makes the copied and deleted counts differ: every step is undone.</summary>
     <Fact>
     Public Sub ArchiveIsUndoneWhenTheCountsDiffer()
-        Dim oConn As IConnection = DocMagazzinoTests.Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Dim nVecchio As Long
             Dim cLog As String
@@ -192,7 +192,7 @@ Public Class FattureStoricoTests
                 oConn.ExecuteNonQuery("delete from " & cTable & " where IDDOC = :pD", New clsParameters(":pD", nVecchio))
             Next
         Finally
-            DocMagazzinoTests.Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
 End Class

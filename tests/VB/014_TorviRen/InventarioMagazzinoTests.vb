@@ -96,7 +96,7 @@ Public Class InventarioMagazzinoTests
     ''' <summary>Inventario on the warehouse menu: a new count in the list, its date, the count, saved as a type-20 document.</summary>
     <Fact>
     Public Sub InventoryStartsFromTheWarehouseMenu()
-        Dim oConn As IConnection = DocMagazzinoTests.Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Dim dData = Articoli(oConn)
             Dim oPc As New ClassiInterfaccia.ClientPC(oConn)
@@ -147,13 +147,13 @@ Public Class InventarioMagazzinoTests
             Assert.Equal("U10", CStr(Db009.Scalar(oConn, "select TIPO || QTA_PREC_TOT from MOVIMENTI_PROV where IDVEND in (select IDVEND from VENDITE where IDDOC = :pD)", New clsParameters(":pD", nIdDoc))))
             Assert.Equal("7 8.4", CStr(Db009.Scalar(oConn, "select QTA_CONTATA || ' ' || COSTO_LORDO_CONTATO from INVENTARIO_PROVVISORIO where IDINVENTARIO = :pD and IDARTICOLO = 9701", New clsParameters(":pD", nIdDoc))))
         Finally
-            DocMagazzinoTests.Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
 
     <Fact>
     Public Sub CountIsRefusedBeforeLaterDocumentsOrWithoutPurchasePrice()
-        Dim oConn As IConnection = DocMagazzinoTests.Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Dim dData = Articoli(oConn)
             Dim lSaved As Boolean
@@ -170,7 +170,7 @@ Public Class InventarioMagazzinoTests
             Assert.Contains(msgs, Function(m) m.StartsWith("Impossibile determinare il costo per l'articolo CHINOTTO"))
             Assert.Equal(nContati, CLng(Db009.Scalar(oConn, cContati)))
         Finally
-            DocMagazzinoTests.Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
 

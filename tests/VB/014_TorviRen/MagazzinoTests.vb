@@ -10,7 +10,7 @@ Public Class MagazzinoTests
     ''' <summary>The menu and every screen its jobs open come up on the stand-in (resources, grids).</summary>
     <Fact>
     Public Sub MenuAndEveryScreenOpen()
-        Dim oConn As IConnection = DocMagazzinoTests.Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Dim oPc As New ClassiInterfaccia.ClientPC(oConn)
             Dim screens As New List(Of Func(Of Form)) From {
@@ -32,7 +32,7 @@ Public Class MagazzinoTests
                 End Using
             Next
         Finally
-            DocMagazzinoTests.Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
 End Class
@@ -51,7 +51,7 @@ Public Class StampaDocMagazzinoTests
         Process.Start("bash", IO.Path.Combine(cRoot, "stubs/MailServer/server.sh") & " start").WaitForExit()
         Dim nMail = If(IO.Directory.Exists(cMailDir), IO.Directory.GetFiles(cMailDir).Length, 0)
 
-        Dim oConn As IConnection = DocMagazzinoTests.Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Db009.ArticoloDiProva(oConn)
             Dim oDoc As New clsDocumento(oConn)
@@ -72,7 +72,7 @@ Public Class StampaDocMagazzinoTests
             Assert.Contains("fornitore@localhost", cMail)
             Assert.Contains(IO.Path.GetFileName(cPdf), cMail)
         Finally
-            DocMagazzinoTests.Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
 End Class

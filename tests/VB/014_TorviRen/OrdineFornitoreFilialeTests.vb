@@ -106,7 +106,7 @@ Public Class OrdineFornitoreFilialeTests
 
     <Fact>
     Public Sub LegacySupplierOrderIsSaved()
-        Dim oConn As IConnection = DocMagazzinoTests.Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Dim nBefore = LastOrder(oConn, 3)
             Dim msgs As New List(Of String)
@@ -115,14 +115,14 @@ Public Class OrdineFornitoreFilialeTests
             Assert.True(nNew > nBefore)
             Assert.Equal(4D, CDec(Db009.Scalar(oConn, "select SUM(QTA) from VENDITE where IDDOC = :pD and IDARTICOLO = 9101", New clsParameters(":pD", nNew))))
         Finally
-            DocMagazzinoTests.Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
 
     ''' <summary>An order to another branch is saved once its web app has taken it; refused by it, nothing is saved.</summary>
     <Fact>
     Public Sub OrderToABranchGoesThroughTheBranchWebApp()
-        Dim oConn As IConnection = DocMagazzinoTests.Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Try
                 Filiale(oConn, 77)
@@ -148,13 +148,13 @@ Public Class OrdineFornitoreFilialeTests
                 FineFiliale(oConn)
             End Try
         Finally
-            DocMagazzinoTests.Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
     ''' <summary>Goods out (32) to a branch against its customer order: saved once the branch web app has confirmed the order.</summary>
     <Fact>
     Public Sub GoodsOutForABranchOrderIsConfirmedToItsWebApp()
-        Dim oConn As IConnection = DocMagazzinoTests.Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Try
                 Filiale(oConn, 77)
@@ -205,14 +205,14 @@ Public Class OrdineFornitoreFilialeTests
                 FineFiliale(oConn)
             End Try
         Finally
-            DocMagazzinoTests.Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
     ''' <summary>Cancelling an order to a branch (OrdineFornitore, list -> cancel): the branch web app must drop it too;
     ''' an order it does not hold stays valid.</summary>
     <Fact>
     Public Sub CancellingABranchOrderGoesThroughTheBranchWebApp()
-        Dim oConn As IConnection = DocMagazzinoTests.Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Try
                 Filiale(oConn, 77)
@@ -253,7 +253,7 @@ Public Class OrdineFornitoreFilialeTests
                 FineFiliale(oConn)
             End Try
         Finally
-            DocMagazzinoTests.Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
 End Class

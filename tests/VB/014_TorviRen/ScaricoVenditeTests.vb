@@ -9,7 +9,7 @@ Public Class ScaricoVenditeTests
 
     <Fact>
     Public Sub SoldGoodsAreTakenFromStock()
-        Dim oConn As IConnection = DocMagazzinoTests.Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             ' article 9141 of its own (9101 is sold by other parts' tests), unloaded as an article (exit causal type 2), 10 in stock
             Db009.ArticoloDiProva(oConn)
@@ -66,13 +66,13 @@ Public Class ScaricoVenditeTests
             Assert.Equal(1D, CDec(Db009.Scalar(oConn, "select IDTIPO_GIACENZA from VENDITE where IDVEND = :pV", New clsParameters(":pV", nIdVend))))
             Assert.Equal(7D, New clsArticolo(9141, oConn).GetGiacenza(1, 2))
         Finally
-            DocMagazzinoTests.Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
 
     <Fact>
     Public Sub UnloadIsRefusedWhenDisabled()
-        Dim oConn As IConnection = DocMagazzinoTests.Apri()
+        Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Dim msgs As New List(Of String)
             Dim tmr = DocMagazzinoTests.Answer(DialogResult.OK, msgs)
@@ -86,7 +86,7 @@ Public Class ScaricoVenditeTests
             End Try
             Assert.Contains("Scarico Vendite Disabilitato.", msgs)
         Finally
-            DocMagazzinoTests.Chiudi(oConn)
+            oConn.Close()
         End Try
     End Sub
 End Class

@@ -8,14 +8,6 @@ Imports RegiaEvBoxCassaCinema
 ''' </summary>
 Public Class RegiaEvBoxCassaCinemaTests
 
-    Private Shared Function Find(Of C As Control)(root As Control, cName As String) As C
-        Return DirectCast(root.Controls.Find(cName, True).First, C)
-    End Function
-
-    Private Shared Sub Click(o As Object, cHandler As String)
-        o.GetType.GetMethod(cHandler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(o, {Nothing, EventArgs.Empty})
-    End Sub
-
     ''' <summary>Types the answers, one per InputBox, into the input boxes the screen asks.</summary>
     Private Shared Function AnswerInputBoxes(ParamArray answers As String()) As Timer
         Dim nNext = 0
@@ -61,28 +53,28 @@ Public Class RegiaEvBoxCassaCinemaTests
 
         Dim oFrm As New frmRegiaEvBoxCassaCinema("cinema", "evolution")
         oFrm.Show()
-        Dim pnl = Find(Of Panel)(oFrm, "pnlItemNormal")
+        Dim pnl = Db008.Ctl(Of Panel)(oFrm, "pnlItemNormal")
         ' list: the stored code with its article ticked
         Dim oMenu = pnl.Controls.Cast(Of usrArticoliChecker).Single
         Assert.Equal("925", oMenu.Codice)
         Assert.Equal({925001L}, oMenu.ListaChecked.Keys.Cast(Of Long).ToArray)
-        Assert.True(Find(Of CheckBox)(oFrm, "chkNormal").Checked)
+        Assert.True(Db008.Ctl(Of CheckBox)(oFrm, "chkNormal").Checked)
 
         ' add: code and description through the two input boxes, then an article ticked
         Dim tmr = AnswerInputBoxes("926", "T025 BIBITA")
-        Click(oFrm, "btnAdd_Click")
+        Ui012.Invoke(oFrm, "btnAdd_Click", Nothing, EventArgs.Empty)
         tmr.Stop()
         Dim oNew = pnl.Controls.Cast(Of usrArticoliChecker).Single(Function(c) c.Codice = "926")
-        Dim lst = Find(Of CheckedListBox)(oNew, "chkList")
+        Dim lst = Db008.Ctl(Of CheckedListBox)(oNew, "chkList")
         lst.SetItemChecked(lst.Items.Cast(Of clsArticoloEvolution).ToList.FindIndex(Function(a) a.IdArticolo = 925002), True)
 
         ' remove: the ticked code goes
-        Find(Of CheckBox)(oMenu, "chkTitle").Checked = True
-        Click(oFrm, "btnDel_Click")
+        Db008.Ctl(Of CheckBox)(oMenu, "chkTitle").Checked = True
+        Ui012.Invoke(oFrm, "btnDel_Click", Nothing, EventArgs.Empty)
         Assert.Equal({"926"}, pnl.Controls.Cast(Of usrArticoliChecker).Select(Function(c) c.Codice).ToArray)
 
         ' save
-        Click(oFrm, "btnOK_Click")
+        Ui012.Invoke(oFrm, "btnOK_Click", Nothing, EventArgs.Empty)
         Assert.Equal({"926|T025 BIBITA|1|0"}, Rows(oCin, "select IDARTICOLO, DESCR, ORDINE, FLAG3D from EVO_CODE"))
         Assert.Equal({"925002|926"}, Rows(oEvo, "select IDARTICOLO, CODICE_CINEMA from ARTICOLI_CINEMA"))
         Assert.Equal({"ABILITATO"}, Rows(oCin, "select PROPERTY_VALUE from PARAMETRI_CASSA where PROPERTY_NAME = 'EVOLUTION_GLASS_3D'"))

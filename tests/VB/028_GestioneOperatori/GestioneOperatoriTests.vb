@@ -115,10 +115,6 @@ Public Class GestioneOperatoriTests
         tmr.Start()
     End Sub
 
-    Private Shared Sub WhenShown(Of T As Form)(act As Action(Of T))
-        WhenShown(Function(f) TypeOf f Is T, Sub(f) act(DirectCast(f, T)))
-    End Sub
-
     ''' <summary>Types login (if shown) and password into the login dialog and presses OK.</summary>
     Private Shared Sub TypeLogin(f As Form, cLogin As String, cPassword As String)
         If cLogin IsNot Nothing Then Ctl(Of TextBox)(f, "txtLOGIN").Text = cLogin
@@ -129,7 +125,7 @@ Public Class GestioneOperatoriTests
     <Fact>
     Public Sub LoginDialogRefusesAWrongPasswordAndReturnsTheOperator()
         Dim cHelp As String = Nothing
-        WhenShown(Of frmLogin)(Sub(f)
+        Db008.WhenShown(Of frmLogin)(Sub(f)
                                    TypeLogin(f, "admin", "sbagliata")
                                    cHelp = Ctl(Of Label)(f, "lblHelp").Text
                                    TypeLogin(f, "admin", "admin")
@@ -137,7 +133,7 @@ Public Class GestioneOperatoriTests
         Dim oOp = clsMakeLogin.GetOperatore(oConn, New clsOperazione(oConn, "USER_MANAGER", False), "Gestione Operatori", clsMakeLogin.TypeLoginDefine.NAME_AND_PASSWORD)
         Assert.Equal(1L, oOp.IdOperatore)
         Assert.Equal("Accesso negato.", cHelp)
-        WhenShown(Of frmLogin)(Sub(f) Ctl(Of Button)(f, "btnEXIT").PerformClick())
+        Db008.WhenShown(Of frmLogin)(Sub(f) Ctl(Of Button)(f, "btnEXIT").PerformClick())
         Assert.Null(clsMakeLogin.GetOperatore(oConn, "Accesso"))
     End Sub
 
@@ -208,7 +204,7 @@ Public Class GestioneOperatoriTests
         Dim nId As Long = NewOperatore()
         Using f As New frmOperatore(oConn, nId, 1)
             f.Show()
-            WhenShown(Of frmCodiciOperatore)(Sub(c)
+            Db008.WhenShown(Of frmCodiciOperatore)(Sub(c)
                                                  Dim cmb = Ctl(Of ComboBox)(c, "cmbTipoCodice")
                                                  cmb.SelectedIndex = 0
                                                  Ctl(Of TextBox)(c, "txtCodice").Text = "BC" & cTag
@@ -249,7 +245,7 @@ Public Class GestioneOperatoriTests
         Assert.Contains("Non tutte le password sono state digitare correttamente.", aMessages)
         ' the till asks the withdrawal password of the holder
         Dim cHelp As String = Nothing
-        WhenShown(Of frmLogin)(Sub(l)
+        Db008.WhenShown(Of frmLogin)(Sub(l)
                                    TypeLogin(l, Nothing, "admin")
                                    cHelp = Ctl(Of Label)(l, "lblHelp").Text
                                    TypeLogin(l, Nothing, cPrelievo)
