@@ -252,4 +252,32 @@ Public Class TillFatturazioneTests
         Assert.Equal("10:2.00 18:3.00", Quote(oConn, nIdOrdine))
         oConn.Close()
     End Sub
+
+    ''' <summary>Without the usual customer (CLIENTE_ABITUALE_ORD) a receipt is refused, and without the per-person article
+    ''' (ARTICOLO_PAGAMENTO_PER_PERSONA) a split bill is: each says what to set, and nothing is issued.</summary>
+    <Fact>
+    Public Sub WithoutTheBillSettingsNothingIsIssued()
+        Dim oConn = Db009.OpenChecked()
+        Postazione(oConn)
+        oConn.ExecuteNonQuery("delete from PROPRIETA_GENERALI where PROPRIETA in ('CLIENTE_ABITUALE_ORD', 'ARTICOLO_PAGAMENTO_PER_PERSONA')")
+        oConn.ExecuteNonQuery("commit")
+        Dim oPc As New ClassiInterfaccia.ClientPC(oConn, ID_PC)
+        Dim nIdOrdine = Ordine(oConn, 2)
+        Dim receipts As New List(Of String), msgs As New List(Of String)
+        TillTablesTests.WhenShown(Of EvBox.frmCoperti)(Sub(f)
+                                                         f.NumeroCoperti = 2
+                                                         TillTablesTests.Btn(f, "btnOK").PerformClick()
+                                                     End Sub)
+        TillTablesTests.WhenShown(Of EvBox.frmRicevutaFatturaContoScalare)(Sub(f) TillTablesTests.Btn(f, "btnOK").PerformClick(), Function(f) Righe(f).Count = 3)
+        Conto(oConn, oPc, Sub(f)
+                              TillTablesTests.Btn(f, "btnFunctionRICEVUTA").PerformClick()
+                              TillTablesTests.Btn(f, "btnContoPerPersona").PerformClick()
+                          End Sub, receipts, msgs)
+        Assert.Contains("Indicare nella configurazione di sistema il prodotto da stampare sul conto per persona.", msgs)
+        Conto(oConn, oPc, Sub(f) TillTablesTests.Btn(f, "btnEMETTI").PerformClick(), receipts, msgs)
+        Assert.Contains("Indicare un cliente o selezionare RICEVUTA", msgs)
+        Assert.Empty(receipts)
+        Assert.Equal("", Quote(oConn, nIdOrdine))
+        oConn.Close()
+    End Sub
 End Class
