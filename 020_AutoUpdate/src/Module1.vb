@@ -197,7 +197,8 @@ Module Module1
 
         currentString = ExeFile.Replace(".exe", "")
         Dim aProcess() As System.Diagnostics.Process
-        aProcess = Diagnostics.Process.GetProcesses()
+        ' by name: another program's process that ends during the loop leaves no name to read
+        aProcess = Diagnostics.Process.GetProcessesByName(currentString)
         For item = 0 To (aProcess.Length - 1)
             If UCase(aProcess(item).ProcessName) = UCase(currentString) Then
                 aProcess(item).CloseMainWindow()

@@ -157,6 +157,37 @@ Public Class EvolutionMainTests
         End Try
     End Sub
 
+    ''' <summary>Operator login (LOGIN_EVMAIN): a wrong password is refused in the login window, which stays; the right one,
+    ''' typed into its password field, opens the launcher.</summary>
+    <Fact>
+    Public Sub WithOperatorLoginAWrongPasswordIsRefusedAndTheRightOneOpensTheLauncher()
+        Dim cLogin = Proprieta("LOGIN_EVMAIN")
+        SetProprieta("LOGIN_EVMAIN", "ABILITATO")
+        Dim p As Process = Nothing
+        Try
+            p = XDisplay.StartProgram(XDisplay.ProgramPath("015_EvolutionMain", "EvolutionMain.exe"))
+            ' the fields stand right of the label "Password" (its window named after it): the password field beside it, the login field a row above
+            Dim wPassword = XDisplay.WaitWindow(p, Function(n) n = "Password", 120)
+            Assert.NotEqual(IntPtr.Zero, wPassword)
+            Threading.Thread.Sleep(2000)
+            ' each typing goes to the field clicked (its text selected), the login window activated and raised over the test's own
+            ' windows first; the refusal is the form's help line "Accesso negato.", which the second typing clears
+            XDisplay.Activate(XDisplay.TopLevel(wPassword))
+            XDisplay.Click(wPassword, 150, -27)
+            XDisplay.Type(wPassword, "admin" & vbTab & "sbagliata" & vbCr)
+            Assert.NotEqual(IntPtr.Zero, XDisplay.WaitWindow(p, Function(n) n = "Accesso negato.", 30))
+            XDisplay.Activate(XDisplay.TopLevel(wPassword))
+            XDisplay.Click(wPassword, 150, 2)
+            XDisplay.Type(wPassword, "admin" & vbCr)
+            Dim w = XDisplay.WaitWindow(p, Function(n) n = "Evolution", 60, True)
+            Assert.True(w <> IntPtr.Zero, "no launcher; windows: " & String.Join(" | ", XDisplay.Windows().Select(Function(kv) kv.Value)))
+            Assert.True(ClickMenu(p, w, 0, Function() p.HasExited))
+        Finally
+            If p IsNot Nothing AndAlso Not p.HasExited Then p.Kill()
+            SetProprieta("LOGIN_EVMAIN", cLogin)
+        End Try
+    End Sub
+
     <Theory>
     <InlineData("", "11_TASTIERE", "frmListaTastiere", "ROOT")>
     <InlineData("03_REGIA", "01_IMPOSTAZIONI_GENERALI", "frmImpostazioni", "03_REGIA")>
