@@ -166,19 +166,15 @@ Public Class EvolutionMainTests
         Dim p As Process = Nothing
         Try
             p = XDisplay.StartProgram(XDisplay.ProgramPath("015_EvolutionMain", "EvolutionMain.exe"))
-            ' the fields stand right of the label "Password" (its window named after it): the password field beside it, the login field a row above
             Dim wPassword = XDisplay.WaitWindow(p, Function(n) n = "Password", 120)
             Assert.NotEqual(IntPtr.Zero, wPassword)
             Threading.Thread.Sleep(2000)
-            ' each typing goes to the field clicked (its text selected), the login window activated and raised over the test's own
-            ' windows first; the refusal is the form's help line "Accesso negato.", which the second typing clears
+            ' the keys go to the login window's focused field, the login field first; the refusal is the form's help line
+            ' "Accesso negato.", and the password field keeps the focus
             XDisplay.Activate(XDisplay.TopLevel(wPassword))
-            XDisplay.Click(wPassword, 150, -27)
             XDisplay.Type(wPassword, "admin" & vbTab & "sbagliata" & vbCr)
             Assert.NotEqual(IntPtr.Zero, XDisplay.WaitWindow(p, Function(n) n = "Accesso negato.", 30))
-            XDisplay.Activate(XDisplay.TopLevel(wPassword))
-            XDisplay.Click(wPassword, 150, 2)
-            XDisplay.Type(wPassword, "admin" & vbCr)
+            XDisplay.Type(wPassword, New String(vbBack, 12) & "admin" & vbCr)
             Dim w = XDisplay.WaitWindow(p, Function(n) n = "Evolution", 60, True)
             Assert.True(w <> IntPtr.Zero, "no launcher; windows: " & String.Join(" | ", XDisplay.Windows().Select(Function(kv) kv.Value)))
             Assert.True(ClickMenu(p, w, 0, Function() p.HasExited))

@@ -34,8 +34,13 @@ Public NotInheritable Class XDisplay
     End Function
     <DllImport("libX11.so.6")> Private Shared Function XKeysymToKeycode(d As IntPtr, keysym As IntPtr) As Byte
     End Function
-    <DllImport("libXtst.so.6")> Private Shared Function XTestFakeKeyEvent(d As IntPtr, keycode As UInteger, isPress As Integer, delay As IntPtr) As Integer
+    <DllImport("libX11.so.6")> Private Shared Function XSendEvent(d As IntPtr, w As IntPtr, propagate As Integer, mask As IntPtr, ByRef e As XKeyEvent) As Integer
     End Function
+    ' Xlib's XKeyEvent, padded to the size of an XEvent
+    <StructLayout(LayoutKind.Sequential, Size:=192)> Private Structure XKeyEvent
+        Public type As Integer, serial As IntPtr, send_event As Integer, display, window, root, subwindow, time As IntPtr
+        Public x, y, x_root, y_root As Integer, state, keycode As UInteger, same_screen As Integer
+    End Structure
     <DllImport("libXtst.so.6")> Private Shared Function XTestFakeButtonEvent(d As IntPtr, button As UInteger, isPress As Integer, delay As IntPtr) As Integer
     End Function
 
@@ -111,15 +116,16 @@ Public NotInheritable Class XDisplay
         XFlush(oDisplay)
     End Sub
 
-    ''' <summary>Types cText (vbTab, vbCr and vbBack as their keys) with the pointer on window w, whose form gets the keys.</summary>
+    ''' <summary>Types cText (vbTab, vbCr and vbBack as their keys) into the program owning window w: the keys are sent to w
+    ''' itself, whatever window has the display's focus or stands over it, and the program hands them to its focused field.</summary>
     Public Shared Sub Type(w As IntPtr, cText As String)
-        Dim child As IntPtr, ax, ay As Integer
-        XTranslateCoordinates(oDisplay, w, XDefaultRootWindow(oDisplay), 2, 2, ax, ay, child)
-        XWarpPointer(oDisplay, IntPtr.Zero, XDefaultRootWindow(oDisplay), 0, 0, 0, 0, ax, ay)
         For Each ch As Char In cText
-            Dim nCode = XKeysymToKeycode(oDisplay, XStringToKeysym(If(ch = vbTab, "Tab", If(ch = vbCr, "Return", If(ch = vbBack, "BackSpace", ch.ToString)))))
-            XTestFakeKeyEvent(oDisplay, nCode, 1, IntPtr.Zero)
-            XTestFakeKeyEvent(oDisplay, nCode, 0, IntPtr.Zero)
+            Dim e As New XKeyEvent With {.display = oDisplay, .window = w, .root = XDefaultRootWindow(oDisplay), .same_screen = 1,
+                .keycode = XKeysymToKeycode(oDisplay, XStringToKeysym(If(ch = vbTab, "Tab", If(ch = vbCr, "Return", If(ch = vbBack, "BackSpace", ch.ToString)))))}
+            For Each t In {2, 3} ' KeyPress, KeyRelease, each through its mask
+                e.type = t
+                XSendEvent(oDisplay, w, 0, New IntPtr(t - 1), e)
+            Next
             XFlush(oDisplay)
             Threading.Thread.Sleep(100)
         Next
