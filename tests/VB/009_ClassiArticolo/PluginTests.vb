@@ -2,24 +2,28 @@ Imports Priradex.Data
 Imports ClassiArticolo
 Imports ClassiArticolo.ClassiArticoli
 
-''' <summary>A cash drawer plug-in as the till finds it: by interface, among the program folder's DLLs.</summary>
+''' <summary>A cash drawer plug-in as the till finds it: by interface, among the program folder's DLLs. Kicked open, it
+''' stays open until it is shut by hand.</summary>
 Public Class FakeCashDrawer
     Implements ICashDrawer
+
+    Private lOpen As Boolean
 
     Public Function ChiaveDll() As String Implements ICashDrawer.ChiaveDll
         Return GetType(FakeCashDrawer).FullName
     End Function
 
     Public Function Init(Connection As IConnection, IdPostazione As Long) As Boolean Implements ICashDrawer.Init
-        Return IdPostazione = 1
+        Return True
     End Function
 
     Public Function Open() As Boolean Implements ICashDrawer.Open
+        lOpen = True
         Return True
     End Function
 
     Public Function IsOpen() As Boolean Implements ICashDrawer.IsOpen
-        Return False
+        Return lOpen
     End Function
 
     Public Function ErrorException() As Exception Implements ICashDrawer.ErrorException

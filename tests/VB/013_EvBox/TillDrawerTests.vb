@@ -3,34 +3,6 @@ Imports Priradex.Data
 Imports ClassiArticolo.ClassiArticoli
 Imports EvBox
 
-''' <summary>A drawer as its plug-in tells it: kicked open, it stays open until it is shut by hand.</summary>
-Public Class Drawer013
-    Implements ICashDrawer
-
-    Private lOpen As Boolean
-
-    Public Function ChiaveDll() As String Implements ICashDrawer.ChiaveDll
-        Return GetType(Drawer013).FullName
-    End Function
-
-    Public Function Init(Connection As IConnection, IdPostazione As Long) As Boolean Implements ICashDrawer.Init
-        Return True
-    End Function
-
-    Public Function Open() As Boolean Implements ICashDrawer.Open
-        lOpen = True
-        Return True
-    End Function
-
-    Public Function IsOpen() As Boolean Implements ICashDrawer.IsOpen
-        Return lOpen
-    End Function
-
-    Public Function ErrorException() As Exception Implements ICashDrawer.ErrorException
-        Return Nothing
-    End Function
-End Class
-
 ''' <summary>The till's cash drawer (workstation property CASH_DRAWER = key:parameters): 009's clsCashDrawerControl finds its
 ''' plug-in among the DLLs of the running program's folder, which under the test host is the host's folder.</summary>
 <Collection("WinForms")>
@@ -94,7 +66,7 @@ Public Class TillDrawerTests
     Public Sub WithTheDrawerOpenNothingIsSoldOrIssued()
         Dim oConn As IConnection = Db009.OpenChecked()
         Dim pc = Till013.Setup(oConn)
-        Dim cCopy = Cassetto(oConn, pc, GetType(Drawer013).FullName & ":", GetType(Drawer013).Assembly.Location)
+        Dim cCopy = Cassetto(oConn, pc, GetType(FakeCashDrawer).FullName & ":", GetType(FakeCashDrawer).Assembly.Location)
         Dim msgs As New List(Of String)
         Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs)
         Try
