@@ -401,11 +401,12 @@ namespace System.Data.OracleClient
             var next = new byte[Math.Max(content.Length, Position + count)];
             Array.Copy(content, next, content.Length);
             Array.Copy(buffer, offset, next, Position, count);
-            using (var cmd = source.Command.Create("UPDATE " + source.Table + " SET " + column + " = @lob_content WHERE " + source.Where))
-            {
-                cmd.Parameters.AddWithValue("@lob_content", next);
-                cmd.ExecuteNonQuery();
-            }
+            lock (source.Command.Connection)
+                using (var cmd = source.Command.Create("UPDATE " + source.Table + " SET " + column + " = @lob_content WHERE " + source.Where))
+                {
+                    cmd.Parameters.AddWithValue("@lob_content", next);
+                    cmd.ExecuteNonQuery();
+                }
             content = next;
             Position += count;
         }

@@ -40,7 +40,7 @@ namespace System.Data.OracleClient
 
         public void Close()
         {
-            Inner?.Close();
+            lock (this) Inner?.Close();
         }
 
         public void Dispose()
@@ -55,8 +55,9 @@ namespace System.Data.OracleClient
 
         public OracleTransaction BeginTransaction()
         {
-            // Oracle's isolation: a reader never waits for a writer, and a locking read keeps only the rows it matched
-            return new OracleTransaction(this, Inner.BeginTransaction(IsolationLevel.ReadCommitted));
+            // Oracle's isolation: a reader never waits for a writer, and a locking read keeps only the rows it matched;
+            // like the connection's commands, its transaction calls wait for another thread's command to end
+            lock (this) return new OracleTransaction(this, Inner.BeginTransaction(IsolationLevel.ReadCommitted));
         }
 
         // Whether the schema holds a column of this name as a date in every table and view that has one (the
@@ -141,12 +142,12 @@ namespace System.Data.OracleClient
         public new OracleConnection Connection => connection;
         protected override DbConnection DbConnection => connection.Inner;
         public override IsolationLevel IsolationLevel => Inner.IsolationLevel;
-        public override void Commit() => Inner.Commit();
-        public override void Rollback() => Inner.Rollback();
+        public override void Commit() { lock (connection) Inner.Commit(); }
+        public override void Rollback() { lock (connection) Inner.Rollback(); }
 
         protected override void Dispose(bool disposing)
         {
-            if (disposing) Inner.Dispose();
+            if (disposing) lock (connection) Inner.Dispose();
             base.Dispose(disposing);
         }
     }
