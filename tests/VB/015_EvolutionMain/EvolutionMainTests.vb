@@ -168,13 +168,17 @@ Public Class EvolutionMainTests
             p = XDisplay.StartProgram(XDisplay.ProgramPath("015_EvolutionMain", "EvolutionMain.exe"))
             Dim wPassword = XDisplay.WaitWindow(p, Function(n) n = "Password", 120)
             Assert.NotEqual(IntPtr.Zero, wPassword)
-            Threading.Thread.Sleep(2000)
-            ' the keys go to the login window's focused field, the login field first; the refusal is the form's help line
-            ' "Accesso negato.", and the password field keeps the focus
             XDisplay.Activate(XDisplay.TopLevel(wPassword))
-            XDisplay.Type(wPassword, "admin" & vbTab & "sbagliata" & vbCr)
+            Threading.Thread.Sleep(3000)
+            ' each try clicks the login field (right of the label "Password", a row above) and types both fields; the refusal
+            ' is the form's help line "Accesso negato."
+            Dim Login = Sub(cPassword As String)
+                            XDisplay.Click(wPassword, 150, -27)
+                            XDisplay.Type(wPassword, New String(vbBack, 20) & "admin" & vbTab & New String(vbBack, 20) & cPassword & vbCr)
+                        End Sub
+            Login("sbagliata")
             Assert.NotEqual(IntPtr.Zero, XDisplay.WaitWindow(p, Function(n) n = "Accesso negato.", 30))
-            XDisplay.Type(wPassword, New String(vbBack, 12) & "admin" & vbCr)
+            Login("admin")
             Dim w = XDisplay.WaitWindow(p, Function(n) n = "Evolution", 60, True)
             Assert.True(w <> IntPtr.Zero, "no launcher; windows: " & String.Join(" | ", XDisplay.Windows().Select(Function(kv) kv.Value)))
             Assert.True(ClickMenu(p, w, 0, Function() p.HasExited))
