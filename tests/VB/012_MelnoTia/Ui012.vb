@@ -24,12 +24,19 @@ Public Module Ui012
     ''' <summary>Answers every message box the job raises with the button giving answer; their texts go to messages.
     ''' The answerer of an earlier test, left running when that test failed, stops here.</summary>
     Public Function AnswerBoxes(answer As DialogResult, Optional messages As List(Of String) = Nothing) As Timer
+        Return AnswerBoxes(Function(cMsg) answer, messages)
+    End Function
+
+    ''' <summary>As AnswerBoxes, each box answered with the button that answerFor gives for its text.</summary>
+    Public Function AnswerBoxes(answerFor As Func(Of String, DialogResult), Optional messages As List(Of String) = Nothing) As Timer
         If tmrLast IsNot Nothing Then tmrLast.Stop()
         Dim tmr As New Timer With {.Interval = 100}
         tmrLast = tmr
         AddHandler tmr.Tick, Sub()
                                  For Each f In Application.OpenForms.OfType(Of ClassiInterfaccia.frmMsgBoxInternal).Where(Function(x) x.Visible).ToList
-                                     If messages IsNot Nothing Then messages.Add(Find(Of Label)(f, Function(l) l.Name = "lblMessage").Text)
+                                     Dim cMsg = Find(Of Label)(f, Function(l) l.Name = "lblMessage").Text
+                                     If messages IsNot Nothing Then messages.Add(cMsg)
+                                     Dim answer = answerFor(cMsg)
                                      Dim b = Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(x) x.Visible AndAlso x.DialogResult = answer)
                                      If b Is Nothing Then b = Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(x) x.Visible)
                                      b.PerformClick()

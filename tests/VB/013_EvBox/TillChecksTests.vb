@@ -9,23 +9,6 @@ Imports Priradex.Data
 <Collection("WinForms")>
 Public Class TillChecksTests
 
-    ''' <summary>Answers the till's boxes: No to a retry on the printer, Yes to everything else; their texts go to msgs.</summary>
-    Private Shared Function Rispondi(msgs As List(Of String)) As Timer
-        Dim tmr As New Timer With {.Interval = 100}
-        AddHandler tmr.Tick, Sub()
-                                 For Each f In Application.OpenForms.OfType(Of ClassiInterfaccia.frmMsgBoxInternal).Where(Function(x) x.Visible).ToList
-                                     Dim cMsg = Ui012.Find(Of Label)(f, Function(l) l.Name = "lblMessage").Text
-                                     msgs.Add(cMsg)
-                                     Dim nAnswer = If(cMsg.Contains("Riprovare"), DialogResult.No, DialogResult.Yes)
-                                     Dim b = Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(x) x.Visible AndAlso x.DialogResult = nAnswer)
-                                     If b Is Nothing Then b = Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(x) x.Visible)
-                                     b.PerformClick()
-                                 Next
-                             End Sub
-        tmr.Start()
-        Return tmr
-    End Function
-
     ''' <summary>The printer stops answering while the receipt is printed: the void on the printer fails (no retry), the
     ''' receipt is cancelled in the database on the operator's Yes, and the check list shows each step.</summary>
     <Fact>
@@ -39,7 +22,8 @@ Public Class TillChecksTests
         oConn.ExecuteNonQuery("delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'CONTROLLO_CARTA'", p)
         oConn.ExecuteNonQuery("insert into POSTAZIONI_PROPRIETA (IDPOSTAZIONE, PROPRIETA, VALORE) values (:pID, 'CONTROLLO_CARTA', 'DISABILITATO')", p)
         Dim msgs As New List(Of String), checks As New List(Of String)
-        Dim tmr = Rispondi(msgs)
+        ' No to a retry on the printer, Yes to everything else
+        Dim tmr = Ui012.AnswerBoxes(Function(m) If(m.Contains("Riprovare"), DialogResult.No, DialogResult.Yes), msgs)
         TillTablesTests.WhenShown(Of EvBox.frmCheckOperazioni)(Sub(c)
                                                                    checks.AddRange(Ui012.Find(Of Panel)(c, Function(x) x.Name = "pnlItems").Controls.OfType(Of EvBox.frmCheckOperazioni.clsItemCheck).OrderBy(Function(i) i.Top).Select(Function(i) i.Descrizione))
                                                                    TillTablesTests.Btn(c, "btnOK").PerformClick()

@@ -36,10 +36,7 @@ Public Class TillDrawerTests
         Dim cCopy = Cassetto(oConn, pc, "IBM_CASH_DRAWER:COM=96", Path.Combine(Path.GetDirectoryName(GetType(frmMenuFunzioni).Assembly.Location), "part.dll"))
         Try
             Assert.True(pc.Login())
-            Using f As New frmMenuFunzioni(New SortedList, Nothing, oConn, New clsOperatoreBox(1, oConn), pc)
-                f.Operazione = "FUNZ_SERVIZIO_APERTURA_CASSETTO"
-                f.Show()
-                Ui012.Invoke(f, "OnActivated", EventArgs.Empty)
+            Using f = TillMenu013.Menu(oConn, pc, New SortedList, "FUNZ_SERVIZIO_APERTURA_CASSETTO")
                 Assert.True(Ui012.Find(Of Control)(f, Function(b) b.Name = "btnOpenCashDrawer").Enabled)
                 f.Close()
             End Using

@@ -198,6 +198,20 @@ Public Class TillFatturazioneTests
         Return Find(Of ClassiInterfaccia.clsPanelScroll)(f, Function(p) p.Name = "panelItems").Controls.Cast(Of Panel).OrderBy(Function(p) p.TabIndex).ToList
     End Function
 
+    ''' <summary>The bill as a receipt split per person for 2 covers, the split confirmed as the dialog lays it out.</summary>
+    Private Shared Function ContoPerDue(oConn As IConnection, oPc As ClassiInterfaccia.ClientPC, receipts As List(Of String), msgs As List(Of String)) As Boolean
+        TillTablesTests.WhenShown(Of EvBox.frmCoperti)(Sub(f)
+                                                         f.NumeroCoperti = 2
+                                                         TillTablesTests.Btn(f, "btnOK").PerformClick()
+                                                     End Sub)
+        ' the dialog lays out a row a person (and the empty last one) when shown
+        TillTablesTests.WhenShown(Of EvBox.frmRicevutaFatturaContoScalare)(Sub(f) TillTablesTests.Btn(f, "btnOK").PerformClick(), Function(f) Righe(f).Count = 3)
+        Return Conto(oConn, oPc, Sub(f)
+                                     TillTablesTests.Btn(f, "btnFunctionRICEVUTA").PerformClick()
+                                     TillTablesTests.Btn(f, "btnContoPerPersona").PerformClick()
+                                 End Sub, receipts, msgs)
+    End Function
+
     ''' <summary>Split bill: the bill of 5.00 split for 2 covers is emitted as two fiscal receipts of 2.50 each (the
     ''' per-person article at the share), both printed, and the order's rows are billed.</summary>
     <Fact>
@@ -206,16 +220,7 @@ Public Class TillFatturazioneTests
         Dim oPc = Postazione(oConn)
         Dim nIdOrdine = Ordine(oConn, 2)
         Dim receipts As New List(Of String), msgs As New List(Of String)
-        TillTablesTests.WhenShown(Of EvBox.frmCoperti)(Sub(f)
-                                                         f.NumeroCoperti = 2
-                                                         TillTablesTests.Btn(f, "btnOK").PerformClick()
-                                                     End Sub)
-        ' the dialog lays out a row a person (and the empty last one) when shown
-        TillTablesTests.WhenShown(Of EvBox.frmRicevutaFatturaContoScalare)(Sub(f) TillTablesTests.Btn(f, "btnOK").PerformClick(), Function(f) Righe(f).Count = 3)
-        Assert.True(Conto(oConn, oPc, Sub(f)
-                                          TillTablesTests.Btn(f, "btnFunctionRICEVUTA").PerformClick()
-                                          TillTablesTests.Btn(f, "btnContoPerPersona").PerformClick()
-                                      End Sub, receipts, msgs))
+        Assert.True(ContoPerDue(oConn, oPc, receipts, msgs))
         Assert.Empty(msgs)
         Assert.Equal(2, receipts.Count)
         Assert.Equal("18:2.50 18:2.50", Quote(oConn, nIdOrdine))
@@ -264,15 +269,7 @@ Public Class TillFatturazioneTests
         Dim oPc As New ClassiInterfaccia.ClientPC(oConn, ID_PC)
         Dim nIdOrdine = Ordine(oConn, 2)
         Dim receipts As New List(Of String), msgs As New List(Of String)
-        TillTablesTests.WhenShown(Of EvBox.frmCoperti)(Sub(f)
-                                                         f.NumeroCoperti = 2
-                                                         TillTablesTests.Btn(f, "btnOK").PerformClick()
-                                                     End Sub)
-        TillTablesTests.WhenShown(Of EvBox.frmRicevutaFatturaContoScalare)(Sub(f) TillTablesTests.Btn(f, "btnOK").PerformClick(), Function(f) Righe(f).Count = 3)
-        Conto(oConn, oPc, Sub(f)
-                              TillTablesTests.Btn(f, "btnFunctionRICEVUTA").PerformClick()
-                              TillTablesTests.Btn(f, "btnContoPerPersona").PerformClick()
-                          End Sub, receipts, msgs)
+        ContoPerDue(oConn, oPc, receipts, msgs)
         Assert.Contains("Indicare nella configurazione di sistema il prodotto da stampare sul conto per persona.", msgs)
         Conto(oConn, oPc, Sub(f) TillTablesTests.Btn(f, "btnEMETTI").PerformClick(), receipts, msgs)
         Assert.Contains("Indicare un cliente o selezionare RICEVUTA", msgs)

@@ -42,13 +42,6 @@ Public Class TillFunctionsTests
         Return tmr
     End Function
 
-    Private Shared Function Menu(oConn As IConnection, pc As ClassiInterfaccia.ClientPC, oStampanti As SortedList) As frmMenuFunzioni
-        Dim f As New frmMenuFunzioni(oStampanti, Nothing, oConn, New clsOperatoreBox(1, oConn), pc)
-        f.Show()
-        Ui012.Invoke(f, "OnActivated", EventArgs.Empty)
-        Return f
-    End Function
-
     ''' <summary>DROP takes 150 of the 500 float: an MM_DROP row named DROP_n for the session, a slip showing 350 left. More than
     ''' the float is refused and writes nothing.</summary>
     <Fact>
@@ -61,7 +54,7 @@ Public Class TillFunctionsTests
         Dim tmr = TillMenu013.Dialoghi(lines), tmrBox = Ui012.AnswerBoxes(DialogResult.OK, messages), tmrI = Importo(150D)
         Dim cDrop = "select DROP_NAME || '|' || IMPORTO || '|' || STATO from MM_DROP@dblink_cinema where IDSESSIONE = 9451"
         Try
-            Using f = Menu(oConn, pc, New SortedList From {{"FISCALE", nIdPrint}})
+            Using f = TillMenu013.Menu(oConn, pc, New SortedList From {{"FISCALE", nIdPrint}})
                 Ui012.Invoke(f, "btnDROP_Click", f, EventArgs.Empty)
                 Assert.Matches("^DROP_\d+\|150\|0$", Db009.Scalar(oConn, cDrop).ToString)
                 Dim cPaper = String.Join("|", lines).Replace(",", ".")
@@ -75,7 +68,7 @@ Public Class TillFunctionsTests
             tmrI.Stop()
             tmrI = Importo(600D)
             Exec(oConn, "delete from MM_DROP@dblink_cinema where IDSESSIONE = 9451")
-            Using f = Menu(oConn, pc, New SortedList From {{"FISCALE", nIdPrint}})
+            Using f = TillMenu013.Menu(oConn, pc, New SortedList From {{"FISCALE", nIdPrint}})
                 Ui012.Invoke(f, "btnDROP_Click", f, EventArgs.Empty)
                 Assert.Contains(messages, Function(m) m.Contains("Massimo prelievo"))
                 Assert.Null(Db009.Scalar(oConn, cDrop))
@@ -106,7 +99,7 @@ Public Class TillFunctionsTests
         Dim lines As New List(Of String), messages As New List(Of String)
         Dim tmr = TillMenu013.Dialoghi(lines), tmrBox = Ui012.AnswerBoxes(DialogResult.OK, messages), tmrI = Importo(120D)
         Try
-            Using f = Menu(oConn, pc, New SortedList From {{"FISCALE", nIdPrint}})
+            Using f = TillMenu013.Menu(oConn, pc, New SortedList From {{"FISCALE", nIdPrint}})
                 Ui012.Invoke(f, "btnPrelievoBancomat_Click", f, EventArgs.Empty)
                 f.Close()
             End Using
@@ -138,7 +131,7 @@ Public Class TillFunctionsTests
         Dim messages As New List(Of String)
         Dim tmr = TillMenu013.Dialoghi(New List(Of String)), tmrBox = Ui012.AnswerBoxes(DialogResult.OK, messages), tmrSys = Till013.CloseSystemBoxes(messages)
         Try
-            Using f = Menu(oConn, TillMenu013.Postazione(oConn), New SortedList From {{"FISCALE", oDef.IdPrint}})
+            Using f = TillMenu013.Menu(oConn, TillMenu013.Postazione(oConn), New SortedList From {{"FISCALE", oDef.IdPrint}})
                 Ui012.Invoke(f, "btnRistampaChiusura_Click", f, EventArgs.Empty)
                 f.Close()
             End Using

@@ -66,6 +66,16 @@ Public Module TillMenu013
         Next
     End Sub
 
+    ''' <summary>Opens the till's function menu as frmBoxBar does; for a FNZ_ key (cOperazione) the operation's button is
+    ''' pressed on activation.</summary>
+    Public Function Menu(oConn As IConnection, pc As ClassiInterfaccia.ClientPC, oStampanti As SortedList, Optional cOperazione As String = Nothing) As frmMenuFunzioni
+        Dim f As New frmMenuFunzioni(oStampanti, Nothing, oConn, New clsOperatoreBox(1, oConn), pc)
+        If cOperazione IsNot Nothing Then f.Operazione = cOperazione
+        f.Show()
+        Ui012.Invoke(f, "OnActivated", EventArgs.Empty)
+        Return f
+    End Function
+
     Public Sub Attendi(lDone As Func(Of Boolean), Optional nSec As Integer = 20)
         Dim tEnd = Now.AddSeconds(nSec)
         Do While Now < tEnd AndAlso Not lDone()
@@ -80,16 +90,6 @@ End Module
 <Collection("WinForms")>
 Public Class TillMenuTests
 
-    ''' <summary>Opens the menu as the till does for a FNZ_ key: the operation's button is pressed on activation.</summary>
-    Private Function Menu(oConn As IConnection, oStampanti As SortedList, cOperazione As String) As frmMenuFunzioni
-        Dim oPc = TillMenu013.Postazione(oConn)
-        Dim f As New frmMenuFunzioni(oStampanti, Nothing, oConn, New clsOperatoreBox(1, oConn), oPc)
-        f.Operazione = cOperazione
-        f.Show()
-        Ui012.Invoke(f, "OnActivated", EventArgs.Empty)
-        Return f
-    End Function
-
     <Fact>
     Public Sub DayCloseOnTheDemoPrinterPrintsTheTotalAndClosesTheMenu()
         Dim oConn As IConnection = Db009.OpenChecked()
@@ -97,7 +97,7 @@ Public Class TillMenuTests
         Dim lines As New List(Of String)
         Dim tmr = TillMenu013.Dialoghi(lines)
         Try
-            Dim f = Menu(oConn, New SortedList From {{"FISCALE", nIdPrint}}, "FUNZ_SERVIZIO_CHIUSURA_GIORNATA")
+            Dim f = TillMenu013.Menu(oConn, TillMenu013.Postazione(oConn), New SortedList From {{"FISCALE", nIdPrint}}, "FUNZ_SERVIZIO_CHIUSURA_GIORNATA")
             TillMenu013.Attendi(Function() f.IsDisposed)
             Assert.True(f.IsDisposed)
             Assert.Equal(DialogResult.OK, f.DialogResult)
@@ -115,7 +115,7 @@ Public Class TillMenuTests
         Dim lines As New List(Of String)
         Dim tmr = TillMenu013.Dialoghi(lines)
         Try
-            Using f = Menu(oConn, New SortedList From {{"FISCALE", nIdPrint}}, "FUNZ_SERVIZIO_LETTURA_REPARTI")
+            Using f = TillMenu013.Menu(oConn, TillMenu013.Postazione(oConn), New SortedList From {{"FISCALE", nIdPrint}}, "FUNZ_SERVIZIO_LETTURA_REPARTI")
                 TillMenu013.Attendi(Function() lines.Count > 0)
                 Assert.Contains(lines, Function(l) l.StartsWith("REPARTO 01"))
                 Assert.False(f.IsDisposed)
@@ -167,7 +167,7 @@ Public Class TillMenuTests
         Dim tmrBox = Ui012.AnswerBoxes(DialogResult.OK, messages)
         Dim tmr = TillMenu013.Dialoghi(New List(Of String))
         Try
-            Using f = Menu(oConn, New SortedList From {{"FISCALE", nIdPrint}}, "FUNZ_SERVIZIO_DATAORA_PRINT")
+            Using f = TillMenu013.Menu(oConn, TillMenu013.Postazione(oConn), New SortedList From {{"FISCALE", nIdPrint}}, "FUNZ_SERVIZIO_DATAORA_PRINT")
                 Assert.Contains(messages, Function(m) m.Contains("data/ora della stampante fiscale terminata con successo"))
                 Assert.True(f.Visible)
                 f.Close()
@@ -188,7 +188,7 @@ Public Class TillMenuTests
         Dim tmrBox = Ui012.AnswerBoxes(DialogResult.Yes, messages)
         Dim tmr = TillMenu013.Dialoghi(New List(Of String))
         Try
-            Using f = Menu(oConn, New SortedList From {{"FISCALE", nIdPrint}}, "FUNZ_SERVIZIO_GIORNALE_DI_FONDO")
+            Using f = TillMenu013.Menu(oConn, TillMenu013.Postazione(oConn), New SortedList From {{"FISCALE", nIdPrint}}, "FUNZ_SERVIZIO_GIORNALE_DI_FONDO")
                 Assert.Contains(messages, Function(m) m.Contains("Stampare il giornale di fondo"))
                 Assert.True(f.Visible)
                 f.Close()
@@ -211,7 +211,7 @@ Public Class TillMenuTests
         Dim lines As New List(Of String)
         Dim tmr = TillMenu013.Dialoghi(lines)
         Try
-            Using f = Menu(oConn, New SortedList From {{"FISCALE", nIdPrint}}, "FUNZ_SERVIZIO_INCASSO_OPERATORE")
+            Using f = TillMenu013.Menu(oConn, TillMenu013.Postazione(oConn), New SortedList From {{"FISCALE", nIdPrint}}, "FUNZ_SERVIZIO_INCASSO_OPERATORE")
                 Assert.Contains(lines, Function(l) l.Contains("Incasso Tipo Documento"))
                 Assert.Contains(oPc.Descr.Trim, lines)
                 Assert.Contains(lines, Function(l) l.StartsWith(cTipo))
@@ -230,7 +230,7 @@ Public Class TillMenuTests
         Dim lines As New List(Of String)
         Dim tmr = TillMenu013.Dialoghi(lines)
         Try
-            Using f = Menu(oConn, New SortedList, "FUNZ_SERVIZIO_CHIUSURA_GIORNATA")
+            Using f = TillMenu013.Menu(oConn, TillMenu013.Postazione(oConn), New SortedList, "FUNZ_SERVIZIO_CHIUSURA_GIORNATA")
                 TillMenu013.Attendi(Function() False, 2)
                 Assert.False(f.IsDisposed)
                 Assert.Empty(lines)
