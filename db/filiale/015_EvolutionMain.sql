@@ -85,7 +85,6 @@ DELIMITER ;
 -- SUPERUSER group, as at the head office. The group grants ALL, and the return by name for the
 -- operations view that the schema check makes on a branch (it lists the operations granted as they are).
 INSERT INTO OPERATORI (IDOPERATORE, LOGIN, PASSWORD, NOME, COGNOME, IDSTATO_RIGA) VALUES (1, 'admin', 'admin', 'Amministratore', 'Filiale', 0);
-CREATE TABLE OPERAZIONI (IDOPERAZIONE VARCHAR2(50) NOT NULL PRIMARY KEY, DESCRIZIONE VARCHAR2(100) NOT NULL);
 INSERT INTO OPERAZIONI (IDOPERAZIONE, DESCRIZIONE) VALUES ('ALL', 'Tutte le Operazioni');
 INSERT INTO OPERAZIONI (IDOPERAZIONE, DESCRIZIONE) VALUES ('STORNO_CASSA_BAR', 'Storno Cassa Bar');
 INSERT INTO GRUPPI_OPERATORI (IDGRUPPO, NOME) VALUES (2, 'SUPERUSER');

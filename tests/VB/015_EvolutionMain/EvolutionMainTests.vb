@@ -168,23 +168,18 @@ Public Class EvolutionMainTests
             p = XDisplay.StartProgram(XDisplay.ProgramPath("015_EvolutionMain", "EvolutionMain.exe"))
             Dim wPassword = XDisplay.WaitWindow(p, Function(n) n = "Password", 120)
             Assert.NotEqual(IntPtr.Zero, wPassword)
-            ' each try activates the window, clicks the login field (right of the label "Password", a row above) and types both
-            ' fields; the refusal is the form's help line "Accesso negato."
+            XDisplay.Activate(XDisplay.TopLevel(wPassword))
+            Threading.Thread.Sleep(3000)
+            ' each try clicks the login field (right of the label "Password", a row above) and types both fields; the refusal
+            ' is the form's help line "Accesso negato."
             Dim Login = Sub(cPassword As String)
-                            XDisplay.Activate(XDisplay.TopLevel(wPassword))
-                            Threading.Thread.Sleep(3000)
                             XDisplay.Click(wPassword, 150, -27)
                             XDisplay.Type(wPassword, New String(vbBack, 20) & "admin" & vbTab & New String(vbBack, 20) & cPassword & vbCr)
                         End Sub
             Login("sbagliata")
             Assert.NotEqual(IntPtr.Zero, XDisplay.WaitWindow(p, Function(n) n = "Accesso negato.", 30))
-            ' a key lost on a busy display leaves the window refusing: the right password is typed again, three tries at most
-            Dim w As IntPtr
-            For i = 1 To 3
-                Login("admin")
-                w = XDisplay.WaitWindow(p, Function(n) n = "Evolution", 40, True)
-                If w <> IntPtr.Zero Then Exit For
-            Next
+            Login("admin")
+            Dim w = XDisplay.WaitWindow(p, Function(n) n = "Evolution", 60, True)
             Assert.True(w <> IntPtr.Zero, "no launcher; windows: " & String.Join(" | ", XDisplay.Windows().Select(Function(kv) kv.Value)))
             Assert.True(ClickMenu(p, w, 0, Function() p.HasExited))
         Finally
