@@ -211,7 +211,7 @@ Public Class TillMenuTests
         Dim lines As New List(Of String)
         Dim tmr = TillMenu013.Dialoghi(lines)
         Try
-            Using f = TillMenu013.Menu(oConn, TillMenu013.Postazione(oConn), New SortedList From {{"FISCALE", nIdPrint}}, "FUNZ_SERVIZIO_INCASSO_OPERATORE")
+            Using f = TillMenu013.Menu(oConn, oPc, New SortedList From {{"FISCALE", nIdPrint}}, "FUNZ_SERVIZIO_INCASSO_OPERATORE")
                 Assert.Contains(lines, Function(l) l.Contains("Incasso Tipo Documento"))
                 Assert.Contains(oPc.Descr.Trim, lines)
                 Assert.Contains(lines, Function(l) l.StartsWith(cTipo))
