@@ -234,6 +234,9 @@ Partial Public Class frmBoxBar
     Private oListModPagProvidersUsed As Dictionary(Of String, ClassiArticolo.ClassiArticoli.IModPagProvider)
     Private oListCodiciScontoPagamenti As SortedList
     Private oListCodiciScontoCards As SortedList
+    ''' <summary>
+    ''' When set, this code replaces the article's discount codes for every appended line.
+    ''' </summary>
     Private oCodiceScontoManuale As ClassiArticolo.ClassiArticoli.clsCodiceSconto
     Private oModelloSconto As ClassiArticolo.ClassiArticoli.clsInfoScontoMODELLO
     Private oTipoDocumentoAutomatico As ClassiArticolo.ClassiArticoli.clsTipoDocumento
@@ -254,6 +257,10 @@ Partial Public Class frmBoxBar
     Private lSplitPayment As Boolean
     Private oListFunzioniTastieraExternDocumento As List(Of ClassiArticolo.ClassiArticoli.IFunzioneTastieraExternal)
     Private oLastRigaDocumentoAppended As ClassiArticolo.ClassiArticoli.clsRigaDocumento
+    ''' <summary>
+    ''' Holds the last main line (SubRiga 0) of a group. It is returned by
+    ''' GetLastRigaDocumentoAppended.
+    ''' </summary>
     Private oLastMainRigaDocumentoAppended As ClassiArticolo.ClassiArticoli.clsRigaDocumento
     Private lAppendingTicketo As Boolean
     Private oListTicketo As Dictionary(Of String, libTicketoEvolution.EvoRequestTicketo)

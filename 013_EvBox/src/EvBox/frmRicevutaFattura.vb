@@ -39,50 +39,10 @@ Partial Public Class frmRicevutaFattura
 
     Const SECONDS_TIMER_FATTURA_MOUSE_DOWN As Long = 2000
 
-
-
-    ''' <summary>
-    ''' Microsoft.VisualBasic.Collection indexes from 1, not 0. Adding an item under a key already
-    ''' present raises an error.
-    ''' </summary>
-
-
-    ''' <summary>
-    ''' Amounts are Decimal, so values such as 0.10 are held exactly and sums do not drift by binary
-    ''' rounding.
-    ''' </summary>
-
-
-
-
-
-    ''' <summary>
-    ''' Windows Forms controls may only be touched from the thread that created them, so work
-    ''' running on this thread must update the UI through Invoke.
-    ''' </summary>
-
-    ''' <summary>
-    ''' A non-generic SortedList needs unique, mutually comparable keys. Add throws
-    ''' ArgumentException on a duplicate key and InvalidOperationException on keys of types that
-    ''' cannot be compared.
-    ''' </summary>
-
-
-
-    ''' <summary>
-    ''' System.Timers.Timer raises Elapsed on a thread-pool thread unless SynchronizingObject is
-    ''' set. A handler that touches controls must marshal back through Invoke or BeginInvoke.
-    ''' </summary>
-
-
 #Region " Contro Scalare Temporaneo"
 #End Region
 
 #Region " Fattura Elettronica"
-    ''' <summary>
-    ''' Add throws on a key already present, while assigning through the indexer overwrites the
-    ''' stored value.
-    ''' </summary>
 #End Region
 
 

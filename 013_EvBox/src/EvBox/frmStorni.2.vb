@@ -10,10 +10,18 @@ Partial Public Class frmStorni
 
     Private nIdPostazioneFilter As Long = 0
     Private nIdOperatoreFilter As Long = 0
+    'Usato per filtrare il documento
+    ''' <summary>
+    ''' Document whose lines the grid shows. 0 means none, and LoadGrid is only called when it is
+    ''' above 0.
+    ''' </summary>
     Private nIdDocFilter As Long = 0
     Private nIdSessioneFilter As Long = 0
 
     Private nIdVendSelected As Long = 0
+    ''' <summary>
+    ''' Keys are the idvend of the selected document lines.
+    ''' </summary>
     Private oListIdVendSelected As New SortedList
     Private lCanStornoDocumentiStessaPOSTAZIONE As Boolean = False
     Private lCanStornoDocumentiStessoOPERATORE As Boolean = False

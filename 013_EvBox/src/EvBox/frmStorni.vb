@@ -48,6 +48,9 @@ Partial Public Class frmStorni
 
     Private oBuonoProssimoScontrino As clsCouponDocumento
 
+    ''' <summary>
+    ''' May be Nothing. In that case a typed reference never resolves to a document.
+    ''' </summary>
     Private oTaxFreeProvider As ITaxFreeProvider
     Private oBackupImageStorni As Image
     ''' <summary>

@@ -26,6 +26,10 @@ Partial Public Class frmVendita
     'Richiesto da Progettazione Windows Form
     Private components As System.ComponentModel.IContainer
 
+    ''' <summary>
+    ''' Lists all of this form's action buttons; ImpostaMenuAZIONI decides which are visible and
+    ''' what btnOccupa reads for the current selection.
+    ''' </summary>
     Friend WithEvents UsrVenditaUbicazioni As usrVenditaUbicazioni
     Friend WithEvents pnlMenuVendita As System.Windows.Forms.Panel
     Friend WithEvents btnExit As ClassiInterfaccia.clsBoxButton

@@ -25,22 +25,11 @@ Partial Public Class frmBoxBar
 #End Region
 
 #Region " Proprietà "
-
-    ''' <summary>
-    ''' When set, this code replaces the article's discount codes for every appended line.
-    ''' </summary>
-
 #End Region
 
 #Region " Eventi "
 
 #End Region
-
-    ''' <summary>
-    ''' Holds the last main line (SubRiga 0) of a group. It is returned by
-    ''' GetLastRigaDocumentoAppended.
-    ''' </summary>
-
 
 #End Region
 

@@ -200,18 +200,6 @@ Partial Public Class frmBoxBar
 #End Region
 
 #Region "lista coda documenti esterni "
-
-    ''' <summary>
-    ''' Pending external sale requests, taken one per tick; handled requests are placed in
-    ''' oQueueExternDocResponse.
-    ''' </summary>
-
-
-    ''' <summary>
-    ''' Held for the whole automatic emission so other code locking the same object waits until it
-    ''' ends.
-    ''' </summary>
-
 #End Region
 
 #Region "variable for timer emissione automatica"

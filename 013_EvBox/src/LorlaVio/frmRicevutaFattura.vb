@@ -8,8 +8,16 @@ Partial Public Class frmRicevutaFattura
 
   Private oConnection As Priradex.Data.IConnection = Nothing
   Private oClientPc As ClassiInterfaccia.ClientPC = Nothing
+  ''' <summary>
+  ''' Microsoft.VisualBasic.Collection indexes from 1, not 0. Adding an item under a key already
+  ''' present raises an error.
+  ''' </summary>
   Private oNumeriOrdini As New Collection
   Private oOrdini As New Collection
+  ''' <summary>
+  ''' Amounts are Decimal, so values such as 0.10 are held exactly and sums do not drift by binary
+  ''' rounding.
+  ''' </summary>
   Private nSaldoIniziale As Decimal = 0
   Private nTotaleElaborato As Decimal = 0
   Private nTotaleDocumento As Decimal = 0
@@ -27,16 +35,29 @@ Partial Public Class frmRicevutaFattura
   Private nIdArticoloCopertoBackup As Long = 0
   Private oDocumentiACredito As New Collection
   Private oDocumentiTicketsDaFatturare As New Collection
+  ''' <summary>
+  ''' Windows Forms controls may only be touched from the thread that created them, so work
+  ''' running on this thread must update the UI through Invoke.
+  ''' </summary>
   Private oThreadLoadRighe As System.Threading.Thread = Nothing
   Private nTotaleDaSaldare As Decimal = 0
   Private nNumeroCoperti As Decimal = 0
   Private nTotalePagato As Decimal = 0
+  ''' <summary>
+  ''' A non-generic SortedList needs unique, mutually comparable keys. Add throws
+  ''' ArgumentException on a duplicate key and InvalidOperationException on keys of types that
+  ''' cannot be compared.
+  ''' </summary>
   Private oListaPagamenti As New SortedList
   Private ListaCoupon As New SortedList
   Private oListaTickets As New SortedList
   Private lEmettiContoScalare As Boolean = False
   Private oListaDocumentiContoScalare As New SortedList
   Private oOperatore As clsOperatoreBox = Nothing
+  ''' <summary>
+  ''' System.Timers.Timer raises Elapsed on a thread-pool thread unless SynchronizingObject is
+  ''' set. A handler that touches controls must marshal back through Invoke or BeginInvoke.
+  ''' </summary>
   Private oTimerMouseDownFattura As System.Timers.Timer = Nothing
 
   Private nNUM_FATTURA_MANUALE As Long = 0
@@ -44,6 +65,10 @@ Partial Public Class frmRicevutaFattura
   Private oBitmapContoScalare As System.Drawing.Bitmap = Nothing
 
   Private FatturaElettronicaProvider As ClassiAnagrafica.ICheckDatiAnagrafici = Nothing
+  ''' <summary>
+  ''' Add throws on a key already present, while assigning through the indexer overwrites the
+  ''' stored value.
+  ''' </summary>
   Private FattureElettronicheEmesse As New Dictionary(Of Long, Long)
   Private oItemCheckFatturaElettronicaSent As ClassiAnagrafica.ICheckDatiAnagrafici = Nothing
   Private IdExpEF_Documento As Long = 0

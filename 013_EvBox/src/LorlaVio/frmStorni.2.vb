@@ -12,10 +12,6 @@ Namespace EvBox
 Partial Public Class frmStorni
     Inherits ClassiInterfaccia.frmBase
 
-    ''' <summary>
-    ''' Keys are the idvend of the selected document lines.
-    ''' </summary>
-
 #Region " Windows Form Designer generated code "
 
 

@@ -6,17 +6,6 @@ Namespace EvBox
 Partial Public Class frmStorni
     Inherits ClassiInterfaccia.frmBase
 
-
-    'Usato per filtrare il documento
-    ''' <summary>
-    ''' Document whose lines the grid shows. 0 means none, and LoadGrid is only called when it is
-    ''' above 0.
-    ''' </summary>
-
-    ''' <summary>
-    ''' May be Nothing. In that case a typed reference never resolves to a document.
-    ''' </summary>
-
     'ricerca velocizzata con barcode
     Private Sub frmStorni_KeyPress(sender As System.Object, e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         e.Handled = False

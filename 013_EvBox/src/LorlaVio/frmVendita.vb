@@ -7,13 +7,6 @@ Partial Class frmVendita
     Inherits ClassiInterfaccia.frmBase
 
     ''' <summary>
-    ''' Lists all of this form's action buttons; ImpostaMenuAZIONI decides which are visible and
-    ''' what btnOccupa reads for the current selection.
-    ''' </summary>
-
-
-
-    ''' <summary>
     ''' Every action button is hidden and btnOccupa reset to OCCUPA first, so with an empty
     ''' selection, or a selection in mixed states, no action is offered.
     ''' </summary>
