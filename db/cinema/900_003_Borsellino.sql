@@ -1,6 +1,6 @@
 -- 003/004 Borsellino, the till's cinema database (user cinema) as the card wallet reads it: the desk by
 -- its machine name (CASSE.PC), this shop's id in the card database (B_IDMIO_NEGOZIO), the manual card
--- reader switched on (PARAMETRI_CASSA BORSELLINO_NOCHIP, DESIGN: no chip reader here), the names of
+-- reader switched on (PARAMETRI_CASSA BORSELLINO_NOCHIP: no chip reader here), the names of
 -- ticket types and halls a ticket charge records. The card transactions table (B_TRANSACTION) is made
 -- by the wallet's own start; its sequence is shared with the seal service (040).
 CREATE TABLE IF NOT EXISTS CASSE (IDCASSA NUMBER NOT NULL PRIMARY KEY);

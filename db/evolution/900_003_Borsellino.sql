@@ -1,6 +1,6 @@
 -- 003/004 Borsellino, the till's Evolution database (user evolution) as the card wallet reads it: this
 -- shop's id in the card database (B_IDMIO_NEGOZIO) and the manual card reader switched on
--- (PROPRIETA_GENERALI BORSELLINO_NOCHIP, DESIGN: no chip reader here). The desk is the POSTAZIONI row
+-- (PROPRIETA_GENERALI BORSELLINO_NOCHIP: no chip reader here). The desk is the POSTAZIONI row
 -- of this machine (010).
 CREATE TABLE IF NOT EXISTS B_IDMIO_NEGOZIO (IDNEGOZIO NUMBER NOT NULL);
 INSERT INTO B_IDMIO_NEGOZIO (IDNEGOZIO) SELECT 1 FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM B_IDMIO_NEGOZIO);

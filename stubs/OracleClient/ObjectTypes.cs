@@ -1,4 +1,4 @@
-// Stand-in for Oracle object types and the table functions built on them (DESIGN.md, Database): MariaDB has
+// Stand-in for Oracle object types and the table functions built on them (README, Stand-ins): MariaDB has
 // neither. A type is a row of stubs_meta.ora_types (read by USER_TYPES); a collection travels as JSON text, an
 // array of rows that are arrays of the object's attributes in order. A function returning a collection becomes
 // the procedure F$ROWS (its body, with its last parameter OUT the rows) and the function F giving those rows,

@@ -1,4 +1,4 @@
-// Stand-in for Oracle's (+) outer joins (DESIGN.md, Database): MariaDB has no (+), so each SELECT level that uses
+// Stand-in for Oracle's (+) outer joins (README, Stand-ins): MariaDB has no (+), so each SELECT level that uses
 // it (subqueries in parentheses and UNION/MINUS branches each on their own) is rewritten as
 // FROM (required tables) LEFT JOIN optional ON <its (+) conditions> ..., the other conditions staying in WHERE.
 using System.Collections.Generic;

@@ -1,5 +1,5 @@
 #!/usr/bin/env bash
-# Stand-in for the suite's Oracle server (DESIGN.md, Database): a private MariaDB 10.11 in sql_mode=ORACLE
+# Stand-in for the suite's Oracle server (README, Stand-ins): a private MariaDB 10.11 in sql_mode=ORACLE
 # on 127.0.0.1:3391 (EV_DB_PORT), data in stubs/db/data, socket and logs in stubs/db/run, account ev with no
 # password. start (the default) starts it when nothing answers on the port, creates the schema databases, in
 # each of them the Oracle functions the engine lacks and the data-dictionary views the code reads, then loads
