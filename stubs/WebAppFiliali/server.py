@@ -3,8 +3,8 @@
 # with the order (042 clsWebAppFilialiORDINE) as JSON in the body (and in the query string).
 # It checks the order as the callers build it and answers a 042 clsWebAppFilialiORDINE_Result in JSON:
 # StatusOK/StatusCode 0 with the order it took, or StatusOK false, a code and the reason.
-# The orders it has taken are kept in memory by their bar code (Create adds, Delete removes, Confirm
-# needs an order with rows for a known branch pair).
+# The orders it has taken are kept in memory by their bar code (Create adds, Delete removes). Confirm
+# looks nothing up: it checks only the order it is sent (two branches, rows with article and quantity).
 import json, sys, time
 from http.server import BaseHTTPRequestHandler, ThreadingHTTPServer
 from urllib.parse import urlparse
