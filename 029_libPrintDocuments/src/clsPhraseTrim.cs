@@ -6,7 +6,7 @@ namespace libPrintDocuments
     /// iText 5's Phrase.Trim, which the served iTextSharp port lacks: drops the whitespace-only
     /// chunks at both ends; False when nothing is left.
     /// </summary>
-    internal static class clsPhraseTrim
+    public static class clsPhraseTrim
     {
         public static bool Trim(this Phrase oPhrase)
         {

@@ -6,6 +6,7 @@ namespace libBordero
     using iTextSharp;
     using iTextSharp.text;
     using iTextSharp.text.pdf;
+    using libPrintDocuments;
 
 
     using System.Data;

@@ -10,6 +10,7 @@ using System.IO;
 using System.Linq;
 using System.Xml.Serialization;
 using Priradex.Data;
+using libPrintDocuments;
 using Color = System.Drawing.Color;
 using Font = iTextSharp.text.Font;
 using Point = System.Drawing.Point;
