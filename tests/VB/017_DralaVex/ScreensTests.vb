@@ -6,8 +6,8 @@ Public Class DralaVexCollection
 End Class
 
 ''' <summary>
-''' 017's back-office screens, each opened with the connection as frmMenuRegia and 015 open them,
-''' after the start code (Evolution_CheckDatabaseTables) that MainTastiere runs.
+''' 017's back-office menu (frmMenuRegia), opened with the connection as MainTastiere opens it, after
+''' the start code (Evolution_CheckDatabaseTables) it runs; the screens it opens have their jobs' tests.
 ''' </summary>
 <Collection("DralaVex")>
 Public Class ScreensTests
@@ -36,26 +36,5 @@ Public Class ScreensTests
 
     <Fact> Public Sub MenuOpens()
         Opens(Function(c) New DralaVex.frmMenuRegia(c))
-    End Sub
-
-    <Fact> Public Sub WorkstationsOpen()
-        Opens(Function(c) New DralaVex.frmPostazioni(c))
-    End Sub
-
-    <Fact> Public Sub KeyboardsListOpens()
-        Opens(Function(c) New DralaVex.frmListaTastiere(c))
-    End Sub
-
-    <Fact> Public Sub KeyboardsPerBranchAndZoneOpen()
-        Opens(Function(c) New DralaVex.frmTastiereFilialiZone(c))
-    End Sub
-
-    <Fact> Public Sub PrintersOpen()
-        Opens(Function(c) New DralaVex.frmStampanti(c))
-    End Sub
-
-    <Fact> Public Sub ExternalAndGenericFunctionsOpen()
-        Opens(Function(c) New DralaVex.frmEditCodiciFunzioniExternal(c))
-        Opens(Function(c) New DralaVex.frmEditCodiciFunzioniGeneriche(c))
     End Sub
 End Class

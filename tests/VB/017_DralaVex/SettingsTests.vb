@@ -28,11 +28,6 @@ Public Class SettingsTests
         Return msgs
     End Function
 
-    <Fact> Public Sub SettingsOpenWithoutErrors()
-        Dim msgs = Drive(Function(c) New DralaVex.frmImpostazioni(c), Sub(f, c) Assert.True(Ctl(Of TextBox)(f, "txtMiaAzienda") IsNot Nothing))
-        Assert.True(msgs.Count = 0, String.Join(vbLf & "----" & vbLf, msgs))
-    End Sub
-
     <Fact> Public Sub CompanyAndTimeSlotsSaveAndReadBack()
         Dim msgs = Drive(Function(c) New DralaVex.frmImpostazioni(c),
             Sub(f, c)
