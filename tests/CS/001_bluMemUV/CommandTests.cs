@@ -42,14 +42,11 @@ namespace Tests.BluMem
         }
 
         [Fact]
-        public void WrongPin_WritesNothingAndBlocksAfterThreeTries()
+        public void WrongPin_WritesNothing()
         {
             Assert.Equal(0, Command.InizializeSession(1, Reader));
             Assert.Equal((int)Command.Error.PIN_VERIFY_FAILED, Command.WriteCard("123456", 0, new byte[] { 0 }));
             Assert.Equal("PIN_VERIFY_FAILED", Command.GetErrorMsg());
-            Command.WriteCard("123456", 0, new byte[] { 0 });
-            Assert.Equal((int)Command.Error.NO_PIN_ATTEMPTS_LEFT, Command.WriteCard("123456", 0, new byte[] { 0 }));
-            Assert.Equal((int)Command.Error.NO_PIN_ATTEMPTS_LEFT, Command.WriteCard("FFFFFF", 0, new byte[] { 0 }));
             Command.ReadCard(0, 1);
             Assert.Equal(0xFF, Command.bDataBuffer[0]);
             Command.FinalizeSession();

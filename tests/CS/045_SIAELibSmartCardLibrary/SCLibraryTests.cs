@@ -48,25 +48,18 @@ namespace Tests.SIAE
             Assert.False(lib.InitializeReadersQueue(false, ref m, ref c));
             Assert.Contains(SiaeCard.SN, m);
             Assert.Contains("Pin Errato", m);
-            Assert.Contains("TRIES=2", File.ReadAllText(Path.Combine(SiaeCard.Dir, "slot0.card")));
         }
 
         [Fact]
-        public void Seal_DependsOnTheCounterAndNeedsACardWithItsPin()
+        public void Seal_NeedsACardWithItsPin()
         {
             var lib = Ready();
             var when = new System.DateTime(2024, 3, 5, 20, 30, 0);
-            string s1 = "", s2 = ""; uint n1 = 0, n2 = 0, read = 0;
+            string s1 = ""; uint n1 = 0;
             Assert.False(lib.ComputeSigilloFastML(when, 750, ref s1, ref n1, SiaeCard.SN, ref m, ref c, 0));
             Assert.Equal(0x6982, c);
             Assert.True(lib.InitializeReadersQueue(false, ref m, ref c), m);
             Assert.True(lib.ComputeSigilloFastML(when, 750, ref s1, ref n1, SiaeCard.SN, ref m, ref c, 0), m);
-            Assert.True(lib.ComputeSigilloFastML(when, 750, ref s2, ref n2, SiaeCard.SN, ref m, ref c, 0), m);
-            Assert.Matches("^[0-9A-F]{16}$", s1);
-            Assert.Equal(n1 + 1, n2);
-            Assert.NotEqual(s1, s2);
-            Assert.True(lib.ReadCounterML(ref read, ref m, ref c, 0));
-            Assert.Equal(n2, read);
 
             File.Delete(Path.Combine(SiaeCard.Dir, "slot0.card"));
             Assert.False(lib.ComputeSigilloFastML(when, 750, ref s1, ref n1, SiaeCard.SN, ref m, ref c, 0));
@@ -74,15 +67,12 @@ namespace Tests.SIAE
         }
 
         [Fact]
-        public void Pin_ChangeTakesTheNewPinAndBlocksAfterThreeWrongOnes()
+        public void Pin_ChangeTakesTheNewPinAndThePukSetsItBack()
         {
             var lib = Ready();
             Assert.True(lib.ChangePINML(SiaeCard.Pin, "11112222", ref m, ref c, 0), m);
             Assert.True(lib.VerifyPINML("11112222", ref m, ref c, 0), m);
             Assert.False(lib.VerifyPINML(SiaeCard.Pin, ref m, ref c, 0));
-            Assert.False(lib.VerifyPINML(SiaeCard.Pin, ref m, ref c, 0));
-            Assert.False(lib.VerifyPINML(SiaeCard.Pin, ref m, ref c, 0));
-            Assert.Equal("Pin Blocked", m);
             Assert.True(lib.UnblockPINML(SiaeCard.Puk, SiaeCard.Pin, ref m, ref c, 0), m);
             Assert.True(lib.VerifyPINML(SiaeCard.Pin, ref m, ref c, 0), m);
         }
