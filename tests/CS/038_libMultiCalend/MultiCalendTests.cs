@@ -1,116 +1,95 @@
 using System;
-using System.Collections.Generic;
 using System.Drawing;
 using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
 using libMultiCalend;
+using libMultiCalendLISTINO;
+using Priradex.Data.oracle;
+using Tests.MultiCalendListino;
 using Xunit;
+using Row = libMultiCalendLISTINO.clsListinoLinkToCalend.clsItemIdPrezzo;
 
 namespace Tests.MultiCalend
 {
     /// <summary>
-    /// A price period as a link keeps it (the calendar knows items only through the link).
+    /// The calendar through 039's price link, as frmEditPrezziArticolo joins them.
     /// </summary>
-    class Period
-    {
-        public DateTime Start, Stop;
-        public string Value;
-        public Period(DateTime start, DateTime stop, string value) { Start = start; Stop = stop; Value = value; }
-    }
-
-    class PeriodLink : iMultiCalendItemsLink
-    {
-        public List<Period> Items = new List<Period>();
-        public List<clsSegment> Received;
-        public event EventHandler DataChanged;
-        public DateTime MinDate() { return DateTime.MinValue; }
-        public DateTime MaxDate() { return DateTime.MaxValue; }
-        public string GetValue(DateTime d) { return Items.Where(p => d >= p.Start && d <= p.Stop).Select(p => p.Value).FirstOrDefault() ?? ""; }
-        public void SetValue(List<clsSegment> oPeriods) { Received = oPeriods; DataChanged?.Invoke(this, new clsMultiCalendItemsLinkEventArgs(this)); }
-        public bool Load() { return true; }
-        public bool Save() { return true; }
-        public Dictionary<defTipoData, DateTime> ExtractPeriodFromItem(object item)
-        {
-            var p = (Period)item;
-            return new Dictionary<defTipoData, DateTime> { { defTipoData.INIZIO, p.Start }, { defTipoData.FINE, p.Stop } };
-        }
-        public bool CheckItemsEqual(object a, object b) { return ((Period)a).Value == ((Period)b).Value; }
-        public defTipoEnabled CheckItemsEnabled(object a) { return defTipoEnabled.ENTRAMBI; }
-        public bool CheckItemIsOld(object o) { return true; }
-        public object GetNewItemPerIntersezione(object value, DateTime dStart, DateTime dStop) { return new Period(dStart, dStop, ((Period)value).Value); }
-        public void TodoOnOldItemWhenIntersec(object o) { }
-        public void SetDataFineItemPerIntersezione(object o, DateTime dStop) { ((Period)o).Stop = dStop; }
-        public List<object> GetAllDataList() { return Items.Cast<object>().ToList(); }
-        public defSingleDateOwnerPaint SingleDateOwnerPaint() { return defSingleDateOwnerPaint.NESSUNO; }
-        public void SingleDateRenderer(Graphics g, RectangleF r, DateTime d, bool valid, bool selecting) { }
-    }
-
-    class Calend : clsMultiCalend
-    {
-        public void Mouse(string what, DateTime day)
-        {
-            var monthRect = (Rectangle)typeof(clsMultiCalend).GetMethod("MonthRect", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(this, new object[] { 0 });
-            var month = new DateTime(day.Year, day.Month, 1);
-            var r = (Rectangle)typeof(clsMultiCalend).GetMethod("DayRect", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(this, new object[] { monthRect, month, day });
-            var e = new MouseEventArgs(MouseButtons.Left, 1, r.X + r.Width / 2, r.Y + r.Height / 2, 0);
-            if (what == "down") OnMouseDown(e); else if (what == "move") OnMouseMove(e); else OnMouseUp(e);
-        }
-    }
-
     public class MultiCalendTests
     {
         static readonly DateTime D1 = new DateTime(2024, 3, 1);
 
+        /// <summary>A left-button mouse event ("down", "move", "up") on a day of the calendar's first month.</summary>
+        static void Mouse(clsMultiCalend calend, string what, DateTime day)
+        {
+            const BindingFlags Own = BindingFlags.NonPublic | BindingFlags.Instance;
+            var monthRect = (Rectangle)typeof(clsMultiCalend).GetMethod("MonthRect", Own).Invoke(calend, new object[] { 0 });
+            var month = new DateTime(day.Year, day.Month, 1);
+            var r = (Rectangle)typeof(clsMultiCalend).GetMethod("DayRect", Own).Invoke(calend, new object[] { monthRect, month, day });
+            var e = new MouseEventArgs(MouseButtons.Left, 1, r.X + r.Width / 2, r.Y + r.Height / 2, 0);
+            string name = what == "down" ? "OnMouseDown" : what == "move" ? "OnMouseMove" : "OnMouseUp";
+            typeof(Control).GetMethod(name, Own).Invoke(calend, new object[] { e });
+        }
+
         [Fact]
         public void DraggingAcrossDays_HandsThePeriodToTheLink()
         {
-            var link = new PeriodLink();
-            var calend = new Calend { Size = new Size(696, 657), Months = 1, MultiCalendItemsLink = link };
+            var conn = new CConnectionOracle();
+            conn.Open("user=evolution;password=evolution;data source=evolution");
             DateTime today = DateTime.Today, from = new DateTime(today.Year, today.Month, 12), to = new DateTime(today.Year, today.Month, 5);
 
-            calend.Mouse("down", from);
-            calend.Mouse("move", to);
-            calend.Mouse("up", to);
+            // an article without a price list: the screen binds its link and loads no rows, so no day is out of range
+            using (var frm = new frmEditPrezziArticolo(conn, 38001))
+            {
+                frm.Show();
+                Application.DoEvents();
+                var calend = (clsMultiCalend)frm.Controls.Find("MultiCalend", true)[0];
+                Mouse(calend, "down", from);
+                Mouse(calend, "move", to);
+                using (PrezziPerPeriodoTests.Answer("7"))
+                    Mouse(calend, "up", to);
 
-            var segment = Assert.Single(link.Received);
-            Assert.Equal(to, segment.Start);
-            Assert.Equal(from, segment.Stop);
+                var row = Assert.Single(((clsListinoLinkToCalend)calend.MultiCalendItemsLink).ListaPrezzi);
+                Assert.Equal(to, row.INIZIO_IDPREZZO);
+                Assert.Equal(from, row.FINE_IDPREZZO);
+                Assert.Equal(7m, row.IMPORTO);
+            }
+            conn.Close();
         }
 
         [Fact]
         public void GetIntersezione_SplitsTheExistingPeriodAroundTheNewOne()
         {
-            var link = new PeriodLink();
-            var existing = new Period(D1, D1.AddDays(30), "5");
+            var link = new clsListinoLinkToCalend();
+            var existing = new Row(0, 0, D1, D1.AddDays(30), 5m);
 
             // inside: before piece, the new segment, after piece
-            var inside = new Period(D1.AddDays(9), D1.AddDays(14), "7");
-            var pieces = clsMultiCalend.GetIntersezione(existing, inside, link).Cast<Period>().ToList();
+            var inside = new Row(0, 0, D1.AddDays(9), D1.AddDays(14), 7m);
+            var pieces = clsMultiCalend.GetIntersezione(existing, inside, link).Cast<Row>().ToList();
             Assert.Equal(new[] { "01/03-09/03 5", "10/03-15/03 7", "16/03-31/03 5" }, pieces.Select(Text));
 
             // over the start: no piece before
-            pieces = clsMultiCalend.GetIntersezione(existing, new Period(D1.AddDays(-5), D1.AddDays(2), "7"), link).Cast<Period>().ToList();
+            pieces = clsMultiCalend.GetIntersezione(existing, new Row(0, 0, D1.AddDays(-5), D1.AddDays(2), 7m), link).Cast<Row>().ToList();
             Assert.Equal(new[] { "25/02-03/03 7", "04/03-31/03 5" }, pieces.Select(Text));
 
             // no overlap: nothing
-            Assert.Empty(clsMultiCalend.GetIntersezione(existing, new Period(D1.AddDays(31), D1.AddDays(40), "7"), link));
+            Assert.Empty(clsMultiCalend.GetIntersezione(existing, new Row(0, 0, D1.AddDays(31), D1.AddDays(40), 7m), link));
         }
 
         [Fact]
         public void GetIntersezione_KeepsAnOpenEndOpen()
         {
-            var link = new PeriodLink();
+            var link = new clsListinoLinkToCalend();
             foreach (var open in new[] { DateTime.MinValue, DateTime.MaxValue })
             {
-                var existing = new Period(D1, open, "5");
-                var pieces = clsMultiCalend.GetIntersezione(existing, new Period(D1.AddDays(400), D1.AddDays(401), "7"), link).Cast<Period>().ToList();
+                var existing = new Row(0, 0, D1, open, 5m);
+                var pieces = clsMultiCalend.GetIntersezione(existing, new Row(0, 0, D1.AddDays(400), D1.AddDays(401), 7m), link).Cast<Row>().ToList();
                 Assert.Equal(3, pieces.Count);
-                Assert.Equal(open, pieces[2].Stop);
-                Assert.Equal(D1.AddDays(402), pieces[2].Start);
+                Assert.Equal(open, pieces[2].FINE_IDPREZZO);
+                Assert.Equal(D1.AddDays(402), pieces[2].INIZIO_IDPREZZO);
             }
         }
 
-        static string Text(Period p) { return p.Start.ToString("dd/MM") + "-" + p.Stop.ToString("dd/MM") + " " + p.Value; }
+        static string Text(Row p) { return p.INIZIO_IDPREZZO.ToString("dd/MM") + "-" + p.FINE_IDPREZZO.ToString("dd/MM") + " " + p.IMPORTO; }
     }
 }

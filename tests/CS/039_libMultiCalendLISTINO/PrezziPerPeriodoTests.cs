@@ -20,7 +20,7 @@ namespace Tests.MultiCalendListino
         const long IdArticolo = 39001, IdListino = 39001;
 
         /// <summary>Answers the price job's dialogs: the first VAT rate, the given price, Yes to each confirmation.</summary>
-        static Timer Answer(string price)
+        internal static Timer Answer(string price)
         {
             var handled = new HashSet<Form>();
             var tmr = new Timer { Interval = 100 };
