@@ -8,37 +8,13 @@ Imports MelnoTia
 <Collection("WinForms")>
 Public Class ArticoliJobsATests
 
-    ''' <summary>Runs a job that opens modal screens; handle acts on each visible form of a watched type name until it
-    ''' returns True (done with that form). The screens a handler opens in its turn are handled meanwhile.</summary>
-    Private Shared Sub Drive(handle As Dictionary(Of String, Func(Of Form, Boolean)), job As Action, answer As DialogResult, Optional messages As List(Of String) = Nothing)
-        Dim tmrBoxes = Ui012.AnswerBoxes(answer, messages)
-        Dim tmr As New Timer With {.Interval = 150}
-        Dim oTaken As New HashSet(Of Form) ' forms being handled or done with
-        Dim tEnd = Now.AddSeconds(40) ' a job that hangs is closed, so the test fails instead of waiting
-        AddHandler tmr.Tick, Sub()
-                                 If Ui012.InsideDoEvents() Then Exit Sub ' a form still filling is not driven yet
-                                 For Each f In Application.OpenForms.OfType(Of Form).Where(Function(x) x.Visible AndAlso handle.ContainsKey(x.GetType.Name) AndAlso Not oTaken.Contains(x)).ToList
-                                     If Now > tEnd Then f.Close() : Continue For
-                                     oTaken.Add(f)
-                                     If Not handle(f.GetType.Name)(f) Then oTaken.Remove(f)
-                                 Next
-                             End Sub
-        Try
-            tmr.Start()
-            job()
-        Finally
-            tmr.Stop()
-            tmrBoxes.Stop()
-        End Try
-    End Sub
-
     ''' <summary>Runs the print of frmMainArticoli's print menu named cItem, driving its screens with h.</summary>
     Private Shared Sub FromPrintMenu(oConn As IConnection, cItem As String, h As Dictionary(Of String, Func(Of Form, Boolean)))
         Using f As New frmMainArticoli(oConn)
             f.Show()
             Application.DoEvents()
             Dim oPrint As ToolStripDropDownButton = Ui012.Find(Of ToolStrip)(f, Function(t) t.Items.ContainsKey("ToolStripDropDownButtonPrint")).Items("ToolStripDropDownButtonPrint")
-            Drive(h, Sub() oPrint.DropDownItems(cItem).PerformClick(), DialogResult.No)
+            Ui012.Drive(h, Sub() oPrint.DropDownItems(cItem).PerformClick(), DialogResult.No)
         End Using
     End Sub
 
@@ -143,7 +119,7 @@ Public Class ArticoliJobsATests
                                         Return True
                                     End Function}}
         Using f As New frmMainArticoli(oConn)
-            Drive(h, Sub() Ui012.Find(Of usrListaArticoli)(f).InterfaceEditVariantiCategoria.EditVariantiCategoria(9601), DialogResult.OK)
+            Ui012.Drive(h, Sub() Ui012.Find(Of usrListaArticoli)(f).InterfaceEditVariantiCategoria.EditVariantiCategoria(9601), DialogResult.OK)
         End Using
         Assert.Equal(1D, Db009.Scalar(oConn, "select count(*) from ARTICOLI_VARIANTI where IDCATEGORIA = 9601 and IDARTICOLO = 0 and IDVARIANTE = 9104"))
         oConn.ExecuteNonQuery("delete from ARTICOLI_VARIANTI where IDCATEGORIA = 9601")
@@ -213,7 +189,7 @@ Public Class ArticoliJobsATests
         Using f As New frmEditArticolo(9101, oConn)
             f.Show()
             Application.DoEvents()
-            Drive(h, Sub()
+            Ui012.Drive(h, Sub()
                          Ui012.Invoke(f, "btnValiditaArticolo_Click", f, EventArgs.Empty)
                          Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) b.Name = "btnSAVE").PerformClick()
                      End Sub, DialogResult.Yes, msgs)

@@ -46,6 +46,30 @@ Public Module Ui012
         Return tmr
     End Function
 
+    ''' <summary>Runs a job that opens modal screens; handle acts on each visible form of a watched type name until it
+    ''' returns True (done with that form). The screens a handler opens in its turn are handled meanwhile.</summary>
+    Public Sub Drive(handle As Dictionary(Of String, Func(Of Form, Boolean)), job As Action, answer As DialogResult, Optional messages As List(Of String) = Nothing)
+        Dim tmrBoxes = AnswerBoxes(answer, messages)
+        Dim tmr As New Timer With {.Interval = 150}
+        Dim oTaken As New HashSet(Of Form) ' forms being handled or done with
+        Dim tEnd = Now.AddSeconds(40) ' a job that hangs is closed, so the test fails instead of waiting
+        AddHandler tmr.Tick, Sub()
+                                 If InsideDoEvents() Then Exit Sub ' a form still filling is not driven yet
+                                 For Each f In Application.OpenForms.OfType(Of Form).Where(Function(x) x.Visible AndAlso handle.ContainsKey(x.GetType.Name) AndAlso Not oTaken.Contains(x)).ToList
+                                     If Now > tEnd Then f.Close() : Continue For
+                                     oTaken.Add(f)
+                                     If Not handle(f.GetType.Name)(f) Then oTaken.Remove(f)
+                                 Next
+                             End Sub
+        Try
+            tmr.Start()
+            job()
+        Finally
+            tmr.Stop()
+            tmrBoxes.Stop()
+        End Try
+    End Sub
+
     ''' <summary>Calls a private member of a screen, as its own button or handler does.</summary>
     Public Function Invoke(o As Object, cName As String, ParamArray args() As Object) As Object
         Return o.GetType.GetMethod(cName, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(o, args)
