@@ -3,7 +3,9 @@
 -- creates and completes the rest). Columns are the ones the code's SQL names. Ids that the code reads
 -- back with RETURNING are given by the table's insert trigger from its sequence. Rows a first start
 -- needs: the standard document types, causali, payment terms, stock types, currency, unit, VAT rate,
--- price list type, the company (IDANAGRAFICA 1) and the root category.
+-- price list type, the company (IDANAGRAFICA 1), the root category and statistics code 0. A row state that the
+-- code's inserts leave out (IDSTATO_RIGA of a VAT rate or category) is 0, the live state its readers filter on, a
+-- category's statistics code 0 (none).
 
 CREATE SEQUENCE SEQ_ANAGRAFICA START WITH 10;
 CREATE SEQUENCE SEQ_CATEGORIA_ARTICOLI START WITH 1;
@@ -45,7 +47,7 @@ CREATE TABLE IVA (
   ARROTONDAMENTO NUMBER,
   IVA_DEFAULT    NUMBER,
   COD_EXTERN     VARCHAR2(50),
-  IDSTATO_RIGA   NUMBER,
+  IDSTATO_RIGA   NUMBER DEFAULT 0,
   DATA_INS       DATE,
   DATA_AGG       DATE
 );
@@ -198,9 +200,9 @@ CREATE TABLE CATEGORIA_ARTICOLI (
   IDCATEGORIA_PADRE  NUMBER,
   IDMODELLO_ARTICOLO NUMBER,
   IDMODELLO_LISTINO  NUMBER,
-  IDSTATO_RIGA       NUMBER,
+  IDSTATO_RIGA       NUMBER DEFAULT 0,
   IDATTR             NUMBER,
-  IDSTATISTICO       NUMBER,
+  IDSTATISTICO       NUMBER DEFAULT 0,
   RIEPILOGO_ENABLED  NUMBER,
   IDPRINT_SOFT       NUMBER,
   IDSTATO            NUMBER DEFAULT 0,
@@ -961,7 +963,10 @@ INSERT INTO TIPO_DOCUMENTO (IDTIP_DOC, DESCR, IDCAUSALE, IDTIPO_GIACENZA, IDMODE
 INSERT INTO ANAGRAFICA (IDANAGRAFICA, DESCR, RAG_SOC, INDIRIZZO, CIVICO, CAP, LOCALITA, PROV, PARTITA_IVA, IDNAZ, IDVALUTA, IDTIPO_LISTINO, IDSTATO) VALUES (1, 'AZIENDA', 'AZIENDA', 'VIA ROMA', '1', '00100', 'ROMA', 'RM', '00000000000', 'IT', 'EUR', 0, 0);
 INSERT INTO ANAGRAFICA (IDANAGRAFICA, DESCR, RAG_SOC, IDNAZ, IDVALUTA, IDTIPO_LISTINO, IDSTATO) VALUES (2, 'CLIENTE GENERICO', 'CLIENTE GENERICO', 'IT', 'EUR', 0, 0);
 INSERT INTO ANAGRAFICA (IDANAGRAFICA, DESCR, RAG_SOC, IDNAZ, IDVALUTA, IDTIPO_LISTINO, IDSTATO) VALUES (3, 'FORNITORE GENERICO', 'FORNITORE GENERICO', 'IT', 'EUR', 0, 0);
-INSERT INTO CATEGORIA_ARTICOLI (IDCATEGORIA, DESCR, IDCATEGORIA_PADRE, IDMODELLO_ARTICOLO, IDMODELLO_LISTINO) VALUES (0, 'ARTICOLI', 0, 0, 0);
+-- the root (the code's parent 0) is no category of the tree: no row state, so the category lists leave it out
+INSERT INTO CATEGORIA_ARTICOLI (IDCATEGORIA, DESCR, IDCATEGORIA_PADRE, IDMODELLO_ARTICOLO, IDMODELLO_LISTINO, IDSTATO_RIGA) VALUES (0, 'ARTICOLI', 0, 0, 0, NULL);
+-- statistics code 0, "none": a category's code when it has none (the new-category dialog proposes it)
+INSERT INTO CODICI_STATISTICI (IDSTATISTICO, CODICE, DESCR) VALUES (0, 'NUL', 'Nessuno');
 INSERT INTO TIPO_NOTE_DOCUMENTI (IDTIPO, DESCR) VALUES (1, 'Nota Documento');
 INSERT INTO TIPO_NOTE_VENDITE (IDTIPO, DESCR) VALUES (1, 'Nota Riga');
 

@@ -127,6 +127,35 @@ Public Class ArticoliJobsATests
         oConn.Close()
     End Sub
 
+    ''' <summary>"Nuova" category (the list's button): a main category typed into frmNewCategoria is saved and shows in the
+    ''' category tree.</summary>
+    <Fact>
+    Public Sub NewCategoryShowsInTheTree()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        oConn.ExecuteNonQuery("delete from CATEGORIA_ARTICOLI where DESCR = 'PIATTI CALDI'")
+        Dim h As New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmBoxMenu", Function(m)
+                               Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(m, Function(b) "PARENT_CATEGORIA_ROOT".Equals(b.Tag)).PerformClick()
+                               Return True
+                           End Function},
+            {"frmNewCategoria", Function(n)
+                                    Ui012.Find(Of TextBox)(n, Function(t) t.Name = "txtDESCR").Text = "PIATTI CALDI"
+                                    Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(n, Function(b) b.Name = "btnOK").PerformClick()
+                                    Return True
+                                End Function}}
+        Using f As New frmMainArticoli(oConn)
+            f.Show()
+            Application.DoEvents()
+            Dim oLista = Ui012.Find(Of usrListaArticoli)(f)
+            Dim oAdd = Ui012.Find(Of ToolStrip)(oLista, Function(t) t.Items.ContainsKey("ToolStripButtonCAT_Add")).Items("ToolStripButtonCAT_Add")
+            Ui012.Drive(h, Sub() oAdd.PerformClick(), DialogResult.OK)
+            Dim oTree = Ui012.Find(Of TreeView)(oLista, Function(t) t.Name = "TreeViewCategorie")
+            Assert.Contains("PIATTI CALDI", From n As TreeNode In oTree.Nodes Select n.Text)
+        End Using
+        oConn.ExecuteNonQuery("delete from CATEGORIA_ARTICOLI where DESCR = 'PIATTI CALDI'")
+        oConn.Close()
+    End Sub
+
     ''' <summary>Property combinations (frmCombinazioniProprietaArticolo, as the multiple copy opens it): the ticked values give
     ''' every combination; one unticked in the review is left out.</summary>
     <Fact>
