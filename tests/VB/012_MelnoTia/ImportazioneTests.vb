@@ -1,11 +1,13 @@
 Imports System.Globalization
 Imports System.Threading
 Imports Priradex.Data
+Imports System.Windows.Forms
 Imports ImportazioneGenerica
+Imports MelnoTia
 
 ''' <summary>
-''' Import of articles from a workbook (036, which the manager's menu starts as New frmStart(conn), handing its
-''' connection to clsImportazione): a row becomes an article with its barcode and sales price.
+''' Import of articles from a workbook and export to one (036, which the manager's menu starts as New frmStart(conn),
+''' handing its connection to clsImportazione): a row becomes an article with its barcode and sales price.
 ''' </summary>
 <Collection("WinForms")>
 Public Class ImportazioneTests
@@ -53,6 +55,50 @@ Public Class ImportazioneTests
 
         IO.File.Delete(cXls)
         Thread.CurrentThread.CurrentCulture = oCulture
+        oConn.Close()
+    End Sub
+
+    ''' <summary>Export (the import menu's "Esportazione", as the manager's "Importazione > Da file" opens it; no template):
+    ''' the chosen .xls and .csv get the articles with a current cost, with their supplier.</summary>
+    <Fact>
+    Public Sub ExportWritesTheArticlesToXlsAndCsv()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        For Each cSql In {"delete from LISTINO where IDLISTINO = 9185", "delete from LISTINI_ARTICOLI where IDLISTINO = 9185", "delete from ARTICOLI where IDARTICOLO = 9184",
+                          "delete from CATEGORIA_ARTICOLI where IDCATEGORIA = 9183", "delete from ANAGRAFICA where IDANAGRAFICA = 9182", "delete from CATEGORIA_ANAGRAFICA where IDCATEGORIA = 9181",
+                          "insert into CATEGORIA_ANAGRAFICA (IDCATEGORIA, DESCR, TIPO_ANAGRAFICA, IDMODELLO) values (9181, 'BEVANDE', 'FO', 0)",
+                          "insert into ANAGRAFICA (IDANAGRAFICA, DESCR, IDCATEGORIA, IDSTATO) values (9182, 'FONTI ALPINE', 9181, 1)",
+                          "insert into CATEGORIA_ARTICOLI (IDCATEGORIA, DESCR, IDCATEGORIA_PADRE, IDMODELLO_ARTICOLO, IDMODELLO_LISTINO) values (9183, 'ACQUE', 0, 0, 0)",
+                          "insert into ARTICOLI (IDARTICOLO, DESCR, NOME, CODICE, IDUDM, SCALA_UDM, IDCATEGORIA, IDTIPO_GIACENZA, IDSTATO, VENDIBILE, DECIMALI, IDMODELLO_ARTICOLO, IDMODELLO_LISTINO) values (9184, 'ACQUA LISCIA', 'ACQUA LISCIA 1L', 'ACQ1L', 1, 0, 9183, 0, 0, 0, 0, 0, 0)",
+                          "insert into LISTINI_ARTICOLI (IDLISTINO, IDARTICOLO, IDANAGRAFICA, IDTIPO_LISTINO, IDVARIANTE, IDVALUTA) values (9185, 9184, 9182, 1, 0, 'EUR')",
+                          "insert into LISTINO (IDPREZZO, IDLISTINO, IDSTATO, IDIVA, IMPORTO, IMPONIBILE, VAL_IVA, ARROTONDAMENTO, PREZZO_VARIABILE, QTA_MIN, QTA_MAX, QTA_UNI, INIZIO_IDPREZZO) values (9186, 9185, 0, 1, 0.61, 0.5, 0.11, 2, 0, 0, 0, 1, TO_DATE('01-01-2020','DD-MM-YYYY'))"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Dim cFiles As New Queue(Of String)({IO.Path.Combine(IO.Path.GetTempPath, "t012_export.xls"), IO.Path.Combine(IO.Path.GetTempPath, "t012_export.csv")})
+        Dim cWritten = cFiles.ToList
+        cWritten.ForEach(Sub(c) IO.File.Delete(c))
+        Dim h As New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmImportazioneMENU", Function(m)
+                                        Ui012.Find(Of Button)(m, Function(b) b.Name = If(cFiles.Count > 0, "btnExport", "btnExit")).PerformClick()
+                                        Return True
+                                    End Function},
+            {"DialogForm", Ui012.AnswerFileDialog(Function() cFiles.Dequeue())},
+            {"MessageBoxForm", Function(b) ' "Utilizzare un modello ?", "Generazione terminata. Aprire il file ?": No
+                                   b.DialogResult = DialogResult.No
+                                   Return True
+                               End Function}}
+        Using f As New frmMainArticoli(oConn)
+            Ui012.Drive(h, Sub() Ui012.Invoke(f, "CaptureImportazioneDaFileClicked", Ui012.Find(Of ClassiArticolo.usrListaArticoli)(f)), DialogResult.OK)
+        End Using
+        Using oFile = IO.File.OpenRead(cWritten(0))
+            Dim oSheet = New NPOI.HSSF.UserModel.HSSFWorkbook(oFile).GetSheetAt(0)
+            Dim oRow = Enumerable.Range(0, oSheet.LastRowNum + 1).Select(Function(i) oSheet.GetRow(i)).First(Function(r) r IsNot Nothing AndAlso r.Cells.Any(Function(c) c.ToString = "ACQUA LISCIA"))
+            Assert.Contains("FONTI ALPINE", oRow.Cells.Select(Function(c) c.ToString))
+        End Using
+        Assert.Contains(IO.File.ReadAllLines(cWritten(1)), Function(l) l.Contains("ACQUA LISCIA") AndAlso l.Contains("FONTI ALPINE"))
+        cWritten.ForEach(Sub(c) IO.File.Delete(c))
+        oConn.ExecuteNonQuery("delete from LISTINO where IDLISTINO = 9185")
+        oConn.ExecuteNonQuery("delete from LISTINI_ARTICOLI where IDLISTINO = 9185")
+        oConn.ExecuteNonQuery("delete from ARTICOLI where IDARTICOLO = 9184")
         oConn.Close()
     End Sub
 

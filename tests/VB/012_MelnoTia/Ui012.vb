@@ -70,6 +70,16 @@ Public Module Ui012
         End Try
     End Sub
 
+    ''' <summary>A Drive handler of the file dialog (Mono's: a DialogForm with its file name box): types cFile() into it and
+    ''' presses Open/Save, as a user does.</summary>
+    Public Function AnswerFileDialog(cFile As Func(Of String)) As Func(Of Form, Boolean)
+        Return Function(d)
+                   Find(Of ComboBox)(d, Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = cFile()
+                   DirectCast(d.AcceptButton, Button).PerformClick()
+                   Return True
+               End Function
+    End Function
+
     ''' <summary>Calls a private member of a screen, as its own button or handler does.</summary>
     Public Function Invoke(o As Object, cName As String, ParamArray args() As Object) As Object
         Return o.GetType.GetMethod(cName, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(o, args)
