@@ -5,7 +5,7 @@
 -- needs: the standard document types, causali, payment terms, stock types, currency, unit, VAT rate,
 -- price list type, the company (IDANAGRAFICA 1), the root category and statistics code 0. A row state that the
 -- code's inserts leave out (IDSTATO_RIGA of a VAT rate or category) is 0, the live state its readers filter on, a
--- category's statistics code 0 (none).
+-- category's statistics code 0 (none); an image's DATA_AGG is the time it is written, which its readers need.
 
 CREATE SEQUENCE SEQ_ANAGRAFICA START WITH 10;
 CREATE SEQUENCE SEQ_CATEGORIA_ARTICOLI START WITH 1;
@@ -213,7 +213,7 @@ CREATE TABLE CATEGORIA_ARTICOLI (
 CREATE TABLE IMMAGINE_CATEGORIA_ARTICOLI (
   IDCATEGORIA NUMBER NOT NULL PRIMARY KEY,
   IMMAGINE    BLOB,
-  DATA_AGG    DATE
+  DATA_AGG    DATE DEFAULT SYSDATE
 );
 
 CREATE TABLE ARTICOLI (
@@ -246,7 +246,7 @@ CREATE TABLE IMMAGINI_ARTICOLO (
   IDARTICOLO      NUMBER NOT NULL,
   IMMAGINE_SMALL  BLOB,
   IMMAGINE_LARGE  BLOB,
-  DATA_AGG        DATE
+  DATA_AGG        DATE DEFAULT SYSDATE
 );
 
 CREATE TABLE ARTICOLI_VARIANTI (

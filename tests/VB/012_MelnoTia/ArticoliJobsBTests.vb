@@ -4,7 +4,7 @@ Imports ClassiArticolo
 Imports ClassiArticolo.ClassiArticoli
 Imports MelnoTia
 
-''' <summary>Jobs of the article editor (frmEditArticolo): stock, branches, other contents, gallery, on article 9502.</summary>
+''' <summary>Jobs of the article editor (frmEditArticolo): stock, branches, other contents, gallery, image, on article 9502.</summary>
 <Collection("WinForms")>
 Public Class ArticoliJobsBTests
 
@@ -12,7 +12,7 @@ Public Class ArticoliJobsBTests
     Private Shared Function Articolo(lGiacenza As Boolean) As IConnection
         Dim oConn As IConnection = Db009.OpenChecked()
         oConn.ExecuteNonQuery("delete from LISTINO where IDLISTINO in (select IDLISTINO from LISTINI_ARTICOLI where IDARTICOLO = 9502)")
-        For Each cSql In {"LISTINI_ARTICOLI", "ARTICOLI_TIPO_CAUSALE", "ARTICOLI_FLAGS_GIACENZA", "PROPRIETA_ARTICOLI", "MOVIMENTI", "GIACENZE", "ARTICOLI_FILIALI", "GALLERIA_ARTICOLI", "CONTENUTI_ARTICOLI", "CONTENUTI_ARTCAT_ORDINE", "ARTICOLI"}
+        For Each cSql In {"LISTINI_ARTICOLI", "ARTICOLI_TIPO_CAUSALE", "ARTICOLI_FLAGS_GIACENZA", "PROPRIETA_ARTICOLI", "MOVIMENTI", "GIACENZE", "ARTICOLI_FILIALI", "GALLERIA_ARTICOLI", "CONTENUTI_ARTICOLI", "CONTENUTI_ARTCAT_ORDINE", "IMMAGINI_ARTICOLO", "ARTICOLI"}
             oConn.ExecuteNonQuery("delete from " & cSql & " where IDARTICOLO = 9502")
         Next
         oConn.ExecuteNonQuery("delete from CATEGORIA_ARTICOLI where IDCATEGORIA = 9501")
@@ -141,6 +141,36 @@ Public Class ArticoliJobsBTests
             Assert.Equal(1, g.ListImageGallery.Count)
         End Using
         oConn.ExecuteNonQuery("delete from GALLERIA_ARTICOLI where IDARTICOLO = 9502")
+        oConn.Close()
+    End Sub
+
+    ''' <summary>Image: a picture loaded with "Carica..." is saved with the article, shows again when the article is reopened
+    ''' and stays through the next save.</summary>
+    <Fact>
+    Public Sub ImageShowsAgainAndStaysAfterTheNextSave()
+        Dim oConn = Articolo(False)
+        Dim cFile = IO.Path.Combine(IO.Path.GetTempPath, "immagine9502.jpg")
+        Using bmp As New Drawing.Bitmap(32, 32)
+            Drawing.Graphics.FromImage(bmp).Clear(Drawing.Color.Orange)
+            bmp.Save(cFile, Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        Dim msgs As New List(Of String)
+        For Each cStep In {"CARICA", "RIAPRI", "RIAPRI"}
+            Using f As New frmEditArticolo(9502, oConn)
+                f.Show()
+                Application.DoEvents()
+                Dim pct = Ui012.Find(Of PictureBox)(f, Function(p) p.Name = "pctARTICOLO")
+                If cStep = "CARICA" Then Ui012.Drive(New Dictionary(Of String, Func(Of Form, Boolean)) From {{"DialogForm", Ui012.AnswerFileDialog(Function() cFile)}},
+                                                     Sub() Click(f, "btnBrowseImageFile"), DialogResult.No)
+                Assert.True(pct.Image IsNot Nothing, cStep)
+                Dim tmr = Ui012.AnswerBoxes(DialogResult.Yes, msgs)
+                Click(f, "btnSAVE")
+                tmr.Stop()
+                Assert.True(f.DialogResult = DialogResult.OK, String.Join("|", msgs))
+            End Using
+        Next
+        Assert.Equal(1D, CDec(Db009.Scalar(oConn, "select count(*) from IMMAGINI_ARTICOLO where IDARTICOLO = 9502 and IMMAGINE_SMALL is not null")))
+        IO.File.Delete(cFile)
         oConn.Close()
     End Sub
 
