@@ -4,7 +4,8 @@ Imports ClassiArticolo
 Imports ClassiArticolo.ClassiArticoli
 Imports MelnoTia
 
-''' <summary>Jobs of the article editor (frmEditArticolo): stock, branches, other contents, gallery, image, on article 9502.</summary>
+''' <summary>Jobs of the article editor (frmEditArticolo): stock, branches, other contents, gallery, image, discount codes, on
+''' article 9502.</summary>
 <Collection("WinForms")>
 Public Class ArticoliJobsBTests
 
@@ -12,7 +13,8 @@ Public Class ArticoliJobsBTests
     Private Shared Function Articolo(lGiacenza As Boolean) As IConnection
         Dim oConn As IConnection = Db009.OpenChecked()
         oConn.ExecuteNonQuery("delete from LISTINO where IDLISTINO in (select IDLISTINO from LISTINI_ARTICOLI where IDARTICOLO = 9502)")
-        For Each cSql In {"LISTINI_ARTICOLI", "ARTICOLI_TIPO_CAUSALE", "ARTICOLI_FLAGS_GIACENZA", "PROPRIETA_ARTICOLI", "MOVIMENTI", "GIACENZE", "ARTICOLI_FILIALI", "GALLERIA_ARTICOLI", "CONTENUTI_ARTICOLI", "CONTENUTI_ARTCAT_ORDINE", "IMMAGINI_ARTICOLO", "ARTICOLI"}
+        For Each cSql In {"LISTINI_ARTICOLI", "ARTICOLI_TIPO_CAUSALE", "ARTICOLI_FLAGS_GIACENZA", "PROPRIETA_ARTICOLI", "MOVIMENTI", "GIACENZE", "ARTICOLI_FILIALI", "GALLERIA_ARTICOLI", "CONTENUTI_ARTICOLI", "CONTENUTI_ARTCAT_ORDINE", "IMMAGINI_ARTICOLO",
+                          "CODICI_SCONTO_ARTICOLI", "CODICI_SCONTO_ARTICOLI_ARK", "ARTICOLI"}
             oConn.ExecuteNonQuery("delete from " & cSql & " where IDARTICOLO = 9502")
         Next
         oConn.ExecuteNonQuery("delete from CATEGORIA_ARTICOLI where IDCATEGORIA = 9501")
@@ -171,6 +173,40 @@ Public Class ArticoliJobsBTests
         Next
         Assert.Equal(1D, CDec(Db009.Scalar(oConn, "select count(*) from IMMAGINI_ARTICOLO where IDARTICOLO = 9502 and IMMAGINE_SMALL is not null")))
         IO.File.Delete(cFile)
+        oConn.Close()
+    End Sub
+
+    ''' <summary>Discount codes (the editor's button): a code set "Disabilitato" for the article is taken off it on save, its
+    ''' link archived with the time it ended.</summary>
+    <Fact>
+    Public Sub DiscountSwitchedOffIsArchived()
+        Dim oConn = Articolo(False)
+        For Each cSql In {"delete from CODICI_SCONTO where IDSCONTO = 9508",
+                          "insert into CODICI_SCONTO (IDSCONTO, DESCR, PERC, FLAG_RIGHE, QTA_MIN, QTA_SCONTATA, INIZIO_VALIDITA) values (9508, 'SCONTO SNACK', 10, 0, 0, 0, TO_DATE('01-01-2020','DD-MM-YYYY'))",
+                          "insert into CODICI_SCONTO_ARTICOLI (IDSCONTO, IDARTICOLO, PERC_MAX, INIZIO_VALIDITA) values (9508, 9502, -1, TO_DATE('01-01-2020','DD-MM-YYYY'))"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Dim h As New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmCodiciScontoArticolo", Function(s)
+                                            Dim oGrid = Ui012.Find(Of DataGridView)(s, Function(g) g.Name = "dgvCodiciScontoArticolo")
+                                            oGrid.Rows.Cast(Of DataGridViewRow).Single(Function(r) CLng(r.Cells("IDSCONTO").Value) = 9508).Selected = True
+                                            Ui012.Find(Of ComboBox)(s, Function(c) c.Name = "cmbModSconto").SelectedItem = frmCodiciScontoArticolo.DescModDisabilitato
+                                            Click(s, "btnOK")
+                                            Return True
+                                        End Function}}
+        Dim msgs As New List(Of String)
+        Using f As New frmEditArticolo(9502, oConn)
+            f.Show()
+            Application.DoEvents()
+            Ui012.Drive(h, Sub()
+                               Click(f, "btnCodiciSconto")
+                               Click(f, "btnSAVE")
+                           End Sub, DialogResult.No, msgs)
+            Assert.True(f.DialogResult = DialogResult.OK, String.Join("|", msgs))
+        End Using
+        Assert.Equal(0D, CDec(Db009.Scalar(oConn, "select count(*) from CODICI_SCONTO_ARTICOLI where IDARTICOLO = 9502")))
+        Assert.Equal(1D, CDec(Db009.Scalar(oConn, "select count(*) from CODICI_SCONTO_ARTICOLI_ARK where IDARTICOLO = 9502 and IDSCONTO = 9508 and PERC_MAX = -1 and FINE_VALIDITA is not null")))
+        oConn.ExecuteNonQuery("delete from CODICI_SCONTO where IDSCONTO = 9508")
         oConn.Close()
     End Sub
 
