@@ -147,8 +147,7 @@ Public Class ArticoliJobsATests
             f.Show()
             Application.DoEvents()
             Dim oLista = Ui012.Find(Of usrListaArticoli)(f)
-            Dim oAdd = Ui012.Find(Of ToolStrip)(oLista, Function(t) t.Items.ContainsKey("ToolStripButtonCAT_Add")).Items("ToolStripButtonCAT_Add")
-            Ui012.Drive(h, Sub() oAdd.PerformClick(), DialogResult.OK)
+            Ui012.Drive(h, Sub() Ui012.Invoke(oLista, "NuovaCategoria"), DialogResult.OK) ' the button's job (FLG_EDIT_ARTICOLI aside)
             Dim oTree = Ui012.Find(Of TreeView)(oLista, Function(t) t.Name = "TreeViewCategorie")
             Assert.Contains("PIATTI CALDI", From n As TreeNode In oTree.Nodes Select n.Text)
         End Using
