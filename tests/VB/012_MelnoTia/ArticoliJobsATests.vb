@@ -8,37 +8,13 @@ Imports MelnoTia
 <Collection("WinForms")>
 Public Class ArticoliJobsATests
 
-    ''' <summary>Runs a job that opens modal screens; handle acts on each visible form of a watched type name until it
-    ''' returns True (done with that form). The screens a handler opens in its turn are handled meanwhile.</summary>
-    Private Shared Sub Drive(handle As Dictionary(Of String, Func(Of Form, Boolean)), job As Action, answer As DialogResult, Optional messages As List(Of String) = Nothing)
-        Dim tmrBoxes = Ui012.AnswerBoxes(answer, messages)
-        Dim tmr As New Timer With {.Interval = 150}
-        Dim oTaken As New HashSet(Of Form) ' forms being handled or done with
-        Dim tEnd = Now.AddSeconds(40) ' a job that hangs is closed, so the test fails instead of waiting
-        AddHandler tmr.Tick, Sub()
-                                 If Ui012.InsideDoEvents() Then Exit Sub ' a form still filling is not driven yet
-                                 For Each f In Application.OpenForms.OfType(Of Form).Where(Function(x) x.Visible AndAlso handle.ContainsKey(x.GetType.Name) AndAlso Not oTaken.Contains(x)).ToList
-                                     If Now > tEnd Then f.Close() : Continue For
-                                     oTaken.Add(f)
-                                     If Not handle(f.GetType.Name)(f) Then oTaken.Remove(f)
-                                 Next
-                             End Sub
-        Try
-            tmr.Start()
-            job()
-        Finally
-            tmr.Stop()
-            tmrBoxes.Stop()
-        End Try
-    End Sub
-
     ''' <summary>Runs the print of frmMainArticoli's print menu named cItem, driving its screens with h.</summary>
     Private Shared Sub FromPrintMenu(oConn As IConnection, cItem As String, h As Dictionary(Of String, Func(Of Form, Boolean)))
         Using f As New frmMainArticoli(oConn)
             f.Show()
             Application.DoEvents()
             Dim oPrint As ToolStripDropDownButton = Ui012.Find(Of ToolStrip)(f, Function(t) t.Items.ContainsKey("ToolStripDropDownButtonPrint")).Items("ToolStripDropDownButtonPrint")
-            Drive(h, Sub() oPrint.DropDownItems(cItem).PerformClick(), DialogResult.No)
+            Ui012.Drive(h, Sub() oPrint.DropDownItems(cItem).PerformClick(), DialogResult.No)
         End Using
     End Sub
 
@@ -143,11 +119,39 @@ Public Class ArticoliJobsATests
                                         Return True
                                     End Function}}
         Using f As New frmMainArticoli(oConn)
-            Drive(h, Sub() Ui012.Find(Of usrListaArticoli)(f).InterfaceEditVariantiCategoria.EditVariantiCategoria(9601), DialogResult.OK)
+            Ui012.Drive(h, Sub() Ui012.Find(Of usrListaArticoli)(f).InterfaceEditVariantiCategoria.EditVariantiCategoria(9601), DialogResult.OK)
         End Using
         Assert.Equal(1D, Db009.Scalar(oConn, "select count(*) from ARTICOLI_VARIANTI where IDCATEGORIA = 9601 and IDARTICOLO = 0 and IDVARIANTE = 9104"))
         oConn.ExecuteNonQuery("delete from ARTICOLI_VARIANTI where IDCATEGORIA = 9601")
         oConn.ExecuteNonQuery("delete from CATEGORIA_ARTICOLI where IDCATEGORIA = 9601")
+        oConn.Close()
+    End Sub
+
+    ''' <summary>"Nuova" category (the list's button): a main category typed into frmNewCategoria is saved and shows in the
+    ''' category tree.</summary>
+    <Fact>
+    Public Sub NewCategoryShowsInTheTree()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        oConn.ExecuteNonQuery("delete from CATEGORIA_ARTICOLI where DESCR = 'PIATTI CALDI'")
+        Dim h As New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmBoxMenu", Function(m)
+                               Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(m, Function(b) "PARENT_CATEGORIA_ROOT".Equals(b.Tag)).PerformClick()
+                               Return True
+                           End Function},
+            {"frmNewCategoria", Function(n)
+                                    Ui012.Find(Of TextBox)(n, Function(t) t.Name = "txtDESCR").Text = "PIATTI CALDI"
+                                    Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(n, Function(b) b.Name = "btnOK").PerformClick()
+                                    Return True
+                                End Function}}
+        Using f As New frmMainArticoli(oConn)
+            f.Show()
+            Application.DoEvents()
+            Dim oLista = Ui012.Find(Of usrListaArticoli)(f)
+            Ui012.Drive(h, Sub() Ui012.Invoke(oLista, "NuovaCategoria"), DialogResult.OK) ' the button's job (FLG_EDIT_ARTICOLI aside)
+            Dim oTree = Ui012.Find(Of TreeView)(oLista, Function(t) t.Name = "TreeViewCategorie")
+            Assert.Contains("PIATTI CALDI", From n As TreeNode In oTree.Nodes Select n.Text)
+        End Using
+        oConn.ExecuteNonQuery("delete from CATEGORIA_ARTICOLI where DESCR = 'PIATTI CALDI'")
         oConn.Close()
     End Sub
 
@@ -213,7 +217,7 @@ Public Class ArticoliJobsATests
         Using f As New frmEditArticolo(9101, oConn)
             f.Show()
             Application.DoEvents()
-            Drive(h, Sub()
+            Ui012.Drive(h, Sub()
                          Ui012.Invoke(f, "btnValiditaArticolo_Click", f, EventArgs.Empty)
                          Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) b.Name = "btnSAVE").PerformClick()
                      End Sub, DialogResult.Yes, msgs)
