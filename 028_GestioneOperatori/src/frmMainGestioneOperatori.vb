@@ -67,7 +67,6 @@ Public Class frmMainGestioneOperatori
             ' screen open at a time.
             AddHandler oForm.Disposed, AddressOf CaptureCloseChildForm
             EnableDisableMenu(False)
-            oForm.Dock = DockStyle.Left
             oForm.Show()
         Else
             MessageBox.Show("Operazione non abilitata.", "Controllo", MessageBoxButtons.OK)
@@ -114,7 +113,7 @@ Public Class frmMainGestioneOperatori
     End Sub
 
     Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub btnExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExport.Click

@@ -280,6 +280,22 @@ Public Class EvolutionMainTests
         Assert.Equal("ROOT", Menu().CurrentMenuOption)
     End Sub
 
+    ''' <summary>Operators left with their own Chiudi (the screen ends itself inside its ShowDialog) give the launcher back
+    ''' enabled.</summary>
+    <Fact>
+    Public Sub OperatorsClosedWithTheirChiudiGiveTheLauncherBack()
+        OpenMain()
+        Dim oGestione As GestioneOperatori.frmMainGestioneOperatori = Nothing
+        Db008.WhenShown(Of GestioneOperatori.frmMainGestioneOperatori)(Sub(f)
+                                                                           oGestione = f
+                                                                           Ui012.Find(Of Button)(f, Function(b) b.Name = "btnExit").PerformClick()
+                                                                       End Sub)
+        Choose("02_OPERATORI")
+        Assert.NotNull(oGestione)
+        Assert.True(oMain.Enabled)
+        Assert.Equal("ROOT", Menu().CurrentMenuOption)
+    End Sub
+
     ''' <summary>Each language entry, labelled in its own language, sets its culture and rebuilds the main menu.</summary>
     <Theory>
     <InlineData("01_ITALIANO", "it-IT", "Italiano")>

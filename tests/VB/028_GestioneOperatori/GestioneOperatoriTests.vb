@@ -162,6 +162,45 @@ Public Class GestioneOperatoriTests
         Assert.Equal(oConn.ExecuteQuery("select idoperatore from operatori").Rows.Count, oXml.Root.Elements("OPERATORE").Count)
     End Sub
 
+    ''' <summary>Gestione gruppi from the main menu: a group is added, given an operation and an operator, saved; the
+    ''' screen, maximized in the main window, settles (Mono's MDI layout looped forever on it docked) and its Chiudi gives
+    ''' the menu back.</summary>
+    <Fact>
+    Public Sub GroupsAreCreatedAndGivenOperationsAndOperators()
+        Dim nId As Long = NewOperatore()
+        Dim cNome As String = "T028 gruppo " & cTag
+        Using f As New frmMainGestioneOperatori(oConn, 0)
+            f.Show()
+            Ctl(Of Button)(f, "btnGruppi").PerformClick()
+            Dim g = f.MdiChildren.OfType(Of frmGruppi).Single
+            Dim nLayouts As Integer = 0
+            AddHandler g.Layout, Sub() nLayouts += 1
+            Dim dEnd = Date.Now.AddSeconds(3)
+            Do While Date.Now < dEnd AndAlso nLayouts < 1000
+                Application.DoEvents()
+            Loop
+            Assert.True(nLayouts < 1000, "the groups screen is laid out without end")
+            Ctl(Of Button)(g, "btnADD").PerformClick()
+            Ctl(Of TextBox)(g, "txtNome").Text = cNome
+            Ctl(Of Button)(g, "btnSave").PerformClick()
+            Dim lst = Ctl(Of ListBox)(g, "lstGruppi")
+            lst.SelectedItem = lst.Items.Cast(Of clsGruppoOperatori).Single(Function(x) x.Nome = cNome)
+            aGruppi.Add(CType(lst.SelectedItem, clsGruppoOperatori))
+            Ctl(Of ListView)(g, "ListViewOperazioni").Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Cassa").Checked = True
+            Db008.WhenShown(Of frmScegliOperatore)(Sub(s)
+                                                       Dim l = Ctl(Of ListBox)(s, "lstOperatori")
+                                                       l.SelectedItem = l.Items.Cast(Of clsOperatore).Single(Function(o) o.IdOperatore = nId)
+                                                   End Sub)
+            Ctl(Of Button)(g, "btnAddOperatore").PerformClick()
+            Ctl(Of Button)(g, "btnSave").PerformClick()
+            Ctl(Of Button)(g, "btnExit").PerformClick()
+            Assert.True(Ctl(Of Panel)(f, "PanelMenu").Enabled)
+        End Using
+        Dim nGruppo = CLng(oConn.ExecuteQuery("select idgruppo from gruppi_operatori where nome = :pN", New clsParameters(":pN", cNome)).Rows(0)(0))
+        Assert.Equal("BOXOFFICE", oConn.ExecuteQuery("select idoperazione from operazioni_abilitate_gruppi where idgruppo = " & nGruppo).Rows.Cast(Of DataRow).Single()(0).ToString)
+        Assert.Equal(nId, CLng(oConn.ExecuteQuery("select idoperatore from gruppi_operatori_link where idgruppo = " & nGruppo).Rows.Cast(Of DataRow).Single()(0)))
+    End Sub
+
     <Fact>
     Public Sub SettingsSavePolicyDaysFlagsAndTheGroupHierarchy()
         Dim oPadre = NewGruppo("T028 padre")
