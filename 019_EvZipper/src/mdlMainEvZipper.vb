@@ -245,7 +245,7 @@ Public Module mdlMainEvZipper
                                 Dim oProcess As New Process
                                 ' The program runs with its own folder as working directory.
                                 oProcess.StartInfo.WorkingDirectory = oInfoResturtAfterCopy.DirectoryName
-                                oProcess.StartInfo.FileName = oInfoResturtAfterCopy.Name
+                                oProcess.StartInfo.FileName = oInfoResturtAfterCopy.FullName.Replace("\"c, Path.DirectorySeparatorChar)
 
                                 System.GC.Collect()
 
@@ -280,7 +280,7 @@ Public Module mdlMainEvZipper
                         If oInfoResturtAfterCopy.Exists Then
                             Dim oProcess As New Process
                             oProcess.StartInfo.WorkingDirectory = oInfoResturtAfterCopy.DirectoryName
-                            oProcess.StartInfo.FileName = oInfoResturtAfterCopy.Name
+                            oProcess.StartInfo.FileName = oInfoResturtAfterCopy.FullName.Replace("\"c, Path.DirectorySeparatorChar)
 
                             System.GC.Collect()
 
@@ -302,7 +302,7 @@ Public Module mdlMainEvZipper
                         If oInfoResturtAfterCopy.Exists Then
                             Dim oProcess As New Process
                             oProcess.StartInfo.WorkingDirectory = oInfoResturtAfterCopy.DirectoryName
-                            oProcess.StartInfo.FileName = oInfoResturtAfterCopy.Name
+                            oProcess.StartInfo.FileName = oInfoResturtAfterCopy.FullName.Replace("\"c, Path.DirectorySeparatorChar)
 
                             oProcess.Start()
                             While oProcess.HasExited = False
@@ -761,7 +761,7 @@ Public Module mdlMainEvZipper
                         If fOracle32.Exists Then
                             Dim oProcess As New Process
                             oProcess.StartInfo.WorkingDirectory = fOracle32.DirectoryName
-                            oProcess.StartInfo.FileName = fOracle32.Name
+                            oProcess.StartInfo.FileName = fOracle32.FullName.Replace("\"c, Path.DirectorySeparatorChar)
                             oProcess.StartInfo.Arguments = cParameters
 
                             System.GC.Collect()
@@ -807,7 +807,7 @@ Public Module mdlMainEvZipper
                             If fOracle64.Exists Then
                                 Dim oProcess As New Process
                                 oProcess.StartInfo.WorkingDirectory = fOracle64.DirectoryName
-                                oProcess.StartInfo.FileName = fOracle64.Name
+                                oProcess.StartInfo.FileName = fOracle64.FullName.Replace("\"c, Path.DirectorySeparatorChar)
                                 oProcess.StartInfo.Arguments = cParameters
 
                                 System.GC.Collect()
@@ -873,7 +873,7 @@ Public Module mdlMainEvZipper
                                 Try
                                     Dim oProcess As New Process
                                     oProcess.StartInfo.WorkingDirectory = oExeInfo.DirectoryName
-                                    oProcess.StartInfo.FileName = oExeInfo.Name
+                                    oProcess.StartInfo.FileName = oExeInfo.FullName.Replace("\"c, Path.DirectorySeparatorChar)
                                     oProcess.StartInfo.Arguments = cParameters2
 
                                     System.GC.Collect()

@@ -338,7 +338,7 @@ Module Module1
 
                     MessageBox.Show("Updates for " & app_name & " completed. ")
                     '   Now run the application from installation program
-                    Dim psi As New ProcessStartInfo(parent_dir + "\AppStart.exe")
+                    Dim psi As New ProcessStartInfo(Path.Combine(parent_dir, "AppStart.exe"))
                     Dim arguments As String = ""
                     psi.Arguments = arguments
                     Process.Start(psi)

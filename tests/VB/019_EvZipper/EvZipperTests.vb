@@ -40,6 +40,33 @@ Public Class EvZipperTests
         Assert.False(File.Exists(Path.Combine(cDir, "stage", "pkg", "app.txt")))
     End Sub
 
+    ''' <summary>Once the package is in place, the make file's BEFORE_RESTART:, RESTART: and RUN: programs are started (each
+    ''' named by its path as 016 joins it, a script noting its name).</summary>
+    <Fact>
+    Public Sub TheMakeFileStartsItsProgramsAfterInstalling()
+        Dim cLog As String = Path.Combine(cDir, "started.log")
+        For Each cName In {"before", "restart", "run"}
+            File.WriteAllText(Path.Combine(cDir, cName & ".sh"), "#!/bin/sh" & vbLf & "echo " & cName & " >> '" & cLog & "'" & vbLf)
+            Process.Start("chmod", "+x " & Path.Combine(cDir, cName & ".sh")).WaitForExit()
+        Next
+        Using z As New ZipOutputStream(File.Create(Path.Combine(cDir, "p.zip")))
+            z.PutNextEntry(New ZipEntry("app.txt"))
+            z.Write({65}, 0, 1)
+        End Using
+        File.WriteAllLines(Path.Combine(cDir, "App.exe.make"), {"-e", "DEST:" & cDir & "/dest", "ZIP:" & cDir & "/p.zip",
+                           "BEFORE_RESTART:[WAIT_END_PROCESS]," & cDir & "\before.sh", "RESTART:" & cDir & "\restart.sh", "RUN:" & cDir & "\run.sh"})
+        Run(Path.Combine(cDir, "stage"), "MAKE:" & cDir & "/App.exe.make")
+        ' RESTART is not waited for
+        Dim dEnd = Date.Now.AddSeconds(10)
+        Do Until (File.Exists(cLog) AndAlso File.ReadAllLines(cLog).Length = 3) OrElse Date.Now > dEnd
+            Threading.Thread.Sleep(100)
+        Loop
+        Assert.True(File.Exists(Path.Combine(cDir, "dest", "app.txt")))
+        Dim aLines = If(File.Exists(cLog), File.ReadAllLines(cLog), {})
+        Assert.Equal("before", aLines.FirstOrDefault)
+        Assert.Equal({"restart", "run"}, aLines.Skip(1).OrderBy(Function(x) x).ToArray)
+    End Sub
+
     <Fact>
     Public Sub EntriesOutsideTheWorkingFolderAreSkipped()
         Using z As New ZipOutputStream(File.Create(Path.Combine(cDir, "bad.zip")))

@@ -6,7 +6,7 @@ Imports System.Diagnostics
 ''' </summary>
 Public Class AutoUpdateTests
     Implements IDisposable
-    Private Const Uri As String = "http://127.0.0.1:8020/updater/engineer/"
+    Private ReadOnly Uri As String = "http://127.0.0.1:" & If(Environment.GetEnvironmentVariable("EV_UPDATE_PORT"), "8020") & "/updater/engineer/"
     Private ReadOnly cDir As String = Path.Combine(Path.GetTempPath(), "t020_" & Guid.NewGuid.ToString("N"))
 
     Private Function Run(ByVal cFunc As String, ByVal cVersion As String) As Process
@@ -48,18 +48,31 @@ Public Class AutoUpdateTests
         Assert.Equal("1.0.0.0", File.ReadAllText(Path.Combine(cDir, "customer_interfaces.txt")))
     End Sub
 
+    ''' <summary>The files of the new version come down; once its message box is answered, the program starts AppStart.exe
+    ''' of the application's folder (here a small program, compiled with Mono's mcs, noting the folder it runs from).</summary>
     <Fact>
-    Public Sub DownloadFetchesTheFilesOfTheNewVersion()
+    Public Sub DownloadFetchesTheFilesOfTheNewVersionAndStartsTheApplication()
+        Directory.CreateDirectory(cDir)
+        File.WriteAllText(Path.Combine(cDir, "AppStart.cs"), "class A { static void Main() { string d = System.AppDomain.CurrentDomain.BaseDirectory; " &
+                          "System.IO.File.WriteAllText(System.IO.Path.Combine(d, ""started.txt""), d); } }")
+        Process.Start(New ProcessStartInfo("mcs", "-out:" & Path.Combine(cDir, "AppStart.exe") & " " & Path.Combine(cDir, "AppStart.cs")) With {.UseShellExecute = False}).WaitForExit()
         Dim p = Run("download", "1.0.0.0")
-        Dim cFile As String = Path.Combine(cDir, "engineer.ini")
-        ' The program ends on a message box: wait for its last file, then close it.
-        Dim sw = Stopwatch.StartNew()
-        While Not File.Exists(cFile) AndAlso sw.ElapsedMilliseconds < 60000 AndAlso Not p.HasExited
-            Threading.Thread.Sleep(200)
-        End While
-        Threading.Thread.Sleep(500)
-        If Not p.HasExited Then p.Kill()
+        Try
+            Dim wOK = XDisplay.WaitWindow(p, Function(n) n = "OK", 60)
+            Assert.NotEqual(IntPtr.Zero, wOK)
+            Threading.Thread.Sleep(500)
+            XDisplay.Click(wOK)
+            Assert.True(p.WaitForExit(30000))
+        Finally
+            If Not p.HasExited Then p.Kill()
+        End Try
         Assert.Equal("engineer data 1.0.0.1" & vbLf, File.ReadAllText(Path.Combine(cDir, "engineer.dat")))
-        Assert.Equal(File.ReadAllText(Path.Combine(cDir, "1.0.0.1", "engineer.ini")), File.ReadAllText(cFile))
+        Assert.Equal(File.ReadAllText(Path.Combine(cDir, "1.0.0.1", "engineer.ini")), File.ReadAllText(Path.Combine(cDir, "engineer.ini")))
+        Dim cStarted = Path.Combine(cDir, "started.txt")
+        Dim dEnd = Date.Now.AddSeconds(10)
+        Do Until File.Exists(cStarted) OrElse Date.Now > dEnd
+            Threading.Thread.Sleep(100)
+        Loop
+        Assert.Equal(cDir, If(File.Exists(cStarted), File.ReadAllText(cStarted).TrimEnd("/"c), ""))
     End Sub
 End Class
