@@ -97,17 +97,17 @@ Public Class clsUpdatePackeg
                 End If
                 applicationsRecordSet.Close()
                 If ok Then
-                    Dim nomePostazioneUpper As String = My.Computer.Name.ToUpper
+                    Dim nomePostazioneUpper As String = My.Computer.Name
                     If CurrentUser = "CINEMA" Then
                         applicationsQuery = "select IDCASSA as IDPOSTAZIONE from CASSE where PC='" & nomePostazioneUpper.Replace("'", "''") & "'"
                     ElseIf CurrentUser = "EVOLUTION" Then
                         applicationsQuery = "select IDPOSTAZIONE from POSTAZIONI where STRINGID='" & nomePostazioneUpper.Replace("'", "''") & "'"
                     End If
                     applicationsRecordSet = Me.Connection.ExecuteQuery(applicationsQuery)
-                    ' The workstation id is looked up by the upper-cased computer name. The user
-                    ' CINEMA reads CASSE.PC and the user EVOLUTION reads POSTAZIONI.STRINGID, so
-                    ' stored names must be upper case to match. An id of 0 or less, or no row,
-                    ' stops the update.
+                    ' The workstation id is looked up by the computer name as the workstation was
+                    ' registered under it (Windows gives it upper-case; a Linux host name is
+                    ' lower-case). The user CINEMA reads CASSE.PC and the user EVOLUTION reads
+                    ' POSTAZIONI.STRINGID. An id of 0 or less, or no row, stops the update.
                     ok = Not applicationsRecordSet.EOF AndAlso Not applicationsRecordSet.Fields("idpostazione").IsNull
                     If ok Then
                         idPostazione = CLng(applicationsRecordSet.Fields("idpostazione").Value)
