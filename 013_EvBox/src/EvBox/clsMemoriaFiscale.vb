@@ -1,8 +1,9 @@
 Namespace EvBox
 ''' <summary>
-''' Reads the fiscal memory (the day's fiscal journal) of the workstation's fiscal printer on a
-''' background thread, one read at a time. frmReadMemoriaFiscale follows it through the shared
-''' events; with the view flag clsViewMemoriaFiscaleReader shows the progress.
+''' Reads the fiscal memory (the day's electronic journal) of the workstation's fiscal printer on a
+''' background thread, one read at a time, and keeps it in MEMORIA_FISCALE_POSTAZIONE for the
+''' workstation and day, where 006's journal check reads it. frmReadMemoriaFiscale follows it
+''' through the shared events; with the view flag clsViewMemoriaFiscaleReader shows the progress.
 ''' </summary>
 Public Class clsMemoriaFiscale
 
@@ -40,7 +41,7 @@ Public Class clsMemoriaFiscale
         End If
 
         Dim dGiorno As Date = Date.Now.Date
-        Dim oThread As New Threading.Thread(Sub() Leggi(ClientId, Printer, dGiorno))
+        Dim oThread As New Threading.Thread(Sub() Leggi(ClientId, Connection, Printer, dGiorno))
         oThread.IsBackground = True
         oThread.Start()
 
@@ -59,19 +60,32 @@ Public Class clsMemoriaFiscale
         End If
     End Sub
 
-    Private Shared Sub Leggi(ByVal ClientId As Long, ByVal Printer As Printers.IPrinterFiscale, ByVal dGiorno As Date)
+    Private Shared Sub Leggi(ByVal ClientId As Long, ByVal Connection As Priradex.Data.IConnection, ByVal Printer As Printers.IPrinterFiscale, ByVal dGiorno As Date)
         Try
             RaiseEvent PeriodChanged(dGiorno, dGiorno)
             RaiseEvent ProgressChanged(0, 1)
             RaiseEvent Message("Cassa " & ClientId.ToString & ": lettura memoria fiscale del " & dGiorno.ToShortDateString)
             If Not StopThread Then
-                Dim cCommand As String = ""
-                Dim nError As Integer = 0
                 If Not Printer.IsOpen Then Printer.Open()
-                If Printer.StampaGiornalePeriodo(dGiorno, dGiorno, cCommand, nError) Then
-                    RaiseEvent Message("Lettura completata.")
+                ' Only the Epson drivers read the journal back; for the others nothing is kept.
+                Dim aRighe As String() = Nothing
+                If TypeOf Printer Is Printers.clsEpsonTM90F Then
+                    aRighe = CType(Printer, Printers.clsEpsonTM90F).GetDGFEDate(dGiorno, dGiorno)
+                ElseIf TypeOf Printer Is Printers.clsEpsonTM90Fv1 Then
+                    aRighe = CType(Printer, Printers.clsEpsonTM90Fv1).GetDGFEDate(dGiorno, dGiorno)
+                End If
+                Dim cGiornale As String = If(aRighe Is Nothing, "", String.Join(vbCrLf, aRighe))
+                If cGiornale.Trim <> "" Then
+                    ' One row a workstation and day: a second read of the day replaces the first.
+                    Dim oParams As New Priradex.Data.clsParameters
+                    oParams.Add(":pIDPOSTAZIONE", ClientId)
+                    oParams.Add(":pGIORNO", dGiorno)
+                    Connection.ExecuteNonQuery("DELETE FROM MEMORIA_FISCALE_POSTAZIONE WHERE IDPOSTAZIONE = :pIDPOSTAZIONE AND GIORNO = :pGIORNO", oParams)
+                    oParams.Add(":pLOG", System.Text.Encoding.UTF8.GetBytes(cGiornale))
+                    Connection.ExecuteNonQuery("INSERT INTO MEMORIA_FISCALE_POSTAZIONE (IDPOSTAZIONE, GIORNO, STATO, LOG) VALUES (:pIDPOSTAZIONE, :pGIORNO, 0, :pLOG)", oParams)
+                    RaiseEvent Message("Lettura completata: " & aRighe.Length.ToString & " righe.")
                 Else
-                    RaiseEvent Message("Lettura fallita (" & nError.ToString & ") " & Printer.ErrorDescription)
+                    RaiseEvent Message("Lettura fallita " & Printer.ErrorDescription)
                 End If
             Else
                 RaiseEvent Message("Lettura interrotta.")
