@@ -34,6 +34,9 @@ Partial Public Class frmBoxBar
 
             If lOk Then lOk = FaseStampaScontrino(DefFaseDiStampaScontrino.AperturaScontrino, Function() Me.Printer.ApriScontrino(nIdDoc))
 
+            ' The document's number on the receipt ties the fiscal journal to it (006's journal check).
+            If lOk Then Me.Printer.RigaVenditaAggiuntiva(nIdDoc, 0, "Documento interno n." & nIdDoc.ToString)
+
             If lOk AndAlso Me.Operatore IsNot Nothing AndAlso ClientPC.GetProprieta("PRINT_OPERATORE_SCONTRINO", "DISABILITATO") = "ABILITATO" Then
                 Me.Printer.RigaVenditaAggiuntiva(nIdDoc, 0, "Oper. " & Me.Operatore.Nome)
             End If
@@ -110,6 +113,8 @@ Partial Public Class frmBoxBar
                 End If
             End If
 
+            If lOk Then InserisciTransFiscali(nIdDoc)
+
             If Not lComFiscaleSempreAperta Then
                 Try
                     Me.Printer.CloseComPort()
@@ -159,6 +164,20 @@ Partial Public Class frmBoxBar
         AnnullaScontrinoSenzaRichieste(nFase)
         Return False
     End Function
+
+    ''' <summary>
+    ''' With FLG_TRANS_FISCALI on, the fiscal transaction of the receipt just printed (TRANS_FISCALI,
+    ''' from f_trans_fiscale, as frmStorni writes it for a credit note), which 006's journal check
+    ''' compares with the payments on the journal; a failure is logged, the sale stands.
+    ''' </summary>
+    Private Sub InserisciTransFiscali(ByVal nIdDoc As Long)
+        If ClientPC.ProprietaGenerali.GetProprieta("FLG_TRANS_FISCALI", "DISABILITATO") <> "ABILITATO" Then Return
+        Try
+            Connection.ExecuteNonQuery("insert into trans_fiscali select * from table(f_trans_fiscale(:pIDDOC))", New Priradex.Data.clsParameters(":pIDDOC", nIdDoc))
+        Catch ex As Exception
+            LogTransFiscaliNonInserite("TRANS_FISCALI non inserite IDDOC", nIdDoc, ex)
+        End Try
+    End Sub
 
 #End Region
 
