@@ -480,11 +480,13 @@ Public Class EvolutionMainTests
         Assert.Equal("10_FILIALI", Menu().CurrentMenuOption)
     End Sub
 
-    ''' <summary>Propagation from the branch menu: the branch FILIALE is ticked and started; a head-office row reaches it.</summary>
+    ''' <summary>Propagation from the branch menu after the launcher's start (its schema check): the branch FILIALE is ticked
+    ''' and started, every step runs on the branch's schema and its row ends green; a head-office row reaches it.</summary>
     <Fact>
     Public Sub PropagationCopiesTheHeadOfficeToTheBranch()
         Dim cFlag = Proprieta("FLG_PROPAGAZIONE")
         SetProprieta("FLG_PROPAGAZIONE", "ABILITATO")
+        Db009.OpenChecked().Close()
         Dim cDescr = "T015 " & Guid.NewGuid.ToString("N").Substring(0, 8)
         Dim nIdIva = CLng(CType(oConn.ExecuteQuery("select nvl(max(IDIVA), 0) + 1 as ID from IVA"), IRecordSet).Fields("ID").Value)
         Dim oPars As New clsParameters(":pID", nIdIva)
@@ -498,6 +500,7 @@ Public Class EvolutionMainTests
         Dim tmrBranch As Timer = Nothing
         Dim tmrRun As New Timer With {.Interval = 200}
         Dim lStarted As Boolean = False
+        Dim oEnd As Color = Color.Empty
         AddHandler tmrRun.Tick, Sub()
                                     Dim f = Application.OpenForms.OfType(Of ClassiArticolo.frmPropagazioneGenerale).FirstOrDefault(Function(x) x.Visible)
                                     If f Is Nothing Then Return
@@ -508,6 +511,7 @@ Public Class EvolutionMainTests
                                         Ui012.Find(Of clsBoxButton)(f, Function(b) b.Name = "btnPropaga").PerformClick()
                                     ElseIf CType(Ui012.Field(f, "oThreadPool"), SortedList).Values.Cast(Of Threading.Thread).All(Function(t) Not t.IsAlive) Then
                                         ' Chiudi comes back while the branch still starts: the user waits for its end
+                                        oEnd = CType(Ui012.Field(oRow, "oLabelCinema"), Label).BackColor
                                         Ui012.Find(Of clsBoxButton)(f, Function(b) b.Name = "btnEXIT").PerformClick()
                                     End If
                                 End Sub
@@ -515,6 +519,7 @@ Public Class EvolutionMainTests
             tmrBranch = OpenBranchMenu("frmPropagazioneGenerale")
             tmrRun.Start()
             Choose("01_PROPAGAZIONE")
+            Assert.Equal(Color.Green, oEnd)
             Assert.Equal(cDescr, CType(oBranch.ExecuteQuery("select DESCR from IVA where IDIVA = (select IDFILIALE from DECODE_FILIALE where TABLE_NAME = 'IVA' and COLUMN_NAME = 'IDIVA' and IDSOURCE = :pID)", New clsParameters(":pID", nIdIva)), IRecordSet).Fields("DESCR").Value)
         Finally
             tmrRun.Stop()
