@@ -57,3 +57,13 @@ CREATE TABLE IF NOT EXISTS FUNZIONI_GENERICHE (
 CREATE TABLE IF NOT EXISTS IVA_ARTICOLI (
   IDIVA NUMBER NOT NULL
 );
+
+-- The workstations whose orders a till bills (frmPostazioni's "Fatturazione di Ordini/Comande di altre
+-- Postazioni": one row of type 10 per till, links 0 for any workstation and category; 013's function menu
+-- enables its orders-to-bill button on it; 009 lists it among the offline tables).
+CREATE TABLE STAMPA_ORDINI_ALTRE_POSTAZIONI (
+  IDPOSTAZIONE      NUMBER NOT NULL,
+  IDTIP_DOC         NUMBER NOT NULL,
+  IDPOSTAZIONE_LINK NUMBER,
+  IDCATEGORIA_LINK  NUMBER
+);

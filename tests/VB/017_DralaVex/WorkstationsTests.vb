@@ -1,13 +1,15 @@
 Imports System.Windows.Forms
 Imports Priradex.Data
 
-''' <summary>017's workstations (frmPostazioni): a new till with its keyboard, cash drawer and receipt printer, and the checks before the save.</summary>
+''' <summary>017's workstations (frmPostazioni): a new till with its keyboard, cash drawer, receipt printer and billing of other
+''' workstations' orders, every setting after them saved too, and the checks before the save.</summary>
 <Collection("DralaVex")>
 Public Class WorkstationsTests
 
     <Fact> Public Sub NewTillSavesKeyboardAndReceiptPrinter()
         Dim oSeed = Db009.OpenChecked()
-        Dim aClean = {"delete from POSTAZIONI_TIPDOC_STAMPANTI where IDPOSTAZIONE in (select IDPOSTAZIONE from POSTAZIONI where DESCR = 'CASSA 017')",
+        Dim aClean = {"delete from STAMPA_ORDINI_ALTRE_POSTAZIONI where IDPOSTAZIONE in (select IDPOSTAZIONE from POSTAZIONI where DESCR = 'CASSA 017')",
+                      "delete from POSTAZIONI_TIPDOC_STAMPANTI where IDPOSTAZIONE in (select IDPOSTAZIONE from POSTAZIONI where DESCR = 'CASSA 017')",
                       "delete from TASTIERE_POSTAZIONI where IDPOSTAZIONE in (select IDPOSTAZIONE from POSTAZIONI where DESCR = 'CASSA 017')",
                       "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE in (select IDPOSTAZIONE from POSTAZIONI where DESCR = 'CASSA 017')",
                       "delete from POSTAZIONI where DESCR = 'CASSA 017'",
@@ -38,6 +40,7 @@ Public Class WorkstationsTests
                 Ui017.Click(f, "btnSaveCassa")
                 Assert.Null(Db009.Scalar(c, "select IDPOSTAZIONE from POSTAZIONI where DESCR = 'CASSA 017'"))
                 cmbPrn.SelectedItem = cmbPrn.Items.Cast(Of Printers.mdlPrintDef.clsPrinter).First(Function(p) p.IdPrint = 9171)
+                SettingsTests.Ctl(Of CheckBox)(f, "chkFATTURA_OrdiniAltri").Checked = True
                 Ui017.Click(f, "btnSaveCassa")
                 Dim par As New clsParameters(":pID", Db009.Scalar(c, "select IDPOSTAZIONE from POSTAZIONI where DESCR = 'CASSA 017'"))
                 Assert.Equal(9172D, Db009.Scalar(c, "select IDTASTIERA from TASTIERE_POSTAZIONI where IDPOSTAZIONE = :pID", par))
@@ -45,6 +48,10 @@ Public Class WorkstationsTests
                              Db009.Scalar(c, "select VALORE from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'CASH_DRAWER'", par))
                 Assert.Equal(9171D, Db009.Scalar(c, "select IDPRINT from POSTAZIONI_TIPDOC_STAMPANTI where IDPOSTAZIONE = :pID and IDTIP_DOC = " &
                                                  CLng(ClassiArticolo.ClassiArticoli.clsDocumento.DefTipiDocumento.SCONTR), par))
+                Assert.Equal(10D, Db009.Scalar(c, "select IDTIP_DOC from STAMPA_ORDINI_ALTRE_POSTAZIONI where IDPOSTAZIONE = :pID", par))
+                ' the settings saved after that row: start mode, paper check, display message
+                Assert.Equal("CASSA", Db009.Scalar(c, "select VALORE from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'MODALITA_AVVIO'", par))
+                Assert.Equal(3D, Db009.Scalar(c, "select count(*) from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA in ('CONTROLLO_CARTA', 'MESSAGGIO_DISPLAY', 'VENDITE_ESTERNE')", par))
                 For Each cSql In aClean
                     c.ExecuteNonQuery(cSql)
                 Next
