@@ -84,6 +84,21 @@ Public Class AnagraficaTests
             Assert.Equal(0, dgv.Rows.Count)
         End Using
     End Sub
+
+    ''' <summary>The browser as 015's registry entry opens it lists the new database's own records, enabled.</summary>
+    <Fact>
+    Public Sub BrowserListsTheNewDatabasesRecords()
+        Dim oConn = Open008()
+        Using f As New frmAnagrafica(oConn, True)
+            f.Show() : Activate(f)
+            Dim dgv = Ctl(Of DataGridView)(f, "dgvANAGRAFICA")
+            Dim nCol = dgv.Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.DataPropertyName = "DESCR").Index
+            Dim aListed = dgv.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(nCol).Value.ToString()).ToList()
+            For Each cDescr In {"AZIENDA", "CLIENTE GENERICO", "FORNITORE GENERICO", "FILIALE"}
+                Assert.Contains(cDescr, aListed)
+            Next
+        End Using
+    End Sub
 End Class
 
 <Collection("WinForms")>

@@ -36,13 +36,13 @@ Public Class DocMagazzinoTests
         Return oDoc
     End Function
 
-    ''' <summary>The editor as BollaDiEntrataMerce / BollaDiUscitaMerce set it up, rows taken from the order.</summary>
-    Private Shared Function Editor(oConn As IConnection, nTipo As clsDocumento.DefTipiDocumento, nIdOrdine As Long, oSaver As frmDocMagazzino.ISaverProvider) As frmDocMagazzino
+    ''' <summary>The editor as BollaDiEntrataMerce / BollaDiUscitaMerce set it up (from the company or nIdMittente), rows taken from the order.</summary>
+    Private Shared Function Editor(oConn As IConnection, nTipo As clsDocumento.DefTipiDocumento, nIdOrdine As Long, oSaver As frmDocMagazzino.ISaverProvider, Optional nIdMittente As Long = 1) As frmDocMagazzino
         Dim ofrm As New frmDocMagazzino(oConn)
         Dim oDoc As New clsDocumento(0, oConn)
         oDoc.TipoDocumento = New clsTipoDocumento(nTipo, oConn)
         oDoc.IdTipoListinoDefault = clsTipoListino.DefTipiListino.Listino_Acquisto
-        oDoc.Mittente = New clsAnagrafica(1, oConn)
+        oDoc.Mittente = New clsAnagrafica(nIdMittente, oConn)
         oDoc.Destinatario = New clsAnagrafica(1, oConn)
         oDoc.DestinatarioMerce = oDoc.Destinatario
         oDoc.Valuta = clsValuta.GetValutaDefault(oConn)
@@ -87,6 +87,19 @@ Public Class DocMagazzinoTests
             ' the note's row moved the goods into the company's stock (TRG_VENDITE -> MOVIMENTI 'E' -> GIACENZE)
             Assert.Equal(1D, CDec(Db009.Scalar(oConn, "select COUNT(*) from MOVIMENTI M, VENDITE V where M.IDVEND = V.IDVEND and V.IDDOC = :pD and M.TIPO = 'E'", New clsParameters(":pD", nNew))))
             Assert.Equal(nStock + 4D, New clsArticolo(9101, oConn).GetGiacenza(1, 2))
+        Finally
+            oConn.Close()
+        End Try
+    End Sub
+
+    ''' <summary>A goods-in note from the new database's generic supplier: its registry data is complete, so the rows open.</summary>
+    <Fact>
+    Public Sub GoodsInNoteFromTheGenericSupplierOpensItsRows()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Try
+            Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.Bolla_Di_Entrata_Merce, 0, New MdlDocEntrataUscita.clsSaverProviderEntrataMerce, 3)
+                Assert.True(Ctl(ofrm, "dgvROWS").Enabled)
+            End Using
         Finally
             oConn.Close()
         End Try

@@ -11,10 +11,10 @@ Public Class OrdineFornitoreFilialeTests
     Private Shared oWebApp As Process
     Private Shared cWebApp As String
 
-    ''' <summary>Branch 9140 (dwh id 140) with article 9101 known there as 99101; this shop is dwh id nMioId. The branch
-    ''' web app is one of the test's own (stubs/WebAppFiliali on a free port), empty as the new database: the shared
-    ''' one keeps the orders it took by bar code, which a new database's document ids give again.</summary>
-    Private Shared Sub Filiale(oConn As IConnection, nMioId As Long)
+    ''' <summary>The branch web app that WBS_CORPORATE names: one of the test's own (stubs/WebAppFiliali on a free port),
+    ''' empty as the new database: the shared one keeps the orders it took by bar code, which a new database's document
+    ''' ids give again.</summary>
+    Private Shared Sub WebApp(oConn As IConnection)
         If oWebApp Is Nothing Then
             Dim cRoot = IO.Path.GetDirectoryName(GetType(OrdineFornitoreFilialeTests).Assembly.Location)
             Do Until IO.File.Exists(IO.Path.Combine(cRoot, "stubs/WebAppFiliali/server.py"))
@@ -37,6 +37,12 @@ Public Class OrdineFornitoreFilialeTests
                 End Try
             Loop Until (Date.Now - t).TotalSeconds > 10
         End If
+        oConn.ExecuteNonQuery("update PROPRIETA_GENERALI set VALORE = :pU where PROPRIETA = 'WBS_CORPORATE'", New clsParameters(":pU", cWebApp))
+    End Sub
+
+    ''' <summary>Branch 9140 (dwh id 140) with article 9101 known there as 99101; this shop is dwh id nMioId; the test's web app.</summary>
+    Private Shared Sub Filiale(oConn As IConnection, nMioId As Long)
+        WebApp(oConn)
         For Each cSql In {"delete from ANAGRAFICA_IS_FILIALE where IDANAGRAFICA = 9140", "delete from DECODE_FILIALE where IDFILIALE in (9140, 9101)",
                           "delete from MIO_IDFILIALE", "delete from ANAGRAFICA where IDANAGRAFICA = 9140",
                           "insert into ANAGRAFICA (IDANAGRAFICA, DESCR, RAG_SOC, IDNAZ, IDVALUTA, IDTIPO_LISTINO, IDSTATO) values (9140, 'FILIALE PROVA', 'FILIALE PROVA', 'IT', 'EUR', 1, 0)",
@@ -45,13 +51,14 @@ Public Class OrdineFornitoreFilialeTests
                           "insert into DECODE_FILIALE (TABLE_NAME, COLUMN_NAME, IDSOURCE, IDFILIALE) values ('ARTICOLI', 'IDARTICOLO', 99101, 9101)"}
             oConn.ExecuteNonQuery(cSql)
         Next
-        oConn.ExecuteNonQuery("update PROPRIETA_GENERALI set VALORE = :pU where PROPRIETA = 'WBS_CORPORATE'", New clsParameters(":pU", cWebApp))
         oConn.ExecuteNonQuery("insert into MIO_IDFILIALE (IDFILIALE_DWH) values (:pId)", New clsParameters(":pId", nMioId))
     End Sub
 
-    ''' <summary>Undoes Filiale: no dwh id of this shop, the shared web app's address, the test's web app ended.</summary>
+    ''' <summary>Undoes Filiale: this shop's dwh id as the new database has it (db/, its company 1), the shared web app's
+    ''' address, the test's web app ended.</summary>
     Private Shared Sub FineFiliale(oConn As IConnection)
         oConn.ExecuteNonQuery("delete from MIO_IDFILIALE")
+        oConn.ExecuteNonQuery("insert into MIO_IDFILIALE (IDFILIALE_DWH) values (1)")
         oConn.ExecuteNonQuery("update PROPRIETA_GENERALI set VALORE = 'http://127.0.0.1:8042/WebAppFiliali/' where PROPRIETA = 'WBS_CORPORATE'")
         If oWebApp IsNot Nothing Then
             oWebApp.Kill()
@@ -60,9 +67,8 @@ Public Class OrdineFornitoreFilialeTests
         End If
     End Sub
 
-    ''' <summary>An order of 4 x 9101 to nIdDest as OrdineFornitore sets the editor up, saved through its saver.</summary>
-    Private Shared Function Salva(oConn As IConnection, nIdDest As Long, msgs As List(Of String)) As Boolean
-        ' the recipient's purchase price of 9101 (2.50, VAT 1), which the editor's row takes
+    ''' <summary>Article 9101 with the recipient's purchase price (2.50, VAT 1), which the editor's row takes.</summary>
+    Private Shared Sub PrezzoDiAcquisto(oConn As IConnection, nIdDest As Long)
         Db009.ArticoloDiProva(oConn)
         Dim nIdListino = 9144 + If(nIdDest = 3, 0, 2)
         Dim oPar As New clsParameters
@@ -71,6 +77,11 @@ Public Class OrdineFornitoreFilialeTests
         oConn.ExecuteNonQuery("insert into LISTINI_ARTICOLI (IDLISTINO, IDARTICOLO, IDANAGRAFICA, IDTIPO_LISTINO, IDVARIANTE, IDVALUTA) values (:pL, 9101, :pA, 1, 0, 'EUR')", oPar)
         oConn.ExecuteNonQuery("delete from LISTINO where IDLISTINO = :pL", New clsParameters(":pL", nIdListino))
         oConn.ExecuteNonQuery("insert into LISTINO (IDPREZZO, IDLISTINO, IDSTATO, IDIVA, IMPORTO, IMPONIBILE, VAL_IVA, ARROTONDAMENTO, PREZZO_VARIABILE, QTA_MIN, QTA_MAX, QTA_UNI, INIZIO_IDPREZZO) values (:pL + 1, :pL, 0, 1, 2.5, 2.05, 0.45, 2, 0, 0, 0, 1, TO_DATE('01-01-2020','DD-MM-YYYY'))", New clsParameters(":pL", nIdListino))
+    End Sub
+
+    ''' <summary>An order of 4 x 9101 to nIdDest as OrdineFornitore sets the editor up, saved through its saver.</summary>
+    Private Shared Function Salva(oConn As IConnection, nIdDest As Long, msgs As List(Of String)) As Boolean
+        PrezzoDiAcquisto(oConn, nIdDest)
         Dim bOk As Boolean
         Dim tmr = DocMagazzinoTests.Answer(DialogResult.No, msgs)
         Try
@@ -100,6 +111,15 @@ Public Class OrdineFornitoreFilialeTests
         Return bOk
     End Function
 
+    ''' <summary>014's supplier orders as the launcher opens them (the list, then what it opens), tmr answering its windows.</summary>
+    Private Shared Sub OrdiniFornitore(oConn As IConnection, tmr As Timer)
+        Try
+            mdlDocMovimentiMagazzino.OrdineFornitore(oConn, New ClassiInterfaccia.ClientPC(oConn))
+        Finally
+            tmr.Stop()
+        End Try
+    End Sub
+
     Private Shared Function LastOrder(oConn As IConnection, nIdDest As Long) As Long
         Return CLng(Db009.Scalar(oConn, "select NVL(MAX(IDDOC),0) from DOCUMENTI where IDTIP_DOC = 38 and IDDEST = :pD", New clsParameters(":pD", nIdDest)))
     End Function
@@ -114,6 +134,66 @@ Public Class OrdineFornitoreFilialeTests
             Dim nNew = LastOrder(oConn, 3)
             Assert.True(nNew > nBefore)
             Assert.Equal(4D, CDec(Db009.Scalar(oConn, "select SUM(QTA) from VENDITE where IDDOC = :pD and IDARTICOLO = 9101", New clsParameters(":pD", nNew))))
+        Finally
+            oConn.Close()
+        End Try
+    End Sub
+
+    ''' <summary>A supplier order to the new database's branch FILIALE as a user makes it (OrdineFornitore, new order, "Altre
+    ''' Filiali", the branch picked in the list that offers them): the branch web app takes it and it is saved.</summary>
+    <Fact>
+    Public Sub OrderToTheBranchFilialeIsPickedAmongTheBranchesAndSent()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Try
+            Try
+                WebApp(oConn)
+                PrezzoDiAcquisto(oConn, 15)
+                ' the article as the branch knows it, by its head-office id (the propagation's mapping there)
+                oConn.ExecuteNonQuery("delete from DECODE_FILIALE where TABLE_NAME = 'ARTICOLI' and IDFILIALE = 9101")
+                oConn.ExecuteNonQuery("insert into DECODE_FILIALE (TABLE_NAME, COLUMN_NAME, IDSOURCE, IDFILIALE) values ('ARTICOLI', 'IDARTICOLO', 9101, 9101)")
+                Dim nBefore = LastOrder(oConn, 15)
+                Dim msgs As New List(Of String), aBranches As New List(Of String)
+                Dim nList = 0, lMenu = False, lPicked = False, lSaving = False, lSaved = False
+                Dim tmr = DocMagazzinoTests.Answer(DialogResult.No, msgs)
+                AddHandler tmr.Tick, Sub()
+                                         For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.DialogResult = DialogResult.None).ToList
+                                             If TypeOf f Is frmListaDocumentiMagazzino Then
+                                                 nList += 1
+                                                 f.DialogResult = If(nList = 1, DialogResult.OK, DialogResult.Cancel)
+                                             ElseIf TypeOf f Is ClassiInterfaccia.frmBoxMenu AndAlso Not lMenu Then
+                                                 lMenu = True
+                                                 Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) b.Text = "Altre Filiali").PerformClick()
+                                             ElseIf TypeOf f Is ClassiAnagrafica.frmAnagrafica AndAlso Not lPicked Then
+                                                 lPicked = True
+                                                 Db008.Activate(f)
+                                                 Dim dgv = Db008.Ctl(Of DataGridView)(f, "dgvANAGRAFICA")
+                                                 Dim nCol = dgv.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.DataPropertyName = "DESCR").Index
+                                                 aBranches.AddRange(dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(nCol).Value.ToString))
+                                                 Dim oRow = dgv.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) r.Cells(nCol).Value.ToString = "FILIALE")
+                                                 If oRow Is Nothing Then
+                                                     f.DialogResult = DialogResult.Cancel
+                                                 Else
+                                                     oRow.Selected = True
+                                                     Ui012.Invoke(f, "dgvANAGRAFICA_MouseClick", dgv, Nothing)
+                                                     Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) b.Name = "btnOK").PerformClick()
+                                                 End If
+                                             ElseIf TypeOf f Is frmDocMag AndAlso Not lSaving AndAlso CType(f, frmDocMag).Documento.Destinatario IsNot Nothing Then
+                                                 lSaving = True
+                                                 f.BeginInvoke(Sub()
+                                                                   Ui012.Invoke(f, "InsertArticoloDirect", 9101L, 0L, 1L, 0L, 4D, 0D, 2.5D, 1L, 0D, 0D)
+                                                                   lSaved = CBool(Ui012.Invoke(f, "Save"))
+                                                                   f.Close()
+                                                               End Sub)
+                                             End If
+                                         Next
+                                     End Sub
+                OrdiniFornitore(oConn, tmr)
+                Assert.Contains("FILIALE", aBranches)
+                Assert.True(lSaved, String.Join(" | ", msgs))
+                Assert.True(LastOrder(oConn, 15) > nBefore)
+            Finally
+                FineFiliale(oConn)
+            End Try
         Finally
             oConn.Close()
         End Try
@@ -235,11 +315,7 @@ Public Class OrdineFornitoreFilialeTests
                                                  f.DialogResult = If(nList = 1, DialogResult.OK, DialogResult.Cancel)
                                              Next
                                          End Sub
-                    Try
-                        mdlDocMovimentiMagazzino.OrdineFornitore(oConn, New ClassiInterfaccia.ClientPC(oConn))
-                    Finally
-                        tmr.Stop()
-                    End Try
+                    OrdiniFornitore(oConn, tmr)
                     Dim nStato = CLng(Db009.Scalar(oConn, "select IDSTATO from DOCUMENTI where IDDOC = :pD", New clsParameters(":pD", nIdDoc)))
                     If nIdDoc = nTaken Then
                         Assert.True(msgs.Contains("Annullo dell'ordine fornitore terminata con successo."), String.Join(" | ", msgs))
