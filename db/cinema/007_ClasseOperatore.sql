@@ -1,8 +1,7 @@
 -- 007 ClasseOperatore, CINEMA schema: the tables and views that the operator jobs read and that
--- clsOperatore.CheckDatabase does not create (it creates the groups, operations, passwords and
--- their views itself at start), plus the rows a first start needs: one operator. CheckDatabase
--- then puts every operator in the SUPERUSER group, which holds the operation ALL (so also
--- USER_MANAGER). Login admin, password admin (the password policy is off until enabled).
+-- clsOperatore.CheckDatabase does not create (it creates the passwords and the views itself at start),
+-- plus the rows a first start needs: one operator in the SUPERUSER group, which holds the operation ALL
+-- (so also USER_MANAGER). Login admin, password admin (the password policy is off until enabled).
 
 CREATE SEQUENCE SEQ_OPERATORI START WITH 2 INCREMENT BY 1;
 
@@ -140,4 +139,20 @@ CREATE TABLE IF NOT EXISTS MM_CASSE_BOX_CONC (
 );
 
 INSERT INTO OPERATORI (IDOPERATORE, LOGIN, PASSWORD, NOME, COGNOME) VALUES (1, 'admin', 'admin', 'Amministratore', 'Operatori');
+
+-- The groups as CheckDatabase makes them on a new install (its layout), with SUPERUSER under the id the
+-- EVOLUTION schema gives it (db/evolution/015_EvolutionMain.sql): 028 writes an operator's group links into
+-- EVOLUTION by CINEMA's ids, so a group has one id in both.
+CREATE TABLE GRUPPI_OPERATORI (IDGRUPPO NUMBER NOT NULL, NOME VARCHAR2(50) NOT NULL, IDPARENT NUMBER DEFAULT 0 NOT NULL);
+CREATE TABLE GRUPPI_OPERATORI_LINK (IDGRUPPO NUMBER NOT NULL, IDOPERATORE NUMBER NOT NULL);
+CREATE TABLE OPERAZIONI_ABILITATE_GRUPPI (IDOPERAZIONE VARCHAR2(50) NOT NULL, IDGRUPPO NUMBER NOT NULL);
+CREATE TABLE OPERAZIONI (IDOPERAZIONE VARCHAR2(50) NOT NULL, DESCRIZIONE VARCHAR2(100) NOT NULL);
+INSERT INTO OPERAZIONI (IDOPERAZIONE, DESCRIZIONE) VALUES ('ALL', 'TUTTE LE OPERAZIONI');
+INSERT INTO GRUPPI_OPERATORI (IDGRUPPO, NOME) VALUES (2, 'SUPERUSER');
+INSERT INTO GRUPPI_OPERATORI_LINK (IDGRUPPO, IDOPERATORE) VALUES (2, 1);
+INSERT INTO OPERAZIONI_ABILITATE_GRUPPI (IDOPERAZIONE, IDGRUPPO) VALUES ('ALL', 2);
+
+-- The suite runs the shop schema, whose tills log operators in from EVOLUTION: 028 keeps them there too
+-- (CheckDatabase writes DISABILITATO only where the flag is missing).
+INSERT INTO PARAMETRI_CASSA (PROPERTY_NAME, PROPERTY_VALUE) VALUES ('EVOLUTION_ENABLED', 'ABILITATO');
 COMMIT;

@@ -26,3 +26,12 @@ BEGIN
 END;
 /
 DELIMITER ;
+
+-- An operator's bar code, magnetic stripe and badge, as CINEMA holds them (db/cinema/007_ClasseOperatore.sql):
+-- 028 writes them here too (codici_operatori@dblink_evolution) when EVOLUTION_ENABLED, and the till reads them.
+CREATE TABLE CODICI_OPERATORI (
+  IDOPERATORE     NUMBER NOT NULL,
+  BAR_CODE        VARCHAR2(100),
+  BANDA_MAGNETICA VARCHAR2(200),
+  OGGETTO         BLOB
+);

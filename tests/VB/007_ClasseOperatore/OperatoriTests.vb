@@ -8,8 +8,9 @@ End Class
 
 ''' <summary>
 ''' 007's jobs on the CINEMA schema of the stand-in, after the start code that 028 runs
-''' (clsOperatore.CheckDatabase, clsOperazione.CheckTableOperazioni). The seeded operator admin/admin
-''' is in SUPERUSER, which holds every operation.
+''' (clsOperatore.CheckDatabase, clsOperazione.CheckTableOperazioni) and the shop's (EVOLUTION), where the
+''' operators are kept too (EVOLUTION_ENABLED). The seeded operator admin/admin is in SUPERUSER, which holds
+''' every operation.
 ''' </summary>
 <Collection("Operatori CINEMA")>
 Public Class OperatoriTests
@@ -20,13 +21,26 @@ Public Class OperatoriTests
     Private oNew As clsOperatore
 
     Public Sub New()
+        Negozio().Close()
         clsOperatore.CheckDatabase(oConn, False)
         clsOperazione.CheckTableOperazioni(oConn)
     End Sub
 
+    ''' <summary>The shop's schema as its start leaves it (009's schema check, the operators' CheckDatabase): the operators
+    ''' saved on CINEMA are written there too.</summary>
+    Friend Shared Function Negozio() As IConnection
+        Dim oShop = Db009.OpenChecked()
+        clsOperatore.CheckDatabase(oShop, True)
+        Return oShop
+    End Function
+
+    ''' <summary>The CINEMA tables and their EVOLUTION copies that hold an operator's rows.</summary>
+    Friend Shared ReadOnly aTabelleOperatore As String() = {"gruppi_operatori_link", "pwd_operatori", "storico_pwd_operatori", "codici_operatori", "operatori_concession", "mm_sessioni", "log_user_admin", "operatori",
+        "evolution.gruppi_operatori_link", "evolution.pwd_operatori", "evolution.codici_operatori", "evolution.operatori"}
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If oNew IsNot Nothing AndAlso oNew.IdOperatore > 0 Then
-            For Each cTab As String In {"gruppi_operatori_link", "pwd_operatori", "storico_pwd_operatori", "mm_sessioni", "log_user_admin", "operatori"}
+            For Each cTab As String In aTabelleOperatore
                 oConn.ExecuteNonQuery("delete from " & cTab & " where idoperatore = :pID", New clsParameters(":pID", oNew.IdOperatore))
             Next
         End If

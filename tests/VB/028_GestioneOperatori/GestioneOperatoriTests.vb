@@ -16,17 +16,23 @@ Public Class GestioneOperatoriTests
     Private ReadOnly oConn As Priradex.Data.oracle.CConnectionOracle = TestDb.Open("cinema")
     Private ReadOnly cTag As String = Guid.NewGuid().ToString("N").Substring(0, 8)
     Private ReadOnly oSaved As New Dictionary(Of String, Object)
+    ''' <summary>Where the settings stand: table, name column, value column.</summary>
+    Private Shared ReadOnly aParametri As String()() = {New String() {"parametri_cassa", "property_name", "property_value"}, New String() {"evolution.proprieta_generali", "proprieta", "valore"}}
     Private ReadOnly aOperatori As New List(Of Long)
     Private ReadOnly aGruppi As New List(Of clsGruppoOperatori)
     Private ReadOnly aMessages As New List(Of String)
     Private ReadOnly tmrBoxes As New Timer With {.Interval = 100}
 
     Public Sub New()
+        OperatoriTests.Negozio().Close()
         clsOperatore.CheckDatabase(oConn, False)
         clsOperazione.CheckTableOperazioni(oConn)
+        ' the settings, and the shop's copies of them that the settings screen writes (EVOLUTION_ENABLED)
         For Each cName As String In {"CECHK_AND_CAMBIO_PASSWORD", "GG_SCADENZA_PASSWORD", "DAY_ASK_CHG_PWD", "HM_STORICAL_PWD_COMP", "MINLENGHT_PWD_POLICY", "HIERARCHY_USERS", "PRELIEVO_CASH_MANAGER", "CONCESSION_ENABLED", "CONCESSION_NCR"}
-            Dim rs As IRecordSet = oConn.ExecuteQuery("select property_value from parametri_cassa where property_name = :pN", New clsParameters(":pN", cName))
-            oSaved(cName) = If(rs.EOF, Nothing, rs.Fields("property_value").Value)
+            For Each cTab In aParametri
+                Dim rs As IRecordSet = oConn.ExecuteQuery("select " & cTab(2) & " from " & cTab(0) & " where " & cTab(1) & " = :pN", New clsParameters(":pN", cName))
+                oSaved(cTab(0) & "|" & cName) = If(rs.EOF, Nothing, rs.Fields(0).Value)
+            Next
         Next
         ' every message box the screens raise is closed and its text kept
         AddHandler tmrBoxes.Tick, Sub()
@@ -41,11 +47,12 @@ Public Class GestioneOperatoriTests
     Public Sub Dispose() Implements IDisposable.Dispose
         tmrBoxes.Dispose()
         For Each kv In oSaved
-            oConn.ExecuteNonQuery("delete from parametri_cassa where property_name = :pN", New clsParameters(":pN", kv.Key))
+            Dim cTab = aParametri.First(Function(t) kv.Key.StartsWith(t(0) & "|"))
+            Dim oPars As New clsParameters(":pN", kv.Key.Substring(cTab(0).Length + 1))
+            oConn.ExecuteNonQuery("delete from " & cTab(0) & " where " & cTab(1) & " = :pN", oPars)
             If kv.Value IsNot Nothing AndAlso Not IsDBNull(kv.Value) Then
-                Dim oPars As New clsParameters(":pN", kv.Key)
                 oPars.Add(":pV", kv.Value)
-                oConn.ExecuteNonQuery("insert into parametri_cassa (property_name, property_value) values (:pN, :pV)", oPars)
+                oConn.ExecuteNonQuery("insert into " & cTab(0) & " (" & cTab(1) & ", " & cTab(2) & ") values (:pN, :pV)", oPars)
             End If
         Next
         For Each oGruppo In aGruppi
@@ -54,7 +61,7 @@ Public Class GestioneOperatoriTests
             oGruppo.Delete()
         Next
         For Each nId In aOperatori
-            For Each cTab As String In {"gruppi_operatori_link", "pwd_operatori", "codici_operatori", "operatori_concession", "log_user_admin", "operatori"}
+            For Each cTab As String In OperatoriTests.aTabelleOperatore
                 oConn.ExecuteNonQuery("delete from " & cTab & " where idoperatore = :pID", New clsParameters(":pID", nId))
             Next
         Next
@@ -135,6 +142,51 @@ Public Class GestioneOperatoriTests
         Assert.Equal("Accesso negato.", cHelp)
         Db008.WhenShown(Of frmLogin)(Sub(f) Ctl(Of Button)(f, "btnEXIT").PerformClick())
         Assert.Null(clsMakeLogin.GetOperatore(oConn, "Accesso"))
+    End Sub
+
+    ''' <summary>Two operators made here (frmOperatore as the operators' list opens it for a new one), one put in SUPERUSER:
+    ''' both reach the shop's till (013's login for a sale, on EVOLUTION), which lets the SUPERUSER one in and refuses the
+    ''' other the sale (SALE_CONCESSION).</summary>
+    <Fact>
+    Public Sub OperatorsMadeHereLogInAtTheShopsTill()
+        Dim aHelp As New List(Of String)
+        Dim oShop As IConnection = OperatoriTests.Negozio()
+        Try
+            For Each cNome In {"capo", "cassa"}
+                Using f As New frmOperatore(oConn, 0, 1)
+                    f.Show()
+                    Ctl(Of TextBox)(f, "txtLOGIN").Text = cNome & cTag
+                    Ctl(Of TextBox)(f, "txtPASSWORD").Text = "Pwd" & cNome & cTag
+                    Ctl(Of TextBox)(f, "txtNOME").Text = cNome
+                    Ctl(Of TextBox)(f, "txtCOGNOME").Text = "T028"
+                    If cNome = "capo" Then
+                        Db008.WhenShown(Of frmScegliGruppo)(Sub(g)
+                                                                Dim lst = Ctl(Of ListBox)(g, "lstGruppi")
+                                                                lst.SelectedItem = lst.Items.Cast(Of clsGruppoOperatori).Single(Function(x) x.Nome = "SUPERUSER")
+                                                            End Sub)
+                        Ctl(Of Button)(f, "btnAdd").PerformClick()
+                    End If
+                    Ctl(Of Button)(f, "btnSave").PerformClick()
+                End Using
+                aOperatori.Add(CLng(oConn.ExecuteQuery("select idoperatore from operatori where login = '" & cNome & cTag & "'").Rows(0)(0)))
+            Next
+            Assert.Empty(aMessages)
+            Dim pc = Till013.NewPc(oShop)
+            Assert.True(pc.Login())
+            For Each cNome In {"capo", "cassa"}
+                Using f As New EvBox.frmLoginUser(oShop, pc, 0, "SALE_CONCESSION")
+                    f.Show()
+                    Ui012.Invoke(f, "OnActivated", EventArgs.Empty)
+                    CType(Till013.TillCtl(f, "txtLOGIN"), TextBox).Text = cNome & cTag
+                    CType(Till013.TillCtl(f, "txtPASSWORD"), TextBox).Text = "Pwd" & cNome & cTag
+                    Ui012.Invoke(f, "btnOK_Click", Nothing, Nothing)
+                    aHelp.Add(f.DialogResult.ToString & " " & CType(Till013.TillCtl(f, "lblHelp"), Control).Text)
+                End Using
+            Next
+        Finally
+            oShop.Close()
+        End Try
+        Assert.Equal({"OK ", "None Operazione non consentita."}, aHelp)
     End Sub
 
     <Fact>
