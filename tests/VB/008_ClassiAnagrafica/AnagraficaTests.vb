@@ -91,11 +91,10 @@ Public Class AnagraficaTests
         Dim oConn = Open008()
         Using f As New frmAnagrafica(oConn, True)
             f.Show() : Activate(f)
-            Dim dgv = Ctl(Of DataGridView)(f, "dgvANAGRAFICA")
-            Dim nCol = dgv.Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.DataPropertyName = "DESCR").Index
-            Dim aListed = dgv.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(nCol).Value.ToString()).ToList()
-            For Each cDescr In {"AZIENDA", "CLIENTE GENERICO", "FORNITORE GENERICO", "FILIALE"}
-                Assert.Contains(cDescr, aListed)
+            ' the company, the generic customer and supplier, the branch (their names are the user's to change)
+            Dim aListed = Ctl(Of DataGridView)(f, "dgvANAGRAFICA").Rows.Cast(Of DataGridViewRow)().Select(Function(r) CLng(r.Cells(0).Value)).ToList()
+            For Each nId In {1L, 2L, 3L, 15L}
+                Assert.Contains(nId, aListed)
             Next
         End Using
     End Sub

@@ -23,6 +23,15 @@ Public Class EditArticoloTests
         Return f
     End Function
 
+    ''' <summary>Deletes the articles named cDescr... with their price lists (a price list of no article stops a propagation).</summary>
+    Private Shared Sub Elimina(oConn As IConnection, cDescr As String)
+        For Each cSql In {"delete from LISTINO where IDLISTINO in (select IDLISTINO from LISTINI_ARTICOLI where IDARTICOLO in (select IDARTICOLO from ARTICOLI where DESCR like :pD))",
+                          "delete from LISTINI_ARTICOLI where IDARTICOLO in (select IDARTICOLO from ARTICOLI where DESCR like :pD)",
+                          "delete from ARTICOLI where DESCR like :pD"}
+            oConn.ExecuteNonQuery(cSql, New clsParameters(":pD", cDescr & "%"))
+        Next
+    End Sub
+
     Private Shared Sub Save(f As frmEditArticolo, answer As DialogResult, messages As List(Of String))
         Dim tmr = Ui012.AnswerBoxes(answer, messages)
         Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) b.Name = "btnSAVE").PerformClick()
@@ -33,7 +42,7 @@ Public Class EditArticoloTests
     Public Sub NewArticleIsSavedAndReloads()
         Dim oConn As IConnection = Db009.OpenChecked()
         Db009.ArticoloDiProva(oConn)
-        oConn.ExecuteNonQuery("delete from ARTICOLI where DESCR like 'ARANCIATA%'")
+        Elimina(oConn, "ARANCIATA")
         Dim msgs As New List(Of String)
         Using f = Fill(oConn, "ARANCIATA", "ARA33")
             Save(f, DialogResult.Yes, msgs)
@@ -43,7 +52,7 @@ Public Class EditArticoloTests
             Assert.Equal("ARANCIATA 33CL", oArt.Nome)
             Assert.Equal(9100L, oArt.Categoria.IdCategoria)
         End Using
-        oConn.ExecuteNonQuery("delete from ARTICOLI where DESCR like 'ARANCIATA%'")
+        Elimina(oConn, "ARANCIATA")
         oConn.Close()
     End Sub
 
