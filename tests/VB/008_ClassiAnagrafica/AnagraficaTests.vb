@@ -84,6 +84,20 @@ Public Class AnagraficaTests
             Assert.Equal(0, dgv.Rows.Count)
         End Using
     End Sub
+
+    ''' <summary>The browser as 015's registry entry opens it lists the new database's own records, enabled.</summary>
+    <Fact>
+    Public Sub BrowserListsTheNewDatabasesRecords()
+        Dim oConn = Open008()
+        Using f As New frmAnagrafica(oConn, True)
+            f.Show() : Activate(f)
+            ' the company, the generic customer and supplier, the branch (their names are the user's to change)
+            Dim aListed = Ctl(Of DataGridView)(f, "dgvANAGRAFICA").Rows.Cast(Of DataGridViewRow)().Select(Function(r) CLng(r.Cells(0).Value)).ToList()
+            For Each nId In {1L, 2L, 3L, 15L}
+                Assert.Contains(nId, aListed)
+            Next
+        End Using
+    End Sub
 End Class
 
 <Collection("WinForms")>
