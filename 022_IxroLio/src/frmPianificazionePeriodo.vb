@@ -494,7 +494,7 @@ Public Class frmPianificazionePeriodo
         ' With no windows, one full-day window from 00.00 to 23.59 is added to the list itself, so
         ' it stays visible after a test or a save.
         If Me.ListViewFasce.Items.Count = 0 Then
-            Me.ListViewFasce.Items.Add(New clsItemFasciaOraria(New clsFasciaOraria(CDate("01-01-2000 00.00"), CDate("01-01-2000 23.59"))))
+            Me.ListViewFasce.Items.Add(New clsItemFasciaOraria(New clsFasciaOraria(New Date(2000, 1, 1, 0, 0, 0), New Date(2000, 1, 1, 23, 59, 0))))
         End If
         For Each FasciaOraria As clsItemFasciaOraria In Me.ListViewFasce.Items
             Me.PianificaGiorni.PianificazioneOraria.Add(FasciaOraria.Fascia)
@@ -537,8 +537,8 @@ Public Class frmPianificazionePeriodo
     Private oCurrentSelectedItemFasce As clsItemFasciaOraria = Nothing
     Private Sub btnAddFascia_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddFascia.Click
         Me.oCurrentSelectedItemFasce = Nothing
-        Me.dtTimeStart.Value = CDate("01-01-2000 00.00")
-        Me.dtTimeStop.Value = CDate("01-01-2000 23.59")
+        Me.dtTimeStart.Value = New Date(2000, 1, 1, 0, 0, 0)
+        Me.dtTimeStop.Value = New Date(2000, 1, 1, 23, 59, 0)
         PanelEdit.Enabled = True
         Me.ListViewFasce.SelectedItems.Clear()
         Me.dtTimeStart.Select()

@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports clsLibEvoTaskBase
 Imports IxroLio
 Imports SyviRex
@@ -71,5 +72,50 @@ Public Class RunnerTests
         Assert.Equal("COUNTING:pass", cMessages)
         ' the slot fired once: it is not due again the same day
         Assert.Equal(0, oRunner.Pianifica.GetNow.Count)
+    End Sub
+
+    ''' <summary>
+    ''' Pianifica on an Italian desktop, as SyviRex opens the list on its CINEMA connection: Nuovo saves the editor's
+    ''' schedule as it opens (every day, the whole day), Modifica takes one day of the month out of it; the schedule that
+    ''' SyviRex reads back for a task (GetPianificazione, as LoadRunners does) is the edited one and is due now.
+    ''' </summary>
+    <Fact>
+    Public Sub ScheduleMadeAndEditedFromPianifica()
+        Dim oCulture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
+        Dim oConn = TestDb.Open("cinema")
+        Dim nId As Long = 0
+        Dim nDay As Integer = If(Now.Day = 1, 2, 1) ' a day of the month that is not today
+        Try
+            Using oList As New frmListPianificazioni(oConn), oRunning As New frmPriradexRunning(True)
+                oList.Show()
+                Dim nLast As Long = oConn.ExecuteQuery("select nvl(max(idpianifica), 0) from pianificazione").Rows(0)(0)
+                Ui017.Dialogs(DialogResult.OK, New Dictionary(Of String, Action(Of Form)) From {
+                    {"frmPianificazionePeriodo", Sub(f) Ui012.Find(Of Button)(f, Function(b) b.Name = "btnOK").PerformClick()}},
+                    Sub() Ui012.Find(Of Button)(oList, Function(b) b.Name = "btnNEW").PerformClick())
+                nId = oConn.ExecuteQuery("select nvl(max(idpianifica), 0) from pianificazione").Rows(0)(0)
+                Assert.True(nId > nLast)
+
+                Ui012.Find(Of ListView)(oList).Items.Cast(Of clsItemPianificazione).Single(Function(i) i.Pianificazione.IdPianifica = nId).Selected = True
+                Ui017.Dialogs(DialogResult.OK, New Dictionary(Of String, Action(Of Form)) From {
+                    {"frmPianificazionePeriodo", Sub(f)
+                                                     Ui012.Find(Of CheckBox)(f, Function(c) c.Name = "chkGGMesi").Checked = True
+                                                     Ui012.Find(Of CheckedListBox)(f, Function(c) c.Name = "chkGiorniMese").SetItemChecked(nDay - 1, False)
+                                                     Ui012.Find(Of Button)(f, Function(b) b.Name = "btnOK").PerformClick()
+                                                 End Sub}},
+                    Sub() Ui012.Find(Of Button)(oList, Function(b) b.Name = "btnEDIT").PerformClick())
+
+                oRunning.ConnectionPianificazione = oConn
+                Dim oSchedule As clsPianificaGiorni = Ui012.Invoke(oRunning, "GetPianificazione", nId)
+                Assert.Equal(30, oSchedule.GiorniMese.Count)
+                Assert.False(oSchedule.GiorniMese.Contains(nDay.ToString))
+                Assert.True(oSchedule.GetNow.Count > 0)
+            End Using
+        Finally
+            oConn.ExecuteNonQuery("delete from pianificazione_orari where idpianifica = " & nId, True)
+            oConn.ExecuteNonQuery("delete from pianificazione where idpianifica = " & nId, True)
+            oConn.Close()
+            Threading.Thread.CurrentThread.CurrentCulture = oCulture
+        End Try
     End Sub
 End Class
