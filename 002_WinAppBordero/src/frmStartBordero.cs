@@ -213,7 +213,7 @@ namespace WinAppBordero
                 if (quota.IsQuotaDEM) (config.QuoteDEM = config.QuoteDEM ?? new List<clsBordQuota>()).Add(quota);
                 else (config.AltreQuote = config.AltreQuote ?? new List<clsBordQuota>()).Add(quota);
                 Configurazione = config;
-                lstQuote.SelectedIndex = lstQuote.Items.Count - 1;
+                lstQuote.SelectedItem = lstQuote.Items.Cast<QuotaItem>().First(i => i.Quota == quota);
             }
             frmDescr.Dispose();
         }

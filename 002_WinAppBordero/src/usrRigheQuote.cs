@@ -1058,11 +1058,20 @@ namespace WinAppBordero
             }
             else
             {
-                clsRigaQuotaView toAdd = new clsRigaQuotaView(new libBordero.Bordero.clsBordQuotaRiga());
+                var riga = new libBordero.Bordero.clsBordQuotaRiga();
+                clsRigaQuotaView toAdd = new clsRigaQuotaView(riga);
                 toAdd.Riga = Quota.Righe != null && Quota.Righe.Count > 0 ? Quota.Righe.Max(w => w.Riga) + 1 : 1;
-                // The same view instance is added to Quota.Righe and to the binding source.
-                Quota.Righe.Add(toAdd);
+                // The quota holds the row, the binding source its view, as AssignData has them.
+                Quota.Righe.Add(riga);
                 bindingSource.Add(toAdd);
+            }
+            // The first row of an empty quota gives the list its type; Mono's grid makes no columns
+            // for it until it is bound again.
+            if (dgvRighe.Columns.Count == 0)
+            {
+                dgvRighe.DataSource = null;
+                dgvRighe.DataSource = bindingSource;
+                AssignColHeaders();
             }
 
             ResizeGrid();
@@ -1084,8 +1093,8 @@ namespace WinAppBordero
                 }
                 else
                 {
-                    var toDelView = (libBordero.Bordero.clsBordQuotaRiga)dgvRighe.Rows[rowIndex].DataBoundItem;
-                    Quota.Righe.Remove(toDelView);
+                    var toDelView = (clsRigaQuotaView)dgvRighe.Rows[rowIndex].DataBoundItem;
+                    Quota.Righe.Remove(toDelView.subObject);
                     bindingSource.Remove(toDelView);
                 }
             }
@@ -1219,7 +1228,7 @@ namespace WinAppBordero
             /// The wrapped row. The private constructor below leaves it unset, so views are built
             /// only through the public constructor, which supplies it.
             /// </summary>
-            private libBordero.Bordero.clsBordQuotaRiga subObject { get; set; }
+            internal libBordero.Bordero.clsBordQuotaRiga subObject { get; set; }
 
             public new long Riga
             {

@@ -20,39 +20,11 @@ namespace Tests.MultiCalendListino
         const long IdArticolo = 39001, IdListino = 39001;
 
         /// <summary>Answers the price job's dialogs: the first VAT rate, the given price, Yes to each confirmation.</summary>
-        static Timer Answer(string price)
-        {
-            var handled = new HashSet<Form>();
-            var tmr = new Timer { Interval = 100 };
-            tmr.Tick += (s, e) =>
-            {
-                foreach (Form f in Application.OpenForms.Cast<Form>().Where(x => x.Visible && !handled.Contains(x)).ToList())
-                {
-                    string kind = f.GetType().Name;
-                    Action act = null;
-                    if (kind == "MessageBoxForm")
-                        act = () => f.DialogResult = DialogResult.Yes;
-                    else if (kind == "frmGetIva")
-                        act = () => { Find<ComboBox>(f).SelectedIndex = 0; Conferma(f).PerformClick(); };
-                    else if (kind == "frmSetValue")
-                        act = () => { Find<TextBox>(f).Text = price; Conferma(f).PerformClick(); };
-                    if (act == null)
-                        continue;
-                    handled.Add(f);
-                    f.BeginInvoke(act); // out of the tick, so that the next dialog's loop ticks again
-                }
-            };
-            tmr.Start();
-            return tmr;
-        }
-
-        static T Find<T>(Control root) where T : Control
-        {
-            foreach (Control c in root.Controls)
-                if ((c as T ?? Find<T>(c)) is T found)
-                    return found;
-            return null;
-        }
+        static Timer Answer(string price) => Dialogs.Answer(f =>
+            f.GetType().Name == "MessageBoxForm" ? () => f.DialogResult = DialogResult.Yes
+            : f.GetType().Name == "frmGetIva" ? () => { Dialogs.Find<ComboBox>(f).SelectedIndex = 0; Conferma(f).PerformClick(); }
+            : f.GetType().Name == "frmSetValue" ? () => { Dialogs.Find<TextBox>(f).Text = price; Conferma(f).PerformClick(); }
+            : (Action)null);
 
         static Button Conferma(Form f) => f.Controls.Cast<Control>().SelectMany(p => p.Controls.OfType<Button>()).First(b => b.Text == "Conferma");
 
