@@ -16,8 +16,9 @@ namespace WServiceVelmeVexConsole
             {
                 Application.EnableVisualStyles();
                 var frm = new LibVelmevex.frmTrasparentConsole();
-                // Blocks until the console window closes, so the shutdown below follows it.
-                frm.ShowDialog();
+                // Runs until the host closes (its tray menu's Esci). A modal loop here would take all
+                // input under Mono from the console window that the host opens beside it.
+                Application.Run(frm);
             }
             ProjectData.EndApp();
         }

@@ -3,7 +3,7 @@
 ''' the installutil of its settings (this machine: the stand-in), "-U" removes it.
 ''' </summary>
 Public Class InstallerTests
-    Private Shared Function Root() As String
+    Friend Shared Function Root() As String
         Dim cDir As String = IO.Path.GetDirectoryName(GetType(InstallerTests).Assembly.Location)
         Do Until IO.File.Exists(IO.Path.Combine(cDir, "Evolution.sln"))
             cDir = IO.Path.GetDirectoryName(cDir)
@@ -11,7 +11,7 @@ Public Class InstallerTests
         Return cDir
     End Function
 
-    Private Shared Sub RunInstaller(cCommand As String, cServices As String)
+    Friend Shared Sub RunInstaller(cCommand As String, cServices As String)
         Dim cExe As String = IO.Directory.GetFiles(IO.Path.Combine(Root(), "023_WServiceSysGinst/src/bin"), "WServiceSysGinst.exe", IO.SearchOption.AllDirectories).First()
         Dim oStart As New ProcessStartInfo("mono", """" & cExe & """ " & cCommand) With {.UseShellExecute = False, .WorkingDirectory = Root()}
         oStart.EnvironmentVariables("EV_SERVICES_DIR") = cServices

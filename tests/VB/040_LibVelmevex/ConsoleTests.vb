@@ -1,0 +1,57 @@
+''' <summary>
+''' The service console as its shortcut starts it, from the service's folder (027), on the service installed by the
+''' installer (023) in a registry of the test's own: Avvia starts the service; Ferma asks for an administrator of the
+''' cinema schema (AMMINISTRATORI), refuses a wrong password and stops the service for the right one.
+''' </summary>
+Public Class ConsoleTests
+    ''' <summary>Ferma, then the login and the password typed into the two administrator boxes in turn.</summary>
+    Private Shared Sub Ferma(p As Process, cLogin As String, cPassword As String)
+        XDisplay.Click(XDisplay.WaitWindow(p, Function(n) n = "Ferma", 10))
+        Dim wBox As IntPtr = IntPtr.Zero
+        For Each cText In {cLogin, cPassword}
+            Dim wPrevious = wBox
+            wBox = XDisplay.WaitWindow(p, Function(n) n = "Utente Amministratore", 30, True)
+            For i = 1 To 40
+                If wBox <> wPrevious Then Exit For
+                Threading.Thread.Sleep(250)
+                wBox = XDisplay.WaitWindow(p, Function(n) n = "Utente Amministratore", 30, True)
+            Next
+            Assert.NotEqual(IntPtr.Zero, wBox)
+            XDisplay.Activate(wBox)
+            Threading.Thread.Sleep(1000)
+            XDisplay.Type(wBox, cText & vbCr)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub FermaStopsTheServiceForAnAdministratorOnly()
+        Dim cServices As String = IO.Path.Combine(IO.Path.GetTempPath(), "ev-services-" & Guid.NewGuid.ToString("N"))
+        ' the service host's lock file stands while the service runs
+        Dim cLock As String = IO.Path.Combine(cServices, "WServiceVelmeVex.lock")
+        Dim p As Process = Nothing
+        Try
+            InstallerTests.RunInstaller("-I", cServices)
+            p = XDisplay.StartProgram(IO.Path.Combine(InstallerTests.Root(), "stubs/WServiceVelmeVex/bin/Release/net48/WServiceVelmeVexConsole.exe"),
+                                      New Dictionary(Of String, String) From {{"EV_SERVICES_DIR", cServices}})
+            Dim wAvvia = XDisplay.WaitWindow(p, Function(n) n = "Avvia", 60)
+            Assert.NotEqual(IntPtr.Zero, wAvvia)
+            XDisplay.Activate(XDisplay.TopLevel(wAvvia))
+            Threading.Thread.Sleep(1000)
+            XDisplay.Click(wAvvia)
+            Assert.NotEqual(IntPtr.Zero, XDisplay.WaitWindow(p, Function(n) n.EndsWith(" Running"), 30))
+            Assert.True(IO.File.Exists(cLock))
+
+            Ferma(p, "admin", "sbagliata")
+            Assert.Equal(IntPtr.Zero, XDisplay.WaitWindow(p, Function(n) n.EndsWith(" Stopped"), 5))
+            Assert.True(IO.File.Exists(cLock))
+
+            Ferma(p, "admin", "admin")
+            Assert.NotEqual(IntPtr.Zero, XDisplay.WaitWindow(p, Function(n) n.EndsWith(" Stopped"), 30))
+            Assert.False(IO.File.Exists(cLock))
+        Finally
+            If p IsNot Nothing AndAlso Not p.HasExited Then p.Kill()
+            InstallerTests.RunInstaller("-U", cServices)
+            IO.Directory.Delete(cServices, True)
+        End Try
+    End Sub
+End Class
