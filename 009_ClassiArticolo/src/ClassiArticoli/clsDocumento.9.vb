@@ -105,6 +105,11 @@ Partial Public Class clsDocumento
         clsDocumento_BollaTrasferimento = DocumentoBollaDiUscitaTrasferimento
         INVENTARIO_PROVVISORIO = DocumentoINVENTARIO_PROVVISORIO
         InventarioProvvisorio = DocumentoINVENTARIO_PROVVISORIO
+        ' 014's inventory (MdlDocEntrataUscita.Inventario): a first count opens a provisional inventory
+        ' (012 frmInventario saves it as INVENTARIO_PROVVISORIO), a count over an open one closes it as the
+        ' definitive inventory, whose list also shows the provisional ones.
+        InventarioAnteprima = DocumentoINVENTARIO_PROVVISORIO
+        DocSottoscortaAnteprima = DocumentoINVENTARIO
         EntrataAuto = DocumentoENTRATA_MERCE_AUTOMATICA
         Bolla_Di_Entrata_Merce_Per_Giacenza_Negativa = DocumentoENTRATA_MERCE_AUTOMATICA
         OrdineFornitore = DocumentoORDINE_FORNITORE
@@ -120,13 +125,11 @@ Partial Public Class clsDocumento
         Accredito = 70
         FattureDaPagare = 72
         BolleAccompagnato = 74
-        InventarioAnteprima = 76
         InventarioScarico = 78
         InventarioVENDITA = 80
         SCARICO_INVENTARIO = 82
         SCARICO_INVENTARIO_VENDITA = 84
         MOV_STORAGE = 86
-        DocSottoscortaAnteprima = 88
         EntrATConsAperto = 90
         EntrATResiAperto = 92
         PrenotazioneMerceInterna = 94

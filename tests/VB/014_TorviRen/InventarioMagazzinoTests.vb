@@ -2,30 +2,36 @@ Imports System.Windows.Forms
 Imports Priradex.Data
 Imports ClassiArticolo.ClassiArticoli
 Imports MelnoTia
+Imports TorviRen
 
-''' <summary>Inventario from 014's warehouse menu: counting in 012's frmInventario and saving the type-20 document.</summary>
+''' <summary>015's Magazzino > Inventario: 014's inventory job, counting in 012's frmInventario.</summary>
 <Collection("WinForms")>
 Public Class InventarioMagazzinoTests
 
-    ''' <summary>Stock article 9701 (purchase price 1.20 from supplier 3, 10 in stock from a goods-in note) and
-    ''' 9702 (no purchase price); returns the first date later than every stock document.</summary>
+    ''' <summary>Stock articles 9701 (purchase price 1.20 from supplier 3, 27 in stock from a goods-in note), 9703 (as 9701,
+    ''' 15 in stock) and 9702 (no purchase price); returns the first date later than every stock document.</summary>
     Private Shared Function Articoli(oConn As IConnection) As Date
         Db009.ArticoloDiProva(oConn)
         ' earlier runs' notes and counts of these articles go first
-        For Each cSql In {"delete from MOVIMENTI where IDARTICOLO in (9701, 9702)", "delete from MOVIMENTI_PROV where IDARTICOLO in (9701, 9702)",
-                          "delete from DOCUMENTI where IDDOC in (select IDDOC from VENDITE where IDARTICOLO in (9701, 9702))",
-                          "delete from VENDITE where IDARTICOLO in (9701, 9702)", "delete from LISTINO where IDLISTINO in (9711, 9712)", "delete from LISTINI_ARTICOLI where IDARTICOLO in (9701, 9702)",
-                          "delete from ARTICOLI where IDARTICOLO in (9701, 9702)", "delete from ARTICOLI_TIPO_CAUSALE where IDARTICOLO in (9701, 9702)",
-                          "delete from GIACENZE where IDARTICOLO in (9701, 9702)", "delete from FORNITORI_ABITUALI where IDARTICOLO in (9701, 9702)",
+        For Each cSql In {"delete from MOVIMENTI where IDARTICOLO in (9701, 9702, 9703)", "delete from MOVIMENTI_PROV where IDARTICOLO in (9701, 9702, 9703)",
+                          "delete from DOCUMENTI where IDDOC in (select IDDOC from VENDITE where IDARTICOLO in (9701, 9702, 9703))",
+                          "delete from VENDITE where IDARTICOLO in (9701, 9702, 9703)", "delete from LISTINO where IDLISTINO in (9711, 9712, 9713, 9714)", "delete from LISTINI_ARTICOLI where IDARTICOLO in (9701, 9702, 9703)",
+                          "delete from ARTICOLI where IDARTICOLO in (9701, 9702, 9703)", "delete from ARTICOLI_TIPO_CAUSALE where IDARTICOLO in (9701, 9702, 9703)",
+                          "delete from GIACENZE where IDARTICOLO in (9701, 9702, 9703)", "delete from FORNITORI_ABITUALI where IDARTICOLO in (9701, 9702, 9703)",
                           "insert into ARTICOLI (IDARTICOLO, DESCR, NOME, CODICE, IDUDM, SCALA_UDM, IDCATEGORIA, IDTIPO_GIACENZA, IDSTATO, VENDIBILE, DECIMALI, IDMODELLO_ARTICOLO, IDMODELLO_LISTINO) values (9701, 'ARANCIATA', 'ARANCIATA 33CL', 'ARA33', 1, 0, 9100, 1, 0, 0, 0, 0, 0)",
                           "insert into ARTICOLI (IDARTICOLO, DESCR, NOME, CODICE, IDUDM, SCALA_UDM, IDCATEGORIA, IDTIPO_GIACENZA, IDSTATO, VENDIBILE, DECIMALI, IDMODELLO_ARTICOLO, IDMODELLO_LISTINO) values (9702, 'CHINOTTO', 'CHINOTTO 33CL', 'CHI33', 1, 0, 9100, 1, 0, 0, 0, 0, 0)",
                           "insert into LISTINI_ARTICOLI (IDLISTINO, IDARTICOLO, IDANAGRAFICA, IDTIPO_LISTINO, IDVARIANTE, IDVALUTA) values (9711, 9701, 0, 0, 0, 'EUR')",
                           "insert into LISTINO (IDPREZZO, IDLISTINO, IDSTATO, IDIVA, IMPORTO, IMPONIBILE, VAL_IVA, ARROTONDAMENTO, PREZZO_VARIABILE, QTA_MIN, QTA_MAX, QTA_UNI, INIZIO_IDPREZZO) values (9711, 9711, 0, 1, 2.5, 2.05, 0.45, 2, 0, 0, 0, 1, TO_DATE('01-01-2020','DD-MM-YYYY'))",
                           "insert into LISTINI_ARTICOLI (IDLISTINO, IDARTICOLO, IDANAGRAFICA, IDTIPO_LISTINO, IDVARIANTE, IDVALUTA) values (9712, 9701, 3, 1, 0, 'EUR')",
-                          "insert into LISTINO (IDPREZZO, IDLISTINO, IDSTATO, IDIVA, IMPORTO, IMPONIBILE, VAL_IVA, ARROTONDAMENTO, PREZZO_VARIABILE, QTA_MIN, QTA_MAX, QTA_UNI, INIZIO_IDPREZZO) values (9712, 9712, 0, 1, 1.2, 0.98, 0.22, 2, 0, 0, 0, 1, TO_DATE('01-01-2020','DD-MM-YYYY'))"}
+                          "insert into LISTINO (IDPREZZO, IDLISTINO, IDSTATO, IDIVA, IMPORTO, IMPONIBILE, VAL_IVA, ARROTONDAMENTO, PREZZO_VARIABILE, QTA_MIN, QTA_MAX, QTA_UNI, INIZIO_IDPREZZO) values (9712, 9712, 0, 1, 1.2, 0.98, 0.22, 2, 0, 0, 0, 1, TO_DATE('01-01-2020','DD-MM-YYYY'))",
+                          "insert into ARTICOLI (IDARTICOLO, DESCR, NOME, CODICE, IDUDM, SCALA_UDM, IDCATEGORIA, IDTIPO_GIACENZA, IDSTATO, VENDIBILE, DECIMALI, IDMODELLO_ARTICOLO, IDMODELLO_LISTINO) values (9703, 'GASSOSA', 'GASSOSA 33CL', 'GAS33', 1, 0, 9100, 1, 0, 0, 0, 0, 0)",
+                          "insert into LISTINI_ARTICOLI (IDLISTINO, IDARTICOLO, IDANAGRAFICA, IDTIPO_LISTINO, IDVARIANTE, IDVALUTA) values (9713, 9703, 0, 0, 0, 'EUR')",
+                          "insert into LISTINO (IDPREZZO, IDLISTINO, IDSTATO, IDIVA, IMPORTO, IMPONIBILE, VAL_IVA, ARROTONDAMENTO, PREZZO_VARIABILE, QTA_MIN, QTA_MAX, QTA_UNI, INIZIO_IDPREZZO) values (9713, 9713, 0, 1, 2.5, 2.05, 0.45, 2, 0, 0, 0, 1, TO_DATE('01-01-2020','DD-MM-YYYY'))",
+                          "insert into LISTINI_ARTICOLI (IDLISTINO, IDARTICOLO, IDANAGRAFICA, IDTIPO_LISTINO, IDVARIANTE, IDVALUTA) values (9714, 9703, 3, 1, 0, 'EUR')",
+                          "insert into LISTINO (IDPREZZO, IDLISTINO, IDSTATO, IDIVA, IMPORTO, IMPONIBILE, VAL_IVA, ARROTONDAMENTO, PREZZO_VARIABILE, QTA_MIN, QTA_MAX, QTA_UNI, INIZIO_IDPREZZO) values (9714, 9714, 0, 1, 1.2, 0.98, 0.22, 2, 0, 0, 0, 1, TO_DATE('01-01-2020','DD-MM-YYYY'))"}
             oConn.ExecuteNonQuery(cSql)
         Next
-        For Each nId In {9701, 9702}
+        For Each nId In {9701, 9702, 9703}
             oConn.ExecuteNonQuery("insert into ARTICOLI_TIPO_CAUSALE (IDARTICOLO, TIPO_MOVIMENTO, IDTIPO_CAUSALE) values (:pA, 'E', 1)", New clsParameters(":pA", nId))
             oConn.ExecuteNonQuery("insert into ARTICOLI_TIPO_CAUSALE (IDARTICOLO, TIPO_MOVIMENTO, IDTIPO_CAUSALE) values (:pA, 'U', 2)", New clsParameters(":pA", nId))
         Next
@@ -35,12 +41,13 @@ Public Class InventarioMagazzinoTests
         oEntrata.Destinatario = New clsAnagrafica(1, oConn)
         oEntrata.DestinatarioMerce = oEntrata.Destinatario
         oEntrata.Valuta = clsValuta.GetValutaDefault(oConn)
-        oEntrata.AddRiga(New clsArticolo(9701, oConn), 10, 0)
+        oEntrata.AddRiga(New clsArticolo(9701, oConn), 27, 0)
+        oEntrata.AddRiga(New clsArticolo(9703, oConn), 15, 0)
         For Each r As clsRigaDocumento In oEntrata.Righe
             r.IdCategoriaDestinatarioMerce = 2
         Next
         Assert.True(oEntrata.SaveDocumento())
-        Assert.Equal(10D, New clsArticolo(9701, oConn).GetGiacenza(1, 2))
+        Assert.Equal(27D, New clsArticolo(9701, oConn).GetGiacenza(1, 2))
         Return CDate(Db009.Scalar(oConn, "select greatest(sysdate, (select max(DATA_INS) from V_DOCUMENTI where IDTIP_DOC in (14, 20, 22, 26, 30, 32, 34, 36)), " &
                                          "(select nvl(max(DATA_INS), sysdate) from SCARICO_VENDITE)) from DUAL")).AddSeconds(1)
     End Function
@@ -63,12 +70,16 @@ Public Class InventarioMagazzinoTests
     End Sub
 
     ''' <summary>Runs a job with the shops' Italian locale (the quantity box reads numbers as it writes them),
-    ''' answering its boxes with Yes; gives the boxes' texts.</summary>
-    Private Shared Function Esegui(job As Action) As List(Of String)
+    ''' answering its boxes with Yes but the offer to keep the inventory's workbook (onSave runs then); gives the boxes' texts.</summary>
+    Private Shared Function Esegui(job As Action, Optional onSave As Action = Nothing) As List(Of String)
         Dim msgs As New List(Of String)
         Dim oCulture = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
-        Dim tmr = Ui012.AnswerBoxes(DialogResult.Yes, msgs)
+        Dim tmr = Ui012.AnswerBoxes(Function(cMsg)
+                                        If cMsg <> "Salvare il documento di inventario ?" Then Return DialogResult.Yes
+                                        If onSave IsNot Nothing Then onSave()
+                                        Return DialogResult.No
+                                    End Function, msgs)
         Try
             job()
         Finally
@@ -78,97 +89,127 @@ Public Class InventarioMagazzinoTests
         Return msgs
     End Function
 
-    ''' <summary>Counts in frmInventario as 014's Inventario opens it (the error paths of its save).</summary>
-    Private Shared Function Conta(oConn As IConnection, dData As Date, counts As Dictionary(Of Long, Decimal), ByRef lSaved As Boolean) As List(Of String)
-        Dim lOk As Boolean
-        Dim msgs = Esegui(Sub()
-                              Using f As New frmInventario(oConn, clsDocumento.DefTipiDocumento.InventarioAnteprima, 0, dData)
-                                  f.Show()
-                                  Application.DoEvents()
-                                  Conta(f, counts)
-                                  lOk = f.DialogResult = DialogResult.OK
-                              End Using
-                          End Sub)
-        lSaved = lOk
+    ''' <summary>015's Magazzino > Inventario once per run, as a user: the list of inventories (noted as its title, its new
+    ''' button and its documents "type:id,"), a new count on it, the date (when asked), the count; a list-only run (no
+    ''' counts) leaves the list, and a date or a count the job refuses is given up. screens notes the date dialog and
+    ''' each count's button, workbooks the workbooks 043 has written when the job offers to keep one.</summary>
+    Private Shared Function DaMenu(oConn As IConnection, runs As List(Of Tuple(Of Date, Dictionary(Of Long, Decimal))),
+                                   lists As List(Of String), screens As List(Of String), workbooks As List(Of String)) As List(Of String)
+        ' 014 finds 043's plug-in among the DLLs of the running program's folder (under the test host the host's),
+        ' which writes its workbooks next to itself
+        Dim cDir = IO.Path.GetDirectoryName(Reflection.Assembly.GetEntryAssembly.Location)
+        Dim cPlugIn = IO.Path.Combine(cDir, "ClassiInterfacciaExcel.dll")
+        Dim lCopied = Not IO.File.Exists(cPlugIn)
+        If lCopied Then IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(frmMagazzino).Assembly.Location), "ClassiInterfacciaExcel.dll"), cPlugIn)
+        Dim oRun As Tuple(Of Date, Dictionary(Of Long, Decimal)) = Nothing
+        Dim nListTicks As Integer
+        Dim oSeen As New List(Of Form)
+        Dim tmrUser As New Timer With {.Interval = 150}
+        AddHandler tmrUser.Tick, Sub()
+                                     For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso Not oSeen.Contains(x)).ToList
+                                         If TypeOf f Is frmListaDocumentiMagazzino Then
+                                             ' once its loader has listed the newest inventory
+                                             Dim ids = DirectCast(DocMagazzinoTests.Ctl(f, "dgvDOC"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("IDTIP_DOC").Value.ToString & ":" & r.Cells("IDDOC").Value.ToString & ",").ToList
+                                             nListTicks += 1
+                                             Dim cLast = TryCast(Db009.Scalar(oConn, "select max(IDTIP_DOC || ':' || IDDOC || ',') from DOCUMENTI where IDDOC = (select max(IDDOC) from DOCUMENTI where IDTIP_DOC in (20, 34))"), String)
+                                             If cLast IsNot Nothing AndAlso Not ids.Contains(cLast) AndAlso nListTicks < 60 Then Continue For
+                                             oSeen.Add(f)
+                                             nListTicks = 0
+                                             lists.Add(DirectCast(f, frmListaDocumentiMagazzino).TextForm & "|" & DocMagazzinoTests.Ctl(f, "btnNew").Text & "|" & String.Concat(ids))
+                                             If oRun.Item2 IsNot Nothing Then Ui012.Invoke(f, "btnNew_Click", f, EventArgs.Empty) Else f.Close()
+                                         ElseIf TypeOf f Is frmDataInventario Then
+                                             oSeen.Add(f)
+                                             screens.Add("Data Inventario")
+                                             Ui012.Find(Of DateTimePicker)(f, Function(d) d.Name = "dtInventario").Value = oRun.Item1
+                                             Ui012.Invoke(f, "btnOK_Click", f, EventArgs.Empty)
+                                             If f.DialogResult <> DialogResult.OK Then f.Close()
+                                         ElseIf TypeOf f Is frmInventario AndAlso DocMagazzinoTests.Ctl(f, "chkCategoria").Enabled Then
+                                             ' once its Shown work is done (it enables the category box last); the count runs after
+                                             ' this tick, so that the screens it opens are answered too
+                                             oSeen.Add(f)
+                                             screens.Add(DocMagazzinoTests.Ctl(f, "btnOK").Text)
+                                             f.BeginInvoke(New MethodInvoker(Sub()
+                                                                                 Conta(DirectCast(f, frmInventario), oRun.Item2)
+                                                                                 If Not f.IsDisposed AndAlso f.Visible Then f.Close()
+                                                                             End Sub))
+                                         ElseIf f.Modal AndAlso f.GetType.Name = "DialogForm" Then
+                                             ' the workbook's print dialog: not printed
+                                             f.DialogResult = DialogResult.Cancel
+                                         End If
+                                     Next
+                                 End Sub
+        Dim msgs As New List(Of String)
+        Using oLauncher As New EvolutionMainTests()
+            oLauncher.OpenMain()
+            oLauncher.Choose("12_MAGAZZINO")
+            tmrUser.Start()
+            Try
+                For Each oRun In runs
+                    msgs.AddRange(Esegui(Sub() oLauncher.Choose("03_INVENTARIO"),
+                                         Sub() workbooks.AddRange(IO.Directory.GetFiles(cDir, "Inventario*.xls").Select(AddressOf IO.Path.GetFileName))))
+                Next
+            Finally
+                tmrUser.Stop()
+                If lCopied Then IO.File.Delete(cPlugIn)
+            End Try
+        End Using
         Return msgs
     End Function
 
-    ''' <summary>Inventario on the warehouse menu: a new count in the list, its date, the count, saved as a type-20 document.</summary>
+    ''' <summary>Inventario three times: a first count of 9701 (27 in stock) and 9703 (15) opens a provisional inventory,
+    ''' which the list then shows; a count over it (25 and 16) closes it as the definitive inventory, booking the decrease
+    ''' and the increase, and the list shows it. Each count is written as 043's workbook.</summary>
     <Fact>
-    Public Sub InventoryStartsFromTheWarehouseMenu()
+    Public Sub InventoryFromTheLauncherOpensAProvisionalCountAndClosesIt()
         Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Dim dData = Articoli(oConn)
-            Dim oPc As New ClassiInterfaccia.ClientPC(oConn)
-            Dim lCounted As Boolean = False
-            Dim cErrore As String = Nothing
-            Dim oSeen As New List(Of Form)
-            ' the user on each screen the job opens
-            Dim tmrUser As New Timer With {.Interval = 150}
-            AddHandler tmrUser.Tick, Sub()
-                                         For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso Not oSeen.Contains(x)).ToList
-                                             If TypeOf f Is TorviRen.frmListaDocumentiMagazzino Then
-                                                 oSeen.Add(f)
-                                                 Ui012.Invoke(f, "btnNew_Click", f, EventArgs.Empty)
-                                             ElseIf TypeOf f Is TorviRen.frmDataInventario Then
-                                                 oSeen.Add(f)
-                                                 Ui012.Find(Of DateTimePicker)(f, Function(d) d.Name = "dtInventario").Value = dData
-                                                 Ui012.Invoke(f, "btnOK_Click", f, EventArgs.Empty)
-                                             ElseIf TypeOf f Is frmInventario AndAlso DocMagazzinoTests.Ctl(f, "chkCategoria").Enabled Then
-                                                 ' once its Shown work is done (it enables the category box last)
-                                                 oSeen.Add(f)
-                                                 lCounted = True
-                                                 Try
-                                                     Conta(DirectCast(f, frmInventario), New Dictionary(Of Long, Decimal) From {{9701, 7D}})
-                                                 Catch ex As Exception
-                                                     ' a failed count closes the screen: the job ends and leaves nothing open
-                                                     cErrore = ex.ToString
-                                                     f.Close()
-                                                 End Try
-                                             End If
-                                         Next
-                                     End Sub
-            Dim msgs As List(Of String)
-            Using fMag As New TorviRen.frmMagazzino(oConn, oPc)
-                fMag.Show()
-                tmrUser.Start()
-                Try
-                    msgs = Esegui(Sub() Ui012.Invoke(fMag, "btnInventario_Click", fMag, EventArgs.Empty))
-                Finally
-                    tmrUser.Stop()
-                End Try
-            End Using
-            Assert.True(lCounted, String.Join(" | ", msgs))
-            Assert.True(cErrore Is Nothing, cErrore)
-            Assert.Contains("Confermare l'Inventario ?", msgs)
-            Dim nIdDoc = CLng(Db009.Scalar(oConn, "select max(IDDOC) from V_DOCUMENTI where IDTIP_DOC = 20 and DATA_INS = :pD", New clsParameters(":pD", dData)))
-            ' 3 fewer than the 10 in stock: an exit line of 3, a provisional movement from 10, and the count's snapshot valued at the purchase price
-            Assert.Equal(3D, CDec(Db009.Scalar(oConn, "select sum(QTA) from VENDITE where IDDOC = :pD and IDARTICOLO = 9701 and IDCAUSALE_MAG = 84", New clsParameters(":pD", nIdDoc))))
-            Assert.Equal("U10", CStr(Db009.Scalar(oConn, "select TIPO || QTA_PREC_TOT from MOVIMENTI_PROV where IDVEND in (select IDVEND from VENDITE where IDDOC = :pD)", New clsParameters(":pD", nIdDoc))))
-            Assert.Equal("7 8.4", CStr(Db009.Scalar(oConn, "select QTA_CONTATA || ' ' || COSTO_LORDO_CONTATO from INVENTARIO_PROVVISORIO where IDINVENTARIO = :pD and IDARTICOLO = 9701", New clsParameters(":pD", nIdDoc))))
+            ' no provisional inventory left open by an earlier run
+            oConn.ExecuteNonQuery("update DOCUMENTI set IDSTATO = 1 where IDTIP_DOC = 34 and IDSTATO = 0")
+            Dim lists As New List(Of String), screens As New List(Of String), workbooks As New List(Of String)
+            Dim msgs = DaMenu(oConn, New List(Of Tuple(Of Date, Dictionary(Of Long, Decimal))) From {
+                                  Tuple.Create(dData, New Dictionary(Of Long, Decimal) From {{9701, 26D}, {9703, 15D}}),
+                                  Tuple.Create(dData, New Dictionary(Of Long, Decimal) From {{9701, 25D}, {9703, 16D}}),
+                                  Tuple.Create(dData, CType(Nothing, Dictionary(Of Long, Decimal)))}, lists, screens, workbooks)
+            Dim cMsgs = String.Join(" | ", msgs)
+            ' a count over the open inventory keeps its date
+            Assert.True(screens.SequenceEqual({"Data Inventario", "Conferma Inventario Provvisorio", "Conferma Inventario Definitivo"}), String.Join(",", screens) & " | " & cMsgs)
+            Dim nProvv = CLng(Db009.Scalar(oConn, "select max(IDDOC) from DOCUMENTI where IDTIP_DOC = 34 and DATA_INS = :pD", New clsParameters(":pD", dData)))
+            Dim nDef = CLng(Db009.Scalar(oConn, "select max(IDDOC) from DOCUMENTI where IDTIP_DOC = 20 and IDDOC_PREC = :pP", New clsParameters(":pP", nProvv)))
+            ' the list of inventories: a new one, then the provisional one open (a new count closes it), then both
+            Assert.True(lists.Count = 3 AndAlso lists.All(Function(l) l.StartsWith("Lista: INVENTARIO")), String.Join(" / ", lists))
+            Assert.Equal({"Crea INVENTARIO", "Crea Inventario Definitivo", "Crea INVENTARIO"}, lists.Select(Function(l) l.Split("|"c)(1)))
+            Assert.Equal({False, True, True}, lists.Select(Function(l) l.Contains("34:" & nProvv & ",")))
+            Assert.Equal({False, False, True}, lists.Select(Function(l) l.Contains("20:" & nDef & ",")))
+            Assert.Equal(0L, clsTipoDocumento.GetIdDocInventarioProvvosorioAperto(oConn))
+            ' the close books what the count found against the stock: 2 out of 9701, 1 into 9703
+            Assert.Equal(25D, New clsArticolo(9701, oConn).GetGiacenza(1, 2))
+            Assert.Equal(16D, New clsArticolo(9703, oConn).GetGiacenza(1, 2))
+            Assert.Equal("9701U2,9703E1", CStr(Db009.Scalar(oConn, "select LISTAGG(M.IDARTICOLO || M.TIPO || M.QTA, ',') WITHIN GROUP (ORDER BY M.IDARTICOLO) from MOVIMENTI M, VENDITE V where M.IDVEND = V.IDVEND and V.IDDOC = :pD", New clsParameters(":pD", nDef))))
+            Assert.True(workbooks.Contains("Inventario" & nProvv & ".xls") AndAlso workbooks.Contains("Inventario" & nDef & ".xls"), String.Join(",", workbooks) & " | " & cMsgs)
         Finally
             oConn.Close()
         End Try
     End Sub
 
+    ''' <summary>Inventario refuses a date before the last stock movement, and a count of an article without a purchase price.</summary>
     <Fact>
-    Public Sub CountIsRefusedBeforeLaterDocumentsOrWithoutPurchasePrice()
+    Public Sub InventoryRefusesAnEarlierDateAndACountWithoutPurchasePrice()
         Dim oConn As IConnection = Db009.OpenChecked()
         Try
             Dim dData = Articoli(oConn)
-            Dim lSaved As Boolean
-            Dim cContati = "select count(*) from VENDITE where IDARTICOLO = 9701 and IDDOC in (select IDDOC from DOCUMENTI where IDTIP_DOC = 20)"
-            Dim nContati = CLng(Db009.Scalar(oConn, cContati))
-            ' a goods-in note later than the count date: a second before the note of 9701
+            oConn.ExecuteNonQuery("update DOCUMENTI set IDSTATO = 1 where IDTIP_DOC = 34 and IDSTATO = 0")
+            Dim cContati = "select count(*) from VENDITE where IDARTICOLO in (9701, 9702) and IDDOC in (select IDDOC from DOCUMENTI where IDTIP_DOC in (20, 34))"
+            ' a second before the goods-in note of 9701
             Dim dNota = CDate(Db009.Scalar(oConn, "select max(DATA_INS) from DOCUMENTI where IDDOC in (select IDDOC from VENDITE where IDARTICOLO = 9701)"))
-            Dim msgs = Conta(oConn, dNota.AddSeconds(-1), New Dictionary(Of Long, Decimal) From {{9701, 7D}}, lSaved)
-            Assert.False(lSaved)
-            Assert.Contains(msgs, Function(m) m.StartsWith("Data manuale precedente agli ultimi documenti"))
-            ' an article without a purchase price
-            msgs = Conta(oConn, dData, New Dictionary(Of Long, Decimal) From {{9701, 7D}, {9702, 1D}}, lSaved)
-            Assert.False(lSaved)
+            Dim lists As New List(Of String), screens As New List(Of String), workbooks As New List(Of String)
+            Dim msgs = DaMenu(oConn, New List(Of Tuple(Of Date, Dictionary(Of Long, Decimal))) From {
+                                  Tuple.Create(dNota.AddSeconds(-1), New Dictionary(Of Long, Decimal) From {{9701, 7D}}),
+                                  Tuple.Create(dData, New Dictionary(Of Long, Decimal) From {{9701, 7D}, {9702, 1D}})}, lists, screens, workbooks)
+            Assert.Equal({"Data Inventario", "Data Inventario", "Conferma Inventario Provvisorio"}, screens)
+            Assert.Contains("Data non valida perchè antecedente all'ultima movimentazione di magazzino. Ricontrollare.", msgs)
             Assert.Contains(msgs, Function(m) m.StartsWith("Impossibile determinare il costo per l'articolo CHINOTTO"))
-            Assert.Equal(nContati, CLng(Db009.Scalar(oConn, cContati)))
+            Assert.Equal(0L, CLng(Db009.Scalar(oConn, cContati)))
         Finally
             oConn.Close()
         End Try

@@ -41,7 +41,7 @@ Public Class EvolutionMainTests
     End Sub
 
     ''' <summary>The launcher as StartEvolutiuon hands it over: workstation logged in, work session open, window activated.</summary>
-    Private Function OpenMain() As frmEvolutionMain
+    Friend Function OpenMain() As frmEvolutionMain
         Dim oClientPC As New ClientPC(oConn) With {.ClientCrypted = False, .TypeClientRefMode = ClientPC.ClientReferenceMode.OnlyReferenceName}
         Assert.True(oClientPC.Login())
         clsEvWorking.OpenWork(oConn, oClientPC.ClientID, 0)
@@ -56,7 +56,7 @@ Public Class EvolutionMainTests
     End Function
 
     ''' <summary>Clicks the option with key cKey once the menu's options stand on their circle.</summary>
-    Private Sub Choose(cKey As String)
+    Friend Sub Choose(cKey As String)
         Dim oMenu = Menu()
         Dim dEnd = Date.Now.AddSeconds(5)
         Do While CInt(Ui012.Field(oMenu, "nPasso")) < 15 AndAlso Date.Now < dEnd
