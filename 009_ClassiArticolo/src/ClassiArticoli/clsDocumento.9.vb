@@ -110,6 +110,8 @@ Partial Public Class clsDocumento
         ' definitive inventory, whose list also shows the provisional ones.
         InventarioAnteprima = DocumentoINVENTARIO_PROVVISORIO
         DocSottoscortaAnteprima = DocumentoINVENTARIO
+        ' The count whose movements stand in MOVIMENTI (012 frmInventario; a provisional one's in MOVIMENTI_PROV).
+        MOV_STORAGE = DocumentoINVENTARIO
         EntrataAuto = DocumentoENTRATA_MERCE_AUTOMATICA
         Bolla_Di_Entrata_Merce_Per_Giacenza_Negativa = DocumentoENTRATA_MERCE_AUTOMATICA
         OrdineFornitore = DocumentoORDINE_FORNITORE
@@ -129,7 +131,6 @@ Partial Public Class clsDocumento
         InventarioVENDITA = 80
         SCARICO_INVENTARIO = 82
         SCARICO_INVENTARIO_VENDITA = 84
-        MOV_STORAGE = 86
         EntrATConsAperto = 90
         EntrATResiAperto = 92
         PrenotazioneMerceInterna = 94

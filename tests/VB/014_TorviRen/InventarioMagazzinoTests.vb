@@ -186,6 +186,8 @@ Public Class InventarioMagazzinoTests
             Assert.Equal(25D, New clsArticolo(9701, oConn).GetGiacenza(1, 2))
             Assert.Equal(16D, New clsArticolo(9703, oConn).GetGiacenza(1, 2))
             Assert.Equal("9701U2,9703E1", CStr(Db009.Scalar(oConn, "select LISTAGG(M.IDARTICOLO || M.TIPO || M.QTA, ',') WITHIN GROUP (ORDER BY M.IDARTICOLO) from MOVIMENTI M, VENDITE V where M.IDVEND = V.IDVEND and V.IDDOC = :pD", New clsParameters(":pD", nDef))))
+            ' the definitive inventory's snapshot (what 043's workbook shows) counts from those movements
+            Assert.Equal("9701:25,9703:16", CStr(Db009.Scalar(oConn, "select LISTAGG(IDARTICOLO || ':' || QTA_CONTATA, ',') WITHIN GROUP (ORDER BY IDARTICOLO) from INVENTARIO where IDINVENTARIO = :pD and IDARTICOLO in (9701, 9703)", New clsParameters(":pD", nDef))))
             Assert.True(workbooks.Contains("Inventario" & nProvv & ".xls") AndAlso workbooks.Contains("Inventario" & nDef & ".xls"), String.Join(",", workbooks) & " | " & cMsgs)
         Finally
             oConn.Close()
