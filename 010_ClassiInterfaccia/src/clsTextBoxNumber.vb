@@ -315,12 +315,13 @@ Public Class clsTextBoxNumber
     Public Property Number() As Decimal
         Get
             ' Text that is not numeric once the dots are removed, such as only prompts, reads
-            ' as 0.
-            If IsNumeric(Me.Text.Replace(".", "")) Then
+            ' as 0. Mono's Text still holds the prompt characters inside the box's TextChanged
+            ' ("___.___._17"), where .NET has spaces: they read as spaces here too.
+            If IsNumeric(Me.Text.Replace(Me.PromptChar, " "c).Replace(".", "")) Then
                 ' Text uses ',' for decimals and '.' for grouping. Val always reads '.' as the
                 ' decimal point, so grouping dots are dropped and the comma swapped. Example:
                 ' " 1.234,50" becomes "1234.50", which gives 1234.5.
-                Return Val(Me.Text.Trim.Replace(".", "").Replace(",", "."))
+                Return Val(Me.Text.Replace(Me.PromptChar, " "c).Trim.Replace(".", "").Replace(",", "."))
             Else
                 Return 0
             End If

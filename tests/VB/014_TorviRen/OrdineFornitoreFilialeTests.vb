@@ -104,19 +104,95 @@ Public Class OrdineFornitoreFilialeTests
         Return CLng(Db009.Scalar(oConn, "select NVL(MAX(IDDOC),0) from DOCUMENTI where IDTIP_DOC = 38 and IDDEST = :pD", New clsParameters(":pD", nIdDest)))
     End Function
 
+    ''' <summary>015's Magazzino > Ordini Fornitori with FLG_EDIT_CATGIACENZA on: the legacy editor for all suppliers,
+    ''' supplier 3 chosen, 9101 and 9104 scanned, their quantities typed into the grid's number box (2 and 3) and
+    ''' confirmed: the order is saved with them.</summary>
     <Fact>
-    Public Sub LegacySupplierOrderIsSaved()
+    Public Sub LegacySupplierOrderFromTheLauncherKeepsTheTypedQuantities()
         Dim oConn As IConnection = Db009.OpenChecked()
+        Dim oFlag = Db009.Scalar(oConn, "select VALORE from PROPRIETA_GENERALI where PROPRIETA = 'FLG_EDIT_CATGIACENZA'")
         Try
+            Db009.ArticoloDiProva(oConn)
+            For Each nId In {9101L, 9104L}
+                ' a scan code and supplier 3's purchase price (listino 9151 / 9155)
+                oConn.ExecuteNonQuery("update ARTICOLI set BAR_CODE = '80' || IDARTICOLO where IDARTICOLO = :pA", New clsParameters(":pA", nId))
+                oConn.ExecuteNonQuery("delete from LISTINO where IDLISTINO = :pA + 50", New clsParameters(":pA", nId))
+                oConn.ExecuteNonQuery("delete from LISTINI_ARTICOLI where IDLISTINO = :pA + 50", New clsParameters(":pA", nId))
+                oConn.ExecuteNonQuery("insert into LISTINI_ARTICOLI (IDLISTINO, IDARTICOLO, IDANAGRAFICA, IDTIPO_LISTINO, IDVARIANTE, IDVALUTA) values (:pA + 50, :pA, 3, 1, 0, 'EUR')", New clsParameters(":pA", nId))
+                oConn.ExecuteNonQuery("insert into LISTINO (IDPREZZO, IDLISTINO, IDSTATO, IDIVA, IMPORTO, IMPONIBILE, VAL_IVA, ARROTONDAMENTO, PREZZO_VARIABILE, QTA_MIN, QTA_MAX, QTA_UNI, INIZIO_IDPREZZO) values (:pA + 50, :pA + 50, 0, 1, 1.2, 0.98, 0.22, 2, 0, 0, 0, 1, TO_DATE('01-01-2020','DD-MM-YYYY'))", New clsParameters(":pA", nId))
+            Next
+            oConn.ExecuteNonQuery("delete from PROPRIETA_GENERALI where PROPRIETA = 'FLG_EDIT_CATGIACENZA'")
+            oConn.ExecuteNonQuery("insert into PROPRIETA_GENERALI (PROPRIETA, VALORE) values ('FLG_EDIT_CATGIACENZA', 'ABILITATO')")
             Dim nBefore = LastOrder(oConn, 3)
             Dim msgs As New List(Of String)
-            Assert.True(Salva(oConn, 3, msgs), String.Join(" | ", msgs))
+            Dim nLists = 0
+            Dim lTyped = False
+            Dim tmr = DocMagazzinoTests.Answer(DialogResult.No, msgs)
+            AddHandler tmr.Tick, Sub()
+                                     For Each f In Application.OpenForms.OfType(Of Form).Where(Function(x) x.Visible AndAlso Not x.IsDisposed).ToList
+                                         If TypeOf f Is frmListaDocumentiMagazzino Then
+                                             ' a new order; back on the list after it, the job is left
+                                             nLists += 1
+                                             If nLists = 1 Then Ui012.Invoke(f, "btnNew_Click", f, EventArgs.Empty) Else f.Close()
+                                         ElseIf TypeOf f Is ClassiInterfaccia.frmBoxMenu Then
+                                             Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) b.Visible AndAlso b.Text = "Tutti i Fornitori").PerformClick()
+                                         ElseIf TypeOf f Is ClassiAnagrafica.frmAnagrafica Then
+                                             DirectCast(f, ClassiAnagrafica.frmAnagrafica).IdAnagraficaSelected = 3
+                                             DirectCast(DocMagazzinoTests.Ctl(f, "btnOK"), Button).PerformClick()
+                                         ElseIf TypeOf f Is frmDocMag AndAlso Not lTyped AndAlso DirectCast(f, frmDocMag).Documento.Destinatario IsNot Nothing AndAlso
+                                                Not Application.OpenForms.OfType(Of Form).Any(Function(x) x.Visible AndAlso x.Modal AndAlso x IsNot f) Then
+                                             lTyped = True
+                                             f.BeginInvoke(New MethodInvoker(Sub() Ordina(DirectCast(f, frmDocMag), {2D, 3D})))
+                                         End If
+                                     Next
+                                 End Sub
+            ' the shops' Italian locale, in which the box shows its number
+            Dim oCulture = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
+            Try
+                Using oLauncher As New EvolutionMainTests()
+                    oLauncher.OpenMain()
+                    oLauncher.Choose("12_MAGAZZINO")
+                    oLauncher.Choose("12_ORDINE_FORNITORE")
+                End Using
+            Finally
+                tmr.Stop()
+                Threading.Thread.CurrentThread.CurrentCulture = oCulture
+            End Try
             Dim nNew = LastOrder(oConn, 3)
-            Assert.True(nNew > nBefore)
-            Assert.Equal(4D, CDec(Db009.Scalar(oConn, "select SUM(QTA) from VENDITE where IDDOC = :pD and IDARTICOLO = 9101", New clsParameters(":pD", nNew))))
+            Assert.True(nNew > nBefore, String.Join(" | ", msgs))
+            Assert.Equal("9101:2,9104:3", CStr(Db009.Scalar(oConn, "select LISTAGG(IDARTICOLO || ':' || QTA, ',') WITHIN GROUP (ORDER BY IDARTICOLO) from VENDITE where IDDOC = :pD", New clsParameters(":pD", nNew))))
         Finally
+            oConn.ExecuteNonQuery("delete from PROPRIETA_GENERALI where PROPRIETA = 'FLG_EDIT_CATGIACENZA'")
+            If oFlag IsNot Nothing Then oConn.ExecuteNonQuery("insert into PROPRIETA_GENERALI (PROPRIETA, VALORE) values ('FLG_EDIT_CATGIACENZA', :pV)", New clsParameters(":pV", oFlag))
             oConn.Close()
         End Try
+    End Sub
+
+    ''' <summary>The user on the legacy editor: each article scanned (its code), then a click on its row's quantity, one
+    ''' into the number box that opens there and the quantity typed key by key; then Conferma.</summary>
+    Private Shared Sub Ordina(f As frmDocMag, quantities As Decimal())
+        Dim dgv = DirectCast(DocMagazzinoTests.Ctl(f, "dgvDoc"), DataGridView)
+        Dim txtBarCode = DirectCast(DocMagazzinoTests.Ctl(f, "txtBarCode"), TextBox)
+        For Each cCode In {"809101", "809104"}
+            txtBarCode.Text = cCode
+            Ui012.Invoke(f, "txtBarCode_KeyDown", txtBarCode, New KeyEventArgs(Keys.Enter))
+        Next
+        For i = 0 To quantities.Length - 1
+            dgv.ClearSelection()
+            dgv.CurrentCell = dgv.Rows(i).Cells("QTA")
+            dgv.CurrentCell.Selected = True
+            Ui012.Invoke(f, "dgvDoc_CellClick", dgv, New DataGridViewCellEventArgs(dgv.CurrentCell.ColumnIndex, i))
+            Dim oBox = Ui012.Find(Of ClassiInterfaccia.clsTextBoxNumber)(f, Function(t) t.Visible AndAlso t.Enabled)
+            ' a click into it selects what it shows, which the keys then replace
+            Ui012.Invoke(oBox, "OnClick", EventArgs.Empty)
+            For Each c In quantities(i).ToString
+                Ui012.Invoke(oBox, "OnKeyPress", New KeyPressEventArgs(c))
+            Next
+        Next
+        Ui012.Invoke(f, "btnOK_Click", f, EventArgs.Empty)
+        ' a refused order is given up
+        If f.Visible Then f.Close()
     End Sub
 
     ''' <summary>An order to another branch is saved once its web app has taken it; refused by it, nothing is saved.</summary>
