@@ -70,12 +70,14 @@ Public Class InventarioMagazzinoTests
     End Sub
 
     ''' <summary>Runs a job with the shops' Italian locale (the quantity box reads numbers as it writes them),
-    ''' answering its boxes with Yes but the offer to keep the inventory's workbook (onSave runs then); gives the boxes' texts.</summary>
+    ''' answering its boxes with Yes but the offer to keep the inventory's workbook (onSave runs then) and the detail of
+    ''' a sales unload that would leave stock below zero; gives the boxes' texts.</summary>
     Private Shared Function Esegui(job As Action, Optional onSave As Action = Nothing) As List(Of String)
         Dim msgs As New List(Of String)
         Dim oCulture = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
         Dim tmr = Ui012.AnswerBoxes(Function(cMsg)
+                                        If cMsg.StartsWith("Alcuni articoli hanno giacenza inferiore a zero.") Then Return DialogResult.No
                                         If cMsg <> "Salvare il documento di inventario ?" Then Return DialogResult.Yes
                                         If onSave IsNot Nothing Then onSave()
                                         Return DialogResult.No
