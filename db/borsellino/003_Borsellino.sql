@@ -1,11 +1,14 @@
 -- 003/004 Borsellino, card database (user borsellino): cards, card types and circuits, shops, top-ups,
 -- uses and their charges, transfers, parameters. Columns as the wallet's SQL names them. The tables that
--- later versions added (B_MODPAG, B_SCADENZE_DOTAZIONE, B_TESSERE_PRECARICATE) and the top-up charge
--- column B_RICARICA.COSTO_RICARICA are made by the wallet's own start (clsConnector.CheckTablesBorsellino,
--- clsRicarica.CheckFieldCostoRicarica). One operation sequence numbers sales, top-ups, transfers and
--- charges, so their ids can be compared (clsTessera.GetMaxIdOperazione).
+-- later versions added (B_SCADENZE_DOTAZIONE, B_TESSERE_PRECARICATE) and the top-up charge column
+-- B_RICARICA.COSTO_RICARICA are made by the wallet's own start (clsConnector.CheckTablesBorsellino,
+-- clsRicarica.CheckFieldCostoRicarica); B_MODPAG is made here, as that check makes it, to hold the payment
+-- modes of a sale or top-up, which no screen fills. One operation sequence numbers sales, top-ups,
+-- transfers and charges, so their ids can be compared (clsTessera.GetMaxIdOperazione).
 -- Rows a first start needs: shop 1 (this one), card type 1 of circuit 1, a few top-up cuts, the default
--- parameters.
+-- parameters with the card number's length (6 digits, what a chip card holds) and the department and text
+-- of the receipt lines of a card sale and a top-up, the payment modes the receipts tell apart (1 cash,
+-- the one chosen first).
 CREATE SEQUENCE SEQ_IDOPERAZIONE START WITH 1 INCREMENT BY 1;
 CREATE SEQUENCE SEQ_IDUTILIZZO START WITH 1 INCREMENT BY 1;
 CREATE SEQUENCE SEQ_IDNEGOZIO START WITH 2 INCREMENT BY 1;
@@ -45,6 +48,8 @@ CREATE TABLE B_PROPRIETA (
   DESCRIZIONE VARCHAR2(255),
   FORMATO     VARCHAR2(20)
 );
+
+CREATE TABLE B_MODPAG (IDMOD_PAG NUMBER NOT NULL PRIMARY KEY, DESCR VARCHAR2(50));
 
 CREATE TABLE B_TESSERE (
   IDTESSERA             VARCHAR2(20) NOT NULL,
@@ -191,3 +196,11 @@ INSERT INTO B_PROPRIETA (PROPRIETA, VALORE, DESCRIZIONE, FORMATO) VALUES ('STORN
 INSERT INTO B_PROPRIETA (PROPRIETA, VALORE, DESCRIZIONE, FORMATO) VALUES ('STORNO_UTILIZZO', 'TRUE', 'Storno degli utilizzi', 'Logico');
 INSERT INTO B_PROPRIETA (PROPRIETA, VALORE, DESCRIZIONE, FORMATO) VALUES ('SCADENZA_GIORNI', '365', 'Giorni di validità', 'Numero');
 INSERT INTO B_PROPRIETA (PROPRIETA, VALORE, DESCRIZIONE, FORMATO) VALUES ('FLAG_SCADENZA_GIORNI', 'TRUE', 'Scadenza a giorni', 'Logico');
+INSERT INTO B_PROPRIETA (PROPRIETA, VALORE, DESCRIZIONE, FORMATO) VALUES ('RICARICA_REPARTO_SCONTRINO', '1', 'Reparto dello scontrino di ricarica', 'Testo');
+INSERT INTO B_PROPRIETA (PROPRIETA, VALORE, DESCRIZIONE, FORMATO) VALUES ('RICARICA_DESC_SCONTRINO', 'Ricarica Tessera', 'Descrizione dello scontrino di ricarica', 'Testo');
+INSERT INTO B_PROPRIETA (PROPRIETA, VALORE, DESCRIZIONE, FORMATO) VALUES ('LENGTH_IDTESSERA', '6', 'Cifre del numero tessera', 'Numero');
+INSERT INTO B_PROPRIETA (PROPRIETA, VALORE, DESCRIZIONE, FORMATO) VALUES ('INIT_REPARTO_SCONTRINO', '1', 'Reparto dello scontrino di vendita', 'Testo');
+INSERT INTO B_PROPRIETA (PROPRIETA, VALORE, DESCRIZIONE, FORMATO) VALUES ('INIT_DESC_SCONTRINO', 'Tessera', 'Descrizione dello scontrino di vendita', 'Testo');
+INSERT INTO B_MODPAG (IDMOD_PAG, DESCR) VALUES (1, 'CONTANTI');
+INSERT INTO B_MODPAG (IDMOD_PAG, DESCR) VALUES (2, 'BANCOMAT');
+INSERT INTO B_MODPAG (IDMOD_PAG, DESCR) VALUES (3, 'CARTA DI CREDITO');

@@ -1,14 +1,18 @@
 -- 003/004 Borsellino, the till's cinema database (user cinema) as the card wallet reads it: the desk by
 -- its machine name (CASSE.PC), this shop's id in the card database (B_IDMIO_NEGOZIO), the manual card
 -- reader switched on (PARAMETRI_CASSA BORSELLINO_NOCHIP, DESIGN: no chip reader here), the names of
--- ticket types and halls a ticket charge records. The card transactions table (B_TRANSACTION) is made
--- by the wallet's own start; its sequence is shared with the seal service (040).
+-- ticket types and halls a ticket charge records, the ticket types' keys (TASTO, the order of the shop's
+-- ticket types list, frmTipiBigliettoBorsellino) and the cinema's name that list shows (DATIFISSI). The
+-- card transactions table (B_TRANSACTION) is made by the wallet's own start; its sequence is shared with
+-- the seal service (040).
 CREATE TABLE IF NOT EXISTS CASSE (IDCASSA NUMBER NOT NULL PRIMARY KEY);
 ALTER TABLE CASSE ADD COLUMN IF NOT EXISTS DESCR VARCHAR2(50);
 ALTER TABLE CASSE ADD COLUMN IF NOT EXISTS PC VARCHAR2(100);
 CREATE TABLE IF NOT EXISTS B_IDMIO_NEGOZIO (IDNEGOZIO NUMBER NOT NULL);
 CREATE SEQUENCE IF NOT EXISTS SEQ_TRANSACTION START WITH 1 INCREMENT BY 1;
 ALTER TABLE TIPO_BIGLIETTO ADD COLUMN IF NOT EXISTS DESCR VARCHAR2(100);
+ALTER TABLE TIPO_BIGLIETTO ADD COLUMN IF NOT EXISTS TASTO VARCHAR2(10);
+CREATE TABLE IF NOT EXISTS DATIFISSI (RAG_SOC VARCHAR2(100));
 ALTER TABLE SALE ADD COLUMN IF NOT EXISTS DESCR VARCHAR2(100);
 
 INSERT INTO CASSE (IDCASSA, DESCR, PC) SELECT 1, 'Cassa 1', @@hostname FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM CASSE WHERE IDCASSA = 1);
@@ -16,3 +20,4 @@ UPDATE CASSE SET DESCR = 'Cassa 1', PC = @@hostname WHERE IDCASSA = 1 AND PC IS 
 INSERT INTO B_IDMIO_NEGOZIO (IDNEGOZIO) SELECT 1 FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM B_IDMIO_NEGOZIO);
 INSERT INTO PARAMETRI_CASSA (PROPERTY_NAME, PROPERTY_VALUE) SELECT 'BORSELLINO_NOCHIP', 'ABILITATO' FROM DUAL
   WHERE NOT EXISTS (SELECT 1 FROM PARAMETRI_CASSA WHERE PROPERTY_NAME = 'BORSELLINO_NOCHIP');
+INSERT INTO DATIFISSI (RAG_SOC) SELECT 'Cinema' FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM DATIFISSI);
