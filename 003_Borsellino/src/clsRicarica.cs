@@ -85,7 +85,9 @@ namespace Borsellino
         /// transaction: the B_RICARICA row, the card's new balance, the reversed row's state. The
         /// charge (the card's RIC_COSTO, else the RICARICA_COSTO parameter) is added only when
         /// AggiungiCostoRicarica. On the desk's cinema session the operation also goes to
-        /// B_TRANSACTION. Returns the top-up, or null when nothing was written.
+        /// B_TRANSACTION. Returns the top-up (its Saldo is the card's new balance), or null when
+        /// nothing was written. Tessera keeps the balance it was read with: the top-up receipt adds
+        /// the value to it (frmSingolaTessera.EseguiRicarica).
         /// </summary>
         public static clsRicarica Create(IConnection Connection, clsTessera Tessera, string Tipo, decimal Valore, int IdStorno, bool AggiungiCostoRicarica)
         {
@@ -175,7 +177,6 @@ namespace Borsellino
             if (lResult)
             {
                 Connection.EndTransaction();
-                Tessera.Saldo = oRicarica.Saldo;
                 return oRicarica;
             }
             Connection.RollBack();
