@@ -73,7 +73,9 @@ namespace AxMelreRa
         private decimal nTotal, nPaid;
         private TimeSpan oClockOffset = TimeSpan.Zero;
         private readonly Dictionary<short, short> oFlags = new Dictionary<short, short>();
-        private readonly Dictionary<short, KeyValuePair<string, decimal>> oTickets = new Dictionary<short, KeyValuePair<string, decimal>>();
+        // the ticket table (opProgTicket); ticket 1 is the free-amount ticket payment as the printer is installed, which
+        // the drivers pay ticket and prepaid-card payments with (opTicket 1) without programming it
+        private readonly Dictionary<short, KeyValuePair<string, decimal>> oTickets = new Dictionary<short, KeyValuePair<string, decimal>> { { 1, new KeyValuePair<string, decimal>("TICKET", 0) } };
         private static readonly float[] Aliquote = { 22f, 10f, 4f, 5f, 0f };
         private string cReadKey;
         private List<string[]> oRead = new List<string[]>();
