@@ -111,13 +111,9 @@ namespace bluMemUV
             {
                 pPin[j] = Pin[j];
             }
-            // lRetry is written by the native call. Any nonzero result is also kept in ErrorCode,
-            // so ErrorCode holds the last failure, not the last call's result.
+            // lRetry is written by the native call; its result is the last command error code.
             iRes = Module1.sbluMemVerifyPin(hCard, pPin, lRetry);
-            if (iRes != 0)
-            {
-                ErrorCode = iRes;
-            }
+            ErrorCode = iRes;
             // Free only after the native call has returned, because the card library reads pPin
             // while it runs.
             Module1.vbFree((void*)pPin);
@@ -167,10 +163,7 @@ namespace bluMemUV
             // The current PIN and the new PIN are passed in that order. Retries left are reported
             // through lRetry, as in VerifyPin.
             iRes = Module1.sbluMemChangePin(hCard, pPin, pNewPin, lRetry);
-            if (iRes != 0)
-            {
-                ErrorCode = iRes;
-            }
+            ErrorCode = iRes;
             // Both native buffers are released on every path that reaches the native call,
             // whatever its result.
             Module1.vbFree((void*)pPin);
