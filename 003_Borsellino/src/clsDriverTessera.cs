@@ -1050,9 +1050,14 @@ namespace Borsellino
 			}
 		}
 
+		/// <summary>
+		/// One manual reader a program: a driver started again keeps the one it polls (ChipReader)
+		/// and that the till's card menu reads into.
+		/// </summary>
 		public static void InitCardReaderManual()
 		{
-			oCardReaderManual = new clsCardReaderManual();
+			if (oCardReaderManual == null)
+				oCardReaderManual = new clsCardReaderManual();
 		}
 
 		public static clsCardReaderManual GetCardReaderManual()

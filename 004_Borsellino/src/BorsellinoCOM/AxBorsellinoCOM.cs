@@ -1067,6 +1067,12 @@ namespace BorsellinoCOM
                 {
                     oServerListener.Close();
                 }
+                // The card window still open closes with the wallet: its thread would outlive the program.
+                frmSingolaTessera oForm = oFormTessera;
+                if (oForm != null)
+                {
+                    oForm.CloseFromExtern();
+                }
                 System.GC.Collect();
 
             }
