@@ -49,7 +49,8 @@ namespace Tests.Borsellino
             IConnection oConn = clsDriverTessera.Connection;
 
             // sell a new card, top it up, charge a cinema ticket (sale 42: 7.50) to it
-            string cId = "T" + DateTime.Now.ToString("HHmmssfff");
+            // a number of the shop's length (LENGTH_IDTESSERA, 6): the reader reads no more
+            string cId = "T" + (DateTime.Now.Ticks / 100000 % 100000).ToString("00000");
             clsTessera oTessera = new clsTessera(oConn, cId, 1);
             oTessera.Tipology = "STD";
             oTessera.PIN = "1234";
@@ -61,7 +62,9 @@ namespace Tests.Borsellino
             Assert.True(oTessera.Vendita());
             clsRicarica oRicarica = clsRicarica.Create(oConn, oTessera, "V", 20m, 0, false);
             Assert.NotNull(oRicarica);
-            Assert.Equal(20m, oTessera.Saldo);
+            Assert.Equal(20m, oRicarica.Saldo);
+            // the card read again after its top-up, as the card window does
+            Assert.True(oTessera.Load());
 
             IConnection oCinema = Open("cinema");
             Assert.True(oTessera.InizioEmissione(clsDriverTessera.IdNegozio));
@@ -197,6 +200,7 @@ namespace Tests.Borsellino
             oTessera.DescOperatoreAgg = oTessera.TipoCassaAgg = "";
             Assert.True(oTessera.Create());
             Assert.NotNull(clsRicarica.Create(oConn, oTessera, "V", nRicarica, 0, false));
+            Assert.True(oTessera.Load());
             return oTessera;
         }
 
@@ -315,7 +319,7 @@ namespace Tests.Borsellino
             int[] aUsi = new int[2];
             for (int i = 0; i < 2; i++)
             {
-                if (i == 1) Assert.NotNull(clsRicarica.Create(oConn, oTessera, "V", 5m, 0, false));
+                if (i == 1) Assert.True(clsRicarica.Create(oConn, oTessera, "V", 5m, 0, false) != null && oTessera.Load());
                 Assert.True(oTessera.InizioEmissione(clsDriverTessera.IdNegozio));
                 Assert.True(oTessera.VenditaBiglietto(oCinema, 42, clsDriverTessera.IdNegozio));
                 oTessera.FineEmissione();
@@ -501,6 +505,51 @@ namespace Tests.Borsellino
             {
                 Application.Idle -= oIdle;
                 oForm.Close();
+                oConn.Close();
+            }
+        }
+
+        [Fact]
+        public void ShopConfigurationListsTheCinemasTicketTypes()
+        {
+            IConnection oConn = Open("borsellino");
+            IConnection oCinema = Open("cinema");
+            oCinema.ExecuteNonQuery("delete from TIPO_BIGLIETTO where IDTIPOBIGL = 9420", true);
+            oCinema.ExecuteNonQuery("insert into TIPO_BIGLIETTO (IDTIPOBIGL, DESCR) values (9420, 'Intero 003')", true);
+            frmNegozi oForm = new frmNegozi(oConn, true);
+            var aMessaggi = new System.Collections.Generic.List<string>();
+            string[] aTipi = null;
+            string cCinema = null;
+            EventHandler oIdle = (s, e) =>
+            {
+                frmMessage oBox = Application.OpenForms.OfType<frmMessage>().FirstOrDefault();
+                if (oBox != null) { aMessaggi.Add(Field<Label>(oBox, "lblText").Text); oBox.DialogResult = DialogResult.OK; return; }
+                frmTipiBigliettoBorsellino oTipi = Application.OpenForms.OfType<frmTipiBigliettoBorsellino>().FirstOrDefault();
+                if (oTipi == null || aTipi != null) return;
+                aTipi = Field<CheckedListBox>(oTipi, "chkListTipoBigl").Items.Cast<object>().Select(o => o.ToString()).ToArray();
+                cCinema = Field<Label>(oTipi, "lblDescCinema").Text;
+                Click(oTipi, "btnEXIT_Click");
+            };
+            Application.Idle += oIdle;
+            try
+            {
+                oForm.Show();
+                // the shop (this one, on the cinema database): Configura...
+                SelectRow(Field<DataGridView>(oForm, "dgvNegozi"), "IDNEGOZIO", "1");
+                Assert.True(Field<Button>(oForm, "btnConNegozio").Enabled);
+                Click(oForm, "btnConNegozio_Click");
+                Assert.Empty(aMessaggi);
+                Assert.NotNull(aTipi);
+                Assert.Contains(aTipi, t => t.Contains("Intero 003"));
+                // the cinema's name and this shop's code above the list
+                Assert.Equal(oCinema.ExecuteQuery("select RAG_SOC from DATIFISSI").Rows[0][0] + "  Negozio: 1", cCinema);
+            }
+            finally
+            {
+                Application.Idle -= oIdle;
+                oForm.Close();
+                oCinema.ExecuteNonQuery("delete from TIPO_BIGLIETTO where IDTIPOBIGL = 9420", true);
+                oCinema.Close();
                 oConn.Close();
             }
         }

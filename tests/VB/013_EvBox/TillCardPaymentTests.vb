@@ -41,15 +41,20 @@ Public Class TillCardPaymentTests
                                                                       Dim t = oListener.AcceptTcpClientAsync()
                                                                       Assert.True(t.Wait(5000), "the capture window did not open the reader")
                                                                       lines.Add(t.Result)
+                                                                      ' the till may have opened its reader again meanwhile (each time it
+                                                                      ' takes the reader back): the capture's line is the newest
+                                                                      Do While oListener.Pending()
+                                                                          lines.Add(oListener.AcceptTcpClient())
+                                                                      Loop
                                                                       Dim b = Text.Encoding.ASCII.GetBytes("%C9456?")
-                                                                      t.Result.GetStream().Write(b, 0, b.Length)
+                                                                      lines.Last.GetStream().Write(b, 0, b.Length)
                                                                   End Sub)
                 DirectCast(Till013.TillCtl(f, "btnCards"), Button).PerformClick()
                 TillMenu013.Attendi(Function() f.Documento.Cards IsNot Nothing AndAlso f.Documento.Cards.List.Count > 0, 10)
                 Dim oCard = DirectCast(f.Documento.Cards.List(1), clsCard)
                 Assert.Equal(9380L, oCard.TipoCard.IdTipoCard)
                 Assert.Equal("456", oCard.CardCode)
-                f.Close()
+                Till013.CloseTill(f)
             End Using
         Finally
             tmrBox.Stop()
@@ -62,12 +67,20 @@ Public Class TillCardPaymentTests
         End Try
     End Sub
 
-    ''' <summary>Prepaid card (the wallet, 003/004, on its manual reader): CARTE, Borsellino, the card's id typed and the card
-    ''' taken in use on the wallet's window; the receipt is paid with the wallet's payment method and the card is charged.</summary>
-    <Fact>
-    Public Sub AReceiptIsPaidWithAPrepaidCard()
-        Dim oConn As IConnection = Db009.OpenChecked()
+    ''' <summary>The receipts on the Epson control's stand-in (EPSON T90 F on COM6), the till's and the wallet's: the journal
+    ''' file it writes them to.</summary>
+    Private Shared Function EpsonJournal(oConn As IConnection) As String
+        Dim cDir = IO.Path.Combine(IO.Path.GetTempPath(), "ev013_" & Guid.NewGuid().ToString("N"))
+        Environment.SetEnvironmentVariable("EV_EPSON_JOURNAL_DIR", cDir)
+        oConn.ExecuteNonQuery("update STAMPANTI set TIPO = 'FS', MODELLO = 'EPSON T90 F', PARAMETRI = 'COM=6;BAUDRATE=9600' where IDPRINT = 9140")
+        Return IO.Path.Combine(cDir, "EpsonFPControl_COM6.journal")
+    End Function
+
+    ''' <summary>The till with the wallet's payment method 9384 (prepaid, BORSELLINO), which switches the wallet on, and the
+    ''' Epson printer, whose journal file is cJournal.</summary>
+    Private Shared Function WalletTill(oConn As IConnection, ByRef cJournal As String) As ClassiInterfaccia.ClientPC
         Dim pc = Till013.Setup(oConn)
+        cJournal = EpsonJournal(oConn)
         Dim p As New clsParameters(":pID", pc.ClientID)
         For Each cSql In {"delete from MOD_PAG where IDMOD_PAG = 9384", "delete from FRAZIONI_COND_PAG where IDMOD_PAG = 9384",
                           "insert into MOD_PAG (IDMOD_PAG, DESCR, TIPO, PERCENTUALE, IDSTATO, BORSELLINO) values (9384, 'BORSELLINO 013', 'P', 0, 0, 1)",
@@ -75,53 +88,187 @@ Public Class TillCardPaymentTests
                           "update POSTAZIONI_PROPRIETA set VALORE = '9141,9142,9143,9384' where IDPOSTAZIONE = :pID and PROPRIETA = 'MODALITA_PAGAMENTO_PREVISTE'"}
             If cSql.Contains(":pID") Then oConn.ExecuteNonQuery(cSql, p) Else oConn.ExecuteNonQuery(cSql)
         Next
-        pc = Till013.NewPc(oConn)
-        Dim receipts As New List(Of String), msgs As New List(Of String)
-        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.OK, msgs), tmrR = Till013.ReadReceipts(receipts)
+        Return Till013.NewPc(oConn)
+    End Function
+
+    Private Shared Function Journal(cJournal As String) As String
+        Return If(IO.File.Exists(cJournal), IO.File.ReadAllText(cJournal), "")
+    End Function
+
+    ''' <summary>A new card number of the shop's length (LENGTH_IDTESSERA, 6), after the prefix.</summary>
+    Private Shared Function NewId(cPrefix As String) As String
+        Return cPrefix & (DateTime.Now.Ticks \ 100000 Mod 1000000).ToString("000000").Substring(cPrefix.Length)
+    End Function
+
+    ''' <summary>A card of the wallet (the till's shop), valid for a year, with the given balance.</summary>
+    Private Shared Function NewCard(nSaldo As Decimal) As Borsellino.clsTessera
+        Dim oBorsellino = Borsellino.clsDriverTessera.Connection
+        Dim oTessera As New Borsellino.clsTessera(oBorsellino, NewId("E"), 1)
+        oTessera.Tipology = "STD"
+        oTessera.IdNegozioIns = Borsellino.clsDriverTessera.IdNegozio
+        oTessera.IdNegozioAgg = Borsellino.clsDriverTessera.IdNegozio
+        Assert.True(oTessera.Create())
+        If nSaldo > 0 Then Assert.NotNull(Borsellino.clsRicarica.Create(oBorsellino, oTessera, "V", nSaldo, 0, False))
+        Assert.True(oTessera.UpdateScadenza(DateTime.Now.AddYears(1)))
+        Assert.True(oTessera.UpdateEnable(True))
+        Return oTessera
+    End Function
+
+    ''' <summary>CARTE, the wallet's card type, the card's id typed on the manual reader: the wallet's window showing it.</summary>
+    Private Shared Function OpenWallet(f As EvBox.frmBoxBar, cIdTessera As String) As Form
+        TillTablesTests.WhenShown(Of ClassiInterfaccia.frmBoxMenu)(Sub(m) Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(m, Function(b) b.Text = "Borsellino").PerformClick())
+        TillTablesTests.WhenShown(Of Borsellino.frmCaptureIdTessera)(Sub(c)
+                                                                         c.IdTessera = cIdTessera
+                                                                         c.DialogResult = DialogResult.OK
+                                                                     End Sub)
+        DirectCast(Till013.TillCtl(f, "btnCards"), Button).PerformClick()
+        Return WalletWindow(Function(t) t.IdTessera = cIdTessera)
+    End Function
+
+    ''' <summary>The wallet's own window (on its own thread) once it shows the card read that isRead accepts.</summary>
+    Private Shared Function WalletWindow(isRead As Func(Of Borsellino.clsTessera, Boolean)) As Form
+        Dim oWin As Form = Nothing
+        TillMenu013.Attendi(Function()
+                                oWin = Application.OpenForms.OfType(Of Borsellino.frmSingolaTessera).FirstOrDefault()
+                                Return oWin IsNot Nothing AndAlso oWin.IsHandleCreated AndAlso Borsellino.clsDriverTessera.Tessera IsNot Nothing AndAlso isRead(Borsellino.clsDriverTessera.Tessera)
+                            End Function, 30)
+        Assert.NotNull(oWin)
+        Return oWin
+    End Function
+
+    ''' <summary>An operation on the wallet's window, on its thread as its own buttons run: the operation's button (enabled),
+    ''' its fields filled, then CONFERMA, which goes on (its questions answered) after this returns.</summary>
+    Private Shared Sub Operate(oWin As Form, cButton As String, fill As Action)
+        oWin.Invoke(New MethodInvoker(Sub()
+                                          Assert.True(DirectCast(Ui012.Field(oWin, cButton), Button).Enabled, cButton)
+                                          Ui012.Invoke(oWin, cButton & "_Click", oWin, EventArgs.Empty)
+                                          fill()
+                                          oWin.BeginInvoke(New MethodInvoker(Sub() Ui012.Invoke(oWin, "btnSAVE_Click", oWin, EventArgs.Empty)))
+                                      End Sub))
+    End Sub
+
+    ''' <summary>Runs a job on the till with the wallet (WalletTill) as mdlMainBox opens it, then closes the till as its exit
+    ''' does. The till's and the wallet's message boxes (on the wallet's thread) are answered, a question with Yes, and the
+    ''' wallet's window telling a new card's PIN closed; their texts are kept in the job's list ("PIN " and the PIN).</summary>
+    Private Shared Sub OnWalletTill(job As Action(Of IConnection, EvBox.frmBoxBar, String, List(Of String)))
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim cJournal As String = Nothing
+        Dim pc = WalletTill(oConn, cJournal)
+        Dim msgs As New List(Of String)
+        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.OK, msgs), tmrS = Till013.CloseSystemBoxes(msgs)
+        TillTablesTests.WhenShown(Of Borsellino.frmMessage)(Sub(b) b.BeginInvoke(New MethodInvoker(Sub()
+                                                                                                     msgs.Add(DirectCast(Ui012.Field(b, "lblText"), Label).Text)
+                                                                                                     b.DialogResult = If(msgs.Last.EndsWith("?"), DialogResult.Yes, DialogResult.OK)
+                                                                                                 End Sub)))
+        TillTablesTests.WhenShown(Of Borsellino.frmPIN)(Sub(w) w.BeginInvoke(New MethodInvoker(Sub()
+                                                                                                 msgs.Add("PIN " & DirectCast(Ui012.Field(w, "txtPIN"), TextBox).Text)
+                                                                                                 w.DialogResult = DialogResult.OK
+                                                                                             End Sub)))
         Try
             Dim f = Till013.Open(oConn, pc)
             Try
-                ' a card of the wallet (the till's shop) with 10.00 on it
-                Dim oBorsellino = Borsellino.clsDriverTessera.Connection
-                Dim oTessera As New Borsellino.clsTessera(oBorsellino, "E" & DateTime.Now.ToString("HHmmssfff"), 1)
-                oTessera.Tipology = "STD"
-                oTessera.IdNegozioIns = Borsellino.clsDriverTessera.IdNegozio
-                oTessera.IdNegozioAgg = Borsellino.clsDriverTessera.IdNegozio
-                Assert.True(oTessera.Create())
-                Assert.NotNull(Borsellino.clsRicarica.Create(oBorsellino, oTessera, "V", 10D, 0, False))
-                Assert.True(oTessera.UpdateScadenza(DateTime.Now.AddYears(1)))
-                Assert.True(oTessera.UpdateEnable(True))
-                ' CARTE, the wallet's card type: its id typed on the manual reader
-                TillTablesTests.WhenShown(Of ClassiInterfaccia.frmBoxMenu)(Sub(m) Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(m, Function(b) b.Text = "Borsellino").PerformClick())
-                TillTablesTests.WhenShown(Of Borsellino.frmCaptureIdTessera)(Sub(c)
-                                                                                 c.IdTessera = oTessera.IdTessera
-                                                                                 c.DialogResult = DialogResult.OK
-                                                                             End Sub)
-                DirectCast(Till013.TillCtl(f, "btnCards"), Button).PerformClick()
-                Dim oAx As BorsellinoCOM.AxBorsellinoCOM = Till013.TillCtl(f, "oBorsellinoCOM")
-                ' the wallet shows the card read in its own window: USA
-                Dim oWin As Form = Nothing
-                TillMenu013.Attendi(Function()
-                                        oWin = Application.OpenForms.OfType(Of Borsellino.frmSingolaTessera).FirstOrDefault()
-                                        Return oWin IsNot Nothing
-                                    End Function, 30)
-                Assert.NotNull(oWin)
-                oWin.Invoke(New MethodInvoker(Sub() Ui012.Invoke(oWin, "btnUSE_Click", oWin, EventArgs.Empty)))
-                TillMenu013.Attendi(Function() oAx.IdTessera = oTessera.IdTessera, 10)
-                Till013.PressArticleKey(f)
-                Till013.EmitAndChoose(f, "BORSELLINO 013")
-                TillMenu013.Attendi(Function() receipts.Count > 1, 10)
-                Assert.Equal(1, receipts.Count)
-                Assert.Equal("10|2.5", Db009.Scalar(oConn, "select D.IDTIP_DOC || '|' || P.IMPORTO from PAGAMENTI P, DOCUMENTI D where P.IDMOD_PAG = 9384 and D.IDDOC = P.IDDOC order by P.IDPAG desc"))
-                Assert.Equal(7.5D, Borsellino.clsTessera.GetSaldoTessera(oBorsellino, oTessera.IdTessera, 1))
+                job(oConn, f, cJournal, msgs)
             Finally
                 Till013.CloseTill(f)
             End Try
         Finally
-            tmrBox.Stop() : tmrR.Stop()
+            tmrBox.Stop() : tmrS.Stop()
             TillTablesTests.StopDrivers()
             oConn.ExecuteNonQuery("delete from FRAZIONI_COND_PAG where IDMOD_PAG = 9384")
             oConn.Close()
         End Try
+    End Sub
+
+    ''' <summary>Issuing a card (the wallet's INIZIALIZZA, which writes B_TESSERE): the till started with the chip reader
+    ''' (BORSELLINO_NOCHIP off) and a blank card in the BluDrive reader's stand-in; the wallet opens its window for the new
+    ''' card by itself, the number typed, sold at no cost (confirmed), its PIN shown; the card is written, its row made and
+    ''' its receipt printed, and the card then reads as one in use.</summary>
+    <Fact>
+    Public Sub ACardIsIssuedOnABlankChipCard()
+        Dim cCard = IO.Path.Combine(IO.Path.GetTempPath(), "ev013_" & Guid.NewGuid().ToString("N") & ".card")
+        IO.File.WriteAllBytes(cCard, Enumerable.Repeat(CByte(&HFF), 259).Concat({CByte(3)}).ToArray())
+        Environment.SetEnvironmentVariable("BLUMEM_CARD", cCard)
+        Dim NoChip = Sub(cValore As String)
+                         Dim oConn = Db009.OpenChecked()
+                         oConn.ExecuteNonQuery("update PROPRIETA_GENERALI set VALORE = :pVALORE where PROPRIETA = 'BORSELLINO_NOCHIP'", New clsParameters(":pVALORE", cValore))
+                         oConn.Close()
+                     End Sub
+        NoChip("DISABILITATO")
+        ' the reader a new start picks (this process's earlier tills kept the manual one)
+        GetType(Borsellino.clsDriverTessera).GetField("oCardReaderManual", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
+        Borsellino.clsDriverTessera.ChipReader = Nothing
+        Borsellino.clsDriverTessera.ReaderConnected = False
+        Try
+            OnWalletTill(Sub(oConn, f, cJournal, msgs)
+                             Dim cId = NewId("")
+                             Dim oWin = WalletWindow(Function(t) t.State = Borsellino.Readers.CardState.Virgin)
+                             Operate(oWin, "btnINIT", Sub() DirectCast(Ui012.Field(oWin, "txtNumTessera"), TextBox).Text = cId)
+                             TillMenu013.Attendi(Function() Borsellino.clsDriverTessera.Tessera IsNot Nothing AndAlso Borsellino.clsDriverTessera.Tessera.IdTessera = cId AndAlso Borsellino.clsDriverTessera.Tessera.State = Borsellino.Readers.CardState.Usable, 30)
+                             Dim cPin = Db009.Scalar(Borsellino.clsDriverTessera.Connection, "select PIN from B_TESSERE where IDTESSERA = :pID and ENABLED = 1", New clsParameters(":pID", cId))
+                             Assert.Equal({"Il Costo della tessera è zero ?", "PIN " & cPin.ToString}, msgs)
+                             Assert.Contains("Tessera " & cId, Journal(cJournal))
+                             Assert.Equal(Borsellino.Readers.CardState.Usable, Borsellino.clsDriverTessera.Tessera.State)
+                         End Sub)
+        Finally
+            NoChip("ABILITATO")
+            Borsellino.clsDriverTessera.ChipReader = Nothing
+            Borsellino.clsDriverTessera.ReaderConnected = False
+            Environment.SetEnvironmentVariable("BLUMEM_CARD", Nothing)
+            IO.File.Delete(cCard)
+        End Try
+    End Sub
+
+    ''' <summary>Top-up (RICARICA) on the wallet's window from the till, paid in cash (the wallet's first payment mode), on the
+    ''' Epson printer: twice, each receipt showing the card's new balance; an amount of 0 is refused.</summary>
+    <Fact>
+    Public Sub ACardIsToppedUpTwiceAndEachReceiptShowsTheNewBalance()
+        OnWalletTill(Sub(oConn, f, cJournal, msgs)
+                         Dim oTessera = NewCard(0D)
+                         Dim oWin = OpenWallet(f, oTessera.IdTessera)
+                         Dim nSaldo As Decimal = 0
+                         For Each nRicarica In {20D, 10D, 0D}
+                             Operate(oWin, "btnRICARICA", Sub() DirectCast(Ui012.Field(oWin, "numRicarica"), NumericUpDown).Value = nRicarica)
+                             If nRicarica = 0 Then
+                                 TillMenu013.Attendi(Function() msgs.Count > 0, 10)
+                                 Assert.Equal({"Inserire un valore corretto di ricarica."}, msgs)
+                             Else
+                                 nSaldo += nRicarica
+                                 Dim cRiga = "Nuovo Saldo Tessera " & nSaldo.ToString("#,##0.00")
+                                 TillMenu013.Attendi(Function() Journal(cJournal).Contains(cRiga), 20)
+                                 Assert.Contains(cRiga, Journal(cJournal))
+                                 Assert.Empty(msgs)
+                             End If
+                             Assert.Equal(nSaldo, Borsellino.clsTessera.GetSaldoTessera(Borsellino.clsDriverTessera.Connection, oTessera.IdTessera, 1))
+                         Next
+                         Assert.Equal("20|10", Db009.Scalar(Borsellino.clsDriverTessera.Connection, "select LISTAGG(VALORE, '|') WITHIN GROUP (ORDER BY IDOPERAZIONE) from B_RICARICA where IDTESSERA = :pID", New clsParameters(":pID", oTessera.IdTessera)))
+                     End Sub)
+    End Sub
+
+    ''' <summary>Prepaid card (the wallet, 003/004, on its manual reader): CARTE, Borsellino, the card's id typed and the card
+    ''' taken in use on the wallet's window; the receipt is paid with the wallet's payment method on the Epson printer (which
+    ''' prints it as its ticket payment) and the card is charged.</summary>
+    <Fact>
+    Public Sub AReceiptIsPaidWithAPrepaidCard()
+        OnWalletTill(Sub(oConn, f, cJournal, msgs)
+                         Dim oTessera = NewCard(10D)
+                         Dim oAx As BorsellinoCOM.AxBorsellinoCOM = Till013.TillCtl(f, "oBorsellinoCOM")
+                         ' the wallet shows the card read in its own window: USA
+                         Dim oWin = OpenWallet(f, oTessera.IdTessera)
+                         oWin.Invoke(New MethodInvoker(Sub() Ui012.Invoke(oWin, "btnUSE_Click", oWin, EventArgs.Empty)))
+                         TillMenu013.Attendi(Function() oAx.IdTessera = oTessera.IdTessera, 10)
+                         ' a receipt the printer refuses ends in the check list of its void
+                         TillTablesTests.WhenShown(Of EvBox.frmCheckOperazioni)(Sub(c)
+                                                                                    msgs.Add(c.Text)
+                                                                                    TillTablesTests.Btn(c, "btnOK").PerformClick()
+                                                                                End Sub)
+                         Till013.PressArticleKey(f)
+                         Till013.EmitAndChoose(f, "BORSELLINO 013")
+                         Dim cRiga = "TICKET" & (2.5D).ToString("#,##0.00", Globalization.CultureInfo.GetCultureInfo("it-IT")).PadLeft(34)
+                         TillMenu013.Attendi(Function() Journal(cJournal).Contains(cRiga), 10)
+                         Assert.Contains(cRiga, Journal(cJournal))
+                         Assert.Empty(msgs)
+                         Assert.Equal("10|2.5", Db009.Scalar(oConn, "select D.IDTIP_DOC || '|' || P.IMPORTO from PAGAMENTI P, DOCUMENTI D where P.IDMOD_PAG = 9384 and D.IDDOC = P.IDDOC order by P.IDPAG desc"))
+                         Assert.Equal(7.5D, Borsellino.clsTessera.GetSaldoTessera(Borsellino.clsDriverTessera.Connection, oTessera.IdTessera, 1))
+                     End Sub)
     End Sub
 End Class
