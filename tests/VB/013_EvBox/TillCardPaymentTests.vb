@@ -132,7 +132,7 @@ Public Class TillCardPaymentTests
                                 oWin = Application.OpenForms.OfType(Of Borsellino.frmSingolaTessera).FirstOrDefault()
                                 Return oWin IsNot Nothing AndAlso oWin.IsHandleCreated AndAlso Borsellino.clsDriverTessera.Tessera IsNot Nothing AndAlso isRead(Borsellino.clsDriverTessera.Tessera)
                             End Function, 30)
-        Assert.NotNull(oWin)
+        Assert.True(oWin IsNot Nothing, "no card window; card read: " & If(Borsellino.clsDriverTessera.Tessera Is Nothing, "none", Borsellino.clsDriverTessera.Tessera.IdTessera) & " " & Borsellino.clsDriverTessera.ErrorBorsellino)
         Return oWin
     End Function
 
