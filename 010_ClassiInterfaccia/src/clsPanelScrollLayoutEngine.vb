@@ -169,9 +169,9 @@ Public Class clsPanelScrollLayoutEngine
 					End If
 
 					' The control is placed before it is sized, so the rectangle below records its
-					' final size.
+					' final size. Outside flow mode it keeps the place its owner gave it.
 					Dim oPointSet As New Point(oPointInsert.X, oPointInsert.Y)
-					oControl.Location=oPointSet
+					If lIsFlow Then oControl.Location=oPointSet
 
 					If oControl.AutoSize Then
 						' Outside flow mode an AutoSize control keeps the size it already has.

@@ -181,6 +181,45 @@ Public Class TillSaleTests
         oConn.Close()
     End Sub
 
+    ''' <summary>Keyboard 9130 with four keys at four places (ACQUA at 0,0 and articles 9561..9563 at 170,10, 10,60 and 170,60, as the
+    ''' keyboard designer saves them): each key stands at its place in the key panel, and a touch there adds its own article.</summary>
+    <Fact>
+    Public Sub KeysStandWhereTheKeyboardPutsThem()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        Dim keys As New Dictionary(Of Long, Drawing.Point) From {{9101, New Drawing.Point(0, 0)}, {9561, New Drawing.Point(170, 10)}, {9562, New Drawing.Point(10, 60)}, {9563, New Drawing.Point(170, 60)}}
+        For Each k In keys.Keys.Skip(1)
+            For Each cSql In {"delete from LISTINO where IDLISTINO = {0}", "delete from LISTINI_ARTICOLI where IDARTICOLO = {0}", "delete from ARTICOLI where IDARTICOLO = {0}",
+                              "insert into ARTICOLI (IDARTICOLO, DESCR, NOME, CODICE, IDUDM, SCALA_UDM, IDCATEGORIA, IDTIPO_GIACENZA, IDSTATO, VENDIBILE, DECIMALI, IDMODELLO_ARTICOLO, IDMODELLO_LISTINO) values ({0}, 'TASTO {0}', 'TASTO {0}', 'T{0}', 1, 0, 9100, 1, 0, 0, 0, 0, 0)",
+                              "insert into LISTINI_ARTICOLI (IDLISTINO, IDARTICOLO, IDANAGRAFICA, IDTIPO_LISTINO, IDVARIANTE, IDVALUTA) values ({0}, {0}, 0, 0, 0, 'EUR')",
+                              "insert into LISTINO (IDPREZZO, IDLISTINO, IDSTATO, IDIVA, IMPORTO, IMPONIBILE, VAL_IVA, ARROTONDAMENTO, PREZZO_VARIABILE, QTA_MIN, QTA_MAX, QTA_UNI, INIZIO_IDPREZZO) values ({0}, {0}, 0, 1, 1, 0.82, 0.18, 2, 0, 0, 0, 1, TO_DATE('01-01-2020','DD-MM-YYYY'))",
+                              "insert into NODI_TASTIERA (IDTASTIERA, IDNODO, IDNODO_PADRE, DESCR, TIPO, IDARTICOLO, AUTOSIZE, BACKCOLOR, FORECOLOR, FONT_NAME, FONT_SIZE, FONT_BOLD, FONT_UNDERLINE, FONT_ITALIC, TEXT_ALIGN, IMAGE_ALIGN, TEXT_IMAGE_RELATION, TOP, LEFT, WIDTH, HEIGHT, BACKGROUND_IMAGE_LAYOUT, GRID_WIDTH, IMAGE_ENABLED) values (9130, {0}, 1, 'TASTO {0}', 3, {0}, 0, -1250856, -16777216, 'DejaVu Sans', 9, 1, 0, 0, 32, 32, 0, {2}, {1}, 75, 40, 1, 0, 0)"}
+                oConn.ExecuteNonQuery(String.Format(cSql, k, keys(k).X, keys(k).Y))
+            Next
+        Next
+        Dim msgs As New List(Of String)
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs)
+        Try
+            Dim f = Till013.Open(oConn, pc)
+            Try
+                Dim oPnl As Control = Till013.TillCtl(f, "usrTastieraBox").CurrentPanelPage
+                For Each k In keys
+                    Dim b = oPnl.GetChildAtPoint(k.Value + New Drawing.Size(5, 5))
+                    Assert.Equal(k.Key, CType(b, clsButtonNode).Node.Articolo.IdArticolo)
+                    Ui012.Invoke(b, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+                    Till013.Pump(3)
+                    Assert.Equal(k.Key, f.Documento.Righe(f.Documento.Righe.Count).Articolo.IdArticolo)
+                Next
+            Finally
+                Till013.CloseTill(f)
+            End Try
+        Finally
+            tmr.Stop()
+        End Try
+        Assert.Empty(msgs)
+        oConn.Close()
+    End Sub
+
     ''' <summary>A cash payment below the total leaves the receipt open with the rest due and the payment panel shown again; paying the rest prints it.</summary>
     <Fact>
     Public Sub PaymentBelowTotalKeepsReceiptOpen()
