@@ -38,12 +38,13 @@ Public Class clsUbicazioneInVendita
         Ordini = 1
         Fatturazione = 2
 
-        ' Names the till (013) uses: the open places of a day, or the billed ones.
+        ' Names the till (013) uses: the open places of a day (also its billing map, which
+        ' lists the occupied tables), or the billed ones.
         LoadAllChild = Ordini
         LOAD_BY_ID = Ordini
         LOAD_BY_STATI_COMBINAZIONE = Ordini
         UbicazioneConSoloFiglioAttivi = Ordini
-        LOAD_CHILDS_RESULTS = Fatturazione
+        LOAD_CHILDS_RESULTS = Ordini
         UbicazioneConFigliGiaListato = Fatturazione
     End Enum
 

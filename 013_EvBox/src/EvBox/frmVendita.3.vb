@@ -56,9 +56,9 @@ Partial Public Class frmVendita
                 If oUbicazioneInVendita.RefreshRigaUbicazione() Then
                     If oUbicazioneInVendita.RefreshStato() Then
 
-                        ' A reserved table opens only its linked order, IdPrenota, after the
+                        ' A table occupied with an order opens only that order, IdPrenota, after the
                         ' selection has been cleared.
-                        If oUbicazioneInVendita.IdStato = ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato Then
+                        If oUbicazioneInVendita.IdStato = ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Occupato Then
                             oUsrVenditaUbicazioni.ClearUbicazioniInVenditaSelected()
                             'Apri solo l'ordine Associato
                             Me.ApriFormOrdine(oUbicazioneInVendita.IdPrenota, oUsrVenditaUbicazioni, False)
@@ -353,7 +353,7 @@ Partial Public Class frmVendita
         ' Occupied covers every in-use table state, plus tables whose order is in WAIT or
         ' WAIT_PICK.
         btnTavoliOCC.Visible = UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Occupato, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) _
-            OrElse UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) _
+            OrElse UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Occupato, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) _
             OrElse UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.RichiestaConto, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) _
             OrElse UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Conto, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) _
            OrElse UbicazioniInVenditaStatoOrdine.Contains(CType(ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.WAIT, ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine).ToString()) _
@@ -438,7 +438,7 @@ Partial Public Class frmVendita
         UsrVenditaUbicazioni.ResetFiltroStatoTavoli(False)
         UsrVenditaUbicazioni.ResetFiltroStatoOrdine(False)
         UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.RichiestaConto, False)
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato, False)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Occupato, False)
         UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Conto, True)
 
         EvidenziaFiltroTavoli(btnTavoliOCC)
@@ -448,7 +448,7 @@ Partial Public Class frmVendita
         UsrVenditaUbicazioni.ModeLoadChild = clsUbicazioneInVendita.DefTypeLoadChild.LOAD_BY_ID
         UsrVenditaUbicazioni.ResetFiltroStatoTavoli(False)
         UsrVenditaUbicazioni.ResetFiltroStatoOrdine(False)
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato, False)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Occupato, False)
         UsrVenditaUbicazioni.AddFiltroStatoOrdine(ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.WAIT, True)
 
         EvidenziaFiltroTavoli(btnTavoliWAIT)
@@ -467,7 +467,7 @@ Partial Public Class frmVendita
         UsrVenditaUbicazioni.ModeLoadChild = clsUbicazioneInVendita.DefTypeLoadChild.LOAD_BY_ID
         UsrVenditaUbicazioni.ResetFiltroStatoTavoli(False)
         UsrVenditaUbicazioni.ResetFiltroStatoOrdine(False)
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato, False)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Occupato, False)
         UsrVenditaUbicazioni.AddFiltroStatoOrdine(ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.WAIT_PICK, True)
         EvidenziaFiltroTavoli(btnTavoliMERCE_PRONTA)
 
@@ -479,7 +479,7 @@ Partial Public Class frmVendita
         UsrVenditaUbicazioni.ModeLoadChild = clsUbicazioneInVendita.DefTypeLoadChild.LOAD_BY_STATI_COMBINAZIONE
         UsrVenditaUbicazioni.ResetFiltroStatoTavoli(False)
         UsrVenditaUbicazioni.ResetFiltroStatoOrdine(False)
-        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato, False)
+        UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Occupato, False)
 
         UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Conto, False)
         UsrVenditaUbicazioni.AddFiltroStatoTavoli(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Pagamento, False)

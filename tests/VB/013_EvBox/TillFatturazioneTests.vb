@@ -46,8 +46,8 @@ Public Class TillFatturazioneTests
         Return New ClassiInterfaccia.ClientPC(oConn, ID_PC)
     End Function
 
-    ''' <summary>An order (16) of nQta pizzas at 2.50 sent to billing (rows in state 22) on table F1 for 2 covers, the
-    ''' table in state CONTO, as the billing map lists it; returns its IDDOC.</summary>
+    ''' <summary>An order (16) of nQta pizzas at 2.50, its rows delivered (20), on table F1 occupied for 2 covers as the
+    ''' order screen occupies it (034's Occupa, state 300); returns its IDDOC.</summary>
     Friend Shared Function Ordine(oConn As IConnection, nQta As Decimal) As Long
         Dim oDoc As New clsDocumento(oConn)
         oDoc.TipoDocumento = New clsTipoDocumento(16, oConn)
@@ -58,9 +58,8 @@ Public Class TillFatturazioneTests
         oDoc.AddRiga(New clsRigaDocumento(New clsArticolo(9136, oConn), oDoc.Valuta, oDoc.Destinatario.TipoListino, nQta, oConn, 0))
         Assert.True(oDoc.SaveDocumento(False, False))
         Dim oPar As New clsParameters(":pID", oDoc.IdDoc)
-        oConn.ExecuteNonQuery("update VENDITE set IDSTATO_AVANZAMENTO = 22 where IDDOC = :pID", oPar, False)
-        oConn.ExecuteNonQuery("insert into OCCUPAZIONE (IDRIGA, IDPRENOTA, IDUBICAZIONE, IDSTATO, QTA) values (SEQ_OCCUPAZIONE.NEXTVAL, :pID, 9364, 350, 2)", oPar, True)
-        oConn.ExecuteNonQuery("commit")
+        oConn.ExecuteNonQuery("update VENDITE set IDSTATO_AVANZAMENTO = 20 where IDDOC = :pID", oPar, True)
+        Assert.True(New ClassiGestionePosti.clsUbicazioneInVendita(ID_F1, 0, 0, oConn).Occupa(oDoc.IdDoc, ID_F1, 2))
         Return oDoc.IdDoc
     End Function
 
@@ -101,6 +100,7 @@ Public Class TillFatturazioneTests
                 TillTablesTests.WhenShown(Of EvBox.frmCalculator)(Sub(f) TillTablesTests.Btn(f, "btnOK").PerformClick())
                 oFatt.Show()
                 Invoke(oFatt, "OnActivated", EventArgs.Empty)
+                TillTablesTests.Btn(oFatt, "btnViewSala").PerformClick() ' Tavoli da fatturare
                 Application.DoEvents()
                 Tocca(oFatt, ID_F1)
                 TillTablesTests.Btn(oFatt, "btnCreaFattura").PerformClick()

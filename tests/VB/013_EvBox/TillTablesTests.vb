@@ -148,6 +148,21 @@ Public Class TillTablesTests
         Assert.True(lPrinted)
     End Sub
 
+    ''' <summary>The table occupied with an order is listed under Occupati, the free one is not.</summary>
+    <Fact>
+    Public Sub AnOccupiedTableShowsUnderOccupati()
+        Dim oConn = Db009.OpenChecked()
+        Dim oPc = Postazione(oConn)
+        Assert.NotNull(OrdinaSulTavolo(oConn, oPc, False))
+        Using oVendita = Vendita(oConn, oPc)
+            oVendita.Show()
+            Application.DoEvents()
+            Btn(oVendita, "btnTavoliOCC").PerformClick()
+            Assert.Equal({ID_T1}, oVendita.VenditaUbicazioni.Ubicazioni.Cast(Of clsButtonVenditaUbicazione).Select(Function(b) b.UbicazioneInvendita.IdUbicazione))
+            oVendita.Close()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub LockUnlockATable()
         Dim oConn = Db009.OpenChecked()
