@@ -63,19 +63,19 @@ Partial Class frmVendita
                             btnFaiContoLibera.Visible = btnFaiConto.Visible
                             btnRistampaOrdine.Visible = ClientPC.GetStampante(16) <> 0
 
-                        ' A booked table can be freed only when children are loaded in
+                        ' A billed table can be freed only when children are loaded in
                         ' UbicazioneConSoloFiglioAttivi mode; in the other mode no button is
                         ' offered.
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Conto
                             '  - Prenotato = 350;
                             If UsrVenditaUbicazioni.ModeLoadChild = ClassiGestionePosti.clsUbicazioneInVendita.DefTypeLoadChild.UbicazioneConSoloFiglioAttivi Then
                                 btnLibera.Visible = True
                             ElseIf UsrVenditaUbicazioni.ModeLoadChild = ClassiGestionePosti.clsUbicazioneInVendita.DefTypeLoadChild.UbicazioneConFigliGiaListato Then
                             End If
 
-                        ' A confirmed booking can be freed in either load mode, and its order can
+                        ' A table awaiting payment can be freed in either load mode, and its order can
                         ' always be reprinted.
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Pagamento
                             '-Confermato = 360;
                             If UsrVenditaUbicazioni.ModeLoadChild = ClassiGestionePosti.clsUbicazioneInVendita.DefTypeLoadChild.UbicazioneConSoloFiglioAttivi Then
                                 btnLibera.Visible = True
@@ -85,12 +85,10 @@ Partial Class frmVendita
 
                             btnRistampaOrdine.Visible = True
 
-                        ' Tables awaiting payment or invoicing get no action at all.
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Pagamento
+                        ' A closed table gets no action at all.
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Chiuso
                             '  -OccupatoInPagamento = 400; Eliminare
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Conto
-                            '  -OccupatoInFatturazione = 500; Eliminare
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Occupato
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.RichiestaConto
                             '- OccupatoConOrdinazione = 340; (Permette il fai Ordine)
 
 
@@ -149,14 +147,14 @@ Partial Class frmVendita
                             btnFaiContoLibera.Visible = True
                             btnRistampaOrdine.Visible = True
 
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Conto
                             '  - Prenotato = 350;
                             If UsrVenditaUbicazioni.ModeLoadChild = ClassiGestionePosti.clsUbicazioneInVendita.DefTypeLoadChild.UbicazioneConSoloFiglioAttivi Then
                                 btnLibera.Visible = True
                             ElseIf UsrVenditaUbicazioni.ModeLoadChild = ClassiGestionePosti.clsUbicazioneInVendita.DefTypeLoadChild.UbicazioneConFigliGiaListato Then
                             End If
 
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Pagamento
                             '-Confermato = 360;
                             If UsrVenditaUbicazioni.ModeLoadChild = ClassiGestionePosti.clsUbicazioneInVendita.DefTypeLoadChild.UbicazioneConSoloFiglioAttivi Then
                                 btnLibera.Visible = True
@@ -164,11 +162,9 @@ Partial Class frmVendita
                                 btnLibera.Visible = True
                             End If
                             btnRistampaOrdine.Visible = True
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Pagamento
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Chiuso
                             '  -OccupatoInPagamento = 400; Eliminare
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Conto
-                            '  -OccupatoInFatturazione = 500; Eliminare
-                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Occupato
+                        Case ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.RichiestaConto
                             '- OccupatoConOrdinazione = 340; (Permette il fai Ordine)
                             btnFaiConto.Visible = True
                             btnFaiContoLibera.Visible = True
@@ -218,10 +214,10 @@ Partial Class frmVendita
 
         Dim oCLickBoxPosti As ClassiGestionePosti.clsButtonVenditaUbicazione = Nothing
         For Each oCLickBoxPosti In oCollectionUbicazioniAListare
-            ' Only booked or confirmed tables count. The booking id, as text, is the key, so a
+            ' Only billed tables or tables awaiting payment count. The booking id, as text, is the key, so a
             ' booking spanning several selected tables is collected once.
-            If oCLickBoxPosti.UbicazioneInvendita.IdStato = clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato OrElse _
-               oCLickBoxPosti.UbicazioneInvendita.IdStato = clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato Then
+            If oCLickBoxPosti.UbicazioneInvendita.IdStato = clsUbicazioneInVendita.StatoRigaUbicazione.Conto OrElse _
+               oCLickBoxPosti.UbicazioneInvendita.IdStato = clsUbicazioneInVendita.StatoRigaUbicazione.Pagamento Then
                 If Not oCollectionUbicazioniAListareIdPrenotazione.Contains(oCLickBoxPosti.UbicazioneInvendita.IdPrenota.ToString()) Then
                     oCollectionUbicazioniAListareIdPrenotazione.Add(oCLickBoxPosti.UbicazioneInvendita.IdPrenota, oCLickBoxPosti.UbicazioneInvendita.IdPrenota.ToString())
                 End If

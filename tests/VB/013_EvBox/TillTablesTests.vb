@@ -163,6 +163,39 @@ Public Class TillTablesTests
         End Using
     End Sub
 
+    ''' <summary>With the bill request on (ORDINE_CONTO_RICHIESTA), CONTO on the table's order asks for the bill
+    ''' (RichiestaConto); the map then still offers ORDINA on that table.</summary>
+    <Fact>
+    Public Sub ATableWhoseBillIsRequestedCanStillOrder()
+        Dim oConn = Db009.OpenChecked()
+        oConn.ExecuteNonQuery("delete from PROPRIETA_GENERALI where PROPRIETA = 'ORDINE_CONTO_RICHIESTA'")
+        oConn.ExecuteNonQuery("insert into PROPRIETA_GENERALI (PROPRIETA, VALORE) values ('ORDINE_CONTO_RICHIESTA', 'ABILITATO')")
+        oConn.ExecuteNonQuery("commit")
+        Try
+            Dim oPc = Postazione(oConn)
+            Assert.NotNull(OrdinaSulTavolo(oConn, oPc, False))
+            Using oVendita = Vendita(oConn, oPc)
+                oVendita.IdTastiera = TastieraEStampante(oConn)
+                oVendita.Show()
+                Application.DoEvents()
+                WhenShown(Of EvBox.frmOrdine)(Sub(f) Btn(f, "btnConto").PerformClick())
+                Tavolo(oVendita, ID_T1).Selected = True
+                Btn(oVendita, "btnOccupa").PerformClick()
+                StopDrivers()
+                Assert.Equal(CDec(Stato.RichiestaConto), Db009.Scalar(oConn, "select IDSTATO from OCCUPAZIONE where IDUBICAZIONE = 9134"))
+                Tavolo(oVendita, ID_T1).Selected = True
+                Application.DoEvents()
+                Assert.True(Btn(oVendita, "btnOccupa").Visible)
+                Assert.Equal("ORDINA", Btn(oVendita, "btnOccupa").Text)
+                oVendita.Close()
+            End Using
+        Finally
+            StopDrivers()
+            oConn.ExecuteNonQuery("delete from PROPRIETA_GENERALI where PROPRIETA = 'ORDINE_CONTO_RICHIESTA'")
+            oConn.ExecuteNonQuery("commit")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub LockUnlockATable()
         Dim oConn = Db009.OpenChecked()
