@@ -45,9 +45,9 @@ Public Class clsCustomKubeComPort
     Public Overloads Sub Write(ByVal Text As String)
 
 
-        ' Encoded with the system code page rather than the port's Encoding, which defaults to
-        ' ASCII and would send accented letters as '?'. A null Text throws.
-        Dim buffer() As Byte = System.Text.Encoding.Default.GetBytes(Text)
+        ' Encoded with Windows-1252 (the code page Chr builds the command bytes in) rather than the port's Encoding, which
+        ' defaults to ASCII and would send accented letters as '?'. A null Text throws.
+        Dim buffer() As Byte = System.Text.Encoding.GetEncoding(1252).GetBytes(Text)
         MyBase.Write(buffer, 0, buffer.Length)
 
 

@@ -103,8 +103,8 @@ End Sub
 
         If Not Me.Socket Is Nothing AndAlso Me.Socket.Connected = True Then
 
-            ' Default is the system ANSI code page, while the reply is read as ASCII.
-            Dim data() As Byte = System.Text.Encoding.Default.GetBytes(Text)
+            ' Windows-1252, the code page Chr builds the command bytes in, so each char goes back to its byte; the reply is read as ASCII.
+            Dim data() As Byte = System.Text.Encoding.GetEncoding(1252).GetBytes(Text)
             Me.Socket.Send(data, data.Length, SocketFlags.None)
             If WaitResponse Then
                 Dim nBytesR As Integer = 0

@@ -144,40 +144,55 @@ Public Class TillFunctionsTests
         End Try
     End Sub
 
-    ''' <summary>Allinea Carta on a network receipt printer (Custom Kube on IP:port): the paper is fed a page and cut.</summary>
+    ''' <summary>Ricevute/Fatture > Allinea Carta from the till, whose receipt printer (document type 18) is a Custom Kube on
+    ''' 127.0.0.1 at a port of the test's: the paper is fed to the page's end (GS F8) and cut (ESC m).</summary>
     <Fact>
     Public Sub PaperAlignFeedsAndCutsOnTheReceiptPrinter()
         Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
         Dim oListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         oListener.Start()
         Dim nPort = DirectCast(oListener.LocalEndpoint, Net.IPEndPoint).Port
         Dim oDef As New clsPrinter("Test 013 KUBE", TipoStampante.NonFiscaleRete, "CUSTOM KUBE RETE", "IP=127.0.0.1:" & nPort, oConn)
         Assert.True(oDef.SaveStampante())
-        Dim nIdPrint = oDef.IdPrint
-        ' the printer: everything it is sent, until the cut; the status it is asked then finds the line closed
+        Dim p As New clsParameters(":pID", pc.ClientID)
+        p.Add(":pPRN", oDef.IdPrint)
+        oConn.ExecuteNonQuery("insert into POSTAZIONI_TIPDOC_STAMPANTI (IDPOSTAZIONE, IDTIP_DOC, IDPRINT, DATA_INS, DATA_AGG) values (:pID, 18, :pPRN, SYSDATE, SYSDATE)", p)
+        ' the printer: every byte it is sent, until the cut; the status it is asked then finds the line closed
         Dim tRead = Threading.Tasks.Task.Run(Function()
                                                    Using c = oListener.AcceptTcpClient()
-                                                       Dim b(1023) As Byte, cGot = ""
+                                                       Dim b(1023) As Byte, oGot As New List(Of Byte)
                                                        c.ReceiveTimeout = 10000
-                                                       Do Until cGot.Contains(Chr(&H1B) & "m")
+                                                       Do Until BitConverter.ToString(oGot.ToArray).Contains("1B-6D")
                                                            Dim n = c.GetStream.Read(b, 0, b.Length)
                                                            If n = 0 Then Exit Do
-                                                           cGot &= Text.Encoding.Default.GetString(b, 0, n)
+                                                           oGot.AddRange(b.Take(n))
                                                        Loop
-                                                       Return cGot
+                                                       Return BitConverter.ToString(oGot.ToArray)
                                                    End Using
                                                End Function)
+        ' the menu presses Ricevute/Fatture on its activation; there Allinea Carta, then both are left
+        TillTablesTests.WhenShown(Of frmMenuFunzioniRicFat)(Sub(r)
+                                                                 Ui012.Invoke(r, "btnAllineaCarta_Click", r, EventArgs.Empty)
+                                                                 r.DialogResult = DialogResult.OK
+                                                             End Sub)
+        TillTablesTests.WhenShown(Of frmMenuFunzioni)(Sub(m)
+                                                          Ui012.Invoke(m, "OnActivated", EventArgs.Empty)
+                                                          m.DialogResult = DialogResult.Cancel
+                                                      End Sub)
         Try
-            Using f As New frmMenuFunzioniRicFat(New SortedList From {{"RICEVUTE", nIdPrint}}, Nothing, oConn, New clsOperatoreBox(1, oConn), TillMenu013.Postazione(oConn))
-                f.Show()
-                Ui012.Invoke(f, "btnAllineaCarta_Click", f, EventArgs.Empty)
-                f.Close()
-            End Using
+            Dim f = Till013.Open(oConn, Till013.NewPc(oConn))
+            Try
+                Ui012.Invoke(f, "OpenMenuFunzioni", True, "FUNZ_SERVIZIO_RICEVUTE_FATTURE")
+            Finally
+                Till013.CloseTill(f)
+            End Try
             Assert.True(tRead.Wait(10000))
-            ' feed to the end of the page (GS F8), then the partial cut (ESC m)
-            Assert.Matches("\x1D[^\x1B]{1,2}\x1Bm", tRead.Result)
+            Assert.Contains("-1D-F8-1B-6D", tRead.Result)
         Finally
+            TillTablesTests.StopDrivers()
             oListener.Stop()
+            oConn.ExecuteNonQuery("delete from POSTAZIONI_TIPDOC_STAMPANTI where IDPOSTAZIONE = :pID and IDTIP_DOC = 18", p)
             oConn.Close()
         End Try
     End Sub
