@@ -139,6 +139,8 @@ Public Class TillCardPaymentTests
     ''' <summary>An operation on the wallet's window, on its thread as its own buttons run: the operation's button (enabled),
     ''' its fields filled, then CONFERMA, which goes on (its questions answered) after this returns.</summary>
     Private Shared Sub Operate(oWin As Form, cButton As String, fill As Action)
+        ' after an operation the window reads the card again and enables its buttons when done
+        TillMenu013.Attendi(Function() CBool(oWin.Invoke(New Func(Of Boolean)(Function() DirectCast(Ui012.Field(oWin, cButton), Button).Enabled))), 10)
         oWin.Invoke(New MethodInvoker(Sub()
                                           Assert.True(DirectCast(Ui012.Field(oWin, cButton), Button).Enabled, cButton)
                                           Ui012.Invoke(oWin, cButton & "_Click", oWin, EventArgs.Empty)
