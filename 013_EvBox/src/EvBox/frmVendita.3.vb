@@ -350,10 +350,9 @@ Partial Public Class frmVendita
         btnTavoliALL.Visible = True
         'se UbicazioneInVendita = Libero allora FREE
         btnTavoliFREE.Visible = UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Libero, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString())
-        ' Occupied covers every in-use table state, plus tables whose order is in WAIT or
-        ' WAIT_PICK.
+        ' Occupied covers every in-use table state (OCCUPATA and PRENOTATA are both Occupato), plus
+        ' tables whose order is in WAIT or WAIT_PICK.
         btnTavoliOCC.Visible = UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Occupato, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) _
-            OrElse UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Occupato, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) _
             OrElse UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.RichiestaConto, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) _
             OrElse UbicazioniInVenditaStatoRiga.Contains(CType(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Conto, ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione).ToString()) _
            OrElse UbicazioniInVenditaStatoOrdine.Contains(CType(ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.WAIT, ClassiArticolo.ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine).ToString()) _
