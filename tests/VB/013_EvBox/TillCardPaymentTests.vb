@@ -125,12 +125,14 @@ Public Class TillCardPaymentTests
         Return WalletWindow(Function(t) t.IdTessera = cIdTessera)
     End Function
 
-    ''' <summary>The wallet's own window (on its own thread) once it shows the card read that isRead accepts.</summary>
+    ''' <summary>The wallet's own window (on its own thread) once it shows the card read that isRead accepts and its Shown
+    ''' work has hooked it to the reader (a button pressed before would close it with its handlers hooked after).</summary>
     Private Shared Function WalletWindow(isRead As Func(Of Borsellino.clsTessera, Boolean)) As Form
         Dim oWin As Form = Nothing
         TillMenu013.Attendi(Function()
                                 oWin = Application.OpenForms.OfType(Of Borsellino.frmSingolaTessera).FirstOrDefault()
-                                Return oWin IsNot Nothing AndAlso oWin.IsHandleCreated AndAlso Borsellino.clsDriverTessera.Tessera IsNot Nothing AndAlso isRead(Borsellino.clsDriverTessera.Tessera)
+                                Return oWin IsNot Nothing AndAlso oWin.IsHandleCreated AndAlso Ui012.Field(oWin, "oTessereChangehandler") IsNot Nothing AndAlso
+                                       Borsellino.clsDriverTessera.Tessera IsNot Nothing AndAlso isRead(Borsellino.clsDriverTessera.Tessera)
                             End Function, 30)
         Assert.True(oWin IsNot Nothing, "no card window; card read: " & If(Borsellino.clsDriverTessera.Tessera Is Nothing, "none", Borsellino.clsDriverTessera.Tessera.IdTessera) & " " & Borsellino.clsDriverTessera.ErrorBorsellino)
         Return oWin
