@@ -30,6 +30,13 @@ Public Class frmPianificazionePeriodo
         ' before it is read.
         Me.SettingCurrent = True
         Me.oPianificaGiorni = Pianifica
+#Region "SET PERIODO"
+        If Me.PianificaGiorni.Inizio <> Nothing Then
+            Me.radioPeriodo.Checked = True
+            Me.dtStart.Value = Me.PianificaGiorni.Inizio
+            Me.dtStop.Value = Me.PianificaGiorni.Fine
+        End If
+#End Region
 #Region "SET MESI"
         If Me.PianificaGiorni.Mesi.Count > 0 Then
             Me.chkMesi.Checked = True

@@ -76,8 +76,9 @@ Public Class RunnerTests
 
     ''' <summary>
     ''' Pianifica on an Italian desktop, as SyviRex opens the list on its CINEMA connection: Nuovo saves the editor's
-    ''' schedule as it opens (every day, the whole day), Modifica takes one day of the month out of it; the schedule that
-    ''' SyviRex reads back for a task (GetPianificazione, as LoadRunners does) is the edited one and is due now.
+    ''' schedule "In un periodo" (this year, every day, the whole day), Modifica takes one weekday out of it; the schedule
+    ''' that SyviRex reads back for a task (GetPianificazione, as LoadRunners does) is the edited one, keeps its period
+    ''' and is due now.
     ''' </summary>
     <Fact>
     Public Sub ScheduleMadeAndEditedFromPianifica()
@@ -85,13 +86,18 @@ Public Class RunnerTests
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
         Dim oConn = TestDb.Open("cinema")
         Dim nId As Long = 0
-        Dim nDay As Integer = If(Now.Day = 1, 2, 1) ' a day of the month that is not today
+        Dim nDay As DayOfWeek = Now.AddDays(1).DayOfWeek ' a weekday that is not today
         Try
             Using oList As New frmListPianificazioni(oConn), oRunning As New frmPriradexRunning(True)
                 oList.Show()
                 Dim nLast As Long = oConn.ExecuteQuery("select nvl(max(idpianifica), 0) from pianificazione").Rows(0)(0)
                 Ui017.Dialogs(DialogResult.OK, New Dictionary(Of String, Action(Of Form)) From {
-                    {"frmPianificazionePeriodo", Sub(f) Ui012.Find(Of Button)(f, Function(b) b.Name = "btnOK").PerformClick()}},
+                    {"frmPianificazionePeriodo", Sub(f)
+                                                     Ui012.Find(Of RadioButton)(f, Function(r) r.Name = "radioPeriodo").Checked = True
+                                                     Ui012.Find(Of DateTimePicker)(f, Function(d) d.Name = "dtStart").Value = New Date(Now.Year, 1, 1)
+                                                     Ui012.Find(Of DateTimePicker)(f, Function(d) d.Name = "dtStop").Value = New Date(Now.Year, 12, 31)
+                                                     Ui012.Find(Of Button)(f, Function(b) b.Name = "btnOK").PerformClick()
+                                                 End Sub}},
                     Sub() Ui012.Find(Of Button)(oList, Function(b) b.Name = "btnNEW").PerformClick())
                 nId = oConn.ExecuteQuery("select nvl(max(idpianifica), 0) from pianificazione").Rows(0)(0)
                 Assert.True(nId > nLast)
@@ -99,16 +105,18 @@ Public Class RunnerTests
                 Ui012.Find(Of ListView)(oList).Items.Cast(Of clsItemPianificazione).Single(Function(i) i.Pianificazione.IdPianifica = nId).Selected = True
                 Ui017.Dialogs(DialogResult.OK, New Dictionary(Of String, Action(Of Form)) From {
                     {"frmPianificazionePeriodo", Sub(f)
-                                                     Ui012.Find(Of CheckBox)(f, Function(c) c.Name = "chkGGMesi").Checked = True
-                                                     Ui012.Find(Of CheckedListBox)(f, Function(c) c.Name = "chkGiorniMese").SetItemChecked(nDay - 1, False)
+                                                     Ui012.Find(Of CheckBox)(f, Function(c) c.Name = "chkGGSet").Checked = True
+                                                     Ui012.Find(Of CheckBox)(f, Function(c) c.Name = "chk" & {"DOM", "LUN", "MAR", "MER", "GIO", "VEN", "SAB"}(nDay)).Checked = False
                                                      Ui012.Find(Of Button)(f, Function(b) b.Name = "btnOK").PerformClick()
                                                  End Sub}},
                     Sub() Ui012.Find(Of Button)(oList, Function(b) b.Name = "btnEDIT").PerformClick())
 
                 oRunning.ConnectionPianificazione = oConn
                 Dim oSchedule As clsPianificaGiorni = Ui012.Invoke(oRunning, "GetPianificazione", nId)
-                Assert.Equal(30, oSchedule.GiorniMese.Count)
-                Assert.False(oSchedule.GiorniMese.Contains(nDay.ToString))
+                Assert.Equal(New Date(Now.Year, 1, 1), oSchedule.Inizio)
+                Assert.Equal(New Date(Now.Year, 12, 31), oSchedule.Fine)
+                Assert.Equal(6, oSchedule.GiorniSettimana.Count)
+                Assert.False(oSchedule.GiorniSettimana.Contains(nDay.ToString))
                 Assert.True(oSchedule.GetNow.Count > 0)
             End Using
         Finally
