@@ -229,28 +229,25 @@ Public Class EvolutionMainTests
         Assert.Equal(cBackTo, Menu().CurrentMenuOption)
     End Sub
 
-    ''' <summary>Web update: the plug-in stored in the database (SetupDll) is written next to the program, loaded and
-    ''' run on the launcher's connection.</summary>
+    ''' <summary>Web update: the site's updater (stubs/WebUpdate) stored as 017 stores it (SetupDll) is written next to the
+    ''' program, loaded and run: the site's file lists the articles on sale with their current price.</summary>
     <Fact>
-    Public Sub TheWebUpdateEntryRunsThePlugInStoredInTheDatabase()
-        Dim cDll = Path.Combine(Path.GetTempPath(), "t015_webupdate.dll")
-        Dim cWritten = Path.Combine(Path.GetDirectoryName(GetType(clsWebUpdateDllProvider).Assembly.Location), "t015_webupdate.dll")
-        File.Copy(GetType(WebUpdate015).Assembly.Location, cDll, True)
-        WebUpdate015.Updated.Clear()
+    Public Sub TheWebUpdateEntryPublishesTheArticlesOnSale()
+        Dim cFile = Path.Combine(Path.GetTempPath(), "webupdate_articoli.csv")
+        File.Delete(cFile)
+        Db009.ArticoloDiProva(oConn)
         Try
-            Assert.True(clsWebUpdateDllProvider.SetupDll(oConn, cDll, True))
+            Assert.True(clsWebUpdateDllProvider.SetupDll(oConn, Path.Combine(InstallerTests.Root(), "stubs/WebUpdate/bin/Release/net48/WebUpdate.dll"), True))
             OpenMain()
             Choose("03_REGIA")
             Choose("09_WEB_UPDATE")
-            Assert.Same(oConn, WebUpdate015.Updated.Single)
-            Assert.True(File.Exists(cWritten))
+            Assert.Contains("9101;ACQ50;ACQUA FRIZZANTE;2.50", File.ReadAllLines(cFile))
             Assert.Equal("03_REGIA", Menu().CurrentMenuOption)
         Finally
             ' no later program or test finds the plug-in
             oConn.ExecuteNonQuery("delete from WEBUPDATE_DLL")
             CType(GetType(clsWebUpdateDllProvider).GetField("oModules", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing), SortedList).Clear()
-            File.Delete(cDll)
-            File.Delete(cWritten)
+            File.Delete(Path.Combine(Path.GetDirectoryName(GetType(clsWebUpdateDllProvider).Assembly.Location), "WebUpdate.dll"))
         End Try
     End Sub
 
@@ -603,23 +600,4 @@ Public Class EvolutionMainTests
         End Try
         Assert.Equal({"Modalità inventario:" & vbCrLf & "Quantita attesa" & vbCrLf & "Modificarla ?", "Passare alla Modalità inventario:" & vbCrLf & "Conta libera" & vbCrLf & "?"}, aMessages)
     End Sub
-End Class
-
-''' <summary>A web update plug-in (009 IWebUpdate) as a DLL brings it: it keeps the connections it updates on.</summary>
-Public Class WebUpdate015
-    Implements IWebUpdate
-    Public Shared ReadOnly Updated As New List(Of IConnection)
-
-    Public Function Setup(Connection As IConnection) As Boolean Implements IWebUpdate.Setup
-        Return True
-    End Function
-
-    Public Function Descr() As String Implements IWebUpdate.Descr
-        Return "T015 web update"
-    End Function
-
-    Public Function UpdateWeb(Connection As IConnection) As Boolean Implements IWebUpdate.UpdateWeb
-        Updated.Add(Connection)
-        Return True
-    End Function
 End Class
