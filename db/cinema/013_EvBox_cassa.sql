@@ -5,6 +5,9 @@
 -- receipt together with their archive and report copies (frmBoxBar.20). The function menu's cash
 -- drop (MM_DROP, named DROP_<SEQ_DROP>) and cash-machine withdrawal (MM_PRELIEVO_BANCOMAT, from the
 -- drawer that MM_STORAGE_LINK ties to the till's storage, whose EXTERNAL_ID is the session's IDCASSA).
+-- The cash office's top-ups of a session's float (MM_REINTEGRI, written by the cash office with
+-- STATO 0): the till's Integrazione button shows while one is pending, and the operator accepts (2) or
+-- refuses (1) it (frmBoxBar.3 CheckIntegrazioni, frmBoxBar.30 btnIntegrazione_Click).
 
 CREATE SEQUENCE IF NOT EXISTS SEQ_EVO_TRANSACTION START WITH 1 INCREMENT BY 1;
 
@@ -62,6 +65,13 @@ CREATE TABLE IF NOT EXISTS MM_DROP (
 CREATE TABLE IF NOT EXISTS MM_PRELIEVO_BANCOMAT (
   IDSESSIONE NUMBER NOT NULL,
   IMPORTO    NUMBER
+);
+
+CREATE TABLE IF NOT EXISTS MM_REINTEGRI (
+  REINT_ID   NUMBER NOT NULL PRIMARY KEY,
+  IDSESSIONE NUMBER NOT NULL,
+  IMPORTO    NUMBER,
+  STATO      NUMBER DEFAULT 0
 );
 
 CREATE TABLE IF NOT EXISTS MM_STORAGE_LINK (

@@ -6,7 +6,7 @@ Imports EvBox
 
 ''' <summary>The rest of the till's function menu (frmMenuFunzioni, as frmBoxBar.OpenMenuFunzioni builds it): cash drop and
 ''' cash-machine withdrawal on the cinema session, reprint of the close, paper, order delivery, and the list of
-''' suspended receipts. Own data 9450..9499.</summary>
+''' suspended receipts; and the till's button for the cash office's top-ups of the session. Own data 9450..9499.</summary>
 <Collection("WinForms")>
 Public Class TillFunctionsTests
 
@@ -16,16 +16,25 @@ Public Class TillFunctionsTests
         Next
     End Sub
 
-    ''' <summary>Cinema session 9451 of operator 1 on till 9452 with a float of 500.</summary>
+    ''' <summary>Cinema session 9451 of operator 1 on this workstation's till with a float of 500, logged in, as the till's
+    ''' start finds it (ClientPC.InitSessione, SESSIONE_OPERATORE), and the till's drawer: storage 9453 linked to the till's
+    ''' storage 9454 (whose EXTERNAL_ID is the workstation), holding cash 9455 of 500, the float.</summary>
     Private Shared Sub Sessione(oConn As IConnection, pc As ClassiInterfaccia.ClientPC)
         FineSessione(oConn)
-        Exec(oConn, "insert into MM_SESSIONI@dblink_cinema (IDSESSIONE, IDCASSA, IDOPERATORE, LOGIN, STATO, FONDO_CASSA_INIZIO) values (9451, 9452, 1, SYSDATE, 1, 500)")
-        pc.Sessione = New ClassiInterfaccia.clsSessioneBox(9451, oConn)
+        Exec(oConn, "insert into MM_SESSIONI@dblink_cinema (IDSESSIONE, IDCASSA, IDOPERATORE, LOGIN, STATO, TYPE, FONDO_CASSA_INIZIO) values (9451, " & pc.ClientID & ", 1, SYSDATE, 40, 'C', 500)",
+             "delete from MM_STORAGE_LINK@dblink_cinema where STORAGE_ID = 9454", "delete from MM_STORAGE_CASH_LINK@dblink_cinema where STORAGE_ID = 9453",
+             "delete from MM_STORAGE@dblink_cinema where STORAGE_ID in (9453, 9454)", "delete from MM_CASH@dblink_cinema where CASH_ID = 9455",
+             "insert into MM_STORAGE@dblink_cinema (STORAGE_ID, STORAGE_TYPE, DESCRIZIONE, EXTERNAL_ID) values (9454, 'CONCESSION_EVO', 'CASSA', " & pc.ClientID & ")",
+             "insert into MM_STORAGE@dblink_cinema (STORAGE_ID, STORAGE_TYPE, DESCRIZIONE) values (9453, 'CASH_DRAWER', 'CASSETTO')",
+             "insert into MM_STORAGE_LINK@dblink_cinema (STORAGE_ID, STORAGE_LINK_ID) values (9454, 9453)",
+             "insert into MM_STORAGE_CASH_LINK@dblink_cinema (STORAGE_ID, CASH_ID) values (9453, 9455)",
+             "insert into MM_CASH@dblink_cinema (CASH_ID, CASH_TYPE, VALORE) values (9455, 'CASH', 500)")
+        Assert.True(pc.InitSessione())
     End Sub
 
     Private Shared Sub FineSessione(oConn As IConnection)
         Exec(oConn, "delete from MM_DROP@dblink_cinema where IDSESSIONE = 9451", "delete from MM_PRELIEVO_BANCOMAT@dblink_cinema where IDSESSIONE = 9451",
-             "delete from MM_SESSIONI@dblink_cinema where IDSESSIONE = 9451")
+             "delete from MM_REINTEGRI@dblink_cinema where IDSESSIONE = 9451", "delete from MM_SESSIONI@dblink_cinema where IDSESSIONE = 9451")
     End Sub
 
     ''' <summary>Types the amount on the withdrawal/drop dialog and confirms it.</summary>
@@ -81,20 +90,13 @@ Public Class TillFunctionsTests
         End Try
     End Sub
 
-    ''' <summary>Prelievo BANCOMAT: 120 out of the drawer tied to the session's till (storage 9453 linked to the till's storage
-    ''' 9454, cash 9455 holding the float) lowers both the session's float and the drawer's cash, and is recorded.</summary>
+    ''' <summary>Prelievo BANCOMAT: 120 out of the drawer tied to the session's till lowers both the session's float and the
+    ''' drawer's cash, and is recorded.</summary>
     <Fact>
     Public Sub WithdrawalLowersTheFloatAndTheDrawer()
         Dim oConn As IConnection = Db009.OpenChecked()
         Dim pc = TillMenu013.Postazione(oConn)
         Sessione(oConn, pc)
-        Exec(oConn, "delete from MM_STORAGE_LINK@dblink_cinema where STORAGE_ID = 9454", "delete from MM_STORAGE_CASH_LINK@dblink_cinema where STORAGE_ID = 9453",
-             "delete from MM_STORAGE@dblink_cinema where STORAGE_ID in (9453, 9454)", "delete from MM_CASH@dblink_cinema where CASH_ID = 9455",
-             "insert into MM_STORAGE@dblink_cinema (STORAGE_ID, STORAGE_TYPE, DESCRIZIONE, EXTERNAL_ID) values (9454, 'CONCESSION_EVO', 'CASSA 9452', 9452)",
-             "insert into MM_STORAGE@dblink_cinema (STORAGE_ID, STORAGE_TYPE, DESCRIZIONE) values (9453, 'CASH_DRAWER', 'CASSETTO 9452')",
-             "insert into MM_STORAGE_LINK@dblink_cinema (STORAGE_ID, STORAGE_LINK_ID) values (9454, 9453)",
-             "insert into MM_STORAGE_CASH_LINK@dblink_cinema (STORAGE_ID, CASH_ID) values (9453, 9455)",
-             "insert into MM_CASH@dblink_cinema (CASH_ID, CASH_TYPE, VALORE) values (9455, 'CASH', 500)")
         Dim nIdPrint = TillMenu013.Stampante(oConn, "DEMO FISCALE", TipoStampante.FiscaleSeriale)
         Dim lines As New List(Of String), messages As New List(Of String)
         Dim tmr = TillMenu013.Dialoghi(lines), tmrBox = Ui012.AnswerBoxes(DialogResult.OK, messages), tmrI = Importo(120D)
@@ -108,6 +110,44 @@ Public Class TillFunctionsTests
             Assert.Equal("120|380|380", Db009.Scalar(oConn, "select P.IMPORTO || '|' || S.FONDO_CASSA_INIZIO || '|' || C.VALORE from MM_PRELIEVO_BANCOMAT@dblink_cinema P, MM_SESSIONI@dblink_cinema S, MM_CASH@dblink_cinema C where P.IDSESSIONE = 9451 and S.IDSESSIONE = 9451 and C.CASH_ID = 9455").ToString)
         Finally
             tmr.Stop() : tmrBox.Stop() : tmrI.Stop()
+            FineSessione(oConn)
+            oConn.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Integrazione: two top-ups the cash office sent to the session (MM_REINTEGRI, pending) show the till's button;
+    ''' the first, accepted, raises the float and the drawer's cash by 50 and prints the slip; the second, refused, leaves
+    ''' them and is marked refused, and the button goes.</summary>
+    <Fact>
+    Public Sub CashOfficeTopUpIsAcceptedOrRefused()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        Sessione(oConn, pc)
+        Exec(oConn, "insert into MM_REINTEGRI@dblink_cinema (REINT_ID, IDSESSIONE, IMPORTO, STATO) values (9456, 9451, 50, 0)",
+             "insert into MM_REINTEGRI@dblink_cinema (REINT_ID, IDSESSIONE, IMPORTO, STATO) values (9457, 9451, 30, 0)")
+        Dim cReint = "", nAccetta = DialogResult.Yes, lines As New List(Of String)
+        TillTablesTests.WhenShown(Of ClassiInterfaccia.frmBoxMenu)(Sub(m) Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(m, Function(b) cReint.Equals(b.Tag)).PerformClick())
+        Dim tmrBox = Ui012.AnswerBoxes(Function(cMsg) If(cMsg.StartsWith("Accetti"), nAccetta, DialogResult.No)), tmr = TillMenu013.Dialoghi(lines)
+        Try
+            Dim f = Till013.Open(oConn, pc, New clsOperatoreBox(1, oConn))
+            Try
+                Dim btn As ClassiInterfaccia.clsBoxButton = Till013.TillCtl(f, "btnIntegrazione")
+                Assert.True(btn.Visible)
+                cReint = "REINT_ID:9456"
+                btn.PerformClick()
+                Assert.True(btn.Visible)
+                cReint = "REINT_ID:9457" : nAccetta = DialogResult.No
+                btn.PerformClick()
+                Assert.False(btn.Visible)
+            Finally
+                Till013.CloseTill(f)
+            End Try
+            Assert.Equal("2|1|550|550", Db009.Scalar(oConn, "select A.STATO || '|' || R.STATO || '|' || S.FONDO_CASSA_INIZIO || '|' || C.VALORE from MM_REINTEGRI@dblink_cinema A, MM_REINTEGRI@dblink_cinema R, " &
+                                                            "MM_SESSIONI@dblink_cinema S, MM_CASH@dblink_cinema C where A.REINT_ID = 9456 and R.REINT_ID = 9457 and S.IDSESSIONE = 9451 and C.CASH_ID = 9455").ToString)
+            Assert.Matches("Integrazione ACCETTATA\|50\.00 EURO\|Firma .*\|Integrazione RIFIUTATA\|30\.00 EURO", String.Join("|", lines).Replace(",", "."))
+        Finally
+            TillTablesTests.StopDrivers()
+            tmrBox.Stop() : tmr.Stop()
             FineSessione(oConn)
             oConn.Close()
         End Try

@@ -40,12 +40,12 @@ Public Module Till013
         Return New ClassiInterfaccia.ClientPC(oConn) With {.ClientCrypted = False, .TypeClientRefMode = ClassiInterfaccia.ClientPC.ClientReferenceMode.NoReference}
     End Function
 
-    ''' <summary>Opens the till as mdlMainBox does and gives it its first activation.</summary>
-    Public Function Open(oConn As IConnection, pc As ClassiInterfaccia.ClientPC) As EvBox.frmBoxBar
+    ''' <summary>Opens the till as mdlMainBox does (with the operator its login gives) and gives it its first activation.</summary>
+    Public Function Open(oConn As IConnection, pc As ClassiInterfaccia.ClientPC, Optional oOperatore As EvBox.clsOperatoreBox = Nothing) As EvBox.frmBoxBar
         Assert.True(pc.Login())
         ClassiArticolo.clsStopThreadTastiera.StopThreads = False
         EvBox.clsBufferedVariantiArticoliInVendita.ResetBuffers()
-        Dim f As New EvBox.frmBoxBar(oConn, "evolution", pc, 9130, Nothing)
+        Dim f As New EvBox.frmBoxBar(oConn, "evolution", pc, 9130, oOperatore)
         f.Show()
         Ui012.Invoke(f, "OnActivated", EventArgs.Empty)
         Pump(10)
