@@ -1,9 +1,8 @@
 -- 014 TorviRen (warehouse): the invoices and credit notes view (VisualizzaFattureNoteDiCredito)
--- lists the types 72 and 68 of 009's DefTipiDocumento (FattureDaPagare, NotaDiCreditoAccredito);
--- as the customer invoice (2) they move no stock (IDTIPO_GIACENZA 0); the supplier's invoice takes
--- the goods-in causal (4), its credit note the goods-out one (6).
+-- lists the customer invoices (2) and the credit notes, type 68 of 009's DefTipiDocumento
+-- (NotaDiCreditoAccredito): like the invoice it moves no stock (IDTIPO_GIACENZA 0); it takes the
+-- goods-out causal (6).
 INSERT INTO TIPO_DOCUMENTO (IDTIP_DOC, DESCR, IDCAUSALE, IDTIPO_GIACENZA, IDMODELLO, IDCOND_PAG) VALUES (68, 'NOTA DI CREDITO ACCREDITO', 6, 0, 0, 1);
-INSERT INTO TIPO_DOCUMENTO (IDTIP_DOC, DESCR, IDCAUSALE, IDTIPO_GIACENZA, IDMODELLO, IDCOND_PAG) VALUES (72, 'FATTURE DA PAGARE', 4, 0, 0, 1);
 
 -- The archive optimisation (frmStoricizza, 009 clsStoricizza): the archive tables it copies the
 -- live rows into (same columns as the live tables), the till sessions of the documents that

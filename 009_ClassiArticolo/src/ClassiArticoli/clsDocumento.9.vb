@@ -119,13 +119,13 @@ Partial Public Class clsDocumento
         OrdineCaricoASupplier = DocumentoORDINE_FORNITORE
         OrdV_PAGATO_IN_NEGOZIO = DocumentoORDINE_FORNITORE
         Trasferimento = DocumentoTrasferimentoInterno
-        ' The invoice the till's bill emits and prints (013 frmRicevutaFattura).
+        ' The invoice the till's bill emits and prints (013 frmRicevutaFattura), which 014's invoices view lists.
         FatturaDifferita = DocumentoFATTURA_IMMEDIATA
+        FattureDaPagare = DocumentoFATTURA_IMMEDIATA
         ' Types of their own that only the other parts name.
         NotaCredito = 66
         NotaDiCreditoAccredito = 68
         Accredito = 70
-        FattureDaPagare = 72
         BolleAccompagnato = 74
         InventarioScarico = 78
         InventarioVENDITA = 80

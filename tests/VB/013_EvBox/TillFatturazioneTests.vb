@@ -135,24 +135,14 @@ Public Class TillFatturazioneTests
         oConn.Close()
     End Sub
 
-    ''' <summary>An invoice under a number of its own: a long press on FATTURA asks for the number, a touch picks the
-    ''' customer, and the invoice paid in cash is printed on DEMO NON FISCALE and counted under that number.</summary>
-    <Fact>
-    Public Sub ATableIsInvoicedUnderAManualNumber()
-        Dim oConn = Db009.OpenChecked()
-        Dim oPc = Postazione(oConn)
-        Dim nIdOrdine = Ordine(oConn, 1)
+    ''' <summary>Customer 9370 T013 VERDI SRL, with the data an invoice needs; the invoice's customer screen finds it by
+    ''' name and a touch picks it.</summary>
+    Friend Shared Sub ClienteFattura(oConn As IConnection)
         oConn.ExecuteNonQuery("delete from ANAGRAFICA where IDANAGRAFICA = 9370")
         oConn.ExecuteNonQuery("insert into ANAGRAFICA (IDANAGRAFICA, DESCR, RAG_SOC, PARTITA_IVA, INDIRIZZO, CIVICO, LOCALITA, CAP, PROV, IDNAZ, IDVALUTA, IDIVA, IDTIPO_LISTINO, IDMOD_PAG, IDCOND_PAG, IDTIPO_GIACENZA, IDSTATO) " &
                               "values (9370, 'T013 VERDI SRL', 'T013 VERDI SRL', '01234567890', 'VIA ROMA', '1', 'MILANO', '20100', 'MI', 'IT', 'EUR', 1, 0, 1, 1, 0, 1)")
         ClassiAnagrafica.clsAnagraficaList.CollectionAnagrafica = Nothing
         ClassiAnagrafica.clsAnagraficaList.InitList(oConn)
-        Dim nNumero = ClassiArticolo.ClassiArticoli.clsProgressivoDocumento.GetProgressivoDocumentoReadOnly(oConn, 2, 0) + 40
-        Dim receipts As New List(Of String), msgs As New List(Of String)
-        TillTablesTests.WhenShown(Of EvBox.frmSelectNumFatturaManuale)(Sub(f)
-                                                                           f.NumeroFattura = nNumero
-                                                                           TillTablesTests.Btn(f, "btnSAVE").PerformClick()
-                                                                       End Sub)
         TillTablesTests.WhenShown(Of ClassiAnagrafica.frmAnagraficaFatturazione)(Sub(f)
                                                                                     Invoke(f, "OnActivated", EventArgs.Empty)
                                                                                     f.ShowEditAfterSelect = False
@@ -160,6 +150,22 @@ Public Class TillFatturazioneTests
                                                                                     Find(Of TextBox)(f, Function(t) t.Name = "txtSearch").Text = "T013 VER"
                                                                                     TillTablesTests.Btn(f, "btnOKRicerca").PerformClick()
                                                                                 End Sub)
+    End Sub
+
+    ''' <summary>An invoice under a number of its own: a long press on FATTURA asks for the number, a touch picks the
+    ''' customer, and the invoice paid in cash is printed on DEMO NON FISCALE and counted under that number.</summary>
+    <Fact>
+    Public Sub ATableIsInvoicedUnderAManualNumber()
+        Dim oConn = Db009.OpenChecked()
+        Dim oPc = Postazione(oConn)
+        Dim nIdOrdine = Ordine(oConn, 1)
+        ClienteFattura(oConn)
+        Dim nNumero = ClassiArticolo.ClassiArticoli.clsProgressivoDocumento.GetProgressivoDocumentoReadOnly(oConn, 2, 0) + 40
+        Dim receipts As New List(Of String), msgs As New List(Of String)
+        TillTablesTests.WhenShown(Of EvBox.frmSelectNumFatturaManuale)(Sub(f)
+                                                                           f.NumeroFattura = nNumero
+                                                                           TillTablesTests.Btn(f, "btnSAVE").PerformClick()
+                                                                       End Sub)
         Assert.True(Conto(oConn, oPc, Sub(f)
                                           Dim btnFattura = Find(Of EvBox.clsBtnRicevutaFattura)(f, Function(b) b.Name = "btnAnagrafica")
                                           Invoke(btnFattura, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))

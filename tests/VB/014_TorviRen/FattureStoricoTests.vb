@@ -40,27 +40,62 @@ Public Class FattureStoricoTests
         Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) b.Visible AndAlso b.Text = cText).PerformClick()
     End Sub
 
+    ''' <summary>Two of article 9101 sold at the till, issued as an invoice (EMETTI, FATTURA) to 013's customer T013 VERDI
+    ''' SRL and paid in cash; returns its IDDOC.</summary>
+    Private Shared Function FatturaAllaCassa(oConn As IConnection) As Long
+        Dim pc = Till013.Setup(oConn)
+        Dim p As New clsParameters(":pID", pc.ClientID)
+        oConn.ExecuteNonQuery("insert into POSTAZIONI_TIPDOC_STAMPANTI (IDPOSTAZIONE, IDTIP_DOC, IDPRINT, DATA_INS, DATA_AGG) values (:pID, 2, 9140, SYSDATE, SYSDATE)", p)
+        TillFatturazioneTests.ClienteFattura(oConn)
+        TillTablesTests.WhenShown(Of EvBox.frmSelectTipoDocumentoDaStampare)(Sub(f) Ui012.Invoke(f, "btnFATTURA_Click", Nothing, Nothing))
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.OK), tmrR = Till013.ReadReceipts(New List(Of String))
+        Dim oTill = Till013.Open(oConn, pc)
+        Try
+            Till013.Calc(oTill, "2", "*")
+            Till013.PressArticleKey(oTill)
+            Till013.EmitAndChoose(oTill, "CONTANTI CASSA")
+            FatturaAllaCassa = oTill.Documento.IdDoc
+            Till013.Tender(oTill, 5D)
+        Finally
+            Till013.CloseTill(oTill)
+            tmr.Stop() : tmrR.Stop() : TillTablesTests.StopDrivers()
+            oConn.ExecuteNonQuery("delete from POSTAZIONI_TIPDOC_STAMPANTI where IDPOSTAZIONE = :pID and IDTIP_DOC = 2", p)
+        End Try
+    End Function
+
+    ''' <summary>015's Fatture/Note di credito: Fatture lists the till's invoice with its customer and, chosen, its amount;
+    ''' Note di Credito lists the credit note.</summary>
     <Fact>
     Public Sub InvoicesAndCreditNotesAreListedByTheirType()
         Dim oConn As IConnection = Db009.OpenChecked()
         Try
-            Dim nFattura = Documento(oConn, clsDocumento.DefTipiDocumento.FattureDaPagare).IdDoc
+            Dim nFattura = FatturaAllaCassa(oConn)
             Dim nNota = Documento(oConn, clsDocumento.DefTipiDocumento.NotaDiCreditoAccredito).IdDoc
             For Each cScelta In {"Fatture", "Note di Credito"}
-                Dim listed As New List(Of String)
+                Dim nDoc = If(cScelta = "Fatture", nFattura, nNota), nImporto = If(cScelta = "Fatture", 5D, 2.5D)
+                Dim listed As New List(Of String), importi As New List(Of Decimal)
                 Dim nTicks = 0
                 Drive(Sub() mdlDocMovimentiMagazzino.VisualizzaFattureNoteDiCredito(oConn, New ClassiInterfaccia.ClientPC(oConn)),
                       New Dictionary(Of String, Action(Of Form)) From {
                         {"frmBoxMenu", Sub(f) Click(f, cScelta)},
                         {"frmListaDocumentiMagazzino", Sub(f)
                                                            Dim dgv = DirectCast(DocMagazzinoTests.Ctl(f, "dgvDOC"), DataGridView)
+                                                           Dim oRow = dgv.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) r.Cells("IDDOC").Value.ToString = nDoc.ToString)
                                                            nTicks += 1
-                                                           If dgv.Rows.Count = 0 AndAlso nTicks < 50 Then Return
-                                                           listed.AddRange(dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("IDDOC").Value.ToString))
+                                                           If oRow Is Nothing AndAlso nTicks < 50 Then Return
+                                                           listed.AddRange(dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("IDDOC").Value.ToString & " " & r.Cells("DESTINATARIO").Value.ToString))
+                                                           ' the document chosen shows its rows with their amounts
+                                                           If oRow IsNot Nothing Then oRow.Selected = True
+                                                           Dim dgvRow = DirectCast(DocMagazzinoTests.Ctl(f, "dgvROW"), DataGridView), t = Date.Now
+                                                           Do
+                                                               Application.DoEvents() : Threading.Thread.Sleep(50)
+                                                               importi = dgvRow.Rows.Cast(Of DataGridViewRow).Select(Function(r) CDec(r.Cells("VENDITA_IMPORTO_SCONTATO").Value)).ToList
+                                                           Loop Until importi.Contains(nImporto) OrElse (Date.Now - t).TotalSeconds > 10
                                                            f.Close()
                                                        End Sub}})
-                Assert.Equal(cScelta = "Fatture", listed.Contains(nFattura.ToString))
-                Assert.Equal(cScelta <> "Fatture", listed.Contains(nNota.ToString))
+                Assert.Equal(cScelta = "Fatture", listed.Contains(nFattura & " T013 VERDI SRL"))
+                Assert.Equal(cScelta <> "Fatture", listed.Exists(Function(l) l.StartsWith(nNota & " ")))
+                Assert.Equal({nImporto}, importi)
             Next
         Finally
             oConn.Close()
