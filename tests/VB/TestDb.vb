@@ -1,4 +1,4 @@
-﻿Imports Priradex.Data.oracle
+Imports Priradex.Data.oracle
 
 ''' <summary>
 ''' Opens the suite's connection class on the stand-in database (started first by stubs/db/db.sh).
@@ -14,7 +14,7 @@ Public Module TestDb
         If Not lDialogChecked Then
             lDialogChecked = True
             Dim cCfg = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), ".mono", "mwf_config")
-            ' an empty memory (a run that ended while Mono wrote it) is dropped too
+            ' an empty memory, which Mono leaves after some runs and which isn't XML, is dropped too
             If IO.File.Exists(cCfg) AndAlso New IO.FileInfo(cCfg).Length = 0 Then IO.File.Delete(cCfg)
             Dim oLast = If(IO.File.Exists(cCfg), XDocument.Load(cCfg).Descendants("value").FirstOrDefault(Function(v) v.@name = "LastFolder"), Nothing)
             If oLast IsNot Nothing AndAlso Not IO.Directory.Exists(oLast.Value) Then IO.File.Delete(cCfg)
