@@ -76,8 +76,9 @@ Public Class frmListaTastiere
 
                 UsrListaTastiere.LoadTastiere(Nothing)
 
-                ' The catalogue is loaded only once; later returns to the list view reuse it.
-                If Not Me.usrListaArticoli.Loaded Then
+                ' The catalogue is loaded only once, with the connection (the Resize that InitializeComponent
+                ' raises comes before it); later returns to the list view reuse it.
+                If Not Me.usrListaArticoli.Loaded AndAlso Me.Connection IsNot Nothing Then
                     Me.usrListaArticoli.InitListaArticoli(Me.Connection)
                 End If
 

@@ -580,6 +580,8 @@ Public Class clsPianificaGiorni
   End Function
 
   Function GetToday() As Collection
+    ' Outside the schedule's period (Inizio..Fine, where set) nothing is due today.
+    If (Inizio <> Nothing AndAlso Now.Date < Inizio.Date) OrElse (Fine <> Nothing AndAlso Now.Date > Fine.Date) Then Return New Collection
     GetToday = GetGiorniOrari(Now.Date, Now.Date)
   End Function
   ''' <summary>
@@ -588,7 +590,7 @@ Public Class clsPianificaGiorni
   Function GetNow() As Collection
     Dim Retval As New Collection
     If PianificazioneOraria Is Nothing = False Then
-      Dim oTempRetval As Collection = GetGiorniOrari(Now.Date, Now.Date)
+      Dim oTempRetval As Collection = GetToday()
       Dim dTempRecord As Date = Nothing
       Dim dTempData As Date = Nothing
       Dim oTempFasciaOraria As clsFasciaOraria

@@ -87,6 +87,9 @@ Public Class ImportazioneTests
                                    Return True
                                End Function}}
         Using f As New frmMainArticoli(oConn)
+            ' as on screen before the user's click, the images that the list started loading have come in
+            Dim oImages As System.ComponentModel.BackgroundWorker = Ui012.Field(Ui012.Find(Of ClassiArticolo.usrListaArticoli)(f), "_BackgroundWorkerLoadImages")
+            Do While oImages.IsBusy : Application.DoEvents() : Loop
             Ui012.Drive(h, Sub() Ui012.Invoke(f, "CaptureImportazioneDaFileClicked", Ui012.Find(Of ClassiArticolo.usrListaArticoli)(f)), DialogResult.OK)
         End Using
         Using oFile = IO.File.OpenRead(cWritten(0))

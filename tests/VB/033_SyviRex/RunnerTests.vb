@@ -41,7 +41,7 @@ End Class
 Public Class RunnerTests
     ''' <summary>
     ''' LoadRunners' steps: the locator finds the task in the folder's assemblies and makes it, the
-    ''' runner takes it, and a schedule whose time slot is now makes the runner start it.
+    ''' runner takes it, and a schedule whose time slot is now, within its period, makes the runner start it.
     ''' </summary>
     <Fact>
     Public Sub DueTaskRuns()
@@ -59,6 +59,12 @@ Public Class RunnerTests
         oRunner.Pianifica = New clsPianificaGiorni
         oRunner.Pianifica.PianificazioneOraria = New clsPianificazioneOraria
         oRunner.Pianifica.PianificazioneOraria.FasceOrarie.Add(New clsFasciaOraria(Now.Date, Now.Date.AddHours(23).AddMinutes(59).AddSeconds(59)))
+
+        ' a period that starts later keeps the slot from being due today; one that holds today does not
+        oRunner.Pianifica.Inizio = Now.Date.AddDays(30)
+        Assert.Equal(0, oRunner.Pianifica.GetNow.Count)
+        oRunner.Pianifica.Inizio = Now.Date.AddDays(-1)
+        oRunner.Pianifica.Fine = Now.Date.AddDays(29)
 
         Dim nBefore As Integer = CountingTask.Passes
         Assert.True(oRunner.Pianifica.GetNow.Count > 0)
