@@ -13,9 +13,9 @@ Public Class WinFormsThreadAttribute
 
     Public Overrides Sub Before(methodUnderTest As Reflection.MethodInfo)
         Dim oField = GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-        Dim oControl As Control = oField.GetValue(Nothing)
-        If oControl Is Nothing OrElse oControl.InvokeRequired Then
-            oControl = New Control()
+        ' reading the field runs the type's initialiser, which makes the control where none is yet
+        If CType(oField.GetValue(Nothing), Control).InvokeRequired Then
+            Dim oControl As New Control()
             oControl.CreateControl()
             oField.SetValue(Nothing, oControl)
         End If

@@ -87,10 +87,11 @@ Public Class ImportazioneTests
                                    Return True
                                End Function}}
         Using f As New frmMainArticoli(oConn)
+            Dim oLista = Ui012.Find(Of ClassiArticolo.usrListaArticoli)(f)
             ' as on screen before the user's click, the images that the list started loading have come in
-            Dim oImages As System.ComponentModel.BackgroundWorker = Ui012.Field(Ui012.Find(Of ClassiArticolo.usrListaArticoli)(f), "_BackgroundWorkerLoadImages")
-            Do While oImages.IsBusy : Application.DoEvents() : Loop
-            Ui012.Drive(h, Sub() Ui012.Invoke(f, "CaptureImportazioneDaFileClicked", Ui012.Find(Of ClassiArticolo.usrListaArticoli)(f)), DialogResult.OK)
+            Dim oImages As System.ComponentModel.BackgroundWorker = Ui012.Field(oLista, "_BackgroundWorkerLoadImages")
+            TillMenu013.Attendi(Function() Not oImages.IsBusy)
+            Ui012.Drive(h, Sub() Ui012.Invoke(f, "CaptureImportazioneDaFileClicked", oLista), DialogResult.OK)
         End Using
         Using oFile = IO.File.OpenRead(cWritten(0))
             Dim oSheet = New NPOI.HSSF.UserModel.HSSFWorkbook(oFile).GetSheetAt(0)
