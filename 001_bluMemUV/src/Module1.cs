@@ -902,8 +902,9 @@ internal partial class Module1
 	internal unsafe static ArrayHolder* MoveArrayHolder(ArrayHolder* h, ArrayHolder* s)
 	{
 		*(int*)h = 0;
-		*((int*)h + 1) = *((int*)s + 1);
+		int num = *((int*)s + 1);
 		AttachArray(h, DetachArray(s));
+		*((int*)h + 1) = num;
 		return h;
 	}
 
