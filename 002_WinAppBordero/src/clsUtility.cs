@@ -232,9 +232,8 @@ namespace WinAppBordero
                     {
                         if (btnCheckd.CheckState == CheckState.Checked)
                         {
-                            // The key is compared by reference against a new string built from
-                            // Tag.ToString().
-                            string val = options.Where(w => w.Key == (object)(btnCheckd.Tag.ToString())).FirstOrDefault().Value;
+                            // The key is compared by value against the button's Tag.
+                            string val = options.Where(w => Equals(w.Key, btnCheckd.Tag)).FirstOrDefault().Value;
                             if (val != null)
                             {
                                 itemsRetValue.Add(btnCheckd.Tag, val);
@@ -526,9 +525,8 @@ namespace WinAppBordero
                         FestiviInNazionaleUnico = valueString == "ABILITATO";
                     }
 
-                    // Depends on quotaDEM: without a DEM section the national single value is
-                    // never read and stays 0.
-                    if (GetValueLineaIniDecimal(line, "[AGIS_NAZIONALE_VALORE]", out valueDec) && quotaDEM != null)
+                    // Read whether or not a DEM section is present; it stays 0 when missing.
+                    if (GetValueLineaIniDecimal(line, "[AGIS_NAZIONALE_VALORE]", out valueDec))
                     {
                         ValoreNazionaleUnico = valueDec;
                     }
