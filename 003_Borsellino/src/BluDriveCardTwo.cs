@@ -70,8 +70,9 @@ namespace Borsellino
                 catch (Exception ex)
                 {
                     // Exceptions from the library are caught here and stored, not rethrown; in
-                    // that case nRet keeps its initial 0.
+                    // that case nRet is set to -1.
                     oErrorBluDriveCardTwo = new Exception("BluDriveCardYwo.InizializeSession ERRORE1 " + ex.ToString());
+                    nRet = -1;
                 }
             }
             catch (Exception ex)
@@ -80,8 +81,7 @@ namespace Borsellino
                 ex.ToString();
                 nRet = -1;
             }
-            // Because nRet stays 0 when the inner catch runs, CardPresent can be true even though
-            // an exception was recorded.
+            // CardPresent is true only when the library returned 0 without throwing.
             lCardPresent = (nRet == 0 );
             return nRet;
         }
