@@ -115,6 +115,7 @@ namespace Borsellino
             }
             catch (Exception Err)
             {
+                System.Windows.Forms.MessageBox.Show(Err.Message);
             }
 
         }
