@@ -34,7 +34,7 @@ namespace PCSCWinScard
             int State = 0;
             int Protocol = clsPCSCWinScard_dll.SCARD_PROTOCOL_T0 | clsPCSCWinScard_dll.SCARD_PROTOCOL_T1;
             PCSCWinScard.clsPCSCWinScard_dll.BytArray ATR = PCSCWinScard.clsPCSCWinScard_dll.GetStruct_BytArray();
-            int ATRLen = 0;
+            int ATRLen = System.Runtime.InteropServices.Marshal.SizeOf(ATR);
             if (SCardStatus(hCard, szReaderName, ref pcchReaderLen, ref State, ref Protocol, ref ATR, ref ATRLen) == 0)
             {
                 switch (State)
