@@ -53,7 +53,7 @@ namespace PCSCWinScard
         /// Several of these ids share a value, so a switch over them would not compile and a lookup
         /// by value cannot tell them apart.
         /// </summary>
-        public const int SCARD_ATTR_VENDOR_NAME = 274;
+        public const int SCARD_ATTR_VENDOR_NAME = (SCARD_CLASS_VENDOR_INFO << 16) | 0x0100;
 
         public const int SCARD_ATTR_VENDOR_IFD_TYPE = 275;
 
@@ -127,7 +127,7 @@ namespace PCSCWinScard
 
         public const int SCARD_ATTR_CURRENT_IO_STATE = 930;
 
-        public const int SCARD_ATTR_ATR_STRING = 931;
+        public const int SCARD_ATTR_ATR_STRING = (SCARD_CLASS_ICC_STATE << 16) | 0x0303;
 
         public const int SCARD_ATTR_ICC_TYPE_PER_ATR = 934;
 
@@ -479,6 +479,7 @@ namespace PCSCWinScard
 
         {
 
+            [MarshalAs(UnmanagedType.ByValArray, SizeConst = 601)]
             public byte[] byBytes;
 
         }
