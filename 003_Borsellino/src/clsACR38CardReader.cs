@@ -249,7 +249,7 @@ namespace Borsellino
                 tmpStr += string.Format("{0:x2}", SendBuff[i]).ToUpper() + " ";
             }
             retcode = SendAPDUandDisplay(2, tmpStr);
-            flag = (retcode == 0);
+            flag = (retcode == 0) && RecvBuffLen >= 2 && RecvBuff[RecvBuffLen - 2] == 0x90 && RecvBuff[RecvBuffLen - 1] == 0x00;
             if (flag)
             {
                 tmpStr = "";
@@ -347,7 +347,7 @@ namespace Borsellino
                 tmpStr += string.Format("{0:x2}", SendBuff[i]).ToUpper() + " ";
 
             retcode = SendAPDUandDisplay(0, tmpStr);
-            flag = (retcode == 0);
+            flag = (retcode == 0) && RecvBuffLen >= 2 && RecvBuff[RecvBuffLen - 2] == 0x90 && RecvBuff[RecvBuffLen - 1] == 0x00;
 
             return flag;
         }
