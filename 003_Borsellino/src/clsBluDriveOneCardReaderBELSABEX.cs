@@ -645,13 +645,13 @@ namespace Borsellino
             intTemp = byte.Parse(cColumn_2, System.Globalization.NumberStyles.HexNumber);
             apointer[3] = intTemp;
 
-            // This write is not gated on the PIN check result above. Its outcome alone decides the
+            // This write runs only when the PIN check above passed. Its outcome then decides the
             // return value.
             if (ReadOnly)
             {
                 Initialize = true;
             }
-            else
+            else if (Initialize)
             {
                 Initialize = WriteAndCheckRead(apointer, 70);
             }
