@@ -188,7 +188,7 @@ namespace Borsellino
                     else
                     {
                         // Even when the session starts, any error the library reports is kept in
-                        // LastError. A true result can therefore come with LastError set.
+                        // LastError.
                         if (BluDriveCardTwo.ErrorBluDriveCardTwo != null)
                         {
                             oLastError = BluDriveCardTwo.ErrorBluDriveCardTwo;
@@ -352,10 +352,6 @@ namespace Borsellino
                             cInit += arr[0];
                         }
                     }
-
-                    // The marker decoded above is overwritten here, so every non-virgin card is
-                    // reported as Initialized and Usable is never reached.
-                    cInit = "INIT";
 
                     if (cInit == "INIT")
                     {
@@ -580,10 +576,6 @@ namespace Borsellino
                 {
                     lResult = this.WriteAndCheckRead(nBufferNumber, 32);
                 }
-                // Forces the result to true, so the retry below never runs, and a failed number
-                // write still goes on to the date step.
-                lResult = true;
-
                 if (lResult == false)
                 {
                     System.Threading.Thread.Sleep(nWaitMs);
