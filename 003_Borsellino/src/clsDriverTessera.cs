@@ -610,6 +610,7 @@ namespace Borsellino
 						// the call.
 						if (LocalIdSessioneAbilitato)
 						{
+							LocalIdSessione = 0;
 							if (LocalOracleUser.Trim().ToUpper() == "CINEMA") 
 							{
 								cSQL = "select IDSESSIONE from MM_SESSIONI where TYPE = 'B' and IDOPERATORE = " + LocalIdOperatore.ToString() + " and IDCASSA = " + LocalIdCassa.ToString();
@@ -1478,16 +1479,18 @@ namespace Borsellino
 										{
 											// Reuses the last manual type when it was chosen for
 											// this exact raw number, skipping a new selection; the
-											// code becomes the first Dimensione characters, with
-											// Prefisso in front when AddLettera is set.
+											// code becomes the first Dimensione characters after a
+											// typed prefix letter, as SelezionaTipoTesseraManuale
+											// takes them, with Prefisso in front when AddLettera is set.
 											if (clsTessera.TipoTesseraManualeLAST != null && clsTessera.TipoTesseraManualeLAST.FullIdReaded == cCode)
 											{
+												int nInizio = ("ABCDEFGHIJKLMNOPQRSTUVWXYZ".Contains(cCode.Substring(0, 1)) && cCode.Substring(0, 1) == clsTessera.TipoTesseraManualeLAST.Prefisso) ? 1 : 0;
 												if (clsTessera.TipoTesseraManualeLAST.AddLettera)
 												{
-													cCode = clsTessera.TipoTesseraManualeLAST.Prefisso + cCode.Substring(0,clsTessera.TipoTesseraManualeLAST.Dimensione);
+													cCode = clsTessera.TipoTesseraManualeLAST.Prefisso + cCode.Substring(nInizio,clsTessera.TipoTesseraManualeLAST.Dimensione);
 												}else
 												{
-													cCode =cCode.Substring(0, clsTessera.TipoTesseraManualeLAST.Dimensione);
+													cCode =cCode.Substring(nInizio, clsTessera.TipoTesseraManualeLAST.Dimensione);
 												}
 											}
 											else
