@@ -59,6 +59,11 @@ namespace Borsellino
 			/// outside it.
 			/// </summary>
 			private object oLock = new Object();
+			/// <summary>
+			/// Incremented by each worker as it starts, so an older worker can tell that a newer
+			/// load has begun.
+			/// </summary>
+			private int nLoadId = 0;
 
 		#endregion
 		
@@ -115,6 +120,7 @@ namespace Borsellino
 			/// </summary>
 			private void  StartLoad()
 			{				
+				int nId = Interlocked.Increment(ref nLoadId);
 				lLoading = true;
 				lStopRequest = false;
 				// The record is null here, so RaiseLoaderEvent never passes this message on. The
@@ -139,7 +145,7 @@ namespace Borsellino
 						if(!lStopRequest)
 						{
 							oRsData = (IRecordSet)Connection.ExecuteQuery(cSQL);
-							while(!lStopRequest && !oRsData.EOF)
+							while(!lStopRequest && nId == nLoadId && !oRsData.EOF)
 							{
 								// RecordPointer is the index of the current row within
 								// CurrentDataRows, so each event carries the DataRow under the
@@ -157,8 +163,10 @@ namespace Borsellino
 				{
 				}
 
-				// This runs whether the load ended normally, was stopped, or failed, because every
-				// exception is swallowed above.
+				// Unless a newer load has started, this runs whether the load ended normally, was
+				// stopped, or failed, because every exception is swallowed above.
+				if (nId != nLoadId)
+					return;
 				lLoading = false;
 				if (!lStopRequest)
 					this.RaiseLoaderEvent("Caricamento terminato.", null);	
