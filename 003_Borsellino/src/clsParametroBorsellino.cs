@@ -19,6 +19,7 @@ namespace Borsellino
         {
             this.Proprieta = Proprieta;
             this.Descrizione = Descrizione;
+            this.Formato = Formato;
         }
         public clsParametroBorsellino(string Proprieta, string Descrizione, DefTipoFormatoDato Formato, string Valore)
         {
@@ -549,7 +550,7 @@ namespace Borsellino
                     oRs.Close();
                     // An unknown code is cached too, with an empty description, so later calls do
                     // not query again.
-                    oListCircuiti.Add(oCircuito.Codice, oCircuito);
+                    oListCircuiti.Add(Codice, oCircuito);
                 }
             }
             else
@@ -585,6 +586,8 @@ namespace Borsellino
                         lRetValue = true;
                     }
                     oRs.Close();
+                    if (lRetValue)
+                        oListCircuiti.Remove(Circuito.Codice);
                 }
             }
             catch (Exception ex)
@@ -678,6 +681,7 @@ namespace Borsellino
                 clsTipoTessera Tipo = clsTipoTessera.GetTipo(Connection, IdTipo);
                 
                 Descrizione = Tipo.Descrizione;
+                Tipology = Tipo.Tipology;
                 Circuito = Tipo.Circuito;
                 Chiave = Tipo.Chiave;
                 Parametri = Tipo.Parametri;
