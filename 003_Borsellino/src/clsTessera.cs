@@ -535,11 +535,11 @@ namespace Borsellino
                         oTipoTesseraManualeSelezionata = oTipoTesseraFindPrefisso;
                         if (oTipoTesseraManualeSelezionata.AddLettera)
                         {
-                            cIdTesseraFinale = oTipoTesseraManualeSelezionata.Prefisso + cIdTesseraLetta.Substring(0, oTipoTesseraManualeSelezionata.Dimensione);
+                            cIdTesseraFinale = oTipoTesseraManualeSelezionata.Prefisso + cIdTesseraLetta.Substring(1, oTipoTesseraManualeSelezionata.Dimensione);
                         }
                         else
                         {
-                            cIdTesseraFinale = cIdTesseraLetta.Substring(0, oTipoTesseraManualeSelezionata.Dimensione);
+                            cIdTesseraFinale = cIdTesseraLetta.Substring(1, oTipoTesseraManualeSelezionata.Dimensione);
                         }
 
                         oTipoTesseraManualeLAST = new clsTipoTesseraIdentificazioneManuale();
@@ -953,18 +953,21 @@ namespace Borsellino
                             }
                         }
 
-                        this.PIN = "";
-                        this.lEnabled = false;
-                        this.nSaldo = 0;
-                        this.IdNegozioIns = 0;
-                        this.IdNegozioAgg = 0;
-                        this.IdAnagrafica = 0;
+                        if (!lPresent)
+                        {
+                            this.PIN = "";
+                            this.lEnabled = false;
+                            this.nSaldo = 0;
+                            this.IdNegozioIns = 0;
+                            this.IdNegozioAgg = 0;
+                            this.IdAnagrafica = 0;
 
-                        this.PIN = "";
-                        this.Enabled = false;
-                        this.Saldo = decimal.Zero;
-                        this.DataScad = DateTime.MinValue;
-                        this.CostoTessera = decimal.Zero;
+                            this.PIN = "";
+                            this.Enabled = false;
+                            this.Saldo = decimal.Zero;
+                            this.DataScad = DateTime.MinValue;
+                            this.CostoTessera = decimal.Zero;
+                        }
                         this.IdAnagrafica = 0;
                         this.DataIns = DateTime.MinValue;
                         this.IdNegozioIns = 0;
@@ -1563,7 +1566,7 @@ namespace Borsellino
                 oRsPin.Close();
                 if (lResult)
                 {
-                    cSql = "update B_TESSERE set PIN = '" + Tessera.PIN.Replace("'", "''") + "' where IDTESSERA = '" + Tessera.IdTessera.Replace("'", "''") + "'";
+                    cSql = "update B_TESSERE set PIN = '" + Tessera.PIN.Replace("'", "''") + "' where IDTESSERA = '" + Tessera.IdTessera.Replace("'", "''") + "' and IDTIPO = " + Tessera.IdTipo.ToString();
                     Connection.ExecuteNonQuery(cSql, false);
                     Connection.ExecuteNonQuery("commit", false);
 
@@ -1771,6 +1774,7 @@ namespace Borsellino
                     catch
                     {
                         lResult = false;
+                        Connection.RollBack();
                     }
                 }
             }
@@ -1951,13 +1955,13 @@ namespace Borsellino
 
                 if (ConnectionCinema.Open())
                 {
-                    this.VenditaBiglietto(
+                    bool lEsito = this.VenditaBiglietto(
                         ConnectionCinema,
                         IdVend,
                         IdNegozioVendita);
 
                     ConnectionCinema.Close();
-                    return true;
+                    return lEsito;
                 }
                 else
                 {
@@ -2046,6 +2050,7 @@ namespace Borsellino
                         catch (Exception ex)
                         {
                             log.Error("clsTessera.VenditaBiglietto RollBack exTransaction", ex);
+                            lResult = false;
                             Connection.RollBack();
                         }
                     }
@@ -2176,6 +2181,7 @@ namespace Borsellino
                     }
                     catch
                     {
+                        lResult = false;
                         Connection.RollBack();
                     }
                 }
