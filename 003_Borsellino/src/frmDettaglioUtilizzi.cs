@@ -57,6 +57,9 @@ namespace Borsellino
             // The first search starts as soon as the form is built, using the values given by the
             // caller. The grid columns must exist before it starts, which is why InitGrid runs
             // first.
+            // The handle must exist before the thread starts so that grid changes are marshalled
+            // to this thread.
+            IntPtr hWnd = this.Handle;
             oThreadSearch = new Thread(new ThreadStart(SearchUtilizzi));
             oThreadSearch.Start();
         }
@@ -72,8 +75,12 @@ namespace Borsellino
 
         private void btnSearch_Click(object sender, EventArgs e)
         {
-            // Each click starts a new thread without waiting for the previous one, so two searches
-            // can interleave their rows in the grid.
+            // A click while a search is still loading is ignored, so two searches never interleave
+            // their rows in the grid.
+            if (oThreadSearch != null && oThreadSearch.IsAlive)
+            {
+                return;
+            }
             oThreadSearch = new Thread(new ThreadStart(SearchUtilizzi));
             oThreadSearch.Start();
         }
@@ -667,18 +674,33 @@ namespace Borsellino
             // them here means a later click on Ricerca filters by the date range.
             this.nIdutilizzoLoad = 0;
             lAllUtilizzi = false;
-            this.ClearRowToGrid();
-
-            oRS = (IRecordSet)Connection.ExecuteQuery(strSQL);
-
-            while (!oRS.EOF)
+            try
             {
-                AddRowToGrid(oRS);
+                this.ClearRowToGrid();
 
-                oRS.MoveNext();
+                oRS = (IRecordSet)Connection.ExecuteQuery(strSQL);
+
+                while (!oRS.EOF)
+                {
+                    AddRowToGrid(oRS);
+
+                    oRS.MoveNext();
+                }
             }
-
-            oRS.Close();
+            catch (System.Exception ex)
+            {
+                if (this.IsHandleCreated && !this.IsDisposed)
+                {
+                    this.BeginInvoke(new MethodInvoker(delegate { frmMessage.ShowDialog(ex.Message, "Dettaglio Utilizzi", MessageBoxButtons.OK, MessageBoxIcon.Error); }));
+                }
+            }
+            finally
+            {
+                if (oRS != null)
+                {
+                    oRS.Close();
+                }
+            }
 
         }
 
