@@ -854,10 +854,11 @@ namespace Borsellino
 					sSql = "create table B_IDMIO_NEGOZIO (IDNEGOZIO NUMBER)";
 					oCon.ExecuteNonQuery(sSql, false);
 				}
+				else
+					return false;
 			}
-			// Reached even after the user declines to create the table, so the insert would then
-			// target a table that does not exist. With no record, lRet is true only when the user
-			// accepts the insert.
+			// Reached only when the table exists or has just been created. With no record, lRet
+			// is true only when the user accepts the insert.
 			if (!lEsisteRecordConfigurazione)
 			{
 				if (frmMessage.ShowDialog("Il negozio in locale su " + DescrizioneUtente + " non ha la configurazione del borsellino. Inserirla ?", "Borsellino", System.Windows.Forms.MessageBoxButtons.YesNo) == System.Windows.Forms.DialogResult.Yes)
