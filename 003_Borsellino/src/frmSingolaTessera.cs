@@ -1136,6 +1136,9 @@ namespace Borsellino {
         /// not hidden behind it. Its opacity is restored afterwards.
         /// </summary>
         private void btnPrint_Click(object sender, System.EventArgs e) {
+            if (this.Tessera == null) {
+                return;
+            }
             double dOpacity = this.Opacity;
             this.Opacity = 0;
             bool lPrintOnZFP = false;
@@ -1199,6 +1202,9 @@ namespace Borsellino {
         }
 
         private void btnDettagli_Click(object sender, System.EventArgs e) {
+            if (this.Tessera == null) {
+                return;
+            }
             frmDettaglioUtilizzi oDettUtilizzi = new frmDettaglioUtilizzi(this.Connection, this.Tessera, true, true, 0);
             oDettUtilizzi.TopMost = true;
             oDettUtilizzi.ShowDialog();
@@ -1499,8 +1505,8 @@ namespace Borsellino {
                 }
                 // lCanTaglioFisso actually means "choose from several cut sizes or one". When it
                 // is false, the free numeric field is shown instead of the combo.
-                lCanTaglioFisso = !(oTipoTes.Tagli.Count <= 0);
-                if (oTipoTes.Tagli.Count > 0) {
+                lCanTaglioFisso = !(oTipoTes == null || oTipoTes.Tagli.Count <= 0);
+                if (lCanTaglioFisso) {
                     if (oTipoTes.Tagli.Count == 1) {
                         foreach (DictionaryEntry oTaglio in oTipoTes.Tagli) {
                             nTaglio = (decimal)oTaglio.Value;
@@ -1653,8 +1659,8 @@ namespace Borsellino {
                 if (oTipoTes == null && this.cTipologyFix.Trim() != "") {
                     oTipoTes = clsTipoTessera.GetTipo(this.Connection, 0);
                 }
-                lCanTaglioFisso = !(oTipoTes.Tagli.Count <= 0);
-                if (oTipoTes.Tagli.Count > 0) {
+                lCanTaglioFisso = !(oTipoTes == null || oTipoTes.Tagli.Count <= 0);
+                if (lCanTaglioFisso) {
                     if (oTipoTes.Tagli.Count == 1) {
                         foreach (DictionaryEntry oTaglio in oTipoTes.Tagli) {
                             nTaglio = (decimal)oTaglio.Value;
@@ -1758,8 +1764,8 @@ namespace Borsellino {
                 if (oTipoTes == null && this.cTipologyFix.Trim() != "") {
                     oTipoTes = clsTipoTessera.GetTipo(this.Connection, 0);
                 }
-                lCanTaglioFisso = !(oTipoTes.Tagli.Count <= 0);
-                if (oTipoTes.Tagli.Count > 0) {
+                lCanTaglioFisso = !(oTipoTes == null || oTipoTes.Tagli.Count <= 0);
+                if (lCanTaglioFisso) {
                     if (oTipoTes.Tagli.Count == 1) {
                         foreach (DictionaryEntry oTaglio in oTipoTes.Tagli) {
                             nTaglio = (decimal)oTaglio.Value;
@@ -2235,7 +2241,7 @@ namespace Borsellino {
                     // The top-up charge is waived when it comes with a sale or an initialization.
                     // RicalcolaTotaleOperazione follows the same rule, so the displayed total
                     // matches what is charged.
-                    lRet = this.EseguiRicarica(this.lVenditaTessera || this.lInitTessera);
+                    lRet = this.EseguiRicarica(!(this.lVenditaTessera || this.lInitTessera));
                 }
                 if (lRet) {
                     this.lblHelp.Text = "Operazioni terminate correttamente.";
