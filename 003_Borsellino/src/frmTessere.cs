@@ -377,7 +377,7 @@ namespace Borsellino
 								}
 							}
 			
-							if(oTableSearch.Table == "B_TESSERE" && oItem.Code.Contains("IDTESSERA"))
+							if(oTableSearch.Table == "B_TESSERE" && oItem.Code == "B_TESSERE.IDTESSERA")
 							{
 								cCondizioneIDTESSERA = cCondition;
 							}
@@ -465,19 +465,30 @@ namespace Borsellino
 		private void StartRicerca()
 		{
 			this.lSearching = true;
-			if(!this.lStopSearch)
+			Priradex.Data.IRecordSet oRS = null;
+			try
 			{
-                Priradex.Data.IRecordSet oRS = (Priradex.Data.IRecordSet)Connection.ExecuteQuery(this.QuerySearch);
-				
-				while(!this.lStopSearch && !oRS.EOF)
+				if(!this.lStopSearch)
 				{
-					this.AddRowToGrid(oRS.CurrentDataRows[int.Parse(oRS.RecordPointer.ToString())]);
-					oRS.MoveNext();
+					oRS = (Priradex.Data.IRecordSet)Connection.ExecuteQuery(this.QuerySearch);
+					
+					while(!this.lStopSearch && !oRS.EOF)
+					{
+						this.AddRowToGrid(oRS.CurrentDataRows[int.Parse(oRS.RecordPointer.ToString())]);
+						oRS.MoveNext();
+					}
 				}
-				oRS.Close();
 			}
-			this.lSearching = false;
-			this.lStopSearch = false;
+			catch(System.Exception ex1)
+			{
+				MessageBox.Show(ex1.ToString());
+			}
+			finally
+			{
+				if(oRS != null)
+					oRS.Close();
+				this.lSearching = false;
+			}
 			this.AddRowToGrid(null);
 		}
 		#endregion
@@ -599,9 +610,11 @@ namespace Borsellino
 		{
 			if(this.lStopSearch && !this.lSearching)
 			{
+				this.timerStoppingSearch.Stop();
 				this.lblEmptySearch.Text = "Ricerca arrestata.";
 				this.btnCloseFromSearch.Enabled = true;
 				this.btnReset.Enabled = true;
+				this.btnresetRicerca.Enabled = true;
 			}
 		}
         private void btnAllutilizziTessera_Click(object sender, System.EventArgs e)
