@@ -125,8 +125,10 @@ namespace Borsellino
 				}
 				rd.Close();
 			}
-			catch
+			catch (Exception ex)
 			{
+				this.btnSAV.Enabled = false;
+				MessageBox.Show(ex.Message, this.Text, MessageBoxButtons.OK, MessageBoxIcon.Error);
 			}
 			this.chkListTipoBigl.Enabled = true;
 		}
