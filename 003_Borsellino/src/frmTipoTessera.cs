@@ -322,6 +322,7 @@ namespace Borsellino
                     this.txtDescr.Text = "";
                     this.txtKey.Text = "";
                     this.txtPar.Text = "";
+                    this.txtTipology.Text = "";
                     this.chkBOX.Checked = true;
                     this.chkCONC.Checked = true;
 
@@ -350,6 +351,7 @@ namespace Borsellino
                     // when the type is created.
                     this.cmbCIRCUITO.Enabled = false;
                     this.txtDescr.Text = this.oTipoTesseraSelected.Descrizione;
+                    this.txtTipology.Text = this.oTipoTesseraSelected.Tipology;
                     this.txtDescr.Enabled = true;
                     this.txtKey.Text = this.oTipoTesseraSelected.Chiave;
                     this.txtKey.Enabled = true;
@@ -521,8 +523,8 @@ namespace Borsellino
                     oTessera.Connection = this.Connection;
                     oTessera.IdTipo = 0;
                     oTessera.Descrizione = this.txtDescr.Text;
-                    // txtTipology is never refilled when a row is selected unless TIPOLOGY_FIX is
-                    // set, so the code saved is whatever text the box still holds.
+                    // txtTipology is loaded from the selected type, or cleared when adding, by
+                    // EnableMenu.
                     oTessera.Tipology = this.txtTipology.Text;
                     oTessera.Chiave = this.txtKey.Text;
                     oTessera.Parametri = this.txtPar.Text;
