@@ -270,7 +270,7 @@ namespace Borsellino
                     break;
 
                 case stNewTesseraNO:
-                    btnOK.Enabled = true;
+                    btnOK.Enabled = false;
                     btnHelp.Text = "La tessera inserita non è più valida.";
                     btnHelp.ImageIndex = 0;
                     lblOldINS.Visible = false;
