@@ -99,6 +99,7 @@ namespace Borsellino
 
             // ADATTA IL CONTROLLO.
             Label LblTempDesc = new Label();
+            LblTempDesc.AutoSize = true;
             LblTempDesc.Font = this.lblProprieta.Font;
             LblTempDesc.Text = this.Parametro.Descrizione;
             Size LblDescSize = LblTempDesc.Size;
@@ -456,7 +457,7 @@ namespace Borsellino
                 else
                 {
                     // Number format: the value is stored with no decimals, so 42 becomes "42".
-                    this.Parametro.Valore = int.Parse(numValore.Value.ToString()).ToString();
+                    this.Parametro.Valore = decimal.Truncate(numValore.Value).ToString();
                     ValueChanged(this);
                 }
             }
