@@ -170,11 +170,11 @@ namespace Borsellino
         }
         /// <summary>
         /// Only the start combo has this handler; the same ordering rule as in range mode is
-        /// applied on each selection.
+        /// applied on each selection, and with a single value the end mirrors the start.
         /// </summary>
         private void cmbINIZIO_SelectedIndexChanged(object sender, EventArgs e)
         {
-            if (this.cmbFINE.SelectedItem == null || string.Compare(((clsItemList)this.cmbFINE.SelectedItem).IdObject.ToString(), ((clsItemList)this.cmbINIZIO.SelectedItem).IdObject.ToString()) < 0)
+            if (!this.chkRange.Checked || this.cmbFINE.SelectedItem == null || string.Compare(((clsItemList)this.cmbFINE.SelectedItem).IdObject.ToString(), ((clsItemList)this.cmbINIZIO.SelectedItem).IdObject.ToString()) < 0)
             {
                 this.cmbFINE.SelectedItem = null;
                 foreach (clsItemList item in this.cmbFINE.Items)
