@@ -223,6 +223,8 @@ namespace Borsellino
             // numFINE
             // 
             this.numFINE.DecimalPlaces = 2;
+            this.numFINE.Maximum = decimal.MaxValue;
+            this.numFINE.Minimum = decimal.MinValue;
             this.numFINE.Dock = System.Windows.Forms.DockStyle.Fill;
             this.numFINE.Location = new System.Drawing.Point(78, 3);
             this.numFINE.Name = "numFINE";
@@ -254,6 +256,8 @@ namespace Borsellino
             // numINIZIO
             // 
             this.numINIZIO.DecimalPlaces = 2;
+            this.numINIZIO.Maximum = decimal.MaxValue;
+            this.numINIZIO.Minimum = decimal.MinValue;
             this.numINIZIO.Dock = System.Windows.Forms.DockStyle.Fill;
             this.numINIZIO.Location = new System.Drawing.Point(78, 3);
             this.numINIZIO.Name = "numINIZIO";
