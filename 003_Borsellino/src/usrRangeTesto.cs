@@ -67,12 +67,13 @@ namespace Borsellino
         }
 
         /// <summary>
-        /// Only start edits push the end up. Edits to the end are checked again only when the range
+        /// Only start edits update the end: with the range off it mirrors the start, otherwise it is
+        /// pushed up. Edits to the end are checked again only when the range
         /// box is toggled.
         /// </summary>
         private void txtINIZIO_TextChanged(object sender, EventArgs e)
         {
-            if (string.Compare(this.txtFINE.Text, this.txtINIZIO.Text) < 0)
+            if (!this.chkRange.Checked || string.Compare(this.txtFINE.Text, this.txtINIZIO.Text) < 0)
             {
                 this.txtFINE.Text = this.txtINIZIO.Text;
             }
