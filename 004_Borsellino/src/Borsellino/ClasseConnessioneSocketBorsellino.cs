@@ -164,12 +164,13 @@ namespace Borsellino
                 if (State == 2 && oBufferStream.Length >= nDataLength)
                 {
                     oBufferStream.Position = 0;
-                    string strData = ClasseConverter.ConvertToString(oBufferStream);
+                    string strData = ClasseConverter.ConvertToString(new MemoryStream(oBufferStream.ToArray(), 0, nDataLength));
                     OnMessageReceived(strData);
                     State = 0;
                     if (oBufferStream.Length > nDataLength)
                     {
                         int leftbytes = int.Parse(oBufferStream.Length.ToString()) - nDataLength;
+                        oBufferStream.Position = nDataLength;
                         oBufferStream.Read(oBuffer, 0, leftbytes);
                         HandleData(leftbytes);
                     }
@@ -241,12 +242,16 @@ namespace Borsellino
 
         private static bool sendingDifferentThread = false;
 
+        private static readonly object lockDifferentThread = new object();
+
         public static string SendMessageToServer(string Data, int port, bool lSendInDifferentThread)
         {
             string ret = "";
 
             if (lSendInDifferentThread)
             {
+              lock (lockDifferentThread)
+              {
                 DataDifferentThread = Data;
                 portDifferentThread = port;
                 retDifferentThread = "";
@@ -310,6 +315,7 @@ namespace Borsellino
                 }
 
                 clsDriverTessera.logger.Debug("SendMessageToServer(DifferentThread): Ret = " + ret);
+              }
 
             }
             else
