@@ -227,10 +227,10 @@ namespace CheckGiornaleDiFondo
                 lValue = true;
             }
             
-            // nPos indexes the trimmed text but is used to cut the untrimmed Line, so leading
-            // spaces shift the cut. When nPos is 0 the description stays empty.
+            // nPos indexes the trimmed text, which is cut at that position. When nPos is 0 the
+            // description stays empty.
             if (nPos > 0)
-                cDesc = Line.Substring(0, nPos);
+                cDesc = cVal.Substring(0, nPos);
 
             return nRes;
         }
@@ -332,7 +332,7 @@ namespace CheckGiornaleDiFondo
                     if (row.Contains(cSep))
                     {
                         string cCod = row.Split(CharDiv)[0];
-                        string cDesc = "";
+                        string cDesc = row.Split(CharDiv)[1];
                         if (!ArticoliChangeDescr.ContainsKey(cCod)) { List<string> cAllDesc = new List<string>(); cAllDesc.Add(cDesc); ArticoliChangeDescr.Add(cCod, cAllDesc); }
                         else if (!ArticoliChangeDescr[cCod].Contains(cDesc)) ArticoliChangeDescr[cCod].Add(cDesc);
                     }
