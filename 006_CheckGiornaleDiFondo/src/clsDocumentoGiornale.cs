@@ -564,6 +564,8 @@ namespace CheckGiornaleDiFondo
                 {
                     oDescGiornale = oDescGiornaleAggiuntiva;
 
+                    lVerificato = (oVendita.Codice == oDescGiornale.TrimEnd());
+
                     if (!lVerificato)
                     {
                         if (oVendita.Descr.TrimEnd().Length > oDescGiornale.TrimEnd().Length)
@@ -696,6 +698,11 @@ namespace CheckGiornaleDiFondo
                         lIsOk = false;
                         Errori.Add(new Exception("DOCUMENTO ANNULLATO SUL FISCALE E NON NEL DATABASE"));
                     }
+                }
+                else if (Annullo)
+                {
+                    lIsOk = false;
+                    Errori.Add(new Exception("DOCUMENTO ANNULLATO NEL DATABASE E NON SUL FISCALE"));
                 }
 
                 foreach (clsVenditaDiControllo oVendita in Vendite)
