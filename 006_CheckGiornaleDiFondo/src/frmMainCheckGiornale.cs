@@ -307,6 +307,7 @@ namespace CheckGiornaleDiFondo
             }
             catch
             {
+                lErrors = true;
                 return;
             }
             finally
