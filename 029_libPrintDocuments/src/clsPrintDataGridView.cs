@@ -192,12 +192,14 @@ namespace libPrintDocuments
 					// Se l'altezza utilizzata nella pagina + l'altezza della riga che ho appena aggiunto
 					// supera la massima altezza utilizzabile
 					// allora devo stampare la pagina
-					if (HeightUtilizedInPage + HeightRow > MaxHeightInPage || n  == Grid.Rows.Count-1){
+					bool PrintPage = (HeightUtilizedInPage + HeightRow > MaxHeightInPage || n  == Grid.Rows.Count-1);
+					while (PrintPage){
+						PrintPage = false;
 						bool LastPage = false;
-						// On the last row, n is raised early so that WriteSelectedRows(rs,n)
-						// includes this row. The n++ at the end of the loop then runs as well,
-						// after the loop is done.
-						if (n  == Grid.Rows.Count-1){
+						// On the last row, when it fits or the page is still empty, n is raised early
+						// so that WriteSelectedRows(rs,n) includes this row. The n++ at the end of the
+						// loop then runs as well, after the loop is done.
+						if (n  == Grid.Rows.Count-1 && (HeightUtilizedInPage + HeightRow <= MaxHeightInPage || rs == n)){
 							LastPage = true;
 							n++;
 						
@@ -253,10 +255,12 @@ namespace libPrintDocuments
 						// The overflowing row is not written on this page. rs = n makes it the
 						// first row of the next page. A page break happens only on overflow. If
 						// the last row fits, no empty page is added after it.
-						if (HeightUtilizedInPage + HeightRow > MaxHeightInPage){
+						if (!LastPage && HeightUtilizedInPage + HeightRow > MaxHeightInPage){
 							HeightUtilizedInPage = 0;
 							rs = n;
 							oPdfDoc.DocPdf.NewPage();
+							// The last row then goes on a page of its own.
+							PrintPage = (n == Grid.Rows.Count-1);
 						}
 						
 					}
@@ -271,6 +275,7 @@ namespace libPrintDocuments
 				oPdfDoc.DocPdf.Close();
 				
 			}catch{
+				throw;
 			}finally{
             #region Finally
 				if (oW!=null){
