@@ -33,7 +33,7 @@ namespace libPrintDocuments
 		/// <summary>
 		/// Builds the PDF in two full passes and overwrites FilePdf each time. The first pass only
 		/// counts pages into nTotalPage, so the second can print "page n of total" footers. Errors
-		/// are caught and discarded, so the caller gets no exception.
+		/// are caught and discarded, so the caller gets no exception; the partial file is removed.
 		/// </summary>
 		public void PrintToFile(string FilePdf, string cDescCopia1, string cDescCopia2, bool Silent)
 		{
@@ -368,6 +368,7 @@ namespace libPrintDocuments
 								// The next page starts with the row that did not fit, because
 								// nEndRow was not advanced for it.
 								nBeginRow=nEndRow;
+								nCurrentRowHeight=tabBody.GetRowHeight(tabBody.Rows.Count - 1);
 								
 								oPdfDoc.DocPdf.NewPage();
 							}
@@ -508,6 +509,10 @@ namespace libPrintDocuments
 			catch(Exception ex)
 			{
 				ex.ToString();
+				try { if (oPdfDoc != null) oPdfDoc.DocPdf.Close(); }
+				catch { }
+				try { File.Delete(FilePdf); }
+				catch { }
 			}
 			finally
 			{
