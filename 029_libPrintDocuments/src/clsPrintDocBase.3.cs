@@ -730,14 +730,14 @@ namespace libPrintDocuments
             header.AddCell(oPdfPCell);
 
             // The payment terms row is added only when terms exist. Its caption and description
-            // are stacked in one cell spanning four of the five columns.
+            // are stacked in one cell spanning all five columns.
             if ((oDocumento.CondizioniDiPagamento != null))
             {
                 oPdfPCell = GetDeafultCell(true);
                 oPdfPCell.AddElement(new iTextSharp.text.Paragraph(GetTranslatePrintDocument("Condizioni di pagamento"), _Font3));
                 oPdfPCell.AddElement(new iTextSharp.text.Paragraph(oDocumento.CondizioniDiPagamento.Descr, _Font3));
                 oPdfPCell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER + iTextSharp.text.Rectangle.LEFT_BORDER + iTextSharp.text.Rectangle.RIGHT_BORDER;
-                oPdfPCell.Colspan = 4;
+                oPdfPCell.Colspan = 5;
                 header.AddCell(oPdfPCell);
             }
 
