@@ -639,7 +639,10 @@ namespace libPrintDocuments
                     // The net discount is derived from the gross ValSconto through the VAT rate
                     // and the price list's rounding. When this branch runs, SCONTI shows the net
                     // figure in place of the percentages.
-                    cScontoNetto = cScontoNetto + "-" + oRiga.Iva.CalcImponibile(oRiga.ValSconto, oRiga.Listino.Arrotondamento).ToString(FormatCurrencty) + string.Format(" ({0}%)", cPerSc);
+                    if (oRiga.Iva != null && oRiga.Listino != null)
+                    {
+                        cScontoNetto = cScontoNetto + "-" + oRiga.Iva.CalcImponibile(oRiga.ValSconto, oRiga.Listino.Arrotondamento).ToString(FormatCurrencty) + string.Format(" ({0}%)", cPerSc);
+                    }
                     cScontoLordo = cScontoLordo + "-" + oRiga.ValSconto.ToString(FormatCurrencty) + string.Format(" ({0}%)", cPerSc);
                     cSconti = cScontoNetto;
                 }
