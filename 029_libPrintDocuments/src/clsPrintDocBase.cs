@@ -681,9 +681,13 @@ namespace libPrintDocuments
             }
             catch (Exception Err)
             {
-                // Exceptions are not rethrown. Callers detect failure only through a missing or
-                // incomplete file.
+                // Exceptions are not rethrown. The partial file is removed, so callers detect
+                // failure through a missing file.
                 Err.ToString();
+                try { if (oPdfDoc != null) oPdfDoc.DocPdf.Close(); }
+                catch { }
+                try { File.Delete(FilePdf); }
+                catch { }
             }
             finally
             {
