@@ -191,6 +191,15 @@ namespace libPrintDocuments
 						PartoDaQui = ArrivaAQui;
 						
 						oPdfDoc.DocPdf.NewPage();
+						
+						//L'ultima riga non entrava: la stampo nella nuova pagina
+						if (ArrivaAQui == Table.Rows.Count-1)
+						{
+							nPageNumber++;
+							oHeader.WriteSelectedRows(0, -1, nLeftMargin, DocumentHeight ,oPdfDoc.Writer.DirectContent);
+							oHeaderBody.WriteSelectedRows(0, -1, nLeftMargin, DocumentHeight - oHeader.TotalHeight - 5f /*Sicurezza*/,oPdfDoc.Writer.DirectContent);
+							oTabBody.WriteSelectedRows(ArrivaAQui,ArrivaAQui+1,nLeftMargin, DocumentHeight - HeaderHeight - 5f /*Sicurezza*/,oPdfDoc.Writer.DirectContent);
+						}
 					}
 						
 					
@@ -274,6 +283,15 @@ namespace libPrintDocuments
 							PartoDaQui = ArrivaAQui;
 							
 							oPdfDoc.DocPdf.NewPage();
+							
+							//L'ultima riga non entrava: la stampo nella nuova pagina
+							if (ArrivaAQui == Table.Rows.Count-1)
+							{
+								nPageNumber++;
+								oHeader.WriteSelectedRows(0, -1, nLeftMargin, DocumentHeight ,oPdfDoc.Writer.DirectContent);
+								oHeaderBody.WriteSelectedRows(0, -1, nLeftMargin, DocumentHeight - oHeader.TotalHeight - 5f /*Sicurezza*/,oPdfDoc.Writer.DirectContent);
+								oTabBody.WriteSelectedRows(ArrivaAQui,ArrivaAQui+1,nLeftMargin, DocumentHeight - HeaderHeight - 5f /*Sicurezza*/,oPdfDoc.Writer.DirectContent);
+							}
 						}
 						
 						
