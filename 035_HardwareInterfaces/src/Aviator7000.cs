@@ -58,9 +58,8 @@ namespace HardwareInterfaces
                 if (cComPort.Trim() != "")
                 {
                     // Line settings are fixed at 4800 baud, odd parity, 7 data bits and one stop
-                    // bit. The method returns true once a COM token is present.
-                    Bilancia.openCom(cComPort, 4800, Parity.Odd, 7, StopBits.One);
-                    bRet = true;
+                    // bit. The method returns true once the port has opened.
+                    bRet = Bilancia.openCom(cComPort, 4800, Parity.Odd, 7, StopBits.One) == 0;
                 }
             }
             catch
@@ -88,13 +87,16 @@ namespace HardwareInterfaces
         {
             get { return nPrice; }
             // Sends the price and blocks, polling every 100 ms. The wait has no time limit and
-            // ends only when the receive handler sets requestCompleted or scaleError.
+            // ends only when requestCompleted or scaleError is set, at once if sending fails.
             set
             {
                 nPrice = value;
                 try
                 {
-                    Bilancia.setScalePrice(nPrice);
+                    if (Bilancia.setScalePrice(nPrice) < 0)
+                    {
+                        Bilancia.scaleError = true;
+                    }
                     while (!Bilancia.requestCompleted && !Bilancia.scaleError)
                     {
                         System.Threading.Thread.Sleep(100);
@@ -126,7 +128,7 @@ namespace HardwareInterfaces
         }
 
         /// <summary>
-        /// Returns false only if an exception escapes. Scale-side failures such as NAK or an
+        /// Returns false if an exception escapes or the request cannot be sent. Scale-side failures such as NAK or an
         /// unparsable frame show up through Error and ErrorDescription instead.
         /// </summary>
         public bool TakeTheWeight()
@@ -135,7 +137,11 @@ namespace HardwareInterfaces
             try
             {
           
-                Bilancia.readScaleData();
+                if (Bilancia.readScaleData() < 0)
+                {
+                    bRet = false;
+                    Bilancia.scaleError = true;
+                }
                 while (!Bilancia.requestCompleted && !Bilancia.scaleError)
                 {
                     System.Threading.Thread.Sleep(100);
@@ -339,7 +345,7 @@ namespace HardwareInterfaces
                 (
                 RetAsciiChar(EOT) +
                 RetAsciiChar(STX) +
-                RetAsciiChar(0x30) + RetAsciiChar(0x31) +
+                RetAsciiChar(0x30) +
                 RetAsciiChar(0x38) +
                 RetAsciiChar(ETX)
                 );
@@ -415,9 +421,11 @@ namespace HardwareInterfaces
             // So buffer[0] is always the first byte of the current reply.
             int i = buffer.Length;
        
-            Array.Resize<byte>(ref buffer,buffer.Length + port.BytesToRead);
+            int count = port.BytesToRead;
+            Array.Resize<byte>(ref buffer,buffer.Length + count);
 
-            port.Read(buffer, i, port.BytesToRead);
+            int read = port.Read(buffer, i, count);
+            Array.Resize<byte>(ref buffer, i + read);
 
           
             // A leading NAK ends the request as an error without any parsing.
@@ -438,6 +446,7 @@ namespace HardwareInterfaces
                 // and the request stays open. Otherwise ACK completes it.
                 if (this.checkOutAutomatic)
                 {
+                   buffer = new byte[0];
                    port.Write(RetAsciiChar(ETX) + RetAsciiChar(ENQ));
                 }
                 else
