@@ -257,9 +257,9 @@ namespace HardwareInterfaces
             // Bytes are decoded with Encoding.Default, the system ANSI code page. Text gathers
             // across events until a complete badge is recognised.
             byte[] cRead = new byte[oPort.BytesToRead];
-            oPort.Read(cRead, 0, oPort.BytesToRead);
+            int nRead = oPort.Read(cRead, 0, cRead.Length);
 
-            string cChars = Encoding.Default.GetString(cRead);
+            string cChars = Encoding.Default.GetString(cRead, 0, nRead);
 
             cText += cChars;
 
