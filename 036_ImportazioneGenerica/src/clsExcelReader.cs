@@ -507,7 +507,13 @@ namespace ImportazioneGenerica
               {
                 // One range read per row returns a 1-based [1, n] array, which is why model column
                 // numbers index it directly.
-                cXCols = (object[,])sheet.get_Range(Range).Value2;
+                object oValue = sheet.get_Range(Range).Value2;
+                cXCols = oValue as object[,];
+                if (cXCols == null)
+                {
+                  cXCols = (object[,])Array.CreateInstance(typeof(object), new int[] { 1, 1 }, new int[] { 1, 1 });
+                  cXCols[1, 1] = oValue;
+                }
               }
               catch
               {
@@ -571,6 +577,7 @@ namespace ImportazioneGenerica
           }
           catch (Exception Ex_Int)
           {
+            End = false;
           }
         }
       }
