@@ -98,8 +98,7 @@ namespace ImportazioneGenerica
       if (cFileName.Trim() == "")
         cFileName = FileName;
 
-      // The message says "Aggiungi a" only when appending to an existing file, yet WriteAllLines
-      // below always overwrites the file.
+      // The message says "Aggiungi a" only when appending to an existing file.
       RaiseInProgress((AppendMode && File.Exists(cFileName) ? "Aggiungi a " : "Crea " )  +  new FileInfo(cFileName).Name); 
       try
       {
@@ -108,14 +107,10 @@ namespace ImportazioneGenerica
 
         this.RaiseInProgress("Insert", Table.Rows.Count + 1, 1);
 
-        string Masc = "";
         string MascIntest = "";
         foreach (DataColumn Col in Table.Columns)
         {
-          // Masc joins all values with tabs so they can be split back into an array; MascIntest
-          // then rejoins them with ';'. A value that contains a tab shifts the fields that follow
-          // it.
-          Masc += (Masc.Trim() != "" ? "\t{" + Col.Ordinal + "}" : "{0}");
+          // MascIntest joins the values with ';'.
           MascIntest += (MascIntest.Trim() != "" ? ";{" + Col.Ordinal + "}" : "{0}");
         }
         List<string> Contents = new List<string>();
@@ -137,10 +132,10 @@ namespace ImportazioneGenerica
         foreach (DataRow Row in Table.Rows)
         {
           this.RaiseInProgress("Insert", Table.Rows.Count + 1, i + 2);
-          string[] Vals = string.Format(Masc, Row.ItemArray).Split('\t');
+          string[] Vals = Array.ConvertAll<object, string>(Row.ItemArray, CsvField);
           // The header line is added only before the first data row, so an empty table writes an
           // empty file.
-          if (Contents.Count == 0)
+          if (Contents.Count == 0 && !(AppendMode && File.Exists(cFileName)))
           {
             Contents.Add(string.Format(MascIntest, HeadersVal));
           }
@@ -148,7 +143,7 @@ namespace ImportazioneGenerica
           i++;
         }
         this.RaiseInProgress("Insert", Table.Rows.Count + 1, Table.Rows.Count + 1);
-        File.WriteAllLines(cFileName, Contents.ToArray());
+        File.AppendAllText(cFileName, string.Join(Environment.NewLine, Contents.ToArray()) + (Contents.Count > 0 ? Environment.NewLine : ""));
         End = File.Exists(cFileName);
         this.RaiseInProgress("Fine");
         End = true;
@@ -158,6 +153,14 @@ namespace ImportazioneGenerica
         End = false;
       }
       return End;
+    }
+
+    private static string CsvField(object v)
+    {
+      string s = string.Format("{0}", v);
+      if (s.IndexOfAny(new char[] { ';', '\r', '\n' }) >= 0)
+        s = "\"" + s.Replace("\"", "\"\"") + "\"";
+      return s;
     }
 
     /// <summary>
@@ -176,6 +179,8 @@ namespace ImportazioneGenerica
       End = InitExcel();
       if (End)
         End = IsReady;
+      try
+      {
       if (End)
       {
         // Values holds the header in row 0 and the data below it, so the whole sheet is written
@@ -242,12 +247,12 @@ namespace ImportazioneGenerica
             numFormat = "#,##0";
           }
           string cAddr = "";
-          // After Z the prefix grows by one "A" each time, so columns 27 to 52 get AA to AZ, but
-          // the 53rd column gets AAA rather than BA.
+          // After Z the prefix becomes the next letter each time, so columns 27 to 52 get AA to AZ,
+          // and the 53rd column gets BA.
           if (posCol >= cMaxCols.Length)
           {
             posCol = 0;
-            prefix += cMaxCols.Substring(posCol, 1);
+            prefix = cMaxCols.Substring(i / cMaxCols.Length - 1, 1);
           }
           cAddr = prefix + cMaxCols.Substring(posCol, 1) + "2:" + prefix + cMaxCols.Substring(posCol, 1) + (Table.Rows.Count + 2).ToString().Trim();
           posCol++;
@@ -264,8 +269,12 @@ namespace ImportazioneGenerica
         this.RaiseInProgress("Fine");
         End = true;
       }
-      // Excel is released on every path, including when it could not be started.
-      this.DisposeExcel();
+      }
+      finally
+      {
+        // Excel is released on every path, including when it could not be started.
+        this.DisposeExcel();
+      }
       return End;
     }
 
