@@ -40,13 +40,13 @@ namespace ImportazioneGenerica
 
         /// <summary>
         /// Result cache per information code: concatenated lookup values mapped to 0 (no query), 1
-        /// (not in database) or 2 (exists). It is refilled from the database on the first check and
-        /// rebuilt at every CheckImportedData.
+        /// (not in database) or 2 (exists). It is cleared and refilled from the database at every
+        /// CheckImportedData.
         /// </summary>
         private Dictionary<string, Dictionary<object, int>> BufferChekNews = new Dictionary<string, Dictionary<object, int>>();
         /// <summary>
-        /// Parameterized lookup query per information code; it is built once, and its being
-        /// non-empty marks the buffers as loaded.
+        /// Parameterized lookup query per information code; it is rebuilt at every check, and its
+        /// being non-empty marks the buffers as loaded.
         /// </summary>
         private Dictionary<string, string> BufferCheckNewsQueries = new Dictionary<string, string>();
         /// <summary>
@@ -807,8 +807,11 @@ namespace ImportazioneGenerica
             this.dataGridViewDATA.ClearSelection();
             DataTable oTable = (DataTable)this.dataGridViewDATA.DataSource;
 
-            // Lookup results are dropped so that a new check sees the current database.
+            // Lookup results and queries are dropped so that a new check preloads the current
+            // database again.
             BufferChekNews = new Dictionary<string, Dictionary<object, int>>();
+            BufferCheckNewsQueries.Clear();
+            BufferCheckNewsParams.Clear();
             // While ResetCellColors is true a rebind clears the color map; AnalisiSingoliValori
             // sets it back to false at the end.
             this.dataGridViewDATA.ResetCellColors = true;
@@ -2381,8 +2384,8 @@ namespace ImportazioneGenerica
                         foreach (DataGridViewCell oCell in this.dataGridViewDATA.SelectedCells)
                         {
                             // Rows are taken from the bound table by grid index. With a filter
-                            // applied this is the filtered copy, so XlsTable keeps the row and the
-                            // save still includes it.
+                            // applied this is the filtered copy, so the matching XlsTable row is
+                            // removed as well when the deletion is confirmed.
                             DataRow oRow = ((DataTable)this.dataGridViewDATA.DataSource).Rows[oCell.RowIndex];
                             if (!RowsToDel.Contains(oRow))
                             {
@@ -2399,6 +2402,17 @@ namespace ImportazioneGenerica
                     {
                         foreach (DataRow oRow in RowsToDel)
                         {
+                            if ((DataTable)this.dataGridViewDATA.DataSource != this.XlsTable)
+                            {
+                                foreach (DataRow oRowXls in this.XlsTable.Rows)
+                                {
+                                    if (oRowXls["_NUMBER_ROW_"].Equals(oRow["_NUMBER_ROW_"]))
+                                    {
+                                        this.XlsTable.Rows.Remove(oRowXls);
+                                        break;
+                                    }
+                                }
+                            }
                             ((DataTable)this.dataGridViewDATA.DataSource).Rows.Remove(oRow);
                         }
 
