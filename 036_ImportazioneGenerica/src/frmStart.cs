@@ -175,6 +175,7 @@ namespace ImportazioneGenerica
                                 catch (Exception oExc)
                                 {
                                     oExc.ToString();
+                                    bCreaFile = false;
                                 }
 
                                 // Closed on both success and failure because every exception above
