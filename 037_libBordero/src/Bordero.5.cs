@@ -375,10 +375,10 @@ namespace libBordero
             }
             catch (Exception )
             {
+                throw;
             }
 
-            // Any exception is swallowed, so a failure part-way returns whatever was built so far,
-            // or null if it failed before the first property row was read.
+            // Any exception is passed on to the caller, so no partly built configuration is returned.
             return objRet;
         }
     }
