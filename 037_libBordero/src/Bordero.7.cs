@@ -286,11 +286,10 @@ namespace libBordero
                     }
                 }
 
-                // Unlike the quota lists, these three are copied without a null check, so Clone
-                // throws when any of them is null.
-                cRet.DescrCodiciLocali = new List<clsDescriptorField>(DescrCodiciLocali);
-                cRet.DescrCampiBordero = new List<clsDescriptorField>(DescrCampiBordero);
-                cRet.DescrTipiEvento = new List<clsDescriptorField>(DescrTipiEvento);
+                // Like the quota lists, a null list stays null in the copy.
+                cRet.DescrCodiciLocali = DescrCodiciLocali == null ? null : new List<clsDescriptorField>(DescrCodiciLocali);
+                cRet.DescrCampiBordero = DescrCampiBordero == null ? null : new List<clsDescriptorField>(DescrCampiBordero);
+                cRet.DescrTipiEvento = DescrTipiEvento == null ? null : new List<clsDescriptorField>(DescrTipiEvento);
 
                 return cRet;
             }
@@ -506,10 +505,10 @@ namespace libBordero
 
         public bool SaveToFile(string FileName)
         {
-            // The buffer is written in full, so when it is larger than the content written, the
-            // file also gets trailing zero bytes.
+            // Only the written content is saved; unused buffer capacity is not written.
+            var Dati = oStream.ToArray();
             var Stream = File.Create(FileName, (int)oStream.GetBuffer().Length);
-            Stream.Write(oStream.GetBuffer(), 0, oStream.GetBuffer().Length);
+            Stream.Write(Dati, 0, Dati.Length);
             Stream.Flush();
             Stream.Close();
             Stream.Dispose();
@@ -518,9 +517,9 @@ namespace libBordero
 
         public MemoryStream GetStream()
         {
-            // Wraps the whole internal buffer, including any unused capacity past the written
-            // length, so the returned stream can be longer than the PDF data.
-            return new MemoryStream(oStream.GetBuffer());
+            // Wraps a copy of the written content only, so the returned stream holds just the
+            // PDF data.
+            return new MemoryStream(oStream.ToArray());
         }
 
         /// <summary>
