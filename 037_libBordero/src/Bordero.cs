@@ -187,7 +187,7 @@ namespace libBordero
         /// <summary>
         /// Produces one PDF per filtered dataset. FilterTable must not be null, because it is
         /// trimmed before any check. A blank value yields a single PDF of the whole dataset,
-        /// labelled with the requested period.
+        /// labelled with the requested period. A sheet that fails to render keeps a null StreamPdf.
         /// </summary>
         public static List<clsInfoDataSet> MultiBorderoStream(string FilterTable, DateTime dDataOraInizio, DateTime dDataOraFine,DataSet DataSetBorderoOriginal, string FontPath)
         {
@@ -200,7 +200,8 @@ namespace libBordero
                 // applied.
                 cloneInfoDs0.InfoFiltri = new Dictionary<string, string>();
                 cloneInfoDs0.InfoFiltri.Add("PERIODO", string.Format("Dal {0} - Al {1}", dDataOraInizio.ToLongDateString(), dDataOraFine.ToLongDateString()));
-                cloneInfoDs0.StreamPdf = GetBorderoPdfStream(cloneInfoDs0.Dataset, FontPath);
+                try { cloneInfoDs0.StreamPdf = GetBorderoPdfStream(cloneInfoDs0.Dataset, FontPath); }
+                catch { }
                 _lstB.Add(cloneInfoDs0);
             }
             else
@@ -213,7 +214,8 @@ namespace libBordero
                     // sheet is produced.
                     if (cloneInfoDs.Dataset.Tables.Contains("BORDERO_DATI") && cloneInfoDs.Dataset.Tables["BORDERO_DATI"].Rows != null && cloneInfoDs.Dataset.Tables["BORDERO_DATI"].Rows.Count > 0)
                     {
-                        cloneInfoDs.StreamPdf = GetBorderoPdfStream(cloneInfoDs.Dataset, FontPath);
+                        try { cloneInfoDs.StreamPdf = GetBorderoPdfStream(cloneInfoDs.Dataset, FontPath); }
+                        catch { }
                         _lstB.Add(cloneInfoDs);
                     }
                 }
@@ -242,7 +244,7 @@ namespace libBordero
         /// Renders the sheet. BORDERO_DATI rows are grouped by summary key, and each group becomes
         /// its own run of pages. Pages are laid out in two passes: the first only counts pages so
         /// the "Pagina x di y" header knows the total, and the second draws them. Any exception
-        /// leaves the stream null, which is what gets returned.
+        /// is passed on to the caller.
         /// </summary>
         public static MemoryStream GetBorderoPdfStream(DataSet oDataSet, string cFontPath)
         {
@@ -702,7 +704,7 @@ namespace libBordero
                 _pdf.DocPdf.Dispose();
                 //--
             }
-            catch (Exception ex) { ex.ToString(); }
+            catch (Exception ex) { ex.ToString(); throw; }
 
             return _Stream;
         }
