@@ -107,6 +107,7 @@ namespace libMultiCalendLISTINO
         private long NEW_IDPREZZO = -1;
         private long NEW_IDTIPO_DEROGA = -1;
         private string NEW_IVATA_RESA = "";
+        private bool IN_DEFAULT_LOAD = false;
 
         public clsListinoLinkToCalend()
         {
@@ -348,7 +349,7 @@ namespace libMultiCalendLISTINO
                 // test.
                 S.Append(" (FINE_IDPREZZO BETWEEN :pDAL6 AND :pAL7 ");
                 S.Append("  OR INIZIO_IDPREZZO BETWEEN :pDAL1 AND :pAL1 ");
-                S.Append("  OR (FINE_IDPREZZO > :pAL3 AND INIZIO_IDPREZZO < :pDAL4))");
+                S.Append("  OR ((FINE_IDPREZZO > :pAL3 OR FINE_IDPREZZO IS NULL) AND INIZIO_IDPREZZO < :pDAL4))");
                 S.Append(" ORDER BY A.INIZIO_IDPREZZO ASC");
                 clsParameters P = new clsParameters();
                 P.Add(":pIDARTICOLO",IDARTICOLO);
@@ -387,10 +388,12 @@ namespace libMultiCalendLISTINO
             catch(Exception E)
             {
             }
-            if(LISTA_IDPREZZO.Count == 0)
+            if(LISTA_IDPREZZO.Count == 0 && !IN_DEFAULT_LOAD)
             {
+                IN_DEFAULT_LOAD = true;
                 CreateDefaultPrezzo();
                 Load();
+                IN_DEFAULT_LOAD = false;
             }
         }
         /// <summary>
@@ -513,7 +516,8 @@ namespace libMultiCalendLISTINO
                     && I.INIZIO_IDPREZZO.Day == pDateTo.Day) {return;}
             }
             NEW_IDPREZZO = -1;
-            CreaPeriodo(pDateTo);
+            CreateDefaultPrezzo();
+            if(NEW_IDPREZZO != -1) {CreaPeriodo(pDateTo);}
         }
         /// <summary>
         /// Copies every source start to every target. With a single target the overlap check spans
@@ -549,7 +553,7 @@ namespace libMultiCalendLISTINO
         {
             TimeSpan T;
             T = new TimeSpan(pDays,0,0,0);
-            foreach(DateTime D in pDateFrom)
+            foreach(DateTime D in (pDays > 0 ? pDateFrom.OrderByDescending(x => x) : pDateFrom.OrderBy(x => x)))
             {
                 MuoviPeriodo(D,T);
             }
