@@ -640,7 +640,7 @@ namespace libMultiCalendLISTINO
         /// <summary>
         /// With Articolo set, rows come from the in-memory article and DB errors propagate;
         /// otherwise, with IDLISTINO &gt; 0, they come from LISTINO and every error is swallowed
-        /// with true still returned. Returns false only with no article and IDLISTINO 0.
+        /// with false returned. Returns false also with no article and IDLISTINO 0.
         /// </summary>
         public bool Load()
         {
@@ -735,6 +735,7 @@ namespace libMultiCalendLISTINO
                 if (this.IDLISTINO > 0)
                 {
                     frmWait oFrmWait = new frmWait("Caricamento...");
+                    bool lLoaded = true;
 
                     try
                     {
@@ -836,13 +837,13 @@ namespace libMultiCalendLISTINO
                             }
                         }
                     }
-                    catch { }
+                    catch { lLoaded = false; }
 
                     oFrmWait.Close();
                     oFrmWait.Dispose();
 
 
-                    return true;
+                    return lLoaded;
                 }
                 else
                     return false;
@@ -891,12 +892,14 @@ namespace libMultiCalendLISTINO
                             {
                                 if (oListino.IdListino == this.IDLISTINO)
                                 {
-                                    // New in-memory rows get only the price and start date; the
-                                    // end date is not copied. oIVA must be set here, otherwise
+                                    // New in-memory rows get the price, start and end date; an
+                                    // open end stays unset. oIVA must be set here, otherwise
                                     // this throws.
                                     ClassiArticolo.ClassiArticoli.clsListino objListino = new ClassiArticolo.ClassiArticoli.clsListino(0, this.oIVA.IDIVA, this.Connection);
                                     objListino.Lordo = oItem.IMPORTO;
                                     objListino.InizioIdPrezzo = oItem.INIZIO_IDPREZZO;
+                                    if (oItem.FINE_IDPREZZO.Date != DateTime.MinValue.Date && oItem.FINE_IDPREZZO.Date != DateTime.MaxValue.Date)
+                                        objListino.FineIdPrezzo = oItem.FINE_IDPREZZO;
                                     oListino.Listini.Add(objListino);
                                 }
                             }
@@ -908,6 +911,7 @@ namespace libMultiCalendLISTINO
             {
                 //update
                 frmWait oFrmWait = new frmWait("Salvataggio...");
+                long nIDLISTINO = this.IDLISTINO;
 
                 try
                 {
@@ -1025,7 +1029,10 @@ namespace libMultiCalendLISTINO
                 if (lReturn == true)
                     this.Connection.EndTransaction();
                 else
+                {
                     this.Connection.RollBack();
+                    this.IDLISTINO = nIDLISTINO;
+                }
 
                 oFrmWait.Close();
                 oFrmWait.Dispose();
