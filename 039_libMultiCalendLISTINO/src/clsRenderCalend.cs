@@ -91,9 +91,9 @@ namespace libMultiCalendLISTINO
             }
             else if (ImageSize.Width > szClient.Width && ImageSize.Height > szClient.Height)
             {
-                // When both sides overflow, the side that overflows by more pixels, not by the
-                // larger ratio, is clamped.
-                if (ImageSize.Width - szClient.Width > ImageSize.Height - szClient.Height)
+                // When both sides overflow, the side that overflows by the larger ratio is
+                // clamped.
+                if ((long)ImageSize.Width * szClient.Height > (long)ImageSize.Height * szClient.Width)
                 {
                     szSizeToDraw = new Size(szClient.Width, (szClient.Width * ImageSize.Height) / ImageSize.Width);
                 }
