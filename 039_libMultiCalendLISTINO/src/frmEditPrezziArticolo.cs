@@ -82,6 +82,7 @@ namespace libMultiCalendLISTINO
             }
             catch(Exception E)
             {
+                MessageBox.Show(this,E.Message);
             }
             if(RET)
             {
@@ -166,6 +167,7 @@ namespace libMultiCalendLISTINO
             }
             catch(Exception E)
             {
+                MessageBox.Show(E.Message);
             }
         }
         /// <summary>
