@@ -25,6 +25,9 @@ public partial class clsExcelInventario : IClassInventarioPrint
         // thread busy. The same pattern follows every later message change.
         System.Windows.Forms.Application.DoEvents();
 
+        Excel.Application exApp = null;
+        Excel.Workbook exWB = null;
+
         try
         {
             // The report spans 18 columns, A to R. The print areas set later are hard-coded as
@@ -47,8 +50,6 @@ public partial class clsExcelInventario : IClassInventarioPrint
 
             InitRiferimentiInventario();
 
-            Excel.Application exApp;
-            Excel.Workbook exWB;
             Excel.Worksheet exWS;
             Excel.Worksheet exWS1 = null;
             Excel.Worksheet exWS2 = null;
@@ -1547,6 +1548,24 @@ public partial class clsExcelInventario : IClassInventarioPrint
             // Any failure, including a parse error on a field, ends the report here. The full
             // exception text is shown to the user.
             System.Windows.Forms.MessageBox.Show("Errore nella stampa dell'inventario\r\n" + ex.ToString(), "Errore");
+
+            try
+            {
+                if (exWB != null)
+                {
+                    exWB.Close(false, misValue, misValue);
+                    clsExcelStandard.releaseObject(exWB);
+                }
+                if (exApp != null)
+                {
+                    exApp.Quit();
+                    clsExcelStandard.releaseObject(exApp);
+                }
+                GC.Collect();
+                GC.WaitForPendingFinalizers();
+            }
+            catch
+            { }
         }
 
         // This runs after both success and failure, so the wait form is always closed.
