@@ -149,9 +149,12 @@ namespace SealsServer.Listener
 
 
             //...terminate client sockets...
-            foreach (ClientHandler cltHandler in ClientSockets)
+            lock (ClientSockets.SyncRoot)
             {
-                cltHandler.Stop();
+                foreach (ClientHandler cltHandler in ClientSockets)
+                {
+                    cltHandler.Stop();
+                }
             }
 
             //stop listener
@@ -176,6 +179,7 @@ namespace SealsServer.Listener
             int errorCode = 0;
 
             ContinueListening = true;
+            ContinueReclaim = true;
 
             // recupero parametri dalla tabella
             if (!oracleLib.getSocketAddress(ref IP, ref Port, ref errorMessage, ref errorCode))
@@ -184,8 +188,17 @@ namespace SealsServer.Listener
                 return;
             }
 
-            string ipLocal = GetLocalIPAddress();
-            IPAddress addr = IPAddress.Parse(IP);
+            string ipLocal = IP;
+            IPAddress addr;
+            try
+            {
+                ipLocal = GetLocalIPAddress();
+                addr = IPAddress.Parse(IP);
+            }
+            catch (Exception ex)
+            {
+                SetNotifyOnMainForm(Color.Red, ex.Message);
+            }
 
             // The result of this choice only changes the message shown. The bind address is
             // reassigned below.
@@ -230,17 +243,25 @@ namespace SealsServer.Listener
 
                     if (newClient != null)
                     {
-                        // Unlike the TLS loop, there is no per-client catch here, so one failure
-                        // ends the whole accept loop.
-                        string ip = IPAddress.Parse(((IPEndPoint)newClient.Client.RemoteEndPoint).Address.ToString()).ToString();
-                        SetNotifyOnMainForm(Color.Blue, string.Format("Richiesta Client# {0} da IP: {1} accettata!", ++ClientNbr, ip));
-                      
-                        // Add and Start run under the same lock, so Reclaim can never inspect a
-                        // handler that has been added but not yet started.
-                        lock (ClientSockets.SyncRoot)
+                        try
                         {
-                            int idx = ClientSockets.Add(new ClientHandler(oracleLib, scLib, newClient, this ));
-                            ((ClientHandler)ClientSockets[idx]).Start();
+                            // A failure while accepting one client is reported and the loop
+                            // goes on with the next connection.
+                            string ip = IPAddress.Parse(((IPEndPoint)newClient.Client.RemoteEndPoint).Address.ToString()).ToString();
+                            SetNotifyOnMainForm(Color.Blue, string.Format("Richiesta Client# {0} da IP: {1} accettata!", ++ClientNbr, ip));
+                      
+                            // Add and Start run under the same lock, so Reclaim can never inspect a
+                            // handler that has been added but not yet started.
+                            lock (ClientSockets.SyncRoot)
+                            {
+                                int idx = ClientSockets.Add(new ClientHandler(oracleLib, scLib, newClient, this ));
+                                ((ClientHandler)ClientSockets[idx]).Start();
+                            }
+                        }
+                        catch (Exception exClient)
+                        {
+                            SetNotifyOnMainForm(Color.Red, exClient.Message);
+                            newClient.Close();
                         }
                     }
                     else
@@ -264,6 +285,7 @@ namespace SealsServer.Listener
             }
             catch (Exception ex)
             {
+                ContinueReclaim = false;
                 SetNotifyOnMainForm(Color.Red, ex.Message);
             }
         }
