@@ -164,9 +164,12 @@ namespace SealsServer.Listener
 
 
             //...terminate client sockets...
-            foreach (ClientHandler cltHandler in ClientSockets)
+            lock (ClientSockets.SyncRoot)
             {
-                cltHandler.Stop();
+                foreach (ClientHandlerTLS cltHandler in ClientSockets)
+                {
+                    cltHandler.Stop();
+                }
             }
 
             //stop listener
@@ -225,8 +228,17 @@ namespace SealsServer.Listener
             // constructor's +1 produced.
             Port = ServerBehaviors.FiscalServerTLSPort;
 
-            string ipLocal = GetLocalIPAddress();
-            IPAddress addr = IPAddress.Parse(IP);
+            string ipLocal = IP;
+            IPAddress addr;
+            try
+            {
+                ipLocal = GetLocalIPAddress();
+                addr = IPAddress.Parse(IP);
+            }
+            catch (Exception ex)
+            {
+                SetNotifyOnMainForm(Color.Red, ex.Message);
+            }
 
             // The result of this choice only changes the message shown. The bind address is
             // reassigned below.
@@ -251,6 +263,7 @@ namespace SealsServer.Listener
 
             // Reclaim must be running before clients are accepted, so finished handlers are
             // removed while the server is up.
+            ContinueReclaim = true;
             ThreadReclaim = new Thread(Reclaim);
             ThreadReclaim.Start();
 
@@ -313,6 +326,7 @@ namespace SealsServer.Listener
             }
             catch (Exception ex)
             {
+                ContinueReclaim = false;
                 SetNotifyOnMainForm(Color.Red, ex.Message);
             }
         }
