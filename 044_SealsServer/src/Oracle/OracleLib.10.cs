@@ -263,8 +263,8 @@ namespace SealsServer.Oracle
                 if (rs.RecordCount == 0)
                 {
                     rs.Close();
-                    // The placeholder has Idclient 0, which no row carries, so an update of it
-                    // changes zero rows.
+                    // The placeholder has Idclient 0. When it is saved, updateSmartClient sends it
+                    // to saveSmartClient, and the real id comes from seq_smart_client.
                     dataSource.Add(new cSmartClient(0, "000", "XXX", "SMART CLIENT", 0));
                     return dataSource;
                 }
@@ -306,7 +306,8 @@ namespace SealsServer.Oracle
                Append(" sc.client_id as clientId,").
                Append(" c.descr as cassa,").
                Append(" sc.enabled").
-               Append(" from /* cinema.smart_client_casse scc,*/ cinema.casse c, cinema.smart_client sc").
+               Append(" from cinema.smart_client_casse scc, cinema.casse c, cinema.smart_client sc").
+               Append(" where scc.idcassa = c.idcassa and scc.idclient = sc.idclient").
                Append(" order by c.idcassa")
                ;
 
@@ -566,6 +567,10 @@ namespace SealsServer.Oracle
                 errorMessage = "Il parametro password deve essere di lunghezza pari a 8!";
                 return false;
             }
+
+            // Idclient 0 marks a new client. Any other id is treated as an existing row to update.
+            if (smartClient.Idclient == 0)
+                return saveSmartClient(conn, smartClient, commit, ref errorMessage, ref errorCode);
 
 
 
