@@ -845,7 +845,7 @@ namespace SealsServer.Oracle
 				while (!rs.EOF)
 				{
 					CodiceSistema = rs.Fields("codice_sistema").Value.ToString();
-					enabled = bool.Parse(rs.Fields("enabled").Value.ToString());
+					enabled = int.Parse(rs.Fields("enabled").Value.ToString()) != 0;
 					rs.MoveNext();
 				}
 				rs.Close();
