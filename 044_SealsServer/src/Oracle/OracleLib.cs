@@ -241,15 +241,15 @@ namespace SealsServer.Oracle
             errorCode = 0;
 
             var sr = new StringBuilder();
-            // Only rows dated in the future are read, in ascending date order. Because the loop
-            // keeps the last value, the latest future rate wins. With no such row, the result is
+            // Only rows already in effect are read, in ascending date order. Because the loop
+            // keeps the last value, the most recent effective rate wins. With no such row, the result is
             // 10.
             sr
                 .Append(" select")
                 .Append(" perc_iva")
                 .Append(" from iva_supplemento")
                 .Append(" where")
-                .Append(" data_agg > sysdate")
+                .Append(" data_agg <= sysdate")
                 .Append(" order by data_agg asc");
 
             var v = sr.ToString();
