@@ -40,5 +40,29 @@ namespace Tests.Bordero
                 File.Delete(file + ".txt");
             }
         }
+
+        /// <summary>
+        /// An INI file with the single national AGIS value and no DEM section keeps the national
+        /// quota as one fixed row of that value.
+        /// </summary>
+        [Fact]
+        public void IniSingleNationalAgisWithoutDem()
+        {
+            string file = Path.Combine(Path.GetTempPath(), "bordero-" + Guid.NewGuid().ToString("N") + ".ini");
+            try
+            {
+                File.WriteAllLines(file, new[] { "[AGIS_PERCENTUALE_VALORE]FISSO", "[AGIS_NAZIONALE]0123456789012|3",
+                    "[AGIS_NAZIONALE_UNICA]ABILITATO", "[AGIS_NAZIONALE_VALORE]7" });
+                var read = clsUtility.ImportFromFileINI(file, out Exception error);
+                Assert.Null(error);
+                var naz = Assert.Single(read.AltreQuote);
+                Assert.Equal("Agis Naz.", naz.Descr);
+                Assert.Equal(7, Assert.Single(naz.Righe).ValoreFisso);
+            }
+            finally
+            {
+                File.Delete(file);
+            }
+        }
     }
 }
