@@ -1,6 +1,9 @@
 using System.Globalization;
+using System.IO;
 using System.Threading;
+using System.Windows.Forms;
 using CheckGiornaleDiFondo;
+using Priradex.Data.oracle;
 using Xunit;
 
 namespace Tests.CheckGiornale
@@ -39,6 +42,29 @@ namespace Tests.CheckGiornale
             Assert.Equal(DefTipoRiga.Annullo, new clsRigaGiornale("ANNULLO").TipoRiga);
             // an amount without decimals is no product
             Assert.Equal(DefTipoRiga.None, new clsRigaGiornale("MF 99000001").TipoRiga);
+        }
+
+        /// <summary>
+        /// A journal description mapped to an article code in an earlier check is read back from
+        /// the mappings file with that code.
+        /// </summary>
+        [Fact]
+        public void StoredDescriptionMappings_AreReadBack()
+        {
+            string file = Path.Combine(Application.StartupPath, "DescrizioniModificate.txt");
+            var conn = new CConnectionOracle();
+            conn.Open("user=evolution;password=evolution;data source=evolution");
+            try
+            {
+                File.WriteAllText(file, "ACQUA NAT" + clsImpostazioniCheckGiornaleDiFondo.CharDiv + "ACQ001\r\n");
+                clsImpostazioniCheckGiornaleDiFondo.InitDescrizioniModificate(conn);
+                Assert.Equal(new[] { "ACQ001" }, clsImpostazioniCheckGiornaleDiFondo.ArticoliChangeDescr["ACQUA NAT"]);
+            }
+            finally
+            {
+                File.Delete(file);
+                conn.Close();
+            }
         }
     }
 }
