@@ -113,6 +113,24 @@ namespace Tests.PrintDocuments
                 Assert.Contains("(" + s + ")Tj", text);
         }
 
+        /// <summary>A table whose last row does not fit on the first page: that row opens page 2.</summary>
+        [Fact]
+        public void TableLastRowOnANewPage()
+        {
+            var articoli = new DataTable("ARTICOLI");
+            articoli.Columns.Add("ARTICOLO");
+            for (int i = 1; i <= 46; i++) articoli.Rows.Add("RIGA " + i);
+
+            string file = TempPdf("TAB");
+            new clsPrintTable(articoli, "Articoli").PrintToFile(file);
+            var reader = new PdfReader(file);
+            string page2 = Encoding.GetEncoding(1252).GetString(reader.GetPageContent(reader.NumberOfPages));
+            Assert.Equal(2, reader.NumberOfPages);
+            reader.Close();
+            File.Delete(file);
+            Assert.Contains("(RIGA 46)Tj", page2);
+        }
+
         /// <summary>The A4 / landscape dialog: true only for the landscape button.</summary>
         [Theory]
         [InlineData("A4 Landscape", true)]
