@@ -78,6 +78,16 @@ namespace Tests.Bordero
         }
 
         /// <summary>
+        /// The report of one screen and day as PDF bytes: they end with the PDF's end marker.
+        /// </summary>
+        [Fact]
+        public void ReportBytesEndWithThePdf()
+        {
+            var pdf = libBordero.Bordero.GetBorderoPdfBytes(Dataset(("S1", new DateTime(2030, 1, 11))), "");
+            Assert.EndsWith("%%EOF", Encoding.ASCII.GetString(pdf).TrimEnd());
+        }
+
+        /// <summary>
         /// The fee rules of an IdUxc saved and read back on the fiscal schema: a new DEM share with
         /// one row, then its removal.
         /// </summary>
