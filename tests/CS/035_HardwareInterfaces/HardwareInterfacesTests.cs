@@ -119,5 +119,23 @@ namespace Tests.HardwareInterfaces
             Assert.Equal("NAK", scale.ErrorDescription);
             Assert.Equal(0m, scale.WeightKg);
         }
+
+        /// <summary>A scale whose port does not open is reported, and a weighing on it fails at once instead of waiting.</summary>
+        [Fact]
+        public void Scale_ThatDoesNotOpenFailsAtOnce()
+        {
+            var listener = Device("COM94");
+            listener.Stop(); // nothing answers on the port
+            IBilancia scale = new Aviator7000Bilancia("COM=94");
+            bool took = true;
+
+            Assert.False(scale.OpenComunication());
+            var weighing = new Thread(() => { scale.PriceKg = 8.00m; took = scale.TakeTheWeight(); }) { IsBackground = true };
+            weighing.Start();
+
+            Assert.True(weighing.Join(5000));
+            Assert.False(took);
+            Assert.True(scale.Error);
+        }
     }
 }
