@@ -109,5 +109,34 @@ namespace Tests.ImportazioneGenerica
             missing.Dispose();
             File.Delete(file);
         }
+
+        /// <summary>A template that maps the first column alone reads that cell of each row.</summary>
+        [Fact]
+        public void Import_ReadsATemplateOfTheFirstColumnAlone()
+        {
+            string file = TempFile(".xlsx");
+            var book = new XSSFWorkbook();
+            ISheet sheet = book.CreateSheet("Articoli");
+            string[] rows = { "Descrizione", "Acqua", "Cola" };
+            for (int r = 0; r < rows.Length; r++)
+                sheet.CreateRow(r).CreateCell(0).SetCellValue(rows[r]);
+            using (var fs = File.Create(file))
+                book.Write(fs);
+
+            var modello = new clsModello();
+            modello.Items.Add(new clsItemModello { CodiceInformazione = "ARTICOLO_DESCR", NomeInformazione = "Descrizione Articolo", Colonna = 1, Chiave = true });
+
+            var reader = new clsExcelReader(file, modello, null);
+            Assert.True(reader.Init());
+            Assert.True(reader.OpenFile(file));
+            Assert.True(reader.ReadFile());
+            reader.Dispose();
+
+            DataTable t = reader.Table;
+            Assert.Equal(2, t.Rows.Count);
+            Assert.Equal("Acqua", t.Rows[0]["ARTICOLO_DESCR"]);
+            Assert.Equal("Cola", t.Rows[1]["ARTICOLO_DESCR"]);
+            File.Delete(file);
+        }
     }
 }
