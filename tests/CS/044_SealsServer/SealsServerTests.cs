@@ -214,13 +214,32 @@ namespace Tests.Seals
         {
             OracleLib db = Db();
             Assert.Equal("001", db.getDataFromSmartClient().Cast<cSmartClient>().First().ClientId);
-            Assert.Contains(db.getDataFromSmartClientCasse().Cast<cSmartClientCasse>(), c => c.ClientId == "001" && c.Cassa == "Cassa 1");
+            // the grid shows the stored assignments (desk 2 to client 001), not every desk with every client
+            Assert.Equal(new[] { 2 }, db.getDataFromSmartClientCasse().Cast<cSmartClientCasse>().Where(c => c.ClientId == "001").Select(c => c.Idcassa));
             foreach (var type in new[] { typeof(cSmartCS), typeof(cSmartSocket), typeof(cSmartClient), typeof(cSmartClientCasse) })
                 using (var form = new SystemAdminParametersForm(db, type))
                 {
                     form.Show();
                     Assert.True(form.Visible);
                 }
+        }
+
+        [Fact]
+        public void AdminGrid_StoresANewClient()
+        {
+            // a row with id 0, as the grid's placeholder for an empty table, is a new client to insert
+            OracleLib db = Db();
+            string errorMessage = "";
+            int errorCode = 0;
+            try
+            {
+                Assert.True(db.updateSmartClient(db.connWtic, new cSmartClient(0, "009", "CASSA009", "Cassa 9", 1), true, ref errorMessage, ref errorCode));
+                Assert.Contains(db.getDataFromSmartClient().Cast<cSmartClient>(), c => c.ClientId == "009" && c.Pwd == "CASSA009" && c.Idclient > 0);
+            }
+            finally
+            {
+                db.connWtic.ExecuteNonQuery("delete from smart_client where client_id = '009'", true);
+            }
         }
     }
 }
