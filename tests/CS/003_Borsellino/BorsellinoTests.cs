@@ -596,6 +596,36 @@ namespace Tests.Borsellino
         }
 
         [Fact]
+        public void CardTypeSavedAgainFromItsAdminScreenKeepsItsTipology()
+        {
+            IConnection oConn = Open("borsellino");
+            string cDescr = "Tipo " + DateTime.Now.ToString("HHmmssfff");
+            Func<object> Tipology = () => oConn.ExecuteQuery("select tipology from b_tipo_tessera where descrizione = :d", new clsParameters(":d", cDescr)).Rows[0][0];
+            frmTipoTessera oForm = new frmTipoTessera(oConn, true);
+            try
+            {
+                oForm.Show();
+                Click(oForm, "btnADD_Click");
+                Field<ComboBox>(oForm, "cmbCIRCUITO").SelectedIndex = 0;
+                Field<TextBox>(oForm, "txtTipology").Text = "TST";
+                Field<TextBox>(oForm, "txtDescr").Text = cDescr;
+                Click(oForm, "btnSAV_Click");
+                Assert.Equal("TST", Tipology());
+
+                // the type chosen in the list and saved again as it stands
+                SelectRow(Field<DataGridView>(oForm, "dgvTIPO_TESSERA"), "DESCRIZIONE", cDescr);
+                Click(oForm, "btnSAV_Click");
+                Assert.Equal("TST", Tipology());
+            }
+            finally
+            {
+                oForm.Close();
+                oConn.ExecuteNonQuery("delete from b_tipo_tessera where descrizione = :d", new clsParameters(":d", cDescr), true);
+                oConn.Close();
+            }
+        }
+
+        [Fact]
         public void ReaderFocusIsHandedOffOverTheLoopback()
         {
             BorsellinoCOM.AxBorsellinoCOM oDesk = new BorsellinoCOM.AxBorsellinoCOM();
