@@ -248,6 +248,24 @@ Public Class TillCardPaymentTests
                      End Sub)
     End Sub
 
+    ''' <summary>A top-up on its own carries the shop's top-up charge (RICARICA_COSTO), as the window's total shows.</summary>
+    <Fact>
+    Public Sub ATopUpOnItsOwnCarriesTheTopUpCharge()
+        OnWalletTill(Sub(oConn, f, cJournal, msgs)
+                         Dim oBorsellino = Borsellino.clsDriverTessera.Connection
+                         oBorsellino.ExecuteNonQuery("insert into B_PROPRIETA (PROPRIETA, VALORE, FORMATO) values ('RICARICA_COSTO', '2', 'Decimal')")
+                         Try
+                             Dim oTessera = NewCard(0D)
+                             Dim oWin = OpenWallet(f, oTessera.IdTessera)
+                             Operate(oWin, "btnRICARICA", Sub() DirectCast(Ui012.Field(oWin, "numRicarica"), NumericUpDown).Value = 20D)
+                             TillMenu013.Attendi(Function() Borsellino.clsTessera.GetSaldoTessera(oBorsellino, oTessera.IdTessera, 1) = 20D, 20)
+                             Assert.Equal(2D, CDec(Db009.Scalar(oBorsellino, "select COSTO_RICARICA from B_RICARICA where IDTESSERA = :pID", New clsParameters(":pID", oTessera.IdTessera))))
+                         Finally
+                             oBorsellino.ExecuteNonQuery("delete from B_PROPRIETA where PROPRIETA = 'RICARICA_COSTO'")
+                         End Try
+                     End Sub)
+    End Sub
+
     ''' <summary>Prepaid card (the wallet, 003/004, on its manual reader): CARTE, Borsellino, the card's id typed and the card
     ''' taken in use on the wallet's window; the receipt is paid with the wallet's payment method on the Epson printer (which
     ''' prints it as its ticket payment) and the card is charged.</summary>
