@@ -169,13 +169,10 @@ namespace WinAppBordero
                     MessageBox.Show("Importazione non riuscita" + (error == null ? "." : ": " + error.Message), Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                     return;
                 }
-                // the descriptions come from the database of the configuration shown
-                if (config != null)
-                {
-                    imported.DescrCodiciLocali = imported.DescrCodiciLocali ?? config.DescrCodiciLocali;
-                    imported.DescrCampiBordero = imported.DescrCampiBordero ?? config.DescrCampiBordero;
-                    imported.DescrTipiEvento = imported.DescrTipiEvento ?? config.DescrTipiEvento;
-                }
+                // the descriptions come from the database of the configuration shown, none before a Carica
+                imported.DescrCodiciLocali = imported.DescrCodiciLocali ?? config?.DescrCodiciLocali ?? new List<clsDescriptorField>();
+                imported.DescrCampiBordero = imported.DescrCampiBordero ?? config?.DescrCampiBordero ?? new List<clsDescriptorField>();
+                imported.DescrTipiEvento = imported.DescrTipiEvento ?? config?.DescrTipiEvento ?? new List<clsDescriptorField>();
                 Configurazione = imported;
             }
         }
