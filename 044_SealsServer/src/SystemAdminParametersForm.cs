@@ -66,6 +66,9 @@ namespace SealsServer
             // The data is bound before the switch below so that the grid rows exist when the first
             // row is checked.
             listaDati = bindingSource();
+            // Mono binds the grid again when its handle is made, and then, with AutoGenerateColumns
+            // off, drops the columns that this binding generates: the handle is made first.
+            IntPtr gridHandle = this.dgViewParameters.Handle;
             this.dgViewParameters.DataSource = listaDati;
             this.dgViewParameters.AutoGenerateColumns = false;
             this.dgViewParameters.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells;
