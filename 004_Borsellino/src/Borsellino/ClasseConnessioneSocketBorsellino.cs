@@ -250,72 +250,72 @@ namespace Borsellino
 
             if (lSendInDifferentThread)
             {
-              lock (lockDifferentThread)
-              {
-                DataDifferentThread = Data;
-                portDifferentThread = port;
-                retDifferentThread = "";
-                sendingDifferentThread = true;
-
-
-                System.Threading.Thread tmpThread = new System.Threading.Thread(SendMessageToServerDifferentThread);
-
-                bool TimerUp = false;
-
-                double millisecondiPassati = 0;
-                System.DateTime dtInit = System.DateTime.Now;
-
-                tmpThread.Start();
-
-                while (true)
+                lock (lockDifferentThread)
                 {
-                    millisecondiPassati = (DateTime.Now - dtInit).TotalMilliseconds;
+                    DataDifferentThread = Data;
+                    portDifferentThread = port;
+                    retDifferentThread = "";
+                    sendingDifferentThread = true;
 
-                    if (sendingDifferentThread == false)
-                    {
-                        TimerUp = false;
-                        break;
-                    }
-                    else
-                    {
 
-                        if (millisecondiPassati > 10000)
+                    System.Threading.Thread tmpThread = new System.Threading.Thread(SendMessageToServerDifferentThread);
+
+                    bool TimerUp = false;
+
+                    double millisecondiPassati = 0;
+                    System.DateTime dtInit = System.DateTime.Now;
+
+                    tmpThread.Start();
+
+                    while (true)
+                    {
+                        millisecondiPassati = (DateTime.Now - dtInit).TotalMilliseconds;
+
+                        if (sendingDifferentThread == false)
                         {
-                            clsDriverTessera.logger.Debug("SendMessageToServer(DifferentThread): TIMEOUT Data = " + Data + " port = " + port.ToString() + " millisendi passati = " + millisecondiPassati.ToString());
-                            TimerUp = true;
-                            tmpThread.Abort();
+                            TimerUp = false;
                             break;
                         }
                         else
                         {
-                            clsDriverTessera.logger.Debug("SendMessageToServer(DifferentThread): Attendo risposta Data = " + Data + " port = " + port.ToString() + " millisendi passati = " + millisecondiPassati.ToString());
-                            System.Threading.Thread.Sleep(100);
+
+                            if (millisecondiPassati > 10000)
+                            {
+                                clsDriverTessera.logger.Debug("SendMessageToServer(DifferentThread): TIMEOUT Data = " + Data + " port = " + port.ToString() + " millisendi passati = " + millisecondiPassati.ToString());
+                                TimerUp = true;
+                                tmpThread.Abort();
+                                break;
+                            }
+                            else
+                            {
+                                clsDriverTessera.logger.Debug("SendMessageToServer(DifferentThread): Attendo risposta Data = " + Data + " port = " + port.ToString() + " millisendi passati = " + millisecondiPassati.ToString());
+                                System.Threading.Thread.Sleep(100);
+                            }
+                        }
+
+                    }
+
+                    if (!TimerUp)
+                    {
+                        clsDriverTessera.logger.Debug("SendMessageToServer(DifferentThread): Risposta ricevuta Data = " + Data + " port = " + port.ToString() + " millisendi passati = " + millisecondiPassati.ToString());
+                    }
+
+                    ret = retDifferentThread;
+
+                    if (ret.Trim() == "")
+                    {
+                        if (TimerUp)
+                        {
+                            ret = "#ERROR#TimeOut";
+                        }
+                        else
+                        {
+                            ret = "#ERROR#Exception";
                         }
                     }
 
+                    clsDriverTessera.logger.Debug("SendMessageToServer(DifferentThread): Ret = " + ret);
                 }
-
-                if (!TimerUp)
-                {
-                    clsDriverTessera.logger.Debug("SendMessageToServer(DifferentThread): Risposta ricevuta Data = " + Data + " port = " + port.ToString() + " millisendi passati = " + millisecondiPassati.ToString());
-                }
-
-                ret = retDifferentThread;
-
-                if (ret.Trim() == "")
-                {
-                    if (TimerUp)
-                    {
-                        ret = "#ERROR#TimeOut";
-                    }
-                    else
-                    {
-                        ret = "#ERROR#Exception";
-                    }
-                }
-
-                clsDriverTessera.logger.Debug("SendMessageToServer(DifferentThread): Ret = " + ret);
-              }
 
             }
             else
