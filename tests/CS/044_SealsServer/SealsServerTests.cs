@@ -221,6 +221,8 @@ namespace Tests.Seals
                 {
                     form.Show();
                     Assert.True(form.Visible);
+                    var grid = (System.Windows.Forms.DataGridView)typeof(SystemAdminParametersForm).GetField("dgViewParameters", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(form);
+                    Assert.True(grid.Columns.Count > 0 && grid.Rows.Count > 0, type.Name);
                 }
         }
 
