@@ -509,10 +509,7 @@ namespace libPrintDocuments
 			catch(Exception ex)
 			{
 				ex.ToString();
-				try { if (oPdfDoc != null) oPdfDoc.DocPdf.Close(); }
-				catch { }
-				try { File.Delete(FilePdf); }
-				catch { }
+				RemovePartialPdf(FilePdf);
 			}
 			finally
 			{

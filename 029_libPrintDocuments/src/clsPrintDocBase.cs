@@ -684,10 +684,7 @@ namespace libPrintDocuments
                 // Exceptions are not rethrown. The partial file is removed, so callers detect
                 // failure through a missing file.
                 Err.ToString();
-                try { if (oPdfDoc != null) oPdfDoc.DocPdf.Close(); }
-                catch { }
-                try { File.Delete(FilePdf); }
-                catch { }
+                RemovePartialPdf(FilePdf);
             }
             finally
             {
@@ -698,6 +695,17 @@ namespace libPrintDocuments
                     frmWait.Dispose();
                 }
             }
+        }
+
+        /// <summary>
+        /// After a failed print: closes the document if it was opened and deletes the partial file.
+        /// </summary>
+        private void RemovePartialPdf(string FilePdf)
+        {
+            try { if (oPdfDoc != null) oPdfDoc.DocPdf.Close(); }
+            catch { }
+            try { File.Delete(FilePdf); }
+            catch { }
         }
 
         /// <summary>
