@@ -143,7 +143,7 @@ namespace ImportazioneGenerica
           i++;
         }
         this.RaiseInProgress("Insert", Table.Rows.Count + 1, Table.Rows.Count + 1);
-        File.AppendAllText(cFileName, string.Join(Environment.NewLine, Contents.ToArray()) + (Contents.Count > 0 ? Environment.NewLine : ""));
+        File.AppendAllLines(cFileName, Contents);
         End = File.Exists(cFileName);
         this.RaiseInProgress("Fine");
         End = true;
