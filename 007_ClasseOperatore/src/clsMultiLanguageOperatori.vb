@@ -143,10 +143,9 @@ Public Class clsMultiLanguageOperatori
                         Next
 
                         Dim oNewItem = New clsItemMessage(cMessage_Base, aTranslationMessages)
-                        ' MESSAGE_BASE must be unique. A duplicate, or a message cached before
-                        ' this call, makes Add throw. The catch below then stops loading with
-                        ' later rows unread, while the result stays True.
-                        Dictionary.Add(cMessage_Base, oNewItem)
+                        ' A duplicate MESSAGE_BASE, or a message cached before this call, is
+                        ' replaced by the row read last.
+                        Dictionary(cMessage_Base) = oNewItem
 
                     End If
 
