@@ -79,6 +79,7 @@ Partial Public Class clsOperatore
                 Scaduta = Rs.Fields("scaduta").Value = 1
                 DataAvviso = Rs.Fields("data_avviso").Value
                 AvvisoScaduto = Rs.Fields("avviso").Value = 1
+                Ris = True
             End If
             Rs.Close()
         Catch objException As Exception
@@ -490,8 +491,10 @@ Partial Public Class clsOperatore
                 sql = "select * from parametri_cassa where property_name = 'PRELIEVO_CASH_MANAGER'"
                 sql &= " and "
                 ' This is a prefix match on the first N characters, where N is the length of the
-                ' id. Id 12 matches a property_value of "12" and also one of "125".
+                ' id, and the next character, if any, must not be a digit. Id 12 matches a
+                ' property_value of "12" but not one of "125".
                 sql &= " substr(property_value, 1, " & IdOperatore.ToString.Length & ") = '" & IdOperatore.ToString.Trim & "'"
+                sql &= " and nvl(substr(property_value, " & (IdOperatore.ToString.Length + 1).ToString & ", 1), ' ') not between '0' and '9'"
                 Dim rs As IRecordSet = oConnection.ExecuteQuery(sql)
                 Ris = Not rs.EOF
                 rs.Close()
