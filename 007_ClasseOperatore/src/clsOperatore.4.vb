@@ -83,7 +83,7 @@ Partial Public Class clsOperatore
             Dim cParams As New clsParameters
 
             cParams.Add(":pIDOPERATORE", IdOperatore)
-            cSQL = "insert into EVOLUTION.storico_pwd_operatori select idoperatore, password, data_ins, sysdate, password_sha1 from pwd_operatori where idoperatore = :pIDOPERATORE"
+            cSQL = "insert into EVOLUTION.storico_pwd_operatori select idoperatore, password, data_ins, sysdate, password_sha1 from EVOLUTION.pwd_operatori where idoperatore = :pIDOPERATORE"
             Connection.ExecuteNonQuery(cSQL, cParams, False)
 
             cParams = New clsParameters
