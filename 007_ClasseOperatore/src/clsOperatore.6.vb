@@ -83,6 +83,10 @@ Partial Public Class clsOperatore
 		sSQL.Append("      PKG_PWD_OPERATORI.UPDT_FRM_TRGR_PWD_USER := 0;")
 		sSQL.Append(" ")
 		sSQL.Append("   END IF;")
+		sSQL.Append(" EXCEPTION")
+		sSQL.Append("   WHEN OTHERS THEN")
+		sSQL.Append("      PKG_PWD_OPERATORI.UPDT_FRM_TRGR_PWD_USER := 0;")
+		sSQL.Append("      RAISE;")
 		sSQL.Append(" ")
 		sSQL.Append(" END;")
 		oCon.ExecuteNonQuery(sSQL.ToString)
@@ -121,6 +125,10 @@ Partial Public Class clsOperatore
 		sSQL.Append("      CINEMA.PKG_PWD_OPERATORI.UPDT_FRM_TRGR_PWD_USER := 0;")
 		sSQL.Append(" ")
 		sSQL.Append("   END IF;")
+		sSQL.Append(" EXCEPTION")
+		sSQL.Append("   WHEN OTHERS THEN")
+		sSQL.Append("      CINEMA.PKG_PWD_OPERATORI.UPDT_FRM_TRGR_PWD_USER := 0;")
+		sSQL.Append("      RAISE;")
 		sSQL.Append(" ")
 		sSQL.Append(" END;")
 		oCon.ExecuteNonQuery(sSQL.ToString)
@@ -160,6 +168,10 @@ Partial Public Class clsOperatore
 		sSQL.Append("      PKG_PWD_OPERATORI.UPDT_FRM_TRGR_PWD_USER_STORICO := 0;")
 		sSQL.Append(" ")
 		sSQL.Append("   END IF;")
+		sSQL.Append(" EXCEPTION")
+		sSQL.Append("   WHEN OTHERS THEN")
+		sSQL.Append("      PKG_PWD_OPERATORI.UPDT_FRM_TRGR_PWD_USER_STORICO := 0;")
+		sSQL.Append("      RAISE;")
 		sSQL.Append(" ")
 		sSQL.Append(" END;")
 		oCon.ExecuteNonQuery(sSQL.ToString)
@@ -197,6 +209,10 @@ Partial Public Class clsOperatore
 		sSQL.Append("      CINEMA.PKG_PWD_OPERATORI.UPDT_FRM_TRGR_PWD_USER_STORICO := 0;")
 		sSQL.Append(" ")
 		sSQL.Append("   END IF;")
+		sSQL.Append(" EXCEPTION")
+		sSQL.Append("   WHEN OTHERS THEN")
+		sSQL.Append("      CINEMA.PKG_PWD_OPERATORI.UPDT_FRM_TRGR_PWD_USER_STORICO := 0;")
+		sSQL.Append("      RAISE;")
 		sSQL.Append(" ")
 		sSQL.Append(" END;")
 		oCon.ExecuteNonQuery(sSQL.ToString)
@@ -382,6 +398,7 @@ Partial Public Class clsOperatore
 		Dim oRs As Priradex.Data.IRecordSet
 		Dim FondoCassaIniziale As Double = 0
 		Dim nIdSess As Object
+		Dim lTransazione As Boolean = False
 
 		Try
 
@@ -415,6 +432,8 @@ Partial Public Class clsOperatore
 				' The operator keeps at most one mm_sessioni row from this method. Any earlier
 				' session of any type is removed first. The delete and insert are committed
 				' together only if the insert returns a positive id.
+				oConnection.BeginTransaction()
+				lTransazione = True
 				sSQL = "delete from mm_sessioni where idoperatore = " & Me.IdOperatore.ToString
 				oConnection.ExecuteNonQuery(sSQL)
 
@@ -459,7 +478,11 @@ Partial Public Class clsOperatore
 
 				If LinkOperatoreCassa Then
 					nIdSessione = nIdSess
-					oConnection.ExecuteNonQuery("COMMIT")
+					oConnection.EndTransaction()
+					lTransazione = False
+				Else
+					lTransazione = False
+					oConnection.RollBack()
 				End If
 
 				If LinkOperatoreCassa Then
@@ -472,6 +495,7 @@ Partial Public Class clsOperatore
 
 			nIdSessione = 0
 			LinkOperatoreCassa = False
+			If lTransazione Then oConnection.RollBack()
 
 		End Try
 
@@ -506,11 +530,14 @@ Partial Public Class clsOperatore
 				End If
 				oConnection.ExecuteNonQuery(sSQL)
 
+				RemoveSession = True
+
 			End If
 
 			oConnection.ExecuteNonQuery("commit")
 
 		Catch
+			RemoveSession = False
 			oConnection.ExecuteNonQuery("rollback")
 		End Try
 
@@ -691,7 +718,7 @@ Partial Public Class clsOperatore
 
 	End Function
 	Public Function LoginOperatoreCassaConcession() As Boolean
-		UpdateStatoOperatoreSuORACLE(TypeStatoOperatore.Login)
+		LoginOperatoreCassaConcession = UpdateStatoOperatoreSuORACLE(TypeStatoOperatore.Login)
 	End Function
 
 	Public Function LogoutOperatoreCassa() As Boolean
