@@ -49,6 +49,8 @@ Partial Public Class clsOperatore
             End If
             oRs.Close()
         Catch ex As Exception
+            nIdCassaBoxOffice = 0
+            nIdCassaConcession = 0
         End Try
         Return (nIdCassaBoxOffice > 0) Or (nIdCassaConcession > 0)
     End Function
@@ -273,7 +275,7 @@ Public Class clsOperazione
                 End If
             Next
         Catch ex As Exception
-
+            lRet = False
         End Try
         Return lRet
     End Function
@@ -337,11 +339,10 @@ Public Class SingletonOperazione
                 _singleton = New SingletonOperazione(Connection)
                 _singleton.LoadOperazioni()
             End If
+            Return _singleton
         Finally
             _mu.ReleaseMutex()
         End Try
-
-        Return _singleton
     End Function
 End Class
 
@@ -488,7 +489,7 @@ Public Class clsLoggerUser
                             If IdOperatore > 0 Then
                                 Command += " and op.idoperatore = " + IdOperatore.ToString
                             End If
-                            Command += " and op.idoperazione = '" + Operazione.IdOperazione.Replace("'", "''") + "'"
+                            Command += " and (op.idoperazione = '" + Operazione.IdOperazione.Replace("'", "''") + "' or op.idoperazione = 'SUPERUSER' or op.idoperazione = 'ALL')"
                             Command += " and o.idoperatore = op.idoperatore"
                         End If
 
@@ -564,8 +565,6 @@ Public Class clsLoggerUser
                                     Else
                                         oRet = Nothing
                                     End If
-                                Else
-                                    oRet = Nothing
                                 End If
                             Else
                                 If MsgBox(cMsg, MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -646,8 +645,9 @@ Public Class clsLoggerUser
         Dim lRet As Boolean = False
 
         Try
-            Dim oFrm As New frmChangePwd(Connection, IdOperatore, True)
-            lRet = (oFrm.ShowDialog() = Windows.Forms.DialogResult.OK)
+            Using oFrm As New frmChangePwd(Connection, IdOperatore, True)
+                lRet = (oFrm.ShowDialog() = Windows.Forms.DialogResult.OK)
+            End Using
         Catch ex As Exception
         End Try
 
