@@ -552,6 +552,7 @@ Partial Public Class clsOperatore
             End If
             rstTemp.Close()
             Me.Stato = nStato
+            Return True
 
 
         Catch ex As Exception
