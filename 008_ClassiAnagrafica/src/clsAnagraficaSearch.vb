@@ -25,6 +25,7 @@ Public Class clsAnagraficaSearcher
     ''' Reloads with the connection given to the last Load, so Load must have run first.
     ''' </summary>
     Public Shared Sub Reset()
+        lDone = False
         clsAnagraficaRecordSet.Reset()
         oThreadLod = New Thread(AddressOf LoadAnagrafica)
         oThreadLod.Start()
@@ -48,10 +49,15 @@ Public Class clsAnagraficaSearcher
     End Function
     ''' <summary>
     ''' Reading the property forces the load. IsFinished is raised on this worker thread, so
-    ''' handlers that touch controls must marshal to the UI thread.
+    ''' handlers that touch controls must marshal to the UI thread. A failed load raises nothing
+    ''' and leaves Done False.
     ''' </summary>
     Private Shared Sub LoadAnagrafica()
-        Dim dtB As DataTable = clsAnagraficaRecordSet.RSAnagrafica(oConnection)
+        Try
+            Dim dtB As DataTable = clsAnagraficaRecordSet.RSAnagrafica(oConnection)
+        Catch ex As Exception
+            Return
+        End Try
         lDone = True
         RaiseEvent IsFinished()
     End Sub
@@ -62,7 +68,9 @@ Public Class clsAnagraficaRecordSet
     Private Shared Lock As New Object
     Private Shared oRSAnagrafica As DataTable = Nothing
     Public Shared Sub Reset()
-        oRSAnagrafica = Nothing
+        SyncLock Lock
+            oRSAnagrafica = Nothing
+        End SyncLock
     End Sub
     Public Shared ReadOnly Property RSAnagrafica(ByVal Connection As IConnection) As DataTable
         Get
@@ -72,8 +80,8 @@ Public Class clsAnagraficaRecordSet
                 If oRSAnagrafica Is Nothing Then
                     Load(Connection)
                 End If
+                Return oRSAnagrafica
             End SyncLock
-            Return oRSAnagrafica
         End Get
     End Property
     ''' <summary>
@@ -100,8 +108,11 @@ Public Class clsAnagraficaRecordSet
         Dim dt As New DataTable()
         Dim ds As New DataSet()
         Try
-            Dim daTable As New System.Data.OracleClient.OracleDataAdapter(New System.Data.OracleClient.OracleCommand(cQuery, DirectCast(oConnection.Conn, System.Data.OracleClient.OracleConnection)))
-            daTable.Fill(dt)
+            Using cmd As New System.Data.OracleClient.OracleCommand(cQuery, DirectCast(oConnection.Conn, System.Data.OracleClient.OracleConnection))
+                Using daTable As New System.Data.OracleClient.OracleDataAdapter(cmd)
+                    daTable.Fill(dt)
+                End Using
+            End Using
         Catch ex As Exception
             ' Rethrown with the same message and the original as InnerException.
             Throw New Exception(ex.Message, ex)
