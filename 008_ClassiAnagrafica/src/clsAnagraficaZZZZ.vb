@@ -136,7 +136,7 @@ Public Class clsAnagraficaZZZZ
             Return nIdAnagrafica
         End Get
         Set(ByVal Value As Long)
-            nIdAnagrafica = 0
+            nIdAnagrafica = Value
         End Set
     End Property
 
