@@ -164,9 +164,9 @@ Public Class clsFunzioniCheckAnagraficaCollector
                     Dim aByteData(CInt(oFileStream.Length)) As Byte
                     oFileStream.Read(aByteData, 0, CInt(oFileStream.Length))
                     oDataStream.Write(aByteData, 0, CInt(oFileStream.Length))
-                    Connection.SaveStream("FUNZIONI_CHECK_ANAGRAFICA", "PACKEG", "CODICE = '" & oModule.Codice.Replace("'", "''") & "'", oDataStream)
                     oFileStream.Close()
                     oFileStream.Dispose()
+                    Connection.SaveStream("FUNZIONI_CHECK_ANAGRAFICA", "PACKEG", "CODICE = '" & oModule.Codice.Replace("'", "''") & "'", oDataStream)
                     oDataStream.Close()
                     oDataStream.Dispose()
 
@@ -188,8 +188,12 @@ Public Class clsFunzioniCheckAnagraficaCollector
                             ReDim aByteData(CInt(oFileStream.Length))
                             oFileStream.Read(aByteData, 0, CInt(oFileStream.Length))
                             oDataStream.Write(aByteData, 0, CInt(oFileStream.Length))
+                            oFileStream.Close()
+                            oFileStream.Dispose()
 
                             Connection.SaveStream("FUNZIONI_CHECK_ANAGRAFICA_DLL", "PACKEG", "CODICE = '" & oModule.Codice.Replace("'", "''") & "' AND NOME_DLL = '" & f.Name.Replace("'", "''") & "'", oDataStream)
+                            oDataStream.Close()
+                            oDataStream.Dispose()
                         Next
 
                     End If
@@ -267,9 +271,9 @@ Public Class clsFunzioniCheckAnagraficaCollector
                     Dim aByteData(CInt(oFileStream.Length)) As Byte
                     oFileStream.Read(aByteData, 0, CInt(oFileStream.Length))
                     oDataStream.Write(aByteData, 0, CInt(oFileStream.Length))
-                    Connection.SaveStream("FUNZIONI_QRCODE_ANAGRAFICA", "PACKEG", "CODICE = '" & oModule.Codice.Replace("'", "''") & "'", oDataStream)
                     oFileStream.Close()
                     oFileStream.Dispose()
+                    Connection.SaveStream("FUNZIONI_QRCODE_ANAGRAFICA", "PACKEG", "CODICE = '" & oModule.Codice.Replace("'", "''") & "'", oDataStream)
                     oDataStream.Close()
                     oDataStream.Dispose()
 
@@ -291,8 +295,12 @@ Public Class clsFunzioniCheckAnagraficaCollector
                             ReDim aByteData(CInt(oFileStream.Length))
                             oFileStream.Read(aByteData, 0, CInt(oFileStream.Length))
                             oDataStream.Write(aByteData, 0, CInt(oFileStream.Length))
+                            oFileStream.Close()
+                            oFileStream.Dispose()
 
                             Connection.SaveStream("FUNZIONI_QRCODE_ANAGRAFICA_DLL", "PACKEG", "CODICE = '" & oModule.Codice.Replace("'", "''") & "' AND NOME_DLL = '" & f.Name.Replace("'", "''") & "'", oDataStream)
+                            oDataStream.Close()
+                            oDataStream.Dispose()
                         Next
 
                     End If
@@ -302,7 +310,7 @@ Public Class clsFunzioniCheckAnagraficaCollector
                     SetupDllQRCODE = False
                 End If
             Catch ex As Exception
-
+                SetupDllQRCODE = False
             End Try
             If Not SetupDllQRCODE Then
                 Connection.RollBack()
@@ -318,7 +326,8 @@ Public Class clsFunzioniCheckAnagraficaCollector
             Dim cPath As String = New IO.FileInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).Directory.FullName
             Dim oReader As Priradex.Data.IRecordSet = CType(Connection.ExecuteQuery("select * from FUNZIONI_CHECK_ANAGRAFICA_DLL"), Priradex.Data.IRecordSet)
             'ora leggo i files salvati e li scrivo su disco
-            While Not oReader.EOF AndAlso Not oReader.Fields("nome_dll").IsNull AndAlso Not oReader.Fields("packeg").IsNull
+            While Not oReader.EOF
+                If Not oReader.Fields("nome_dll").IsNull AndAlso Not oReader.Fields("packeg").IsNull Then
                 'prendo il nome-dll da database
                 Dim cNomeDLL As String = oReader.Fields("nome_dll").Value.ToString
                 Dim cFullName As String = GetPathInFolder(cPath, cNomeDLL)
@@ -349,6 +358,7 @@ Public Class clsFunzioniCheckAnagraficaCollector
                     oStream.Dispose()
                 End If
 
+                End If
                 oReader.MoveNext()
             End While
             oReader.Close()
@@ -393,7 +403,7 @@ Public Class clsFunzioniCheckAnagraficaCollector
                 oReader.MoveNext()
             End While
             oReader.Close()
-
+            CheckDll = True
 
         Catch ex As Exception
         End Try
@@ -402,7 +412,8 @@ Public Class clsFunzioniCheckAnagraficaCollector
             Dim cPath As String = New IO.FileInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).Directory.FullName
             Dim oReader As Priradex.Data.IRecordSet = CType(Connection.ExecuteQuery("select * from FUNZIONI_QRCODE_ANAGRAFICA_DLL"), Priradex.Data.IRecordSet)
             'ora leggo i files salvati e li scrivo su disco
-            While Not oReader.EOF AndAlso Not oReader.Fields("nome_dll").IsNull AndAlso Not oReader.Fields("packeg").IsNull
+            While Not oReader.EOF
+                If Not oReader.Fields("nome_dll").IsNull AndAlso Not oReader.Fields("packeg").IsNull Then
                 'prendo il nome-dll da database
                 Dim cNomeDLL As String = oReader.Fields("nome_dll").Value.ToString
                 Dim cFullName As String = GetPathInFolder(cPath, cNomeDLL)
@@ -433,6 +444,7 @@ Public Class clsFunzioniCheckAnagraficaCollector
                     oStream.Dispose()
                 End If
 
+                End If
                 oReader.MoveNext()
             End While
             oReader.Close()
@@ -600,7 +612,7 @@ Public Class clsFunzioniCheckAnagraficaCollector
 
             Dim oImageProcess As New ImageResizer.ImageJob
             oImageProcess.Instructions = New ImageResizer.Instructions(String.Format("width={0}&height={1}&format={2}&mode=carve", nwidth, nheight, "jpg"))
-            oImageProcess.DisposeSourceObject = False
+            oImageProcess.DisposeSourceObject = True
             Dim NewStream As New System.IO.MemoryStream
             oImageProcess.Source = New System.Drawing.Bitmap(SourceStream)
             oImageProcess.Dest = NewStream
@@ -634,7 +646,7 @@ Public Class clsFunzioniCheckAnagraficaCollector
 
             Dim oImageProcess As New ImageResizer.ImageJob
             oImageProcess.Instructions = New ImageResizer.Instructions(String.Format("width={0}&height={1}&format={2}&mode=carve", nwidth, nheight, "jpg"))
-            oImageProcess.DisposeSourceObject = False
+            oImageProcess.DisposeSourceObject = True
             Dim NewStream As New System.IO.MemoryStream
             oImageProcess.Source = New System.Drawing.Bitmap(OriginalStream)
             oImageProcess.Dest = NewStream
