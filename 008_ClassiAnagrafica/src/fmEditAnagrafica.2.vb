@@ -38,7 +38,7 @@ Partial Public Class fmEditAnagrafica
 
         oWaitForm.WaitMessage("Anagrafica", "Inizializzazione...")
 
-        ' Any exception ends loading with no message: lists after the failing query stay empty and
+        ' Any exception ends loading with a message: lists after the failing query stay empty and
         ' the location grids are not set up.
         Try
 
@@ -220,7 +220,7 @@ Partial Public Class fmEditAnagrafica
             ImpostaGriglieLocalita()
 
         Catch ex As Exception
-
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         Finally
             ' In Finally so the wait message closes even when loading fails.
             oWaitForm.Close()
