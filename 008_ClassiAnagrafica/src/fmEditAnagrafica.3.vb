@@ -469,7 +469,7 @@ Partial Public Class fmEditAnagrafica
     End Sub
 
     Private Sub txtCap_LostFocus(sender As Object, e As System.EventArgs) Handles txtCap.LostFocus
-        NascondiGriglieLocalita()
+        If Not (dgvCAP.Visible AndAlso dgvCAP.RectangleToScreen(dgvCAP.ClientRectangle).Contains(Control.MousePosition)) Then NascondiGriglieLocalita()
     End Sub
 
     Private Sub txtCap_TextChanged(sender As Object, e As System.EventArgs) Handles txtCap.TextChanged
@@ -562,7 +562,7 @@ Partial Public Class fmEditAnagrafica
     End Sub
 
     Private Sub txtNazione_LostFocus(sender As Object, e As System.EventArgs) Handles txtNazione.LostFocus
-        NascondiGriglieLocalita()
+        If Not (dgvNazione.Visible AndAlso dgvNazione.RectangleToScreen(dgvNazione.ClientRectangle).Contains(Control.MousePosition)) Then NascondiGriglieLocalita()
     End Sub
 
     Private Sub txtNazione_TextChanged(sender As Object, e As System.EventArgs) Handles txtNazione.TextChanged
@@ -687,7 +687,7 @@ Partial Public Class fmEditAnagrafica
     End Sub
 
     Private Sub txtProvincia_LostFocus(sender As Object, e As System.EventArgs) Handles txtProvincia.LostFocus
-        NascondiGriglieLocalita()
+        If Not (dgvPROVINCIA.Visible AndAlso dgvPROVINCIA.RectangleToScreen(dgvPROVINCIA.ClientRectangle).Contains(Control.MousePosition)) Then NascondiGriglieLocalita()
     End Sub
 
     Private Sub txtProvincia_TextChanged(sender As Object, e As System.EventArgs) Handles txtProvincia.TextChanged
