@@ -412,10 +412,14 @@ Partial Public Class fmEditAnagrafica
 
                 End If
 
-                ' An error in either query ends the load. Fields already filled keep their values.
+                ' An error in either query ends the load with a message. Fields already filled keep
+                ' their values.
                 oRs.Close()
 
             Catch ex As Exception
+
+                lAssign = False
+                BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
 
             End Try
 
