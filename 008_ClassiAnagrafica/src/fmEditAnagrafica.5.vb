@@ -158,7 +158,8 @@ Partial Public Class fmEditAnagrafica
                 oRs.Close()
                 lAssign = False
             Catch ex As Exception
-
+                lAssign = False
+                Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             End Try
 
         End If
