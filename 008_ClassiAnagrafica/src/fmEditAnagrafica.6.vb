@@ -323,6 +323,7 @@ Partial Public Class fmEditAnagrafica
                 End If
 
                 'FILIALE
+                If lRet = True Then
                 sQ = "select * from filiali where idanagrafica = " + nIdAnagrafica.ToString
                 Dim rs As Priradex.Data.IRecordSet = oConnection.ExecuteQuery(sQ)
                 nIdTastiera = 0
@@ -371,6 +372,7 @@ Partial Public Class fmEditAnagrafica
                         sQ = "insert into ANAGRAFICA_IS_FILIALE (idanagrafica, data_ins) values (" + nIdAnagrafica.ToString + ", sysdate)"
                         oConnection.ExecuteNonQuery(sQ, True)
                     End If
+                End If
                 End If
             End If
 
