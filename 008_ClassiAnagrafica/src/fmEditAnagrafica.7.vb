@@ -24,11 +24,11 @@ Partial Public Class fmEditAnagrafica
                 Dim IDModello As Object = IIf(Not oRecordSet.EOF AndAlso Not oRecordSet.Fields("IDMODELLO").IsNull, oRecordSet.Fields("IDMODELLO").Value, 0)
                 oRecordSet.Close()
 
-                ' Any failure in the lookup or model load is swallowed. The layout code below then
-                ' works with whatever Modello currently holds.
+                ' Any failure in the lookup or model load clears Modello, so the layout code below
+                ' draws no properties.
                 Modello = New ClassiArticoli.clsModelloProprieta("ANAGRAFICA", CLng(IDModello), oConnection)
             Catch ex As Exception
-
+                Modello = Nothing
             End Try
 
             Try
@@ -91,8 +91,8 @@ Partial Public Class fmEditAnagrafica
                         Dim MaxRows As Long = 0
                         Dim MaxCols As Long = 0
 
-                        ' The grid size is the largest Row and Col found in the layout, with cells
-                        ' counted from 1.
+                        ' The grid size is the largest Row and Col found in the layout, spans
+                        ' included, with cells counted from 1.
                         For Each TabProp As ClassiArticoli.clsCellProprieta In Modello.TabsProprieta
                             If TabProp.Row > MaxRows Then
                                 MaxRows = TabProp.Row
@@ -103,11 +103,11 @@ Partial Public Class fmEditAnagrafica
                         Next
 
                         For Each ModProp As ClassiArticoli.clsCellProprieta In Modello.TabsProprieta
-                            If ModProp.Row > MaxRows Then
-                                MaxRows = ModProp.Row
+                            If ModProp.Row + ModProp.RowSpan > MaxRows Then
+                                MaxRows = ModProp.Row + ModProp.RowSpan
                             End If
-                            If ModProp.Col > MaxCols Then
-                                MaxCols = ModProp.Col
+                            If ModProp.Col + ModProp.ColSpan > MaxCols Then
+                                MaxCols = ModProp.Col + ModProp.ColSpan
                             End If
                         Next
 
@@ -335,10 +335,14 @@ Partial Public Class fmEditAnagrafica
                 If capture IsNot Nothing Then
                     capture.Init(oConnection)
 
-                    Dim QrCodeReturn As clsQrCodeAnagrafica = capture.CaptureQrCodeAnagrafica
+                    Dim QrCodeReturn As clsQrCodeAnagrafica = Nothing
                     ' The module is closed before the form fields are filled. Only the returned
                     ' object is used after this point.
-                    capture.Close(oConnection)
+                    Try
+                        QrCodeReturn = capture.CaptureQrCodeAnagrafica
+                    Finally
+                        capture.Close(oConnection)
+                    End Try
                     If QrCodeReturn IsNot Nothing Then
                         txtRagSoc.Text = QrCodeReturn.anag.denom
                         txtPIazienda.Text = QrCodeReturn.anag.piva
@@ -374,9 +378,10 @@ Partial Public Class fmEditAnagrafica
                 End If
             End If
         Catch ex As Exception
-            ' Any failure ends the capture silently. Fields already filled before the failure keep
+            ' Any failure ends the capture with a message. Fields already filled before the failure keep
             ' their new values.
             ex.ToString()
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
     ''' <summary>
@@ -387,9 +392,9 @@ Partial Public Class fmEditAnagrafica
         Dim ReturnValue As New List(Of String)
         Try
             ' This matches digits, then optionally one of "{", ".", ",", "}", then optionally one
-            ' digit and one "/", and then exactly one character that is not the letter "w". For
+            ' digit and one "/", and then optionally one character that is not the letter "w". For
             ' example, in "Via Roma 12/A" it matches "12/A".
-            Dim oRegEx As New Regex("[\d]+[{\.,\,}]?[\d]?[/]?[^w]")
+            Dim oRegEx As New Regex("[\d]+[{\.,\,}]?[\d]?[/]?[^w]?")
             Dim oMatches As MatchCollection = oRegEx.Matches(Text)
             Dim rowValue As String = String.Empty
             For Each oMatch As Match In oMatches
