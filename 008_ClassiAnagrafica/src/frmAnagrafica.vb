@@ -1654,8 +1654,8 @@ Public Class frmAnagrafica
                         Dim sCapCerca As String = oQrCodeAnagrafica.anag.domFisc.cap
                         Dim sNazioneCerca As String = oQrCodeAnagrafica.anag.domFisc.naz
                         Dim sProvinciaCerca As String = oQrCodeAnagrafica.anag.domFisc.prov
-                        Dim sCodiceSDICerca As String = IIf(oQrCodeAnagrafica.SDI IsNot Nothing, oQrCodeAnagrafica.SDI.cod, "")
-                        Dim sEMailPECCerca As String = IIf(oQrCodeAnagrafica.SDI IsNot Nothing, oQrCodeAnagrafica.SDI.pec, "")
+                        Dim sCodiceSDICerca As String = If(oQrCodeAnagrafica.SDI IsNot Nothing, oQrCodeAnagrafica.SDI.cod, "")
+                        Dim sEMailPECCerca As String = If(oQrCodeAnagrafica.SDI IsNot Nothing, oQrCodeAnagrafica.SDI.pec, "")
 
                         Dim oCheckAnag As New clsCheckAnagrafica(Me.nIdAnagraficaSelected, _
                                                                  sNazioneCerca, _
@@ -1747,7 +1747,7 @@ Public Class frmAnagrafica
 
             End If
         Catch ex As Exception
-            ex.ToString()
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
