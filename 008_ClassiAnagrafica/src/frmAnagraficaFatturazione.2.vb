@@ -422,6 +422,7 @@ Partial Public Class frmAnagraficaFatturazione
                 ors.Close()
             Catch ex As Exception
                 Dim exc As Exception = ex
+                lAssign = False
             End Try
 
 
