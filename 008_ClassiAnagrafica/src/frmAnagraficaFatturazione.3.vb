@@ -59,7 +59,8 @@ Partial Public Class frmAnagraficaFatturazione
                 oRs.Close()
 
             Catch ex As Exception
-
+                lAssign = False
+                Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             End Try
         End If
     End Sub
