@@ -351,7 +351,7 @@ Partial Public Class frmAnagraficaFatturazione
                         ' matched. Declining to load it sets bMatch to False, which also skips the
                         ' update prompt below.
                         If oCheckAnagraficaResult.IdAnagrafica > 0 Then
-                            If Me.IdAnagrafica = 0 OrElse Me.IdAnagrafica <> oInfo.IdAnagrafica Then
+                            If Me.IdAnagrafica = 0 OrElse Me.IdAnagrafica <> oCheckAnagraficaResult.IdAnagrafica Then
                                 bMatch = BoxMsgBox.MessageInfo("Trovata un'altra anagrafica registrata, caricarla ?", MsgBoxStyle.YesNo, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes
                                 If bMatch Then
                                     Me.nIdAnagrafica = oCheckAnagraficaResult.IdAnagrafica
