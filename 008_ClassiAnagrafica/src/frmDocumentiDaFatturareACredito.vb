@@ -174,7 +174,7 @@ Public Class frmDocumentiDaFatturareACredito
 
 
                 Catch ex As Exception
-
+                    ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
                 End Try
             End If
 
@@ -363,7 +363,7 @@ Public Class frmDocumentiDaFatturareACredito
             End If
 
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
@@ -392,10 +392,14 @@ Public Class frmDocumentiDaFatturareACredito
                         ' row is skipped. The same happens with the Totale row at 651.
                         Dim nIdDOC As Long = Long.Parse(oRow.Cells(0).Value.ToString)
                         ' State 1 marks the document as invoiced. The list shows only IDSTATO = 0,
-                        ' so the document drops out on reload. A failure in either call skips only
-                        ' this document.
+                        ' so the document drops out on reload. A failure to change the state skips
+                        ' only this document; a failure to archive it is shown.
                         ClassiArticolo.ClassiArticoli.clsDocumentoDaFatturare.ChangeStato(nIdDOC, 1, oConnection)
-                        ClassiArticolo.ClassiArticoli.clsDocumentoDaFatturare.Archivia(nIdDOC, oConnection)
+                        Try
+                            ClassiArticolo.ClassiArticoli.clsDocumentoDaFatturare.Archivia(nIdDOC, oConnection)
+                        Catch exArchivia As Exception
+                            ClassiInterfaccia.BoxMsgBox.Message(exArchivia.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+                        End Try
                     Catch ex As Exception
 
                     End Try
@@ -416,7 +420,11 @@ Public Class frmDocumentiDaFatturareACredito
                         ' State 2 marks the document as not to be invoiced. It then leaves the
                         ' IDSTATO = 0 list in the same way.
                         ClassiArticolo.ClassiArticoli.clsDocumentoDaFatturare.ChangeStato(nIdDOC, 2, oConnection)
-                        ClassiArticolo.ClassiArticoli.clsDocumentoDaFatturare.Archivia(nIdDOC, oConnection)
+                        Try
+                            ClassiArticolo.ClassiArticoli.clsDocumentoDaFatturare.Archivia(nIdDOC, oConnection)
+                        Catch exArchivia As Exception
+                            ClassiInterfaccia.BoxMsgBox.Message(exArchivia.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+                        End Try
                     Catch ex As Exception
 
                     End Try
