@@ -238,6 +238,10 @@ Public Class usrSelectSingleAnagrafica
     End Sub
 
 
+    Private Sub usrSelectSingleAnagrafica_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        RemoveHandler clsAnagraficaSearcher.IsFinished, AddressOf CaptureAnagraficaLoaded
+    End Sub
+
     Private Sub dgvAnagrafica_CellMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles dgvAnagrafica.CellMouseClick
         AssegnaDaAnagrafica(True)
     End Sub
@@ -322,13 +326,13 @@ Public Class usrSelectSingleAnagrafica
         End If
 
         ' Carica l'anagrafica
+        AddHandler clsAnagraficaSearcher.IsFinished, AddressOf CaptureAnagraficaLoaded
         If clsAnagraficaSearcher.Done Then
             ' The registry list is already loaded, so the button is enabled at once instead of
             ' waiting for IsFinished.
             CaptureAnagraficaLoaded()
         Else
             ' carica anagrafica
-            AddHandler clsAnagraficaSearcher.IsFinished, AddressOf CaptureAnagraficaLoaded
             clsAnagraficaSearcher.Load(oConnection)
         End If
         ' Until this searcher reports Done, the locality grid fill methods return without doing
@@ -554,7 +558,7 @@ Public Class usrSelectSingleAnagrafica
                 ' Ultima riga
                 oGrid.ClearSelection()
                 oGrid.Rows(oGrid.RowCount - 1).Selected = True
-                oGrid.FirstDisplayedScrollingRowIndex = Math.Max(oGrid.RowCount - lVisibleGridRows, oGrid.RowCount - 1)
+                oGrid.FirstDisplayedScrollingRowIndex = Math.Max(0, oGrid.RowCount - lVisibleGridRows)
                 lHandled = True
             ElseIf e.KeyCode = Keys.Down Then
                 ' Tasto giu
@@ -1612,6 +1616,7 @@ Public Class usrSelectSingleAnagrafica
             If oAnagrafica Is Nothing Then
                 ' inserimento del soggetto
                 oAnagrafica = New clsAnagrafica(0, oConnection)
+                oAnagrafica.Descr = txtRagSoc.Text
                 lInsert = True
             Else
                 ' verifico se l'anagrafica è stata modificata
@@ -1637,6 +1642,7 @@ Public Class usrSelectSingleAnagrafica
                 oAnagrafica.PartitaIVA = txtPIazienda.Text
                 oAnagrafica.CodFisc = txtCFazienda.Text
                 oAnagrafica.Save()
+                lngRet = oAnagrafica.IdAnagrafica
                 ' disabilito l'invio dell'anagrafica
                 btnAnagrafica.Image = My.Resources.rollerForeWHITEbackBLACK
                 btnAnagrafica.Enabled = False
