@@ -15,6 +15,7 @@ Public Class clsTipoGiacenza
     ''' </summary>
     Private nIdTipoGiacenza As Long = -1
     Private cDescr As String = ""
+    Private bLetturaFallita As Boolean = False
     Private oConnection As Priradex.Data.IConnection
 
     Public Sub New()
@@ -66,10 +67,12 @@ Public Class clsTipoGiacenza
         If oTmp Is Nothing Then
             nIdTipoGiacenza = IdTipoGiacenza
             Me.Connection = Connection
-            ' Read errors are swallowed. The instance is cached even when no row was found, with
-            ' an empty description.
+            ' After a read error the instance is not cached, so the id is read again next time.
+            ' It is cached even when no row was found, with an empty description.
             InitTipoGiacenza()
-            clsSingletonCollection.Objects("TIPO_GIACENZA", IdTipoGiacenza.ToString) = Me
+            If Not bLetturaFallita Then
+                clsSingletonCollection.Objects("TIPO_GIACENZA", IdTipoGiacenza.ToString) = Me
+            End If
         Else
             nIdTipoGiacenza = oTmp.IdTipoGiacenza
             cDescr = oTmp.cDescr
@@ -124,6 +127,7 @@ Public Class clsTipoGiacenza
                 End If
             End If
         Catch ex As Exception
+            bLetturaFallita = True
         End Try
     End Sub
 
