@@ -64,7 +64,7 @@ Public Class clsIVA
                         End With
                         Dim oRs As IRecordSet = Connection.ExecuteQuery(cSqlStm.ToString)
                         While Not oRs.EOF
-                            Dim oTmp2 As clsIVA = New clsIVA(Long.Parse(oRs.Fields("idiva").Value.ToString), oRs.Fields("descr").Value.ToString, Decimal.Parse(oRs.Fields("perc").Value.ToString), Decimal.Parse(oRs.Fields("arrotondamento").Value.ToString), oRs.Fields("reparto").Value, IIf(oRs.Fields("cod_extern").IsNull, "", oRs.Fields("cod_extern").Value.ToString), IIf(Not oRs.Fields("iva_default").IsNull, oRs.Fields("iva_default").Value = 1, False), Me.Connection)
+                            Dim oTmp2 As clsIVA = New clsIVA(Long.Parse(oRs.Fields("idiva").Value.ToString), oRs.Fields("descr").Value.ToString, Decimal.Parse(oRs.Fields("perc").Value.ToString), Decimal.Parse(oRs.Fields("arrotondamento").Value.ToString), oRs.Fields("reparto").Value, IIf(oRs.Fields("cod_extern").IsNull, "", oRs.Fields("cod_extern").Value.ToString), IIf(Not oRs.Fields("iva_default").IsNull, oRs.Fields("iva_default").Value = 1, False), Connection)
                             clsSingletonCollection.Objects("IVA", oTmp2.IdIva) = oTmp2
                             oRs.MoveNext()
                         End While
@@ -82,13 +82,14 @@ Public Class clsIVA
 
         End Try
 
-        ' An id that is missing from the table still gets cached, with default fields, because
-        ' InitIva's failure is not checked.
+        ' An id whose row cannot be read keeps default fields and is not cached, so it is read
+        ' again next time.
         If oTmp Is Nothing Then
             nIdIva = IdIva
             oConnection = Connection
-            InitIva()
-            clsSingletonCollection.Objects("IVA", IdIva) = Me
+            If InitIva() Then
+                clsSingletonCollection.Objects("IVA", IdIva) = Me
+            End If
         Else
             ' The fields are copied, so this instance is separate from the cached one.
             nIdIva = oTmp.IdIva
