@@ -92,7 +92,7 @@ Namespace ClassiArticoli.FunzioniArticoli
                     dctParameters.Add("{DATA}", Documento.DataIns.Day.ToString("00") & "-" & Documento.DataIns.Month.ToString("00") & "-" & Documento.DataIns.Year.ToString("0000"))
                     dctParameters.Add("{ORA}", Documento.DataIns.Hour.ToString("00") & "." & Documento.DataIns.Minute.ToString("00"))
                     dctParameters.Add("{IDDOC}", Documento.IdDoc)
-                    dctParameters.Add("{TIPO_DOCUMENTO}", IIf(Documento.TipoDocumento IsNot Nothing, Documento.TipoDocumento.Descr, ""))
+                    dctParameters.Add("{TIPO_DOCUMENTO}", If(Documento.TipoDocumento IsNot Nothing, Documento.TipoDocumento.Descr, ""))
                     dctParameters.Add("{OPERATORE}", IIf(Documento.IdOperatore > 0, "", ""))
                     dctParameters.Add("{POSTAZIONE}", IIf(Documento.IdPostazione > 0, "", ""))
 
@@ -112,7 +112,7 @@ Namespace ClassiArticoli.FunzioniArticoli
 
                     ' The quantity uses the default ToString, with no fixed decimals.
                     dctParameters.Add("{QTA}", RigaDocumento.Qta.ToString())
-                    dctParameters.Add("{UDM}", IIf(RigaDocumento.ScalaUdm IsNot Nothing, RigaDocumento.ScalaUdm.Sigla, ""))
+                    dctParameters.Add("{UDM}", If(RigaDocumento.ScalaUdm IsNot Nothing, RigaDocumento.ScalaUdm.Sigla, ""))
 
                     dctParameters.Add("{TOT_RIGA}", RigaDocumento.Importo.ToString("#,##0.00"))
                     dctParameters.Add("{TOT_RIGA_SCONTATO}", RigaDocumento.ImportoScontato.ToString("#,##0.00"))
