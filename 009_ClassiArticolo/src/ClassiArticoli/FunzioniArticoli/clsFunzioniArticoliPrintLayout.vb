@@ -137,11 +137,10 @@ Namespace ClassiArticoli.FunzioniArticoli
                         If System.IO.File.Exists(cFullNameDll) Then
                             System.IO.File.Delete(cFullNameDll)
                         End If
-                        Dim fs As New System.IO.FileStream(cFullNameDll, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
-                        Dim Fields As Byte() = rs.Fields("packeg").Value
-                        fs.Write(Fields, 0, Fields.Length)
-                        fs.Close()
-                        fs.Dispose()
+                        Using fs As New System.IO.FileStream(cFullNameDll, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
+                            Dim Fields As Byte() = rs.Fields("packeg").Value
+                            fs.Write(Fields, 0, Fields.Length)
+                        End Using
 
                         lReturn = LoadAssemblyFromFile(IdFunzione, cFullNameDll)
                     End If
@@ -268,29 +267,31 @@ Namespace ClassiArticoli.FunzioniArticoli
                         Pars.Add(":pNOME_DLL", Instance.NomeDll)
                         Connection.ExecuteNonQuery(cQry.ToString, Pars, False)
 
-                        Connection.EndTransaction()
+                        ' The file and the image are read before the commit, so that a failure
+                        ' still rolls back the row. SaveStream runs after it, in its own transaction.
+                        Using mfs As New System.IO.MemoryStream, m2 As New System.IO.MemoryStream
+                            Using ffs As New System.IO.FileStream(cFullName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+                                Dim buffer(ffs.Length) As Byte
+                                ffs.Read(buffer, 0, ffs.Length)
+                                mfs.Write(buffer, 0, ffs.Length)
+                            End Using
+                            If (Instance.ImageFunzione IsNot Nothing) Then
+                                Instance.ImageFunzione.Save(m2, System.Drawing.Imaging.ImageFormat.Jpeg)
+                            End If
 
-                        Dim ffs As New System.IO.FileStream(cFullName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
-                        Dim mfs As New System.IO.MemoryStream
-                        Dim buffer(ffs.Length) As Byte
-                        ffs.Read(buffer, 0, ffs.Length)
-                        mfs.Write(buffer, 0, ffs.Length)
-                        Connection.SaveStream("FUNZIONI_ARTICOLI_CODE", "PACKEG", "IDFUNZIONE = " & Instance.IdFunzione.ToString, mfs)
-                        If (Instance.ImageFunzione IsNot Nothing) Then
-                            Dim m2 As New System.IO.MemoryStream
-                            Instance.ImageFunzione.Save(m2, System.Drawing.Imaging.ImageFormat.Jpeg)
-                            Connection.SaveStream("FUNZIONI_ARTICOLI_CODE", "IMAGE", "IDFUNZIONE = " & Instance.IdFunzione.ToString, m2)
-                        End If
-                        ffs.Close()
-                        ffs.Dispose()
-                        mfs.Close()
-                        mfs.Dispose()
+                            Connection.EndTransaction()
+
+                            Connection.SaveStream("FUNZIONI_ARTICOLI_CODE", "PACKEG", "IDFUNZIONE = " & Instance.IdFunzione.ToString, mfs)
+                            If (Instance.ImageFunzione IsNot Nothing) Then
+                                Connection.SaveStream("FUNZIONI_ARTICOLI_CODE", "IMAGE", "IDFUNZIONE = " & Instance.IdFunzione.ToString, m2)
+                            End If
+                        End Using
                         lReturn = True
                     Else
                         lReturn = False
                     End If
                 Catch ex As Exception
-
+                    lReturn = False
                 End Try
 
 
