@@ -171,7 +171,7 @@ Public Class clsRigaDistintaBase
 
 		nIdDistinta = IdDistinta
 
-		nIdArticoloPadre = IdArticoloPadre
+		If ArticoloPadre IsNot Nothing Then nIdArticoloPadre = ArticoloPadre.IdArticolo
 		nIdSerialePadre = IdSerialePadre
 		nIdArticolo = IdArticolo
 		nIdSeriale = IdSeriale
