@@ -810,7 +810,7 @@ Public Class clsTipoAnagrafica
     Public Sub New(ByVal Tipo As String, ByVal Connection As IConnection)
         Dim oObj As clsTipoAnagrafica = Nothing
         Try
-            oObj = CType(clsSingletonCollection.Objects("TIPO_ANAGRAFICA", cTipo), clsTipoAnagrafica)
+            oObj = CType(clsSingletonCollection.Objects("TIPO_ANAGRAFICA", Tipo), clsTipoAnagrafica)
         Catch ex As Exception
 
         End Try
