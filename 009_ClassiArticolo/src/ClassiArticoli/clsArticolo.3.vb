@@ -68,6 +68,10 @@ Partial Public Class clsArticolo
             IdSeriale = lArticoloCache.IdSeriale
             VariantiArticolo = lArticoloCache.VariantiArticolo
             IdPrint = lArticoloCache.IdPrint
+            IdFornitoreDefault = lArticoloCache.IdFornitoreDefault
+            QtaConfezione = lArticoloCache.QtaConfezione
+            ValoreBollato = lArticoloCache.ValoreBollato
+            ArrotondamentoCent = lArticoloCache.ArrotondamentoCent
 
             EmettereCouponInScontrino = lArticoloCache.EmettereCouponInScontrino
             PercCouponInScontrino = lArticoloCache.PercCouponInScontrino
@@ -155,13 +159,18 @@ Partial Public Class clsArticolo
                     Next
                 End If
 
-                ' Adds the courtesy-receipt function only when it is not already present under its
-                ' IdFunzione, so repeated loads do not add it twice.
+                ' Adds the courtesy-receipt function only when it is not already present, under its
+                ' IdFunzione as key or as an entry with that IdFunzione (the database load adds it under
+                ' negative keys), so repeated loads do not add it twice.
                 If ListaModScontriniCortesia IsNot Nothing AndAlso ListaModScontriniCortesia.Count > 0 Then
                     If oFunzioniArticolo Is Nothing Then oFunzioniArticolo = New FunzioniArticoli.clsFunzioniArticoloLink(Connection, Me.IdArticolo)
                     If oFunzioniArticolo.Funzioni Is Nothing Then oFunzioniArticolo.Funzioni = New SortedList
                     Dim lFunzioneScontrinoCortesia As New clsFunzioneArticoloScontrinoCortesia
-                    If Not oFunzioniArticolo.Funzioni.ContainsKey(lFunzioneScontrinoCortesia.IdFunzione()) Then
+                    Dim lGiaPresente As Boolean = oFunzioniArticolo.Funzioni.ContainsKey(lFunzioneScontrinoCortesia.IdFunzione())
+                    For Each lFunz As DictionaryEntry In oFunzioniArticolo.Funzioni
+                        If TypeOf lFunz.Value Is clsFunzioneArticoloCode AndAlso CType(lFunz.Value, clsFunzioneArticoloCode).IdFunzione = lFunzioneScontrinoCortesia.IdFunzione() Then lGiaPresente = True
+                    Next
+                    If Not lGiaPresente Then
                         Dim oFunzScontCortesiaRicostructed As New clsFunzioneArticoloCode(lFunzioneScontrinoCortesia.IdFunzione(), lFunzioneScontrinoCortesia.Codice(), lFunzioneScontrinoCortesia.Codice(), lFunzioneScontrinoCortesia.Descrizione())
                         oFunzioniArticolo.Funzioni.Add(oFunzScontCortesiaRicostructed.IdFunzione, oFunzScontCortesiaRicostructed)
                     End If
@@ -205,6 +214,7 @@ Partial Public Class clsArticolo
 
             IdModello = 0
             If lFlagLoaded Then
+                IdModello = lArticoloCache.IdModello
                 If lArticoloCache.Proprieta IsNot Nothing Then
                     For Each lProp As DictionaryEntry In lArticoloCache.Proprieta
                         Me.Proprieta.Add(lProp.Key, lProp.Value.Clone())
@@ -461,6 +471,9 @@ Partial Public Class clsArticolo
                     profiler.Add("LoadDecodeArticolo", DateTime.Now - start)
                     start = DateTime.Now
 
+                    If lFlagLoaded Then
+                        InitFlagsGiancenza()
+                    End If
                     profiler.Add("InitFlagsGiancenza", DateTime.Now - start)
                     start = DateTime.Now
 
