@@ -364,7 +364,7 @@ Namespace ClassiArticoli
         ''' <summary>
         ''' Min and max default to 0, which means no row or a null column. A row for the article
         ''' takes precedence over one for its category. The flags below are assigned only when
-        ''' IdArticolo &gt; 0. Flags after a failing query keep their earlier values.
+        ''' IdArticolo &gt; 0. A failing query passes its error on to the caller.
         ''' </summary>
         Private Sub InitModalitaVariantiInVendita()
             Dim strSQL As String = ""
@@ -452,6 +452,7 @@ Namespace ClassiArticoli
                     oRis.Close()
 
                 Catch EX As Exception
+                    Throw
 
                 Finally
 
@@ -739,8 +740,7 @@ Namespace ClassiArticoli
         End Function
         ''' <summary>
         ''' A non-positive IdDistinta loads by article and serial, and a positive one loads that
-        ''' bill directly. The function returns True in every case, because the value is set before
-        ''' the Try block.
+        ''' bill directly. The function returns True on success and False when loading fails.
         ''' </summary>
         Public Function LoadDistintaBase(Optional ByVal IdDistinta As Long = 0) As Boolean
             LoadDistintaBase = True
@@ -751,7 +751,7 @@ Namespace ClassiArticoli
                     oDistintaBase = New clsDistintaBase(Me.Connection, IdDistinta)
                 End If
             Catch EX As Exception
-
+                LoadDistintaBase = False
             End Try
         End Function
         ''' <summary>
