@@ -262,6 +262,7 @@ Partial Public Class clsArticolo
                     End If
 
                     ExternalConnection.EndTransaction()
+                    lOk = True
                 Catch ex As Exception
                     ' On rollback the exception is not rethrown, so the caller sees only the
                     ' returned value.
@@ -280,6 +281,7 @@ Partial Public Class clsArticolo
                     End If
 
                     oCon.EndTransaction()
+                    lOk = True
                 Catch ex As Exception
                     oCon.RollBack()
                 End Try
@@ -335,6 +337,7 @@ Partial Public Class clsArticolo
                     Call clsItemVarianteCombinazioni.CheckCreateCombinazioniVariantiSingolo(ExternalConnection, 0, IdArticolo)
 
                     ExternalConnection.EndTransaction()
+                    lOk = True
                 Catch ex As Exception
                     ExternalConnection.RollBack()
                 End Try
@@ -370,6 +373,7 @@ Partial Public Class clsArticolo
                     Call clsItemVarianteCombinazioni.CheckCreateCombinazioniVariantiSingolo(oCon, 0, IdArticolo)
 
                     oCon.EndTransaction()
+                    lOk = True
                 Catch ex As Exception
                     oCon.RollBack()
                 End Try
