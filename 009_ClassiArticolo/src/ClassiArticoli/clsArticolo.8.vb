@@ -450,7 +450,7 @@ Partial Public Class clsArticolo
             Dim j As New ImageResizer.ImageJob() With {
                 .Instructions = New ImageResizer.Instructions(
                     String.Format("width={0}&height={1}&format={2}&mode=carve", w, h, "jpg")),
-                .DisposeSourceObject = False
+                .DisposeSourceObject = True
             }
             Dim T As New IO.MemoryStream
             j.Source = New Bitmap(str)
@@ -499,7 +499,7 @@ Partial Public Class clsArticolo
                 'Create a job
                 Dim j As New ImageResizer.ImageJob() With {
                     .Instructions = New ImageResizer.Instructions("format=jpg"),
-                    .DisposeSourceObject = False
+                    .DisposeSourceObject = True
                     }
                 Dim str As New IO.MemoryStream
 
@@ -582,7 +582,7 @@ Partial Public Class clsArticolo
                 'Create a job
                 Dim j As New ImageResizer.ImageJob() With {
                     .Instructions = New ImageResizer.Instructions("format=jpg"),
-                    .DisposeSourceObject = False
+                    .DisposeSourceObject = True
                     }
                 Dim str As New IO.MemoryStream
 
