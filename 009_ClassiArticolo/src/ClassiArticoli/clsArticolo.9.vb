@@ -29,12 +29,13 @@ Namespace ClassiArticoli
 
 #Region " CheckSumEAN13 "
         ''' <summary>
-        ''' Digits are weighted from the leftmost digit of the decimal text, 1 at odd positions and
-        ''' 3 at even ones. Example: 400638133393 gives 20 + 23*3 = 89, so the check digit is 1.
+        ''' Digits are weighted from the leftmost digit of the decimal text, zero-padded on the left
+        ''' to 12 digits, 1 at odd positions and 3 at even ones. Example: 400638133393 gives
+        ''' 20 + 23*3 = 89, so the check digit is 1.
         ''' </summary>
         Public Shared Function CheckSumEAN13(ByVal nContatore As Long) As Byte
 
-            Dim sContatore As String = nContatore.ToString.Trim()
+            Dim sContatore As String = nContatore.ToString.Trim().PadLeft(12, "0"c)
             Dim nTemp As Byte = 0
             ' A Byte sum is enough for 12 digits, at most 6*9 + 6*27 = 216. Longer inputs can
             ' overflow it.
