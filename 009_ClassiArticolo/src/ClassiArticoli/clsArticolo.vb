@@ -146,6 +146,7 @@ Namespace ClassiArticoli
             Me.Vendibile = lVendibile
             Me.nStato = nStato
             Me.PrezzoVariabile = lPrezzoVariabile
+            Me.lPrezzoInCent = lprezzoVariabileInCent
             Me.IdSeriale = nIdSeriale
             Me.ValiditaArticolo = New clsValiditaOggetto(cDefinizioneValidita)
             Me.IdModello = nIdModello
