@@ -11,8 +11,8 @@ Public Class clsArticoloUltimoInventario
 
     Private nIdArticolo As Long
     ''' <summary>
-    ''' DateTime.MinValue means no inventory was found; it also stays so when the query throws,
-    ''' because the Catch below is empty.
+    ''' DateTime.MinValue means no inventory was found; when the query throws, the error is
+    ''' passed on to the caller by the Catch below.
     ''' </summary>
     Private dUltimoInventario As DateTime = DateTime.MinValue
 
@@ -47,7 +47,7 @@ Public Class clsArticoloUltimoInventario
             End If
             oRecordSet.Close()
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
