@@ -17,8 +17,8 @@ Namespace ClassiArticoli
    InitCardsDocumento(Connection)
   End Sub
   ''' <summary>
-  ''' Rows missing either the type or the code are skipped. An error stops reading and keeps the
-  ''' cards loaded so far.
+  ''' Rows missing either the type or the code are skipped. An error stops reading and is passed
+  ''' on to the caller.
   ''' </summary>
   Private Sub InitCardsDocumento(Connection As Priradex.Data.IConnection)
    Dim cSql As String
@@ -40,6 +40,7 @@ Namespace ClassiArticoli
     End While
     oRs.Close()
    Catch ex As Exception
+    Throw
    End Try
   End Sub
   Public Property List As SortedList
