@@ -24,7 +24,7 @@ Public Class clsCategoriaAnagrafica
             If Not IsNothing(oConnection) Then
                 InitCategoriaAnagrafica()
             End If
-            clsSingletonCollection.Objects("CATEGORIA_ANAGRAFICA", IdCategoria) = Me
+            If Not bErroreCaricamento Then clsSingletonCollection.Objects("CATEGORIA_ANAGRAFICA", IdCategoria) = Me
         Else
             nIdCategoria = oSingleton.nIdCategoria
             oConnection = oSingleton.oConnection
@@ -32,6 +32,7 @@ Public Class clsCategoriaAnagrafica
             oTipoAnagrafica = oSingleton.oTipoAnagrafica
         End If
     End Sub
+    Private bErroreCaricamento As Boolean = False
     Private Sub InitCategoriaAnagrafica()
         Try
             Dim cSql As String = "select * from categoria_anagrafica where idcategoria = " & nIdCategoria.ToString
@@ -57,6 +58,7 @@ Public Class clsCategoriaAnagrafica
                 End If
             End If
         Catch ex As Exception
+            bErroreCaricamento = True
         End Try
     End Sub
 
@@ -145,7 +147,7 @@ Public Class clsCategoriaAnagrafica
         oRet.oConnection = Me.oConnection
         oRet.nIdCategoria = Me.nIdCategoria
         oRet.cDescr = Me.cDescr
-        oRet.oTipoAnagrafica = IIf(Me.oTipoAnagrafica Is Nothing, Nothing, Me.oTipoAnagrafica.Clone)
+        oRet.oTipoAnagrafica = If(Me.oTipoAnagrafica Is Nothing, Nothing, Me.oTipoAnagrafica.Clone)
 
         Return oRet
     End Function
