@@ -739,7 +739,7 @@ Namespace ClassiArticoli
                         oModelloArticolo = ClassiArticoli.clsModelloProprieta.GetModelloOptimized("ARTICOLI", Me.nIdModelloArticolo)
                         If oModelloArticolo Is Nothing Then
                             oModelloArticolo = New ClassiArticoli.clsModelloProprieta("ARTICOLI", Me.nIdModelloArticolo, Me.oCon)
-                            ClassiArticoli.clsModelloProprieta.SetModelloOptimized("ARTICOLI", oModelloArticolo)
+                            ClassiArticoli.clsModelloProprieta.SetModelloOptimized("ARTICOLI", oModelloArticolo.Clone)
                         End If
                     Catch ex As Exception
 
@@ -1100,8 +1100,8 @@ Namespace ClassiArticoli
 
         ''' <summary>
         ''' Categories are cached per process under "CATEGORIA_ARTICOLI" and the id. The first call
-        ''' loads from the database and stores the instance. Later calls return a clone of the
-        ''' stored one, and this method does not reload it.
+        ''' loads from the database and stores a copy of the instance. Later calls return a clone
+        ''' of the stored one, and this method does not reload it.
         ''' </summary>
         Public Shared Function GetCategoriaArticolo(ByVal IdCategoria As Long, ByVal Connection As Priradex.Data.IConnection) As clsCategoriaArticolo
             Dim oRes As clsCategoriaArticolo = Nothing
@@ -1114,7 +1114,11 @@ Namespace ClassiArticoli
 
             If oTemp Is Nothing Then
                 oRes = New clsCategoriaArticolo(IdCategoria, Connection)
-                clsSingletonCollection.Objects("CATEGORIA_ARTICOLI", oRes.IdCategoria.ToString) = oRes
+                oTemp = oRes.Clone()
+                If oRes.Image IsNot Nothing Then
+                    oTemp.Image = CType(oRes.Image.Clone, System.Drawing.Image)
+                End If
+                clsSingletonCollection.Objects("CATEGORIA_ARTICOLI", oRes.IdCategoria.ToString) = oTemp
             Else
                 oRes = oTemp.Clone()
             End If
