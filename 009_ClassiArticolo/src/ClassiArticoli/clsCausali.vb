@@ -247,6 +247,7 @@ Namespace ClassiArticoli
         ''' </summary>
         Private nIdCategoria As Long = 2
         Private cDescr As String = ""
+        Private bCaricamentoFallito As Boolean = False
         Private oConnection As IConnection
 
         Public Sub New()
@@ -258,7 +259,8 @@ Namespace ClassiArticoli
         End Sub
 
         ''' <summary>
-        ''' Only the first instance for an id reads the database, and it becomes the cached entry.
+        ''' An instance reads the database only while its id is not cached, and becomes the cached
+        ''' entry unless the load failed.
         ''' Later instances copy the cached fields, including the cached connection, and the
         ''' Connection argument is then not kept.
         ''' </summary>
@@ -274,9 +276,11 @@ Namespace ClassiArticoli
                 nIdCategoria = IdCategoria
                 Me.Connection = Connection
                 Me.InitCategoriaGiacenza()
-                ' The instance is cached even when no row was found or the load failed. Later
-                ' instances for this id then copy the same description without querying again.
-                clsSingletonCollection.Objects("CATEGORIE_GIACENZA", IdCategoria.ToString) = Me
+                ' The instance is cached even when no row was found, but not when the load failed.
+                ' Later instances for this id then copy the same description without querying again.
+                If Not bCaricamentoFallito Then
+                    clsSingletonCollection.Objects("CATEGORIE_GIACENZA", IdCategoria.ToString) = Me
+                End If
             Else
                 nIdCategoria = oRet.nIdCategoria
                 cDescr = oRet.cDescr
@@ -327,6 +331,7 @@ Namespace ClassiArticoli
                     End If
                 End If
             Catch ex As Exception
+                bCaricamentoFallito = True
             End Try
         End Sub
 
@@ -408,6 +413,7 @@ Namespace ClassiArticoli
         Private oTipoMovimento As clsTipoMovimento
         Private oCarico As clsTipoMovimento
         Private oScarico As clsTipoMovimento
+        Private bCaricamentoFallito As Boolean = False
         Private oConnection As IConnection
 
         Public Sub New()
@@ -437,12 +443,12 @@ Namespace ClassiArticoli
             End Try
             If oRet Is Nothing Then
                 InitTipoCausale()
-                clsSingletonCollection.Objects("TIPO_CAUSALE", IdTipoCausale.ToString) = Me
+                If Not bCaricamentoFallito Then clsSingletonCollection.Objects("TIPO_CAUSALE", IdTipoCausale.ToString) = Me
             Else
                 cDescr = oRet.cDescr
-                oTipoMovimento = oRet.oTipoMovimento.Clone
-                oCarico = oRet.Carico.Clone
-                oScarico = oRet.Scarico.Clone
+                oTipoMovimento = If(oRet.oTipoMovimento Is Nothing, Nothing, oRet.oTipoMovimento.Clone)
+                oCarico = If(oRet.Carico Is Nothing, Nothing, oRet.Carico.Clone)
+                oScarico = If(oRet.Scarico Is Nothing, Nothing, oRet.Scarico.Clone)
             End If
         End Sub
 
@@ -522,6 +528,7 @@ Namespace ClassiArticoli
                     End If
                 End If
             Catch ex As Exception
+                bCaricamentoFallito = True
             End Try
         End Sub
 
@@ -559,6 +566,7 @@ Namespace ClassiArticoli
         Private nIdCausale As Long = 0
         Private cDescr As String = ""
         Private oTipoCausale As clsTipoCausale
+        Private bCaricamentoFallito As Boolean = False
         Private oConnection As IConnection
 
         Public Sub New()
@@ -586,10 +594,10 @@ Namespace ClassiArticoli
             End Try
             If oRet Is Nothing Then
                 Me.InitCausale()
-                clsSingletonCollection.Objects("CAUSALE", IdCausale.ToString) = Me
+                If Not bCaricamentoFallito Then clsSingletonCollection.Objects("CAUSALE", IdCausale.ToString) = Me
             Else
                 cDescr = oRet.cDescr
-                oTipoCausale = oRet.TipoCausale.Clone
+                oTipoCausale = If(oRet.TipoCausale Is Nothing, Nothing, oRet.TipoCausale.Clone)
             End If
         End Sub
 
@@ -654,6 +662,7 @@ Namespace ClassiArticoli
                     End If
                 End If
             Catch ex As Exception
+                bCaricamentoFallito = True
             End Try
         End Sub
 
