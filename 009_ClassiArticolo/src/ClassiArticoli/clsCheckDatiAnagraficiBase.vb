@@ -932,13 +932,14 @@ Namespace ClassiArticoli
                     Strsql.Append(" CALC_PAGAMENTI.TOTALE_DOCUMENTO,")
                     Strsql.Append(" CALC_PAGAMENTI.TOTALE_PAGATO,")
                     ' Row 1 takes as much of the shortfall as its own amount allows. Each later
-                    ' row takes the shortfall minus the running total up to the row before.
+                    ' row takes the shortfall minus the running total up to the row before, capped
+                    ' at its own amount and never below zero.
                     ' Example: a discounted total of 160.00 paid as 50.00 and 50.00 on two rows
                     ' gives DEC_PAG 60.00. Row 1 gets LEAST(50.00, 60.00) = 50.00 and row 2 gets
                     ' 60.00 - 50.00 = 10.00, so the two shares add up to the whole gap.
                     ' INCREMENTO_PAGAMENTO is built the same way from INC_PAG and INC_PAG_PROG.
-                    Strsql.Append(" DECODE(CALC_PAGAMENTI.RIGA, 1, CALC_PAGAMENTI.DEC_PAG_RIGA, CALC_PAGAMENTI.DEC_PAG - NVL(LAG(CALC_PAGAMENTI.DEC_PAG_PROG, 1) OVER (PARTITION BY CALC_PAGAMENTI.IDDOC ORDER BY CALC_PAGAMENTI.IDDOC, CALC_PAGAMENTI.RIGA), 0)) AS SCONTO_PAGAMENTO,")
-                    Strsql.Append(" DECODE(CALC_PAGAMENTI.RIGA, 1, CALC_PAGAMENTI.INC_PAG_RIGA, CALC_PAGAMENTI.INC_PAG - NVL(LAG(CALC_PAGAMENTI.INC_PAG_PROG, 1) OVER (PARTITION BY CALC_PAGAMENTI.IDDOC ORDER BY CALC_PAGAMENTI.IDDOC, CALC_PAGAMENTI.RIGA), 0)) AS INCREMENTO_PAGAMENTO")
+                    Strsql.Append(" DECODE(CALC_PAGAMENTI.RIGA, 1, CALC_PAGAMENTI.DEC_PAG_RIGA, GREATEST(LEAST(CALC_PAGAMENTI.IMPORTO, CALC_PAGAMENTI.DEC_PAG - NVL(LAG(CALC_PAGAMENTI.DEC_PAG_PROG, 1) OVER (PARTITION BY CALC_PAGAMENTI.IDDOC ORDER BY CALC_PAGAMENTI.IDDOC, CALC_PAGAMENTI.RIGA), 0)), 0)) AS SCONTO_PAGAMENTO,")
+                    Strsql.Append(" DECODE(CALC_PAGAMENTI.RIGA, 1, CALC_PAGAMENTI.INC_PAG_RIGA, GREATEST(LEAST(CALC_PAGAMENTI.IMPORTO, CALC_PAGAMENTI.INC_PAG - NVL(LAG(CALC_PAGAMENTI.INC_PAG_PROG, 1) OVER (PARTITION BY CALC_PAGAMENTI.IDDOC ORDER BY CALC_PAGAMENTI.IDDOC, CALC_PAGAMENTI.RIGA), 0)), 0)) AS INCREMENTO_PAGAMENTO")
                     Strsql.Append(" FROM ")
                     Strsql.Append(" (")
                     Strsql.Append("    SELECT ")
@@ -1999,7 +2000,7 @@ Namespace ClassiArticoli
                     Strsql.Append(" SELECT IDMOD_PAG, 'MP01' AS CODICE FROM MOD_PAG WHERE TIPO = 'C'")
                     Strsql.Append(" UNION ALL")
                     'tutti quelli di tipo pos
-                    Strsql.Append(" SELECT IDMOD_PAG, 'MP08' AS CODICE FROM MOD_PAG WHERE TIPO = 'V' AND DESCR IN ('BANCOMAT', 'CARTA DI CREDITO', 'NCR', 'POS MANUALE', 'INGENICO', 'GIFTCARD', 'COUPON', 'TICKET')")
+                    Strsql.Append(" SELECT IDMOD_PAG, 'MP08' AS CODICE FROM MOD_PAG WHERE TIPO = 'V' AND DESCR IN ('BANCOMAT', 'CARTA DI CREDITO', 'NCR', 'POS MANUALE', 'INGENICO', 'TICKET')")
                     Strsql.Append(" UNION ALL")
                     'tutti quelli di tipo bonifico
                     Strsql.Append(" SELECT IDMOD_PAG, 'MP05' AS CODICE FROM MOD_PAG WHERE TIPO = 'V' AND DESCR = 'BONIFICO'")
