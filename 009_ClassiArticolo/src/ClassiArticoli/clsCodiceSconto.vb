@@ -2,8 +2,8 @@ Imports Priradex.Data
 
 Namespace ClassiArticoli
 ''' <summary>
-''' Discount code. The first instance built for an id is shared through clsSingletonCollection, and
-''' later instances copy its fields.
+''' Discount code. The first instance that loads an id without error is shared through
+''' clsSingletonCollection, and later instances copy its fields.
 ''' </summary>
 Public Class clsCodiceSconto
 
@@ -19,6 +19,7 @@ Public Class clsCodiceSconto
   Private cIdEvoDiscount As String = 0
   Private nQtaMin As Decimal = 0
   Private nQtaScontata As Decimal = 0
+  Private lCaricato As Boolean = False
 
   Public Sub New()
 
@@ -42,9 +43,11 @@ Public Class clsCodiceSconto
     If oCodSconto Is Nothing = True Then
       Me.InitCodiceSconto(Connection)
 
-      ' The instance itself is stored, not a copy. It is stored even if loading failed and left
-      ' defaults, and later edits to it reach every later constructor.
-      clsSingletonCollection.Objects("CODICI_SCONTO", IdSconto.ToString) = Me
+      ' The instance itself is stored, not a copy. It is stored only when the query completed,
+      ' and later edits to it reach every later constructor.
+      If Me.lCaricato = True Then
+        clsSingletonCollection.Objects("CODICI_SCONTO", IdSconto.ToString) = Me
+      End If
     Else
       Me.cDescr = oCodSconto.cDescr
       Me.nPerc = oCodSconto.nPerc
@@ -116,6 +119,7 @@ Public Class clsCodiceSconto
         End Try
       End If
       oRS.Close()
+      Me.lCaricato = True
     Catch ex As Exception
     End Try
   End Sub
