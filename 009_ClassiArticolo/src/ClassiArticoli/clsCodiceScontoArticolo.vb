@@ -138,7 +138,7 @@ Public Class clsCodiceScontoArticolo
             End While
             rs.Close()
         Catch ex As Exception
-
+            Throw
         End Try
         Return ht
     End Function
