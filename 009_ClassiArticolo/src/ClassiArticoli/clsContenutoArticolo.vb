@@ -115,6 +115,7 @@ Namespace ClassiArticoli
         ''' </summary>
         Public Shared Function SaveContenutoArticolo(ByVal IdArticolo As Long, ByVal Contenuto As clsContenutoArticolo, ByVal Connection As IConnection) As Boolean
             Dim bRet As Boolean = False
+            Dim nIdInserito As Long = 0
             Try
                 Dim sSQL As Text.StringBuilder
                 Dim oParameters As clsParameters
@@ -160,6 +161,7 @@ Namespace ClassiArticoli
                     ' Writes the generated IDCONTENUTO back into the passed object. The bytes
                     ' saved below depend on it.
                     Contenuto.IdContenuto = Long.Parse(Connection.ExecuteNonQuery(sSQL.ToString, "IDCONTENUTO", oParameters, True).ToString)
+                    nIdInserito = Contenuto.IdContenuto
                 Else
                     sSQL = New Text.StringBuilder
                     sSQL.Append("UPDATE CONTENUTI_ARTICOLI")
@@ -181,15 +183,17 @@ Namespace ClassiArticoli
                     oParameters.Add(":pCONTENT_TYPE", Contenuto.ContentType.ContentType)
                     Connection.ExecuteNonQuery(sSQL.ToString, oParameters, True)
                 End If
-                ' Contenuto must not be Nothing. MemoryStream throws on a null array, and False is
-                ' then returned after the row above has already been written.
+                ' Contenuto must not be Nothing. MemoryStream throws on a null array, False is
+                ' then returned and a row inserted above is removed again.
                 Dim oStream As New System.IO.MemoryStream(Contenuto.Contenuto)
                 ' The bytes are stored in a separate step, after the row exists, keyed by
                 ' IdContenuto.
                 Connection.SaveStream("CONTENUTI_ARTICOLI", "CONTENT", "IDCONTENUTO = " & Contenuto.IdContenuto.ToString, oStream)
                 bRet = True
             Catch ex As Exception
-
+                If nIdInserito > 0 Then
+                    EliminaContenuto(nIdInserito, Connection)
+                End If
             End Try
             Return bRet
         End Function
