@@ -25,8 +25,8 @@ Public Class clsCouponDocumento
 
     ''' <summary>
     ''' Draws random ids from Oracle until one is not in documenti_coupon, then inserts it. bOk
-    ''' stays True while the id exists or the insert throws, so either case retries with a fresh id.
-    ''' Returns the new id, or 0 if an error occurs outside the insert.
+    ''' stays True while the id exists or the insert throws because the id was taken meanwhile, so
+    ''' either case retries with a fresh id. Returns the new id, or 0 if any other error occurs.
     ''' </summary>
     Public Function CreateNewCoupon(ByVal IdDocEmissione As Long, ByVal Importo As Decimal) As Long
         nIdDocEmissione = IdDocEmissione
@@ -61,7 +61,9 @@ Public Class clsCouponDocumento
                         oConnection.ExecuteNonQuery(strSQL, False)
                         oConnection.ExecuteNonQuery("commit", False)
                     Catch ex As Exception
-                        bOk = True
+                        Dim oCheck As IRecordSet = oConnection.ExecuteQuery("select idcoupon from documenti_coupon where idcoupon = :pIDCOUPON", New clsParameters(":pIDCOUPON", nIdCoupon))
+                        bOk = Not oCheck.EOF
+                        If Not bOk Then Throw
                     End Try
                 End If
                 oRecordset.Close()
@@ -159,9 +161,11 @@ Public Class clsCouponDocumento
     ''' </summary>
     Public Function SetIdDocRitiro(ByVal IdDocRitiro As Long) As Boolean
         Dim bValue As Boolean = False
+        Dim bTransazione As Boolean = False
 
         Try
             oConnection.BeginTransaction()
+            bTransazione = True
             Dim strSQL As String = "update DOCUMENTI_COUPON set IDDOC_RITIRO = " & IdDocRitiro.ToString & ", DATA_RIT = sysdate where IDCOUPON = " & IdCoupon.ToString
             ' Only the database row changes. The IdDocRitiro property keeps its old value until
             ' InitCoupon is called again.
@@ -173,6 +177,11 @@ Public Class clsCouponDocumento
             End If
         Catch ex As Exception
             bValue = False
+            ' Only a transaction begun here is rolled back, never one that made BeginTransaction fail.
+            Try
+                If bTransazione Then oConnection.RollBack()
+            Catch exRollBack As Exception
+            End Try
         End Try
         Return bValue
     End Function
