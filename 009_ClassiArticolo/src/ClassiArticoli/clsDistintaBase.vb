@@ -35,7 +35,7 @@ Public Class clsDistintaBase
   ''' unique.
   ''' </summary>
   Private Sub NewFromDistintaBase(ByVal DistintaBase As clsDistintaBase)
-    Me.Connection = DistintaBase.Connection
+    If oConnection Is Nothing Then Me.Connection = DistintaBase.Connection
     Me.IdDistinta = DistintaBase.IdDistinta
     Me.IdArticoloPadre = DistintaBase.IdArticoloPadre
     Me.IdserialePadre = DistintaBase.IdserialePadre
@@ -167,7 +167,7 @@ Public Class clsDistintaBase
   ''' <summary>
   ''' Rows load in riga_distinta order. The validity fields are overwritten on every row, so the
   ''' last row's dates remain. Any exception ends loading with no error, keeping the rows read so
-  ''' far.
+  ''' far and marking the bill as not existing.
   ''' </summary>
   Private Sub LoadComponentiDistintaBase(Optional HandlerLoad As EventHandler = Nothing)
     oComponenti.Clear()
@@ -266,6 +266,7 @@ Public Class clsDistintaBase
       End While
       oRecordSet.Close()
     Catch ex As Exception
+      lExistDistintaBase = False
 
     End Try
   End Sub
@@ -316,6 +317,9 @@ Public Class clsDistintaBase
       Dim sSQL As String = ""
       Dim oRecordSet As Priradex.Data.IRecordSet = Nothing
       Dim nNewIdDistinta As Long = 0
+      Dim nOldIdDistinta As Long = nIdDistinta
+      Dim dOldInizio As Date = dInizioValidita
+      Dim dOldFine As Date = dFineValidita
       Dim sInizio As String = ""
       Dim sFine As String = ""
 
@@ -352,7 +356,7 @@ Public Class clsDistintaBase
           SaveDistintaBase = (oConnection.ExecuteNonQuery(sSQL, False) > 0)
         End If
         ' The object takes the new id and dates here, before the outcome of the transaction is
-        ' known.
+        ' known; a failed save gives the old ones back.
         nIdDistinta = nNewIdDistinta
         dInizioValidita = dInizio
         dFineValidita = dFine
@@ -442,9 +446,15 @@ Public Class clsDistintaBase
         If SaveDistintaBase Then
           oConnection.EndTransaction()
         Else
+          nIdDistinta = nOldIdDistinta
+          dInizioValidita = dOldInizio
+          dFineValidita = dOldFine
           oConnection.RollBack()
         End If
       Catch ex As Exception
+        nIdDistinta = nOldIdDistinta
+        dInizioValidita = dOldInizio
+        dFineValidita = dOldFine
         oConnection.RollBack()
         SaveDistintaBase = False
       End Try
@@ -680,7 +690,7 @@ Public Class clsDistintaBase
 
       Dim oScaricoComponentiInventario As New Collection
 
-      If clsBufferDistintaBase.DistintaBaseBuffered And clsBufferDistintaBase.ExistDistintaBaseCalculated(IdDistinta, Quantita) Then
+      If clsBufferDistintaBase.DistintaBaseBuffered AndAlso dDataVendita = Nothing AndAlso clsBufferDistintaBase.ExistDistintaBaseCalculated(IdDistinta, Quantita) Then
         oReturn = clsBufferDistintaBase.GetDistintaBaseCalculated(IdDistinta, Quantita)
       Else
 
@@ -821,8 +831,9 @@ Public Class clsDistintaBase
           End If
         Next
 
-        ' The cache key is the bill id plus the requested quantity.
-        If clsBufferDistintaBase.DistintaBaseBuffered Then
+        ' The cache key is the bill id plus the requested quantity, so only results computed
+        ' without a sale date are cached.
+        If clsBufferDistintaBase.DistintaBaseBuffered AndAlso dDataVendita = Nothing Then
           clsBufferDistintaBase.SetDistintaBaseCalculated(IdDistinta, Quantita, oReturn)
         End If
       End If
