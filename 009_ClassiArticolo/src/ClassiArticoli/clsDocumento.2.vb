@@ -40,13 +40,15 @@ Namespace ClassiArticoli
                     Dim oRS As Priradex.Data.IRecordSet = Connection.ExecuteQuery(sSql, New Priradex.Data.clsParameters(":pIDDOC", IdDoc))
                     If Not oRS.EOF Then
                         ' These header fields are read with no null check and are expected to be
-                        ' present on every document.
+                        ' present on every document; the goods recipient is optional, as on insert.
                         TipoDocumento = New clsTipoDocumento(oRS.Fields("idtip_doc").Value, Connection)
                         DataIns = oRS.Fields("data_ins").Value
                         dDataAgg = oRS.Fields("data_agg").Value
                         Mittente = New clsAnagrafica(oRS.Fields("idmitt").Value, Connection)
                         Destinatario = New clsAnagrafica(oRS.Fields("iddest").Value, Connection)
-                        DestinatarioMerce = New clsAnagrafica(oRS.Fields("iddest_merce").Value, Connection)
+                        If Not oRS.Fields("iddest_merce").IsNull Then
+                            DestinatarioMerce = New clsAnagrafica(oRS.Fields("iddest_merce").Value, Connection)
+                        End If
                         If Not oRS.Fields("idstato").IsNull Then
                             StatoDocumento = CType(oRS.Fields("idstato").Value, clsDocumento.DefStatoDocumento)
                         Else
@@ -177,7 +179,7 @@ Namespace ClassiArticoli
                 End If
 
             Catch ex As Exception
-
+                Throw
             End Try
         End Sub
 
@@ -224,7 +226,7 @@ Namespace ClassiArticoli
                     If Not TipoDocumento Is Nothing AndAlso TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoORDINE_CLIENTE Then
                         If oRiga.StatoAvanzamento Is Nothing OrElse oRiga.StatoAvanzamento.IdStato <> DefStatoRigaOrdineCliente.StatoRigaChiusa Then
                             ' Collection.Add throws on a duplicate KeyRiga. The outer Catch then
-                            ' stops loading silently, and every later row is skipped.
+                            ' passes the error on, and the document does not load.
                             Righe.Add(oRiga, oRiga.KeyRiga)
                         End If
                     Else
@@ -235,7 +237,7 @@ Namespace ClassiArticoli
                 oRS.Close()
 
             Catch ex As Exception
-
+                Throw
             End Try
 
             oOptimizeLoadRigheDocumento = New Dictionary(Of Long, clsArticolo)
@@ -462,7 +464,7 @@ Namespace ClassiArticoli
                                         End If
                                         oRS.Close()
                                         If nIdVendOrig > 0 Then
-                                            sSQL = "SELECT IDDOC FROM DOCUMENTI WHERE IDVEND = :pIDVEND UNION ALL " & _
+                                            sSQL = "SELECT IDDOC FROM VENDITE WHERE IDVEND = :pIDVEND UNION ALL " & _
                                                                                 "SELECT IDDOC FROM STORICO_VENDITE WHERE IDVEND = :pIDVEND"
                                             oRS = Connection.ExecuteQuery(sSQL, New Priradex.Data.clsParameters(":pIDVEND", nIdVendOrig))
                                             If Not oRS.EOF Then
