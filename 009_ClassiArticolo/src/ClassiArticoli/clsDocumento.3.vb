@@ -463,6 +463,7 @@ Partial Public Class clsDocumento
                 Next
 
             ElseIf value Is Nothing Then
+                Me.oAliquotaIvaApplicata = Nothing
                 Dim oSortListino As New SortedList
                 For Each oTmpRiga As clsRigaDocumento In Me.Righe
                     If Not oTmpRiga.Listino Is Nothing Then
