@@ -12,7 +12,7 @@ Partial Public Class clsDocumento
             For Each oRigaDocumento As clsRigaDocumento In Me.Righe
                 ' Only rows with IdStato 0 count, one summary per IdIva. The list is rebuilt and
                 ' reread through Me.Connection on every access.
-                If oRigaDocumento.IdStato = 0 AndAlso Not oListaRiepilogo.ContainsKey(oRigaDocumento.Iva.IdIva) Then
+                If oRigaDocumento.IdStato = 0 AndAlso oRigaDocumento.Iva IsNot Nothing AndAlso Not oListaRiepilogo.ContainsKey(oRigaDocumento.Iva.IdIva) Then
                     Dim oRigaRiepilogoIva As New clsRigaRiepilogoIvaDocumento(oRigaDocumento.Iva.IdIva, Me.Connection, Me)
                     oListaRiepilogo.Add(oRigaDocumento.Iva.IdIva, oRigaRiepilogoIva)
                 End If
@@ -369,8 +369,6 @@ Partial Public Class clsDocumento
             'OPERAZIONI:
             'ANNULLO STATO DOC
 
-            Me.StatoDocumento = DefStatoDocumento.StatoDocumentiAnnullato
-
             If Me.IdDoc > 0 Then
                 ' When IdDoc is 0 or less, nothing is written, the result is False, and an own
                 ' transaction is still ended with no statements.
@@ -391,6 +389,8 @@ Partial Public Class clsDocumento
             If Not TransactionInProgress Then
                 Me.Connection.EndTransaction()
             End If
+
+            Me.StatoDocumento = DefStatoDocumento.StatoDocumentiAnnullato
         Catch ex As Exception
             lRet = False
             If Not TransactionInProgress Then
