@@ -256,9 +256,13 @@ Partial Public Class clsDocumento
                 sSQL = sSQL & " idtip_doc = " & TipoDocumento.IdTipoDocumento.ToString & ","
                 sSQL = sSQL & " idmitt = " & Mittente.IdAnagrafica.ToString & ","
                 sSQL = sSQL & " iddest = " & Destinatario.IdAnagrafica.ToString & ","
-                ' The update branch reads DestinatarioMerce, Mittente and Destinatario without a
-                ' Nothing check, so all three must be set before updating.
-                sSQL = sSQL & " iddest_merce = " & DestinatarioMerce.IdAnagrafica.ToString & ","
+                ' The update branch reads Mittente and Destinatario without a Nothing check, so
+                ' both must be set before updating. A missing goods recipient writes null.
+                If DestinatarioMerce Is Nothing Then
+                    sSQL = sSQL & " iddest_merce = null,"
+                Else
+                    sSQL = sSQL & " iddest_merce = " & DestinatarioMerce.IdAnagrafica.ToString & ","
+                End If
 
                 If lDataInsManuale = True Then
                     sSQL = sSQL & " data_ins = to_date('"
@@ -324,8 +328,7 @@ Partial Public Class clsDocumento
 
 
             ' Deleting first means DOCUMENTI_SPLIT_PAYMENT holds at most one row per document, and
-            ' only while lSplitPayment is set. An exception here is caught and does not change
-            ' bRet.
+            ' only while lSplitPayment is set. An exception here is rethrown and fails the save.
             If bRet Then
                 Try
                     sSQL = "DELETE FROM DOCUMENTI_SPLIT_PAYMENT WHERE IDDOC = :pIDDOC"
@@ -336,7 +339,7 @@ Partial Public Class clsDocumento
                         Connection.ExecuteNonQuery(sSQL, New Priradex.Data.clsParameters(":pIDDOC", IdDoc), False)
                     End If
                 Catch ex As Exception
-
+                    Throw
                 End Try
 
             End If
@@ -766,7 +769,7 @@ Partial Public Class clsDocumento
 
             If bRet = True Then
                 ' Document notes with Id 0 take the document id. They share this connection, and
-                ' an exception while saving them leaves bRet unchanged.
+                ' an exception while saving them fails the save.
                 If Note Is Nothing = False AndAlso Note.Count > 0 Then
                     Try
                         For Each Nota As clsNota In Note
@@ -777,7 +780,7 @@ Partial Public Class clsDocumento
                             Nota.Save(TransactionInProgess)
                         Next
                     Catch ex As Exception
-
+                        Throw
                     End Try
                 End If
             End If
@@ -785,11 +788,13 @@ Partial Public Class clsDocumento
 
             If bRet Then
                 'inserisco i totali dell'iva
+                Dim lTotaliIvaCancellati As Boolean = False
                 Try
                     ' VAT totals are rewritten from scratch for each rate. VAL_IVA is gross minus
-                    ' taxable, for example 122 - 100 = 22. An exception here is caught and leaves
-                    ' bRet unchanged.
+                    ' taxable, for example 122 - 100 = 22. A database without IVA_DOCUMENTI fails
+                    ' the delete and saves no totals; an exception after the delete fails the save.
                     Connection.ExecuteNonQuery("delete from IVA_DOCUMENTI where IDDOC = :pIDDOC", New Priradex.Data.clsParameters(":pIDDOC", IdDoc), False)
+                    lTotaliIvaCancellati = True
 
                     For Each oKeyValue As DictionaryEntry In GetTotaliIVA(Nothing)
                         Dim oRiep As clsRigaRiepilogoIvaDocumento = oKeyValue.Value
@@ -806,7 +811,7 @@ Partial Public Class clsDocumento
 
                     Next
                 Catch ex As Exception
-
+                    If lTotaliIvaCancellati Then Throw
                 End Try
             End If
 
