@@ -294,6 +294,8 @@ Namespace ClassiArticoli
                         Connection.ExecuteNonQuery(cSQL, oParams, False)
                     End If
                 End If
+
+                bResult = True
             Catch ex As Exception
                 WriteErrorSaveDocumento(ex, cOperazione, cSQL)
             End Try
