@@ -426,7 +426,10 @@ Partial Public Class clsDocumento
                     End If
                 End If
                 Sql &= " sysdate,"
-                If Riga.DestinatarioMerce Is Nothing Then
+                If Riga.DestinatarioMerce Is Nothing AndAlso Me.DestinatarioMerce Is Nothing Then
+                    Sql &= " null,"
+                    Sql &= " null,"
+                ElseIf Riga.DestinatarioMerce Is Nothing Then
                     Sql &= Me.DestinatarioMerce.IdAnagrafica.ToString & ","
                     If Me.TipoDocumento.IdTipoDocumento = 20 Then
                         If Riga.Causale Is Nothing Then
