@@ -313,7 +313,7 @@ Partial Public Class clsDocumento
                                             ' each subrow key ends up with one descriptor holding
                                             ' the running totals.
                                             For Each oRDX As clsRigaDocumento In CType(oListOfRigheTemp.GetByIndex(oListOfRigheTemp.IndexOfKey(cKeyRg)), clsSingleRigaDescriptorRicevuteFatture).RigheDocumento
-                                                oSingleRigaDocumentoFull.RigheDocumento.Add(oRDX)
+                                                oSingleRigaRigaDocumento.RigheDocumento.Add(oRDX)
                                             Next
                                             oSingleRigaRigaDocumento.RigheDocumento.Add(oRigaR)
                                             oListOfRigheTemp.Remove(cKeyRg)
@@ -430,6 +430,7 @@ Public Class clsSingleRigaDescriptorRicevuteFatture
         PercIva = nPercIva
         ValIva = nValIva
         Prezzo = nPrezzo
+        Me.IsVariante = IsVariante
         Me.Articolo = Articolo
         Me.ScalaUdm = ScalaUdm
         Me.ChiaveMinIdGruppoNumRiga = cChiaveMinIdGruppoNumRiga
