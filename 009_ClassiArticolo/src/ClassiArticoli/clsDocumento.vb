@@ -475,8 +475,8 @@ Partial Public Class clsDocumento
         End Get
         Set(ByVal value As Int64)
             ' Both paths change IdZona. An id of 0 or less, or no connection, resets the zone to
-            ' 0. A missing row or a NULL IDZONA keeps the previous zone, and so does any query
-            ' error, because it is swallowed here.
+            ' 0. A missing row or a NULL IDZONA keeps the previous zone. A query error is
+            ' swallowed here and also resets the zone to 0.
             nIdPostazione = value
             Try
                 'recupero anche la zona della postazione di lavoro che me la ritrovo subito pronta
@@ -491,7 +491,7 @@ Partial Public Class clsDocumento
                     nIdZona = 0
                 End If
             Catch ex As Exception
-
+                nIdZona = 0
             End Try
 
         End Set
