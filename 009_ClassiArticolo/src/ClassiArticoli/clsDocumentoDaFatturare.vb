@@ -70,6 +70,7 @@ Public Class clsDocumentoDaFatturare
             End If
             oRecordset.Close()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
