@@ -100,6 +100,7 @@ Public Class clsFasciaOrariaTipoListino
                             oValuta = Nothing
                             oTipoListino = Nothing
                             oIVA = Nothing
+                            nIdArticolo = 0
 
                             'Prendo una per una le info di lettura
                             For Each cInfoSingola In cInfoLettura
@@ -169,6 +170,8 @@ Public Class clsFasciaOrariaTipoListino
 
                                 If nIdArticolo > 0 Then
                                     Me.Articolo = New clsArticolo(nIdArticolo, Me.Connection)
+                                Else
+                                    Me.Articolo = Nothing
                                 End If
 
                                 lFasciaValida = True
