@@ -41,7 +41,7 @@ Public Class clsFunzioneGenericaAssembly
         Try
             oDll = DllAssembly.CreateInstance(TypeAssembly.FullName)
         Catch ex As Exception
-            oDll = Nothing
+            Throw
         End Try
         Return oDll
     End Function
