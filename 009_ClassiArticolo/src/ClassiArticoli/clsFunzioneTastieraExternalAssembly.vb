@@ -117,7 +117,7 @@ Public Class clsFunzioneTastieraExternalAssembly
                 oDataSet.Close()
 
                 'carica file dll principale
-                ret = LoadAssemblyFromFile(CodiceFunzione, FileDll, descrizioneFunz, nIdFunzione)
+                If ret = True Then ret = LoadAssemblyFromFile(CodiceFunzione, FileDll, descrizioneFunz, nIdFunzione)
 
             End If
 
@@ -236,11 +236,12 @@ Public Class clsFunzioneTastieraExternalAssembly
             Try
                 ret2 = ofunzione.Setup(Connection)
             Catch ex As Exception
-
+                ret = False
             End Try
 
             If ret2 = True Then
                 Connection.BeginTransaction()
+                ret = False
                 Try
                     Dim sbBuilder As System.Text.StringBuilder = Nothing
                     Dim oParam As clsParameters = Nothing
@@ -288,10 +289,15 @@ Public Class clsFunzioneTastieraExternalAssembly
                             msDll.Write(b, 0, streamDll.Length)
 
                             Connection.SaveStream("FUNZIONI_EXTERNAL_DLL_FILES", "PACKEG", "CODICE = '" & ofunzione.Codice.Replace("'", "''") & "' AND NOME_DLL = '" & objInfoFileSingle.Name.Replace("'", "''") & "'", msDll)
+                            streamDll.Close()
+                            streamDll.Dispose()
+                            msDll.Close()
+                            msDll.Dispose()
                         Next
                     End If
 
                     Connection.EndTransaction()
+                    ret = True
 
                     Dim streamExe As New IO.FileStream(cFullName, IO.FileMode.Open, System.IO.FileAccess.Read)
                     Dim msExe As New System.IO.MemoryStream
@@ -299,11 +305,14 @@ Public Class clsFunzioneTastieraExternalAssembly
                     streamExe.Read(bExe, 0, streamExe.Length)
                     msExe.Write(bExe, 0, streamExe.Length)
 
-                    Connection.SaveStream("FUNZIONI_EXTERNAL_DLL", "PACKEG", "CODICE = '" & ofunzione.Codice.Replace("'", "''") & "'", msExe)
-                    streamExe.Close()
-                    streamExe.Dispose()
-                    msExe.Close()
-                    msExe.Dispose()
+                    Try
+                        Connection.SaveStream("FUNZIONI_EXTERNAL_DLL", "PACKEG", "CODICE = '" & ofunzione.Codice.Replace("'", "''") & "'", msExe)
+                    Finally
+                        streamExe.Close()
+                        streamExe.Dispose()
+                        msExe.Close()
+                        msExe.Dispose()
+                    End Try
                     If Not aFiles Is Nothing AndAlso aFiles.Length > 0 Then
                         For Each aSingleFile As String In aFiles
                             Dim objInfoFileSingle As New System.IO.FileInfo(aSingleFile)
@@ -338,6 +347,7 @@ Public Class clsFunzioneTastieraExternalAssembly
 
     Public Shared Function CheckDll(ByVal Connection As IConnection) As Boolean
         Dim ret As Boolean = False
+        Dim Fallito As Boolean = False
         Try
             Dim Folder As String = New System.IO.FileInfo(Reflection.Assembly.GetExecutingAssembly.Location).Directory.FullName
 
@@ -389,6 +399,7 @@ Public Class clsFunzioneTastieraExternalAssembly
                         'carica file dll principale
                         If ret = True Then ret = LoadAssemblyFromFile(CodiceFunzione, NomeFileDllPath, descrizioneFunz, nIdFunzione)
                     End If
+                    If ret = False Then Fallito = True
                 End If
 
 
@@ -398,6 +409,7 @@ Public Class clsFunzioneTastieraExternalAssembly
         Catch ex As Exception
             ex.ToString()
         End Try
+        If Fallito = True Then ret = False
         Return ret
     End Function
 End Class
