@@ -49,11 +49,10 @@ Public Class clsFunzioniGenericheCollector
                         File.Delete(cFullName)
                     End If
 
-                    Dim oFSD As New FileStream(cFullName, FileMode.Create, FileAccess.ReadWrite)
-                    Dim oPack() As Byte = oRs.Fields("packeg").Value
-                    oFSD.Write(oPack, 0, oPack.Length)
-                    oFSD.Close()
-                    oFSD.Dispose()
+                    Using oFSD As New FileStream(cFullName, FileMode.Create, FileAccess.ReadWrite)
+                        Dim oPack() As Byte = oRs.Fields("packeg").Value
+                        oFSD.Write(oPack, 0, oPack.Length)
+                    End Using
 
                     lRet = LoadAssemblyFromFile(cCodice, cAzione, cFullName)
                 End If
@@ -159,26 +158,24 @@ Public Class clsFunzioniGenericheCollector
                     oParameters.Add(":pNOME_DLL", oFnGen.NomeDll)
                     oParameters.Add(":pDESCR", oFnGen.Descrizione())
                     Connection.ExecuteNonQuery(sSQL.ToString, oParameters, False)
-                    Connection.EndTransaction()
 
-                    Dim oFS As New System.IO.FileStream(cFullName, IO.FileMode.Open, IO.FileAccess.Read)
-                    Dim oMS As New System.IO.MemoryStream
+                    Using oFS As New System.IO.FileStream(cFullName, IO.FileMode.Open, IO.FileAccess.Read)
+                        Using oMS As New System.IO.MemoryStream
 
-                    Dim buffer(oFS.Length) As Byte
-                    oFS.Read(buffer, 0, oFS.Length)
-                    oMS.Write(buffer, 0, oFS.Length)
+                            Dim buffer(oFS.Length) As Byte
+                            oFS.Read(buffer, 0, oFS.Length)
+                            oMS.Write(buffer, 0, oFS.Length)
 
-                    Connection.SaveStream("FUNZIONI_GENERICHE", "PACKEG", "CODICE = '" & Replace(oFnGen.Codice, "'", "''") & "'", oMS)
-                    oFS.Close()
-                    oFS.Dispose()
-                    oMS.Close()
-                    oMS.Dispose()
+                            Connection.EndTransaction()
+                            Connection.SaveStream("FUNZIONI_GENERICHE", "PACKEG", "CODICE = '" & Replace(oFnGen.Codice, "'", "''") & "'", oMS)
+                        End Using
+                    End Using
                     ret = True
                 Else
                     ret = False
                 End If
             Catch ex As Exception
-
+                ret = False
             End Try
 
             If Not ret Then
@@ -231,6 +228,7 @@ Public Class clsFunzioniGenericheCollector
                 oRs.MoveNext()
             Loop
             oRs.Close()
+            ret = True
 
         Catch ex As Exception
 
