@@ -512,9 +512,9 @@ NextVariazione:
 
                         For Each oArt As clsPromoCheckQta In oCashbackMigliore
                             If oArt.QtaScontata > 0 Then
-                                ' Bounded by the line's whole quantity and by what is left of the
-                                ' total, e.g. with 3 left, a line of 2 takes 2 and leaves 1.
-                                Dim nQtaScontata As Decimal = Math.Min(oArt.Qta, nQtaScontataTot)
+                                ' Bounded by the line's chosen count and by what is left of the
+                                ' total, e.g. with 3 left, a count of 2 takes 2 and leaves 1.
+                                Dim nQtaScontata As Decimal = Math.Min(oArt.QtaScontata, nQtaScontataTot)
                                 nQtaScontataTot = nQtaScontataTot - nQtaScontata
                                 If nQtaScontata > 0 Then
                                     oArt.Qta = nQtaScontata
