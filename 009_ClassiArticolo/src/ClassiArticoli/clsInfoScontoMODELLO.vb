@@ -109,8 +109,8 @@ Public Class clsInfoScontoMODELLO
     End Function
     ''' <summary>
     ''' Returns Nothing when the model id is not found or the header query fails. Errors are
-    ''' swallowed, so if the property query fails after the header was read, the model comes back
-    ''' holding only the properties loaded so far.
+    ''' swallowed, and if the property query fails after the header was read, Nothing is returned
+    ''' as well.
     ''' </summary>
     Public Shared Function GetModello(ByVal Connection As IConnection, ByVal IdModello As Long) As clsInfoScontoMODELLO
         Dim oRet As clsInfoScontoMODELLO = Nothing
@@ -154,13 +154,14 @@ Public Class clsInfoScontoMODELLO
                     oInfoScontoPROPRIETA.NomeCampo = rstModelli.Fields("nome_campo").Value.ToString
                     oInfoScontoPROPRIETA.TipoDato = New clsTipoDato(CType(rstModelli.Fields("idtipo_dato").Value, clsTipoDato.DefTipoDato), Connection)
                     ' ORDINE is the dictionary key, so two rows with the same ORDINE make Add
-                    ' throw. The error is swallowed and loading stops at that row.
+                    ' throw. The error is swallowed and no model is returned.
                     oRet.ListaProprieta.Add(Long.Parse(rstModelli.Fields("ordine").Value.ToString), oInfoScontoPROPRIETA)
                     rstModelli.MoveNext()
                 End While
                 rstModelli.Close()
             End If
         Catch ex As Exception
+            oRet = Nothing
         End Try
         Return oRet
     End Function
