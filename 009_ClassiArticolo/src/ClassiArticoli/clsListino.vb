@@ -79,7 +79,9 @@ Namespace ClassiArticoli
         Public Sub New(ByVal oRecordSetIdPrezzo As IRecordSet, Connection As IConnection)
             oConnection = Connection
             nIdPrezzo = oRecordSetIdPrezzo.Fields("idprezzo").Value
-            oIva = New clsIVA(CLng(oRecordSetIdPrezzo.Fields("idiva").Value), Me.Connection, False)
+            If Not oRecordSetIdPrezzo.Fields("idiva").IsNull Then
+                oIva = New clsIVA(CLng(oRecordSetIdPrezzo.Fields("idiva").Value), Me.Connection, False)
+            End If
 
             InitIdPrezzo(oRecordSetIdPrezzo)
         End Sub
@@ -114,7 +116,9 @@ Namespace ClassiArticoli
             nImponibile = Listino.Netto
             nImporto = Listino.Lordo
             nValIva = Listino.ValIva
-            oIva = New clsIVA(Listino.Iva.IdIva, Connection, False)
+            If Not Listino.Iva Is Nothing Then
+                oIva = New clsIVA(Listino.Iva.IdIva, Connection, False)
+            End If
             nQtaUni = Listino.QtaUni
             nQtaMin = Listino.QtaMin
             nQtaMax = Listino.QtaMax
@@ -763,9 +767,6 @@ Namespace ClassiArticoli
                         cSQL = cSQL + " fine_idprezzo = sysdate"
                         If lDisableIdprezzo Then
                             cSQL = cSQL + " , idstato = 1"
-                            ' Kept in step with the row so the in-memory state matches what was
-                            ' written.
-                            IdStato = 1
                         End If
 
                         cSQL = cSQL + " where idprezzo = " + ":pIDPREZZO"
@@ -790,7 +791,6 @@ Namespace ClassiArticoli
 
                         If lDisableIdprezzo Then
                             cSQL = cSQL + " , idstato = 1"
-                            IdStato = 1
                         End If
 
                         cSQL = cSQL + " where idprezzo = " + ":pIDPREZZO"
@@ -802,6 +802,12 @@ Namespace ClassiArticoli
                         End Try
 
                         oConnection.ExecuteNonQuery(cSQL, oParams, True)
+                    End If
+
+                    If lDisableIdprezzo Then
+                        ' Kept in step with the row so the in-memory state matches what was
+                        ' written.
+                        IdStato = 1
                     End If
 
                     ' Reread so FineIdPrezzo holds the exact stored value, including the sysdate
