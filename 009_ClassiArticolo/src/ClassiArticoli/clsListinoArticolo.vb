@@ -52,9 +52,11 @@ Public Class clsListinoArticolo
     Sub New(ByVal ListinoArticolo As clsListinoArticolo)
         Me.oConnection = ListinoArticolo.Connection
         Me.nIdArticolo = ListinoArticolo.IdArticolo
-        ' The source must have a Sconto, which only InitListinoArticolo or this constructor
-        ' assign. Otherwise this line throws.
-        Me.Sconto = New clsScontoListino(ListinoArticolo.Sconto.IdListino, ListinoArticolo.Sconto.Percentuale, ListinoArticolo.Sconto.Connection)
+        ' Sconto is copied only when the source has one, which only InitListinoArticolo or this
+        ' constructor assign.
+        If ListinoArticolo.Sconto IsNot Nothing Then
+            Me.Sconto = New clsScontoListino(ListinoArticolo.Sconto.IdListino, ListinoArticolo.Sconto.Percentuale, ListinoArticolo.Sconto.Connection)
+        End If
         Me.nIdListino = ListinoArticolo.IdListino
         Me.oTipoListino = New clsTipoListino(ListinoArticolo.TipoListino)
         Me.nIdAnagrafica = ListinoArticolo.IdAnagrafica
