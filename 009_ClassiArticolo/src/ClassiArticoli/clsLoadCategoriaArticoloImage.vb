@@ -27,6 +27,7 @@ Public Class clsLoadCategoriaArticoloImage
     Public Shared Function GetBufferedImages(ByVal IdCategoria As Long, ByVal DataAgg As DateTime) As Image
         Dim oImage As Image = Nothing
 
+        SyncLock oSyncLock
         If oBufferedImages.ContainsKey(IdCategoria) Then
             ' A different date means the category changed. The old entry is dropped and Nothing is
             ' returned, so the caller reloads the image.
@@ -36,17 +37,20 @@ Public Class clsLoadCategoriaArticoloImage
                 oBufferedImages.Remove(IdCategoria)
             End If
         End If
+        End SyncLock
 
         Return oImage
     End Function
 
     Public Shared Sub SetBufferedImages(ByVal IdCategoria As Long, ByVal DataAgg As DateTime, ByVal oImage As Image)
         ' Dictionary.Add throws on an existing key, so the old entry is removed first.
+        SyncLock oSyncLock
         If oBufferedImages.ContainsKey(IdCategoria) Then
             oBufferedImages.Remove(IdCategoria)
         End If
 
         oBufferedImages.Add(IdCategoria, New KeyValuePair(Of DateTime, Image)(DataAgg, oImage))
+        End SyncLock
     End Sub
 
 End Class
