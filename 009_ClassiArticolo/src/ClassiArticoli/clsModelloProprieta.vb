@@ -92,8 +92,8 @@ Public Class clsModelloProprieta
 
             Call LoadModello()
 
-            ' Me is cached whether or not LoadModello found any rows.
-            Call SetModelloOptimized(Table, Me)
+            ' A copy of Me is cached whether or not LoadModello found any rows.
+            Call SetModelloOptimized(Table, Me.Clone)
         Else
             oConnection = Connection
             ' The connection passed in wins; the cached one is used only when none is given.
