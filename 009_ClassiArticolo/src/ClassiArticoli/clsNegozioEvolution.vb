@@ -76,7 +76,7 @@ Public Class clsRegionalSettings
                         Case 0 '"95"
                             cDescOS = "95"
                         Case 10 '"98"
-                            If osInfo.Version.Revision = "2222A" Then '"98SE"
+                            If osInfo.Version.Revision.ToString() = "2222A" Then '"98SE"
                                 cDescOS = "98SE"
                             Else
                                 cDescOS = "98"
