@@ -133,7 +133,7 @@ Public Class clsOffLine
 	End Sub
 	''' <summary>
 	''' Returns True only if the path resolves and every name from GetTablesNames exists as
-	''' &lt;name&gt;.XML directly in that folder.
+	''' &lt;name&gt;.XML in the evolution subfolder of that folder.
 	''' </summary>
 	Public Shared Function CheckExistOfflineDatabaseInternal() As Boolean
 		Dim lRet As Boolean = False
@@ -154,7 +154,7 @@ Public Class clsOffLine
 					' table being checked.
 					frmProgressOffline.Value += 1
 					RaiseEvent CheckOfflineTableEvent()
-					If Not System.IO.File.Exists(cPath & cTabella & ".XML") Then
+					If Not System.IO.File.Exists(cPath & "evolution\" & cTabella & ".XML") Then
 						cLastmessage = "Impossibile trovare la tabella " & cTabella
 						RaiseEvent CheckOfflineTableEvent()
 						lRet = False
