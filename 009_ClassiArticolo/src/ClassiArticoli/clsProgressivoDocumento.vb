@@ -150,6 +150,12 @@ Public Class clsProgressivoDocumento
       End If
 
     Catch ex As Exception
+      If TransactionInProgress = False Then
+        Try
+          Connection.RollBack()
+        Catch
+        End Try
+      End If
     End Try
   End Function
   ''' <summary>
@@ -221,6 +227,12 @@ Public Class clsProgressivoDocumento
       End If
 
     Catch ex As Exception
+      If TransactionInProgres = False Then
+        Try
+          Connection.RollBack()
+        Catch
+        End Try
+      End If
     End Try
   End Function
   ''' <summary>
@@ -401,9 +413,9 @@ Public Class clsProgressivoDocumento
           oPar.Add(":pRIFERIMENTO", cRiferimento)
           Connection.ExecuteNonQuery(cSql, oPar)
         End If
-        ' The stored counter is raised only when the manual one is beyond the next value. With
+        ' The stored counter is raised only when the manual one is at or beyond the next value. With
         ' stored 10 (read 11), a manual 15 sets it to 15 and a manual 8 leaves it unchanged.
-        If nContatoreLettoDaTabella < Contatore Then
+        If nContatoreLettoDaTabella <= Contatore Then
           'aggiorno il progressivo nella tabella PROGRESSIVI_DOCUMENTI
           SetProgressivoDocumento(Connection, TransactionInProgres, IdTipDoc, Contatore, 0)
         End If
