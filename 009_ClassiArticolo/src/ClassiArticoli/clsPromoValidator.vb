@@ -175,8 +175,7 @@ Namespace ClassiArticoli
 
         ''' <summary>
         ''' Editor variant: it also marks archived promos, and keeps category details as categories
-        ''' instead of expanding them. Like GetPromoValidator, it returns Nothing on an empty result
-        ''' or on any failure.
+        ''' instead of expanding them. It returns Nothing on an empty result or on any failure.
         ''' </summary>
         Public Shared Function GetPromoValidatorEditor(ByVal Connection As IConnection, ByVal lSoloPromoAttive As Boolean) As clsPromoValidator
 
@@ -280,8 +279,8 @@ Namespace ClassiArticoli
 
         ''' <summary>
         ''' Builds one clsPromo per IDPROMO and one clsGruppoPromo per group, with category promos
-        ''' already expanded to their articles. It returns Nothing when the query yields no rows or
-        ''' when any step throws, never a partly filled validator.
+        ''' already expanded to their articles. It returns Nothing when the query yields no rows; when
+        ''' any step throws, the exception reaches the caller, never a partly filled validator.
         ''' </summary>
         Public Shared Function GetPromoValidator(ByVal Connection As IConnection, ByVal lSoloPromoAttive As Boolean) As clsPromoValidator
 
@@ -383,6 +382,7 @@ Namespace ClassiArticoli
                 oPromoValidator = oTmpPromoValidator
 
             Catch ex As Exception
+                Throw
             End Try
 
 
