@@ -294,8 +294,8 @@ Namespace ClassiArticoli
                 ' This is the unit gross cost times the pack size, and the pack size also counts
                 ' as at least 1. Example: IMPORTO 12, QTA_UNI 6 and QTA_CONFEZIONE 4 give 8.
                 oSBFields.Append(" (LISTINO.IMPORTO / GREATEST (1, NVL (QTA_UNI, 0))) * GREATEST (1, NVL (ARTICOLI.QTA_CONFEZIONE, 0)) AS COSTO_LORDO_CONFEZIONE,")
-                oSBFields.Append(" (LISTINO.IMPONIBILE / GREATEST (1, NVL (QTA_UNI, 0))) AS COSTO_NETTO_CONFEZIONE,")
-                oSBFields.Append(" (LISTINO.VAL_IVA / GREATEST (1, NVL (QTA_UNI, 0))) AS VAL_IVA_CONFEZIONE")
+                oSBFields.Append(" (LISTINO.IMPONIBILE / GREATEST (1, NVL (QTA_UNI, 0))) * GREATEST (1, NVL (ARTICOLI.QTA_CONFEZIONE, 0)) AS COSTO_NETTO_CONFEZIONE,")
+                oSBFields.Append(" (LISTINO.VAL_IVA / GREATEST (1, NVL (QTA_UNI, 0))) * GREATEST (1, NVL (ARTICOLI.QTA_CONFEZIONE, 0)) AS VAL_IVA_CONFEZIONE")
                 oSBFields.Append(" FROM ")
                 oSBFields.Append(" V_RICERCA_ARTICOLI,")
                 oSBFields.Append(" ARTICOLI,")
@@ -480,8 +480,8 @@ Namespace ClassiArticoli
                 oSBFields.Append(" LISTINO.IMPONIBILE / GREATEST(1, NVL(QTA_UNI, 0)) AS COSTO_NETTO_UNITARIO,    ")
                 oSBFields.Append(" LISTINO.VAL_IVA / GREATEST(1, NVL(QTA_UNI, 0)) AS VAL_IVA_UNITARIA,")
                 oSBFields.Append(" (LISTINO.IMPORTO / GREATEST(1, NVL(QTA_UNI, 0))) * GREATEST(1, NVL(ARTICOLI.QTA_CONFEZIONE, 0)) AS COSTO_LORDO_CONFEZIONE,")
-                oSBFields.Append(" (LISTINO.IMPONIBILE / GREATEST(1, NVL(QTA_UNI, 0))) AS COSTO_NETTO_CONFEZIONE,    ")
-                oSBFields.Append(" (LISTINO.VAL_IVA / GREATEST(1, NVL(QTA_UNI, 0))) AS VAL_IVA_CONFEZIONE")
+                oSBFields.Append(" (LISTINO.IMPONIBILE / GREATEST(1, NVL(QTA_UNI, 0))) * GREATEST(1, NVL(ARTICOLI.QTA_CONFEZIONE, 0)) AS COSTO_NETTO_CONFEZIONE,    ")
+                oSBFields.Append(" (LISTINO.VAL_IVA / GREATEST(1, NVL(QTA_UNI, 0))) * GREATEST(1, NVL(ARTICOLI.QTA_CONFEZIONE, 0)) AS VAL_IVA_CONFEZIONE")
                 oSBFields.Append(" FROM")
                 ' Branch, supplier and article are tied through FORNITORI_ABITUALI_FILIALI. An
                 ' article therefore shows up for a branch only through a supplier listed there.
@@ -2626,6 +2626,7 @@ Namespace ClassiArticoli
                                     oCounterProprieta.IndexValue = 1
                                 End If
                             Next
+                            nIndexProp = ListaCounterProprieta.Count
                         Else
                             Exit While
                         End If
