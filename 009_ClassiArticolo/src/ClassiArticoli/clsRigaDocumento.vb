@@ -942,9 +942,10 @@ Public Class clsRigaDocumento
 
     ''' <summary>
     ''' Looks up the price for article, price-list type and currency and stores it in oListino
-    ''' directly. This bypasses the Listino setter, so ValSconto is not recomputed. Returns True
-    ''' whenever the query ran, even if no price was found, and False only when the connection does
-    ''' not open or an error occurs. Opens the connection if needed and leaves it open.
+    ''' directly. This bypasses the Listino setter, so ValSconto is recomputed only when percentage
+    ''' discounts are set. Returns True whenever the query ran, even if no price was found, and
+    ''' False only when the connection does not open or an error occurs. Opens the connection if
+    ''' needed and leaves it open.
     ''' </summary>
     Private Function InitListino(Optional ByVal nPrezzoLordo As Decimal = 0, Optional ByVal AnchePrezziPassatiDisabilitati As Boolean = False, Optional ByVal IdAnagraficaPassato As Long = -1) As Boolean
         Dim bRes As Boolean = False
@@ -1020,6 +1021,8 @@ Public Class clsRigaDocumento
                         oListino = Articolo.GetCreateIDPrezzoVariabile(nPrezzoLordo, oTipoListino.IdTipoListino, Valuta.IdValuta,
                                                                        Connection)
                     End If
+
+                    If PercIdSconto + PercSconto1 + PercSconto2 > 0 Then RicalcValSconto()
 
                     oRs.Close()
 
@@ -1203,12 +1206,13 @@ Public Class clsRigaDocumento
 
 #Region " Helper Priradex Web "
     ''' <summary>
-    ''' The constructor call needs Listino to be set and runs InitListino. Most fields are then
-    ''' overwritten with objects rebuilt from their ids. QtaScontata, Nota, ListFunzioni,
-    ''' RifRigaFiscalizzata, DaStampare, Fiscalizzata and DescFiscale are not carried over.
+    ''' The constructor call runs InitListino, with the row's own price-list type when Listino is
+    ''' not set. Most fields are then overwritten with objects rebuilt from their ids. QtaScontata,
+    ''' Nota, ListFunzioni, RifRigaFiscalizzata, DaStampare, Fiscalizzata and DescFiscale are not
+    ''' carried over.
     ''' </summary>
     Public Function Clone() As clsRigaDocumento
-        Dim oRes As New clsRigaDocumento(Me.Articolo, Me.Valuta, Me.Listino.TipoListino, Me.Qta, Me.Connection, 0)
+        Dim oRes As New clsRigaDocumento(Me.Articolo, Me.Valuta, If(Me.Listino IsNot Nothing, Me.Listino.TipoListino, oTipoListino), Me.Qta, Me.Connection, 0)
 
         oRes.oConnection = Me.Connection
         oRes.nIdDoc = Me.IdDoc
