@@ -376,7 +376,7 @@ Public Class clsScontoDocumentoPerAliquota
     End Property
     Public ReadOnly Property TotaleIvaScontata As Decimal
         Get
-            Return TotaleImponibileScontato - TotaleScontoNetto
+            Return ValIva - TotaleValoreIvaSconto
         End Get
     End Property
     Public ReadOnly Property TotaleValoreIvaSconto As Decimal
