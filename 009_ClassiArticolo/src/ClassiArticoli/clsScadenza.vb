@@ -36,7 +36,7 @@ Public Class clsScadenza
             oRs.Close()
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
@@ -53,7 +53,7 @@ Public Class clsScadenza
             End While
             oRs.Close()
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -145,7 +145,7 @@ Public Class clsScadenza
             End If
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
@@ -358,7 +358,9 @@ Public Class clsModPagProviderAssembly
                 End While
                 oRsDll.Close()
 
-                bRet = LoadAssemblyFromFile(CodiceProvider, cNomeDllToLoad)
+                If bRet = True Then
+                    bRet = LoadAssemblyFromFile(CodiceProvider, cNomeDllToLoad)
+                End If
 
             End If
         Catch ex As Exception
@@ -575,6 +577,12 @@ Public Class clsModPagProviderAssembly
 
                             Connection.SaveStream("MODPAG_PROVIDERS_FILES", "PACKEG", "CODICE = '" & oModPagProvider.Codice.Replace("'", "''") & "' AND NOME_DLL = '" & oNewFileInfo.Name.Replace("'", "''") & "'", oMemoryStreamFile)
                             'Fine spostamento blob
+
+                            oFileStreamFile.Close()
+                            oFileStreamFile.Dispose()
+
+                            oMemoryStreamFile.Close()
+                            oMemoryStreamFile.Dispose()
                         Next
 
                     End If
@@ -648,7 +656,7 @@ Public Class clsModPagProviderAssembly
                     bRet = False
                 End If
             Catch ex As Exception
-
+                bRet = False
             End Try
 
             If bRet = False Then
@@ -677,8 +685,10 @@ Public Class clsModPagProviderAssembly
             sb.Append(" ORDER BY MODPAG_PROVIDERS.CODICE")
 
             Dim oRs As IRecordSet = Connection.ExecuteQuery(sb.ToString, New clsParameters(":pIDPOSTAZIONE", IdPostazione))
+            Dim bEsito As Boolean = True
             While oRs.EOF = False
                 Dim cCodice As Object = oRs.Fields("codice").Value.ToString
+                bRet = True
                 'Cerchiamo nella cartella se c'è la dll codice.dll:
                 If GetDllAssembly(CStr(cCodice)) Is Nothing Then
                     '---------------------------------------------------
@@ -722,9 +732,11 @@ Public Class clsModPagProviderAssembly
                     '---------------------------------------------------
 
                 End If
+                bEsito = bEsito AndAlso bRet
                 oRs.MoveNext()
             End While
             oRs.Close()
+            bRet = bRet AndAlso bEsito
 
 
         Catch ex As Exception
