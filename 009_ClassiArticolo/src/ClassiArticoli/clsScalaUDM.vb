@@ -97,6 +97,7 @@ Public Class clsScalaUDM
             Me.Connection = oScala.oCon
             cDescr = oScala.cDescr
             cSigla = oScala.cSigla
+            cCodExtern = oScala.cCodExtern
         End If
 
     End Sub
@@ -125,6 +126,7 @@ Public Class clsScalaUDM
             Me.Connection = oScala.oCon
             cDescr = oScala.cDescr
             cSigla = oScala.cSigla
+            cCodExtern = oScala.cCodExtern
         End If
     End Sub
     ''' <summary>
