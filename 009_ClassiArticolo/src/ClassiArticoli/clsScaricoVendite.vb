@@ -241,7 +241,8 @@ Public Class clsScaricoVendite
   ''' <summary>
   ''' Rebuilds every work table from scratch, and the order matters. Purging ROOT comes before the
   ''' orphan delete on ARTICOLI, and the document, causal and inventory snapshots must exist before
-  ''' GetQueryScaricoVendite joins them. Callers ignore the return value.
+  ''' GetQueryScaricoVendite joins them. Returns True only when every step succeeded; CreateNewScarico
+  ''' uses it to commit or roll back, and ExistVenditeDaScaricare ignores it.
   ''' </summary>
   Private Function CreateVenditeDaScaricare() As Boolean
     Dim lReturn As Boolean = False
@@ -422,6 +423,8 @@ Public Class clsScaricoVendite
 
         oConnection.ExecuteNonQuery(sSQL, False)
       End With
+
+      lReturn = True
     Catch ex As Exception
 
     End Try
@@ -557,9 +560,11 @@ Public Class clsScaricoVendite
         Try
           oConnection.BeginTransaction()
 
-          Call CreateVenditeDaScaricare()
-
-          oConnection.EndTransaction()
+          If CreateVenditeDaScaricare() Then
+            oConnection.EndTransaction()
+          Else
+            oConnection.RollBack()
+          End If
         Catch ex As Exception
           ' A failed preparation is rolled back and the run continues with whatever the work
           ' tables then hold.
@@ -914,7 +919,7 @@ Public Class clsScaricoVendite
               sSQL = sSQL & " " & oRS.Fields("idmitt").Value.ToString() & ","
               sSQL = sSQL & " " & nIdCatGiacenza.ToString() & ","
               sSQL = sSQL & " " & oRS.Fields("idarticolo").Value.ToString() & ","
-              sSQL = sSQL & " " & oRS.Fields("idseriale").Value & ","
+              sSQL = sSQL & " " & If(oRS.Fields("idseriale").IsNull, "null", oRS.Fields("idseriale").Value.ToString()) & ","
               ' The quantity is formatted with the current culture, so a decimal comma is turned
               ' into a dot for the SQL literal. For example, 1,5 becomes 1.5.
               sSQL = sSQL & " " & oRS.Fields("qta_articolo").Value.ToString().Replace(",", ".") & ","
@@ -922,8 +927,8 @@ Public Class clsScaricoVendite
               sSQL = sSQL & " " & oRS.Fields("scala_udm_articolo").Value.ToString() & ","
               sSQL = sSQL & " sysdate, "
               sSQL = sSQL & " null,"
-              sSQL = sSQL & " " & oRS.Fields("iddistinta").Value.ToString() & ","
-              sSQL = sSQL & " " & oRS.Fields("riga_distinta").Value.ToString()
+              sSQL = sSQL & " " & If(oRS.Fields("iddistinta").IsNull, "null", oRS.Fields("iddistinta").Value.ToString()) & ","
+              sSQL = sSQL & " " & If(oRS.Fields("riga_distinta").IsNull, "null", oRS.Fields("riga_distinta").Value.ToString())
               sSQL = sSQL & " )"
 
               nIdMov = Convert.ToInt64(oConnection.ExecuteNonQuery(sSQL, "IDMOV", False))
@@ -1139,6 +1144,7 @@ Public Class clsScaricoVendite
         Catch ex As Exception
           ' Only the batch still open is rolled back.
           oConnection.RollBack()
+          lReturn = False
 
           ClassiInterfaccia.BoxMsgBox.Message("Errore durante lo scarico. Operazione Annullata." & vbCrLf & _
                       "Dettagli: " & ex.ToString(), MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
@@ -1241,6 +1247,8 @@ Public Class clsScaricoVendite
         oConnection.ExecuteNonQuery(sSQL, False)
 
         oConnection.ExecuteNonQuery("commit", False)
+
+        lReturn = True
       End If
 
       oRS.Close()
