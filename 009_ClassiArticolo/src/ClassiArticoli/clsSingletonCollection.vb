@@ -31,9 +31,11 @@ Public Class clsSingletonCollection
 	''' <remarks></remarks>
 	Public Shared Sub Reset(ByVal ObjectId As String)
 		' Drops one group, so the next read of CollectionObject recreates it empty.
-		While Cols.Contains(ObjectId)
-			Cols.Remove(ObjectId)
-		End While
+		SyncLock Lock
+			While Cols.Contains(ObjectId)
+				Cols.Remove(ObjectId)
+			End While
+		End SyncLock
 	End Sub
 
 	''' <summary>
@@ -89,17 +91,19 @@ Public Class clsSingletonCollection
 			End SyncLock
 		End Get
 		Set(ByVal value As SortedList)
-			If Cols Is Nothing Then
-				Cols = New SortedList
-			End If
-			' Replaces the whole group for this key, and the objects previously stored under it
-			' are dropped.
-			If Cols.Contains(Key) Then
-				Cols.Remove(Key)
-				Cols.Add(Key, value)
-			Else
-				Cols.Add(Key, value)
-			End If
+			SyncLock Lock
+				If Cols Is Nothing Then
+					Cols = New SortedList
+				End If
+				' Replaces the whole group for this key, and the objects previously stored under it
+				' are dropped.
+				If Cols.Contains(Key) Then
+					Cols.Remove(Key)
+					Cols.Add(Key, value)
+				Else
+					Cols.Add(Key, value)
+				End If
+			End SyncLock
 		End Set
 	End Property
 
@@ -119,13 +123,15 @@ Public Class clsSingletonCollection
 			End If
 		End Get
 		Set(ByVal value As Object)
-			Dim Coll As SortedList = CollectionObject(Key)
-			If Coll.Contains(ObjectId) Then
-				Coll.Remove(ObjectId)
-				Coll.Add(ObjectId, value)
-			Else
-				Coll.Add(ObjectId, value)
-			End If
+			SyncLock Lock
+				Dim Coll As SortedList = CollectionObject(Key)
+				If Coll.Contains(ObjectId) Then
+					Coll.Remove(ObjectId)
+					Coll.Add(ObjectId, value)
+				Else
+					Coll.Add(ObjectId, value)
+				End If
+			End SyncLock
 		End Set
 	End Property
 
