@@ -199,7 +199,7 @@ Namespace ClassiArticoli
 
 
             Catch ex As Exception
-
+                Throw
             End Try
 
         End Sub
