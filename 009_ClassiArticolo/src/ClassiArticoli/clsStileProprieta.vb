@@ -183,11 +183,11 @@ Namespace ClassiArticoli
                         End If
 
                         If Not oRs.Fields("fore_color").IsNull Then
-                            Me.ForeColor = oRs.Fields("fore_color").Value
+                            Me.ForeColor = Color.FromArgb(CInt(oRs.Fields("fore_color").Value))
                         End If
 
                         If Not oRs.Fields("back_color").IsNull Then
-                            Me.BackColor = oRs.Fields("back_color").Value
+                            Me.BackColor = Color.FromArgb(CInt(oRs.Fields("back_color").Value))
                         End If
                         ' The font parts restart from Tahoma 10 regular for each of the three
                         ' fonts. A name, size or flag read for one font never carries into the
@@ -237,11 +237,11 @@ Namespace ClassiArticoli
                         End If
 
                         If Not oRs.Fields("desc_fore_color").IsNull Then
-                            Me.DescForeColor = oRs.Fields("desc_fore_color").Value
+                            Me.DescForeColor = Color.FromArgb(CInt(oRs.Fields("desc_fore_color").Value))
                         End If
 
                         If Not oRs.Fields("desc_back_color").IsNull Then
-                            Me.DescBackColor = oRs.Fields("desc_back_color").Value
+                            Me.DescBackColor = Color.FromArgb(CInt(oRs.Fields("desc_back_color").Value))
                         End If
                         ' Same restart for the Desc font, independent of what the first font read.
                         oFontName = "Tahoma" : nFontSize = 10 : oFontStyle = FontStyle.Regular
@@ -283,11 +283,11 @@ Namespace ClassiArticoli
                         End If
 
                         If Not oRs.Fields("control_fore_color").IsNull Then
-                            Me.InputControlForeColor = oRs.Fields("control_fore_color").Value
+                            Me.InputControlForeColor = Color.FromArgb(CInt(oRs.Fields("control_fore_color").Value))
                         End If
 
                         If Not oRs.Fields("control_back_color").IsNull Then
-                            Me.InputControlBackColor = oRs.Fields("control_back_color").Value
+                            Me.InputControlBackColor = Color.FromArgb(CInt(oRs.Fields("control_back_color").Value))
                         End If
                         ' Same restart for the input control font, independent of the two fonts
                         ' before it.
@@ -408,8 +408,8 @@ Namespace ClassiArticoli
                         cQuery += Me.Height.ToString.Replace(",", ".") & ","
                         cQuery += Me.Left.ToString.Replace(",", ".") & ","
                         cQuery += Me.Top.ToString.Replace(",", ".") & ","
-                        cQuery += Me.ForeColor.ToString.Replace(",", ".") & ","
-                        cQuery += Me.BackColor.ToString.Replace(",", ".") & ","
+                        cQuery += Me.ForeColor.ToArgb.ToString & ","
+                        cQuery += Me.BackColor.ToArgb.ToString & ","
                         ' Quotes are doubled inside text literals, so a value a'b is written as
                         ' 'a''b'.
                         cQuery += "'" & Me.Font.Name.Replace("'", "''") & "',"
@@ -421,8 +421,8 @@ Namespace ClassiArticoli
                         cQuery += Me.DescHeight.ToString.Replace(",", ".") & ","
                         cQuery += Me.DescLeft.ToString.Replace(",", ".") & ","
                         cQuery += Me.DescTop.ToString.Replace(",", ".") & ","
-                        cQuery += Me.DescForeColor.ToString.Replace(",", ".") & ","
-                        cQuery += Me.DescBackColor.ToString.Replace(",", ".") & ","
+                        cQuery += Me.DescForeColor.ToArgb.ToString & ","
+                        cQuery += Me.DescBackColor.ToArgb.ToString & ","
                         cQuery += "'" & Me.DescFont.Name.Replace("'", "''") & "',"
                         cQuery += Me.DescFont.Size.ToString.Replace(",", ".") & ","
                         cQuery += IIf(Me.DescFont.Bold, "1", "0") & ","
@@ -437,8 +437,8 @@ Namespace ClassiArticoli
                         cQuery += Me.InputControlHeight.ToString.Replace(",", ".") & ","
                         cQuery += Me.InputControlLeft.ToString.Replace(",", ".") & ","
                         cQuery += Me.InputControlTop.ToString.Replace(",", ".") & ","
-                        cQuery += Me.InputControlForeColor.ToString.Replace(",", ".") & ","
-                        cQuery += Me.InputControlBackColor.ToString.Replace(",", ".") & ","
+                        cQuery += Me.InputControlForeColor.ToArgb.ToString & ","
+                        cQuery += Me.InputControlBackColor.ToArgb.ToString & ","
                         cQuery += "'" & Me.InputControlFont.Name.Replace("'", "''") & "',"
                         cQuery += Me.InputControlFont.Size.ToString.Replace(",", ".") & ","
                         cQuery += IIf(Me.InputControlFont.Bold, "1", "0") & ","
@@ -456,8 +456,8 @@ Namespace ClassiArticoli
                         cQuery += " height = " & Me.Height.ToString.Replace(",", ".") & ","
                         cQuery += " left = " & Me.Left.ToString.Replace(",", ".") & ","
                         cQuery += " top = " & Me.Top.ToString.Replace(",", ".") & ","
-                        cQuery += " fore_color = " & Me.ForeColor.ToString.Replace(",", ".") & ","
-                        cQuery += " back_color = " & Me.BackColor.ToString.Replace(",", ".") & ","
+                        cQuery += " fore_color = " & Me.ForeColor.ToArgb.ToString & ","
+                        cQuery += " back_color = " & Me.BackColor.ToArgb.ToString & ","
                         cQuery += " font_name = '" & Me.Font.Name.Replace("'", "''") & "',"
                         cQuery += " font_size = " & Me.Font.Size.ToString.Replace(",", ".") & ","
                         cQuery += " font_bold = " & IIf(Me.Font.Bold, "1", "0") & ","
@@ -467,8 +467,8 @@ Namespace ClassiArticoli
                         cQuery += " desc_height = " & Me.DescHeight.ToString.Replace(",", ".") & ","
                         cQuery += " desc_left = " & Me.DescLeft.ToString.Replace(",", ".") & ","
                         cQuery += " desc_top = " & Me.DescTop.ToString.Replace(",", ".") & ","
-                        cQuery += " desc_fore_color = " & Me.DescForeColor.ToString.Replace(",", ".") & ","
-                        cQuery += " desc_back_color = " & Me.DescBackColor.ToString.Replace(",", ".") & ","
+                        cQuery += " desc_fore_color = " & Me.DescForeColor.ToArgb.ToString & ","
+                        cQuery += " desc_back_color = " & Me.DescBackColor.ToArgb.ToString & ","
                         cQuery += " desc_font_name = '" & Me.DescFont.Name.Replace("'", "''") & "',"
                         cQuery += " desc_font_size = " & Me.DescFont.Size.ToString.Replace(",", ".") & ","
                         cQuery += " desc_font_bold = " & IIf(Me.DescFont.Bold, "1", "0") & ","
@@ -481,8 +481,8 @@ Namespace ClassiArticoli
                         cQuery += " control_height = " & Me.InputControlHeight.ToString.Replace(",", ".") & ","
                         cQuery += " control_left = " & Me.InputControlLeft.ToString.Replace(",", ".") & ","
                         cQuery += " control_top = " & Me.InputControlTop.ToString.Replace(",", ".") & ","
-                        cQuery += " control_fore_color = " & Me.InputControlForeColor.ToString.Replace(",", ".") & ","
-                        cQuery += " control_back_color = " & Me.InputControlBackColor.ToString.Replace(",", ".") & ","
+                        cQuery += " control_fore_color = " & Me.InputControlForeColor.ToArgb.ToString & ","
+                        cQuery += " control_back_color = " & Me.InputControlBackColor.ToArgb.ToString & ","
                         cQuery += " control_font_name = '" & Me.InputControlFont.Name.Replace("'", "''") & "',"
                         cQuery += " control_font_size = " & Me.InputControlFont.Size.ToString.Replace(",", ".") & ","
                         cQuery += " control_font_bold = " & IIf(Me.InputControlFont.Bold, "1", "0") & ","
@@ -803,22 +803,21 @@ Namespace ClassiArticoli
 
         Public ReadOnly Property IsMaskOnlyAplha() As Boolean
             Get
-                ' Not applies to the first test only, so the result is True when Format lacks "?"
-                ' or contains "L". An empty Format gives True. The two properties below have the
-                ' same shape.
-                Return Not Me.Format.Contains("?") OrElse Me.Format.Contains("L")
+                ' The result is True when Format contains "?" or "L". An empty Format gives False.
+                ' The two properties below have the same shape.
+                Return Me.Format.Contains("?") OrElse Me.Format.Contains("L")
             End Get
         End Property
 
         Public ReadOnly Property IsMaskOnlyNumber() As Boolean
             Get
-                Return Not Me.Format.Contains("9") OrElse Me.Format.Contains("0")
+                Return Me.Format.Contains("9") OrElse Me.Format.Contains("0")
             End Get
         End Property
 
         Public ReadOnly Property IsMaskAlphaNumeric() As Boolean
             Get
-                Return Not Me.Format.Contains("A") OrElse Me.Format.Contains("&")
+                Return Me.Format.Contains("A") OrElse Me.Format.Contains("&")
             End Get
         End Property
 
