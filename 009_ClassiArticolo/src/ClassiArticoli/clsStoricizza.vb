@@ -620,6 +620,7 @@ Public Class clsStoricizza
                 If lChiave Then
                     RaiseEvent StoricizzazioneMessageChanged(Me, "Conferma Definitiva...")
                     Connection.EndTransaction()
+                    lRet = True
                 Else
                     RaiseEvent StoricizzazioneMessageChanged(Me, "Annullo Operazioni...")
                     Connection.RollBack()
