@@ -73,11 +73,12 @@ Public Class clsTaxFreeProviderAssembly
                     If IO.File.Exists(NomeFileDllPath) = True Then
                         IO.File.Delete(NomeFileDllPath)
                     End If
-                    Dim oStreamDll As New IO.FileStream(NomeFileDllPath, IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
-                    Dim oBytes As Byte() = oDataSet.Fields("packeg").Value
-                    oStreamDll.Write(oBytes, 0, oBytes.Length)
-                    oStreamDll.Close()
-                    oStreamDll.Dispose()
+                    Using oStreamDll As New IO.FileStream(NomeFileDllPath, IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
+                        Dim oBytes As Byte() = oDataSet.Fields("packeg").Value
+                        oStreamDll.Write(oBytes, 0, oBytes.Length)
+                        oStreamDll.Close()
+                        oStreamDll.Dispose()
+                    End Using
                     Trovato = True
                 End If
             End If
@@ -95,11 +96,12 @@ Public Class clsTaxFreeProviderAssembly
                     If IO.File.Exists(NomeFileDllPath) = True Then
                         IO.File.Delete(NomeFileDllPath)
                     End If
-                    Dim oStreamDll As New IO.FileStream(NomeFileDllPath, IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
-                    Dim oBytes As Byte() = oDataSet.Fields("packeg").Value
-                    oStreamDll.Write(oBytes, 0, oBytes.Length)
-                    oStreamDll.Close()
-                    oStreamDll.Dispose()
+                    Using oStreamDll As New IO.FileStream(NomeFileDllPath, IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
+                        Dim oBytes As Byte() = oDataSet.Fields("packeg").Value
+                        oStreamDll.Write(oBytes, 0, oBytes.Length)
+                        oStreamDll.Close()
+                        oStreamDll.Dispose()
+                    End Using
 
                     If NomeFileDllPath.Trim.ToUpper.EndsWith(".DLL") = True Then
                         ret = LoadAssemblyFromFileUnsafe(NomeFileDllPath)
@@ -110,7 +112,7 @@ Public Class clsTaxFreeProviderAssembly
                 oDataSet.Close()
 
                 'carica file dll principale
-                ret = LoadAssemblyFromFile(CodiceProvider, FileDll)
+                If ret = True Then ret = LoadAssemblyFromFile(CodiceProvider, FileDll)
 
             End If
         Catch ex As Exception
@@ -238,6 +240,8 @@ Public Class clsTaxFreeProviderAssembly
                         'carica file dll principale
                         If ret = True Then ret = LoadAssemblyFromFile(CodiceProvider, NomeFileDllPath)
                     End If
+                Else
+                    ret = True
                 End If
 
 
