@@ -58,6 +58,7 @@ Public Class clsTicketDaFatturare
             End If
             oRecordset.Close()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
