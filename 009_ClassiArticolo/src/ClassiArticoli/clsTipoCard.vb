@@ -172,6 +172,7 @@ Namespace ClassiArticoli
       TipiCardOptimizer.Add(IdTipoCard, Me)
      End If
     Catch ex As Exception
+     Throw
     End Try
    End If
 
@@ -204,6 +205,7 @@ Namespace ClassiArticoli
     End If
 
    Catch ex As Exception
+    Return
    End Try
 
    ' The result is recorded even when it is Nothing.
