@@ -16,6 +16,7 @@ Public Class clsTipoDocumento
     Private oTipoGiacenza As clsTipoGiacenza
     Private oCondPag As clsCondPag
     Private lBarCodeEnabled As Boolean = False
+    Private lInitOk As Boolean = False
 
     Sub New(ByVal IdTipoDocumento As Long, ByVal Connection As IConnection)
 
@@ -34,9 +35,9 @@ Public Class clsTipoDocumento
             Me.Connection = Connection
             InitTipoDocumento()
             ' The cache entry is this instance itself, registered only after InitTipoDocumento has
-            ' filled it. Later instances with the same id copy from it through Clone, so changes
-            ' made later to this first instance reach every instance built afterwards.
-            clsSingletonCollection.Objects("TIPO_DOCUMENTO", IdTipoDocumento.ToString) = Me
+            ' filled it without error. Later instances with the same id copy from it through Clone,
+            ' so changes made later to this first instance reach every instance built afterwards.
+            If lInitOk Then clsSingletonCollection.Objects("TIPO_DOCUMENTO", IdTipoDocumento.ToString) = Me
         Else
             ' Here the field is assigned directly, so the connection is not opened on this path.
             oConnection = Connection
@@ -242,6 +243,7 @@ Public Class clsTipoDocumento
 
             End If
             oRec.Close()
+            lInitOk = True
 
         Catch ex As System.Exception
 
@@ -448,6 +450,11 @@ Public Class clsTipoDocumento
                             cSql &= " idcond_pag <> " & nIdCondPag
                             cSql &= " or "
                             cSql &= " idmodello <> " & nIdModello
+                            cSql &= " or descr is null"
+                            cSql &= " or idcausale is null"
+                            cSql &= " or idtipo_giacenza is null"
+                            cSql &= " or idcond_pag is null"
+                            cSql &= " or idmodello is null"
                             cSql &= " )"
                             Connection.ExecuteNonQuery(cSql, False)
                             ' Each statement is committed on its own, so the types already written
@@ -487,6 +494,7 @@ Public Class clsTipoDocumento
 
             Next
             'stati documenti
+            Dim lTriggerDisabilitato As Boolean = False
             Try
                 Dim oStatiDocumento As New Collection
                 Dim cDescrStato As String = ""
@@ -510,17 +518,18 @@ Public Class clsTipoDocumento
                     ' States are only inserted when missing. An existing state row is never
                     ' compared or updated.
                     If oRec.EOF Then
-                        ' The trigger is disabled just for this insert and enabled again straight
-                        ' after it.
-                        cSql = "alter trigger trg_stato_documenti disable"
-                        Connection.ExecuteNonQuery(cSql, False)
+                        ' The trigger is disabled before the first insert, while nothing is pending
+                        ' yet, and enabled again once the transaction has ended.
+                        If Not lTriggerDisabilitato Then
+                            cSql = "alter trigger trg_stato_documenti disable"
+                            Connection.ExecuteNonQuery(cSql, False)
+                            lTriggerDisabilitato = True
+                        End If
                         cSql = "insert into stato_documenti (idstato, descr, idstato_riga, idattr, data_ins, data_agg)"
                         cSql &= " values"
                         ' The row is stamped with the database's sysdate for both insert and
                         ' update dates.
                         cSql &= " (" & oStato & ", '" & cDescrStato.Replace("'", "''") & "', 0, 2, sysdate, sysdate)"
-                        Connection.ExecuteNonQuery(cSql, False)
-                        cSql = "alter trigger trg_stato_documenti enable"
                         Connection.ExecuteNonQuery(cSql, False)
                     End If
                     oRec.Close()
@@ -528,6 +537,13 @@ Public Class clsTipoDocumento
                 Connection.EndTransaction()
             Catch ex As System.Exception
                 Connection.RollBack()
+            End Try
+            Try
+                If lTriggerDisabilitato Then
+                    cSql = "alter trigger trg_stato_documenti enable"
+                    Connection.ExecuteNonQuery(cSql, False)
+                End If
+            Catch ex As System.Exception
             End Try
             'Causali
             Try
