@@ -130,7 +130,7 @@ Public Class clsTipoListino
             rs.Close()
             ' Caches only after the query has completed. An exception before this line leaves the
             ' id uncached, so the next instance queries again.
-            clsSingletonCollection.Objects("TIPO_LISTINO", IdTipoListino) = Me
+            clsSingletonCollection.Objects("TIPO_LISTINO", IdTipoListino) = Me.Clone()
         Catch ex As Exception
 
         End Try
