@@ -137,6 +137,7 @@ Namespace ClassiArticoli
                 End If
 
                 cnt.EndTransaction()
+                bRes = True
             Catch ex As Exception
                 Connection.RollBack()
             End Try
@@ -230,6 +231,7 @@ Namespace ClassiArticoli
                 End If
 
                 Connection.EndTransaction()
+                bRes = True
             Catch ex As Exception
                 Connection.RollBack()
             End Try
