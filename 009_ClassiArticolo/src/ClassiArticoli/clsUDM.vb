@@ -81,9 +81,10 @@ Public Class clsUDM
             nIdUdm = IdUdm
             oCon = Connection
             ' Loading comes before caching, so later instances copy the description, scales and
-            ' flag already loaded.
-            InitIdUDM()
-            clsSingletonCollection.Objects("UDM", IdUdm.ToString) = Me
+            ' flag already loaded. A unit whose load fails is not cached.
+            If InitIdUDM() Then
+                clsSingletonCollection.Objects("UDM", IdUdm.ToString) = Me
+            End If
         Else
             nIdUdm = oUDM.nIdUdm
             oCon = oUDM.oCon
@@ -109,8 +110,9 @@ Public Class clsUDM
             nIdUdm = IdUdm
             cDescr = Descr
             oCon = Connection
-            InitIdUDM()
-            clsSingletonCollection.Objects("UDM", IdUdm.ToString) = Me
+            If InitIdUDM() Then
+                clsSingletonCollection.Objects("UDM", IdUdm.ToString) = Me
+            End If
         Else
             nIdUdm = oUDM.nIdUdm
             oCon = oUDM.oCon
@@ -145,7 +147,9 @@ Public Class clsUDM
                 End If
                 oRs.Close()
 
-                LoadScaleUdm()
+                If Not LoadScaleUdm() Then
+                    lRet = False
+                End If
 
                 ' Bilancia is True when at least one udm_bilancia row exists for this unit.
                 cSQL = "select * from udm_bilancia where idudm = " & Me.IdUdm.ToString
@@ -197,6 +201,7 @@ Public Class clsUDM
                     oRs.MoveNext()
                 End While
                 oRs.Close()
+                lRet = True
             End If
         Catch ex As Exception
             lRet = False
