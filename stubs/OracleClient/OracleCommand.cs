@@ -412,7 +412,7 @@ namespace System.Data.OracleClient
         }
     }
 
-    public sealed class OracleDataAdapter
+    public sealed class OracleDataAdapter : IDisposable
     {
         private readonly OracleCommand command;
 
@@ -422,5 +422,8 @@ namespace System.Data.OracleClient
         }
 
         public int Fill(DataTable table) => command.Fill(table);
+
+        // The adapter holds nothing of its own: the command stays its caller's to dispose.
+        public void Dispose() { }
     }
 }
