@@ -143,6 +143,30 @@ Public Class OperatoriTests
     End Sub
 
     <Fact>
+    Public Sub DecliningTheOptionalChangeInTheWarningDaysStillLogsIn()
+        SetParametro("CECHK_AND_CAMBIO_PASSWORD", "ABILITATO")
+        ' a password lasts 90 days and the change is offered in its last 10: set 85 days ago, it is offered
+        SetParametro("GG_SCADENZA_PASSWORD", "90")
+        SetParametro("DAY_ASK_CHG_PWD", "10")
+        Try
+            Dim nId As Long = NewOperatore("Segreta1").IdOperatore
+            Assert.True(clsOperatore.SaveNewPasswordCINEMA(oConn, nId, "Avviso123", False))
+            oConn.ExecuteNonQuery("update pwd_operatori set data_ins = sysdate - 85 where idoperatore = :pID", New clsParameters(":pID", nId))
+            Dim cMessage As String = ""
+            Dim oAsk As New clsLoggerUser.delegateFunctionChangePassword_Message(Function(c, id, msg)
+                                                                                     cMessage = msg
+                                                                                     Return False
+                                                                                 End Function)
+            Dim oOp As clsOperatore = clsLoggerUser.Login(oConn, cLogin, "Avviso123", Nothing, 0, oAsk)
+            Assert.Contains("scade il", cMessage)
+            Assert.NotNull(oOp)
+            Assert.Equal(nId, oOp.IdOperatore)
+        Finally
+            SetParametro("DAY_ASK_CHG_PWD", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub GroupIsCreatedRenamedFilledAndDeletedOnlyWhenEmpty()
         Dim nId As Long = NewOperatore("Segreta1").IdOperatore
         Dim oGruppo As New clsGruppoOperatori(oConn, 0, "T007 " & cLogin)
