@@ -167,6 +167,26 @@ Public Class OperatoriTests
     End Sub
 
     <Fact>
+    Public Sub AtTheShopTheOldPasswordIsInTheHistoryAfterAChangeHere()
+        SetParametro("CECHK_AND_CAMBIO_PASSWORD", "ABILITATO")
+        SetParametro("GG_SCADENZA_PASSWORD", "90")
+        Dim oOp As clsOperatore = NewOperatore("Segreta1")
+        Dim oShop As IConnection = Negozio()
+        Try
+            oOp.Password = "Seconda12"
+            Assert.True(oOp.SaveOperatore(False), oOp.LastErrorSave)
+            Dim cError As String = ""
+            Dim nComplex As Integer = 0
+            ' the shop refuses a password among its operator's last ones
+            Assert.False(clsOperatore.CheckPolicyPassword(oShop, oOp.IdOperatore, "Segreta1", "Segreta1", cError, nComplex))
+            Assert.Contains("già utilizzate", cError)
+        Finally
+            oShop.ExecuteNonQuery("delete from storico_pwd_operatori where idoperatore = :pID", New clsParameters(":pID", oOp.IdOperatore))
+            oShop.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub GroupIsCreatedRenamedFilledAndDeletedOnlyWhenEmpty()
         Dim nId As Long = NewOperatore("Segreta1").IdOperatore
         Dim oGruppo As New clsGruppoOperatori(oConn, 0, "T007 " & cLogin)
