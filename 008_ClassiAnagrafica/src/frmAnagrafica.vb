@@ -1758,8 +1758,8 @@ Public Class frmAnagrafica
         Dim olstValues As New List(Of String)
         Try
             ' Each match is a run of digits. It may be followed by one of { . , } and a digit,
-            ' then an optional '/', and it must end with one more character that is not 'w'.
-            Dim oRegex As New Regex("[\d]+[{\.,\,}]?[\d]?[/]?[^w]")
+            ' then an optional '/', and it may end with one more character that is not 'w'.
+            Dim oRegex As New Regex("[\d]+[{\.,\,}]?[\d]?[/]?[^w]?")
             Dim oMatchCollection As MatchCollection = oRegex.Matches(Text)
             Dim sValue As String = String.Empty
             For Each oElemen As Match In oMatchCollection

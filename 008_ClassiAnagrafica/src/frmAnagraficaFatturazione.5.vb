@@ -20,10 +20,10 @@ Partial Public Class frmAnagraficaFatturazione
     Public Function ExtractNumericValues(ByVal Text As String) As List(Of String)
         Dim result As New List(Of String)
         Try
-            ' The class {\.,\,} matches a brace, dot or comma. [^w] takes one extra character,
+            ' The class {\.,\,} matches a brace, dot or comma. [^w]? takes one extra character,
             ' often a space, which Trim removes. For example, "12/A" in "Via Roma 12/A" comes out
             ' as "12/A". "Via 4 Novembre 10" gives "4" and "10".
-            Dim regExg As New Text.RegularExpressions.Regex("[\d]+[{\.,\,}]?[\d]?[/]?[^w]")
+            Dim regExg As New Text.RegularExpressions.Regex("[\d]+[{\.,\,}]?[\d]?[/]?[^w]?")
             Dim matches As Text.RegularExpressions.MatchCollection = regExg.Matches(Text)
             Dim value As String = String.Empty
             For Each match As Text.RegularExpressions.Match In matches
