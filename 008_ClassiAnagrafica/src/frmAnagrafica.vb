@@ -1620,8 +1620,12 @@ Public Class frmAnagrafica
 
                     ' Each module is initialised, used once and closed on the same connection.
                     oMetodoQRCode.Init(Me.oConnection)
-                    Dim oQrCodeAnagrafica As clsQrCodeAnagrafica = oMetodoQRCode.CaptureQrCodeAnagrafica()
-                    oMetodoQRCode.Close(Me.oConnection)
+                    Dim oQrCodeAnagrafica As clsQrCodeAnagrafica = Nothing
+                    Try
+                        oQrCodeAnagrafica = oMetodoQRCode.CaptureQrCodeAnagrafica()
+                    Finally
+                        oMetodoQRCode.Close(Me.oConnection)
+                    End Try
 
                     If oQrCodeAnagrafica IsNot Nothing Then
                         Dim sRagSocCerca As String = oQrCodeAnagrafica.anag.denom

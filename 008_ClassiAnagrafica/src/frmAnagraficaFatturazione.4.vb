@@ -465,8 +465,12 @@ Partial Public Class frmAnagraficaFatturazione
                     ' Init, capture and Close all receive the form's connection. Close runs before
                     ' the output is examined.
                     oCaptureQrCodeAnagrafica.Init(Me.oConnection)
-                    Dim oOutput As clsQrCodeAnagrafica = oCaptureQrCodeAnagrafica.CaptureQrCodeAnagrafica
-                    oCaptureQrCodeAnagrafica.Close(Me.oConnection)
+                    Dim oOutput As clsQrCodeAnagrafica = Nothing
+                    Try
+                        oOutput = oCaptureQrCodeAnagrafica.CaptureQrCodeAnagrafica
+                    Finally
+                        oCaptureQrCodeAnagrafica.Close(Me.oConnection)
+                    End Try
                     If Not oOutput Is Nothing Then
                         Me.txtRagSoc.Text = oOutput.anag.denom
                         Me.txtPIazienda.Text = oOutput.anag.piva
@@ -568,8 +572,8 @@ Partial Public Class frmAnagraficaFatturazione
                 End If
             End If
         Catch ex As Exception
-            ' Any failure in capture or lookup ends the operation without a message.
-            ex.ToString()
+            ' Any failure in capture or lookup ends the operation with a message.
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 

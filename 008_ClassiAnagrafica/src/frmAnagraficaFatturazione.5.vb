@@ -87,8 +87,12 @@ Partial Public Class frmAnagraficaFatturazione
                     ' Init must come before the capture and Close after it, on the same
                     ' connection.
                     oIModule.Init(oConnection)
-                    Dim qrCodeAnag As clsQrCodeAnagrafica = oIModule.CaptureQrCodeAnagrafica()
-                    oIModule.Close(oConnection)
+                    Dim qrCodeAnag As clsQrCodeAnagrafica = Nothing
+                    Try
+                        qrCodeAnag = oIModule.CaptureQrCodeAnagrafica()
+                    Finally
+                        oIModule.Close(oConnection)
+                    End Try
 
                     If qrCodeAnag IsNot Nothing Then
 
@@ -225,8 +229,8 @@ Partial Public Class frmAnagraficaFatturazione
             End If
 
         Catch ex As Exception
-            ' Any exception in the capture flow ends here and no message is shown.
-            ex.ToString()
+            ' Any exception in the capture flow ends here with a message.
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
 
     End Sub
