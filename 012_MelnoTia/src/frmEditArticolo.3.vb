@@ -157,15 +157,15 @@ Partial Public Class frmEditArticolo
                                 Next
                             End If
 
-                            ' Second pass over the bounds. Appended cells sit in column 1, so a
-                            ' template with no cells of its own would otherwise leave
+                            ' Second pass over the bounds, spans included. Appended cells sit in
+                            ' column 1, so a template with no cells of its own would otherwise leave
                             ' iMaxColModello at 0 and no grid columns would be created.
                             For Each oCellaProprieta As ClassiArticolo.ClassiArticoli.clsCellProprieta In Modello.TabsProprieta
-                                If oCellaProprieta.Row > iMaxRowModello Then
-                                    iMaxRowModello = oCellaProprieta.Row
+                                If oCellaProprieta.Row + oCellaProprieta.RowSpan > iMaxRowModello Then
+                                    iMaxRowModello = oCellaProprieta.Row + oCellaProprieta.RowSpan
                                 End If
-                                If oCellaProprieta.Col > iMaxColModello Then
-                                    iMaxColModello = oCellaProprieta.Col
+                                If oCellaProprieta.Col + oCellaProprieta.ColSpan > iMaxColModello Then
+                                    iMaxColModello = oCellaProprieta.Col + oCellaProprieta.ColSpan
                                 End If
                             Next
 

@@ -250,19 +250,19 @@ Public Class usrEditModello
                     Me.chkStyleGridTAB.Checked = False
                     Me.chkStyleGridFORM.Checked = True
 
-                    ' The grid size comes from the largest saved Row and Col. Example: entries at
-                    ' (1,1) and (3,2) give a 3 by 2 grid of six empty cells. An empty
-                    ' TabsProprieta gives no cells.
+                    ' The grid size comes from the largest saved Row and Col, spans included.
+                    ' Example: entries at (1,1) and (3,2) give a 3 by 2 grid of six empty cells. An
+                    ' empty TabsProprieta gives no cells.
                     Dim lMaxRow As Long = 0
                     Dim lMaxCol As Long = 0
                     For Each oCellBase As ClassiArticolo.ClassiArticoli.clsCellProprieta In oModello.TabsProprieta
                         'Calcolo la Massima altezza(Riga)
-                        If oCellBase.Row > lMaxRow Then
-                            lMaxRow = oCellBase.Row
+                        If oCellBase.Row + oCellBase.RowSpan > lMaxRow Then
+                            lMaxRow = oCellBase.Row + oCellBase.RowSpan
                         End If
                         'Calcolo la Massima Larghezza(Colonna)
-                        If oCellBase.Col > lMaxCol Then
-                            lMaxCol = oCellBase.Col
+                        If oCellBase.Col + oCellBase.ColSpan > lMaxCol Then
+                            lMaxCol = oCellBase.Col + oCellBase.ColSpan
                         End If
                     Next
 
