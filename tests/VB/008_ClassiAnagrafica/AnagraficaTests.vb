@@ -98,6 +98,43 @@ Public Class AnagraficaTests
             Next
         End Using
     End Sub
+
+    ''' <summary>A QR capture module as a plug-in DLL gives it: it reads a code with no SDI block.</summary>
+    Private Class ModuloQr
+        Implements ICaptureQrCodeAnagrafica
+        Public ReadOnly Property Codice As String = "T008QR" Implements ICaptureQrCodeAnagrafica.Codice
+        Public ReadOnly Property Descrizione As String = "" Implements ICaptureQrCodeAnagrafica.Descrizione
+        Public ReadOnly Property NomeDll As String = "" Implements ICaptureQrCodeAnagrafica.NomeDll
+        Public ReadOnly Property Image As Drawing.Image = Nothing Implements ICaptureQrCodeAnagrafica.Image
+        Public Function Init(c As Priradex.Data.IConnection) As Boolean Implements ICaptureQrCodeAnagrafica.Init, ICaptureQrCodeAnagrafica.Close
+            Return True
+        End Function
+        Public Function ExecuteOnSetup(c As Priradex.Data.IConnection, s As Boolean) As Boolean Implements ICaptureQrCodeAnagrafica.ExecuteOnSetup
+            Return True
+        End Function
+        Public Function CaptureQrCodeAnagrafica() As clsQrCodeAnagrafica Implements ICaptureQrCodeAnagrafica.CaptureQrCodeAnagrafica
+            Return New clsQrCodeAnagrafica With {.anag = New Anag With {.denom = "T008 BIANCHI SPA", .piva = "09876543210", .naz = "IT",
+                .domFisc = New DomFisc With {.ind = "VIA ROMA 1", .com = "MILANO", .cap = "20100", .prov = "MI", .naz = "IT"}}}
+        End Function
+    End Class
+
+    ''' <summary>A scanned code without the SDI block still finds the registered customer.</summary>
+    <Fact>
+    Public Sub BrowserQrScanWithoutSdiFindsTheCustomer()
+        Dim oConn = Open008()
+        clsFunzioniCheckAnagraficaCollector.oModulesQRCodeReader("T008QR") = New clsFunzioneQRCodeAnagraficaGenericaAssembly(Nothing, Nothing, "T008QR") With {.InstanceForced = New ModuloQr}
+        Try
+            Using f As New frmAnagrafica(oConn, True)
+                f.Show() : Activate(f)
+                LastMessage = Nothing
+                Answer("No")
+                Ctl(Of clsBoxButton)(f, "btnQRCode").PerformClick()
+                Assert.Equal("Ragione sociale T008 BIANCHI SPA" & vbCrLf & " P.IVA 09876543210" & vbCrLf & "trovati, modificare l'anagrafica ?", LastMessage)
+            End Using
+        Finally
+            clsFunzioniCheckAnagraficaCollector.oModulesQRCodeReader.Remove("T008QR")
+        End Try
+    End Sub
 End Class
 
 <Collection("WinForms")>
@@ -174,6 +211,37 @@ Public Class AnagraficaPickerTests
             Assert.True(u.AnagraficaIsValid())
             Ctl(Of TextBox)(u, "txtCivico").Text = ""
             Assert.False(u.AnagraficaIsValid())
+        End Using
+    End Sub
+
+    ''' <summary>A customer typed in the inline selector is saved under the typed name, its id comes back, and the search is offered again.</summary>
+    <Fact>
+    Public Sub InlineSelectorSavesATypedNewCustomer()
+        Dim oConn = Open008()
+        Dim t = Date.Now
+        ' the search reloads after the save on the connection of its last Load: this test's, not an earlier test's closed one
+        clsAnagraficaSearcher.Load(oConn)
+        While Not clsAnagraficaSearcher.Done AndAlso Date.Now < t.AddSeconds(20)
+            Application.DoEvents()
+        End While
+        Using host As New Form, u As New usrSelectSingleAnagrafica
+            host.Controls.Add(u) : host.Show()
+            u.InitSingleAnagrafica(oConn)
+            Ctl(Of TextBox)(u, "txtRagSoc").Text = "T008 VIOLA SRL"
+            Ctl(Of TextBox)(u, "txtPIazienda").Text = "44455566677"
+            For Each n In {"txtIndirizzo", "txtCivico", "txtLocalita", "txtCap", "txtProvincia"}
+                Ctl(Of TextBox)(u, n).Text = "X"
+            Next
+            Ctl(Of TextBox)(u, "txtNazione").Text = "IT"
+            Dim nId = u.SaveAnagrafica()
+            Assert.True(nId > 0)
+            Assert.Equal("T008 VIOLA SRL", Db009.Scalar(oConn, "select DESCR from ANAGRAFICA where IDANAGRAFICA = " & nId))
+            Dim btn = Ctl(Of Control)(u, "btnAnagrafica")
+            t = Date.Now
+            While Not btn.Enabled AndAlso Date.Now < t.AddSeconds(20)
+                Application.DoEvents()
+            End While
+            Assert.True(btn.Enabled)
         End Using
     End Sub
 
