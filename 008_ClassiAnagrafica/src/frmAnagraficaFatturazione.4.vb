@@ -85,7 +85,7 @@ Partial Public Class frmAnagraficaFatturazione
         Me.ImpostaGrigliaCap(Me.chkHelpLocalita.Checked)
     End Sub
     Private Sub txtCap_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCap.LostFocus
-        Me.NascondiGriglieLocalita()
+        If Not (Me.dgvCAP.Visible AndAlso Me.dgvCAP.RectangleToScreen(Me.dgvCAP.ClientRectangle).Contains(Control.MousePosition)) Then Me.NascondiGriglieLocalita()
     End Sub
 
     Private Sub txtCap_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCap.TextChanged
@@ -148,7 +148,7 @@ Partial Public Class frmAnagraficaFatturazione
         Me.ImpostaGrigliaNazione(Me.chkHelpLocalita.Checked)
     End Sub
     Private Sub txtNazione_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNazione.LostFocus
-        Me.NascondiGriglieLocalita()
+        If Not (Me.dgvNazione.Visible AndAlso Me.dgvNazione.RectangleToScreen(Me.dgvNazione.ClientRectangle).Contains(Control.MousePosition)) Then Me.NascondiGriglieLocalita()
     End Sub
 
     Private Sub txtNazione_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNazione.TextChanged
@@ -215,7 +215,7 @@ Partial Public Class frmAnagraficaFatturazione
         Me.ImpostaGrigliaProvincia(Me.chkHelpLocalita.Checked)
     End Sub
     Private Sub txtProvincia_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtProvincia.LostFocus
-        Me.NascondiGriglieLocalita()
+        If Not (Me.dgvPROVINCIA.Visible AndAlso Me.dgvPROVINCIA.RectangleToScreen(Me.dgvPROVINCIA.ClientRectangle).Contains(Control.MousePosition)) Then Me.NascondiGriglieLocalita()
     End Sub
 
     Private Sub txtProvincia_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtProvincia.TextChanged
