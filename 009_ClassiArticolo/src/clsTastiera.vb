@@ -256,7 +256,7 @@ Public Class clsTastiera
 
                     Dim oJob As ImageResizer.ImageJob = New ImageResizer.ImageJob()
                     oJob.Instructions = New ImageResizer.Instructions("format=jpg")
-                    oJob.DisposeSourceObject = False
+                    oJob.DisposeSourceObject = True
 
                     Dim oMemoryStream2 As New System.IO.MemoryStream
                     oJob.Source = New System.Drawing.Bitmap(oMemoryStream)
@@ -897,7 +897,7 @@ Public Class clsTastiera
 
                         Dim oJob As ImageResizer.ImageJob = New ImageResizer.ImageJob()
                         oJob.Instructions = New ImageResizer.Instructions("format=jpg")
-                        oJob.DisposeSourceObject = False
+                        oJob.DisposeSourceObject = True
 
                         Dim oMemoryStream2 As New System.IO.MemoryStream
                         oJob.Source = New System.Drawing.Bitmap(oMemoryStream)
@@ -934,7 +934,7 @@ Public Class clsTastiera
 
                         Dim oJob As ImageResizer.ImageJob = New ImageResizer.ImageJob()
                         oJob.Instructions = New ImageResizer.Instructions("format=jpg")
-                        oJob.DisposeSourceObject = False
+                        oJob.DisposeSourceObject = True
 
                         Dim oMemoryStream2 As New System.IO.MemoryStream
                         oJob.Source = New System.Drawing.Bitmap(oMemoryStream)
@@ -996,7 +996,7 @@ Public Class clsTastiera
 
             Dim oJob As ImageResizer.ImageJob = New ImageResizer.ImageJob()
             oJob.Instructions = New ImageResizer.Instructions(String.Format("width={0}&height={1}&format={2}&mode=carve", nWVal, nHVal, "jpg"))
-            oJob.DisposeSourceObject = False
+            oJob.DisposeSourceObject = True
 
             Dim oMemoryStream2 As New System.IO.MemoryStream
             oJob.Source = New System.Drawing.Bitmap(oMemoryStream)

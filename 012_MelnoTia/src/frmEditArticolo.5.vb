@@ -355,7 +355,7 @@ Partial Public Class frmEditArticolo
                         'resize immagine
                         Dim j As New ImageResizer.ImageJob() With {
                             .Instructions = New ImageResizer.Instructions("format=jpg"),
-                            .DisposeSourceObject = False
+                            .DisposeSourceObject = True
                         }
                         Dim m As New System.IO.MemoryStream
                         ' The Bitmap reads from immagineStream, so that stream stays open until
