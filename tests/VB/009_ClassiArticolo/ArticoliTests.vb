@@ -48,4 +48,52 @@ Public Class ArticoliTests
         oConn.Close()
     End Sub
 
+    <Fact>
+    Public Sub ImmediateUnloadingSavedWithTheArticleIsThereWhenItLoadsAgain()
+        Dim oConn = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        oConn.ExecuteNonQuery("delete from ARTICOLI_FLAGS_GIACENZA where IDARTICOLO = 9101")
+        Dim oArt As New clsArticolo(9101, oConn)
+        oArt.ScaricoImmediato = True
+        oArt.SaveFlagsGiacenza()
+
+        Assert.True(New clsArticolo(9101, oConn).ScaricoImmediato)
+        oConn.ExecuteNonQuery("delete from ARTICOLI_FLAGS_GIACENZA where IDARTICOLO = 9101")
+        oConn.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ArticleFromTheTillCacheKeepsModelRoundingStampAndPackage()
+        Dim oConn = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        oConn.ExecuteNonQuery("update ARTICOLI set IDMODELLO_ARTICOLO = 3, ARROTONDAMENTO_CENT = 5, VALORE_BOLLATO = 1, QTA_CONFEZIONE = 6 where IDARTICOLO = 9101")
+        clsOptimizeArticoli.OptimizeArticoli = True
+        Try
+            Dim oLetto As New clsArticolo(9101, oConn)
+            Dim oDallaCache As New clsArticolo(9101, oConn)
+            Assert.Same(oLetto, clsOptimizeArticoli.GetArticolo(9101))
+            Assert.Equal(3L, oDallaCache.IdModello)
+            Assert.Equal(5L, oDallaCache.ArrotondamentoCent)
+            Assert.True(oDallaCache.ValoreBollato)
+            Assert.Equal(6D, oDallaCache.QtaConfezione)
+        Finally
+            clsOptimizeArticoli.OptimizeArticoli = False
+            clsOptimizeArticoli.Reset()
+        End Try
+        oConn.Close()
+    End Sub
+
+    <Fact>
+    Public Sub NewBarCodeWithALeadingZeroPrefixHasTheEan13CheckDigit()
+        Dim oConn = Db009.OpenChecked()
+        oConn.ExecuteNonQuery("delete from BARCODE_CONTATORI where PREFISSO = '02'")
+        Try
+            ' 0 2 0 0 0 0 0 0 0 0 0 1: 2 x 3 + 1 x 3 = 9, so the check digit is 1
+            Assert.Equal("0200000000011", clsArticolo.GetNewBarCode("02", 13, oConn))
+        Finally
+            oConn.ExecuteNonQuery("delete from BARCODE_CONTATORI where PREFISSO = '02'")
+        End Try
+        oConn.Close()
+    End Sub
+
 End Class
