@@ -9,10 +9,11 @@ Partial Public Class clsArticolo
         Dim lRet As Boolean = True
         Try
             ' If the constructor throws, oDistintaBase keeps its previous value, and the function
-            ' still returns True.
+            ' returns False.
             oDistintaBase = New clsDistintaBase(Connection, IdArticolo, IdSeriale, HandlerLoad)
 
         Catch ex As Exception
+            lRet = False
         End Try
         Return lRet
     End Function
