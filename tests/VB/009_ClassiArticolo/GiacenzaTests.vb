@@ -22,4 +22,16 @@ Public Class GiacenzaTests
         oConn.Close()
     End Sub
 
+    ''' <summary>A causal whose row is not there, taken by two document rows: the second copies the first, cached empty.</summary>
+    <Fact>
+    Public Sub CausaleWithoutRowIsTakenByASecondRow()
+        Dim oConn = TestDb.Open()
+        oConn.ExecuteNonQuery("delete from CAUSALI where IDCAUSALE = 9471")
+        Dim oPrima As New clsCausale(9471, oConn)
+        Dim oSeconda As New clsCausale(9471, oConn)
+        Assert.Equal("", oSeconda.Descr)
+        Assert.Null(oSeconda.TipoCausale)
+        oConn.Close()
+    End Sub
+
 End Class
