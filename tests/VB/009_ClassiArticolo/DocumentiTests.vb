@@ -46,4 +46,55 @@ Public Class DocumentiTests
         oConn.Close()
     End Sub
 
+    ''' <summary>The insert takes a customer order without a goods recipient: it is saved again and read back.</summary>
+    <Fact>
+    Public Sub AnOrderWithoutGoodsRecipientIsSavedAgainAndReadBack()
+        Dim oConn = Db009.OpenChecked()
+        Dim oDoc = NuovoScontrino(oConn)
+        oDoc.TipoDocumento = New clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoORDINE_CLIENTE, oConn)
+        oDoc.DestinatarioMerce = Nothing
+        oConn.BeginTransaction()
+        Dim lInserito = oDoc.SaveDocumento(True)
+        Dim lAggiornato = oDoc.SaveDocumento(True)
+        oConn.EndTransaction()
+        Assert.True(lInserito, "insert")
+        Assert.True(lAggiornato, "update")
+        Dim oLetto As New clsDocumento(oDoc.IdDoc, oConn)
+        Assert.Null(oLetto.DestinatarioMerce)
+        Assert.Equal(2L, oLetto.Destinatario.IdAnagrafica)
+        oConn.Close()
+    End Sub
+
+    ''' <summary>A row with a 10% discount gets a new price: the discount is 10% of the new amount.</summary>
+    <Fact>
+    Public Sub ANewPriceOnADiscountedRowKeepsItsPercentage()
+        Dim oConn = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        Dim oRiga = NuovoScontrino(oConn).AddRiga(New clsArticolo(9101, oConn), 2, 0)
+        oRiga.PercSconto1 = 10
+        Assert.Equal(4.5D, oRiga.ImportoScontato)
+        oConn.ExecuteNonQuery("insert into LISTINO (IDPREZZO, IDLISTINO, IDSTATO, IDIVA, IMPORTO, IMPONIBILE, VAL_IVA, ARROTONDAMENTO, PREZZO_VARIABILE, QTA_MIN, QTA_MAX, QTA_UNI, INIZIO_IDPREZZO) values (9106, 9102, 0, 1, 3, 2.46, 0.54, 2, 0, 0, 0, 1, TO_DATE('01-01-2020','DD-MM-YYYY'))")
+        Try
+            Assert.True(oRiga.ChangePrezzoRiga(3D))
+            Assert.Equal(6D, oRiga.Importo)
+            Assert.Equal(5.4D, oRiga.ImportoScontato)
+        Finally
+            oConn.ExecuteNonQuery("delete from LISTINO where IDPREZZO = 9106")
+            oConn.Close()
+        End Try
+    End Sub
+
+    ''' <summary>A forced VAT rate taken off again no longer applies to the rows added next.</summary>
+    <Fact>
+    Public Sub AForcedVatRateTakenOffLeavesNewRowsAtTheirOwnRate()
+        Dim oConn = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        Dim oDoc = NuovoScontrino(oConn)
+        oDoc.AliquotaIvaApplicata = New clsIVA(2, oConn, False)
+        oDoc.AliquotaIvaApplicata = Nothing
+        oDoc.AddRiga(New clsArticolo(9101, oConn), 2, 0)
+        Assert.Equal(0.9D, oDoc.TotaleIVA)
+        oConn.Close()
+    End Sub
+
 End Class
