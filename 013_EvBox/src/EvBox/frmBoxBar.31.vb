@@ -136,6 +136,8 @@ Partial Public Class frmBoxBar
                             If Not arl Is Nothing Then
                                 For Each lIdModello As Long In arl
                                     Dim oModello As clsInfoScontoMODELLO = clsInfoScontoMODELLO.GetModello(Me.Connection, lIdModello)
+                                    ' A model that does not load whole can't be applied, so it is not offered.
+                                    If oModello Is Nothing Then Continue For
                                     option1 = New ClassiInterfaccia.frmBoxMenu.BoxMsgBoxOptionMenu(oModello.Descr, "IDMODELLO=" & oModello.IdModello.ToString.Trim)
                                     coll.Add(option1)
                                 Next
