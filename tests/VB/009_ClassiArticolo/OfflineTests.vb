@@ -11,17 +11,19 @@ Public Class OfflineTests
     Public Sub OfflineDatabaseIsUsedOnlyWhenEveryTableIsThere()
         Dim cPath As String = CStr(clsOffLine.OfflineDatabasePath)
         Assert.EndsWith("OfflineDB\", cPath)
-        Directory.CreateDirectory(cPath)
+        ' the tables lie where the connection reads them, in its evolution folder
+        Dim cDir As String = cPath & "evolution\"
+        Directory.CreateDirectory(cDir)
         Dim cTables = clsOffLine.GetTablesNames().Cast(Of String)().ToList()
         Try
             For Each cTable In cTables
-                File.WriteAllText(cPath & cTable & ".XML", "<" & cTable & " />")
+                File.WriteAllText(cDir & cTable & ".XML", "<" & cTable & " />")
             Next
             Assert.True(clsOffLine.CheckExistOfflineDatabase())
             Dim oConn = clsOffLine.GetConnection()
             Assert.Equal(cPath & "evolution\", oConn.ConnectionString)
 
-            File.Delete(cPath & cTables.Last() & ".XML")
+            File.Delete(cDir & cTables.Last() & ".XML")
             Assert.False(clsOffLine.CheckExistOfflineDatabase())
         Finally
             Directory.Delete(cPath, True)
