@@ -97,4 +97,42 @@ Public Class DocumentiTests
         oConn.Close()
     End Sub
 
+    <Fact>
+    Public Sub ManualNumberEqualToTheNextOneIsNotGivenAgain()
+        Dim oConn = Db009.OpenChecked()
+        oConn.ExecuteNonQuery("delete from PROGRESSIVI_DOCUMENTI where IDTIP_DOC = 9190")
+        oConn.ExecuteNonQuery("delete from CONTATORI_DOCUMENTI where IDDOC in (9191, 9192)")
+        ' the type's counter stands at 10: a document numbered 11 by hand, then the next one numbered by itself
+        clsProgressivoDocumento.SetProgressivoDocumento(oConn, False, 9190, 10)
+        Dim nAnno As Long = 0, nNumero As Long = 0, cRif As String = ""
+        Assert.True(clsProgressivoDocumento.InsertRifDocumentoManuale(oConn, False, 9190, 9191, nAnno, 11, cRif, 0))
+        Assert.True(clsProgressivoDocumento.InsertRifDocumento(oConn, 9190, 9192, nAnno, nNumero, cRif))
+        Assert.Equal(12L, nNumero)
+        oConn.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PercentOnTheDearestUnitsGoesToTheUnitsTheBestCombinationChose()
+        Dim oConn = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        Dim oValuta = clsValuta.GetValutaDefault(oConn)
+        Dim oTipo As New clsTipoListino(0, oConn)
+        ' three waters at 2.50 and two lemons at 5.00; 50% on three of them, the dearest
+        Dim oAcqua As New clsRigaDocumento(New clsArticolo(9101, oConn), oValuta, oTipo, 3, oConn)
+        oAcqua.Listino = New clsListino(2.05D, 1, 2.5D, 0.45D, oConn)
+        Dim oLimone As New clsRigaDocumento(New clsArticolo(9104, oConn), oValuta, oTipo, 2, oConn)
+        oLimone.Listino = New clsListino(4.1D, 1, 5D, 0.9D, oConn)
+        Dim oGruppo As New clsGruppoPromo(1, 3, clsGruppoPromo.DefCheckQtaMin.QtaMinimaTraTuttiIProdotti,
+                                          clsGruppoPromo.DefApplicazioneSconto.ScontoInQuantitaSuRigaPiuCostosa, 1, 50, 0, 0)
+        oGruppo.Articoli.Add(9101)
+        oGruppo.Articoli.Add(9104)
+        oGruppo.CheckAddArticolo(oAcqua)
+        oGruppo.CheckAddArticolo(oLimone)
+        Assert.True(oGruppo.VerificaGruppo())
+        oGruppo.AssegnaArticoliDaScontare()
+        ' one water and both lemons: half of 12.50
+        Assert.Equal(6.25D, oGruppo.TotaleScontoGruppo)
+        oConn.Close()
+    End Sub
+
 End Class
