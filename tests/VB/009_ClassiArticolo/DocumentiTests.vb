@@ -135,4 +135,15 @@ Public Class DocumentiTests
         oConn.Close()
     End Sub
 
+    <Fact>
+    Public Sub PriceWithoutVatRateStillPricesTheLine()
+        Dim oConn = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        oConn.ExecuteNonQuery("update LISTINO set IDIVA = null where IDPREZZO = 9103")
+        Dim oDoc = NuovoScontrino(oConn)
+        oDoc.AddRiga(New clsArticolo(9101, oConn), 2, 0)
+        Assert.Equal(5D, oDoc.ImportoScontato)
+        oConn.Close()
+    End Sub
+
 End Class
