@@ -323,11 +323,12 @@ Public Class clsModPagProviderAssembly
                     If System.IO.File.Exists(cPercorsoDll) = True Then
                         System.IO.File.Delete(cPercorsoDll)
                     End If
-                    Dim oFileStream As New System.IO.FileStream(cPercorsoDll, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
-                    Dim oArray() As Byte = DirectCast(oRsDll.Fields("packeg").Value, Byte())
-                    oFileStream.Write(oArray, 0, oArray.Length)
-                    oFileStream.Close()
-                    oFileStream.Dispose()
+                    Using oFileStream As New System.IO.FileStream(cPercorsoDll, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
+                        Dim oArray() As Byte = DirectCast(oRsDll.Fields("packeg").Value, Byte())
+                        oFileStream.Write(oArray, 0, oArray.Length)
+                        oFileStream.Close()
+                        oFileStream.Dispose()
+                    End Using
                     bTrovato = True
                 End If
             End If
@@ -344,11 +345,12 @@ Public Class clsModPagProviderAssembly
                     If System.IO.File.Exists(cPercorsoDll) = True Then
                         System.IO.File.Delete(cPercorsoDll)
                     End If
-                    Dim oFileStream As New System.IO.FileStream(cPercorsoDll, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
-                    Dim oArray() As Byte = DirectCast(oRsDll.Fields("packeg").Value, Byte())
-                    oFileStream.Write(oArray, 0, oArray.Length)
-                    oFileStream.Close()
-                    oFileStream.Dispose()
+                    Using oFileStream As New System.IO.FileStream(cPercorsoDll, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
+                        Dim oArray() As Byte = DirectCast(oRsDll.Fields("packeg").Value, Byte())
+                        oFileStream.Write(oArray, 0, oArray.Length)
+                        oFileStream.Close()
+                        oFileStream.Dispose()
+                    End Using
 
                     If cPercorsoDll.Trim.ToUpper.EndsWith(".DLL") Then
                         bRet = LoadAssemblyFromFileUnsafe(cPercorsoDll)
