@@ -46,6 +46,7 @@ namespace System.Data.OracleClient
         private static readonly Regex Bind = new Regex(@"\G[@:](\w+)(?![\w.(])");
         private static readonly Regex OrderKeys = new Regex(@"\bFROM\b|\bORDER\s+BY\b|(?<set>\b(?:UNION|MINUS|INTERSECT|EXCEPT)\b)", Options);
         private static readonly Regex Trigger = new Regex(@"^(\s*CREATE\s+(?:OR\s+REPLACE\s+)?TRIGGER\s+)([\w.$#]+)(\s+(?:BEFORE|AFTER)\s+)(.+?)(\s+ON\s+[\w.$#]+\s+FOR\s+EACH\s+ROW\b)(.*)$", Options);
+        private static readonly Regex GroupByNumber = new Regex(@"(?<=\bGROUP\s+BY\s+(?:(?:(?!\b(?:HAVING|ORDER|UNION|MINUS|SELECT|FROM|WHERE)\b)[^()])*?,\s*)?)(?<![\w.])\d+(?![\w.])(?=\s*(?:,|\)|$|\b(?:HAVING|ORDER|UNION|MINUS)\b))", Options);
         private static readonly Regex TriggerEvent = new Regex(@"^(INSERT|UPDATE|DELETE)(?:\s+OF\s+(.+))?$", Options);
 
         // what is known to be a date: the binds (without '@') whose value is one, the columns the dictionary holds as one
@@ -131,6 +132,8 @@ namespace System.Data.OracleClient
                 ? m.Value
                 : "TRUNC(" + m.Groups["left"].Value + ")" + (m.Groups["not"].Success ? " <> " : " = ") + "TRUNC(" + m.Groups["right"].Value + ")");
 
+            // GROUP BY .., 0, ..: a number there is a constant to Oracle, a select item's position to MariaDB
+            s = GroupByNumber.Replace(s, "0+$0");
             s = OrderBySelectItems(s);
             s = DateArithmetic(s, new Dates { Binds = dateBinds, Column = dateColumn });
             for (Match m = Pivot.Match(s); m.Success; m = Pivot.Match(s, m.Index + 1))
