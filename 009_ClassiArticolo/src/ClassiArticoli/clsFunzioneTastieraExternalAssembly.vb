@@ -80,11 +80,12 @@ Public Class clsFunzioneTastieraExternalAssembly
                     If IO.File.Exists(NomeFileDllPath) = True Then
                         IO.File.Delete(NomeFileDllPath)
                     End If
-                    Dim oStreamDll As New IO.FileStream(NomeFileDllPath, IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
-                    Dim oBytes As Byte() = oDataSet.Fields("packeg").Value
-                    oStreamDll.Write(oBytes, 0, oBytes.Length)
-                    oStreamDll.Close()
-                    oStreamDll.Dispose()
+                    Using oStreamDll As New IO.FileStream(NomeFileDllPath, IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
+                        Dim oBytes As Byte() = oDataSet.Fields("packeg").Value
+                        oStreamDll.Write(oBytes, 0, oBytes.Length)
+                        oStreamDll.Close()
+                        oStreamDll.Dispose()
+                    End Using
                     Trovato = True
                 End If
             End If
@@ -102,11 +103,12 @@ Public Class clsFunzioneTastieraExternalAssembly
                     If IO.File.Exists(NomeFileDllPath) = True Then
                         IO.File.Delete(NomeFileDllPath)
                     End If
-                    Dim oStreamDll As New IO.FileStream(NomeFileDllPath, IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
-                    Dim oBytes As Byte() = oDataSet.Fields("packeg").Value
-                    oStreamDll.Write(oBytes, 0, oBytes.Length)
-                    oStreamDll.Close()
-                    oStreamDll.Dispose()
+                    Using oStreamDll As New IO.FileStream(NomeFileDllPath, IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
+                        Dim oBytes As Byte() = oDataSet.Fields("packeg").Value
+                        oStreamDll.Write(oBytes, 0, oBytes.Length)
+                        oStreamDll.Close()
+                        oStreamDll.Dispose()
+                    End Using
 
                     If NomeFileDllPath.Trim.ToUpper.EndsWith(".DLL") = True Then
                         ret = LoadAssemblyFromFileUnsafe(NomeFileDllPath)
