@@ -1620,8 +1620,12 @@ Public Class frmAnagrafica
 
                     ' Each module is initialised, used once and closed on the same connection.
                     oMetodoQRCode.Init(Me.oConnection)
-                    Dim oQrCodeAnagrafica As clsQrCodeAnagrafica = oMetodoQRCode.CaptureQrCodeAnagrafica()
-                    oMetodoQRCode.Close(Me.oConnection)
+                    Dim oQrCodeAnagrafica As clsQrCodeAnagrafica = Nothing
+                    Try
+                        oQrCodeAnagrafica = oMetodoQRCode.CaptureQrCodeAnagrafica()
+                    Finally
+                        oMetodoQRCode.Close(Me.oConnection)
+                    End Try
 
                     If oQrCodeAnagrafica IsNot Nothing Then
                         Dim sRagSocCerca As String = oQrCodeAnagrafica.anag.denom
@@ -1654,8 +1658,8 @@ Public Class frmAnagrafica
                         Dim sCapCerca As String = oQrCodeAnagrafica.anag.domFisc.cap
                         Dim sNazioneCerca As String = oQrCodeAnagrafica.anag.domFisc.naz
                         Dim sProvinciaCerca As String = oQrCodeAnagrafica.anag.domFisc.prov
-                        Dim sCodiceSDICerca As String = IIf(oQrCodeAnagrafica.SDI IsNot Nothing, oQrCodeAnagrafica.SDI.cod, "")
-                        Dim sEMailPECCerca As String = IIf(oQrCodeAnagrafica.SDI IsNot Nothing, oQrCodeAnagrafica.SDI.pec, "")
+                        Dim sCodiceSDICerca As String = If(oQrCodeAnagrafica.SDI IsNot Nothing, oQrCodeAnagrafica.SDI.cod, "")
+                        Dim sEMailPECCerca As String = If(oQrCodeAnagrafica.SDI IsNot Nothing, oQrCodeAnagrafica.SDI.pec, "")
 
                         Dim oCheckAnag As New clsCheckAnagrafica(Me.nIdAnagraficaSelected, _
                                                                  sNazioneCerca, _
@@ -1747,7 +1751,7 @@ Public Class frmAnagrafica
 
             End If
         Catch ex As Exception
-            ex.ToString()
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
@@ -1758,8 +1762,8 @@ Public Class frmAnagrafica
         Dim olstValues As New List(Of String)
         Try
             ' Each match is a run of digits. It may be followed by one of { . , } and a digit,
-            ' then an optional '/', and it must end with one more character that is not 'w'.
-            Dim oRegex As New Regex("[\d]+[{\.,\,}]?[\d]?[/]?[^w]")
+            ' then an optional '/', and it may end with one more character that is not 'w'.
+            Dim oRegex As New Regex("[\d]+[{\.,\,}]?[\d]?[/]?[^w]?")
             Dim oMatchCollection As MatchCollection = oRegex.Matches(Text)
             Dim sValue As String = String.Empty
             For Each oElemen As Match In oMatchCollection

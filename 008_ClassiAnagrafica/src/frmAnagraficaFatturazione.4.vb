@@ -85,7 +85,7 @@ Partial Public Class frmAnagraficaFatturazione
         Me.ImpostaGrigliaCap(Me.chkHelpLocalita.Checked)
     End Sub
     Private Sub txtCap_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCap.LostFocus
-        Me.NascondiGriglieLocalita()
+        If Not (Me.dgvCAP.Visible AndAlso Me.dgvCAP.RectangleToScreen(Me.dgvCAP.ClientRectangle).Contains(Control.MousePosition)) Then Me.NascondiGriglieLocalita()
     End Sub
 
     Private Sub txtCap_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCap.TextChanged
@@ -148,7 +148,7 @@ Partial Public Class frmAnagraficaFatturazione
         Me.ImpostaGrigliaNazione(Me.chkHelpLocalita.Checked)
     End Sub
     Private Sub txtNazione_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNazione.LostFocus
-        Me.NascondiGriglieLocalita()
+        If Not (Me.dgvNazione.Visible AndAlso Me.dgvNazione.RectangleToScreen(Me.dgvNazione.ClientRectangle).Contains(Control.MousePosition)) Then Me.NascondiGriglieLocalita()
     End Sub
 
     Private Sub txtNazione_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNazione.TextChanged
@@ -215,7 +215,7 @@ Partial Public Class frmAnagraficaFatturazione
         Me.ImpostaGrigliaProvincia(Me.chkHelpLocalita.Checked)
     End Sub
     Private Sub txtProvincia_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtProvincia.LostFocus
-        Me.NascondiGriglieLocalita()
+        If Not (Me.dgvPROVINCIA.Visible AndAlso Me.dgvPROVINCIA.RectangleToScreen(Me.dgvPROVINCIA.ClientRectangle).Contains(Control.MousePosition)) Then Me.NascondiGriglieLocalita()
     End Sub
 
     Private Sub txtProvincia_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtProvincia.TextChanged
@@ -351,7 +351,7 @@ Partial Public Class frmAnagraficaFatturazione
                         ' matched. Declining to load it sets bMatch to False, which also skips the
                         ' update prompt below.
                         If oCheckAnagraficaResult.IdAnagrafica > 0 Then
-                            If Me.IdAnagrafica = 0 OrElse Me.IdAnagrafica <> oInfo.IdAnagrafica Then
+                            If Me.IdAnagrafica = 0 OrElse Me.IdAnagrafica <> oCheckAnagraficaResult.IdAnagrafica Then
                                 bMatch = BoxMsgBox.MessageInfo("Trovata un'altra anagrafica registrata, caricarla ?", MsgBoxStyle.YesNo, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes
                                 If bMatch Then
                                     Me.nIdAnagrafica = oCheckAnagraficaResult.IdAnagrafica
@@ -465,8 +465,12 @@ Partial Public Class frmAnagraficaFatturazione
                     ' Init, capture and Close all receive the form's connection. Close runs before
                     ' the output is examined.
                     oCaptureQrCodeAnagrafica.Init(Me.oConnection)
-                    Dim oOutput As clsQrCodeAnagrafica = oCaptureQrCodeAnagrafica.CaptureQrCodeAnagrafica
-                    oCaptureQrCodeAnagrafica.Close(Me.oConnection)
+                    Dim oOutput As clsQrCodeAnagrafica = Nothing
+                    Try
+                        oOutput = oCaptureQrCodeAnagrafica.CaptureQrCodeAnagrafica
+                    Finally
+                        oCaptureQrCodeAnagrafica.Close(Me.oConnection)
+                    End Try
                     If Not oOutput Is Nothing Then
                         Me.txtRagSoc.Text = oOutput.anag.denom
                         Me.txtPIazienda.Text = oOutput.anag.piva
@@ -568,8 +572,8 @@ Partial Public Class frmAnagraficaFatturazione
                 End If
             End If
         Catch ex As Exception
-            ' Any failure in capture or lookup ends the operation without a message.
-            ex.ToString()
+            ' Any failure in capture or lookup ends the operation with a message.
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 

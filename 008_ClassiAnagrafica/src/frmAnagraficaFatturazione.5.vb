@@ -20,10 +20,10 @@ Partial Public Class frmAnagraficaFatturazione
     Public Function ExtractNumericValues(ByVal Text As String) As List(Of String)
         Dim result As New List(Of String)
         Try
-            ' The class {\.,\,} matches a brace, dot or comma. [^w] takes one extra character,
+            ' The class {\.,\,} matches a brace, dot or comma. [^w]? takes one extra character,
             ' often a space, which Trim removes. For example, "12/A" in "Via Roma 12/A" comes out
             ' as "12/A". "Via 4 Novembre 10" gives "4" and "10".
-            Dim regExg As New Text.RegularExpressions.Regex("[\d]+[{\.,\,}]?[\d]?[/]?[^w]")
+            Dim regExg As New Text.RegularExpressions.Regex("[\d]+[{\.,\,}]?[\d]?[/]?[^w]?")
             Dim matches As Text.RegularExpressions.MatchCollection = regExg.Matches(Text)
             Dim value As String = String.Empty
             For Each match As Text.RegularExpressions.Match In matches
@@ -87,8 +87,12 @@ Partial Public Class frmAnagraficaFatturazione
                     ' Init must come before the capture and Close after it, on the same
                     ' connection.
                     oIModule.Init(oConnection)
-                    Dim qrCodeAnag As clsQrCodeAnagrafica = oIModule.CaptureQrCodeAnagrafica()
-                    oIModule.Close(oConnection)
+                    Dim qrCodeAnag As clsQrCodeAnagrafica = Nothing
+                    Try
+                        qrCodeAnag = oIModule.CaptureQrCodeAnagrafica()
+                    Finally
+                        oIModule.Close(oConnection)
+                    End Try
 
                     If qrCodeAnag IsNot Nothing Then
 
@@ -225,8 +229,8 @@ Partial Public Class frmAnagraficaFatturazione
             End If
 
         Catch ex As Exception
-            ' Any exception in the capture flow ends here and no message is shown.
-            ex.ToString()
+            ' Any exception in the capture flow ends here with a message.
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
 
     End Sub

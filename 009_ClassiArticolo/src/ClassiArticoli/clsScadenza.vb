@@ -36,7 +36,7 @@ Public Class clsScadenza
             oRs.Close()
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
@@ -53,7 +53,7 @@ Public Class clsScadenza
             End While
             oRs.Close()
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -145,7 +145,7 @@ Public Class clsScadenza
             End If
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
@@ -323,11 +323,12 @@ Public Class clsModPagProviderAssembly
                     If System.IO.File.Exists(cPercorsoDll) = True Then
                         System.IO.File.Delete(cPercorsoDll)
                     End If
-                    Dim oFileStream As New System.IO.FileStream(cPercorsoDll, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
-                    Dim oArray() As Byte = DirectCast(oRsDll.Fields("packeg").Value, Byte())
-                    oFileStream.Write(oArray, 0, oArray.Length)
-                    oFileStream.Close()
-                    oFileStream.Dispose()
+                    Using oFileStream As New System.IO.FileStream(cPercorsoDll, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
+                        Dim oArray() As Byte = DirectCast(oRsDll.Fields("packeg").Value, Byte())
+                        oFileStream.Write(oArray, 0, oArray.Length)
+                        oFileStream.Close()
+                        oFileStream.Dispose()
+                    End Using
                     bTrovato = True
                 End If
             End If
@@ -344,11 +345,12 @@ Public Class clsModPagProviderAssembly
                     If System.IO.File.Exists(cPercorsoDll) = True Then
                         System.IO.File.Delete(cPercorsoDll)
                     End If
-                    Dim oFileStream As New System.IO.FileStream(cPercorsoDll, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
-                    Dim oArray() As Byte = DirectCast(oRsDll.Fields("packeg").Value, Byte())
-                    oFileStream.Write(oArray, 0, oArray.Length)
-                    oFileStream.Close()
-                    oFileStream.Dispose()
+                    Using oFileStream As New System.IO.FileStream(cPercorsoDll, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
+                        Dim oArray() As Byte = DirectCast(oRsDll.Fields("packeg").Value, Byte())
+                        oFileStream.Write(oArray, 0, oArray.Length)
+                        oFileStream.Close()
+                        oFileStream.Dispose()
+                    End Using
 
                     If cPercorsoDll.Trim.ToUpper.EndsWith(".DLL") Then
                         bRet = LoadAssemblyFromFileUnsafe(cPercorsoDll)
@@ -358,7 +360,9 @@ Public Class clsModPagProviderAssembly
                 End While
                 oRsDll.Close()
 
-                bRet = LoadAssemblyFromFile(CodiceProvider, cNomeDllToLoad)
+                If bRet = True Then
+                    bRet = LoadAssemblyFromFile(CodiceProvider, cNomeDllToLoad)
+                End If
 
             End If
         Catch ex As Exception
@@ -575,6 +579,12 @@ Public Class clsModPagProviderAssembly
 
                             Connection.SaveStream("MODPAG_PROVIDERS_FILES", "PACKEG", "CODICE = '" & oModPagProvider.Codice.Replace("'", "''") & "' AND NOME_DLL = '" & oNewFileInfo.Name.Replace("'", "''") & "'", oMemoryStreamFile)
                             'Fine spostamento blob
+
+                            oFileStreamFile.Close()
+                            oFileStreamFile.Dispose()
+
+                            oMemoryStreamFile.Close()
+                            oMemoryStreamFile.Dispose()
                         Next
 
                     End If
@@ -648,7 +658,7 @@ Public Class clsModPagProviderAssembly
                     bRet = False
                 End If
             Catch ex As Exception
-
+                bRet = False
             End Try
 
             If bRet = False Then
@@ -677,8 +687,10 @@ Public Class clsModPagProviderAssembly
             sb.Append(" ORDER BY MODPAG_PROVIDERS.CODICE")
 
             Dim oRs As IRecordSet = Connection.ExecuteQuery(sb.ToString, New clsParameters(":pIDPOSTAZIONE", IdPostazione))
+            Dim bEsito As Boolean = True
             While oRs.EOF = False
                 Dim cCodice As Object = oRs.Fields("codice").Value.ToString
+                bRet = True
                 'Cerchiamo nella cartella se c'è la dll codice.dll:
                 If GetDllAssembly(CStr(cCodice)) Is Nothing Then
                     '---------------------------------------------------
@@ -722,9 +734,11 @@ Public Class clsModPagProviderAssembly
                     '---------------------------------------------------
 
                 End If
+                bEsito = bEsito AndAlso bRet
                 oRs.MoveNext()
             End While
             oRs.Close()
+            bRet = bRet AndAlso bEsito
 
 
         Catch ex As Exception
