@@ -80,12 +80,7 @@ Public Class clsFunzioneTastieraExternalAssembly
                     If IO.File.Exists(NomeFileDllPath) = True Then
                         IO.File.Delete(NomeFileDllPath)
                     End If
-                    Using oStreamDll As New IO.FileStream(NomeFileDllPath, IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
-                        Dim oBytes As Byte() = oDataSet.Fields("packeg").Value
-                        oStreamDll.Write(oBytes, 0, oBytes.Length)
-                        oStreamDll.Close()
-                        oStreamDll.Dispose()
-                    End Using
+                    IO.File.WriteAllBytes(NomeFileDllPath, oDataSet.Fields("packeg").Value)
                     Trovato = True
                 End If
             End If
@@ -103,12 +98,7 @@ Public Class clsFunzioneTastieraExternalAssembly
                     If IO.File.Exists(NomeFileDllPath) = True Then
                         IO.File.Delete(NomeFileDllPath)
                     End If
-                    Using oStreamDll As New IO.FileStream(NomeFileDllPath, IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
-                        Dim oBytes As Byte() = oDataSet.Fields("packeg").Value
-                        oStreamDll.Write(oBytes, 0, oBytes.Length)
-                        oStreamDll.Close()
-                        oStreamDll.Dispose()
-                    End Using
+                    IO.File.WriteAllBytes(NomeFileDllPath, oDataSet.Fields("packeg").Value)
 
                     If NomeFileDllPath.Trim.ToUpper.EndsWith(".DLL") = True Then
                         ret = LoadAssemblyFromFileUnsafe(NomeFileDllPath)

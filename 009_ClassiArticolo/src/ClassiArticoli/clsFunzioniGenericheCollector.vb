@@ -49,10 +49,7 @@ Public Class clsFunzioniGenericheCollector
                         File.Delete(cFullName)
                     End If
 
-                    Using oFSD As New FileStream(cFullName, FileMode.Create, FileAccess.ReadWrite)
-                        Dim oPack() As Byte = oRs.Fields("packeg").Value
-                        oFSD.Write(oPack, 0, oPack.Length)
-                    End Using
+                    File.WriteAllBytes(cFullName, oRs.Fields("packeg").Value)
 
                     lRet = LoadAssemblyFromFile(cCodice, cAzione, cFullName)
                 End If

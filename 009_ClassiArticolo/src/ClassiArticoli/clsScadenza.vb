@@ -323,12 +323,7 @@ Public Class clsModPagProviderAssembly
                     If System.IO.File.Exists(cPercorsoDll) = True Then
                         System.IO.File.Delete(cPercorsoDll)
                     End If
-                    Using oFileStream As New System.IO.FileStream(cPercorsoDll, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
-                        Dim oArray() As Byte = DirectCast(oRsDll.Fields("packeg").Value, Byte())
-                        oFileStream.Write(oArray, 0, oArray.Length)
-                        oFileStream.Close()
-                        oFileStream.Dispose()
-                    End Using
+                    System.IO.File.WriteAllBytes(cPercorsoDll, DirectCast(oRsDll.Fields("packeg").Value, Byte()))
                     bTrovato = True
                 End If
             End If
@@ -345,12 +340,7 @@ Public Class clsModPagProviderAssembly
                     If System.IO.File.Exists(cPercorsoDll) = True Then
                         System.IO.File.Delete(cPercorsoDll)
                     End If
-                    Using oFileStream As New System.IO.FileStream(cPercorsoDll, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
-                        Dim oArray() As Byte = DirectCast(oRsDll.Fields("packeg").Value, Byte())
-                        oFileStream.Write(oArray, 0, oArray.Length)
-                        oFileStream.Close()
-                        oFileStream.Dispose()
-                    End Using
+                    System.IO.File.WriteAllBytes(cPercorsoDll, DirectCast(oRsDll.Fields("packeg").Value, Byte()))
 
                     If cPercorsoDll.Trim.ToUpper.EndsWith(".DLL") Then
                         bRet = LoadAssemblyFromFileUnsafe(cPercorsoDll)

@@ -137,10 +137,7 @@ Namespace ClassiArticoli.FunzioniArticoli
                         If System.IO.File.Exists(cFullNameDll) Then
                             System.IO.File.Delete(cFullNameDll)
                         End If
-                        Using fs As New System.IO.FileStream(cFullNameDll, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
-                            Dim Fields As Byte() = rs.Fields("packeg").Value
-                            fs.Write(Fields, 0, Fields.Length)
-                        End Using
+                        System.IO.File.WriteAllBytes(cFullNameDll, rs.Fields("packeg").Value)
 
                         lReturn = LoadAssemblyFromFile(IdFunzione, cFullNameDll)
                     End If
