@@ -423,10 +423,14 @@ Namespace ClassiArticoli
                         ' Lunedi del mese.". This is why GetDescGGSettimanaValidi skips its "Solo"
                         ' and "Tranne" forms in this mode.
                         cRet += " Dal " + Me.GiorniInizio.ToString.Trim + "° " + GetDescGGSettimanaValidi() + " al " + Me.GiorniFine.ToString.Trim + "° " + GetDescGGSettimanaValidi() + " del mese." ' Dal giorno numero
+                    ElseIf Me.GetSegment(16, 7) <> "1111111" Then
+                        cRet += " Solo " + GetDescGGSettimanaValidi() + "."
                     End If
                 ElseIf Me.ModalitaRangeGiorni = defModRangeGiorni.Anno Then
                     If Not (Me.GiorniInizio = 1 And (Me.GiorniFine = 365 Or Me.GiorniFine = 366)) Then ' Se non tutti i giorni
                         cRet += " Dal " + Me.GiorniInizio.ToString.Trim + "° " + GetDescGGSettimanaValidi() + " al " + Me.GiorniFine.ToString.Trim + "° " + GetDescGGSettimanaValidi() + " dell'anno." ' Dal giorno numero
+                    ElseIf Me.GetSegment(16, 7) <> "1111111" Then
+                        cRet += " Solo " + GetDescGGSettimanaValidi() + "."
                     End If
                 End If
             End If
@@ -438,9 +442,9 @@ Namespace ClassiArticoli
             ' A start of 00:00 or 00:01 with an end of 23:59 counts as all day and is not
             ' described.
             If Not (FasciaOrariaInizio.Hour = 0 AndAlso FasciaOrariaInizio.Minute <= 1 AndAlso FasciaOrariaFine.Hour = 23 And FasciaOrariaFine.Minute = 59) Then
-                ' Only hours are compared here. An end hour above the start hour is a same-day
-                ' band; otherwise the text says the band ends the following day, e.g. 22:00-06:00.
-                If Me.FasciaOrariaFine.Hour > Me.FasciaOrariaInizio.Hour Then
+                ' An end not earlier than the start is a same-day band; otherwise the text says
+                ' the band ends the following day, e.g. 22:00-06:00.
+                If Me.FasciaOrariaFine.Hour > Me.FasciaOrariaInizio.Hour OrElse (Me.FasciaOrariaFine.Hour = Me.FasciaOrariaInizio.Hour AndAlso Me.FasciaOrariaFine.Minute >= Me.FasciaOrariaInizio.Minute) Then
                     cRet += " " + "Nella fascia oraria " + FasciaOrariaInizio.Hour.ToString("00") + "." + FasciaOrariaInizio.Minute.ToString("00") + "-" + FasciaOrariaFine.Hour.ToString("00") + "." + FasciaOrariaFine.Minute.ToString("00")
                 Else
                     cRet += " " + "Dalle ore " + FasciaOrariaInizio.Hour.ToString("00") + "." + FasciaOrariaInizio.Minute.ToString("00") + " alle ore " + FasciaOrariaFine.Hour.ToString("00") + "." + FasciaOrariaFine.Minute.ToString("00") + " del giorno seguente."
@@ -886,15 +890,16 @@ Namespace ClassiArticoli
             'Es: gennaio 7.00 alle 23.59
             If dDataOra.DayOfWeek = DayOfWeek.Monday Then
                 ' The band crosses midnight. When the previous day is flagged and this one is not,
-                ' only the morning tail up to the band end counts. When this day is flagged, only
-                ' times from the band start onward count. With neither flagged the result stays
+                ' only the morning tail up to the band end counts. When this day is flagged, times
+                ' from the band start onward count, and the morning tail too when the previous day
+                ' is flagged. With neither flagged the result stays
                 ' False. The same shape repeats below, each day looking back at the one before it,
                 ' Monday at Sunday.
                 If bInizioSeraFine Then
                     If Me.Domenica AndAlso Not Me.Lunedi Then
                         bRet = dDataOra <= dFineFasciaOraria
                     ElseIf Me.Lunedi Then
-                        bRet = dDataOra >= dInizioFasciaOraria
+                        bRet = dDataOra >= dInizioFasciaOraria OrElse (Me.Domenica AndAlso dDataOra <= dFineFasciaOraria)
                     End If
                 Else
                     bRet = Me.Lunedi AndAlso (dDataOra >= dInizioFasciaOraria AndAlso dDataOra <= dFineFasciaOraria)
@@ -904,7 +909,7 @@ Namespace ClassiArticoli
                     If Me.Lunedi AndAlso Not Me.Martedi Then
                         bRet = dDataOra <= dFineFasciaOraria
                     ElseIf Me.Martedi Then
-                        bRet = dDataOra >= dInizioFasciaOraria
+                        bRet = dDataOra >= dInizioFasciaOraria OrElse (Me.Lunedi AndAlso dDataOra <= dFineFasciaOraria)
                     End If
                 Else
                     bRet = Me.Martedi AndAlso (dDataOra >= dInizioFasciaOraria AndAlso dDataOra <= dFineFasciaOraria)
@@ -914,7 +919,7 @@ Namespace ClassiArticoli
                     If Me.Martedi AndAlso Not Me.Mercoledi Then
                         bRet = dDataOra <= dFineFasciaOraria
                     ElseIf Me.Mercoledi Then
-                        bRet = dDataOra >= dInizioFasciaOraria
+                        bRet = dDataOra >= dInizioFasciaOraria OrElse (Me.Martedi AndAlso dDataOra <= dFineFasciaOraria)
                     End If
                 Else
                     bRet = Me.Mercoledi AndAlso (dDataOra >= dInizioFasciaOraria AndAlso dDataOra <= dFineFasciaOraria)
@@ -924,7 +929,7 @@ Namespace ClassiArticoli
                     If Me.Mercoledi AndAlso Not Me.Giovedi Then
                         bRet = dDataOra <= dFineFasciaOraria
                     ElseIf Me.Giovedi Then
-                        bRet = dDataOra >= dInizioFasciaOraria
+                        bRet = dDataOra >= dInizioFasciaOraria OrElse (Me.Mercoledi AndAlso dDataOra <= dFineFasciaOraria)
                     End If
                 Else
                     bRet = Me.Giovedi AndAlso (dDataOra >= dInizioFasciaOraria AndAlso dDataOra <= dFineFasciaOraria)
@@ -934,7 +939,7 @@ Namespace ClassiArticoli
                     If Me.Giovedi AndAlso Not Me.Venerdi Then
                         bRet = dDataOra <= dFineFasciaOraria
                     ElseIf Me.Venerdi Then
-                        bRet = dDataOra >= dInizioFasciaOraria
+                        bRet = dDataOra >= dInizioFasciaOraria OrElse (Me.Giovedi AndAlso dDataOra <= dFineFasciaOraria)
                     End If
                 Else
                     bRet = Me.Venerdi AndAlso (dDataOra >= dInizioFasciaOraria AndAlso dDataOra <= dFineFasciaOraria)
@@ -944,7 +949,7 @@ Namespace ClassiArticoli
                     If Me.Venerdi AndAlso Not Me.Sabato Then
                         bRet = dDataOra <= dFineFasciaOraria
                     ElseIf Me.Sabato Then
-                        bRet = dDataOra >= dInizioFasciaOraria
+                        bRet = dDataOra >= dInizioFasciaOraria OrElse (Me.Venerdi AndAlso dDataOra <= dFineFasciaOraria)
                     End If
                 Else
                     bRet = Me.Sabato AndAlso (dDataOra >= dInizioFasciaOraria AndAlso dDataOra <= dFineFasciaOraria)
@@ -954,7 +959,7 @@ Namespace ClassiArticoli
                     If Me.Sabato AndAlso Not Me.Domenica Then
                         bRet = dDataOra <= dFineFasciaOraria
                     ElseIf Me.Domenica Then
-                        bRet = dDataOra >= dInizioFasciaOraria
+                        bRet = dDataOra >= dInizioFasciaOraria OrElse (Me.Sabato AndAlso dDataOra <= dFineFasciaOraria)
                     End If
                 Else
                     bRet = Me.Domenica AndAlso (dDataOra >= dInizioFasciaOraria AndAlso dDataOra <= dFineFasciaOraria)
