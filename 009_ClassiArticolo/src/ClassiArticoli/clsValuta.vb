@@ -29,9 +29,9 @@ Public Class clsValuta
                 ' A failure part-way keeps the currencies already cached and continues with the
                 ' lookup below.
                 Try
-                    ' NVL maps NULLs to '' and 0. A NULL CAMBIO_FISSO therefore loads as 0, not
-                    ' the default 1, and a NULL ARROTONDAMENTO as 0, not 2.
-                    Dim cSQL As String = "select IDVALUTA, NVL(DESCR, '') AS DESCR, NVL(SIMBOLO,'') AS SIMBOLO, NVL(ARROTONDAMENTO, 0) AS ARROTONDAMENTO, NVL(CAMBIO_FISSO,0) AS CAMBIO_FISSO from valuta order by idvaluta"
+                    ' NVL maps NULLs to '' and to the defaults. A NULL CAMBIO_FISSO therefore loads
+                    ' as the default 1, and a NULL ARROTONDAMENTO as 2.
+                    Dim cSQL As String = "select IDVALUTA, NVL(DESCR, '') AS DESCR, NVL(SIMBOLO,'') AS SIMBOLO, NVL(ARROTONDAMENTO, 2) AS ARROTONDAMENTO, NVL(CAMBIO_FISSO,1) AS CAMBIO_FISSO from valuta order by idvaluta"
                     Dim oRs As Priradex.Data.IRecordSet = Connection.ExecuteQuery(cSQL)
                     While Not oRs.EOF
                         Dim OV As New clsValuta(oRs.Fields("idvaluta").Value, oRs.Fields("descr").Value.ToString, oRs.Fields("simbolo").Value.ToString, CDec(oRs.Fields("cambio_fisso").Value), CDec(oRs.Fields("arrotondamento").Value))
@@ -50,13 +50,14 @@ Public Class clsValuta
 
         End Try
 
-        ' On a miss this instance is cached even when InitValuta finds no row. It then holds only
-        ' its id and the defaults 1 and 2.
+        ' On a miss this instance is cached only when InitValuta finds the row. Otherwise it holds
+        ' only its id and the defaults 1 and 2.
         If oValuta Is Nothing Then
             cIdValuta = idValuta
             oConnection = Connection
-            InitValuta()
-            clsSingletonCollection.Objects("VALUTA", idValuta) = Me
+            If InitValuta() Then
+                clsSingletonCollection.Objects("VALUTA", idValuta) = Me
+            End If
         Else
             ' Every field is copied, so this instance equals the cached one but is a separate
             ' object.
@@ -131,7 +132,7 @@ Public Class clsValuta
                     If Not oRs.EOF Then
                         lRet = True
                         ' A NULL column keeps the current value: the defaults 1 and 2 unless
-                        ' already set. The bulk load above turns NULL into 0 instead.
+                        ' already set. The bulk load above maps NULL to the same defaults.
                         If Not oRs.Fields("descr").IsNull Then
                             cDescr = oRs.Fields("descr").Value.ToString
                         End If
