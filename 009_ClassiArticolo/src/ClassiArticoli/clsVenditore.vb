@@ -119,6 +119,7 @@ Public Class clsVenditore
             End If
             oRs.Close()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
