@@ -209,6 +209,7 @@ Public Class clsWebUpdateDllProvider
 
 
         If Not oFnGen Is Nothing Then
+            ret = False
             Connection.BeginTransaction()
             Try
                 Dim sSQL As System.Text.StringBuilder = Nothing
@@ -224,15 +225,17 @@ Public Class clsWebUpdateDllProvider
                 oParameters.Add(":pDESCR", oFnGen.Descr)
                 oParameters.Add(":pNOME_DLL", New FileInfo(cFullName).Name)
                 Connection.ExecuteNonQuery(sSQL.ToString, oParameters, False)
-                Connection.EndTransaction()
 
-                Dim oFS As New System.IO.FileStream(cFullName, IO.FileMode.Open, IO.FileAccess.Read)
                 Dim oMS As New System.IO.MemoryStream
+                Using oFS As New System.IO.FileStream(cFullName, IO.FileMode.Open, IO.FileAccess.Read)
+                    Dim buffer(oFS.Length) As Byte
+                    oFS.Read(buffer, 0, oFS.Length)
+                    oMS.Write(buffer, 0, oFS.Length)
+                End Using
 
-                Dim buffer(oFS.Length) As Byte
-                oFS.Read(buffer, 0, oFS.Length)
-                oMS.Write(buffer, 0, oFS.Length)
-
+                ' The file is read before the commit, so that a failure still rolls back the
+                ' rows. SaveStream runs after it, in its own transaction.
+                Connection.EndTransaction()
                 Connection.SaveStream("WEBUPDATE_DLL", "PACKEG", "NOME_DLL IS NOT NULL", oMS)
                 ret = True
             Catch ex As Exception
