@@ -363,14 +363,16 @@ Public Class clsButtonNode
         End If
         ' Roundness is the arc diameter, so every straight edge starts and ends Roundness / 2 = 5
         ' px in from a corner to join the arcs.
-        pevent.Graphics.DrawArc(New Pen(MyColor), mRectangle.X, mRectangle.Y, Roundness, Roundness, 180, 90) ' top left corner 
-        pevent.Graphics.DrawLine(New Pen(MyColor), mRectangle.X + Roundness / 2, mRectangle.Y, mRectangle.X + mRectangle.Width - Roundness / 2 - 1, mRectangle.Y) 'Top
-        pevent.Graphics.DrawArc(New Pen(MyColor), mRectangle.X + mRectangle.Width - Roundness - 1, mRectangle.Y, Roundness, Roundness, 0, -90) ' top right corner 
-        pevent.Graphics.DrawLine(New Pen(MyColor), mRectangle.X + mRectangle.Width - 1, mRectangle.Y + Roundness / 2, mRectangle.X + mRectangle.Width - 1, mRectangle.Y + mRectangle.Height - Roundness / 2)  ' right
-        pevent.Graphics.DrawArc(New Pen(MyColor), mRectangle.X, mRectangle.Y + mRectangle.Height - Roundness - 1, Roundness, Roundness, 90, 90) ' bottom left corner 
-        pevent.Graphics.DrawLine(New Pen(MyColor), mRectangle.X + Roundness / 2, mRectangle.Y + mRectangle.Height - 1, mRectangle.X + mRectangle.Width - Roundness / 2 - 1, mRectangle.Y + mRectangle.Height - 1) ' bottom
-        pevent.Graphics.DrawArc(New Pen(MyColor), mRectangle.X + mRectangle.Width - Roundness - 1, mRectangle.Y + mRectangle.Height - Roundness - 1, Roundness, Roundness, 0, 90)
-        pevent.Graphics.DrawLine(New Pen(MyColor), mRectangle.X, mRectangle.Y + Roundness / 2, mRectangle.X, mRectangle.Y + mRectangle.Height - Roundness / 2 - 1) 'left
+        Using lBorderPen As New Pen(MyColor)
+            pevent.Graphics.DrawArc(lBorderPen, mRectangle.X, mRectangle.Y, Roundness, Roundness, 180, 90) ' top left corner 
+            pevent.Graphics.DrawLine(lBorderPen, mRectangle.X + Roundness / 2, mRectangle.Y, mRectangle.X + mRectangle.Width - Roundness / 2 - 1, mRectangle.Y) 'Top
+            pevent.Graphics.DrawArc(lBorderPen, mRectangle.X + mRectangle.Width - Roundness - 1, mRectangle.Y, Roundness, Roundness, 0, -90) ' top right corner 
+            pevent.Graphics.DrawLine(lBorderPen, mRectangle.X + mRectangle.Width - 1, mRectangle.Y + Roundness / 2, mRectangle.X + mRectangle.Width - 1, mRectangle.Y + mRectangle.Height - Roundness / 2)  ' right
+            pevent.Graphics.DrawArc(lBorderPen, mRectangle.X, mRectangle.Y + mRectangle.Height - Roundness - 1, Roundness, Roundness, 90, 90) ' bottom left corner 
+            pevent.Graphics.DrawLine(lBorderPen, mRectangle.X + Roundness / 2, mRectangle.Y + mRectangle.Height - 1, mRectangle.X + mRectangle.Width - Roundness / 2 - 1, mRectangle.Y + mRectangle.Height - 1) ' bottom
+            pevent.Graphics.DrawArc(lBorderPen, mRectangle.X + mRectangle.Width - Roundness - 1, mRectangle.Y + mRectangle.Height - Roundness - 1, Roundness, Roundness, 0, 90)
+            pevent.Graphics.DrawLine(lBorderPen, mRectangle.X, mRectangle.Y + Roundness / 2, mRectangle.X, mRectangle.Y + mRectangle.Height - Roundness / 2 - 1) 'left
+        End Using
 
 
         Dim gp = New Drawing2D.GraphicsPath()
@@ -497,6 +499,7 @@ Public Class clsButtonNode
 
                 Dim lOrgImageWidth As Integer = lDTTRImage.Width
                 Dim lOrgImageHeight As Integer = lDTTRImage.Height
+                If lDTTRImage IsNot Me.Image Then lDTTRImage.Dispose()
 
                 Dim lImageWidth As Integer = MyRectangle.Width
                 Dim lImageHeight As Integer = MyRectangle.Height
@@ -584,7 +587,7 @@ Public Class clsButtonNode
                 ' The caption is shortened one character at a time, with "...", until it fits the
                 ' band or every character has been tried. The first pass measures the whole text
                 ' plus "...".
-                While lNodeTextWidth > oImageRectangle.Width And n < lNodeText.Length
+                While lNodeTextWidth > oImageRectangle.Width And n < Me.Text.Length
                     lNodeText = Me.Text.Substring(0, Me.Text.Length - n) + "..."
                     lTextSize = pevent.Graphics.MeasureString(lNodeText, lTextFont)
                     lNodeTextWidth = lTextSize.Width
@@ -629,7 +632,7 @@ Public Class clsButtonNode
                     If Not MyTL2.Added Then
                         lAdded = True
                         lTextSize = pevent.Graphics.MeasureString(lNodeText.Trim & IIf(lNodeText.Trim = "", "", " ") & MyTL2.Line.Trim, lTextFont)
-                        If lTextSize.Width >= mRectangle.Width Then
+                        If lTextSize.Width >= mRectangle.Width AndAlso lNodeText.Trim <> "" Then
                             Exit For
                         Else
                             MyTL2.Added = True
@@ -731,7 +734,9 @@ Public Class clsButtonNode
                         If lDimension > 48 Then
                             lDimension = 48
                         End If
-                        pevent.Graphics.DrawImage(My.Resources.diskette_48, New Rectangle(MyRectangle.Left, MyRectangle.Top, lDimension, lDimension))
+                        Using lDiskette As System.Drawing.Image = My.Resources.diskette_48
+                            pevent.Graphics.DrawImage(lDiskette, New Rectangle(MyRectangle.Left, MyRectangle.Top, lDimension, lDimension))
+                        End Using
                     End If
                 Catch ex As Exception
 
@@ -758,8 +763,9 @@ Public Class clsButtonNode
                                         Else
                                             Dim X As Single = (Me.ClientRectangle.Width - lImage.Width) / 2
                                             Dim Y As Single = (Me.ClientRectangle.Height - lImage.Height) / 2
-                                            pevent.Graphics.DrawImage(My.Resources.ArticoloDeleted, X, Y)
+                                            pevent.Graphics.DrawImage(lImage, X, Y)
                                         End If
+                                        lImage.Dispose()
                                     End If
                                 End If
                             Catch ex As Exception
@@ -773,8 +779,9 @@ Public Class clsButtonNode
                                 Else
                                     Dim X As Single = (Me.ClientRectangle.Width - lImage.Width) / 2
                                     Dim Y As Single = (Me.ClientRectangle.Height - lImage.Height) / 2
-                                    pevent.Graphics.DrawImage(My.Resources.ArticoloDeleted, X, Y)
+                                    pevent.Graphics.DrawImage(lImage, X, Y)
                                 End If
+                                lImage.Dispose()
 
                             End If
 
@@ -802,6 +809,7 @@ Public Class clsButtonNode
                         Else
                             pevent.Graphics.DrawString(" 0,00 €", lTextFont, New SolidBrush(Me.ForeColor), mRectangle.Top - mRectangle.Height + lNodeTextHeight + lMargin, mRectangle.Left + mRectangle.Width - lInternal3DSize - lNodeTextHeight)
                         End If
+                        pevent.Graphics.ResetTransform()
 
                     Else
                         If (oNodo.Valuta IsNot Nothing AndAlso oNodo.PrezzoCorrente <> 0) Then
@@ -833,6 +841,7 @@ Public Class clsButtonNode
             Dim lImageSize As New Size(lWidth, lWidth)
             Dim lImagePosition As New Point((Me.ClientRectangle.Width - lImageSize.Width) / 2, (Me.ClientRectangle.Height - lImageSize.Height) / 2)
             pevent.Graphics.DrawImage(lRefresh, lImagePosition.X, lImagePosition.Y, lImageSize.Width, lImageSize.Height)
+            lRefresh.Dispose()
 
         End If
 
@@ -844,6 +853,9 @@ Public Class clsButtonNode
             Dim lNewColor = Color.FromArgb(80, lColor.R, lColor.G, lColor.B)
             Dim lBrush As New SolidBrush(lNewColor)
             pevent.Graphics.FillRectangle(lBrush, Me.ClientRectangle)
+        End If
+        If lTextFont IsNot Me.Font Then
+            lTextFont.Dispose()
         End If
 
     End Sub
