@@ -192,7 +192,7 @@ Public Class clsNodeTastiera
             lLoadingForEdit = Me.oNodoPadre.LoadingForEdit
         End If
         
-        If Not Me.oNodoPadre.Connection Is Nothing Then
+        If Not Me.oNodoPadre Is Nothing AndAlso Not Me.oNodoPadre.Connection Is Nothing Then
             oCon = oNodoPadre.Connection
             Me.InitNodo()
         End If
@@ -225,7 +225,7 @@ Public Class clsNodeTastiera
             lLoadingForEdit = Me.oNodoPadre.LoadingForEdit
         End If
 
-        If Not Me.oNodoPadre.Connection Is Nothing Then
+        If Not Me.oNodoPadre Is Nothing AndAlso Not Me.oNodoPadre.Connection Is Nothing Then
             oCon = oNodoPadre.Connection
             cIdValuta = clsValuta.GetValutaDefault(oNodoPadre.Connection).IdValuta
             Me.InitNodo()
@@ -257,7 +257,7 @@ Public Class clsNodeTastiera
             lLoadingForEdit = Me.oNodoPadre.LoadingForEdit
         End If
         cIdValuta = "EUR"
-        If Not Me.oNodoPadre.Connection Is Nothing Then
+        If Not Me.oNodoPadre Is Nothing AndAlso Not Me.oNodoPadre.Connection Is Nothing Then
             oCon = oNodoPadre.Connection
             cIdValuta = clsValuta.GetValutaDefault(oNodoPadre.Connection).IdValuta
 
@@ -286,13 +286,13 @@ Public Class clsNodeTastiera
             lLoadingForEdit = Me.oNodoPadre.LoadingForEdit
         End If
 
-        If Not Me.oNodoPadre.Connection Is Nothing Then
+        If Not Me.oNodoPadre Is Nothing AndAlso Not Me.oNodoPadre.Connection Is Nothing Then
             oCon = oNodoPadre.Connection
             cIdValuta = clsValuta.GetValutaDefault(oNodoPadre.Connection).IdValuta
             Me.InitNodo()
         End If
         ' Applied after InitNodo, so the given image replaces a loaded one unless it is Nothing.
-        ImageNodo = Immagine
+        If Not Immagine Is Nothing Then ImageNodo = Immagine
         If oButton Is Nothing Then
             oButton = New clsButtonNode(Me)
             oButton.Image = Immagine
@@ -544,6 +544,7 @@ Public Class clsNodeTastiera
                                 ' The article description replaces the descr column, and the
                                 ' article's property descriptions are appended after a space when
                                 ' there are any.
+                                If Not oArticolo Is Nothing Then
                                 cDescr = oArticolo.Descr
 
                                 Try
@@ -556,7 +557,7 @@ Public Class clsNodeTastiera
                                 End Try
 
                                 ' Any idarticolo above zero on a non-function node makes it an
-                                ' article node, whatever the tipo column said.
+                                ' article node, whatever the tipo column said, once the article has loaded.
                                 nTypeOfNodeTastiera = DefTypeOfNodeTastiera.Articolo
 
                                 ' The price is read only when a currency is set. With no matching
@@ -567,6 +568,7 @@ Public Class clsNodeTastiera
                                     If Not oListino Is Nothing Then
                                         Me.nPrezzoCorrente = oListino.Lordo
                                     End If
+                                End If
                                 End If
                             End If
                         End If
@@ -618,18 +620,18 @@ Public Class clsNodeTastiera
                             iSize = SystemInformation.MenuFont.Size
                         End If
 
-                        ' Only a single style flag maps to its FontStyle. Two or three flags set
-                        ' together give Regular, the same as no flag set.
+                        ' Each style flag set adds its FontStyle. With no flag set the font is
+                        ' Regular.
                         If lBold Then
                             If lUnderline Then
                                 If lItalic Then
-                                    oButton.Font = New Drawing.Font(cFont, iSize, FontStyle.Regular)
+                                    oButton.Font = New Drawing.Font(cFont, iSize, FontStyle.Bold Or FontStyle.Underline Or FontStyle.Italic)
                                 Else
-                                    oButton.Font = New Drawing.Font(cFont, iSize, FontStyle.Regular)
+                                    oButton.Font = New Drawing.Font(cFont, iSize, FontStyle.Bold Or FontStyle.Underline)
                                 End If
                             Else
                                 If lItalic Then
-                                    oButton.Font = New Drawing.Font(cFont, iSize, FontStyle.Regular)
+                                    oButton.Font = New Drawing.Font(cFont, iSize, FontStyle.Bold Or FontStyle.Italic)
                                 Else
                                     oButton.Font = New Drawing.Font(cFont, iSize, FontStyle.Bold)
                                 End If
@@ -637,7 +639,7 @@ Public Class clsNodeTastiera
                         Else
                             If lUnderline Then
                                 If lItalic Then
-                                    oButton.Font = New Drawing.Font(cFont, iSize, FontStyle.Regular)
+                                    oButton.Font = New Drawing.Font(cFont, iSize, FontStyle.Underline Or FontStyle.Italic)
                                 Else
                                     oButton.Font = New Drawing.Font(cFont, iSize, FontStyle.Underline)
                                 End If
@@ -883,6 +885,7 @@ Public Class clsNodeTastiera
                         End If
                     End If
                 Else
+                    oImageNodo = value
                     Me.NodoIsChangedToSave = True
                     If Not oButton Is Nothing Then
                         Me.Button.Image = oImageNodo
