@@ -479,6 +479,8 @@ Partial Public Module mdlPropagazione
                 End If
 
             Catch ex As Exception
+                bRittorno = False
+                Optimizer.SendOutput("Errore nella propagazione delle stampanti comande", ex, clsOptiomizer_Prp.DefLevelMessage.Info, True)
             End Try
 
             EseguiPropagazioneStampantiComande = bRittorno
