@@ -70,7 +70,10 @@ Partial Public Module mdlPropagazione
                                 TargetConnection.ExecuteNonQuery(SQL, New Priradex.Data.clsParameters(":pIDARTICOLO", nIDARTICOLO), False)
                                 SQL = "IDARTICOLO = " & nIDARTICOLO.ToString
                                 TargetConnection.SaveStream("IMMAGINI_VARIANTI", "IMAGE", SQL, oSmall)
+                                oSmall.Dispose()
                             End If
+                            oImage.Dispose()
+                            oMemImage.Dispose()
                         Catch ex As Exception
 
                         End Try
@@ -464,13 +467,15 @@ aggiorna:
                                     oFunzExt.Propagazione(SourceConnection, TargetConnection)
                                 End If
                             Catch exIns As Exception
-
+                                Optimizer.SendOutput("Propagazione funzioni esterne, Errore " & exIns.ToString(), Nothing, clsOptiomizer_Prp.DefLevelMessage.Info, True)
+                                EseguiPropagazioneFUNZIONI_EXTERNAL_DLL = False
                             End Try
                         Next
 
                     End If
                 Catch ex As Exception
-
+                    Optimizer.SendOutput("Propagazione funzioni esterne, Errore generico " & ex.ToString(), Nothing, clsOptiomizer_Prp.DefLevelMessage.Info, True)
+                    EseguiPropagazioneFUNZIONI_EXTERNAL_DLL = False
                 End Try
             End If
 
