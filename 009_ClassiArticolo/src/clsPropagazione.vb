@@ -16,8 +16,8 @@ Partial Public Module mdlPropagazione
 
     ''' <summary>
     ''' Result flag for the whole run. It starts True and becomes False on the first row that
-    ''' fails validation or the first data group that returns False. Every later step checks it
-    ''' before running.
+    ''' fails validation, the first data group that returns False or an error caught below. Every
+    ''' later step checks it before running.
     ''' </summary>
     Private Function EseguiPropagazione() As Boolean
       EseguiPropagazione = True
@@ -280,6 +280,7 @@ Partial Public Module mdlPropagazione
         End Try
       Catch ex As Exception
         Optimizer.SendOutput("Errore in esecuzione propagazione", ex, clsOptiomizer_Prp.DefLevelMessage.Info, True)
+        EseguiPropagazione = False
       End Try
       ' Reached on every path, because all exceptions are caught above.
       Optimizer.Working = False
