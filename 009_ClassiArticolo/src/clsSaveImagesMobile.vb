@@ -80,6 +80,7 @@ Public Class clsSaveImagesMobile
                         If System.IO.Directory.Exists(cValue) Then
                             TestInit = True
                             TypeSave = DefTypeSaveImageMobile.LocalPath
+                            If cValue.EndsWith("\") = False Then cValue = cValue + "\"
                             PathToSave = cValue
                         End If
                     End If
@@ -140,6 +141,7 @@ Public Class clsSaveImagesMobile
 
             Dim Count As Long = Convert.ToInt64(RS.RecordCount)
             Dim Index As Long = 0
+            Dim imgShown As Image = Nothing
 
             TestSave = True
             ' The loop stops at the first picture that fails, so the remaining buttons are not
@@ -174,6 +176,12 @@ Public Class clsSaveImagesMobile
                         TestSave = True
 
                     End If
+
+                    ' The handler shows imgtemp until the next picture replaces it. msIn is left
+                    ' open: imgtemp may be read from it.
+                    If imgShown IsNot Nothing Then imgShown.Dispose()
+                    imgShown = imgtemp
+                    img.Dispose()
 
                 Catch ex As Exception
                     TestSave = False
