@@ -59,7 +59,9 @@ Public Class clsTastieraLoaderTrack
     ''' Only detaches the handlers. The keypad itself is left untouched.
     ''' </summary>
     Public Sub Dispose()
-        Me.ResetTastieraHandler()
+        If oTastieraLinked IsNot Nothing Then
+            Me.ResetTastieraHandler()
+        End If
     End Sub
 
     Public Sub CaptureNodeAdded(ByVal oNode As clsNodeTastiera)
