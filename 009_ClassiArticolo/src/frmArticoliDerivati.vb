@@ -30,6 +30,8 @@ Partial Public Class frmArticoliDerivati
             oPict.Image = oArticolo.Image
             Dim oBitMap As New Bitmap(oPict.Width, oPict.Height)
             oPict.DrawToBitmap(oBitMap, New Rectangle(0, 0, oBitMap.Width, oBitMap.Height))
+            oPict.Image = Nothing
+            oPict.Dispose()
 
             btnEditArticoloMacro.Image = oBitMap
 
