@@ -75,7 +75,7 @@ Public Class frmCodStatisCategorie
             Loop
             oRS.Close()
         Catch ex As Exception
-
+            BoxMsgBox.Message("Errore nel caricamento dei codici: " & ex.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
