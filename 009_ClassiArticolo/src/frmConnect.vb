@@ -64,8 +64,8 @@ Public Class frmConnect
             End If
             If lAddManualName Then
                 Dim oBtn As New ClassiInterfaccia.clsBoxButton()
-                ' The button's tag is only a marker. If the text box is left blank, OK returns
-                ' this marker as the selection.
+                ' The button's tag is only a marker. If the text box is left blank, OK does
+                ' not close the dialog.
                 oBtn.Tag = "#MANUALE#"
                 oBtn.Text = "Altro"
                 oBtn.BorderStyle = ClassiInterfaccia.clsBoxButton.DefBorderStyle.RoundRectSimple
@@ -155,7 +155,7 @@ Public Class frmConnect
                 cSelectedItem = txtConnessioneManuale.Text.Trim
             End If
         End If
-        If cSelectedItem.Trim <> "" Then
+        If cSelectedItem.Trim <> "" AndAlso cSelectedItem <> "#MANUALE#" Then
             Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
     End Sub
