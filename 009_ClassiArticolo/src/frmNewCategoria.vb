@@ -319,7 +319,7 @@ Public Class frmNewCategoria
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
 
         ' Each statement below is committed on its own. An exception midway leaves the earlier
-        ' steps saved; the outer catch swallows it and DialogResult is not set, so the dialog
+        ' steps saved; the outer catch reports it and DialogResult is not set, so the dialog
         ' stays open.
         Try
 
@@ -460,7 +460,7 @@ Public Class frmNewCategoria
 
             End If
 
-            If resultOK AndAlso nIdCategoria > 0 Then
+            If resultOK AndAlso nIdCategoria > 0 AndAlso (Not cmbCodiceStatistico.SelectedItem Is Nothing) Then
                 sQuery = "update CATEGORIA_ARTICOLI set IDSTATISTICO = " & _
                             DirectCast(cmbCodiceStatistico.SelectedItem, ClassiInterfaccia.clsItemComboStandard).Id & _
                         " where IDCATEGORIA = " & nIdCategoria.ToString
@@ -539,7 +539,7 @@ Public Class frmNewCategoria
             End If
 
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message("Errore durante il salvataggio: " & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
 
     End Sub
