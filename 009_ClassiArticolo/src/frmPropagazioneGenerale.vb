@@ -179,6 +179,7 @@ Public Class frmPropagazioneGenerale
             System.Threading.Thread.Sleep(100)
         End While
 
+        Try
         Dim oDatabaseConnection As New Priradex.Data.oracle.CConnectionOracle
         ' Used when the main connection string gives no usable data source.
         Dim cDataSource As String = "evolution"
@@ -186,13 +187,15 @@ Public Class frmPropagazioneGenerale
         Try
             If Not Me.oSourceConnection Is Nothing AndAlso Me.oSourceConnection.ConnectionString.Trim <> "" AndAlso _
                     Me.oSourceConnection.ConnectionString.Trim.ToUpper.Contains("DATA SOURCE=") Then
-                ' Everything after "DATA SOURCE=" is taken in upper case and all semicolons are
-                ' removed, so "User Id=u;Data Source=prod;" yields "PROD". When no semicolon
-                ' follows, the default data source is kept.
+                ' The value after "DATA SOURCE=" up to the next semicolon is taken in upper case,
+                ' so "User Id=u;Data Source=prod;" yields "PROD". When the value is empty, the
+                ' default data source is kept.
                 Dim cTmpDataSource As String = Me.oSourceConnection.ConnectionString.Substring(Me.oSourceConnection.ConnectionString.ToUpper.IndexOf("DATA SOURCE=")).ToUpper.Replace("DATA SOURCE=", "")
                 If cTmpDataSource.Contains(";") Then
-                    cTmpDataSource = cTmpDataSource.Replace(";", "")
-                    cDataSource = cTmpDataSource
+                    cTmpDataSource = cTmpDataSource.Substring(0, cTmpDataSource.IndexOf(";"))
+                End If
+                If cTmpDataSource.Trim <> "" Then
+                    cDataSource = cTmpDataSource.Trim
                 End If
             End If
         Catch ex As Exception
@@ -203,6 +206,7 @@ Public Class frmPropagazioneGenerale
         ' When Open fails, no Propagazione is attached to the row and no end colour is set, so the
         ' row keeps its initial look.
         If oDatabaseConnection.Open Then
+            Try
 
             Dim oPropagazione As New mdlPropagazione.clsPropagazione(oDatabaseConnection, IdFiliale)
 
@@ -227,13 +231,18 @@ Public Class frmPropagazioneGenerale
                 oProgressProp.SetEndProcedure(Color.Red)
             End If
 
-            ' Disconnette connessione
-            oDatabaseConnection.Close()
-            oDatabaseConnection.Dispose()
+            Finally
+                ' Disconnette connessione
+                oDatabaseConnection.Close()
+                oDatabaseConnection.Dispose()
+            End Try
         End If
+        Catch ex As Exception
 
-        ' Libera CountThread
-        Call Me.IsCountThreadProceed(False)
+        Finally
+            ' Libera CountThread
+            Call Me.IsCountThreadProceed(False)
+        End Try
     End Sub
 
 #Region " DELEGATE "
@@ -273,13 +282,20 @@ Public Class frmPropagazioneGenerale
             ' Cerca dentro le prop se ne ha trovato una ancora non finita
             For Each oProgressProp As usrProgressPropagazione In Me.PanelControls.Controls
                 ' A row with no Propagazione or no Optimizer counts as finished. This covers
-                ' unticked rows, rows still waiting for a slot and rows whose connection failed.
+                ' unticked rows and rows whose connection failed; rows still waiting for a slot
+                ' are caught by the thread check below.
                 If Not oProgressProp.Propagazione Is Nothing AndAlso Not oProgressProp.Propagazione.Optimizer Is Nothing Then
                     If Not oProgressProp.Propagazione.Optimizer.Working Then
                         n -= 1
                     End If
                 Else
                     n -= 1
+                End If
+            Next
+            ' Ticked rows not yet attached to a Propagazione still have a live thread.
+            For Each oThread As System.Threading.Thread In Me.oThreadPool.Values
+                If oThread.IsAlive Then
+                    n += 1
                 End If
             Next
             ' If the loop throws, bWorking stays True and the timer restarts, so the check is
@@ -727,8 +743,8 @@ Public Class frmPropagazioneGenerale
                     nTot -= (nMinuti * 60)
                 End If
 
-                ' Assigning the Double to a Long rounds rather than truncates.
-                nSecondi = nTot
+                ' Math.Floor truncates, so the seconds never round up.
+                nSecondi = Math.Floor(nTot)
 
                 If nOre > 0 Then
                     cResult += IIf(cResult.Trim <> "", " ", "") & nOre.ToString & " ore"
@@ -865,7 +881,9 @@ Public Class frmPropagazioneGenerale
                     Dim r As Rectangle = Me.ClientRectangle
                     ' Leaves a one-pixel margin, so the 10×10 label draws an 8×8 dot.
                     r.Inflate(-1, -1)
-                    e.Graphics.FillEllipse(New SolidBrush(oColor), r)
+                    Using oBrush As New SolidBrush(oColor)
+                        e.Graphics.FillEllipse(oBrush, r)
+                    End Using
                 End If
             End Sub
 
