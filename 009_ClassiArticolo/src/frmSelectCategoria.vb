@@ -146,6 +146,9 @@ Public Class frmSelectCategoria
                                     oNodeParent = TreeViewCategorie.GetNode(nID, Nothing)
                                 End If
                                 sQuery = "select IDCATEGORIA, DESCR, IDCATEGORIA_PADRE from categoria_articoli where idcategoria_padre = " & nID.ToString & " order by descr"
+                                If lCategorieUsate Then
+                                    sQuery = "select IDCATEGORIA, DESCR, IDCATEGORIA_PADRE from categoria_articoli where idcategoria_padre = " & nID.ToString & " and exists (select null from articoli where idstato = 0 and idcategoria = categoria_Articoli.idcategoria) order by descr"
+                                End If
                                 oRec = Connection.ExecuteQuery(sQuery)
                             End If
                         End If
@@ -154,9 +157,10 @@ Public Class frmSelectCategoria
                 End If
             End If
         Catch ex As Exception
+            Call BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
 
         End Try
-        ' Reached even after an exception, which is swallowed above. In that case the tree keeps
+        ' Reached even after an exception, which is reported above. In that case the tree keeps
         ' whatever nodes were added so far.
         Me.UseWaitCursor = False
     End Sub
@@ -213,10 +217,14 @@ Public Class frmSelectCategoria
 
     Private Sub chkRoot_CheckedChanged(sender As Object, e As EventArgs) Handles chkRoot.CheckedChanged
         ' Only a user check that happens while the box is enabled selects the root. Unchecking
-        ' leaves the current id unchanged.
+        ' goes back to the node selected in the tree, if any.
         If chkRoot.Enabled AndAlso chkRoot.Checked Then
             nIdcategoria = 0
             btnOK.Enabled = True
+        ElseIf chkRoot.Enabled Then
+            nIdcategoria = -1
+            btnOK.Enabled = False
+            Call TreeViewCategorie_AfterSelect(TreeViewCategorie, Nothing)
         End If
     End Sub
 
