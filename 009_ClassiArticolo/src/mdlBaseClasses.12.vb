@@ -100,6 +100,9 @@ Partial Public Module mdlBaseClasses
                     If oMemNew.Length < oMem.Length Then
                         oConnection.SaveStream("immagini_articolo", "immagine_small", "idarticolo = " & idarticolo.ToString, oMemNew)
                     End If
+                    oImg.Dispose()
+                    oMemNew.Dispose()
+                    oMem.Dispose()
                 End If
             Catch ex As Exception
 
@@ -132,6 +135,9 @@ Partial Public Module mdlBaseClasses
                     If oMemNew.Length < oMem.Length Then
                         oConnection.SaveStream("IMMAGINE_CATEGORIA_ARTICOLI", "IMMAGINE", "IDCATEGORIA = " & idcategoria.ToString, oMemNew)
                     End If
+                    oImg.Dispose()
+                    oMemNew.Dispose()
+                    oMem.Dispose()
                 End If
             Catch ex As Exception
 
