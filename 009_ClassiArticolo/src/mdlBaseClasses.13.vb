@@ -100,7 +100,7 @@ Partial Public Module mdlBaseClasses
         Dim idArticolo As Long = 0
 
         Do While Not rs.EOF
-            idCategoria = CLng(rs.Fields("idcategoria").Value)
+            idCategoria = If(IsDBNull(rs.Fields("idcategoria").Value), 0, CLng(rs.Fields("idcategoria").Value))
             idArticolo = CLng(rs.Fields("idarticolo").Value)
 
             ' Runs for every category/product pair on every call, not only when the table was just
