@@ -186,6 +186,7 @@ Partial Public Module mdlBaseClasses
         Dim oRs1 As IRecordSet = Nothing
         Dim nIdPrint As Long = 0
         Dim nIdTipDoc As Long = 0
+        Dim bInsertStampanteFallito As Boolean = False
 
         ' Each column is checked on its own, so a partly upgraded STAMPANTI gets only what it
         ' lacks.
@@ -348,6 +349,7 @@ Partial Public Module mdlBaseClasses
                 ' never carries into the next.
                 nIdPrint = 0
                 nIdTipDoc = 10
+                bInsertStampanteFallito = False
                 sSql = "select valore from postazioni_proprieta "
                 sSql = sSql & " where "
                 sSql = sSql & " idpostazione = " & nPostazione.ToString
@@ -405,10 +407,11 @@ Partial Public Module mdlBaseClasses
                                 sSql = sSql & " )"
                                 ' If the insert fails, nIdPrint stays 0 and this workstation gets
                                 ' no document type 10 row. Its NOME_STAMPANTE and PORTA_STAMPANTE
-                                ' properties are still deleted further down.
+                                ' properties are then kept for a later run.
                                 nIdPrint = oConnection.ExecuteNonQuery(sSql, "IDPRINT", False)
                             Catch ex As Exception
                                 nIdPrint = 0
+                                bInsertStampanteFallito = True
                             End Try
                         Else
                             nIdPrint = CType(oRs1.Fields("idprint").Value, Long)
@@ -577,20 +580,22 @@ Partial Public Module mdlBaseClasses
                     oRs1.Close()
                 End If
                 'Cancello le proprieta postazione
-                sSql = "delete from postazioni_proprieta  "
-                sSql = sSql & " where "
-                sSql = sSql & " idpostazione = " & nPostazione.ToString
-                sSql = sSql & " and "
-                sSql = sSql & " proprieta = 'NOME_STAMPANTE' "
-                oConnection.ExecuteNonQuery(sSql, False)
-                ' These deletes run whatever the steps above managed to write, so a printer that
-                ' was not migrated loses its legacy setting too.
-                sSql = "delete from postazioni_proprieta  "
-                sSql = sSql & " where "
-                sSql = sSql & " idpostazione = " & nPostazione.ToString
-                sSql = sSql & " and "
-                sSql = sSql & " proprieta = 'PORTA_STAMPANTE' "
-                oConnection.ExecuteNonQuery(sSql, False)
+                ' Skipped after a failed printer insert, which keeps both properties for a later
+                ' run. A name without a port is still deleted.
+                If Not bInsertStampanteFallito Then
+                    sSql = "delete from postazioni_proprieta  "
+                    sSql = sSql & " where "
+                    sSql = sSql & " idpostazione = " & nPostazione.ToString
+                    sSql = sSql & " and "
+                    sSql = sSql & " proprieta = 'NOME_STAMPANTE' "
+                    oConnection.ExecuteNonQuery(sSql, False)
+                    sSql = "delete from postazioni_proprieta  "
+                    sSql = sSql & " where "
+                    sSql = sSql & " idpostazione = " & nPostazione.ToString
+                    sSql = sSql & " and "
+                    sSql = sSql & " proprieta = 'PORTA_STAMPANTE' "
+                    oConnection.ExecuteNonQuery(sSql, False)
+                End If
                 sSql = "delete from postazioni_proprieta  "
                 sSql = sSql & " where "
                 sSql = sSql & " idpostazione = " & nPostazione.ToString
