@@ -233,7 +233,7 @@ Partial Public Module mdlBaseClasses
     Protected Overrides Sub OnPaint(e As PaintEventArgs)
       ' Paints a button face over the whole strip before the base paint, so the items are drawn on
       ' top of it.
-      ButtonRenderer.DrawButton(e.Graphics, Me.ClientRectangle, CType(0, PushButtonState))
+      ButtonRenderer.DrawButton(e.Graphics, Me.ClientRectangle, PushButtonState.Normal)
       MyBase.OnPaint(e)
     End Sub
 
