@@ -167,7 +167,7 @@ Partial Public Module mdlBaseClasses
         sSQL = "select view_name from user_views where view_name = 'V_WEB_QUERIES_PARAMS'"
         Dim oRSVPars As Priradex.Data.IRecordSet = oConnection.ExecuteQuery(sSQL)
         If oRSVPars.EOF Then
-            sSQL = "CREATE OR REPLACE FORCE VIEW EVOLUTION.V_WEB_QUERIES_PARAMS "
+            sSQL = "CREATE OR REPLACE FORCE VIEW V_WEB_QUERIES_PARAMS "
             sSQL &= " ( "
             sSQL &= "    Q_CODE, "
             sSQL &= "    Q_DESCR, "
@@ -403,14 +403,14 @@ Partial Public Module mdlBaseClasses
             oRS.Close()
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
 
     ''' <summary>
     ''' Creates the daily total and target tables if missing, adds totals for new days, and
-    ''' recreates the three views on every call. An exception ends it silently.
+    ''' recreates the three views on every call. An exception is passed on to the caller.
     ''' </summary>
     Public Sub CreateTotaliGiornalieri(ByVal oConnection As IConnection)
         Try
@@ -461,7 +461,8 @@ Partial Public Module mdlBaseClasses
 
             ' Each day is summed over DOCUMENTI and STORICO_DOCUMENTI together. Only days missing
             ' from TOTALI_GIORNALIERI are inserted, which keeps the GIORNO primary key from being
-            ' violated. A day already stored, today included, is never recomputed later.
+            ' violated. Today is left out until it has ended, so a stored day is complete and is
+            ' never recomputed later.
             sSQL = "INSERT INTO TOTALI_GIORNALIERI"
             sSQL &= " SELECT"
             sSQL &= " GIORNO,"
@@ -503,7 +504,7 @@ Partial Public Module mdlBaseClasses
             sSQL &= " )"
 
             'NON ELABORA DI NUOVO SE GIORNO PRESENTE IN TOTALI_GIORNALIERI
-            sSQL &= " WHERE TRUNC(GIORNO) NOT IN (SELECT TRUNC(GIORNO) FROM TOTALI_GIORNALIERI) "
+            sSQL &= " WHERE TRUNC(GIORNO) NOT IN (SELECT TRUNC(GIORNO) FROM TOTALI_GIORNALIERI) AND GIORNO < TRUNC(SYSDATE) "
             sSQL &= " GROUP BY"
             sSQL &= " GIORNO"
             sSQL &= " ORDER BY"
@@ -596,7 +597,7 @@ Partial Public Module mdlBaseClasses
             oConnection.ExecuteNonQuery(sSQL, False)
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
