@@ -184,7 +184,7 @@ Partial Public Module mdlBaseClasses
             ' Reached only when every step above completed without an exception.
             clsInfoScontoMODELLO.CreateView(oConnection)
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
