@@ -92,11 +92,11 @@ Partial Public Module mdlBaseClasses
         ' ignored.
         cSQLString += vbCrLf + " FROM inventario,(SELECT MAX(idinventario) AS idinventario FROM inventario WHERE data_inventario < ddatalimite) numero_ultimo_inventario"
         cSQLString += vbCrLf + " WHERE inventario.idinventario = numero_ultimo_inventario.idinventario group by inventario.idinventario,inventario.data_inventario,inventario.idarticolo) ultimo_inventario,"
-        ' If no count precedes ddatalimite, this subquery has no rows. The cross join then empties
-        ' articoli_magazzino, and every article is reported with zero consumption.
-        cSQLString += vbCrLf + " (SELECT MAX(inventario.data_inventario) AS data_ultimo_inventario,numero_ultimo_inventario.data_fine,numero_ultimo_inventario.idinventario FROM inventario,"
+        ' If no count precedes ddatalimite, this subquery still returns one row through the outer
+        ' join, with the same fallback start date used by the quantity function.
+        cSQLString += vbCrLf + " (SELECT NVL(MAX(inventario.data_inventario),to_date('01-01-2000','DD-MM-YYYY')) AS data_ultimo_inventario,numero_ultimo_inventario.data_fine,numero_ultimo_inventario.idinventario FROM inventario,"
         cSQLString += vbCrLf + " (SELECT ddatalimite AS data_fine,MAX(idinventario) AS idinventario FROM inventario WHERE data_inventario < ddatalimite) numero_ultimo_inventario"
-        cSQLString += vbCrLf + " WHERE inventario.idinventario = numero_ultimo_inventario.idinventario"
+        cSQLString += vbCrLf + " WHERE numero_ultimo_inventario.idinventario = inventario.idinventario(+)"
         cSQLString += vbCrLf + " GROUP BY numero_ultimo_inventario.data_fine,numero_ultimo_inventario.idinventario) data_ultimo_inventario"
         cSQLString += vbCrLf + " WHERE articoli_con_giacenza.idarticolo = ultimo_inventario.idarticolo(+)) articoli_magazzino"
         ' Only documents of type 10 or 2 with idstato 0 count as sales here. Both window ends are
@@ -130,9 +130,9 @@ Partial Public Module mdlBaseClasses
         cSQLString += vbCrLf + " (SELECT inventario.idinventario,inventario.data_inventario, inventario.idarticolo, sum(inventario.qta_contata) AS qta_inizio"
         cSQLString += vbCrLf + " FROM inventario, (SELECT MAX(idinventario) AS idinventario FROM inventario WHERE data_inventario < ddatalimite) numero_ultimo_inventario"
         cSQLString += vbCrLf + " WHERE inventario.idinventario = numero_ultimo_inventario.idinventario group by inventario.idinventario,inventario.data_inventario, inventario.idarticolo) ultimo_inventario,"
-        cSQLString += vbCrLf + " (SELECT MAX(inventario.data_inventario) AS data_ultimo_inventario, numero_ultimo_inventario.data_fine, numero_ultimo_inventario.idinventario"
+        cSQLString += vbCrLf + " (SELECT NVL(MAX(inventario.data_inventario),to_date('01-01-2000','DD-MM-YYYY')) AS data_ultimo_inventario, numero_ultimo_inventario.data_fine, numero_ultimo_inventario.idinventario"
         cSQLString += vbCrLf + " FROM inventario,(SELECT ddatalimite AS data_fine,MAX(idinventario) AS idinventario FROM inventario WHERE data_inventario < ddatalimite) numero_ultimo_inventario"
-        cSQLString += vbCrLf + " WHERE inventario.idinventario = numero_ultimo_inventario.idinventario"
+        cSQLString += vbCrLf + " WHERE numero_ultimo_inventario.idinventario = inventario.idinventario(+)"
         cSQLString += vbCrLf + " GROUP BY numero_ultimo_inventario.data_fine, numero_ultimo_inventario.idinventario) data_ultimo_inventario"
         cSQLString += vbCrLf + " WHERE articoli_con_giacenza.idarticolo = ultimo_inventario.idarticolo(+)) articoli_magazzino"
         cSQLString += vbCrLf + " WHERE (documenti.idtip_doc = 10 or documenti.idtip_doc = 2) AND documenti.idstato = 0 AND documenti.data_ins >= articoli_magazzino.data_inizio AND documenti.data_ins <= articoli_magazzino.data_fine"
@@ -464,9 +464,9 @@ Partial Public Module mdlBaseClasses
         cSQLString += vbCrLf + " (SELECT inventario.idinventario,"
         cSQLString += vbCrLf + " inventario.data_inventario,"
         cSQLString += vbCrLf + " inventario.idarticolo,"
-        ' qta_contata is taken row by row, not summed as in F_TABLE_CONSUMI_ALLA_DATA_E. An
-        ' article counted on two rows of the same count therefore appears twice.
-        cSQLString += vbCrLf + " inventario.qta_contata AS qta_inizio"
+        ' qta_contata is summed per article, as in F_TABLE_CONSUMI_ALLA_DATA_E. An
+        ' article counted on two rows of the same count therefore appears once.
+        cSQLString += vbCrLf + " SUM(inventario.qta_contata) AS qta_inizio"
         cSQLString += vbCrLf + " FROM inventario,"
         cSQLString += vbCrLf + " (SELECT MAX"
         cSQLString += vbCrLf + " (idinventario"
@@ -474,7 +474,8 @@ Partial Public Module mdlBaseClasses
         cSQLString += vbCrLf + " FROM inventario"
         cSQLString += vbCrLf + " WHERE data_inventario < ddatalimite) numero_ultimo_inventario"
         cSQLString += vbCrLf + " WHERE inventario.idinventario ="
-        cSQLString += vbCrLf + " numero_ultimo_inventario.idinventario) ultimo_inventario,"
+        cSQLString += vbCrLf + " numero_ultimo_inventario.idinventario"
+        cSQLString += vbCrLf + " GROUP BY inventario.idinventario, inventario.data_inventario, inventario.idarticolo) ultimo_inventario,"
         cSQLString += vbCrLf + " (SELECT   MAX"
         cSQLString += vbCrLf + " (inventario.data_inventario"
         cSQLString += vbCrLf + " ) AS data_ultimo_inventario,"
