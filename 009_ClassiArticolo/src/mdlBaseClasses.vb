@@ -135,6 +135,7 @@ Partial Public Module mdlBaseClasses
                     oConnection.ExecuteNonQuery("commit", False)
                 End If
                 rsVersioneDB.Close()
+                SetDatabaseEvolutionVersion = True
             End If
         Catch ex As Exception
             SetDatabaseEvolutionVersion = False
