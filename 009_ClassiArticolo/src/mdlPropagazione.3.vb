@@ -32,7 +32,7 @@ Partial Public Module mdlPropagazione
                 Evolution_CheckDatabaseTables(TargetConnection)
 
                 'impostazione della lunghezza del processo
-                Optimizer.Length = 93
+                Optimizer.Length = 94
 
                 ' One Counter step comes before each Addtable below. Optimizer.Length, set above,
                 ' is the total used for this progress. Adding or removing a table means changing
