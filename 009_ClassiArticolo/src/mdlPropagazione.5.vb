@@ -78,7 +78,7 @@ Partial Public Module mdlPropagazione
                     oRs1 = SourceConnection.ExecuteQuery(sSQL.ToString, New clsParameters(":pIDFILIALE", IdFiliale))
                     Optimizer.Counter = 0
                     Optimizer.Length = oRs1.RecordCount
-                    Optimizer.TableRecordPoint = CLng(oRs1.RecordCount)
+                    Optimizer.TableRecordCounter = CLng(oRs1.RecordCount)
 
 
                     ' The loop ends at the last row or at the first row whose article or
@@ -185,7 +185,7 @@ Partial Public Module mdlPropagazione
                                 oRet.Close()
 
                                 'qui verifico la decodifica dell'idlistino  e riempio la tabella decodifiche (qui aggiunto if 20150507)
-                                If GetIdListinoTarget(lngSourceIDLISTINO) = 0 Then
+                                If tOptimizerStatus = True AndAlso GetIdListinoTarget(lngSourceIDLISTINO) = 0 Then
                                     sSQL = New StringBuilder
                                     sSQL.Append("insert into DECODE_FILIALE_IDLISTINO (IDARTICOLO, IDANAGRAFICA, IDTIPO_LISTINO, IDVARIANTE, IDVALUTA, IDSOURCE, IDFILIALE)")
                                     sSQL.Append("values (:pIDARTICOLO, :pIDANAGRAFICA, :pIDTIPO_LISTINO, :pIDVARIANTE, :pIDVALUTA, :pIDSOURCE, :pIDFILIALE)")
@@ -203,7 +203,8 @@ Partial Public Module mdlPropagazione
                                 End If
                             End If
                         Catch ex As Exception
-                            ex.ToString()
+                            tOptimizerStatus = False
+                            Optimizer.SendOutput("Errore di propagazione dei listini", ex, clsOptiomizer_Prp.DefLevelMessage.Info, True)
                         End Try
                         oRs1.MoveNext()
                     Loop
