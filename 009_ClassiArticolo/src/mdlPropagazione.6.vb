@@ -340,17 +340,20 @@ Partial Public Module mdlPropagazione
                         SQLExpr = "insert into DISTINTA_BASE_ESPANSA select * from TABLE(F_LISTA_DISTINTE_PERIODO) order by IDDISTINTA, RIGA_DISTINTA"
                         TargetConnection.ExecuteQuery(SQLExpr)
                     Catch ex As Exception
-                        ' A failed rebuild makes the result False without writing any output.
+                        ' A failed rebuild is logged and makes the result False.
+                        Optimizer.SendOutput("Errore ricostruzione distinta base espansa", ex, clsOptiomizer_Prp.DefLevelMessage.Info, True)
                         PropagazioneDistintaBase = False
                     End Try
                 End If
             Catch ex As Exception
                 Optimizer.SendOutput("Errore propagazione distinta base", ex, clsOptiomizer_Prp.DefLevelMessage.Info, True)
+                PropagazioneDistintaBase = False
             End Try
         End Function
 
         ''' <summary>
-        ''' Returns the next SEQ_IDDISTINTA value, or 0 when the query fails or gives null.
+        ''' Returns the next SEQ_IDDISTINTA value, or 0 when the query gives null. A failing query
+        ''' raises its error to the caller.
         ''' </summary>
         Private Function GetNewIdDistinta(TargetConnection As IConnection) As Long
             Dim ris As Long = 0
@@ -365,6 +368,7 @@ Partial Public Module mdlPropagazione
                 End If
                 rs.Close()
             Catch ex As Exception
+                Throw
             End Try
             Return ris
         End Function
@@ -512,7 +516,7 @@ Partial Public Module mdlPropagazione
 
         ''' <summary>
         ''' Runs the function copy step through the IFunzioniPropagator instance. The result is
-        ''' always True, because errors are caught and ris is never changed.
+        ''' False when an error is caught, and True otherwise.
         ''' </summary>
         Public Function FunzioniPropagator() As Boolean
             Dim ris As Boolean = True
@@ -536,6 +540,8 @@ Partial Public Module mdlPropagazione
                     Optimizer.SendOutput("Propagazione Funzioni terminata", Nothing, clsOptiomizer_Prp.DefLevelMessage.Info, True)
                 End If
             Catch ex As Exception
+                ris = False
+                Optimizer.SendOutput("Errore propagazione funzioni", ex, clsOptiomizer_Prp.DefLevelMessage.Info, True)
             End Try
 
             Return ris
