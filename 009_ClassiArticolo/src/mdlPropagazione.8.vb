@@ -110,6 +110,7 @@ Partial Public Module mdlPropagazione
 						Next
 					Catch ex As Exception
 						Dim msg As String = ex.ToString & "."
+						System.Diagnostics.Trace.TraceError("EvFunzioniPropagator: " & cFullName & ": " & msg)
 						InstanceForced = Nothing
 					End Try
 				End If
