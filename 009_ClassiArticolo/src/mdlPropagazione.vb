@@ -80,9 +80,9 @@ Partial Public Module mdlPropagazione
 
                 End If
 
-                ' The "|" separator is added only once the text so far is not blank after Trim.
-                cTitle = cTitle & IIf(cTitle.Trim = "", "", "|") & cColumnToPrint
-                cValues = cValues & IIf(cValues.Trim = "", "", "|") & cValue
+                ' The "|" separator is added only once the text so far is not empty.
+                cTitle = cTitle & IIf(cTitle = "", "", "|") & cColumnToPrint
+                cValues = cValues & IIf(cValues = "", "", "|") & cValue
 
             Next
 
@@ -283,17 +283,24 @@ Partial Public Module mdlPropagazione
                                         If dc.Type = DefTipoDato_Prp.Blob Then
                                             'Comparazione dei dati binari byte per byte
                                             xb = 0
-                                            For Each b1 As Byte In dc.Value
-                                                If b1 <> oRS.Fields(dc.ColumnName).Value(xb) Then
-                                                    nTipoOperazione = DefTipoOperazioneRiga_Prp.Update
-                                                    If UpdateColumns.ContainsKey(dc.ColumnName) = False Then
-                                                        UpdateColumns.Add(dc.ColumnName, oRS.Fields(dc.ColumnName).Value)
-                                                    End If
-                                                    Exit For
+                                            If dc.Value.Length <> oRS.Fields(dc.ColumnName).Value.Length Then
+                                                nTipoOperazione = DefTipoOperazioneRiga_Prp.Update
+                                                If UpdateColumns.ContainsKey(dc.ColumnName) = False Then
+                                                    UpdateColumns.Add(dc.ColumnName, oRS.Fields(dc.ColumnName).Value)
                                                 End If
-                                                xb = xb + 1
+                                            Else
+                                                For Each b1 As Byte In dc.Value
+                                                    If b1 <> oRS.Fields(dc.ColumnName).Value(xb) Then
+                                                        nTipoOperazione = DefTipoOperazioneRiga_Prp.Update
+                                                        If UpdateColumns.ContainsKey(dc.ColumnName) = False Then
+                                                            UpdateColumns.Add(dc.ColumnName, oRS.Fields(dc.ColumnName).Value)
+                                                        End If
+                                                        Exit For
+                                                    End If
+                                                    xb = xb + 1
 
-                                            Next
+                                                Next
+                                            End If
                                         Else
 
                                             ' Equals is type-sensitive, so a boxed Integer 5 and a
@@ -403,7 +410,7 @@ Partial Public Module mdlPropagazione
                                                 Next
                                             ElseIf dc.Type = DefTipoDato_Prp.DateAndTime Then
                                                 'Se la data da modificare è maggiore della modificare allora la modifico
-                                                If dc.Value >= oRS.Fields(dc.ColumnName).Value Then
+                                                If dc.Value > oRS.Fields(dc.ColumnName).Value Then
                                                     'Se il valore è diverso allora modifico il record
                                                     nTipoOperazione = DefTipoOperazioneRiga_Prp.Update
                                                     For Each d1 In Values
@@ -595,8 +602,6 @@ Partial Public Module mdlPropagazione
         Private Sub FineIdPropagazione()
             Dim line As String = ""
 
-            IdPropagazione = 0
-
             Try
 
 
@@ -615,6 +620,7 @@ Partial Public Module mdlPropagazione
 
             End Try
 
+            IdPropagazione = 0
 
         End Sub
 
@@ -658,17 +664,21 @@ Partial Public Module mdlPropagazione
                     'il database della filiale
                     If bOk = True Then
                         ' Propagation runs only when the table list loaded. The target connection
-                        ' is closed either way, unless an exception occurs first.
+                        ' is closed either way.
                         bOk = EseguiPropagazione()
                     End If
                     '----------------------------------------------------------
 
-                    TargetConnection.Close()
-                    TargetConnection.Dispose()
-
                 Catch ex As Exception
                     Optimizer.SendOutput("Errore generico di propagazione.", ex, clsOptiomizer_Prp.DefLevelMessage.Info, True)
 
+                Finally
+                    Try
+                        TargetConnection.Close()
+                        TargetConnection.Dispose()
+                    Catch ex As Exception
+                        Optimizer.SendOutput("Errore generico di propagazione.", ex, clsOptiomizer_Prp.DefLevelMessage.Info, True)
+                    End Try
                 End Try
 
             End If
@@ -677,6 +687,8 @@ Partial Public Module mdlPropagazione
             If bOk = False Then
                 Optimizer.Working = False
             End If
+
+            FineIdPropagazione()
 
             Return bOk
         End Function
