@@ -360,7 +360,7 @@ Partial Public Class usrListaArticoli
                 End If
 
             Catch ex As Exception
-
+                BoxMsgBox.Message(False, ex.ToString, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             End Try
 
             pb1.Close()
@@ -453,6 +453,7 @@ Partial Public Class usrListaArticoli
                     If f.ShowDialog() = DialogResult.OK Then
                         arRes = f.SelectedItems
                     End If
+                    f.Dispose()
                 End If
                 ors.Close()
 
@@ -536,7 +537,7 @@ Partial Public Class usrListaArticoli
 
                         Next
                     Catch ex2 As Exception
-
+                        BoxMsgBox.Message(False, ex2.ToString, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
                     End Try
                     pbr.Close()
                     pbr.Dispose()
