@@ -146,7 +146,7 @@ Partial Public Class usrListaArticoli
                                 CollCategorieSostitutive.Add(IdCategoriaTree, IdCategoriaTree.ToString)
                             Next
 
-                            ' Root is not selectable here. A result of 0 means the dialog was
+                            ' Root is not selectable here. A result of -1 means the dialog was
                             ' cancelled or failed, which the > 0 test below treats as "do
                             ' nothing".
                             IdCategoriaSostitutiva = GetNewIdcategoria(CollCategorieSostitutive, False)
@@ -240,9 +240,8 @@ Partial Public Class usrListaArticoli
                         Next
 
                         ' Root is selectable here, and 0 stands for "no parent category", which
-                        ' moves the subcategories to the top level. GetNewIdcategoria also returns
-                        ' 0 on cancel or error, and the >= 0 test below accepts that value as
-                        ' well.
+                        ' moves the subcategories to the top level. GetNewIdcategoria returns -1
+                        ' on cancel or error, which the >= 0 test below refuses.
                         IdCategoriaSostitutiva = GetNewIdcategoria(CollCategorieSostitutive, True)
 
                         If IdCategoriaSostitutiva >= 0 And Not CollCategorieSostitutive.Contains(IdCategoriaSostitutiva.ToString) Then
@@ -284,14 +283,11 @@ Partial Public Class usrListaArticoli
                                         ' the message box does not show the busy cursor.
                                         UseWaitCursor = False
                                         BoxMsgBox.MessageExclamation(String.Format("Attenzione superato il livello massimo di {0} delle categorie articoli.", GetMaxLivelloCategoria().ToString), MsgBoxStyle.OkOnly, System.Drawing.ContentAlignment.MiddleCenter)
-                                    Else
-                                        ' The move is committed here, before the delete. If the
-                                        ' delete below fails, the ROLLBACK in the catch block
-                                        ' cannot undo the move.
-                                        Connection.EndTransaction()
                                     End If
 
                                     'Cancellazione della categoria da eliminare:
+                                    ' The move stays uncommitted until the delete succeeds, so the
+                                    ' rollback in the catch block undoes both.
                                     If lReturnValue Then
                                         ' The category has no direct children left after the move
                                         ' and no articles of its own, so the row can be deleted.
@@ -299,7 +295,7 @@ Partial Public Class usrListaArticoli
                                                    " where idcategoria =  " & IdCategoria.ToString
 
                                         Connection.ExecuteNonQuery(sqlString, False)
-                                        Connection.ExecuteNonQuery("COMMIT", False)
+                                        Connection.EndTransaction()
 
                                         lReturnValue = True
                                         UseWaitCursor = False
@@ -307,7 +303,7 @@ Partial Public Class usrListaArticoli
                                     End If
                                 Catch ex As Exception
                                     BoxMsgBox.Message("Errore durante lo spostamento delle sottocategorie." & vbCrLf & ex.ToString, MsgBoxStyle.Critical, System.Drawing.ContentAlignment.MiddleCenter)
-                                    Connection.ExecuteNonQuery("ROLLBACK", False)
+                                    Connection.RollBack()
                                     lReturnValue = False
                                 End Try
 
@@ -421,7 +417,7 @@ Partial Public Class usrListaArticoli
 
                     IdCategoriaSostitutiva = GetNewIdcategoria(CollCategorieSostitutive, False)
 
-                    If IdCategoriaSostitutiva >= 0 And Not CollCategorieSostitutive.Contains(IdCategoriaSostitutiva.ToString) Then
+                    If IdCategoriaSostitutiva > 0 And Not CollCategorieSostitutive.Contains(IdCategoriaSostitutiva.ToString) Then
 
                         NweCategoria = New ClassiArticolo.ClassiArticoli.clsCategoriaArticolo(IdCategoriaSostitutiva, Connection)
 
@@ -493,14 +489,14 @@ Partial Public Class usrListaArticoli
 
 
     ''' <summary>
-    ''' Opens the category selector and returns the chosen id. It returns 0 when the user cancels or
-    ''' the form raises an error, so callers cannot tell "cancelled" from a real selection of id 0.
+    ''' Opens the category selector and returns the chosen id. It returns -1 when the user cancels or
+    ''' the form raises an error, so "cancelled" is never taken for a selection of the top level, 0.
     ''' CategorieNonValide is handed to the form as the ids not to offer, and CanSelectRoot controls
     ''' whether the top level can be chosen.
     ''' </summary>
     Private Function GetNewIdcategoria(Optional ByVal CategorieNonValide As Collection = Nothing, Optional ByVal CanSelectRoot As Boolean = False) As Long
         Dim foSelectCategoria As frmSelectCategoria
-        Dim lReturnValue As Long = 0
+        Dim lReturnValue As Long = -1
 
         Try
             foSelectCategoria = New frmSelectCategoria(Connection, CategorieNonValide, CanSelectRoot, False)
@@ -513,7 +509,7 @@ Partial Public Class usrListaArticoli
             foSelectCategoria.Dispose()
         Catch ex As Exception
             BoxMsgBox.Message(False, ex.ToString, MsgBoxStyle.OkOnly, System.Drawing.ContentAlignment.MiddleCenter)
-            lReturnValue = 0
+            lReturnValue = -1
         End Try
 
         Return lReturnValue
