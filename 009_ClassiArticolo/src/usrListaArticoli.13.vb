@@ -39,8 +39,9 @@ Partial Public Class usrListaArticoli
 #End Region
 
     ''' <summary>
-    ''' Copies the selected source articles into the local database one at a time. Errors are
-    ''' swallowed at every level, and the function returns no value.
+    ''' Copies the selected source articles into the local database one at a time. Errors while
+    ''' importing an article or listing articles are shown, others are swallowed, and the
+    ''' function returns no value.
     ''' </summary>
     Private Function ImportFromDB()
         Dim oConSource As IConnection = New Priradex.Data.oracle.CConnectionOracle
@@ -101,6 +102,7 @@ Partial Public Class usrListaArticoli
                         Dim cIDCategoria As Long = 0
                         Dim cIDPrezzo As Long = 0
                         For Each cKeyArticolo As String In cCollArticoliKey
+                            Try
 
                             ' These values are reset per article so that a skip or a failure does
                             ' not carry the previous article's category or price id forward.
@@ -120,9 +122,9 @@ Partial Public Class usrListaArticoli
                                 oFormMessage.Refresh()
                                 Me.Refresh()
                                 ' A duplicate is any local article whose description equals the
-                                ' source description exactly, whatever its state. A duplicate is
+                                ' trimmed source description, whatever its state. A duplicate is
                                 ' skipped entirely and is never updated.
-                                cImportArticolo = (Import_ExistDescArticolo(oRsArticoli.Fields("descr").Value.ToString, oCon) = False)
+                                cImportArticolo = (Import_ExistDescArticolo(oRsArticoli.Fields("descr").Value.ToString.Trim(), oCon) = False)
                                 If cImportArticolo = False Then oFormMessage.InfoText = "Prodotto già presente nel database locale " & oRsArticoli.Fields("descr").Value.ToString
                             Else
                                 oFormMessage.InfoText = "Impossibile determinare l'articolo con codice " & cKeyArticolo & " sul database remoto."
@@ -263,6 +265,7 @@ Partial Public Class usrListaArticoli
                                                                                                             & " l.importo," _
                                                                                                             & " l.imponibile," _
                                                                                                             & " l.val_iva," _
+                                                                                                            & " l.idiva," _
                                                                                                             & " i.perc," _
                                                                                                             & " i.descr" _
                                                                                                             & " from listini_articoli la," _
@@ -498,6 +501,9 @@ Partial Public Class usrListaArticoli
                                     clsArt.SaveImageArticolo()
                                 End If
                             End If
+                            Catch ex As Exception
+                                BoxMsgBox.Message("Errore nell'importazione dell'articolo " & cKeyArticolo & ": " & ex.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
+                            End Try
                         Next
                     Catch ex As Exception
 
@@ -514,6 +520,9 @@ Partial Public Class usrListaArticoli
                 LoadArticoli("", 0, False)
             End If
         Catch ex As Exception
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
+        Finally
+            If oConSource.State = ConnectionState.Open Then oConSource.Close()
         End Try
     End Function
 
