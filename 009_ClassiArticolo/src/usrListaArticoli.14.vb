@@ -61,7 +61,7 @@ Partial Public Class usrListaArticoli
                 ' Grouping depends on the query's order by c.descr: a new CATEGORIA element is
                 ' started only when the description differs from the previous row's, so later
                 ' items keep being appended to the current oNodeC.
-                If cCatString.Trim <> oRec.Fields("categoria").Value.ToString Then
+                If cCatString.Trim <> oRec.Fields("categoria").Value.ToString.Trim Then
                     cCatString = oRec.Fields("categoria").Value.ToString
                     oNodeC = oXmlDoc.CreateElement("CATEGORIA")
 
@@ -122,7 +122,7 @@ Partial Public Class usrListaArticoli
             End If
 
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message("Impossibile completare l'esportazione articoli." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
         End Try
 
         oFormWait.Close()
@@ -254,7 +254,9 @@ Partial Public Class usrListaArticoli
                             Connection.EndTransaction()
 
                         Catch ex As Exception
+                            bRes = False
                             Connection.RollBack()
+                            ClassiInterfaccia.BoxMsgBox.Message("Impossibile eliminare gli articoli selezionati." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
                         End Try
 
                         LoadArticoli("", 0, False)
@@ -481,7 +483,7 @@ Partial Public Class usrListaArticoli
         ResetContenutiWeb()
 
         pnlContentWEB.Visible = False
-        splitterContenutiWeb.Visible = False
+        splitterContenuti.Visible = False
     End Sub
 
     Private Sub ResetContenutiWeb()
