@@ -39,7 +39,7 @@ Partial Public Class usrListaArticoli
                 Dim cSQL As String = "select idstato, count(*) as numero from articoli where idcategoria = " & Me.IdCategoria.ToString & " group by idstato"
                 Dim RecordSet As Priradex.Data.IRecordSet = Connection.ExecuteQuery(cSQL)
 
-                If Not RecordSet.EOF Then
+                Do While Not RecordSet.EOF
                     ' State 0 adds to both totals, state 1 adds only to NumeroArticoli, and any
                     ' other state is ignored.
                     If RecordSet.Fields("idstato").Value = 0 Then
@@ -52,7 +52,8 @@ Partial Public Class usrListaArticoli
                             Me.NumeroArticoli += RecordSet.Fields("numero").Value
                         End If
                     End If
-                End If
+                    RecordSet.MoveNext()
+                Loop
                 RecordSet.Close()
 
             Catch ex As Exception
@@ -160,10 +161,13 @@ Partial Public Class usrListaArticoli
             Dim XPD As XPath.XPathDocument = New XPath.XPathDocument(oReaderXml)
             Dim XTW As XmlTextWriter = New XmlTextWriter(cFileBufferHtml, System.Text.Encoding.UTF8)
 
-            XslTarget.Transform(XPD, Nothing, XTW)
-            oReaderXml.Close()
-            XTW.Flush()
-            XTW.Close()
+            Try
+                XslTarget.Transform(XPD, Nothing, XTW)
+                oReaderXml.Close()
+                XTW.Flush()
+            Finally
+                XTW.Close()
+            End Try
 
             ' The Xsl text of ModelloZeroConCss is appended as is after the transformed output.
             ' Nothing is appended when that model is missing or its text is blank.
@@ -308,6 +312,11 @@ Partial Public Class usrListaArticoli
         TimerLoadImages.Stop()
 
         oQueueImages.Clear()
+        ' The boxes are disposed but not their pictures, which a drop may have handed to an
+        ' article or category; the pictures hold no file open.
+        Do While FlowLayoutPanelResults.Controls.Count > 0
+            FlowLayoutPanelResults.Controls(0).Dispose()
+        Loop
         FlowLayoutPanelResults.Controls.Clear()
 
         If BackgroundWorkerSearchPATH.IsBusy Then BackgroundWorkerSearchPATH.CancelAsync()
@@ -430,7 +439,14 @@ Partial Public Class usrListaArticoli
             Dim cImageURL As String = oQueueImages.Dequeue
             Dim cFileName As String = New System.IO.FileInfo(cImageURL).Name
 
-            oPictureBoxSearch.Image = System.Drawing.Bitmap.FromFile(cImageURL)
+            Try
+                Using oFileImage As Image = System.Drawing.Bitmap.FromFile(cImageURL)
+                    oPictureBoxSearch.Image = New Bitmap(oFileImage)
+                End Using
+            Catch ex As Exception
+                oPictureBoxSearch.Dispose()
+                Return
+            End Try
             oPictureBoxSearch.FileName = cFileName
             FlowLayoutPanelResults.Controls.Add(oPictureBoxSearch)
 
@@ -445,8 +461,8 @@ Partial Public Class usrListaArticoli
     ''' <summary>
     ''' Walks the tree breadth first. Each pass takes the first pending directory, moves it into
     ''' SelectionCollection and queues its subdirectories at the end. The result holds the root path
-    ''' plus every directory below it. If the search is cancelled, the result is an empty
-    ''' collection, so the caller enqueues no files.
+    ''' plus every directory below it, leaving out any directory that cannot be read. If the search
+    ''' is cancelled, the result is an empty collection, so the caller enqueues no files.
     ''' </summary>
     Private Function ScanFilesForImages(ByVal RootPath As String) As Collection
         Dim PathsReader As Collection = New Collection
@@ -499,7 +515,12 @@ Partial Public Class usrListaArticoli
             Else
 
                 PathSearched = CurrentDirectory.Path
-                cParentDir = IO.Directory.GetDirectories(PathSearched)
+                Try
+                    cParentDir = IO.Directory.GetDirectories(PathSearched)
+                Catch ex As UnauthorizedAccessException
+                    cParentDir = New String() {}
+                    SelectionCollection.Remove(CurrentDirectory.Path)
+                End Try
 
                 ''leggiamo le directory figlio
                 If Not BackgroundWorkerSearchPATH.CancellationPending Then
@@ -553,10 +574,10 @@ Partial Public Class usrListaArticoli
             Dim cSingleTextSearch As String()
             cSingleTextSearch = cText.Split(" ")
             For Each sText As String In cSingleTextSearch
-                cTextSearch &= IIf(cTextSearch.Trim = "", "", "+") & sText
+                cTextSearch &= IIf(cTextSearch.Trim = "", "", "+") & Uri.EscapeDataString(sText)
             Next
         Else
-            cTextSearch = cText.Trim
+            cTextSearch = Uri.EscapeDataString(cText.Trim)
         End If
 
         WebBrowserIMAGE.WebBrowserShortcutsEnabled = False
