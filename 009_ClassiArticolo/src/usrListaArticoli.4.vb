@@ -68,6 +68,7 @@ Partial Public Class usrListaArticoli
                 Dim oItem As clsNodeListViewItem = CType(ListViewArticoli.SelectedItems(0), clsNodeListViewItem)
                 LoadContenutiWebArticolo(oItem.Articolo.IdArticolo, oItem.Articolo.Descr)
             Catch ex As Exception
+                BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             End Try
         End If
     End Sub
