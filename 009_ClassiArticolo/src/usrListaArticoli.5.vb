@@ -25,7 +25,7 @@ Partial Public Class usrListaArticoli
                 Dim oNodoArticolo As clsNodeListViewItem = Nothing
                 Try
                     'Get Current clsNode
-                    Dim ptClient As Point = Me.PointToClient(New Point(e.X, e.Y))
+                    Dim ptClient As Point = New Point(e.X, e.Y)
                     oNodoArticolo = ListViewArticoli.GetItemAt(ptClient.X, ptClient.Y)
                 Catch ex As Exception
                     oNodoArticolo = Nothing
@@ -35,6 +35,7 @@ Partial Public Class usrListaArticoli
                 ' were copied from, and the user must choose PASTE.
                 If oNodoArticolo IsNot Nothing AndAlso oNodoArticolo.Articolo IsNot Nothing AndAlso oNodoArticolo.Articolo.IdArticolo <> clsItemContenuto.IdArticoloCopy AndAlso BoxMsgBox.MessageMenuFreeResult("Menu", "Incolla Contenuti", New Collection From {New frmBoxMenu.BoxMsgBoxOptionMenu("Incolla", "PASTE"), New frmBoxMenu.BoxMsgBoxOptionMenu("Abbandona", "ABORT")}) = "PASTE" Then
                     Dim frmProgressBarPaste As New frmProgressBar
+                    Try
                     frmProgressBarPaste.MaxValue = 0
                     frmProgressBarPaste.Value = 0
 
@@ -75,6 +76,8 @@ Partial Public Class usrListaArticoli
                                     If otmp.CategoriaContenuto.IdCategoriaContenuto = .CategoriaContenuto.IdCategoriaContenuto AndAlso otmp.TipoContenuto.IdTipoContenuto = .TipoContenuto.IdTipoContenuto AndAlso otmp.IdModello = .IdModello Then
                                         'SOVRASCRIVI
                                         Dim nId As Long = otmp.IdContenuto
+                                        oNewContenuto.IdContenuto = nId
+                                        ListContenuto.Remove(otmp)
                                         GoTo SaveContenuto
                                     End If
                                 Next
@@ -87,6 +90,10 @@ SaveContenuto:
                             clsContenutoArticolo.ReorderCategorie(oNodoArticolo.Articolo.IdArticolo, Connection)
                         End With
                     Next
+                    Finally
+                        frmProgressBarPaste.Close()
+                        frmProgressBarPaste.Dispose()
+                    End Try
 
                 End If
             End If
@@ -255,11 +262,13 @@ SaveContenuto:
         ElseIf SharedTypeViewArticoli = View.Tile Then
             Me.ListViewArticoli.View = View.Tile
         End If
-        ' This runs after the view setters above, so these settings override whatever those
-        ' setters set.
-        ToolStripMenuCategorie.AlphaVisible = True
-        Me.btnExpandCategorie.Visible = False
-        Me.btnReduceCategorie.Visible = False
+        ' Outside tree mode this runs after the view setters above, so these settings override
+        ' whatever those setters set.
+        If SharedTypeViewCategorie <> DefTypeViewCategorie.Tree Then
+            ToolStripMenuCategorie.AlphaVisible = True
+            Me.btnExpandCategorie.Visible = False
+            Me.btnReduceCategorie.Visible = False
+        End If
     End Sub
 
     ''' <summary>
