@@ -18,6 +18,7 @@ Partial Public Class usrListaArticoli
         If e.Data.GetDataPresent(GetType(clsPictureBoxToDrag)) Then
             oNode = GetItemInDrag(ListViewCategorie, e)
             If Not oNode Is Nothing AndAlso Not oNode.Categoria Is Nothing Then
+                Dim oOldImage As Image = oNode.Categoria.Image
                 Try
                     Dim oPic As clsPictureBoxToDrag = e.Data.GetData(GetType(clsPictureBoxToDrag))
                     If oPic IsNot Nothing Then
@@ -40,11 +41,16 @@ Partial Public Class usrListaArticoli
 
                                 'nodo impostare il tree node
                                 oNode.ImageKey = "I" & oNode.Categoria.IdCategoria.ToString
+                            Else
+                                ' The save reports its errors as False, not by throwing.
+                                oNode.Categoria.Image = oOldImage
+                                BoxMsgBox.Message("Errore nel salvataggio dell'immagine della categoria", MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
                             End If
                         End If
                     End If
                 Catch ex As Exception
-
+                    oNode.Categoria.Image = oOldImage
+                    BoxMsgBox.Message("Errore nel salvataggio dell'immagine della categoria" & vbCrLf & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
                 End Try
             ElseIf oNode Is Nothing Then
                 Try
@@ -77,6 +83,7 @@ Partial Public Class usrListaArticoli
 
                         Catch ex As Exception
                             Connection.RollBack()
+                            BoxMsgBox.Message("Errore nello spostamento degli articoli" & vbCrLf & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
                         End Try
                     End If
                 Else
@@ -91,6 +98,7 @@ Partial Public Class usrListaArticoli
 
                         Catch ex As Exception
                             Connection.RollBack()
+                            BoxMsgBox.Message("Errore nello spostamento dell'articolo" & vbCrLf & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
                         End Try
                     End If
                 End If
@@ -112,9 +120,12 @@ Partial Public Class usrListaArticoli
                     oNode = GetItemInDrag(ListViewCategorie, e)
                     If oNode IsNot Nothing AndAlso Not oNode.Categoria Is Nothing Then
                         Try
-                            ' Image.FromFile keeps the file open while the image lives, and throws
+                            ' The image is copied so the file is not kept open, and FromFile throws
                             ' on a file that is not an image. The empty Catch ignores that.
-                            Dim oPic As Image = Image.FromFile(aFilesPath(0))
+                            Dim oPic As Image
+                            Using oFileImage As Image = Image.FromFile(aFilesPath(0))
+                                oPic = New Bitmap(oFileImage)
+                            End Using
                             If oPic IsNot Nothing Then
                                 oNode.Categoria.Image = oPic
                                 'save image
