@@ -38,6 +38,7 @@ Partial Public Class usrListaArticoli
 
         Dim oDictionaryTestTime As New System.Collections.Generic.Dictionary(Of Long, System.Collections.Generic.Dictionary(Of String, TimeSpan))
         Dim tStartProcess As Date = Date.Now
+        Dim lBeginUpdate As Boolean = False
         Try
 
             ' With a closed connection nothing is queried and the list is not cleared. The final
@@ -289,7 +290,7 @@ Partial Public Class usrListaArticoli
                     cWhere &= " or"
                     cWhere &= " a.bar_code LIKE :pLIKE"
                     cWhere &= " or"
-                    cWhere &= " a.idarticolo = (select idarticolo from decode_articoli where idarticolo = a.idarticolo and cod_extern LIKE :pLIKE)"
+                    cWhere &= " a.idarticolo IN (select idarticolo from decode_articoli where idarticolo = a.idarticolo and cod_extern LIKE :pLIKE)"
                     cWhere &= " )"
                     ' One named parameter serves all four LIKE conditions.
                     oPars.Add(":pLIKE", "%" & cFullSearch.ToUpper & "%")
@@ -328,6 +329,7 @@ Partial Public Class usrListaArticoli
                 ' BeginUpdate stops repainting while rows are added.
                 ' SetListViewArticoliVisible(True) after the loop calls the matching EndUpdate.
                 SetListViewArticoliVisible(False)
+                lBeginUpdate = True
 
                 ' Cancellation is checked per row and again before each step that touches the
                 ' controls. A cancel stops at the next check, and the partial list is cleared
@@ -338,6 +340,8 @@ Partial Public Class usrListaArticoli
                     Dim nIdArticolo As Long = oRs.Fields("idarticolo").Value
                     If oDictionaryTestTime.ContainsKey(nIdArticolo) = False Then
                         oDictionaryTestTime.Add(nIdArticolo, New System.Collections.Generic.Dictionary(Of String, TimeSpan))
+                    Else
+                        oDictionaryTestTime(nIdArticolo).Clear()
                     End If
 
                     tStartProcess = Date.Now
@@ -536,6 +540,7 @@ Partial Public Class usrListaArticoli
 
                 tStartProcess = Date.Now
 
+                lBeginUpdate = False
                 SetListViewArticoliVisible(True)
 
                 oDictionaryTestTime(0).Add("SET_VISIBLE", Date.Now - tStartProcess)
@@ -544,7 +549,10 @@ Partial Public Class usrListaArticoli
             End If
 
         Catch ex As Exception
-
+            If lBeginUpdate Then
+                lBeginUpdate = False
+                SetListViewArticoliVisible(True)
+            End If
         End Try
 
         ' On cancel the rows added so far are cleared, so a partial list is never left visible.
@@ -643,6 +651,9 @@ Partial Public Class usrListaArticoli
 
         End Try
 
+        g.Dispose()
+        oPicFolder.Dispose()
+
 
     End Sub
 
@@ -678,6 +689,8 @@ Partial Public Class usrListaArticoli
         Catch ex As Exception
 
         End Try
+
+        g.Dispose()
 
 
     End Sub
