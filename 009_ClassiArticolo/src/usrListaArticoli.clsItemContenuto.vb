@@ -143,12 +143,17 @@ Partial Public Class usrListaArticoli
                     If Categoria.DescCategoriaContenuto.Trim <> "" Then
                         Dim rcf As New RectangleF(0, 0, Me.ClientRectangle.Width, Me.ClientRectangle.Height)
 
-                        e.Graphics.FillRectangle(New SolidBrush(System.Drawing.Color.DarkGray), rcf)
-                        e.Graphics.DrawImage(My.Resources.FolderBlack, New Rectangle(2, 2, rc.Width - 4, rc.Height - 4))
-                        Dim sf = New StringFormat()
-                        sf.Alignment = StringAlignment.Center
-                        sf.LineAlignment = StringAlignment.Center
-                        e.Graphics.DrawString(Categoria.DescCategoriaContenuto & IIf(ListaContenuti.Count > 0, vbCrLf & ListaContenuti.Count.ToString, ""), Me.Font, New SolidBrush(Me.ForeColor), rcf, sf)
+                        Using brFill As New SolidBrush(System.Drawing.Color.DarkGray)
+                            e.Graphics.FillRectangle(brFill, rcf)
+                        End Using
+                        Using imgFolder = My.Resources.FolderBlack
+                            e.Graphics.DrawImage(imgFolder, New Rectangle(2, 2, rc.Width - 4, rc.Height - 4))
+                        End Using
+                        Using sf As New StringFormat(), brText As New SolidBrush(Me.ForeColor)
+                            sf.Alignment = StringAlignment.Center
+                            sf.LineAlignment = StringAlignment.Center
+                            e.Graphics.DrawString(Categoria.DescCategoriaContenuto & IIf(ListaContenuti.Count > 0, vbCrLf & ListaContenuti.Count.ToString, ""), Me.Font, brText, rcf, sf)
+                        End Using
 
                         If ListaContenuti.Count > 0 Then
                             Dim nLeft As Single = rcf.X + 20
@@ -284,7 +289,7 @@ Partial Public Class usrListaArticoli
                             nWidth = rcImage.Width
                             nHeight = nWidth
                         ElseIf Image.Width <= rcImage.Width And Image.Height > rcImage.Height Then
-                            nHeight = Me.Height
+                            nHeight = rcImage.Height
                             nWidth = nHeight
                         End If
 
@@ -292,10 +297,10 @@ Partial Public Class usrListaArticoli
 
 
                         If Image.Width > rcImage.Width And Image.Height > rcImage.Height Then
-                            ' The axis with the larger overflow in pixels sets the scale; for
-                            ' example, 300x200 in 100x95 overflows by 200 vs 105, giving 100x66.67
+                            ' The axis with the larger size ratio sets the scale; for
+                            ' example, 300x200 in 100x95 gives ratios 3 vs 2.1, giving 100x66.67
                             ' before the 3 px margin.
-                            If Image.Width - rcImage.Width > Image.Height - rcImage.Height Then
+                            If Image.Width / rcImage.Width > Image.Height / rcImage.Height Then
                                 nWidth = rcImage.Width
                                 nHeight = nWidth * Image.Height / Image.Width
                             Else
@@ -339,7 +344,9 @@ Partial Public Class usrListaArticoli
 
             End If
             ' The caption is drawn even when there is no image.
-            pe.Graphics.DrawString(cDesc, New Font("Tahoma", 8, FontStyle.Regular), Brushes.Black, 0, Me.ClientRectangle.Height - 15)
+            Using fntDesc As New Font("Tahoma", 8, FontStyle.Regular)
+                pe.Graphics.DrawString(cDesc, fntDesc, Brushes.Black, 0, Me.ClientRectangle.Height - 15)
+            End Using
 
         End Sub
 
