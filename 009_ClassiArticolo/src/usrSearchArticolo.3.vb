@@ -273,7 +273,7 @@ Partial Public Class usrSearchArticolo
                 For Each oCol In oListaColonne
                     Dim DictCol As DictionaryEntry = CType(oCol, DictionaryEntry)
                     If Not oListColumnsDb.Contains(DictCol.Value.Nome) Then
-                        nIndexDel = DictCol.Key
+                        nIndexDel = oListaColonne.IndexOfValue(DictCol.Value)
                         sNameDel = DictCol.Value.Nome
                         ' An entry with a blank name is neither deleted nor removed, and it ends
                         ' the loop.
@@ -461,7 +461,7 @@ Partial Public Class usrSearchArticolo
                     'ricerca contestuale
                     If ContestualeAbilitata Then
                         'ricerca contestuale conservata
-                        RicercaContestuale = True
+                        RicercaContestuale = (oRs.Fields("visible").Value = 1)
                         FieldFilterName = oRs.Fields("nome_colonna").Value.ToString
                     End If
                 Else
@@ -528,7 +528,11 @@ Partial Public Class usrSearchArticolo
                 If FieldFilterName.Trim() <> "" Then
 
                     sSQL = New System.Text.StringBuilder
-                    sSQL.Append("INSERT INTO LAYOUT_RICERCA_ARTICOLO (TIPO_RICERCA, POS_COLONNA, NOME_COLONNA, DESC_COLONNA, VISIBLE, WIDTH, DATA_AGG)")
+                    If ConfigurazioneDiStampa Then
+                        sSQL.Append("INSERT INTO LAYOUT_PRINT_ARTICOLO (TIPO_RICERCA, POS_COLONNA, NOME_COLONNA, DESC_COLONNA, VISIBLE, WIDTH, DATA_AGG)")
+                    Else
+                        sSQL.Append("INSERT INTO LAYOUT_RICERCA_ARTICOLO (TIPO_RICERCA, POS_COLONNA, NOME_COLONNA, DESC_COLONNA, VISIBLE, WIDTH, DATA_AGG)")
+                    End If
                     sSQL.Append("VALUES (:pTIPO_RICERCA, :pPOS_COLONNA, :pNOME_COLONNA, :pDESC_COLONNA, :pVISIBLE, :pWIDTH, SYSDATE)")
 
                     Dim oClsParams As New clsParameters
