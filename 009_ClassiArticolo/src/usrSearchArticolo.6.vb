@@ -106,8 +106,8 @@ Partial Public Class usrSearchArticolo
     'MENU STAMPA
 
     Private Sub ToolStripMenuLayoutView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuLayoutView.Click
-        ' Any exception is discarded. The menu checks and the layout flag are already switched
-        ' by the time the reload runs.
+        ' Any exception is reported to the user. The menu checks and the layout flag are already
+        ' switched by the time the reload runs.
         Try
             Me.CloseEdit()
             ToolStripMenuLayoutView.Checked = True
@@ -120,7 +120,7 @@ Partial Public Class usrSearchArticolo
             Me.lFirstLoad = True
             Me.LoadArticoli()
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -138,7 +138,7 @@ Partial Public Class usrSearchArticolo
             Me.lFirstLoad = True
             Me.LoadArticoli()
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
