@@ -24,9 +24,9 @@ Imports System.Security.Cryptography
     End Property
 
     ''' <summary>
-    ''' Loads a known station by id, swallowing any failure. If the first query throws,
-    ''' InitProprietaClientPC and the general properties are skipped and ProprietaGenerali stays
-    ''' Nothing.
+    ''' Loads a known station by id and passes any failure on to the caller. If the first query
+    ''' throws, InitProprietaClientPC and the general properties are skipped and the exception
+    ''' propagates.
     ''' </summary>
     Public Sub New(ByVal Connection As Priradex.Data.IConnection, ByVal IdPostazione As Long)
         Me.Connection = Connection
@@ -67,7 +67,7 @@ Imports System.Security.Cryptography
             Call InitProprietaClientPC()
             oProprietaGenerali = New clsProprietaGenerali(Me.Connection)
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -86,7 +86,7 @@ Imports System.Security.Cryptography
 
         If Not Me("CASSA_CINEMA", "").Trim() = "" Then
             ' The string is converted implicitly to Long. A non-numeric value throws
-            ' InvalidCastException, which the calling constructor or Login swallows.
+            ' InvalidCastException, which Login swallows and the calling constructor passes on.
             nClientIdCinema = Me("CASSA_CINEMA", "")
         End If
 
