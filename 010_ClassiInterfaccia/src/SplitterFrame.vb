@@ -164,6 +164,11 @@ Public Class SplitterFrame
             End Select
             ' Runs after all custom drawing, so anything it draws sits on top.
             clsCulturMessages.DrawTranslateDebug(e.Graphics, Me.Text, False)
+            oBrushG.Dispose()
+            oBrushG1.Dispose()
+            oAnchorDark.Dispose()
+            oAnchorLight.Dispose()
+            oAnchorDark2.Dispose()
 
         Catch ex As Exception
             ' Any failure while painting falls back to base painting. Part of the custom face may
