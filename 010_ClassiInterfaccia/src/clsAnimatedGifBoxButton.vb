@@ -38,6 +38,7 @@ Public Class clsAnimatedGifBoxButton
         StopTimerAnimation()
         If System.ComponentModel.LicenseManager.UsageMode = System.ComponentModel.LicenseUsageMode.Runtime Then
             oTimers = New System.Timers.Timer(nInterval)
+            oTimers.SynchronizingObject = Me
             oTimers.Enabled = True
             oTimers.Start()
         End If
@@ -371,6 +372,7 @@ Public Class clsAnimatedGifBoxButton
         If oRectAdjusted.Height <= 0 Then oRectAdjusted.Height = 1
         oLGBrush = New Drawing2D.LinearGradientBrush(oRectAdjusted, StartColor, EndColor, Drawing2D.LinearGradientMode.Vertical)
         pevent.Graphics.FillRectangle(oLGBrush, oRectAdjusted)
+        oLGBrush.Dispose()
 
         If Not ButtonStateTemp Then
             StartColor = Color.FromArgb(255, 10, 10, 10)
@@ -391,44 +393,49 @@ Public Class clsAnimatedGifBoxButton
         If oRectAdjusted.Height <= 0 Then oRectAdjusted.Height = 1
         oLGBrush = New Drawing2D.LinearGradientBrush(oRectAdjusted, StartColor, EndColor, Drawing2D.LinearGradientMode.Vertical)
         pevent.Graphics.FillRectangle(oLGBrush, oRectAdjusted)
+        oLGBrush.Dispose()
 
         'external highligt
-        pevent.Graphics.DrawRectangle(New Pen(Color.Black), 0, 0, oRectClient.Width, oRectClient.Height)
+        pevent.Graphics.DrawRectangle(Pens.Black, 0, 0, oRectClient.Width, oRectClient.Height)
 
         Dim oBorderColorTemp As Color = New Color()
+        Dim oBorderPen As Pen = Nothing
         ' The border lights when the button is hot or pressed, or when LastPressed is set. With
         ' style None, a lit rectangle is still drawn, but nothing is drawn at rest.
         If MyPushButtonState = Windows.Forms.VisualStyles.PushButtonState.Hot Or lLastPressed = True Or MyPushButtonState = Windows.Forms.VisualStyles.PushButtonState.Pressed Then
             oBorderColorTemp = oBorderColorSelected
+            oBorderPen = New Pen(oBorderColorTemp)
             If BorderStyle = clsBoxButton.DefBorderStyle.None Or BorderStyle = clsBoxButton.DefBorderStyle.Rectangle Then
-                pevent.Graphics.DrawRectangle(New Pen(oBorderColorTemp), oRectClient)
+                pevent.Graphics.DrawRectangle(oBorderPen, oRectClient)
             ElseIf BorderStyle = clsBoxButton.DefBorderStyle.RoundRectangle Then
-                pevent.Graphics.DrawArc(New Pen(oBorderColorTemp), CSng(oRectClient.X), CSng(oRectClient.Y), nBorderRoundRect, nBorderRoundRect, 180, 90)
-                pevent.Graphics.DrawArc(New Pen(oBorderColorTemp), CSng(oRectClient.X), CSng(oRectClient.Y), nBorderRoundRect, nBorderRoundRect, 180, 90)
-                pevent.Graphics.DrawLine(New Pen(oBorderColorTemp), oRectClient.X + nBorderRoundRect / 2, CSng(oRectClient.Y), oRectClient.Width - nBorderRoundRect / 2 - 1, CSng(oRectClient.Y))
-                pevent.Graphics.DrawArc(New Pen(oBorderColorTemp), oRectClient.Width - nBorderRoundRect - 1, CSng(oRectClient.Y), nBorderRoundRect, nBorderRoundRect, 0, -90)
-                pevent.Graphics.DrawLine(New Pen(oBorderColorTemp), CSng(oRectClient.Width - 1), oRectClient.Y + nBorderRoundRect / 2, oRectClient.Width - 1, CSng(oRectClient.Height - nBorderRoundRect / 2))
-                pevent.Graphics.DrawArc(New Pen(oBorderColorTemp), CSng(oRectClient.X), oRectClient.Height - nBorderRoundRect - 1, nBorderRoundRect, nBorderRoundRect, 90, 90)
-                pevent.Graphics.DrawLine(New Pen(oBorderColorTemp), oRectClient.X + nBorderRoundRect / 2, CSng(oRectClient.Height - 1), oRectClient.Width - nBorderRoundRect / 2 - 1, CSng(oRectClient.Height - 1))
-                pevent.Graphics.DrawArc(New Pen(oBorderColorTemp), oRectClient.Width - nBorderRoundRect - 1, oRectClient.Height - nBorderRoundRect - 1, nBorderRoundRect, nBorderRoundRect, 0, 90)
-                pevent.Graphics.DrawLine(New Pen(oBorderColorTemp), CSng(oRectClient.X), oRectClient.Y + nBorderRoundRect / 2, CSng(oRectClient.X), CSng(oRectClient.Height - nBorderRoundRect / 2 - 1))
+                pevent.Graphics.DrawArc(oBorderPen, CSng(oRectClient.X), CSng(oRectClient.Y), nBorderRoundRect, nBorderRoundRect, 180, 90)
+                pevent.Graphics.DrawArc(oBorderPen, CSng(oRectClient.X), CSng(oRectClient.Y), nBorderRoundRect, nBorderRoundRect, 180, 90)
+                pevent.Graphics.DrawLine(oBorderPen, oRectClient.X + nBorderRoundRect / 2, CSng(oRectClient.Y), oRectClient.Width - nBorderRoundRect / 2 - 1, CSng(oRectClient.Y))
+                pevent.Graphics.DrawArc(oBorderPen, oRectClient.Width - nBorderRoundRect - 1, CSng(oRectClient.Y), nBorderRoundRect, nBorderRoundRect, 0, -90)
+                pevent.Graphics.DrawLine(oBorderPen, CSng(oRectClient.Width - 1), oRectClient.Y + nBorderRoundRect / 2, oRectClient.Width - 1, CSng(oRectClient.Height - nBorderRoundRect / 2))
+                pevent.Graphics.DrawArc(oBorderPen, CSng(oRectClient.X), oRectClient.Height - nBorderRoundRect - 1, nBorderRoundRect, nBorderRoundRect, 90, 90)
+                pevent.Graphics.DrawLine(oBorderPen, oRectClient.X + nBorderRoundRect / 2, CSng(oRectClient.Height - 1), oRectClient.Width - nBorderRoundRect / 2 - 1, CSng(oRectClient.Height - 1))
+                pevent.Graphics.DrawArc(oBorderPen, oRectClient.Width - nBorderRoundRect - 1, oRectClient.Height - nBorderRoundRect - 1, nBorderRoundRect, nBorderRoundRect, 0, 90)
+                pevent.Graphics.DrawLine(oBorderPen, CSng(oRectClient.X), oRectClient.Y + nBorderRoundRect / 2, CSng(oRectClient.X), CSng(oRectClient.Height - nBorderRoundRect / 2 - 1))
             End If
         Else
             oBorderColorTemp = oBorderColor
+            oBorderPen = New Pen(oBorderColorTemp)
             If BorderStyle = clsBoxButton.DefBorderStyle.Rectangle Then
-                pevent.Graphics.DrawRectangle(New Pen(oBorderColorTemp), oRectClient)
+                pevent.Graphics.DrawRectangle(oBorderPen, oRectClient)
             ElseIf BorderStyle = clsBoxButton.DefBorderStyle.RoundRectangle Then
-                pevent.Graphics.DrawArc(New Pen(oBorderColorTemp), CSng(oRectClient.X), CSng(oRectClient.Y), nBorderRoundRect, nBorderRoundRect, 180, 90)
-                pevent.Graphics.DrawArc(New Pen(oBorderColorTemp), CSng(oRectClient.X), CSng(oRectClient.Y), nBorderRoundRect, nBorderRoundRect, 180, 90)
-                pevent.Graphics.DrawLine(New Pen(oBorderColorTemp), oRectClient.X + nBorderRoundRect / 2, CSng(oRectClient.Y), oRectClient.Width - nBorderRoundRect / 2 - 1, CSng(oRectClient.Y))
-                pevent.Graphics.DrawArc(New Pen(oBorderColorTemp), oRectClient.Width - nBorderRoundRect - 1, CSng(oRectClient.Y), nBorderRoundRect, nBorderRoundRect, 0, -90)
-                pevent.Graphics.DrawLine(New Pen(oBorderColorTemp), CSng(oRectClient.Width - 1), oRectClient.Y + nBorderRoundRect / 2, oRectClient.Width - 1, CSng(oRectClient.Height - nBorderRoundRect / 2))
-                pevent.Graphics.DrawArc(New Pen(oBorderColorTemp), CSng(oRectClient.X), oRectClient.Height - nBorderRoundRect - 1, nBorderRoundRect, nBorderRoundRect, 90, 90)
-                pevent.Graphics.DrawLine(New Pen(oBorderColorTemp), oRectClient.X + nBorderRoundRect / 2, CSng(oRectClient.Height - 1), oRectClient.Width - nBorderRoundRect / 2 - 1, CSng(oRectClient.Height - 1))
-                pevent.Graphics.DrawArc(New Pen(oBorderColorTemp), oRectClient.Width - nBorderRoundRect - 1, oRectClient.Height - nBorderRoundRect - 1, nBorderRoundRect, nBorderRoundRect, 0, 90)
-                pevent.Graphics.DrawLine(New Pen(oBorderColorTemp), CSng(oRectClient.X), oRectClient.Y + nBorderRoundRect / 2, CSng(oRectClient.X), CSng(oRectClient.Height - nBorderRoundRect / 2 - 1))
+                pevent.Graphics.DrawArc(oBorderPen, CSng(oRectClient.X), CSng(oRectClient.Y), nBorderRoundRect, nBorderRoundRect, 180, 90)
+                pevent.Graphics.DrawArc(oBorderPen, CSng(oRectClient.X), CSng(oRectClient.Y), nBorderRoundRect, nBorderRoundRect, 180, 90)
+                pevent.Graphics.DrawLine(oBorderPen, oRectClient.X + nBorderRoundRect / 2, CSng(oRectClient.Y), oRectClient.Width - nBorderRoundRect / 2 - 1, CSng(oRectClient.Y))
+                pevent.Graphics.DrawArc(oBorderPen, oRectClient.Width - nBorderRoundRect - 1, CSng(oRectClient.Y), nBorderRoundRect, nBorderRoundRect, 0, -90)
+                pevent.Graphics.DrawLine(oBorderPen, CSng(oRectClient.Width - 1), oRectClient.Y + nBorderRoundRect / 2, oRectClient.Width - 1, CSng(oRectClient.Height - nBorderRoundRect / 2))
+                pevent.Graphics.DrawArc(oBorderPen, CSng(oRectClient.X), oRectClient.Height - nBorderRoundRect - 1, nBorderRoundRect, nBorderRoundRect, 90, 90)
+                pevent.Graphics.DrawLine(oBorderPen, oRectClient.X + nBorderRoundRect / 2, CSng(oRectClient.Height - 1), oRectClient.Width - nBorderRoundRect / 2 - 1, CSng(oRectClient.Height - 1))
+                pevent.Graphics.DrawArc(oBorderPen, oRectClient.Width - nBorderRoundRect - 1, oRectClient.Height - nBorderRoundRect - 1, nBorderRoundRect, nBorderRoundRect, 0, 90)
+                pevent.Graphics.DrawLine(oBorderPen, CSng(oRectClient.X), oRectClient.Y + nBorderRoundRect / 2, CSng(oRectClient.X), CSng(oRectClient.Height - nBorderRoundRect / 2 - 1))
             End If
         End If
+        oBorderPen.Dispose()
 
         'draw button image
         Dim BorderMove As Long = 3
@@ -449,7 +456,7 @@ Public Class clsAnimatedGifBoxButton
                         myImageWidth = oRectClient.Width
                         myImageHeight = myImageWidth
                     ElseIf Me.Image.Width <= oRectClient.Width And Me.Image.Height > oRectClient.Height Then
-                        myImageHeight = Me.Height
+                        myImageHeight = oRectClient.Height
                         myImageWidth = myImageHeight
                     End If
                 Else
@@ -575,7 +582,7 @@ Public Class clsAnimatedGifBoxButton
         If oSize.Width > oRectClient.Width AndAlso Me.AutoEllipsis Then
             ' Characters are dropped from the end until the text plus "..." fits the client width.
             ' After the loop, oSize holds the size including "...", without the reduction above.
-            While oSize.Width > oRectClient.Width
+            While oSize.Width > oRectClient.Width AndAlso stringwithoutmem.Length > 0
                 stringwithoutmem = stringwithoutmem.Substring(0, stringwithoutmem.Length - 1)
                 oSize = TextRenderer.MeasureText(stringwithoutmem & "...", Me.Font)
             End While
@@ -611,7 +618,9 @@ Public Class clsAnimatedGifBoxButton
         ' underlined, at the width of the text before it. It is always drawn in Orange, whatever
         ' ForeColorEnabled holds.
         If MyBase.Enabled Then
-            pevent.Graphics.DrawString(stringwithoutmem, Me.Font, New SolidBrush(oForeColorEnabled), pStringText)
+            Using oTextBrush As New SolidBrush(oForeColorEnabled)
+                pevent.Graphics.DrawString(stringwithoutmem, Me.Font, oTextBrush, pStringText)
+            End Using
             If stringmem.Trim() <> "" Then
                 Dim myFont As Font = Me.Font
                 ' The underline is inverted relative to the caption font. An underlined font draws
@@ -636,10 +645,13 @@ Public Class clsAnimatedGifBoxButton
                     Dim nBeforeLen As Single = CType(System.Math.Truncate(pevent.Graphics.MeasureString(stringbefore, myFont).Width), Single)
                     pevent.Graphics.DrawString(stringmem, myFont, Brushes.Orange, New Point(pStringText.X + nBeforeLen, pStringText.Y))
                 End If
+                myFont.Dispose()
             End If
         Else
             ' When disabled, the raw Text is drawn: ampersands show and no ellipsis is applied.
-            pevent.Graphics.DrawString(Me.Text, Me.Font, New SolidBrush(oForeColorDisabled), pStringText)
+            Using oTextBrush As New SolidBrush(oForeColorDisabled)
+                pevent.Graphics.DrawString(Me.Text, Me.Font, oTextBrush, pStringText)
+            End Using
         End If
     End Sub
 
