@@ -25,13 +25,17 @@ Public Class clsArrowButtonRenderer
         oRectGradient = New Rectangle(oRect.Left, oRect.Top, oRect.Width, Int(oRect.Height / 2))
         oBrush = New Drawing2D.LinearGradientBrush(oRectGradient, cBackColor, cBackColorGradient, Drawing2D.LinearGradientMode.Vertical)
         g.FillRectangle(oBrush, oRectGradient)
+        oBrush.Dispose()
 
         cBackColor = Color.FromArgb(255, 10, 10, 10)
         cBackColorGradient = Color.FromArgb(255, 2, 2, 2)
         oRectGradient = New Rectangle(oRect.Left, oRect.Top + Int(oRect.Height / 2), oRect.Width, Int(oRect.Height / 2) + 1)
         oBrush = New Drawing2D.LinearGradientBrush(oRectGradient, cBackColor, cBackColorGradient, Drawing2D.LinearGradientMode.Vertical)
         g.FillRectangle(oBrush, oRectGradient)
-        g.DrawRectangle(New Pen(Color.Black), x, y, oRect.Width, oRect.Height)
+        oBrush.Dispose()
+        Using oPen As New Pen(Color.Black)
+            g.DrawRectangle(oPen, x, y, oRect.Width, oRect.Height)
+        End Using
 
         If image Is Nothing = False Then
 
@@ -55,7 +59,7 @@ Public Class clsArrowButtonRenderer
                         nImageWidth = nImageHeight
                     End If
                 ElseIf image.Width > oRect.Width And image.Height > oRect.Height Then
-                    If image.Width - oRect.Width > image.Height - oRect.Height Then
+                    If image.Width / oRect.Width > image.Height / oRect.Height Then
                         nImageWidth = oRect.Width
                         nImageHeight = nImageWidth * image.Height / image.Width
                     Else
@@ -72,6 +76,7 @@ Public Class clsArrowButtonRenderer
                 Dim oRectScale As New Rectangle(0, 0, nImageWidth, nImageHeight)
                 Dim oG As Graphics = Graphics.FromImage(image)
                 oG.SetClip(oRectScale)
+                oG.Dispose()
             End If
 
             Dim oRectImage As New Rectangle(x, y, nImageWidth, nImageHeight)
