@@ -523,6 +523,7 @@ Imports System.Drawing.Drawing2D
         If oBrushRect.Height <= 0 Then oBrushRect.Height = 1
         Dim oIMGFillTr As New Drawing2D.LinearGradientBrush(oBrushRect, oTwoColorL, oTwoColorK, LinearGradientMode.Vertical)
         pevent.Graphics.FillRectangle(oIMGFillTr, oBrushRect)
+        oIMGFillTr.Dispose()
 
         If lInternalTest = False Then
             oTwoColorL = Color.FromArgb(255, 10, 10, 10)
@@ -548,9 +549,10 @@ Imports System.Drawing.Drawing2D
 
         oIMGFillTr = New Drawing2D.LinearGradientBrush(oBrushRect, oTwoColorL, oTwoColorK, LinearGradientMode.Vertical)
         pevent.Graphics.FillRectangle(oIMGFillTr, oBrushRect)
+        oIMGFillTr.Dispose()
 
         ' A black outline first, so borders drawn next sit on top of it.
-        pevent.Graphics.DrawRectangle(New Pen(Color.Black), 0, 0, r.Width, r.Height)
+        pevent.Graphics.DrawRectangle(Pens.Black, 0, 0, r.Width, r.Height)
 
         Dim oSelected As Color
         oSelected = New Color()
@@ -560,40 +562,44 @@ Imports System.Drawing.Drawing2D
         ' draws no border.
         If MyPushButtonState = Windows.Forms.VisualStyles.PushButtonState.Hot Or lLastPressed = True Or MyPushButtonState = Windows.Forms.VisualStyles.PushButtonState.Pressed Then
             oSelected = Me.BorderColorSelected
+            Dim oBorderPen As New Pen(oSelected)
             If BorderStyle = DefBorderStyle.None Or BorderStyle = DefBorderStyle.Rectangle Then
-                pevent.Graphics.DrawRectangle(New Pen(oSelected), r)
+                pevent.Graphics.DrawRectangle(oBorderPen, r)
             Else
                 If BorderStyle = DefBorderStyle.RoundRectangle Then
                     ' Traces the same corners and edges as the clip path, in the border colour.
-                    pevent.Graphics.DrawArc(New Pen(oSelected), CSng(r.X), CSng(r.Y), nRoundRect, nRoundRect, 180, 90)
-                    pevent.Graphics.DrawArc(New Pen(oSelected), CSng(r.X), CSng(r.Y), nRoundRect, nRoundRect, 180, 90)
-                    pevent.Graphics.DrawLine(New Pen(oSelected), r.X + (nRoundRect / 2), CSng(r.Y), CSng(r.Width - 1 - nRoundRect / 2), r.Y)
-                    pevent.Graphics.DrawArc(New Pen(oSelected), r.Width - nRoundRect - 1, CSng(r.Y), nRoundRect, nRoundRect, 0, -90)
-                    pevent.Graphics.DrawLine(New Pen(oSelected), CSng(r.Width - 1), r.Y + (nRoundRect / 2), CSng(r.Width - 1), CSng(r.Height - nRoundRect / 2))
-                    pevent.Graphics.DrawArc(New Pen(oSelected), r.X, r.Height - nRoundRect - 1, nRoundRect, nRoundRect, 90, 90)
-                    pevent.Graphics.DrawLine(New Pen(oSelected), r.X + (nRoundRect / 2), CSng(r.Height - 1), CSng(r.Width - (nRoundRect / 2) - 1), CSng(r.Height - 1))
-                    pevent.Graphics.DrawArc(New Pen(oSelected), CSng(r.Width - nRoundRect - 1), CSng(r.Height - nRoundRect - 1), nRoundRect, nRoundRect, 0, 90)
-                    pevent.Graphics.DrawLine(New Pen(oSelected), CSng(r.X), CSng(r.Y + (nRoundRect / 2)), r.X, CSng(r.Height - (nRoundRect / 2) - 1))
+                    pevent.Graphics.DrawArc(oBorderPen, CSng(r.X), CSng(r.Y), nRoundRect, nRoundRect, 180, 90)
+                    pevent.Graphics.DrawArc(oBorderPen, CSng(r.X), CSng(r.Y), nRoundRect, nRoundRect, 180, 90)
+                    pevent.Graphics.DrawLine(oBorderPen, r.X + (nRoundRect / 2), CSng(r.Y), CSng(r.Width - 1 - nRoundRect / 2), r.Y)
+                    pevent.Graphics.DrawArc(oBorderPen, r.Width - nRoundRect - 1, CSng(r.Y), nRoundRect, nRoundRect, 0, -90)
+                    pevent.Graphics.DrawLine(oBorderPen, CSng(r.Width - 1), r.Y + (nRoundRect / 2), CSng(r.Width - 1), CSng(r.Height - nRoundRect / 2))
+                    pevent.Graphics.DrawArc(oBorderPen, r.X, r.Height - nRoundRect - 1, nRoundRect, nRoundRect, 90, 90)
+                    pevent.Graphics.DrawLine(oBorderPen, r.X + (nRoundRect / 2), CSng(r.Height - 1), CSng(r.Width - (nRoundRect / 2) - 1), CSng(r.Height - 1))
+                    pevent.Graphics.DrawArc(oBorderPen, CSng(r.Width - nRoundRect - 1), CSng(r.Height - nRoundRect - 1), nRoundRect, nRoundRect, 0, 90)
+                    pevent.Graphics.DrawLine(oBorderPen, CSng(r.X), CSng(r.Y + (nRoundRect / 2)), r.X, CSng(r.Height - (nRoundRect / 2) - 1))
                 End If
             End If
+            oBorderPen.Dispose()
 
         Else
             oSelected = Me.BorderColor
+            Dim oBorderPen As New Pen(oSelected)
             If BorderStyle = DefBorderStyle.Rectangle Then
-                pevent.Graphics.DrawRectangle(New Pen(oSelected), r)
+                pevent.Graphics.DrawRectangle(oBorderPen, r)
             Else
                 If BorderStyle = DefBorderStyle.RoundRectangle Then
-                    pevent.Graphics.DrawArc(New Pen(oSelected), CSng(r.X), CSng(r.Y), nRoundRect, nRoundRect, 180, 90)
-                    pevent.Graphics.DrawArc(New Pen(oSelected), CSng(r.X), CSng(r.Y), nRoundRect, nRoundRect, 180, 90)
-                    pevent.Graphics.DrawLine(New Pen(oSelected), r.X + (nRoundRect / 2), CSng(r.Y), CSng(r.Width - 1 - nRoundRect / 2), r.Y)
-                    pevent.Graphics.DrawArc(New Pen(oSelected), r.Width - nRoundRect - 1, CSng(r.Y), nRoundRect, nRoundRect, 0, -90)
-                    pevent.Graphics.DrawLine(New Pen(oSelected), CSng(r.Width - 1), r.Y + (nRoundRect / 2), CSng(r.Width - 1), CSng(r.Height - nRoundRect / 2))
-                    pevent.Graphics.DrawArc(New Pen(oSelected), r.X, r.Height - nRoundRect - 1, nRoundRect, nRoundRect, 90, 90)
-                    pevent.Graphics.DrawLine(New Pen(oSelected), r.X + nRoundRect / 2, CSng(r.Height - 1), CSng(r.Width - nRoundRect / 2 - 1), CSng(r.Height - 1))
-                    pevent.Graphics.DrawArc(New Pen(oSelected), CSng(r.Width - nRoundRect - 1), CSng(r.Height - nRoundRect - 1), nRoundRect, nRoundRect, 0, 90)
-                    pevent.Graphics.DrawLine(New Pen(oSelected), CSng(r.X), CSng(r.Y + nRoundRect / 2), CSng(r.X), CSng(r.Height - nRoundRect / 2 - 1))
+                    pevent.Graphics.DrawArc(oBorderPen, CSng(r.X), CSng(r.Y), nRoundRect, nRoundRect, 180, 90)
+                    pevent.Graphics.DrawArc(oBorderPen, CSng(r.X), CSng(r.Y), nRoundRect, nRoundRect, 180, 90)
+                    pevent.Graphics.DrawLine(oBorderPen, r.X + (nRoundRect / 2), CSng(r.Y), CSng(r.Width - 1 - nRoundRect / 2), r.Y)
+                    pevent.Graphics.DrawArc(oBorderPen, r.Width - nRoundRect - 1, CSng(r.Y), nRoundRect, nRoundRect, 0, -90)
+                    pevent.Graphics.DrawLine(oBorderPen, CSng(r.Width - 1), r.Y + (nRoundRect / 2), CSng(r.Width - 1), CSng(r.Height - nRoundRect / 2))
+                    pevent.Graphics.DrawArc(oBorderPen, r.X, r.Height - nRoundRect - 1, nRoundRect, nRoundRect, 90, 90)
+                    pevent.Graphics.DrawLine(oBorderPen, r.X + nRoundRect / 2, CSng(r.Height - 1), CSng(r.Width - nRoundRect / 2 - 1), CSng(r.Height - 1))
+                    pevent.Graphics.DrawArc(oBorderPen, CSng(r.Width - nRoundRect - 1), CSng(r.Height - nRoundRect - 1), nRoundRect, nRoundRect, 0, 90)
+                    pevent.Graphics.DrawLine(oBorderPen, CSng(r.X), CSng(r.Y + nRoundRect / 2), CSng(r.X), CSng(r.Height - nRoundRect / 2 - 1))
                 End If
             End If
+            oBorderPen.Dispose()
         End If
 
 
@@ -651,6 +657,7 @@ Imports System.Drawing.Drawing2D
                 fWidth -= nStdOffset
             End If
 
+            If iImage IsNot Me.Image Then iImage.Dispose()
             Dim rImage As New Rectangle(0, 0, fWidth, fHeight)
             Dim ptPointImage As Object = New Point((r.Width - fWidth) / 2 + 1, (r.Height - fHeight) / 2)
 
@@ -763,7 +770,8 @@ Imports System.Drawing.Drawing2D
         End Select
 
         If Me.Enabled Then
-            pevent.Graphics.DrawString(s, oFont, New SolidBrush(Me.ForeColorEnabled), ptPoint)
+            Dim oTextBrush As New SolidBrush(Me.ForeColorEnabled)
+            pevent.Graphics.DrawString(s, oFont, oTextBrush, ptPoint)
             ' The access key character is drawn again over the caption, shifted right by the GDI+
             ' width of sFirstPart. Layout above used TextRenderer, so the two measurements can
             ' differ slightly.
@@ -778,19 +786,23 @@ Imports System.Drawing.Drawing2D
                 End If
 
                 If sFirstPart = "" Then
-                    pevent.Graphics.DrawString(sSupport, oSafe, Brushes.Orange, ptPoint)
+                    pevent.Graphics.DrawString(sSupport, oSafe, oTextBrush, ptPoint)
                 Else
                     Dim iSizeString As SizeF = pevent.Graphics.MeasureString(sFirstPart, oSafe)
                     Dim iNumber As Single = Fix(iSizeString.Width)
-                    pevent.Graphics.DrawString(sSupport, oSafe, Brushes.Orange, New Point(ptPoint.X + iNumber, ptPoint.Y))
+                    pevent.Graphics.DrawString(sSupport, oSafe, oTextBrush, New Point(ptPoint.X + iNumber, ptPoint.Y))
                 End If
+                oSafe.Dispose()
             End If
+            oTextBrush.Dispose()
             'UNDERLINE
         Else
-            ' The disabled path draws Me.Text unchanged, so ampersands stay visible and no
-            ' ellipsis trimming applies.
-            pevent.Graphics.DrawString(Me.Text, oFont, New SolidBrush(oForeColorDisabled), ptPoint)
+            ' The disabled path draws the same prepared caption, without the underlined key.
+            Dim oDisabledBrush As New SolidBrush(oForeColorDisabled)
+            pevent.Graphics.DrawString(s, oFont, oDisabledBrush, ptPoint)
+            oDisabledBrush.Dispose()
         End If
+        If oFont IsNot Me.Font Then oFont.Dispose()
         ' Called last, so whatever it draws lands over the caption.
         clsCulturMessages.DrawTranslateDebug(pevent.Graphics, Me.Text, Me.TranslateObject)
     End Sub
