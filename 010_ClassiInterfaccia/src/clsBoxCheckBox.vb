@@ -152,6 +152,7 @@ Imports System.Windows.Forms.VisualStyles
 
         oLgBrush = New LinearGradientBrush(New Rectangle(oCenterRect.Left, oCenterRect.Top, oCenterRect.Width, oCenterRect.Height), nColorTop, nColorBottom, LinearGradientMode.Vertical)
         pevent.Graphics.FillRectangle(oLgBrush, oCenterRect)
+        oLgBrush.Dispose()
 
 
         If Not Me.Checked Then
@@ -169,15 +170,20 @@ Imports System.Windows.Forms.VisualStyles
 
         oLgBrush = New LinearGradientBrush(New Rectangle(oCenterRect.Left, oCenterRect.Top, oCenterRect.Width, oCenterRect.Height), nColorTop, nColorBottom, LinearGradientMode.Vertical)
         pevent.Graphics.FillRectangle(oLgBrush, oCenterRect)
+        oLgBrush.Dispose()
 
         ' lMouseEnter changes without invalidating, so the hover border only appears at the next
         ' repaint. Hover and checked draw the same border.
         If lMouseEnter Then
-            pevent.Graphics.DrawRectangle(New Pen(Color.FromArgb(255, 248, 180, 48)), 1, 1, Me.ClientRectangle.Width - 2, Me.ClientRectangle.Height - 2)
+            Using oSelPen As New Pen(oBorderColorSelected)
+                pevent.Graphics.DrawRectangle(oSelPen, 1, 1, Me.ClientRectangle.Width - 2, Me.ClientRectangle.Height - 2)
+            End Using
         End If
 
         If Checked Then
-            pevent.Graphics.DrawRectangle(New Pen(Color.FromArgb(255, 248, 180, 48)), 1, 1, Me.ClientRectangle.Width - 2, Me.ClientRectangle.Height - 2)
+            Using oSelPen As New Pen(oBorderColorSelected)
+                pevent.Graphics.DrawRectangle(oSelPen, 1, 1, Me.ClientRectangle.Width - 2, Me.ClientRectangle.Height - 2)
+            End Using
         End If
 
         nColorBorder = New Color
@@ -186,7 +192,9 @@ Imports System.Windows.Forms.VisualStyles
         ' This border sits one pixel inside the highlight. On a 100-px-wide client, the
         ' highlight's right edge is at x=99 and this border's at x=98.
         If Me.BorderStyle = clsBoxButton.DefBorderStyle.Rectangle Then
-            pevent.Graphics.DrawRectangle(New Pen(nColorBorder), oRectF.X, oRectF.Y, oRectF.Width - 2, oRectF.Height - 2)
+            Using oBorderPen As New Pen(nColorBorder)
+                pevent.Graphics.DrawRectangle(oBorderPen, oRectF.X, oRectF.Y, oRectF.Width - 2, oRectF.Height - 2)
+            End Using
         End If
 
         nMargin = 2
@@ -231,6 +239,7 @@ Imports System.Windows.Forms.VisualStyles
 
         oImageBackColor = Color.WhiteSmoke
         lPenteColor = New Pen(Color.FromArgb(100, CInt(oImageBackColor.R), CInt(oImageBackColor.G), CInt(oImageBackColor.B)))
+        lPenteColor.Dispose()
 
         ' nCheckboxState only affects this size lookup. A SizeCheckBox with both sides positive
         ' overrides the result.
@@ -295,7 +304,9 @@ Imports System.Windows.Forms.VisualStyles
         End If
 
         ' This is painted after the tick so the alpha-30 black dims the box and the tick alike.
-        pevent.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(30, CInt(Color.Black.R), CInt(Color.Black.G), CInt(Color.Black.B))), nPointIcon.x, nPointIcon.y, nSizeChecks.Width, nSizeChecks.Height)
+        Using oShadeBrush As New SolidBrush(Color.FromArgb(30, CInt(Color.Black.R), CInt(Color.Black.G), CInt(Color.Black.B)))
+            pevent.Graphics.FillRectangle(oShadeBrush, nPointIcon.x, nPointIcon.y, nSizeChecks.Width, nSizeChecks.Height)
+        End Using
 
 
         oRectF.Inflate(2, 2)
