@@ -28,6 +28,7 @@ Public Class clsButtonControlBox
                                          nColor2, _
                                          LinearGradientMode.Vertical)
             pevent.Graphics.FillRectangle(oBrush1, New Rectangle(0, 0, Width, Height / 2))
+            oBrush1.Dispose()
 
             nColor1 = Color.FromArgb(140, 10, 10, 10)
             nColor2 = Color.FromArgb(140, 2, 2, 2)
@@ -36,6 +37,7 @@ Public Class clsButtonControlBox
                                          nColor2, _
                                          LinearGradientMode.Vertical)
             pevent.Graphics.FillRectangle(oBrush1, New Rectangle(0, Height / 2, Width, Height / 2))
+            oBrush1.Dispose()
 
             ' The close button gets a red fill inset by one pixel, then a faint white wash at
             ' alpha 12 on top.
@@ -47,6 +49,7 @@ Public Class clsButtonControlBox
                                              nColor2, _
                                              LinearGradientMode.Vertical)
                 pevent.Graphics.FillRectangle(oBrush1, New Rectangle(1, 1, Width - 2, Height - 2))
+                oBrush1.Dispose()
 
                 nColor1 = Color.FromArgb(12, Color.White.R, Color.White.G, Color.White.B)
                 nColor2 = Color.FromArgb(12, Color.White.R, Color.White.G, Color.White.B)
@@ -55,6 +58,7 @@ Public Class clsButtonControlBox
                                              nColor2, _
                                              LinearGradientMode.Vertical)
                 pevent.Graphics.FillRectangle(oBrush1, New Rectangle(1, 1, Width - 2, Height - 2))
+                oBrush1.Dispose()
 
             End If
             Select Case nStyle
