@@ -141,7 +141,9 @@ Public Class clsCell
                 RemoveHandler oValue.MouseMove, AddressOf CaptureControlMouseMove
                 RemoveHandler oValue.GotFocus, AddressOf CaptureControlFocused
                 RaiseEvent BeforeValueChanged(Me)
+                Me.Controls.Remove(oValue)
                 oValue = value
+                If oImageValue IsNot Nothing Then oImageValue.Dispose()
                 oImageValue = Nothing
                 If Config = False Then Me.Controls.Add(oValue)
                 Invalidate()
@@ -153,8 +155,11 @@ Public Class clsCell
                 RemoveHandler oValue.MouseMove, AddressOf CaptureControlMouseMove
                 RemoveHandler oValue.GotFocus, AddressOf CaptureControlFocused
                 RaiseEvent BeforeValueChanged(Me)
+                Me.Controls.Remove(oValue)
                 oValue = value
+                Dim oOldImage As Drawing.Image = oImageValue
                 oImageValue = New Drawing.Bitmap(oValue.ClientRectangle.Width, oValue.ClientRectangle.Height)
+                If oOldImage IsNot Nothing Then oOldImage.Dispose()
                 oValue.DrawToBitmap(oImageValue, oValue.ClientRectangle)
                 If Config = False Then Me.Controls.Add(oValue)
                 Invalidate()
@@ -254,7 +259,9 @@ Public Class clsCell
             Size = MinimumSize
             If oValue IsNot Nothing Then
                 Try
+                    Dim oOldImage As Drawing.Image = oImageValue
                     oImageValue = New Drawing.Bitmap(oValue.ClientRectangle.Width, oValue.ClientRectangle.Height)
+                    If oOldImage IsNot Nothing Then oOldImage.Dispose()
                     oValue.DrawToBitmap(oImageValue, oValue.ClientRectangle)
                 Catch ex As Exception
                 End Try
@@ -275,9 +282,11 @@ Public Class clsCell
         If oValue IsNot Nothing AndAlso oImageValue IsNot Nothing Then
             e.Graphics.DrawImage(oImageValue, New Drawing.Point(0, 0))
             If lViewTabIndex Then
-                e.Graphics.DrawString(TabIndex.ToString, New Font("Tahoma", 20, FontStyle.Bold), _
-                            New SolidBrush(Drawing.Color.FromArgb(120, Drawing.Color.Red)), _
+                Using oFont As New Font("Tahoma", 20, FontStyle.Bold), _
+                      oBrush As New SolidBrush(Drawing.Color.FromArgb(120, Drawing.Color.Red))
+                    e.Graphics.DrawString(TabIndex.ToString, oFont, oBrush, _
                             ClientRectangle, oStringFormat)
+                End Using
             End If
         Else
             If Config Then
@@ -304,7 +313,12 @@ Public Class clsCell
         End If
         ' Drawn last so the half-transparent highlight covers the snapshot too; shown only in
         ' Config mode.
-        If Config AndAlso (lIsSelected OrElse lDragEnter) Then e.Graphics.FillRectangle(New SolidBrush(Drawing.Color.FromArgb(120, Drawing.Color.AliceBlue)), ClientRectangle)
+        If Config AndAlso (lIsSelected OrElse lDragEnter) Then
+            Using oBrush As New SolidBrush(Drawing.Color.FromArgb(120, Drawing.Color.AliceBlue))
+                e.Graphics.FillRectangle(oBrush, ClientRectangle)
+            End Using
+        End If
+        oStringFormat.Dispose()
     End Sub
     Public Event RightMouseCellClick(ByVal oCell As clsCell, ByVal e As System.Windows.Forms.MouseEventArgs)
     Protected Overrides Sub OnMouseClick(ByVal e As System.Windows.Forms.MouseEventArgs)
@@ -335,7 +349,7 @@ Public Class clsCell
     End Sub
 
     Protected Overrides Sub OnDragOver(ByVal drgevent As System.Windows.Forms.DragEventArgs)
-        If lDragEnter = False AndAlso IsEmpty = True Then
+        If lDragEnter = False AndAlso IsEmpty = True AndAlso drgevent.Data.GetDataPresent(TypeDrag) Then
             lDragEnter = True
             Invalidate()
         End If
