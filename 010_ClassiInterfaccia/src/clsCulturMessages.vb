@@ -47,6 +47,7 @@ Public Class clsCulturMessages
 			Return oApplicationCulturInfo
 		End Get
 		Set(ByVal value As clsApplicationCulturInfo)
+			SyncLock Lock
 			If Not Messages Is Nothing Then
 				Messages.Clear()
 			End If
@@ -57,6 +58,7 @@ Public Class clsCulturMessages
 			If Not oApplicationCulturInfo Is Nothing Then
 				AddHandler oApplicationCulturInfo.CulturInfoChanged, AddressOf CaptureCulturInfoChanged
 			End If
+			End SyncLock
 		End Set
 	End Property
 
@@ -179,12 +181,18 @@ Public Class clsCulturMessages
 				oGraphicsPath.AddArc(New Drawing.RectangleF(0, 0, oStringSize.Width / 4, oStringSize.Width / 4), 0, 360)
 				oGraphicsPath.CloseAllFigures()
 				Graphics.FillPath(oBrush, oGraphicsPath)
+				oGraphicsPath.Dispose()
+				oBrush.Dispose()
 				oGraphicsPath = New System.Drawing.Drawing2D.GraphicsPath()
 				oColor = System.Drawing.Color.FromArgb(lAlpha, IIf(lMessageIsTranslated, System.Drawing.Color.Green, System.Drawing.Color.Red))
 				oBrush = New System.Drawing.SolidBrush(oColor)
 				oGraphicsPath.AddArc(New Drawing.RectangleF((oStringSize.Width / 4) + 3, 0, oStringSize.Width / 4, oStringSize.Width / 4), 0, 360)
 				oGraphicsPath.CloseAllFigures()
 				Graphics.FillPath(oBrush, oGraphicsPath)
+				oGraphicsPath.Dispose()
+				oBrush.Dispose()
+				oStringFormat.Dispose()
+				oDefaultFont.Dispose()
 			End If
 		Catch ex As Exception
 
