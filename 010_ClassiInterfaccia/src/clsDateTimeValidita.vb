@@ -87,6 +87,7 @@
         ' ----- alla stringa più lunga del piorello
         Dim nSizeButtonOther As Single = oGraphics.MeasureString("  Nessuna  ", oFontButton, ClientRectangle.Width).Width
         Dim nSizeDateText As Single = oGraphics.MeasureString(sTest, Font, ClientRectangle.Width).Width
+        oGraphics.Dispose()
 
         ' ----- Adeguo la dimensione
         ResizeRedraw = True
@@ -124,6 +125,7 @@
         Set(ByVal value As TipoValoreData)
             ' Stored before MyBase.Value is assigned, so the ValueChanged handler triggered by
             ' that assignment already sees the new state.
+            Dim nOldTipoValore As TipoValoreData = nTipoValore
             nTipoValore = value
 
             ' ----- Debbo riproporre l'ultimo valore o aggiornarlo ?
@@ -137,6 +139,8 @@
                 End If
             Catch ex As Exception
                 ex.ToString()
+                nTipoValore = nOldTipoValore
+                Exit Property
             End Try
 
             ' ----- Lancia un evento di modifica tipo
@@ -154,7 +158,9 @@
         ' afterwards puts the button and state text on top of it.
         If m.Msg = &HF Then
             Try
-                InvokePaint(Me, New PaintEventArgs(Me.CreateGraphics(), Me.ClientRectangle))
+                Using oPaintGraphics As Graphics = Me.CreateGraphics()
+                    InvokePaint(Me, New PaintEventArgs(oPaintGraphics, Me.ClientRectangle))
+                End Using
             Catch ex As Exception
 
             End Try
@@ -227,7 +233,7 @@
                 End If
 
                 ' ----- Estrae la grandezza di questa stringa
-                nWidthValue = e.Graphics.MeasureString(sText, Font, ClientRectangle.Width).Width
+                nWidthValue = e.Graphics.MeasureString(sText, oFontButton, ClientRectangle.Width).Width
 
                 ' ----- Calcolo rettangolo di pressione del button interno
                 oRectInternalButton = New Rectangle(ClientRectangle.Width - nWidthValue - 18, -1, nWidthValue, ClientRectangle.Height + 2)
@@ -401,6 +407,7 @@
             End If
         Catch ex As Exception
             ex.ToString()
+            lAssignValue = False
         End Try
 
     End Sub
