@@ -65,7 +65,7 @@ Public Class clsEvoVScrollbar
         nHeightBtn = Me.Width
         nWidthBtn = Me.Width
         oRectBtnUp = New Rectangle(1, 1, nWidthBtn, nHeightBtn)
-        oRectBtnUp = New Rectangle(1, Me.Height - nHeightBtn, nWidthBtn, nHeightBtn)
+        oRectBtnDn = New Rectangle(1, Me.Height - nHeightBtn, nWidthBtn, nHeightBtn)
     End Sub
     Public Property Value As Single
         Get
@@ -77,10 +77,10 @@ Public Class clsEvoVScrollbar
                 ' Tells OnPaint to skip the frame and arrow buttons, since only the track region
                 ' is invalidated.
                 lChangeOnlyValue = True
-                Me.Invalidate(New Region(oRectBackBar))
+                Me.Invalidate(oRectBackBar)
                 ' Converts thumb pixels to content pixels. With nSizeCtrl 1000 and nMaxHeight 200,
                 ' a Value of 20 gives nTop 100.
-                Dim nTop As Single = nValue * nSizeCtrl / nMaxHeight
+                Dim nTop As Single = If(nMaxHeight = 0, 0, nValue * nSizeCtrl / nMaxHeight)
                 If ActiveMoveControl = True Then
                     For Each oMw As clsControlToMove In oControlsToMove
                         oMw.Control.Location = New Point(oMw.Location.X, oMw.Location.Y - nTop)
@@ -153,17 +153,18 @@ Public Class clsEvoVScrollbar
 
     Protected Overrides Sub OnPaint(e As System.Windows.Forms.PaintEventArgs)
         MyBase.OnPaint(e)
-        Dim oRect As Rectangle = e.ClipRectangle
         nWidthBtn = Me.Width
         nHeightBtn = Me.Width
         ' The frame and arrow buttons are redrawn only when the paint was not caused by a Value
         ' change. The hit-test rectangles for the buttons are rebuilt here as well.
         If lChangeOnlyValue = False Then
-            e.Graphics.DrawRectangle(New Pen(Color.Black), 0, 0, oRect.Width - 1, oRect.Height - 1)
-            clsArrowButtonRenderer.DrawArrowButton(e.Graphics, 1, 1, nWidthBtn, nHeightBtn, My.Resources.allwhiteminifrecciaup.ToBitmap)
-            clsArrowButtonRenderer.DrawArrowButton(e.Graphics, 1, e.ClipRectangle.Height - nHeightBtn, nWidthBtn, nHeightBtn, My.Resources.allwhiteminifrecciadown.ToBitmap)
+            e.Graphics.DrawRectangle(Pens.Black, 0, 0, Me.Width - 1, Me.Height - 1)
+            Using oBmpUp As Bitmap = My.Resources.allwhiteminifrecciaup.ToBitmap, oBmpDn As Bitmap = My.Resources.allwhiteminifrecciadown.ToBitmap
+                clsArrowButtonRenderer.DrawArrowButton(e.Graphics, 1, 1, nWidthBtn, nHeightBtn, oBmpUp)
+                clsArrowButtonRenderer.DrawArrowButton(e.Graphics, 1, Me.Height - nHeightBtn, nWidthBtn, nHeightBtn, oBmpDn)
+            End Using
             oRectBtnUp = New Rectangle(1, 1, nWidthBtn, nHeightBtn)
-            oRectBtnDn = New Rectangle(1, e.ClipRectangle.Height - nHeightBtn, nWidthBtn, nHeightBtn)
+            oRectBtnDn = New Rectangle(1, Me.Height - nHeightBtn, nWidthBtn, nHeightBtn)
         End If
         ' Reset so the next paint is full, unless Value sets it again.
         lChangeOnlyValue = False
@@ -178,10 +179,10 @@ Public Class clsEvoVScrollbar
             oRectBar.Offset(0, nValue)
             clsRoundeRect.Draw(e.Graphics, oRectBar.Left, oRectBar.Top, oRectBar.Width, oRectBar.Height, 2, 2, Color.Empty)
             ' Four grip lines, 4 pixels apart, centred on the middle of the thumb.
-            e.Graphics.DrawLine(Pens.Black, 10, nTop - 6, e.ClipRectangle.Width - 11, nTop - 6)
-            e.Graphics.DrawLine(Pens.Black, 10, nTop - 2, e.ClipRectangle.Width - 11, nTop - 2)
-            e.Graphics.DrawLine(Pens.Black, 10, nTop + 2, e.ClipRectangle.Width - 11, nTop + 2)
-            e.Graphics.DrawLine(Pens.Black, 10, nTop + 6, e.ClipRectangle.Width - 11, nTop + 6)
+            e.Graphics.DrawLine(Pens.Black, 10, nTop - 6, Me.Width - 11, nTop - 6)
+            e.Graphics.DrawLine(Pens.Black, 10, nTop - 2, Me.Width - 11, nTop - 2)
+            e.Graphics.DrawLine(Pens.Black, 10, nTop + 2, Me.Width - 11, nTop + 2)
+            e.Graphics.DrawLine(Pens.Black, 10, nTop + 6, Me.Width - 11, nTop + 6)
         End If
         clsCulturMessages.DrawTranslateDebug(e.Graphics, Me.Text, False)
     End Sub
@@ -252,7 +253,7 @@ Public Class clsEvoVScrollbar
                     ElseIf oCtrl.Top < oMinTop Then
                         oMinTop = oCtrl.Top
                     End If
-                    nValue = oMinTop
+                    nValue = 0
                 Next
             End If
             ' Scrolling is enabled only when the content is taller than the view. Otherwise Value
