@@ -70,13 +70,15 @@ Public Class clsPanelBarCode
                 Dim osize As Size = TextRenderer.MeasureText(cBarCode, Font)
                 ' Text wider than the bars is left aligned. Otherwise it is centred under them,
                 ' over a background patch at the bottom.
+                Using oBrush As New SolidBrush(BackColor)
                 If osize.Width >= nX Then
-                    e.Graphics.FillRectangle(New SolidBrush(BackColor), 0, nY - osize.Height - 2, osize.Width + 2, osize.Height + 2)
+                    e.Graphics.FillRectangle(oBrush, 0, nY - osize.Height - 2, osize.Width + 2, osize.Height + 2)
                     TextRenderer.DrawText(e.Graphics, cBarCode, Font, New Point(1, nY - osize.Height - 1), Color.Black)
                 Else
-                    e.Graphics.FillRectangle(New SolidBrush(BackColor), (nX - osize.Width) / 2, nY - osize.Height - 2, osize.Width + 2, osize.Height + 2)
+                    e.Graphics.FillRectangle(oBrush, (nX - osize.Width) / 2, nY - osize.Height - 2, osize.Width + 2, osize.Height + 2)
                     TextRenderer.DrawText(e.Graphics, cBarCode, Font, New Point((nX - osize.Width) / 2 + 1, nY - osize.Height - 1), Color.Black)
                 End If
+                End Using
 
             End If
         Catch ex As Exception
