@@ -73,10 +73,13 @@ Public Class clsPanelMainContainer
         ' Text that is only blanks draws nothing. Otherwise it is centred both ways in the client
         ' area.
         If Text.Trim <> "" Then
-            Dim oSf As New StringFormat()
-            oSf.LineAlignment = StringAlignment.Center
-            oSf.Alignment = StringAlignment.Center
-            e.Graphics.DrawString(Text, Font, New SolidBrush(ForeColor), ClientRectangle, oSf)
+            Using oSf As New StringFormat()
+                oSf.LineAlignment = StringAlignment.Center
+                oSf.Alignment = StringAlignment.Center
+                Using oBrush As New SolidBrush(ForeColor)
+                    e.Graphics.DrawString(Text, Font, oBrush, ClientRectangle, oSf)
+                End Using
+            End Using
         End If
 
 	End Sub
