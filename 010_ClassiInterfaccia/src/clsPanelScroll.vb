@@ -241,7 +241,17 @@ Public Class clsPanelScroll
 			Return oScroller
 		End Get
 		Set(oValue As clsScroller)
+			If (oScroller IsNot Nothing) Then
+				RemoveHandler oScroller.ScrollMouseUp, AddressOf CaptureScrollerMouseUp
+				oScroller.ContainerToScroll=Nothing
+			End If
 			oScroller=oValue
+			If (oScroller IsNot Nothing) Then
+				AddHandler oScroller.ScrollMouseUp, AddressOf CaptureScrollerMouseUp
+				If lTouchScroll Then
+					oScroller.ContainerToScroll=Me
+				End If
+			End If
 		End Set
 	End Property
 
