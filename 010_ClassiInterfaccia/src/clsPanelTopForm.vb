@@ -181,6 +181,7 @@ Public Class clsPanelTopForm
                                                    nColor2, _
                                                    LinearGradientMode.Vertical)
             nGraphics.FillRectangle(oBrush1, New Rectangle(0, 0, Width, Height / 2))
+            oBrush1.Dispose()
             If BackColor = Color.Black Then
                 nColor1 = Color.FromArgb(255, 10, 10, 10)
                 nColor2 = Color.FromArgb(255, 2, 2, 2)
@@ -193,10 +194,13 @@ Public Class clsPanelTopForm
                                                    nColor2, _
                                                    LinearGradientMode.Vertical)
             nGraphics.FillRectangle(oBrush2, New Rectangle(0, Height / 2, Width, Height / 2))
+            oBrush2.Dispose()
 
             'Icon
             If Not oIcon Is Nothing Then
-                nGraphics.DrawImage(oIcon.ToBitmap, New Rectangle(4, 7, 20, 20))
+                Using nBitmap As Bitmap = oIcon.ToBitmap
+                    nGraphics.DrawImage(nBitmap, New Rectangle(4, 7, 20, 20))
+                End Using
             End If
             'Text
             Dim nRectangleText As New Rectangle(28, 5, ClientRectangle.Width - IIf(lControlBoxButtonEnabled, 105, 32), ClientRectangle.Height - 12)
@@ -230,6 +234,7 @@ Public Class clsPanelTopForm
                     nGraphics.DrawString(DateTime.Now.Hour.ToString("00") + "." + _
                     DateTime.Now.Minute.ToString("00") + "." + _
                     DateTime.Now.Second.ToString("00"), nFont, Brushes.WhiteSmoke, nRectangleText, nFormatStringLeft)
+                    nFormatStringLeft.Dispose()
                 End If
             Catch ex As Exception
             End Try
@@ -256,14 +261,15 @@ Public Class clsPanelTopForm
                     ElseIf nSizeAdd.Width < nSizeAdd.Height Then
                         nSizeAdd.Height = nRectangleText.Width
                     End If
-                    ' The hit rectangle is stored only on the first such paint and never
-                    ' recomputed, so after a resize the click area can differ from where the icon
-                    ' is drawn.
-                    If oRectLang.Width = 0 Then oRectLang = New Rectangle(nRectangleText.Right - nSizeAdd.Width, nRectangleText.Y, nSizeAdd.Width, nSizeAdd.Height)
+                    ' The hit rectangle is recomputed on every such paint, so after a resize the
+                    ' click area follows where the icon is drawn.
+                    oRectLang = New Rectangle(nRectangleText.Right - nSizeAdd.Width, nRectangleText.Y, nSizeAdd.Width, nSizeAdd.Height)
                     e.Graphics.DrawIcon(My.Resources.itaicon, New Rectangle(nRectangleText.Right - nSizeAdd.Width, nRectangleText.Y, nSizeAdd.Width, nSizeAdd.Height))
                 End If
             Catch ex As Exception
             End Try
+            nFont.Dispose()
+            nGraphics.Dispose()
             ResumeLayout()
         Catch ex As Exception
         End Try
