@@ -117,7 +117,7 @@ Public Class clsReadWriteBLOB
 			End If
 
 		Catch ex As Exception
-			lReturn=True
+			lReturn=False
 
 		End Try
 
@@ -137,7 +137,7 @@ Public Class clsReadWriteBLOB
 			lReturn=PutStreamToFieldBlob(Connection, cTable, cField, cWhere, ImageMemoryStream)
 
 		Catch ex As Exception
-			lReturn=True
+			lReturn=False
 
 		End Try
 
