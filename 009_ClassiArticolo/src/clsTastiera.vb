@@ -300,6 +300,7 @@ Public Class clsTastiera
             Loop
 
             oRs.Close()
+            lRet = True
         Catch ex As Exception
 
         End Try
@@ -543,6 +544,7 @@ Public Class clsTastiera
     Private oOldNodesTo_UPD As New Dictionary(Of String, Dictionary(Of String, Long))
     Private nContatoreOperazioniSave As Long = 0
     Private nMaxNumeroOperazioniSave As Long = 0
+    Private lSaveNodeFailed As Boolean = False
 
     ''' <summary>
     ''' Runs for every visited node. Nodes left Undefined build parameters but run no statement and
@@ -693,7 +695,9 @@ Public Class clsTastiera
             End If
 
 
-            If oNode.Articolo IsNot Nothing Then
+            If oNode.Button Is Nothing Then
+                ' A node without a Button has no image columns.
+            ElseIf oNode.Articolo IsNot Nothing Then
                 If oNode.Button.Image Is Nothing Then
                     oPars.Add(":pIMAGE_FORMAT", "")
                     oPars.Add(":pIMAGE_ENABLED", 0)
@@ -886,7 +890,9 @@ Public Class clsTastiera
 
 
             If Not oNode.TypeActionOnSave = clsNodeTastiera.DefTypeActionOnSave.Undefined Then
-                If oNode.Articolo IsNot Nothing Then
+                If oNode.Button Is Nothing Then
+                    ' A node without a Button has no image to store.
+                ElseIf oNode.Articolo IsNot Nothing Then
                     If oNode.Button.Image IsNot Nothing Then
 
                         ' The image is encoded as JPEG, then run again through ImageResizer as
@@ -965,11 +971,11 @@ Public Class clsTastiera
                 End If
             End If
         Catch ex As Exception
-
+            lSaveNodeFailed = True
+            Return
         End Try
-        ' The flags are cleared even when the node failed, because the catch above swallows the
-        ' error. A failed insert is retried on the next save, since its row is still missing. A
-        ' failed update is not, because NodoIsChangedToSave is now False.
+        ' The flags are cleared only when the node was saved. A failed node keeps its flags, so
+        ' SaveNodesTastiera reports the failure and the node is retried on the next save.
         oNode.TypeActionOnSave = clsNodeTastiera.DefTypeActionOnSave.Undefined
         oNode.NodoIsChangedToSave = False
     End Sub
@@ -1584,6 +1590,7 @@ Public Class clsTastiera
                     RaiseEvent EventSaveNode(nContatoreOperazioniSave, nMaxNumeroOperazioniSave, String.Format("Inserimento/Modifica di {0} nodi", (oOldNodesTo_INS.Count + oOldNodesTo_UPD.Count).ToString), Nothing)
                 End If
 
+                lSaveNodeFailed = False
                 AddHandler NodeVisited, AddressOf SaveSingleNode
                 Call VisitaAlbero()
                 RemoveHandler NodeVisited, AddressOf SaveSingleNode
@@ -1591,6 +1598,7 @@ Public Class clsTastiera
                 ' Inserts and updates commit one node at a time. This commit covers the deletes
                 ' above.
                 Connection.ExecuteNonQuery("commit", False)
+                If lSaveNodeFailed Then Throw New Exception("Salvataggio nodi tastiera non completato")
                 lRet = IdTastiera
 
                 'Inizio Salvataggio Immagini Mobili
