@@ -96,4 +96,14 @@ Public Class ArticoliTests
         oConn.Close()
     End Sub
 
+    ''' <summary>An article's validity in an overnight band (22:00-06:00, every day): the hours after midnight belong to the band
+    ''' opened the evening before.</summary>
+    <Fact>
+    Public Sub OvernightValidityBandHoldsAfterMidnight()
+        Dim oVal As New clsValiditaOggetto With {.FasciaOrariaInizio = New Date(2000, 1, 1, 22, 0, 0), .FasciaOrariaFine = New Date(2000, 1, 1, 6, 0, 0)}
+        Assert.True(oVal.Valido(New Date(2026, 12, 14, 3, 0, 0))) ' a Monday, in Sunday's band
+        Assert.True(oVal.Valido(New Date(2026, 12, 14, 23, 0, 0)))
+        Assert.False(oVal.Valido(New Date(2026, 12, 14, 12, 0, 0)))
+    End Sub
+
 End Class
