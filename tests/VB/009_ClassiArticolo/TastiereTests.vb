@@ -23,4 +23,23 @@ Public Class TastiereTests
         oConn.Close()
     End Sub
 
+    <Fact>
+    Public Sub BoldItalicKeyLoadsBackBoldAndItalic()
+        Dim oConn = Db009.OpenChecked()
+        Dim oTas As New clsTastiera(0, oConn)
+        oTas.Descr = "TASTIERA STILI"
+        Dim oKey As New clsNodeTastiera(0, oTas.GetNewCounter(), "GRASSETTO CORSIVO", clsNodeTastiera.DefTypeOfNodeTastiera.SubMenu, oTas.Root)
+        oKey.Button.Font = New Drawing.Font("Arial", 10, Drawing.FontStyle.Bold Or Drawing.FontStyle.Italic)
+        oTas.AddNode(oKey, oTas.Root)
+        Dim nId As Long = oTas.SaveTastiera()
+        Assert.True(nId > 0)
+
+        Dim oFont As Drawing.Font = DirectCast(New clsTastiera(nId, oConn).Root.NodeChilds(1), clsNodeTastiera).Button.Font
+        oConn.ExecuteNonQuery("delete from NODI_TASTIERA where IDTASTIERA = " & nId.ToString)
+        oConn.ExecuteNonQuery("delete from TASTIERE where IDTASTIERA = " & nId.ToString)
+        oConn.Close()
+        Assert.True(oFont.Bold)
+        Assert.True(oFont.Italic)
+    End Sub
+
 End Class
