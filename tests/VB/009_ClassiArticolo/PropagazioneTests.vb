@@ -73,4 +73,36 @@ Public Class PropagazioneTests
         src.Close() : tgt.Close()
     End Sub
 
+    ''' <summary>A branch blob shorter or longer than the head office's is a change: the row is copied again.</summary>
+    <Fact>
+    Public Sub ABranchBlobOfAnotherLengthIsCopiedAgain()
+        Dim src = TestDb.Open(), tgt = TestDb.Open("filiale")
+        src.ExecuteNonQuery("delete from PROMO_DESC_SCONTRINO where IDPROMO = 9040")
+        tgt.ExecuteNonQuery("delete from PROMO_DESC_SCONTRINO where IDPROMO = 9040")
+        src.ExecuteNonQuery("insert into PROMO_DESC_SCONTRINO (IDPROMO, ENABLED, TESTO_SCONTRINO) values (9040, 1, :pT)", New clsParameters(":pT", New Byte() {1, 2, 3}))
+        Dim oProp As New clsPropagazione(src, 5) With {.TargetConnection = tgt}
+        Dim oPromo As New clsTable_Prp("PROMO_DESC_SCONTRINO", tgt, oProp)
+        oPromo.GetColumn("IDPROMO").Search = True
+        Propaga(oProp, New clsDecodeFilialeAllTabs_Prt, oPromo, "select * from PROMO_DESC_SCONTRINO where IDPROMO = 9040")
+        For Each aBranch In {New Byte() {1, 2}, New Byte() {1, 2, 3, 4}}
+            tgt.ExecuteNonQuery("update PROMO_DESC_SCONTRINO set TESTO_SCONTRINO = :pT where IDPROMO = 9040", New clsParameters(":pT", aBranch))
+            Propaga(oProp, New clsDecodeFilialeAllTabs_Prt, oPromo, "select * from PROMO_DESC_SCONTRINO where IDPROMO = 9040")
+            Assert.Equal(New Byte() {1, 2, 3}, CType(Scalar(tgt, "select TESTO_SCONTRINO from PROMO_DESC_SCONTRINO where IDPROMO = 9040"), Byte()))
+        Next
+        src.ExecuteNonQuery("delete from PROMO_DESC_SCONTRINO where IDPROMO = 9040")
+        tgt.ExecuteNonQuery("delete from PROMO_DESC_SCONTRINO where IDPROMO = 9040")
+        src.Close() : tgt.Close()
+    End Sub
+
+    ''' <summary>A run ends with its end time, also when its branch can't be reached (here: no FILIALI row).</summary>
+    <Fact>
+    Public Sub ARunGetsItsEndTime()
+        Dim src = TestDb.Open()
+        src.ExecuteNonQuery("delete from LISTA_PROPAGAZIONI where IDANAGRAFICA = 9041")
+        Assert.False(New clsPropagazione(src, 9041).Propaga())
+        Assert.Equal(1D, Scalar(src, "select count(*) from LISTA_PROPAGAZIONI where IDANAGRAFICA = 9041 and FINE is not null"))
+        src.ExecuteNonQuery("delete from LISTA_PROPAGAZIONI where IDANAGRAFICA = 9041")
+        src.Close()
+    End Sub
+
 End Class
