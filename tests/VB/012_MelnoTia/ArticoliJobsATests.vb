@@ -101,6 +101,38 @@ Public Class ArticoliJobsATests
         Assert.Equal("MAGAZZINO", oValues(2))
     End Sub
 
+    ''' <summary>Tabular print "Articoli in vendita e Giacenze" after its view lost two columns of the saved layout and gained
+    ''' one: the search drops both from the layout and still lists the article.</summary>
+    <Fact>
+    Public Sub SaleTableDropsTwoColumnsTheViewLost()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        For Each cSql In {"delete from ARTICOLI_TIPO_CAUSALE where IDARTICOLO = 9101", "delete from LAYOUT_RICERCA_ARTICOLO where TIPO_RICERCA = -1",
+                          "insert into ARTICOLI_TIPO_CAUSALE (IDARTICOLO, TIPO_MOVIMENTO, IDTIPO_CAUSALE) values (9101, 'U', 2)",
+                          "insert into LAYOUT_RICERCA_ARTICOLO (TIPO_RICERCA, POS_COLONNA, NOME_COLONNA, DESC_COLONNA, VISIBLE, WIDTH) select -1, COLUMN_ID, COLUMN_NAME, COLUMN_NAME, 1, 80 from USER_TAB_COLUMNS where TABLE_NAME = 'V_RICERCA_ARTICOLI_VENDITA' and COLUMN_NAME <> 'SIGLA'",
+                          "insert into LAYOUT_RICERCA_ARTICOLO (TIPO_RICERCA, POS_COLONNA, NOME_COLONNA, DESC_COLONNA, VISIBLE, WIDTH) values (-1, 200, 'PROPRIETA_1', 'Proprieta 1', 1, 80)",
+                          "insert into LAYOUT_RICERCA_ARTICOLO (TIPO_RICERCA, POS_COLONNA, NOME_COLONNA, DESC_COLONNA, VISIBLE, WIDTH) values (-1, 201, 'PROPRIETA_2', 'Proprieta 2', 1, 80)"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Dim lListed As Boolean = False
+        Dim h As New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmRicercaArticolo", Function(f)
+                                       If Not Ui012.Find(Of DataGridView)(f, Function(x) x.Name = "dgvRow").Rows.Cast(Of DataGridViewRow).Any(Function(r) "ACQ50".Equals(r.Cells("CODICE").Value)) Then Return False ' still loading
+                                       lListed = True
+                                       f.Close()
+                                       Return True
+                                   End Function}}
+        Try
+            FromPrintMenu(oConn, "btnV_RICERCA_ARTICOLI_VENDITA", h)
+            Assert.True(lListed)
+            Assert.Equal(0D, Db009.Scalar(oConn, "select count(*) from LAYOUT_RICERCA_ARTICOLO where TIPO_RICERCA = -1 and NOME_COLONNA like 'PROPRIETA%'"))
+        Finally
+            oConn.ExecuteNonQuery("delete from ARTICOLI_TIPO_CAUSALE where IDARTICOLO = 9101")
+            oConn.ExecuteNonQuery("delete from LAYOUT_RICERCA_ARTICOLO where TIPO_RICERCA = -1")
+            oConn.Close()
+        End Try
+    End Sub
+
     ''' <summary>Variants per category (the list's IEditVariantiCategoria, as frmMainArticoli hands it in): an article dropped
     ''' on the category's variants is saved on exit.</summary>
     <Fact>
