@@ -256,7 +256,8 @@ Partial Public Class usrListaArticoli
                                                         If noldC.CategoriaContenuto.IdCategoriaContenuto = ct.CategoriaContenuto.IdCategoriaContenuto AndAlso _
                                                         noldC.TipoContenuto.IdTipoContenuto = ct.TipoContenuto.IdTipoContenuto AndAlso _
                                                         noldC.IdModello = ct.IdModello Then
-                                                            Dim idContentArticolo As Long = noldC.IdContenuto
+                                                            C.IdContenuto = noldC.IdContenuto
+                                                            oldContentArticoloLinked.Remove(noldC)
                                                             Exit For
                                                         End If
                                                     Next
@@ -278,7 +279,8 @@ Partial Public Class usrListaArticoli
                                                     If noldC.CategoriaContenuto.IdCategoriaContenuto = ct.CategoriaContenuto.IdCategoriaContenuto AndAlso _
                                                     noldC.TipoContenuto.IdTipoContenuto = ct.TipoContenuto.IdTipoContenuto AndAlso _
                                                     noldC.IdModello = ct.IdModello Then
-                                                        Dim idContentArticolo As Long = noldC.IdContenuto
+                                                        C.IdContenuto = noldC.IdContenuto
+                                                        oldContentArticoloLinked.Remove(noldC)
                                                         Exit For
                                                     End If
                                                 Next
@@ -313,7 +315,8 @@ Partial Public Class usrListaArticoli
                                                 If noldC.CategoriaContenuto.IdCategoriaContenuto = ct.CategoriaContenuto.IdCategoriaContenuto AndAlso _
                                                 noldC.TipoContenuto.IdTipoContenuto = ct.TipoContenuto.IdTipoContenuto AndAlso _
                                                 noldC.IdModello = ct.IdModello Then
-                                                    Dim idContentArticolo As Long = noldC.IdContenuto
+                                                    C.IdContenuto = noldC.IdContenuto
+                                                    oldContentArticoloLinked.Remove(noldC)
                                                     Exit For
                                                 End If
                                             Next
@@ -339,7 +342,8 @@ Partial Public Class usrListaArticoli
                                                 If noldC.CategoriaContenuto.IdCategoriaContenuto = ct.CategoriaContenuto.IdCategoriaContenuto AndAlso _
                                                 noldC.TipoContenuto.IdTipoContenuto = ct.TipoContenuto.IdTipoContenuto AndAlso _
                                                 noldC.IdModello = ct.IdModello Then
-                                                    Dim idContentArticolo As Long = noldC.IdContenuto
+                                                    C.IdContenuto = noldC.IdContenuto
+                                                    oldContentArticoloLinked.Remove(noldC)
                                                     Exit For
                                                 End If
                                             Next
