@@ -175,17 +175,19 @@ Partial Public Class usrListaArticoli
 
                         Else
                             ' An empty category is hatched instead of showing squares.
-                            e.Graphics.FillRectangle(New System.Drawing.Drawing2D.HatchBrush(Drawing2D.HatchStyle.DiagonalCross, Color.FromArgb(100, Color.DarkGray), BackColor), rcf)
+                            Using brHatch As New System.Drawing.Drawing2D.HatchBrush(Drawing2D.HatchStyle.DiagonalCross, Color.FromArgb(100, Color.DarkGray), BackColor)
+                                e.Graphics.FillRectangle(brHatch, rcf)
+                            End Using
                         End If
                     End If
 
                 ElseIf TipoItem = defTypeItemContenutiArticoli.Contenuto AndAlso Contenuto IsNot Nothing Then
                     'draw contenuto
                     Dim rf = New RectangleF(2, 2, Me.ClientRectangle.Width - 4, Me.ClientRectangle.Height - 4)
-                    Dim sf = New StringFormat()
+                    Using sf As New StringFormat(), brText As New SolidBrush(Me.ForeColor)
                     sf.Alignment = StringAlignment.Near
                     sf.LineAlignment = StringAlignment.Near
-                    e.Graphics.DrawString(Contenuto.Ordine.ToString & " (ID " & Contenuto.IdContenuto.ToString & ")", Me.Font, New SolidBrush(Me.ForeColor), rf, sf)
+                    e.Graphics.DrawString(Contenuto.Ordine.ToString & " (ID " & Contenuto.IdContenuto.ToString & ")", Me.Font, brText, rf, sf)
 
 
                     sf.Alignment = StringAlignment.Center
@@ -195,7 +197,8 @@ Partial Public Class usrListaArticoli
                     ' first, then the content type.
                     If Contenuto.TipoContenuto IsNot Nothing Then cString = cString & IIf(cString.Trim = "", "", vbCrLf) + Contenuto.TipoContenuto.DescTipoContenuto
                     If Contenuto.ContentType IsNot Nothing Then cString = cString & IIf(cString.Trim = "", "", vbCrLf) + Contenuto.ContentType.ContentType
-                    e.Graphics.DrawString(cString, Me.Font, New SolidBrush(Me.ForeColor), rf, sf)
+                    e.Graphics.DrawString(cString, Me.Font, brText, rf, sf)
+                    End Using
 
                 ElseIf TipoItem = defTypeItemContenutiArticoli.ContenutoModificabile AndAlso Contenuto IsNot Nothing Then
                     'draw contenuto
@@ -211,10 +214,10 @@ Partial Public Class usrListaArticoli
                         e.Graphics.ResetClip()
                     End If
 
-                    Dim sf = New StringFormat()
+                    Using sf As New StringFormat(), brText As New SolidBrush(Me.ForeColor)
                     sf.Alignment = StringAlignment.Near
                     sf.LineAlignment = StringAlignment.Near
-                    e.Graphics.DrawString(Contenuto.Ordine.ToString & " (ID " & Contenuto.IdContenuto.ToString & ")", Me.Font, New SolidBrush(Me.ForeColor), rf, sf)
+                    e.Graphics.DrawString(Contenuto.Ordine.ToString & " (ID " & Contenuto.IdContenuto.ToString & ")", Me.Font, brText, rf, sf)
 
 
                     sf.Alignment = StringAlignment.Center
@@ -230,7 +233,8 @@ Partial Public Class usrListaArticoli
                     Dim cString As String = ""
                     If Contenuto.TipoContenuto IsNot Nothing Then cString = cString & IIf(cString.Trim = "", "", vbCrLf) + Contenuto.TipoContenuto.DescTipoContenuto
                     If Contenuto.ContentType IsNot Nothing Then cString = cString & IIf(cString.Trim = "", "", vbCrLf) + Contenuto.ContentType.ContentType
-                    e.Graphics.DrawString(cString, Me.Font, New SolidBrush(Me.ForeColor), rf, sf)
+                    e.Graphics.DrawString(cString, Me.Font, brText, rf, sf)
+                    End Using
 
 
                 End If
