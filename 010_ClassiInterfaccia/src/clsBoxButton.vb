@@ -627,7 +627,7 @@ Imports System.Drawing.Drawing2D
                         fWidth = r.Width
                         fHeight = fWidth
                     ElseIf iImage.Width <= r.Width And iImage.Height > r.Height Then
-                        fHeight = Me.Height
+                        fHeight = r.Height
                         fWidth = fHeight
                     End If
                 Else
