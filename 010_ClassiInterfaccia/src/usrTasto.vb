@@ -529,7 +529,7 @@ Public Class usrTasto
         If oSizeText.Width > rClient.Width Then
             ' Characters are dropped one at a time and the text is measured again with the
             ' ellipsis attached, until it fits in rClient.
-            While oSizeText.Width > rClient.Width
+            While oSizeText.Width > rClient.Width AndAlso sText.Length > 0
                 sText = sText.Substring(0, sText.Length - 1)
                 oSizeText = TextRenderer.MeasureText(sText & "...", Me.Font)
             End While
