@@ -442,6 +442,7 @@ Public Class usrTasto
         If rcRect1.Height <= 0 Then rcRect1.Height = 1
         Dim objBrush1 As LinearGradientBrush = New LinearGradientBrush(rcRect1, rColor1, rColor2, LinearGradientMode.Vertical)
         pevent.Graphics.FillRectangle(objBrush1, rcRect1)
+        objBrush1.Dispose()
 
         'Draw For Dwn Button
         If Not bSunken Then
@@ -461,55 +462,60 @@ Public Class usrTasto
         If rcRect1.Height <= 0 Then rcRect1.Height = 1
         objBrush1 = New LinearGradientBrush(rcRect1, rColor1, rColor2, LinearGradientMode.Vertical)
         pevent.Graphics.FillRectangle(objBrush1, rcRect1)
+        objBrush1.Dispose()
 
-        pevent.Graphics.DrawRectangle(New Pen(Color.Black), 0, 0, rClient.Width, rClient.Height)
+        pevent.Graphics.DrawRectangle(Pens.Black, 0, 0, rClient.Width, rClient.Height)
 
         Dim ocolDraw As Color
         'Disegno bordo per tasto premuto
         If MyPushButtonState = PushButtonState.Hot Or lLastPressed Or MyPushButtonState = PushButtonState.Pressed Then
             ocolDraw = oBorderColorSelected
+            Dim oBorderPen As New Pen(ocolDraw)
             ' With style None the highlight still draws a plain rectangle, while the normal state
             ' draws no border at all.
             If BorderStyleDraw = clsBoxButton.DefBorderStyle.None Or _
                  BorderStyleDraw = clsBoxButton.DefBorderStyle.Rectangle Then
-                pevent.Graphics.DrawRectangle(New Pen(ocolDraw), rClient)
+                pevent.Graphics.DrawRectangle(oBorderPen, rClient)
             ElseIf BorderStyleDraw = clsBoxButton.DefBorderStyle.RoundRectangle Then
 
                 ' The rounded outline is traced as four corner arcs of diameter nRound and four
                 ' straight lines that start and stop half a diameter from each corner.
-                pevent.Graphics.DrawArc(New Pen(ocolDraw), rClient.X, rClient.Y, nRound, nRound, 180, 90)
-                pevent.Graphics.DrawArc(New Pen(ocolDraw), rClient.X, rClient.Y, nRound, nRound, 180, 90)
+                pevent.Graphics.DrawArc(oBorderPen, rClient.X, rClient.Y, nRound, nRound, 180, 90)
+                pevent.Graphics.DrawArc(oBorderPen, rClient.X, rClient.Y, nRound, nRound, 180, 90)
 
-                pevent.Graphics.DrawLine(New Pen(ocolDraw), rClient.X + nRound / 2, rClient.Y, rClient.Width - nRound / 2 - 1, rClient.Y)
+                pevent.Graphics.DrawLine(oBorderPen, rClient.X + nRound / 2, rClient.Y, rClient.Width - nRound / 2 - 1, rClient.Y)
 
-                pevent.Graphics.DrawArc(New Pen(ocolDraw), rClient.Width - nRound - 1, rClient.Y, nRound, nRound, 0, -90)
+                pevent.Graphics.DrawArc(oBorderPen, rClient.Width - nRound - 1, rClient.Y, nRound, nRound, 0, -90)
 
-                pevent.Graphics.DrawLine(New Pen(ocolDraw), rClient.Width - 1, rClient.Y + nRound / 2, rClient.Width - 1, rClient.Height - nRound / 2)
+                pevent.Graphics.DrawLine(oBorderPen, rClient.Width - 1, rClient.Y + nRound / 2, rClient.Width - 1, rClient.Height - nRound / 2)
 
-                pevent.Graphics.DrawArc(New Pen(ocolDraw), rClient.X, rClient.Height - nRound - 1, nRound, nRound, 90, 90)
+                pevent.Graphics.DrawArc(oBorderPen, rClient.X, rClient.Height - nRound - 1, nRound, nRound, 90, 90)
 
-                pevent.Graphics.DrawLine(New Pen(ocolDraw), rClient.X + nRound / 2, rClient.Height - 1, rClient.Width - nRound / 2 - 1, rClient.Height - 1)
+                pevent.Graphics.DrawLine(oBorderPen, rClient.X + nRound / 2, rClient.Height - 1, rClient.Width - nRound / 2 - 1, rClient.Height - 1)
 
-                pevent.Graphics.DrawArc(New Pen(ocolDraw), rClient.Width - nRound - 1, rClient.Height - nRound - 1, nRound, nRound, 0, 90)
+                pevent.Graphics.DrawArc(oBorderPen, rClient.Width - nRound - 1, rClient.Height - nRound - 1, nRound, nRound, 0, 90)
 
-                pevent.Graphics.DrawLine(New Pen(ocolDraw), rClient.X, rClient.Y + nRound / 2, rClient.X, rClient.Height - nRound / 2 - 1)
+                pevent.Graphics.DrawLine(oBorderPen, rClient.X, rClient.Y + nRound / 2, rClient.X, rClient.Height - nRound / 2 - 1)
 
             End If
+            oBorderPen.Dispose()
         Else
             ocolDraw = oBorderColor
+            Dim oBorderPen As New Pen(ocolDraw)
             If BorderStyleDraw = clsBoxButton.DefBorderStyle.Rectangle Then
-                pevent.Graphics.DrawRectangle(New Pen(ocolDraw), rClient)
+                pevent.Graphics.DrawRectangle(oBorderPen, rClient)
             ElseIf BorderStyleDraw = clsBoxButton.DefBorderStyle.RoundRectangle Then
-                pevent.Graphics.DrawArc(New Pen(ocolDraw), rClient.X, rClient.Y, nRound, nRound, 180, 90)
-                pevent.Graphics.DrawArc(New Pen(ocolDraw), rClient.X, rClient.Y, nRound, nRound, 180, 90)
-                pevent.Graphics.DrawLine(New Pen(ocolDraw), rClient.X + nRound / 2, rClient.Y, rClient.Width - nRound / 2 - 1, rClient.Y)
-                pevent.Graphics.DrawArc(New Pen(ocolDraw), rClient.Width - nRound - 1, rClient.Y, nRound, nRound, 0, -90)
-                pevent.Graphics.DrawLine(New Pen(ocolDraw), rClient.Width - 1, rClient.Y + nRound / 2, rClient.Width - 1, rClient.Height - nRound / 2)
-                pevent.Graphics.DrawArc(New Pen(ocolDraw), rClient.X, rClient.Height - nRound - 1, nRound, nRound, 90, 90)
-                pevent.Graphics.DrawLine(New Pen(ocolDraw), rClient.X + nRound / 2, rClient.Height - 1, rClient.Width - nRound / 2 - 1, rClient.Height - 1)
-                pevent.Graphics.DrawArc(New Pen(ocolDraw), rClient.Width - nRound - 1, rClient.Height - nRound - 1, nRound, nRound, 0, 90)
-                pevent.Graphics.DrawLine(New Pen(ocolDraw), rClient.X, rClient.Y + nRound / 2, rClient.X, rClient.Height - nRound / 2 - 1)
+                pevent.Graphics.DrawArc(oBorderPen, rClient.X, rClient.Y, nRound, nRound, 180, 90)
+                pevent.Graphics.DrawArc(oBorderPen, rClient.X, rClient.Y, nRound, nRound, 180, 90)
+                pevent.Graphics.DrawLine(oBorderPen, rClient.X + nRound / 2, rClient.Y, rClient.Width - nRound / 2 - 1, rClient.Y)
+                pevent.Graphics.DrawArc(oBorderPen, rClient.Width - nRound - 1, rClient.Y, nRound, nRound, 0, -90)
+                pevent.Graphics.DrawLine(oBorderPen, rClient.Width - 1, rClient.Y + nRound / 2, rClient.Width - 1, rClient.Height - nRound / 2)
+                pevent.Graphics.DrawArc(oBorderPen, rClient.X, rClient.Height - nRound - 1, nRound, nRound, 90, 90)
+                pevent.Graphics.DrawLine(oBorderPen, rClient.X + nRound / 2, rClient.Height - 1, rClient.Width - nRound / 2 - 1, rClient.Height - 1)
+                pevent.Graphics.DrawArc(oBorderPen, rClient.Width - nRound - 1, rClient.Height - nRound - 1, nRound, nRound, 0, 90)
+                pevent.Graphics.DrawLine(oBorderPen, rClient.X, rClient.Y + nRound / 2, rClient.X, rClient.Height - nRound / 2 - 1)
             End If
+            oBorderPen.Dispose()
         End If
 
         ' Inset in pixels from the edge for the left, right, top and bottom alignments.
