@@ -1081,7 +1081,7 @@ Public Class clsButtonNode
         MySize.Width = MySize.Width - (System.Windows.Forms.TextRenderer.MeasureText("0", Me.Font).Width / 3)
         ' The caption is trimmed to fit, with "...", only when AutoEllipsis is on.
         If (MySize.Width > MyRectangle.Width) AndAlso Me.AutoEllipsis = True Then
-            Do While MySize.Width > MyRectangle.Width
+            Do While MySize.Width > MyRectangle.Width AndAlso MyText.Length > 0
                 MyText = MyText.Substring(0, MyText.Length - 1)
                 MySize = System.Windows.Forms.TextRenderer.MeasureText(MyText & "...", Me.Font)
             Loop
