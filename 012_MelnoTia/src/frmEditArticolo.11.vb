@@ -369,7 +369,7 @@ Partial Public Class frmEditArticolo
                 If Me.AutoEllipsis Then
 
                     'Disegno Testo button
-                    While (sz.Width > _clientRectangle.Width)
+                    While (sz.Width > _clientRectangle.Width) AndAlso t.Length > 0
                         t = t.Substring(0, t.Length - 1)
                         sz = TextRenderer.MeasureText(t & "...", _FontToDraw)
                     End While
