@@ -444,9 +444,9 @@ Public Class clsAnimatedGifBoxButton
             Dim myImageWidth As Single = Me.Image.Width
             Dim myImageHeight As Single = Me.Image.Height
             ' Pictures are only scaled down, never up. A square picture takes the shorter client
-            ' side. Otherwise the side that overflows by more pixels is pinned and the other keeps
-            ' the aspect ratio. Example: 200x100 in an 80x40 client overflows 120 against 60, so
-            ' it becomes 80x40, then 77x37 after the inset.
+            ' side. Otherwise the side that overflows by the larger factor is pinned and the other
+            ' keeps the aspect ratio. Example: 200x100 in an 80x40 client is 2.5 times too big both
+            ' ways, so it becomes 80x40, then 77x37 after the inset.
             If Me.Image.Width > oRectClient.Width Or Me.Image.Height > oRectClient.Height Then
                 If Me.Image.Width = Me.Image.Height Then
                     If Me.Image.Width > oRectClient.Width And Me.Image.Height > oRectClient.Height Then
@@ -461,7 +461,7 @@ Public Class clsAnimatedGifBoxButton
                     End If
                 Else
                     If Me.Image.Width > oRectClient.Width And Me.Image.Height > oRectClient.Height Then
-                        If Me.Image.Width - oRectClient.Width > Me.Image.Height - oRectClient.Height Then
+                        If Me.Image.Width / oRectClient.Width > Me.Image.Height / oRectClient.Height Then
                             myImageWidth = CType(oRectClient.Width, Single)
                             myImageHeight = myImageWidth * Me.Image.Height / Me.Image.Width
                         Else

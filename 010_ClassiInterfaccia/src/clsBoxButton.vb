@@ -616,8 +616,8 @@ Imports System.Drawing.Drawing2D
             Dim fHeight As Single = iImage.Height
 
             ' Square images stay square. Other images keep their aspect ratio, scaled on the axis
-            ' that overflows more. Example: 200x100 into r of 99x49 gives nx=101 and ny=51, so
-            ' width 99 and height 49.5, then 96 by 46.5 after the offset.
+            ' that overflows by the larger factor. Example: 200x100 into r of 99x49 gives nx=2.02
+            ' and ny=2.04, so height 49 and width 98, then 95 by 46 after the offset.
             If iImage.Width > r.Width Or iImage.Height > r.Height Then
                 If iImage.Width = iImage.Height Then
                     If iImage.Width > r.Width And iImage.Height > r.Height Then
@@ -632,8 +632,8 @@ Imports System.Drawing.Drawing2D
                     End If
                 Else
                     If iImage.Width > r.Width And iImage.Height > r.Height Then
-                        Dim nx As Integer = iImage.Width - r.Width
-                        Dim ny As Integer = iImage.Height - r.Height
+                        Dim nx As Single = iImage.Width / r.Width
+                        Dim ny As Single = iImage.Height / r.Height
                         If nx > ny Then
                             fWidth = r.Width
                             fHeight = fWidth * iImage.Height / iImage.Width
