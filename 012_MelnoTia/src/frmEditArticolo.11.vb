@@ -224,8 +224,8 @@ Partial Public Class frmEditArticolo
                 Dim rectCentrata As Rectangle
 
                 ' Oversized images are scaled to keep their aspect ratio, and the side that
-                ' overflows more decides. A 64x48 image in a 40x30 area overflows by 24 against
-                ' 18, so it becomes 40 wide and 40*48/64 = 30 high.
+                ' overflows by the larger factor decides. A 64x48 image in a 40x30 area is 1.6
+                ' times too big both ways, so it becomes 30 high and 30*64/48 = 40 wide.
                 If myImmagine.Width > _clientRectangle.Width Or myImmagine.Height > _clientRectangle.Height Then
 
                     If myImmagine.Width = myImmagine.Height Then
@@ -242,7 +242,7 @@ Partial Public Class frmEditArticolo
 
                         ElseIf myImmagine.Width <= _clientRectangle.Width And myImmagine.Height > _clientRectangle.Height Then
 
-                            ISDH = Me.Height
+                            ISDH = _clientRectangle.Height
                             ISDW = ISDH
 
                         End If
@@ -251,7 +251,7 @@ Partial Public Class frmEditArticolo
 
                         If myImmagine.Width > _clientRectangle.Width And myImmagine.Height > _clientRectangle.Height Then
 
-                            If myImmagine.Width - _clientRectangle.Width > myImmagine.Height - _clientRectangle.Height Then
+                            If myImmagine.Width / _clientRectangle.Width > myImmagine.Height / _clientRectangle.Height Then
 
                                 ISDW = _clientRectangle.Width
                                 ISDH = ISDW * myImmagine.Height / myImmagine.Width
