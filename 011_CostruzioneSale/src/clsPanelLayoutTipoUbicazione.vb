@@ -125,16 +125,16 @@ Public Class clsPanelLayoutTipoUbicazione
                         small = area.Width
                         altezza = small
                     ElseIf oImageBack.Width <= area.Width And oImageBack.Height > area.Height Then
-                        altezza = Height
+                        altezza = area.Height
                         small = altezza
 
                     End If
                 Else
                     If oImageBack.Width > area.Width And oImageBack.Height > area.Height Then
-                        ' The side with the larger overflow in pixels sets the size. A 400x200
-                        ' image in a 100x150 area overflows by 300 against 50, so it becomes
-                        ' 100x50.
-                        If oImageBack.Width - area.Width > oImageBack.Height - area.Height Then
+                        ' The side that overflows by the larger factor sets the size. A 400x200
+                        ' image in a 100x150 area is 4 times too wide against 1.3 times too tall,
+                        ' so it becomes 100x50.
+                        If oImageBack.Width / area.Width > oImageBack.Height / area.Height Then
 
                             small = area.Width
                             altezza = small * oImageBack.Height / oImageBack.Width
@@ -189,13 +189,13 @@ Public Class clsPanelLayoutTipoUbicazione
                         small = area.Width
                         altezza = small
                     ElseIf oImageFront.Width <= area.Width And oImageFront.Height > area.Height Then
-                        altezza = Height
+                        altezza = area.Height
                         small = altezza
 
                     End If
                 Else
                     If oImageFront.Width > area.Width And oImageFront.Height > area.Height Then
-                        If oImageFront.Width - area.Width > oImageFront.Height - area.Height Then
+                        If oImageFront.Width / area.Width > oImageFront.Height / area.Height Then
 
                             small = area.Width
                             altezza = small * oImageFront.Height / oImageFront.Width
