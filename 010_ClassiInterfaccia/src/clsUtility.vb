@@ -33,7 +33,9 @@ Public Class clsPanelProgressBarLikeVista
             nMaxValue = nMax
             ' The setter paints at once through a new Graphics covering the whole client area,
             ' instead of waiting for a later paint message.
-            Me.InvokePaint(Me, New PaintEventArgs(Me.CreateGraphics, Me.ClientRectangle))
+            Using oGraphics As Graphics = Me.CreateGraphics
+                Me.InvokePaint(Me, New PaintEventArgs(oGraphics, Me.ClientRectangle))
+            End Using
         End Set
 
         Get
@@ -43,7 +45,9 @@ Public Class clsPanelProgressBarLikeVista
     Public Property Value() As Long
         Set(nValue As Long)
             nBarValue = nValue
-            Me.InvokePaint(Me, New PaintEventArgs(Me.CreateGraphics, Me.ClientRectangle))
+            Using oGraphics As Graphics = Me.CreateGraphics
+                Me.InvokePaint(Me, New PaintEventArgs(oGraphics, Me.ClientRectangle))
+            End Using
         End Set
 
         Get
@@ -196,7 +200,9 @@ Public Class clsPanelProgressBarLikeVistaText
     Public Property MaxValue() As Long
         Set(nMax As Long)
             nMaxValue = nMax
-            Me.InvokePaint(Me, New PaintEventArgs(Me.CreateGraphics, Me.ClientRectangle))
+            Using oGraphics As Graphics = Me.CreateGraphics
+                Me.InvokePaint(Me, New PaintEventArgs(oGraphics, Me.ClientRectangle))
+            End Using
         End Set
 
         Get
@@ -206,7 +212,9 @@ Public Class clsPanelProgressBarLikeVistaText
     Public Property Value() As Long
         Set(nValue As Long)
             nBarValue = nValue
-            Me.InvokePaint(Me, New PaintEventArgs(Me.CreateGraphics, Me.ClientRectangle))
+            Using oGraphics As Graphics = Me.CreateGraphics
+                Me.InvokePaint(Me, New PaintEventArgs(oGraphics, Me.ClientRectangle))
+            End Using
         End Set
 
         Get

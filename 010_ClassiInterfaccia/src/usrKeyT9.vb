@@ -57,6 +57,7 @@ Public Class usrKeyT9
                         sz = G.MeasureString(txtValue.Text, txtValue.Font).ToSize
                     Loop
                 End If
+                G.Dispose()
             Catch ex As Exception
             End Try
         Catch ex As Exception
