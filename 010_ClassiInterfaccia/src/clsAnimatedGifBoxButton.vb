@@ -615,12 +615,10 @@ Public Class clsAnimatedGifBoxButton
         End Select
 
         ' The caption is drawn without ampersands. The key letter is then drawn again on top,
-        ' underlined, at the width of the text before it. It is always drawn in Orange, whatever
-        ' ForeColorEnabled holds.
+        ' underlined, at the width of the text before it, in the caption's colour.
         If MyBase.Enabled Then
-            Using oTextBrush As New SolidBrush(oForeColorEnabled)
-                pevent.Graphics.DrawString(stringwithoutmem, Me.Font, oTextBrush, pStringText)
-            End Using
+            Dim oTextBrush As New SolidBrush(oForeColorEnabled)
+            pevent.Graphics.DrawString(stringwithoutmem, Me.Font, oTextBrush, pStringText)
             If stringmem.Trim() <> "" Then
                 Dim myFont As Font = Me.Font
                 ' The underline is inverted relative to the caption font. An underlined font draws
@@ -640,17 +638,18 @@ Public Class clsAnimatedGifBoxButton
                     End If
                 End If
                 If stringbefore = "" Then
-                    pevent.Graphics.DrawString(stringmem, myFont, Brushes.Orange, pStringText)
+                    pevent.Graphics.DrawString(stringmem, myFont, oTextBrush, pStringText)
                 Else
                     Dim nBeforeLen As Single = CType(System.Math.Truncate(pevent.Graphics.MeasureString(stringbefore, myFont).Width), Single)
-                    pevent.Graphics.DrawString(stringmem, myFont, Brushes.Orange, New Point(pStringText.X + nBeforeLen, pStringText.Y))
+                    pevent.Graphics.DrawString(stringmem, myFont, oTextBrush, New Point(pStringText.X + nBeforeLen, pStringText.Y))
                 End If
                 myFont.Dispose()
             End If
+            oTextBrush.Dispose()
         Else
-            ' When disabled, the raw Text is drawn: ampersands show and no ellipsis is applied.
+            ' When disabled, the same prepared caption is drawn, without the underlined key.
             Using oTextBrush As New SolidBrush(oForeColorDisabled)
-                pevent.Graphics.DrawString(Me.Text, Me.Font, oTextBrush, pStringText)
+                pevent.Graphics.DrawString(stringwithoutmem, Me.Font, oTextBrush, pStringText)
             End Using
         End If
     End Sub

@@ -592,8 +592,8 @@ Public Class usrTasto
                 End If
             End If
         Else
-            ' Disabled keys show the full Text, not the shortened one, in orange-red.
-            pevent.Graphics.DrawString(Text, Me.Font, Brushes.OrangeRed, ptText)
+            ' Disabled keys show the same shortened caption, in orange-red.
+            pevent.Graphics.DrawString(sText, Me.Font, Brushes.OrangeRed, ptText)
         End If
 
     End Sub
