@@ -326,9 +326,9 @@ Partial Public Class frmEditArticolo
             Dim _FontToDraw As Font = Me.Font
 
             ' Only the first "&" marks the mnemonic. strLeft holds the text before it without
-            ' ampersands, and the character after it is drawn again, underlined and orange, over
-            ' the plain text. For "Sal&va", strLeft is "Sal" and "v" is drawn at p.X plus the
-            ' measured width of "Sal".
+            ' ampersands, and the character after it is drawn again, underlined and in the
+            ' caption's colour, over the plain text. For "Sal&va", strLeft is "Sal" and "v" is
+            ' drawn at p.X plus the measured width of "Sal".
             If Me.UseMnemonic AndAlso Me.Text.Contains("&") Then
 
                 strFirstNoMnemonic = ""
@@ -398,7 +398,8 @@ Partial Public Class frmEditArticolo
 
             If Me.Enabled Then
 
-                pevent.Graphics.DrawString(t, _FontToDraw, New SolidBrush(Me.ForeColorEnabled), p)
+                Dim oTextBrush As New SolidBrush(Me.ForeColorEnabled)
+                pevent.Graphics.DrawString(t, _FontToDraw, oTextBrush, p)
 
                 If strFirstNoMnemonic.Trim <> "" Then
 
@@ -423,22 +424,23 @@ Partial Public Class frmEditArticolo
 
                     If strLeft = "" Then
 
-                        pevent.Graphics.DrawString(strFirstNoMnemonic, _FontMnemonicArea, Brushes.Orange, p)
+                        pevent.Graphics.DrawString(strFirstNoMnemonic, _FontMnemonicArea, oTextBrush, p)
 
                     Else
 
                         Dim dPosX = pevent.Graphics.MeasureString(strLeft, _FontMnemonicArea)
                         Dim s1 = CInt(Math.Truncate(dPosX.Width))
 
-                        pevent.Graphics.DrawString(strFirstNoMnemonic, _FontMnemonicArea, Brushes.Orange, New Point(p.X + s1, p.Y))
+                        pevent.Graphics.DrawString(strFirstNoMnemonic, _FontMnemonicArea, oTextBrush, New Point(p.X + s1, p.Y))
 
                     End If
 
                 End If
+                oTextBrush.Dispose()
 
             Else
 
-                pevent.Graphics.DrawString(Me.Text, _FontToDraw, New SolidBrush(Me.ForeColorDisable), p)
+                pevent.Graphics.DrawString(t, _FontToDraw, New SolidBrush(Me.ForeColorDisable), p)
 
             End If
 
