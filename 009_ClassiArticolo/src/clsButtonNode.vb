@@ -1116,7 +1116,7 @@ Public Class clsButtonNode
             pevent.Graphics.DrawString(MyText, Me.Font, Brushes.Orange, MyTextLocation)
         Else
 
-            pevent.Graphics.DrawString(Me.Text, Me.Font, Brushes.OrangeRed, MyTextLocation)
+            pevent.Graphics.DrawString(MyText, Me.Font, Brushes.OrangeRed, MyTextLocation)
         End If
 
 
