@@ -34,4 +34,47 @@ Public Class GiacenzaTests
         oConn.Close()
     End Sub
 
+    ''' <summary>No count before the date: the expected stock (F_TABLE_SIMULAZIONE_QTA_E) takes what came in less what was sold.</summary>
+    <Fact>
+    Public Sub ExpectedStockWithoutACountSubtractsTheSales()
+        Dim oConn = Db009.OpenChecked()
+        Dim aPulizia = {"delete from VENDITE where IDDOC in (9481, 9482)", "delete from DOCUMENTI where IDDOC in (9481, 9482)",
+                        "delete from ARTICOLI_TIPO_CAUSALE where IDARTICOLO = 9480", "delete from ARTICOLI where IDARTICOLO = 9480"}
+        For Each cSql In aPulizia
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        oConn.ExecuteNonQuery("insert into ARTICOLI (IDARTICOLO, DESCR, IDUDM, SCALA_UDM, IDCATEGORIA, IDTIPO_GIACENZA, IDSTATO) values (9480, 'CAFFE', 1, 0, 0, 1, 0)")
+        oConn.ExecuteNonQuery("insert into ARTICOLI_TIPO_CAUSALE (IDARTICOLO, TIPO_MOVIMENTO, IDTIPO_CAUSALE) values (9480, 'E', 1)")
+        ' A goods-in note of 10 on 1 June 2000 and a receipt selling 3 on 1 July.
+        For Each oDoc In {({"9481", "22", "10", "01-06-2000"}), ({"9482", "2", "3", "01-07-2000"})}
+            oConn.ExecuteNonQuery("insert into DOCUMENTI (IDDOC, IDSTATO, IDTIP_DOC, DATA_INS) values (" & oDoc(0) & ", 0, " & oDoc(1) & ", TO_DATE('" & oDoc(3) & "','DD-MM-YYYY'))")
+            oConn.ExecuteNonQuery("insert into VENDITE (IDVEND, IDSTATO, DATA_INS, IDDOC, NUM_RIGA, IDARTICOLO, QTA, IDUDM, SCALA_UDM, IDTIPO_GIACENZA) values (" & oDoc(0) & ", 0, TO_DATE('" & oDoc(3) & "','DD-MM-YYYY'), " & oDoc(0) & ", 1, 9480, " & oDoc(2) & ", 1, 0, 0)")
+        Next
+
+        Try
+            Dim rs As IRecordSet = oConn.ExecuteQuery("select QTA_CONSUMATA, QTA_ATTESA from TABLE(F_TABLE_SIMULAZIONE_QTA_E(TO_DATE('31-12-2000','DD-MM-YYYY'))) where IDARTICOLO = 9480")
+            Assert.Equal(3D, CDec(rs.Fields("qta_consumata").Value))
+            Assert.Equal(7D, CDec(rs.Fields("qta_attesa").Value))
+            rs.Close()
+        Finally
+            ' later tests take the last document of a type
+            For Each cSql In aPulizia
+                oConn.ExecuteNonQuery(cSql)
+            Next
+            oConn.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Sale rows saved without a line number (TRG_VENDITE) are numbered one after the other.</summary>
+    <Fact>
+    Public Sub RowsWithoutLineNumberAreNumberedInTurn()
+        Dim oConn = Db009.OpenChecked()
+        oConn.ExecuteNonQuery("delete from VENDITE where IDDOC = 9483")
+        oConn.ExecuteNonQuery("insert into VENDITE (IDVEND, IDSTATO, IDDOC, IDARTICOLO, QTA, IDTIPO_GIACENZA) values (9483, 0, 9483, 9480, 1, 0)")
+        oConn.ExecuteNonQuery("insert into VENDITE (IDVEND, IDSTATO, IDDOC, IDARTICOLO, QTA, IDTIPO_GIACENZA) values (9484, 0, 9483, 9480, 1, 0)")
+        Assert.Equal(2D, CDec(Db009.Scalar(oConn, "select NUM_RIGA from VENDITE where IDVEND = 9484")))
+        oConn.ExecuteNonQuery("delete from VENDITE where IDDOC = 9483")
+        oConn.Close()
+    End Sub
+
 End Class
