@@ -101,7 +101,7 @@ Partial Public Module mdlBaseClasses
 
         Do While Not rs.EOF
             idCategoria = If(IsDBNull(rs.Fields("idcategoria").Value), 0, CLng(rs.Fields("idcategoria").Value))
-            idArticolo = CLng(rs.Fields("idarticolo").Value)
+            idArticolo = If(IsDBNull(rs.Fields("idarticolo").Value), 0, CLng(rs.Fields("idarticolo").Value))
 
             ' Runs for every category/product pair on every call, not only when the table was just
             ' created above. The table and indexes are created before this loop.
