@@ -64,7 +64,10 @@ Partial Public Module mdlBaseClasses
 
                             cSQL = "IDARTICOLO = " & idarticolo.ToString
                             oConnection.SaveStream("IMMAGINI_VARIANTI", "IMAGE", cSQL, oMemVariante)
+                            oMemVariante.Dispose()
                         End If
+                        oImg.Dispose()
+                        oMem.Dispose()
 
                     Catch ex As Exception
 
