@@ -303,7 +303,7 @@ Partial Public Module mdlBaseClasses
         Dim oRecFun As IRecordSet = oConnection.ExecuteQuery(cSQL)
         If oRecFun.EOF = True Then
             cSQL = ""
-            cSQL &= " CREATE OR REPLACE function EVOLUTION.F_GET_CODART_CONTATORE(cCodice VARCHAR2) return VARCHAR2"
+            cSQL &= " CREATE OR REPLACE function F_GET_CODART_CONTATORE(cCodice VARCHAR2) return VARCHAR2"
             cSQL &= " is"
             cSQL &= "  cRet VARCHAR2(30);"
             cSQL &= "  begin"

@@ -175,10 +175,9 @@ Partial Public Module mdlBaseClasses
                 sQuery = ""
                 ' This block runs only when the trigger is missing, so editing the text here
                 ' never changes a trigger that is already installed. The same holds for every
-                ' view and trigger below. The created name is qualified with the EVOLUTION
-                ' schema, while the lookup reads user_triggers, which lists only the connected
-                ' user's own objects.
-                sQuery += " CREATE OR REPLACE TRIGGER EVOLUTION.TRG_IMPORT_EXPORT_INS BEFORE"
+                ' view and trigger below. Like the lookup in user_triggers, the name is the
+                ' connected user's own.
+                sQuery += " CREATE OR REPLACE TRIGGER TRG_IMPORT_EXPORT_INS BEFORE"
                 sQuery += " INSERT OR UPDATE ON IMPORT_EXPORT FOR EACH ROW"
                 sQuery += " DECLARE"
                 sQuery += "     iCounter IMPORT_EXPORT.IDREQUEST%TYPE;"
@@ -749,7 +748,7 @@ Partial Public Module mdlBaseClasses
             oRecord = oConnection.ExecuteQuery(sQuery)
             If oRecord.EOF = True Then
                 sQuery = ""
-                sQuery += " CREATE OR REPLACE TRIGGER EVOLUTION.TRG_IMPORT_MODELLI_INS BEFORE"
+                sQuery += " CREATE OR REPLACE TRIGGER TRG_IMPORT_MODELLI_INS BEFORE"
                 sQuery += " INSERT ON IMPORT_ARTICOLI_MODELLI FOR EACH ROW"
                 sQuery += " DECLARE"
                 sQuery += "     iCounter IMPORT_ARTICOLI_MODELLI.IDMODELLO%TYPE;"

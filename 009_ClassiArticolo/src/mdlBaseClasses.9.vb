@@ -155,7 +155,7 @@ Partial Public Module mdlBaseClasses
 
         oRecordSet = oConnection.ExecuteQuery(sSQL)
         If oRecordSet.EOF Then
-            sSQL = "CREATE TABLE EVOLUTION.INV_ARTICOLI"
+            sSQL = "CREATE TABLE INV_ARTICOLI"
             sSQL = sSQL & " ("
             sSQL = sSQL & "   IDINVENTARIO                NUMBER,"
             sSQL = sSQL & "   IDARTICOLO                  NUMBER,"
@@ -186,7 +186,7 @@ Partial Public Module mdlBaseClasses
 
         oRecordSet = oConnection.ExecuteQuery(sSQL)
         If oRecordSet.EOF Then
-            sSQL = "CREATE TABLE EVOLUTION.INV_ENTRATE"
+            sSQL = "CREATE TABLE INV_ENTRATE"
             sSQL = sSQL & " ("
             sSQL = sSQL & "   IDINVENTARIO                NUMBER,"
             sSQL = sSQL & "   IDARTICOLO                  NUMBER,"
@@ -210,7 +210,7 @@ Partial Public Module mdlBaseClasses
 
         oRecordSet = oConnection.ExecuteQuery(sSQL)
         If oRecordSet.EOF Then
-            sSQL = "CREATE TABLE EVOLUTION.INV_ENTRATE_AUTO"
+            sSQL = "CREATE TABLE INV_ENTRATE_AUTO"
             sSQL = sSQL & " ("
             sSQL = sSQL & "   IDINVENTARIO                NUMBER,"
             sSQL = sSQL & "   IDARTICOLO                  NUMBER,"
@@ -232,7 +232,7 @@ Partial Public Module mdlBaseClasses
 
         oRecordSet = oConnection.ExecuteQuery(sSQL)
         If oRecordSet.EOF Then
-            sSQL = "CREATE TABLE EVOLUTION.INV_ENTRATE_RESI"
+            sSQL = "CREATE TABLE INV_ENTRATE_RESI"
             sSQL = sSQL & " ("
             sSQL = sSQL & "   IDINVENTARIO                NUMBER,"
             sSQL = sSQL & "   IDARTICOLO                  NUMBER,"
@@ -256,7 +256,7 @@ Partial Public Module mdlBaseClasses
         If oRecordSet.EOF Then
             bCreateInventarioProvvisorio = True
 
-            sSQL = "CREATE TABLE EVOLUTION.INV_USCITE"
+            sSQL = "CREATE TABLE INV_USCITE"
             sSQL = sSQL & " ("
             sSQL = sSQL & "   IDINVENTARIO                NUMBER,"
             sSQL = sSQL & "   IDARTICOLO                  NUMBER,"
@@ -280,7 +280,7 @@ Partial Public Module mdlBaseClasses
         If oRecordSet.EOF Then
             bCreateInventarioProvvisorio = True
 
-            sSQL = "CREATE TABLE EVOLUTION.INV_TRASFERIMENTI"
+            sSQL = "CREATE TABLE INV_TRASFERIMENTI"
             sSQL = sSQL & " ("
             sSQL = sSQL & "   IDINVENTARIO                NUMBER,"
             sSQL = sSQL & "   IDARTICOLO                  NUMBER,"
@@ -304,7 +304,7 @@ Partial Public Module mdlBaseClasses
         If oRecordSet.EOF Then
             bCreateInventarioProvvisorio = True
 
-            sSQL = "CREATE TABLE EVOLUTION.INV_DEPERITO"
+            sSQL = "CREATE TABLE INV_DEPERITO"
             sSQL = sSQL & " ("
             sSQL = sSQL & "   IDINVENTARIO                NUMBER,"
             sSQL = sSQL & "   IDARTICOLO                  NUMBER,"
@@ -328,7 +328,7 @@ Partial Public Module mdlBaseClasses
         If oRecordSet.EOF Then
             bCreateInventarioProvvisorio = True
 
-            sSQL = "CREATE TABLE EVOLUTION.INV_CONSUMI"
+            sSQL = "CREATE TABLE INV_CONSUMI"
             sSQL = sSQL & " ("
             sSQL = sSQL & "   IDINVENTARIO                NUMBER,"
             sSQL = sSQL & "   IDARTICOLO                  NUMBER,"
@@ -352,7 +352,7 @@ Partial Public Module mdlBaseClasses
         If oRecordSet.EOF Then
             bCreateInventarioProvvisorio = True
 
-            sSQL = "CREATE TABLE EVOLUTION.INV_VENDUTO"
+            sSQL = "CREATE TABLE INV_VENDUTO"
             sSQL = sSQL & " ("
             sSQL = sSQL & "   IDINVENTARIO                NUMBER,"
             sSQL = sSQL & "   IDARTICOLO                  NUMBER,"
@@ -376,7 +376,7 @@ Partial Public Module mdlBaseClasses
         If oRecordSet.EOF Then
             bCreateInventarioProvvisorio = True
 
-            sSQL = "CREATE TABLE EVOLUTION.INV_MODALITA"
+            sSQL = "CREATE TABLE INV_MODALITA"
             sSQL = sSQL & " ("
             sSQL = sSQL & "   IDINVENTARIO                NUMBER,"
             ' An insert that leaves MODALITA out gets 'ABILITATO'. An explicit NULL is rejected by
@@ -407,7 +407,7 @@ Partial Public Module mdlBaseClasses
             ' The table is created without IDCAT_GIACENZA, QTA_ENTRATA_RESI, the two
             ' COSTO_*_ENTRATO_RESI columns and IDPREZZO. The checks below add them, so the table
             ' is complete only after those steps. Unlike INV_ARTICOLI, it has no primary key.
-            sSQL = "CREATE TABLE EVOLUTION.INVENTARIO"
+            sSQL = "CREATE TABLE INVENTARIO"
             sSQL = sSQL & " ("
             sSQL = sSQL & "   IDINVENTARIO                NUMBER,"
             sSQL = sSQL & "   DATA_INVENTARIO             DATE,"
@@ -682,7 +682,7 @@ Partial Public Module mdlBaseClasses
 
             ' Same columns as INVENTARIO, upgraded by the same ALTER steps in the same order, so
             ' both tables keep matching column positions. Change the two sets of checks together.
-            sSQL = "CREATE TABLE EVOLUTION.INVENTARIO_PROVVISORIO"
+            sSQL = "CREATE TABLE INVENTARIO_PROVVISORIO"
             sSQL = sSQL & " ("
             sSQL = sSQL & "   IDINVENTARIO                NUMBER,"
             sSQL = sSQL & "   DATA_INVENTARIO             DATE,"
@@ -902,7 +902,7 @@ Partial Public Module mdlBaseClasses
         If oRecordSet.EOF Then
             bCreateInventarioProvvisorio = True
 
-            sSQL = "CREATE TABLE EVOLUTION.BACK_INVENTARIO_PROVVISORIO"
+            sSQL = "CREATE TABLE BACK_INVENTARIO_PROVVISORIO"
             sSQL = sSQL & " ("
             sSQL = sSQL & "   IDARTICOLO                  NUMBER,"
             ' Only IDARTICOLO and QTA_CONTATA are created here. IDCAT_GIACENZA is added by the
@@ -939,7 +939,7 @@ Partial Public Module mdlBaseClasses
 
         oRecordSet = oConnection.ExecuteQuery(sSQL)
         If oRecordSet.EOF Then
-            sSQL = "CREATE TABLE EVOLUTION.FILES_INVENTARI_OFFLINE"
+            sSQL = "CREATE TABLE FILES_INVENTARI_OFFLINE"
             sSQL = sSQL & " ("
             sSQL = sSQL & " DATA_INVENTARIO DATE NOT NULL,"
             sSQL = sSQL & " IDPOSTAZIONE NUMBER NOT NULL,"
