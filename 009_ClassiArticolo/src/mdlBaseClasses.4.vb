@@ -137,7 +137,7 @@ Partial Public Module mdlBaseClasses
             ' OR REPLACE, so edits to this text reach existing databases. It depends on
             ' OBJ_TAB_TRANS_FISCALI and OBJ_ROW_TRANS_FISCALI, which must already exist when it is
             ' compiled.
-            sSQL = "CREATE OR REPLACE FUNCTION EVOLUTION.f_trans_fiscale (niddoc IN NUMBER)"
+            sSQL = "CREATE OR REPLACE FUNCTION f_trans_fiscale (niddoc IN NUMBER)"
             sSQL &= vbCrLf & "    RETURN obj_tab_trans_fiscali"
             sSQL &= vbCrLf & " IS"
             sSQL &= vbCrLf & "    v_tab           obj_tab_trans_fiscali;"

@@ -29,7 +29,7 @@ Partial Public Module mdlBaseClasses
         ' table type or function depends on. A change to this attribute list therefore never
         ' reaches a database where the type already exists.
         If oRecordSet.EOF = True Then
-            cSQLString = "CREATE OR REPLACE TYPE EVOLUTION.OBJ_ROW_CONSUMI_PERIODO_E AS OBJECT (IDARTICOLO_VEN NUMBER, IDUDM_VEN NUMBER, SCALA_UDM_VEN NUMBER, QTA_VENDUTA NUMBER, IDARTICOLO NUMBER, IDUDM NUMBER, SCALA_UDM NUMBER, QTA_CONSUMATA NUMBER)"
+            cSQLString = "CREATE OR REPLACE TYPE OBJ_ROW_CONSUMI_PERIODO_E AS OBJECT (IDARTICOLO_VEN NUMBER, IDUDM_VEN NUMBER, SCALA_UDM_VEN NUMBER, QTA_VENDUTA NUMBER, IDARTICOLO NUMBER, IDUDM NUMBER, SCALA_UDM NUMBER, QTA_CONSUMATA NUMBER)"
             oConnection.ExecuteNonQuery(cSQLString, False)
         End If
         oRecordSet.Close()
@@ -44,15 +44,16 @@ Partial Public Module mdlBaseClasses
         oRecordSet = oConnection.ExecuteQuery(cSQLString)
         If oRecordSet.EOF = True Then
             ' Created after OBJ_ROW_CONSUMI_PERIODO_E because it is a table of that object type.
-            cSQLString = "CREATE OR REPLACE TYPE EVOLUTION.OBJ_TABLE_CONSUMI_PERIODO_E AS TABLE OF EVOLUTION.OBJ_ROW_CONSUMI_PERIODO_E"
+            cSQLString = "CREATE OR REPLACE TYPE OBJ_TABLE_CONSUMI_PERIODO_E AS TABLE OF OBJ_ROW_CONSUMI_PERIODO_E"
             oConnection.ExecuteNonQuery(cSQLString, False)
         End If
         oRecordSet.Close()
 
         ' Returns one row per stock article and selling article pair, holding the quantity sold
         ' and the stock quantity it consumed since the last count before ddatalimite. Unqualified
-        ' type names inside the body resolve in the function owner's schema, which is EVOLUTION.
-        cSQLString = "CREATE OR REPLACE FUNCTION evolution.F_TABLE_CONSUMI_ALLA_DATA_E(ddatalimite IN DATE) RETURN OBJ_TABLE_CONSUMI_PERIODO_E"
+        ' type names inside the body resolve in the function owner's schema, the connected user's,
+        ' where the types above are made.
+        cSQLString = "CREATE OR REPLACE FUNCTION F_TABLE_CONSUMI_ALLA_DATA_E(ddatalimite IN DATE) RETURN OBJ_TABLE_CONSUMI_PERIODO_E"
         cSQLString += vbCrLf + " IS"
         cSQLString += vbCrLf + "  v_tab obj_table_consumi_periodo_e;"
         cSQLString += vbCrLf + " BEGIN"
@@ -175,7 +176,7 @@ Partial Public Module mdlBaseClasses
         If oRecordSet.EOF = True Then
             ' The constructor calls below pass values by position, so they must follow this
             ' attribute order exactly.
-            cSQLString = "CREATE OR REPLACE TYPE EVOLUTION.OBJ_ROW_SIMULAZIONE_QTA_E AS OBJECT (IDINVENTARIO NUMBER, DATA_INVENTARIO DATE, IDARTICOLO NUMBER, IDUDM NUMBER,SCALA_UDM NUMBER, IDTIP_DOC_INVENTARIO NUMBER, DATA_INVENTARIO_PRECEDENTE DATE, IDINVENTARIO_PRECEDENTE NUMBER, QTA_INIZIALE NUMBER, QTA_ENTRATA NUMBER, QTA_ENTRATA_AUTO NUMBER, QTA_USCITA NUMBER, QTA_DEPERITA NUMBER, QTA_TRASFERITA NUMBER, QTA_CONSUMATA NUMBER, QTA_ATTESA NUMBER, TIPO_RIGA NUMBER, IDARTICOLO_VEN NUMBER, IDUDM_VEN NUMBER, SCALA_UDM_VEN NUMBER, QTA_ARTICOLO_VEN NUMBER)"
+            cSQLString = "CREATE OR REPLACE TYPE OBJ_ROW_SIMULAZIONE_QTA_E AS OBJECT (IDINVENTARIO NUMBER, DATA_INVENTARIO DATE, IDARTICOLO NUMBER, IDUDM NUMBER,SCALA_UDM NUMBER, IDTIP_DOC_INVENTARIO NUMBER, DATA_INVENTARIO_PRECEDENTE DATE, IDINVENTARIO_PRECEDENTE NUMBER, QTA_INIZIALE NUMBER, QTA_ENTRATA NUMBER, QTA_ENTRATA_AUTO NUMBER, QTA_USCITA NUMBER, QTA_DEPERITA NUMBER, QTA_TRASFERITA NUMBER, QTA_CONSUMATA NUMBER, QTA_ATTESA NUMBER, TIPO_RIGA NUMBER, IDARTICOLO_VEN NUMBER, IDUDM_VEN NUMBER, SCALA_UDM_VEN NUMBER, QTA_ARTICOLO_VEN NUMBER)"
             oConnection.ExecuteNonQuery(cSQLString, False)
         End If
         oRecordSet.Close()
@@ -189,7 +190,7 @@ Partial Public Module mdlBaseClasses
 
         oRecordSet = oConnection.ExecuteQuery(cSQLString)
         If oRecordSet.EOF = True Then
-            cSQLString = "CREATE OR REPLACE TYPE EVOLUTION.OBJ_TABLE_SIMULAZIONE_QTA_E AS TABLE OF EVOLUTION.OBJ_ROW_SIMULAZIONE_QTA_E"
+            cSQLString = "CREATE OR REPLACE TYPE OBJ_TABLE_SIMULAZIONE_QTA_E AS TABLE OF OBJ_ROW_SIMULAZIONE_QTA_E"
             oConnection.ExecuteNonQuery(cSQLString, False)
         End If
         oRecordSet.Close()
@@ -203,7 +204,7 @@ Partial Public Module mdlBaseClasses
 
         oRecordSet = oConnection.ExecuteQuery(cSQLString)
         If oRecordSet.EOF = True Then
-            cSQLString = "CREATE OR REPLACE TYPE EVOLUTION.OBJ_ROW_SIMULAZIONE_CST_E AS OBJECT  "
+            cSQLString = "CREATE OR REPLACE TYPE OBJ_ROW_SIMULAZIONE_CST_E AS OBJECT  "
             cSQLString += " (IDINVENTARIO NUMBER, DATA_INVENTARIO DATE,"
             cSQLString += " IDARTICOLO NUMBER, IDUDM NUMBER,"
             cSQLString += " SCALA_UDM NUMBER, COSTO_LORDO NUMBER,"
@@ -237,7 +238,7 @@ Partial Public Module mdlBaseClasses
 
         oRecordSet = oConnection.ExecuteQuery(cSQLString)
         If oRecordSet.EOF = True Then
-            cSQLString = "CREATE OR REPLACE TYPE EVOLUTION.OBJ_TABLE_SIMULAZIONE_CST_E AS TABLE OF EVOLUTION.OBJ_ROW_SIMULAZIONE_CST_E"
+            cSQLString = "CREATE OR REPLACE TYPE OBJ_TABLE_SIMULAZIONE_CST_E AS TABLE OF OBJ_ROW_SIMULAZIONE_CST_E"
             oConnection.ExecuteNonQuery(cSQLString, False)
         End If
         oRecordSet.Close()
@@ -246,7 +247,7 @@ Partial Public Module mdlBaseClasses
         ' Gives, per stock article, the quantity at the last count, the movements since then, and
         ' the expected stock at ddatalimite. It reads F_TABLE_CONSUMI_ALLA_DATA_E, so it must be
         ' created after that function.
-        cSQLString = "CREATE OR REPLACE FUNCTION evolution.F_TABLE_SIMULAZIONE_QTA_E (ddatalimite IN DATE) RETURN obj_table_simulazione_qta_e"
+        cSQLString = "CREATE OR REPLACE FUNCTION F_TABLE_SIMULAZIONE_QTA_E (ddatalimite IN DATE) RETURN obj_table_simulazione_qta_e"
         cSQLString += vbCrLf + " IS"
         cSQLString += vbCrLf + " v_tab   obj_table_simulazione_qta_e;"
         cSQLString += vbCrLf + " BEGIN"
@@ -542,7 +543,7 @@ Partial Public Module mdlBaseClasses
         cSQLString = ""
         ' Adds unit costs to the rows of f_table_simulazione_qta_e and multiplies them by each
         ' quantity. It must be created after that function because it calls it.
-        cSQLString = "CREATE OR REPLACE FUNCTION evolution.f_table_simulazione_cst_e ("
+        cSQLString = "CREATE OR REPLACE FUNCTION f_table_simulazione_cst_e ("
         cSQLString += vbCrLf + " ddatalimite            IN   DATE,"
         cSQLString += vbCrLf + " nflagcostodatalimite   IN   NUMBER"
         cSQLString += vbCrLf + " )"

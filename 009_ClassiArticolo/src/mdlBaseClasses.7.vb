@@ -11,7 +11,7 @@ Partial Public Module mdlBaseClasses
     Private Sub CreateTrgVendite(ByVal oConnection As IConnection)
         Dim myQuery As String = ""
         'TRIGGER VENDITE
-        myQuery = "CREATE OR REPLACE TRIGGER EVOLUTION.TRG_VENDITE BEFORE"
+        myQuery = "CREATE OR REPLACE TRIGGER TRG_VENDITE BEFORE"
         ' In Oracle, UPDATE OF fires on update only when the statement's SET list names
         ' IDTIPO_GIACENZA. Updates that leave it out skip the field lock, the DATA_AGG refresh and
         ' the defaults below. Inserts always fire.
