@@ -237,14 +237,13 @@ Partial Public Module mdlBaseClasses
             sSql = sSql & " DATA_AGG DATE NOT NULL,"
             sSql = sSql & " PRIMARY KEY(IDPOSTAZIONE,IDTIP_DOC,IDPRINT),"
             sSql = sSql & " FOREIGN KEY (IDPOSTAZIONE)"
-            ' The foreign keys name the EVOLUTION schema explicitly, while the existence checks
-            ' read user_tables. This requires POSTAZIONI, TIPO_DOCUMENTO and STAMPANTI in
-            ' EVOLUTION to be visible from the connected schema.
-            sSql = sSql & " REFERENCES EVOLUTION.POSTAZIONI (IDPOSTAZIONE) ENABLE VALIDATE,"
+            ' The foreign keys, like the existence checks in user_tables, name the connected
+            ' user's own POSTAZIONI, TIPO_DOCUMENTO and STAMPANTI.
+            sSql = sSql & " REFERENCES POSTAZIONI (IDPOSTAZIONE) ENABLE VALIDATE,"
             sSql = sSql & " FOREIGN KEY (IDTIP_DOC)"
-            sSql = sSql & " REFERENCES EVOLUTION.TIPO_DOCUMENTO (IDTIP_DOC) ENABLE VALIDATE,"
+            sSql = sSql & " REFERENCES TIPO_DOCUMENTO (IDTIP_DOC) ENABLE VALIDATE,"
             sSql = sSql & " FOREIGN KEY (IDPRINT)"
-            sSql = sSql & " REFERENCES EVOLUTION.STAMPANTI (IDPRINT) ENABLE VALIDATE"
+            sSql = sSql & " REFERENCES STAMPANTI (IDPRINT) ENABLE VALIDATE"
             sSql = sSql & " )"
             oConnection.ExecuteNonQuery(sSql, False)
         End If
@@ -268,9 +267,9 @@ Partial Public Module mdlBaseClasses
             sSql = sSql & " DATA_AGG DATE NOT NULL,"
             sSql = sSql & " PRIMARY KEY(IDTIP_DOC,IDPRINT),"
             sSql = sSql & " FOREIGN KEY (IDTIP_DOC)"
-            sSql = sSql & " REFERENCES EVOLUTION.TIPO_DOCUMENTO (IDTIP_DOC) ENABLE VALIDATE,"
+            sSql = sSql & " REFERENCES TIPO_DOCUMENTO (IDTIP_DOC) ENABLE VALIDATE,"
             sSql = sSql & " FOREIGN KEY (IDPRINT)"
-            sSql = sSql & " REFERENCES EVOLUTION.STAMPANTI (IDPRINT) ENABLE VALIDATE"
+            sSql = sSql & " REFERENCES STAMPANTI (IDPRINT) ENABLE VALIDATE"
             sSql = sSql & " )"
             oConnection.ExecuteNonQuery(sSql, False)
 
