@@ -10,7 +10,7 @@ Partial Module mdlBaseClasses
 
         Dim strQuery As String = ""
 
-        strQuery = "CREATE OR REPLACE TRIGGER evolution.trg_movimenti"
+        strQuery = "CREATE OR REPLACE TRIGGER trg_movimenti"
         strQuery &= vbCrLf & "    BEFORE INSERT"
         strQuery &= vbCrLf & "    ON movimenti"
         strQuery &= vbCrLf & "    FOR EACH ROW"
@@ -58,9 +58,9 @@ Partial Module mdlBaseClasses
         ' Line breaks become spaces, so the whole body is sent as one line. A "--" comment added
         ' to this text would then swallow everything after it.
         oConnection.ExecuteNonQuery(strQuery.Replace(vbCrLf, " "), False)
-        strQuery = "CREATE OR REPLACE TRIGGER evolution.trg_movimenti_p"
+        strQuery = "CREATE OR REPLACE TRIGGER trg_movimenti_p"
         strQuery &= vbCrLf & "    BEFORE INSERT"
-        strQuery &= vbCrLf & "    ON evolution.movimenti_prov"
+        strQuery &= vbCrLf & "    ON movimenti_prov"
         strQuery &= vbCrLf & "    FOR EACH ROW"
         strQuery &= vbCrLf & " DECLARE"
         strQuery &= vbCrLf & "    icounter                movimenti_prov.idmov%TYPE;"
