@@ -32,4 +32,31 @@ Public Class SchemaCheckTests
         oConn.Close()
     End Sub
 
+    ''' <summary>A branch runs the check on its own schema (propagation, 015 with FILIALE): what it looks up in its own
+    ''' dictionary it makes there, so the check completes and is not run again.</summary>
+    <Fact>
+    Public Sub CheckCompletesOnABranchSchema()
+        Dim oConn = TestDb.Open("filiale")
+        If Exists(oConn, "VERSIONE_DATABASE") Then oConn.ExecuteNonQuery("drop table VERSIONE_DATABASE")
+
+        Assert.True(mdlBaseClasses.Evolution_CheckDatabaseTables(oConn))
+        Assert.Equal(206L, mdlBaseClasses.GetDatabaseEvolutionVersion(oConn))
+        Assert.True(Exists(oConn, "INV_ARTICOLI"))
+        oConn.Close()
+    End Sub
+
+    ''' <summary>A variant row set on an article with no category (a NULL IDCATEGORIA) does not stop the check.</summary>
+    <Fact>
+    Public Sub VariantRowWithoutCategoryDoesNotStopTheCheck()
+        Dim oConn = Db009.OpenChecked()
+        oConn.ExecuteNonQuery("delete from ARTICOLI_VARIANTI where IDARTICOLO = 9485")
+        oConn.ExecuteNonQuery("insert into ARTICOLI_VARIANTI (IDCATEGORIA, IDARTICOLO, IDVARIANTE, TIPO) values (NULL, 9485, 9486, 0)")
+        oConn.ExecuteNonQuery("drop table VERSIONE_DATABASE")
+
+        Assert.True(mdlBaseClasses.Evolution_CheckDatabaseTables(oConn))
+        Assert.Equal(206L, mdlBaseClasses.GetDatabaseEvolutionVersion(oConn))
+        oConn.ExecuteNonQuery("delete from ARTICOLI_VARIANTI where IDARTICOLO = 9485")
+        oConn.Close()
+    End Sub
+
 End Class
