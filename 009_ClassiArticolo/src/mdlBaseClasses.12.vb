@@ -64,7 +64,10 @@ Partial Public Module mdlBaseClasses
 
                             cSQL = "IDARTICOLO = " & idarticolo.ToString
                             oConnection.SaveStream("IMMAGINI_VARIANTI", "IMAGE", cSQL, oMemVariante)
+                            oMemVariante.Dispose()
                         End If
+                        oImg.Dispose()
+                        oMem.Dispose()
 
                     Catch ex As Exception
 
@@ -100,6 +103,9 @@ Partial Public Module mdlBaseClasses
                     If oMemNew.Length < oMem.Length Then
                         oConnection.SaveStream("immagini_articolo", "immagine_small", "idarticolo = " & idarticolo.ToString, oMemNew)
                     End If
+                    oImg.Dispose()
+                    oMemNew.Dispose()
+                    oMem.Dispose()
                 End If
             Catch ex As Exception
 
@@ -132,6 +138,9 @@ Partial Public Module mdlBaseClasses
                     If oMemNew.Length < oMem.Length Then
                         oConnection.SaveStream("IMMAGINE_CATEGORIA_ARTICOLI", "IMMAGINE", "IDCATEGORIA = " & idcategoria.ToString, oMemNew)
                     End If
+                    oImg.Dispose()
+                    oMemNew.Dispose()
+                    oMem.Dispose()
                 End If
             Catch ex As Exception
 
@@ -294,7 +303,7 @@ Partial Public Module mdlBaseClasses
         Dim oRecFun As IRecordSet = oConnection.ExecuteQuery(cSQL)
         If oRecFun.EOF = True Then
             cSQL = ""
-            cSQL &= " CREATE OR REPLACE function EVOLUTION.F_GET_CODART_CONTATORE(cCodice VARCHAR2) return VARCHAR2"
+            cSQL &= " CREATE OR REPLACE function F_GET_CODART_CONTATORE(cCodice VARCHAR2) return VARCHAR2"
             cSQL &= " is"
             cSQL &= "  cRet VARCHAR2(30);"
             cSQL &= "  begin"

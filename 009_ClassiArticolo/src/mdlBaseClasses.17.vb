@@ -186,6 +186,7 @@ Partial Public Module mdlBaseClasses
         Dim oRs1 As IRecordSet = Nothing
         Dim nIdPrint As Long = 0
         Dim nIdTipDoc As Long = 0
+        Dim bInsertStampanteFallito As Boolean = False
 
         ' Each column is checked on its own, so a partly upgraded STAMPANTI gets only what it
         ' lacks.
@@ -236,14 +237,13 @@ Partial Public Module mdlBaseClasses
             sSql = sSql & " DATA_AGG DATE NOT NULL,"
             sSql = sSql & " PRIMARY KEY(IDPOSTAZIONE,IDTIP_DOC,IDPRINT),"
             sSql = sSql & " FOREIGN KEY (IDPOSTAZIONE)"
-            ' The foreign keys name the EVOLUTION schema explicitly, while the existence checks
-            ' read user_tables. This requires POSTAZIONI, TIPO_DOCUMENTO and STAMPANTI in
-            ' EVOLUTION to be visible from the connected schema.
-            sSql = sSql & " REFERENCES EVOLUTION.POSTAZIONI (IDPOSTAZIONE) ENABLE VALIDATE,"
+            ' The foreign keys, like the existence checks in user_tables, name the connected
+            ' user's own POSTAZIONI, TIPO_DOCUMENTO and STAMPANTI.
+            sSql = sSql & " REFERENCES POSTAZIONI (IDPOSTAZIONE) ENABLE VALIDATE,"
             sSql = sSql & " FOREIGN KEY (IDTIP_DOC)"
-            sSql = sSql & " REFERENCES EVOLUTION.TIPO_DOCUMENTO (IDTIP_DOC) ENABLE VALIDATE,"
+            sSql = sSql & " REFERENCES TIPO_DOCUMENTO (IDTIP_DOC) ENABLE VALIDATE,"
             sSql = sSql & " FOREIGN KEY (IDPRINT)"
-            sSql = sSql & " REFERENCES EVOLUTION.STAMPANTI (IDPRINT) ENABLE VALIDATE"
+            sSql = sSql & " REFERENCES STAMPANTI (IDPRINT) ENABLE VALIDATE"
             sSql = sSql & " )"
             oConnection.ExecuteNonQuery(sSql, False)
         End If
@@ -267,9 +267,9 @@ Partial Public Module mdlBaseClasses
             sSql = sSql & " DATA_AGG DATE NOT NULL,"
             sSql = sSql & " PRIMARY KEY(IDTIP_DOC,IDPRINT),"
             sSql = sSql & " FOREIGN KEY (IDTIP_DOC)"
-            sSql = sSql & " REFERENCES EVOLUTION.TIPO_DOCUMENTO (IDTIP_DOC) ENABLE VALIDATE,"
+            sSql = sSql & " REFERENCES TIPO_DOCUMENTO (IDTIP_DOC) ENABLE VALIDATE,"
             sSql = sSql & " FOREIGN KEY (IDPRINT)"
-            sSql = sSql & " REFERENCES EVOLUTION.STAMPANTI (IDPRINT) ENABLE VALIDATE"
+            sSql = sSql & " REFERENCES STAMPANTI (IDPRINT) ENABLE VALIDATE"
             sSql = sSql & " )"
             oConnection.ExecuteNonQuery(sSql, False)
 
@@ -348,6 +348,7 @@ Partial Public Module mdlBaseClasses
                 ' never carries into the next.
                 nIdPrint = 0
                 nIdTipDoc = 10
+                bInsertStampanteFallito = False
                 sSql = "select valore from postazioni_proprieta "
                 sSql = sSql & " where "
                 sSql = sSql & " idpostazione = " & nPostazione.ToString
@@ -405,10 +406,11 @@ Partial Public Module mdlBaseClasses
                                 sSql = sSql & " )"
                                 ' If the insert fails, nIdPrint stays 0 and this workstation gets
                                 ' no document type 10 row. Its NOME_STAMPANTE and PORTA_STAMPANTE
-                                ' properties are still deleted further down.
+                                ' properties are then kept for a later run.
                                 nIdPrint = oConnection.ExecuteNonQuery(sSql, "IDPRINT", False)
                             Catch ex As Exception
                                 nIdPrint = 0
+                                bInsertStampanteFallito = True
                             End Try
                         Else
                             nIdPrint = CType(oRs1.Fields("idprint").Value, Long)
@@ -577,20 +579,22 @@ Partial Public Module mdlBaseClasses
                     oRs1.Close()
                 End If
                 'Cancello le proprieta postazione
-                sSql = "delete from postazioni_proprieta  "
-                sSql = sSql & " where "
-                sSql = sSql & " idpostazione = " & nPostazione.ToString
-                sSql = sSql & " and "
-                sSql = sSql & " proprieta = 'NOME_STAMPANTE' "
-                oConnection.ExecuteNonQuery(sSql, False)
-                ' These deletes run whatever the steps above managed to write, so a printer that
-                ' was not migrated loses its legacy setting too.
-                sSql = "delete from postazioni_proprieta  "
-                sSql = sSql & " where "
-                sSql = sSql & " idpostazione = " & nPostazione.ToString
-                sSql = sSql & " and "
-                sSql = sSql & " proprieta = 'PORTA_STAMPANTE' "
-                oConnection.ExecuteNonQuery(sSql, False)
+                ' Skipped after a failed printer insert, which keeps both properties for a later
+                ' run. A name without a port is still deleted.
+                If Not bInsertStampanteFallito Then
+                    sSql = "delete from postazioni_proprieta  "
+                    sSql = sSql & " where "
+                    sSql = sSql & " idpostazione = " & nPostazione.ToString
+                    sSql = sSql & " and "
+                    sSql = sSql & " proprieta = 'NOME_STAMPANTE' "
+                    oConnection.ExecuteNonQuery(sSql, False)
+                    sSql = "delete from postazioni_proprieta  "
+                    sSql = sSql & " where "
+                    sSql = sSql & " idpostazione = " & nPostazione.ToString
+                    sSql = sSql & " and "
+                    sSql = sSql & " proprieta = 'PORTA_STAMPANTE' "
+                    oConnection.ExecuteNonQuery(sSql, False)
+                End If
                 sSql = "delete from postazioni_proprieta  "
                 sSql = sSql & " where "
                 sSql = sSql & " idpostazione = " & nPostazione.ToString

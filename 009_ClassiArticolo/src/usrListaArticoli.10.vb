@@ -256,7 +256,8 @@ Partial Public Class usrListaArticoli
                                                         If noldC.CategoriaContenuto.IdCategoriaContenuto = ct.CategoriaContenuto.IdCategoriaContenuto AndAlso _
                                                         noldC.TipoContenuto.IdTipoContenuto = ct.TipoContenuto.IdTipoContenuto AndAlso _
                                                         noldC.IdModello = ct.IdModello Then
-                                                            Dim idContentArticolo As Long = noldC.IdContenuto
+                                                            C.IdContenuto = noldC.IdContenuto
+                                                            oldContentArticoloLinked.Remove(noldC)
                                                             Exit For
                                                         End If
                                                     Next
@@ -278,7 +279,8 @@ Partial Public Class usrListaArticoli
                                                     If noldC.CategoriaContenuto.IdCategoriaContenuto = ct.CategoriaContenuto.IdCategoriaContenuto AndAlso _
                                                     noldC.TipoContenuto.IdTipoContenuto = ct.TipoContenuto.IdTipoContenuto AndAlso _
                                                     noldC.IdModello = ct.IdModello Then
-                                                        Dim idContentArticolo As Long = noldC.IdContenuto
+                                                        C.IdContenuto = noldC.IdContenuto
+                                                        oldContentArticoloLinked.Remove(noldC)
                                                         Exit For
                                                     End If
                                                 Next
@@ -313,7 +315,8 @@ Partial Public Class usrListaArticoli
                                                 If noldC.CategoriaContenuto.IdCategoriaContenuto = ct.CategoriaContenuto.IdCategoriaContenuto AndAlso _
                                                 noldC.TipoContenuto.IdTipoContenuto = ct.TipoContenuto.IdTipoContenuto AndAlso _
                                                 noldC.IdModello = ct.IdModello Then
-                                                    Dim idContentArticolo As Long = noldC.IdContenuto
+                                                    C.IdContenuto = noldC.IdContenuto
+                                                    oldContentArticoloLinked.Remove(noldC)
                                                     Exit For
                                                 End If
                                             Next
@@ -339,7 +342,8 @@ Partial Public Class usrListaArticoli
                                                 If noldC.CategoriaContenuto.IdCategoriaContenuto = ct.CategoriaContenuto.IdCategoriaContenuto AndAlso _
                                                 noldC.TipoContenuto.IdTipoContenuto = ct.TipoContenuto.IdTipoContenuto AndAlso _
                                                 noldC.IdModello = ct.IdModello Then
-                                                    Dim idContentArticolo As Long = noldC.IdContenuto
+                                                    C.IdContenuto = noldC.IdContenuto
+                                                    oldContentArticoloLinked.Remove(noldC)
                                                     Exit For
                                                 End If
                                             Next
@@ -360,7 +364,7 @@ Partial Public Class usrListaArticoli
                 End If
 
             Catch ex As Exception
-
+                BoxMsgBox.Message(False, ex.ToString, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             End Try
 
             pb1.Close()
@@ -453,6 +457,7 @@ Partial Public Class usrListaArticoli
                     If f.ShowDialog() = DialogResult.OK Then
                         arRes = f.SelectedItems
                     End If
+                    f.Dispose()
                 End If
                 ors.Close()
 
@@ -536,7 +541,7 @@ Partial Public Class usrListaArticoli
 
                         Next
                     Catch ex2 As Exception
-
+                        BoxMsgBox.Message(False, ex2.ToString, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
                     End Try
                     pbr.Close()
                     pbr.Dispose()

@@ -224,8 +224,8 @@ Partial Public Class frmEditArticolo
                 Dim rectCentrata As Rectangle
 
                 ' Oversized images are scaled to keep their aspect ratio, and the side that
-                ' overflows more decides. A 64x48 image in a 40x30 area overflows by 24 against
-                ' 18, so it becomes 40 wide and 40*48/64 = 30 high.
+                ' overflows by the larger factor decides. A 64x48 image in a 40x30 area is 1.6
+                ' times too big both ways, so it becomes 30 high and 30*64/48 = 40 wide.
                 If myImmagine.Width > _clientRectangle.Width Or myImmagine.Height > _clientRectangle.Height Then
 
                     If myImmagine.Width = myImmagine.Height Then
@@ -242,7 +242,7 @@ Partial Public Class frmEditArticolo
 
                         ElseIf myImmagine.Width <= _clientRectangle.Width And myImmagine.Height > _clientRectangle.Height Then
 
-                            ISDH = Me.Height
+                            ISDH = _clientRectangle.Height
                             ISDW = ISDH
 
                         End If
@@ -251,7 +251,7 @@ Partial Public Class frmEditArticolo
 
                         If myImmagine.Width > _clientRectangle.Width And myImmagine.Height > _clientRectangle.Height Then
 
-                            If myImmagine.Width - _clientRectangle.Width > myImmagine.Height - _clientRectangle.Height Then
+                            If myImmagine.Width / _clientRectangle.Width > myImmagine.Height / _clientRectangle.Height Then
 
                                 ISDW = _clientRectangle.Width
                                 ISDH = ISDW * myImmagine.Height / myImmagine.Width
@@ -326,9 +326,9 @@ Partial Public Class frmEditArticolo
             Dim _FontToDraw As Font = Me.Font
 
             ' Only the first "&" marks the mnemonic. strLeft holds the text before it without
-            ' ampersands, and the character after it is drawn again, underlined and orange, over
-            ' the plain text. For "Sal&va", strLeft is "Sal" and "v" is drawn at p.X plus the
-            ' measured width of "Sal".
+            ' ampersands, and the character after it is drawn again, underlined and in the
+            ' caption's colour, over the plain text. For "Sal&va", strLeft is "Sal" and "v" is
+            ' drawn at p.X plus the measured width of "Sal".
             If Me.UseMnemonic AndAlso Me.Text.Contains("&") Then
 
                 strFirstNoMnemonic = ""
@@ -369,7 +369,7 @@ Partial Public Class frmEditArticolo
                 If Me.AutoEllipsis Then
 
                     'Disegno Testo button
-                    While (sz.Width > _clientRectangle.Width)
+                    While (sz.Width > _clientRectangle.Width) AndAlso t.Length > 0
                         t = t.Substring(0, t.Length - 1)
                         sz = TextRenderer.MeasureText(t & "...", _FontToDraw)
                     End While
@@ -398,7 +398,8 @@ Partial Public Class frmEditArticolo
 
             If Me.Enabled Then
 
-                pevent.Graphics.DrawString(t, _FontToDraw, New SolidBrush(Me.ForeColorEnabled), p)
+                Dim oTextBrush As New SolidBrush(Me.ForeColorEnabled)
+                pevent.Graphics.DrawString(t, _FontToDraw, oTextBrush, p)
 
                 If strFirstNoMnemonic.Trim <> "" Then
 
@@ -423,22 +424,23 @@ Partial Public Class frmEditArticolo
 
                     If strLeft = "" Then
 
-                        pevent.Graphics.DrawString(strFirstNoMnemonic, _FontMnemonicArea, Brushes.Orange, p)
+                        pevent.Graphics.DrawString(strFirstNoMnemonic, _FontMnemonicArea, oTextBrush, p)
 
                     Else
 
                         Dim dPosX = pevent.Graphics.MeasureString(strLeft, _FontMnemonicArea)
                         Dim s1 = CInt(Math.Truncate(dPosX.Width))
 
-                        pevent.Graphics.DrawString(strFirstNoMnemonic, _FontMnemonicArea, Brushes.Orange, New Point(p.X + s1, p.Y))
+                        pevent.Graphics.DrawString(strFirstNoMnemonic, _FontMnemonicArea, oTextBrush, New Point(p.X + s1, p.Y))
 
                     End If
 
                 End If
+                oTextBrush.Dispose()
 
             Else
 
-                pevent.Graphics.DrawString(Me.Text, _FontToDraw, New SolidBrush(Me.ForeColorDisable), p)
+                pevent.Graphics.DrawString(t, _FontToDraw, New SolidBrush(Me.ForeColorDisable), p)
 
             End If
 
