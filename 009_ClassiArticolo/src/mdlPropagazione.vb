@@ -283,23 +283,23 @@ Partial Public Module mdlPropagazione
                                         If dc.Type = DefTipoDato_Prp.Blob Then
                                             'Comparazione dei dati binari byte per byte
                                             xb = 0
-                                            If dc.Value.Length <> oRS.Fields(dc.ColumnName).Value.Length Then
-                                                nTipoOperazione = DefTipoOperazioneRiga_Prp.Update
-                                                If UpdateColumns.ContainsKey(dc.ColumnName) = False Then
-                                                    UpdateColumns.Add(dc.ColumnName, oRS.Fields(dc.ColumnName).Value)
-                                                End If
-                                            Else
+                                            ' Blobs of different lengths differ without a byte compare.
+                                            Dim lBlobDiverso As Boolean = dc.Value.Length <> oRS.Fields(dc.ColumnName).Value.Length
+                                            If Not lBlobDiverso Then
                                                 For Each b1 As Byte In dc.Value
                                                     If b1 <> oRS.Fields(dc.ColumnName).Value(xb) Then
-                                                        nTipoOperazione = DefTipoOperazioneRiga_Prp.Update
-                                                        If UpdateColumns.ContainsKey(dc.ColumnName) = False Then
-                                                            UpdateColumns.Add(dc.ColumnName, oRS.Fields(dc.ColumnName).Value)
-                                                        End If
+                                                        lBlobDiverso = True
                                                         Exit For
                                                     End If
                                                     xb = xb + 1
 
                                                 Next
+                                            End If
+                                            If lBlobDiverso Then
+                                                nTipoOperazione = DefTipoOperazioneRiga_Prp.Update
+                                                If UpdateColumns.ContainsKey(dc.ColumnName) = False Then
+                                                    UpdateColumns.Add(dc.ColumnName, oRS.Fields(dc.ColumnName).Value)
+                                                End If
                                             End If
                                         Else
 
