@@ -18,7 +18,7 @@ Public Class clsRoundeRect
         Dim oWhiteBorderCol As Color = Color.GhostWhite
 
         g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
-        If BackColor = Nothing Then
+        If BackColor <> Nothing Then
             DrawRoundedRectangle(g, BackColor, oRect.Left + nBorderWidth, oRect.Top + nBorderWidth, oRect.Right - nBorderWidth, oRect.Bottom - nBorderWidth, r, False)
         End If
         DrawRoundedRectangle(g, oBlackBorderCol, oRect.Left + nBorderWidth, oRect.Top + nBorderWidth, oRect.Right - nBorderWidth, oRect.Bottom - nBorderWidth, r, False)
@@ -32,16 +32,17 @@ Public Class clsRoundeRect
     ''' filled with b, or with a solid brush of c when b is Nothing.
     ''' </summary>
     Public Shared Sub DrawRoundedRectangle(g As Graphics, c As Color, x As Single, y As Single, w As Single, h As Single, r As Single, Optional f As Boolean = False, Optional b As Brush = Nothing)
+        Dim p As New Pen(c)
         If f = False Then
-            g.DrawLine(New Pen(c), x + r, y, w - r, y)
-            g.DrawLine(New Pen(c), x + r, h, w - r, h)
-            g.DrawLine(New Pen(c), x, y + r, x, h - r)
-            g.DrawLine(New Pen(c), w, y + r, w, h - r)
+            g.DrawLine(p, x + r, y, w - r, y)
+            g.DrawLine(p, x + r, h, w - r, h)
+            g.DrawLine(p, x, y + r, x, h - r)
+            g.DrawLine(p, w, y + r, w, h - r)
 
-            g.DrawArc(New Pen(c), x, y, r * 2, r * 2, 180, 90)
-            g.DrawArc(New Pen(c), w - r * 2, y, r * 2, r * 2, 0, -90)
-            g.DrawArc(New Pen(c), x, h - r * 2, r * 2, r * 2, 90, 90)
-            g.DrawArc(New Pen(c), w - r * 2, h - r * 2, r * 2, r * 2, 0, 90)
+            g.DrawArc(p, x, y, r * 2, r * 2, 180, 90)
+            g.DrawArc(p, w - r * 2, y, r * 2, r * 2, 0, -90)
+            g.DrawArc(p, x, h - r * 2, r * 2, r * 2, 90, 90)
+            g.DrawArc(p, w - r * 2, h - r * 2, r * 2, r * 2, 0, 90)
         Else
             Dim b1 As Brush
             If b Is Nothing Then
@@ -54,20 +55,24 @@ Public Class clsRoundeRect
             ' 2, the first starts at 4 and is 15 wide.
             g.FillRectangle(b1, x + r - 1, y, w - x - r * 2 + 2, h - y)
             g.FillRectangle(b1, x, y + r - 1, w - x, h - y - r * 2 + 2)
-            g.DrawLine(New Pen(c), x + r, y, w - r, y)
-            g.DrawLine(New Pen(c), x + r, h, w - r, h)
-            g.DrawLine(New Pen(c), x, y + r, x, h - r)
-            g.DrawLine(New Pen(c), w, y + r, w, h - r)
+            g.DrawLine(p, x + r, y, w - r, y)
+            g.DrawLine(p, x + r, h, w - r, h)
+            g.DrawLine(p, x, y + r, x, h - r)
+            g.DrawLine(p, w, y + r, w, h - r)
 
             g.FillPie(b1, x, y, r * 2, r * 2, 180, 90)
-            g.DrawArc(New Pen(c), x, y, r * 2, r * 2, 180, 90)
+            g.DrawArc(p, x, y, r * 2, r * 2, 180, 90)
             g.FillPie(b1, w - r * 2, y, r * 2, r * 2, 0, -90)
-            g.DrawArc(New Pen(c), w - r * 2, y, r * 2, r * 2, 0, -90)
+            g.DrawArc(p, w - r * 2, y, r * 2, r * 2, 0, -90)
             g.FillPie(b1, x, h - r * 2, r * 2, r * 2, 90, 90)
-            g.DrawArc(New Pen(c), x, h - r * 2, r * 2, r * 2, 90, 90)
+            g.DrawArc(p, x, h - r * 2, r * 2, r * 2, 90, 90)
             g.FillPie(b1, w - r * 2, h - r * 2, r * 2, r * 2, 0, 90)
-            g.DrawArc(New Pen(c), w - r * 2, h - r * 2, r * 2, r * 2, 0, 90)
+            g.DrawArc(p, w - r * 2, h - r * 2, r * 2, r * 2, 0, 90)
+            If b Is Nothing Then
+                b1.Dispose()
+            End If
         End If
+        p.Dispose()
 
     End Sub
 
