@@ -156,11 +156,12 @@ Imports System.ComponentModel
     End Sub
 
     Private Sub AddHandlerControl(oControl As Control)
-        AddHandler oControl.MouseMove, AddressOf CaptureMouseMove
-        AddHandler oControl.MouseWheel, AddressOf CaptureMouseWheel
-        AddHandler oControl.MouseUp, AddressOf CaptureMouseUp
         If lIsComplexControlInside Then
             InitControlsMousePreview(oControl)
+        Else
+            AddHandler oControl.MouseMove, AddressOf CaptureMouseMove
+            AddHandler oControl.MouseWheel, AddressOf CaptureMouseWheel
+            AddHandler oControl.MouseUp, AddressOf CaptureMouseUp
         End If
     End Sub
 
@@ -279,6 +280,11 @@ Imports System.ComponentModel
         Dim nStep As Integer = 10
         ' A nonzero Delta converts to True. A zero Delta changes nothing.
         If e.Delta Then
+            ' Without a gesture in progress the step is measured from the pointer itself.
+            If LastPoint = Nothing Then
+                CurrentPoint = DirectCast(sender, Control).PointToScreen(e.Location)
+                LastPoint = CurrentPoint
+            End If
             If ScrollType = ScrollTypeDef.Horizontal Or ScrollType = ScrollTypeDef.Both Then
                 ' The wheel shifts CurrentPoint by the step and then applies the same clamping as
                 ' a drag, measured against LastPoint.
