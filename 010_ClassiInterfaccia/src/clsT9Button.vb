@@ -72,8 +72,8 @@ Public Class clsT9Button
 
     Private Sub CaptureCurrentValueChanged(ByVal Value As String)
         If InvokeRequired Then
-            Dim delTimerT9Elapsed As New MethodInvoker(AddressOf CaptureTimerT9Elapsed)
-            Invoke(delTimerT9Elapsed)
+            Dim delCurrentValueChanged As New Action(Of String)(AddressOf CaptureCurrentValueChanged)
+            Invoke(delCurrentValueChanged, Value)
             Exit Sub
         End If
 
@@ -256,13 +256,16 @@ Public Class clsT9Button
                 Dim rP As New Rectangle(r.Top, r.Left, 5, 5)
                 For i As Integer = 1 To CurrentSymbPrincipal.Value.Length
                     If i = nIndex Then
-                        e.Graphics.FillEllipse(New SolidBrush(Color.Green), rP)
+                        e.Graphics.FillEllipse(Brushes.Green, rP)
                     Else
                         e.Graphics.FillEllipse(brushText, rP)
                     End If
                     rP.Offset(7, 0)
                 Next i
             End If
+
+            brushText.Dispose()
+            stringFormat.Dispose()
         End If
 
         '--- Alternate
@@ -277,6 +280,7 @@ Public Class clsT9Button
             r2.Offset(-10, -5)
 
             Dim sf2 As New StringFormat
+            Dim brushAlt As New SolidBrush(clsT9State.ForeColorAlternate)
             sf2.LineAlignment = StringAlignment.Far
             sf2.Alignment = StringAlignment.Far
 
@@ -286,12 +290,13 @@ Public Class clsT9Button
 
             If caption = " " Then
                 caption = CurrentSymbAlternate.Value.Replace(" ", "_")
-                e.Graphics.DrawString(caption, clsT9State.FontPrincipal, New SolidBrush(clsT9State.ForeColorAlternate), r2, sf2)
+                e.Graphics.DrawString(caption, clsT9State.FontPrincipal, brushAlt, r2, sf2)
             Else
-                e.Graphics.DrawString(caption, clsT9State.FontAlternate, New SolidBrush(clsT9State.ForeColorAlternate), r2, sf2)
+                e.Graphics.DrawString(caption, clsT9State.FontAlternate, brushAlt, r2, sf2)
             End If
 
-
+            brushAlt.Dispose()
+            sf2.Dispose()
         End If
     End Sub
 
