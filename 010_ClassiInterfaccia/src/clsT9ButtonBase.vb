@@ -114,6 +114,7 @@ Public Class clsT9ButtonBase
         ' Clip to the rounded path so the square gradient fills below only show inside the
         ' corners.
         e.Graphics.SetClip(graphPathF)
+        graphPathF.Dispose()
         Dim penShadow As Pen = System.Drawing.Pens.White
 
         Dim r As Rectangle
@@ -150,6 +151,7 @@ Public Class clsT9ButtonBase
         lgBrush = New System.Drawing.Drawing2D.LinearGradientBrush(lgr, color1, color2, System.Drawing.Drawing2D.LinearGradientMode.Vertical)
 
         e.Graphics.FillRectangle(lgBrush, lgr)
+        lgBrush.Dispose()
 
 
 
@@ -170,6 +172,7 @@ Public Class clsT9ButtonBase
         lgBrush = New System.Drawing.Drawing2D.LinearGradientBrush(lgr, color1, color2, System.Drawing.Drawing2D.LinearGradientMode.Vertical)
 
         e.Graphics.FillRectangle(lgBrush, lgr)
+        lgBrush.Dispose()
 
         '######### LINEE *******************************************************
 
@@ -192,17 +195,19 @@ Public Class clsT9ButtonBase
 
         ' The clip was reset just above, so the border covers the full control instead of being
         ' cut by the rounded path.
-        e.Graphics.DrawArc(New Pen(PenColor), curve.X, curve.Y, nCalWidth2K9, nCalWidth2K9, 180, 90) ' SX Up
-        e.Graphics.DrawArc(New Pen(PenColor), curve.X, curve.Y, nCalWidth2K9, nCalWidth2K9, 180, 90) ' SX Up
-        e.Graphics.DrawLine(New Pen(PenColor), curve.X + nCalWidth2K9 / 2, curve.Y, curve.Width - nCalWidth2K9 / 2 - 1, curve.Y)              ' line Up
-        e.Graphics.DrawArc(New Pen(PenColor), curve.Width - nCalWidth2K9 - 1, curve.Y, nCalWidth2K9, nCalWidth2K9, 0, -90)                       ' DX Up
+        Dim borderPen As New Pen(PenColor)
+        e.Graphics.DrawArc(borderPen, curve.X, curve.Y, nCalWidth2K9, nCalWidth2K9, 180, 90) ' SX Up
+        e.Graphics.DrawArc(borderPen, curve.X, curve.Y, nCalWidth2K9, nCalWidth2K9, 180, 90) ' SX Up
+        e.Graphics.DrawLine(borderPen, curve.X + nCalWidth2K9 / 2, curve.Y, curve.Width - nCalWidth2K9 / 2 - 1, curve.Y)              ' line Up
+        e.Graphics.DrawArc(borderPen, curve.Width - nCalWidth2K9 - 1, curve.Y, nCalWidth2K9, nCalWidth2K9, 0, -90)                       ' DX Up
 
-        e.Graphics.DrawLine(New Pen(PenColor), curve.Width - 1, curve.Y + nCalWidth2K9 / 2, curve.Width - 1, curve.Height - nCalWidth2K9 / 2)
+        e.Graphics.DrawLine(borderPen, curve.Width - 1, curve.Y + nCalWidth2K9 / 2, curve.Width - 1, curve.Height - nCalWidth2K9 / 2)
 
-        e.Graphics.DrawArc(New Pen(PenColor), curve.X, curve.Height - nCalWidth2K9 - 1, nCalWidth2K9, nCalWidth2K9, 90, 90)                       ' SX Bottom
-        e.Graphics.DrawLine(New Pen(PenColor), curve.X + nCalWidth2K9 / 2, curve.Height - 1, curve.Width - nCalWidth2K9 / 2 - 1, curve.Height - 1) ' line Bottom
-        e.Graphics.DrawArc(New Pen(PenColor), curve.Width - nCalWidth2K9 - 1, curve.Height - nCalWidth2K9 - 1, nCalWidth2K9, nCalWidth2K9, 0, 90) 'DX Bottom
-        e.Graphics.DrawLine(New Pen(PenColor), curve.X, curve.Y + nCalWidth2K9 / 2, curve.X, curve.Height - nCalWidth2K9 / 2 - 1)
+        e.Graphics.DrawArc(borderPen, curve.X, curve.Height - nCalWidth2K9 - 1, nCalWidth2K9, nCalWidth2K9, 90, 90)                       ' SX Bottom
+        e.Graphics.DrawLine(borderPen, curve.X + nCalWidth2K9 / 2, curve.Height - 1, curve.Width - nCalWidth2K9 / 2 - 1, curve.Height - 1) ' line Bottom
+        e.Graphics.DrawArc(borderPen, curve.Width - nCalWidth2K9 - 1, curve.Height - nCalWidth2K9 - 1, nCalWidth2K9, nCalWidth2K9, 0, 90) 'DX Bottom
+        e.Graphics.DrawLine(borderPen, curve.X, curve.Y + nCalWidth2K9 / 2, curve.X, curve.Height - nCalWidth2K9 / 2 - 1)
+        borderPen.Dispose()
 
 
         Dim iImageInset As Object = 3
@@ -227,7 +232,7 @@ Public Class clsT9ButtonBase
                             w = rect.Width
                             h = w
                         ElseIf Image.Width <= rect.Width And Image.Height > rect.Height Then
-                            h = Height
+                            h = rect.Height
                             w = h
                         End If
                     Else
@@ -264,7 +269,7 @@ Public Class clsT9ButtonBase
                     Case ContentAlignment.BottomCenter
                         p = New Point(CInt(((rect.Width - w) / 2)), CInt((rect.Height - h) - iImageInset))
                     Case ContentAlignment.BottomLeft
-                        p = New Point(CInt(iImageInset), CInt(rect.Height - Image.Height - iImageInset))
+                        p = New Point(CInt(iImageInset), CInt(rect.Height - h - iImageInset))
                     Case ContentAlignment.BottomRight
                         p = New Point(CInt((rect.Width - w) - iImageInset), CInt(rect.Height - h - iImageInset))
                     Case ContentAlignment.MiddleCenter
@@ -305,7 +310,11 @@ Public Class clsT9ButtonBase
 
 
         ' Subclasses that keep Text empty draw nothing here and paint their own captions.
-        e.Graphics.DrawString(Me.Text, Me.Font, New SolidBrush(Me.ForeColor), r, stringFormat)
+        Dim foreBrush As New SolidBrush(Me.ForeColor)
+        e.Graphics.DrawString(Me.Text, Me.Font, foreBrush, r, stringFormat)
+        foreBrush.Dispose()
+        brushText.Dispose()
+        stringFormat.Dispose()
 
 
     End Sub
