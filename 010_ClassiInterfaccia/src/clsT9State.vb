@@ -130,7 +130,9 @@ Public Class clsT9State
     Public Shared Sub CaptureTimerT9Elapsed(ByVal sender As System.Object, ByVal e As System.Timers.ElapsedEventArgs)
         ' Elapsed runs on a thread-pool thread because no SynchronizingObject is set, so
         ' TimerT9Elapsed handlers must marshal to the UI themselves. Stopping here makes each
-        ' press fire once, since AutoReset stays on.
+        ' press fire once, since AutoReset stays on. A signal raised before the latest press
+        ' belongs to the previous period and is ignored.
+        If e.SignalTime < TimerStartTime Then Return
         oTimerClick.Stop()
         RaiseEvent TimerT9Elapsed()
     End Sub
