@@ -106,9 +106,9 @@ Public Class clsTastoStandard
             Return cValues
         End Get
         Set(ByVal value As String)
-            ' Values is cleared before the Substring calls. A string shorter than three
-            ' characters, or Nothing, throws inside the Try and leaves only the entries added
-            ' before it: "aA" leaves LOWER and UPPER with no ALTGR, and Invalidate is skipped.
+            ' A string shorter than three characters, or Nothing, is padded with spaces, so all
+            ' three entries always exist. A space entry means "no AltGr".
+            value = (value & "").PadRight(3)
             Values.Clear()
             Try
                 Values.Add(value.Substring(0, 1), "LOWER", Nothing, Nothing)
@@ -281,9 +281,10 @@ Public Class clsTastoStandard
                 ' would stay unchanged.
                 Text = CType(Me.Values.Item("ALTGR"), String)
             Else
-                ' Clearing only resets the flag. Text keeps the AltGr character until Text,
-                ' IsUpper or TipoTasto is assigned again.
+                ' Clearing resets the flag, and a Multi key reloads Text and Value from the
+                ' current flags.
                 lAltGr = False
+                If TipoTasto = EnumTipoTasto.Multi Then Text = Text
             End If
             Invalidate()
         End Set
@@ -365,6 +366,7 @@ Public Class clsTastoStandard
 
         brush = New Drawing2D.LinearGradientBrush(grfxRect, colStart, colEnd, Drawing2D.LinearGradientMode.Vertical)
         grfx.FillRectangle(brush, grfxRect)
+        brush.Dispose()
 
         If Not lDarkEffect Then
             colStart = Color.FromArgb(255, 10, 10, 10)
@@ -380,11 +382,16 @@ Public Class clsTastoStandard
         End If
         brush = New Drawing2D.LinearGradientBrush(grfxRect, colStart, colEnd, Drawing2D.LinearGradientMode.Vertical)
         grfx.FillRectangle(brush, grfxRect)
+        brush.Dispose()
 
         If MyPushButtonState = VisualStyles.PushButtonState.Hot Or MyPushButtonState = VisualStyles.PushButtonState.Pressed Then
-            pevent.Graphics.DrawRectangle(New Pen(Color.FromArgb(255, 248, 180, 48)), 1, 1, Me.ClientRectangle.Width - 2, Me.ClientRectangle.Height - 2)
+            Using oPennaBordo As New Pen(Color.FromArgb(255, 248, 180, 48))
+                pevent.Graphics.DrawRectangle(oPennaBordo, 1, 1, Me.ClientRectangle.Width - 2, Me.ClientRectangle.Height - 2)
+            End Using
         ElseIf lLastPressed Then
-            pevent.Graphics.DrawRectangle(New Pen(Color.FromArgb(255, 248, 180, 48)), 1, 1, Me.ClientRectangle.Width - 2, Me.ClientRectangle.Height - 2)
+            Using oPennaBordo As New Pen(Color.FromArgb(255, 248, 180, 48))
+                pevent.Graphics.DrawRectangle(oPennaBordo, 1, 1, Me.ClientRectangle.Width - 2, Me.ClientRectangle.Height - 2)
+            End Using
         End If
 
 
@@ -398,9 +405,13 @@ Public Class clsTastoStandard
                 ' Special keys draw their label at the top-left corner, 4 pixels in.
                 oTextPosizione = New Point(CType(nDistance, Integer), CType(nDistance, Integer))
                 If Me.Enabled Then
-                    pevent.Graphics.DrawString(Text, Font, New SolidBrush(ForeColor), oTextPosizione)
+                    Using oPennello As New SolidBrush(ForeColor)
+                        pevent.Graphics.DrawString(Text, Font, oPennello, oTextPosizione)
+                    End Using
                 Else
-                    pevent.Graphics.DrawString(Text, Font, New SolidBrush(DisableForeColor), oTextPosizione)
+                    Using oPennello As New SolidBrush(DisableForeColor)
+                        pevent.Graphics.DrawString(Text, Font, oPennello, oTextPosizione)
+                    End Using
                 End If
 
 
@@ -408,9 +419,13 @@ Public Class clsTastoStandard
                 ' Normal and Arrows text is centred on the whole control, not on ButtonRect.
                 oTextPosizione = New Point(CType((((Me.Width - zDimensioni.Width) / 2) + 1), Integer), CType((((Me.Height - zDimensioni.Height) / 2)), Integer))
                 If Me.Enabled Then
-                    pevent.Graphics.DrawString(Text, Font, New SolidBrush(ForeColor), oTextPosizione)
+                    Using oPennello As New SolidBrush(ForeColor)
+                        pevent.Graphics.DrawString(Text, Font, oPennello, oTextPosizione)
+                    End Using
                 Else
-                    pevent.Graphics.DrawString(Text, Font, New SolidBrush(DisableForeColor), oTextPosizione)
+                    Using oPennello As New SolidBrush(DisableForeColor)
+                        pevent.Graphics.DrawString(Text, Font, oPennello, oTextPosizione)
+                    End Using
                 End If
             Case EnumTipoTasto.Multi
                 Dim cTestoPiccolo As String = ""
@@ -448,7 +463,10 @@ Public Class clsTastoStandard
                     ' character's height and width.
                     zDimensioni = TextRenderer.MeasureText(Text, oFontPiccolo)
                     oTextPosizione = New Point(CType(nDistance, Integer), CType((Me.Height - zDimensioni.Height - nDistance), Integer))
-                    pevent.Graphics.DrawString(cTestoPiccolo, oFontPiccolo, New SolidBrush(oColorePiccolo), oTextPosizione)
+                    Using oPennelloPiccolo As New SolidBrush(oColorePiccolo)
+                        pevent.Graphics.DrawString(cTestoPiccolo, oFontPiccolo, oPennelloPiccolo, oTextPosizione)
+                    End Using
+                    If oFontPiccolo IsNot Font Then oFontPiccolo.Dispose()
                 End If
                 If Values.Contains("UPPER") Then
                     If IsUpper And Not IsAltGr Then
@@ -471,7 +489,10 @@ Public Class clsTastoStandard
                     cTestoPiccolo = CType(Values("UPPER"), String)
                     zDimensioni = TextRenderer.MeasureText(Text, oFontPiccolo)
                     oTextPosizione = New Point(CType(nDistance, Integer), CType(nDistance, Integer))
-                    pevent.Graphics.DrawString(cTestoPiccolo, oFontPiccolo, New SolidBrush(oColorePiccolo), oTextPosizione)
+                    Using oPennelloPiccolo As New SolidBrush(oColorePiccolo)
+                        pevent.Graphics.DrawString(cTestoPiccolo, oFontPiccolo, oPennelloPiccolo, oTextPosizione)
+                    End Using
+                    If oFontPiccolo IsNot Font Then oFontPiccolo.Dispose()
                 End If
 
                 If Values.Contains("ALTGR") Then
@@ -496,7 +517,10 @@ Public Class clsTastoStandard
                     zDimensioni = TextRenderer.MeasureText(Text, oFontPiccolo)
                     ' Right-aligned: x = Width - measured width - 4.
                     oTextPosizione = New Point(CType(((Me.Width - zDimensioni.Width - nDistance)), Integer), CType(((Me.Height - zDimensioni.Height - nDistance)), Integer))
-                    pevent.Graphics.DrawString(cTestoPiccolo, oFontPiccolo, New SolidBrush(oColorePiccolo), oTextPosizione)
+                    Using oPennelloPiccolo As New SolidBrush(oColorePiccolo)
+                        pevent.Graphics.DrawString(cTestoPiccolo, oFontPiccolo, oPennelloPiccolo, oTextPosizione)
+                    End Using
+                    If oFontPiccolo IsNot Font Then oFontPiccolo.Dispose()
                 End If
         End Select
 
