@@ -30,7 +30,7 @@ Public Class clsTextBoxNumber
                 Me.SelectionLength = Me.Text.Length - Me.SelectionStart
                 e.Handled = True
             Else
-                Me.Text = Text.Substring(0, Me.SelectionStart - 1) & e.KeyChar & Me.Text.Substring(Me.SelectionStart)
+                Me.Text = Text.Substring(0, Me.SelectionStart) & e.KeyChar & Me.Text.Substring(Me.SelectionStart)
                 e.Handled = True
             End If
         ElseIf IsNumeric(e.KeyChar) Then
@@ -92,8 +92,8 @@ Public Class clsTextBoxNumber
                     Me.SelectionStart = Me.Text.Length
                     Me.Refresh()
                 ElseIf Me.Mask.Contains(",") OrElse Me.Mask.Contains(".") Then
-                    If IsNumeric(sLeftNumber.Substring(1).Replace(".", "") & e.KeyChar) Then
-                        Me.Number = CLng(sLeftNumber.Substring(1).Replace(".", "") & e.KeyChar)
+                    If IsNumeric(sLeftNumber.Replace(".", "") & e.KeyChar) Then
+                        Me.Number = CLng(sLeftNumber.Replace(".", "") & e.KeyChar)
                         Me.Refresh()
                         Me.SelectionLength = 0
                         Me.SelectionStart = Me.Text.Length
@@ -248,7 +248,8 @@ Public Class clsTextBoxNumber
                         ' NumberLeftPos reads " 12" as 12, and 12 + 0.45 gives 12.45.
                         dnewnumber = dleftnumber + dRemove
                     Else
-                        dnewnumber = (dleftnumber * 10) + drightnumber + dRemove
+                        Dim sRightDigits As String = Me.Text.Substring(Me.SelectionStart, Me.Text.LastIndexOf(",") - Me.SelectionStart).Replace(".", "").Trim
+                        dnewnumber = (dleftnumber * CDec(10 ^ sRightDigits.Length)) + drightnumber + dRemove
                     End If
                     Me.Number = dnewnumber
                     Me.SelectionLength = 0
@@ -263,7 +264,8 @@ Public Class clsTextBoxNumber
                 If Me.SelectionStart = Me.Text.Length Then
                     dnewnumber = dleftnumber
                 Else
-                    dnewnumber = (dleftnumber * CDec(10)) + drightnumber
+                    Dim sRightDigits As String = Me.Text.Substring(Me.SelectionStart).Replace(".", "").Trim
+                    dnewnumber = (dleftnumber * CDec(10 ^ sRightDigits.Length)) + drightnumber
                 End If
                 Me.Number = dnewnumber
                 Me.SelectionLength = 0
@@ -332,7 +334,7 @@ Public Class clsTextBoxNumber
                 ' so it is as long as the mask. Commas in that padding become '.', and '#'
                 ' placeholders become PromptChar. With a blank mask the setter leaves Text
                 ' unchanged.
-                Me.Text = (((Me.Mask.Substring(0, Me.Mask.Length - Len(Format(value, Me.Mask)))).Replace(",", ".")) + Format(value, Me.Mask)).Replace("#", Me.PromptChar).Replace(Me.PromptChar & "0,", Me.PromptChar & Me.PromptChar & ",")
+                Me.Text = (((Me.Mask.Substring(0, System.Math.Max(0, Me.Mask.Length - Len(Format(value, Me.Mask))))).Replace(",", ".")) + Format(value, Me.Mask)).Replace("#", Me.PromptChar).Replace(Me.PromptChar & "0,", Me.PromptChar & Me.PromptChar & ",")
             End If
 
         End Set
@@ -547,8 +549,9 @@ Public Class clsTrasparentButton
             ' alpha 100. It is painted after the base, so it overlays the image and text.
             Dim MyColorBegin As System.Drawing.Color = Color.FromArgb(20, CType(col1.R, Int32), CType(col1.G, Int32), CType(col1.B, Int32))
             Dim MyColorEnd As System.Drawing.Color = Color.FromArgb(100, CType(col2.R, Int32), CType(col2.G, Int32), CType(col2.B, Int32))
-            Dim oBrush As New System.Drawing.Drawing2D.LinearGradientBrush(oRect, MyColorBegin, MyColorEnd, Drawing2D.LinearGradientMode.Vertical)
-            pevent.Graphics.FillEllipse(oBrush, oRect)
+            Using oBrush As New System.Drawing.Drawing2D.LinearGradientBrush(oRect, MyColorBegin, MyColorEnd, Drawing2D.LinearGradientMode.Vertical)
+                pevent.Graphics.FillEllipse(oBrush, oRect)
+            End Using
         End If
     End Sub
 
