@@ -72,6 +72,11 @@ Public Class clsTimeSpanBoxButton
         End Set
     End Property
 
+    Protected Overrides Sub OnResize(ByVal e As System.EventArgs)
+        MyBase.OnResize(e)
+        oRectAnimation = Nothing
+    End Sub
+
     Protected Overrides Sub OnPaint(ByVal pevent As System.Windows.Forms.PaintEventArgs)
         MyBase.OnPaint(pevent)
 
@@ -142,6 +147,7 @@ Public Class clsTimeSpanBoxButton
                             pevent.Graphics.SetClip(oInRect)
 
                             pevent.Graphics.FillRectangle(oBarSolidBrush, oInRect)
+                            pevent.Graphics.ResetClip()
                         End If
                     Catch ex As Exception
                     End Try
@@ -178,6 +184,7 @@ Public Class clsTimeSpanBoxButton
                                     oRegion.Exclude(oPathBorder)
                                 End If
                                 pevent.Graphics.FillRegion(oBarSolidBrush, oRegion)
+                                oRegion.Dispose()
                             Else
                                 ' Sweep angle in degrees. 6000 of 10000 gives 216. GDI+ measures
                                 ' angles clockwise from the 3 o'clock position, so the shape
@@ -195,7 +202,7 @@ Public Class clsTimeSpanBoxButton
                                     oInRect.Width -= (2 * nTypeAnimationBorderSize)
                                     oInRect.Height -= (2 * nTypeAnimationBorderSize)
 
-                                    oPath.AddArc(oInRect, 0, nAngleCircle)
+                                    oPath.AddArc(oInRect, nAngleCircle, -nAngleCircle)
 
                                     oPath.CloseAllFigures()
 
@@ -204,6 +211,8 @@ Public Class clsTimeSpanBoxButton
                                     pevent.Graphics.FillPie(oBarSolidBrush, oInRect, 0, nAngleCircle)
                                 End If
                             End If
+                            oPath.Dispose()
+                            oPathBorder.Dispose()
                         End If
                     Catch ex As Exception
                     End Try
@@ -234,7 +243,12 @@ Public Class clsTimeSpanBoxButton
             ' Removing before adding keeps at most one handler attached however often this is set.
             ' A zero or negative total leaves none.
             RemoveHandler oTimer.Elapsed, AddressOf CaptureTimerElapsed
-            If nTotalTime > 0 Then AddHandler oTimer.Elapsed, AddressOf CaptureTimerElapsed
+            If nTotalTime > 0 Then
+                AddHandler oTimer.Elapsed, AddressOf CaptureTimerElapsed
+                oTimer.Start()
+            Else
+                oTimer.Stop()
+            End If
 
             Invalidate()
         End Set
@@ -247,6 +261,7 @@ Public Class clsTimeSpanBoxButton
         Set(ByVal value As Color)
             oBarColor = value
             ' A new brush is made so that painting uses the new colour.
+            oBarSolidBrush.Dispose()
             oBarSolidBrush = New SolidBrush(oBarColor)
             Invalidate()
         End Set
@@ -266,6 +281,15 @@ Public Class clsTimeSpanBoxButton
 
     Private Sub SetBar()
         Invalidate()
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            oTimer.Stop()
+            RemoveHandler oTimer.Elapsed, AddressOf CaptureTimerElapsed
+            oTimer.Dispose()
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 
 End Class
