@@ -97,14 +97,15 @@ Public Class frmBoxMenu
         Dim iRows As Integer = 0
 
         Dim lblSize As New Label
-        ' Set before the optional Font is applied, so row height follows the designer font while
-        ' widths below use the new font.
+        ' Starts with the designer font; replaced below when an optional Font is given, so row
+        ' height and widths use the same font.
         lblSize.Font = Me.lblMessage.Font
         lblSize.Text = Message
 
         If Font IsNot Nothing Then
             Me.Font = Font
             Me.lblMessage.Font = Font
+            lblSize.Font = Font
         End If
 
         If Message.Contains(vbCrLf) Then
@@ -211,6 +212,7 @@ Public Class frmBoxMenu
             Else
                 isMenuButtonClass.Font = New System.Drawing.Font("Tahoma", 10, FontStyle.Bold)
             End If
+            AddHandler isMenuButtonClass.Disposed, AddressOf HandlerDisposedOptionMenu
             isMenuButtonClass.MinimumSize = New System.Drawing.Size(0, 60)
             isMenuButtonClass.Tag = boxOptionMenu.OptionResult
             isMenuButtonClass.TranslateObject = Translate
@@ -318,7 +320,7 @@ Public Class frmBoxMenu
 
 
                 TextAreaHeight = CInt(lblSize.Height * iRows + lblSize.Height * Int(TextAreaWidth / MaximumSize.Width))
-                TextAreaWidth = lblMessage.MaximumSize.Width
+                TextAreaWidth = MaximumSize.Width
             Else
                 TextAreaHeight = lblSize.Height * iRows + 0
             End If
@@ -337,6 +339,10 @@ Public Class frmBoxMenu
         ' Tag holds the clicked option's OptionResult. Close ends ShowDialog.
         Me.cResult = CType(Sender, clsBoxButton).Tag
         Me.Close()
+    End Sub
+    Private Sub HandlerDisposedOptionMenu(ByVal Sender As Object, ByVal e As System.EventArgs)
+        ' Each option button owns the bold font created for it.
+        CType(Sender, Control).Font.Dispose()
     End Sub
 
 #End Region
