@@ -538,6 +538,8 @@ Public Class frmGridEditDataTable
     Private Sub RemoveHandlerEventiGriglie()
         RemoveHandler dgvHeaders.ColumnWidthChanged, AddressOf CaptureColumnWidthChanged
         RemoveHandler dgvRows.ColumnWidthChanged, AddressOf CaptureColumnWidthChanged
+        RemoveHandler dgvHeaders.ColumnDisplayIndexChanged, AddressOf CaptureColumnDisplayIndexChanged
+        RemoveHandler dgvRows.ColumnDisplayIndexChanged, AddressOf CaptureColumnDisplayIndexChanged
         For Each oC As KeyValuePair(Of String, clsGridOneMultiColumn) In oListColumns
             With oC.Value
                 RemoveHandler .FiltersChanged, AddressOf CaptureFilterChanged
@@ -591,14 +593,14 @@ Public Class frmGridEditDataTable
                 End If
                 rowHeaders.Cells.Add(oDgvCell)
                 dgvHeaders.Columns.Add(oDgvTbC)
-                For Each oDgvTbC In CType(dgvRows.Columns, DataGridViewColumnCollection)
-                    If oDgvTbC.DataPropertyName = oC.ColumnName Then
-                        If oListColumns.ContainsKey(oDgvTbC.DataPropertyName) Then
+                For Each oDgvRC As System.Windows.Forms.DataGridViewColumn In CType(dgvRows.Columns, DataGridViewColumnCollection)
+                    If oDgvRC.DataPropertyName = oC.ColumnName Then
+                        If oListColumns.ContainsKey(oDgvRC.DataPropertyName) Then
                             Dim oCM As clsGridOneMultiColumn = oListColumns.Item(oC.ColumnName)
-                            oDgvTbC.Frozen = oCM.Frozen
-                            oDgvTbC.HeaderText = oCM.Desc
+                            oDgvRC.Frozen = oCM.Frozen
+                            oDgvRC.HeaderText = oCM.Desc
                         Else
-                            oDgvTbC.Visible = False
+                            oDgvRC.Visible = False
                         End If
                         Exit For
                     End If
@@ -756,11 +758,11 @@ Public Class frmGridEditDataTable
             lMirroringGridProperties = False
         End If
     End Sub
-    Private Sub CaptureColumnDisplayIndexChanged(ByVal sender As DataGridView, ByVal e As DataGridViewColumnEventArgs)
+    Private Sub CaptureColumnDisplayIndexChanged(ByVal sender As Object, ByVal e As DataGridViewColumnEventArgs)
         If Not lMirroringGridProperties Then
             lMirroringGridProperties = True
             Try
-                GetTargetMirrorGrid(sender).Columns(e.Column.Index).DisplayIndex = e.Column.DisplayIndex
+                GetTargetMirrorGrid(CType(sender, DataGridView)).Columns(e.Column.Index).DisplayIndex = e.Column.DisplayIndex
             Catch ex As Exception
             End Try
             lMirroringGridProperties = False
