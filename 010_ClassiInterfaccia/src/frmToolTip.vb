@@ -19,7 +19,7 @@ Public Class frmToolTip
         Dim nMyHeight As Integer = 0
         cTitle = Title
         If cMessage.Contains(vbCrLf) Then
-            MyMessages = cMessage.Split(vbCr)
+            MyMessages = cMessage.Split(New String() {vbCrLf}, StringSplitOptions.None)
         ElseIf cMessage.Contains(Chr(10)) Then
             MyMessages = cMessage.Split(Chr(10))
         ElseIf cMessage.Contains(vbCr) Then
@@ -33,9 +33,8 @@ Public Class frmToolTip
 
         nMaxWidth = 0
         nNumMsg = 0
-        ' Line widths are measured with this font, one size smaller in pixel units, while line
-        ' height and drawing use Font.
-        MyFontMeasure = New Font(Me.Font.Name, Me.Font.SizeInPoints - 1, FontStyle.Regular, GraphicsUnit.Pixel)
+        ' Line widths are measured with the same Font used for line height and drawing.
+        MyFontMeasure = Font
 
         For Each im As String In MyMessages
             ' Nothing and blank lines add neither width nor a line count.
@@ -82,11 +81,11 @@ Public Class frmToolTip
                 MySize.Height += mnMover
                 Top = MyRect.Top - MySize.Height
 
-                If Width > MyRect.Width Then
+                If MySize.Width > MyRect.Width Then
                     ' Keeps the balloon's right edge on the primary monitor.
                     Left = Math.Min(MyRect.Left, SystemInformation.PrimaryMonitorSize.Width - MySize.Width)
                 Else
-                    Left = MyRect.Left - (MyRect.Width - MySize.Width) / 2
+                    Left = MyRect.Left + (MyRect.Width - MySize.Width) / 2
                 End If
             ElseIf MyRect.Bottom + mnMover + MySize.Height <= SystemInformation.PrimaryMonitorSize.Height Then
                 'vado giù 
@@ -97,11 +96,12 @@ Public Class frmToolTip
                 Top = MyRect.Bottom
                 MySize.Height += mnMover
                 MyRectBallon.Y += mnMover
+                MyClientRectangle.Y += mnMover
 
                 If MySize.Width > MyRect.Width Then
                     Left = Math.Min(MyRect.Left, SystemInformation.PrimaryMonitorSize.Width - MySize.Width)
                 Else
-                    Left = MyRect.Left - (MyRect.Width - MySize.Width) / 2
+                    Left = MyRect.Left + (MyRect.Width - MySize.Width) / 2
                 End If
             Else
                 ' Sideways placements offset by the cone width (20) instead of its height.
@@ -111,13 +111,14 @@ Public Class frmToolTip
                     MyAnchor = AnchorStyles.Left
                     MySize.Width += mnMover
                     MyRectBallon.X += mnMover
-                    Left = MyRect.Right + mnMover
+                    MyClientRectangle.X += mnMover
+                    Left = MyRect.Right
                     Top = Math.Min(MyRect.Top, SystemInformation.PrimaryMonitorSize.Height - MySize.Height)
                 Else
                     'a sx 
                     MyAnchor = AnchorStyles.Right
                     MySize.Width += mnMover
-                    Left = MyRect.Left - mnMover - MySize.Width
+                    Left = MyRect.Left - MySize.Width
                     Top = Math.Min(MyRect.Top, SystemInformation.PrimaryMonitorSize.Height - MySize.Height)
 
                 End If
@@ -173,27 +174,27 @@ Public Class frmToolTip
         ' the gaps between them, then the outline is drawn over the fill.
         Dim nOffSetX As Single = Padding.Horizontal / 2
         Dim oColor As Pen = Pens.LightBlue
-        Dim oFill As New SolidBrush(Color.WhiteSmoke)
+        Dim oFill As Brush = Brushes.WhiteSmoke
 
         e.Graphics.FillEllipse(oFill, MyRectBallon.Left, MyRectBallon.Top, nOffSetX, nOffSetX)
-        e.Graphics.FillEllipse(oFill, MyRectBallon.Width - nOffSetX, MyRectBallon.Top, nOffSetX, nOffSetX)
-        e.Graphics.FillEllipse(oFill, MyRectBallon.Left, MyRectBallon.Height - nOffSetX, nOffSetX, nOffSetX)
-        e.Graphics.FillEllipse(oFill, MyRectBallon.Width - nOffSetX, MyRectBallon.Height - nOffSetX, nOffSetX, nOffSetX)
+        e.Graphics.FillEllipse(oFill, MyRectBallon.Right - nOffSetX, MyRectBallon.Top, nOffSetX, nOffSetX)
+        e.Graphics.FillEllipse(oFill, MyRectBallon.Left, MyRectBallon.Bottom - nOffSetX, nOffSetX, nOffSetX)
+        e.Graphics.FillEllipse(oFill, MyRectBallon.Right - nOffSetX, MyRectBallon.Bottom - nOffSetX, nOffSetX, nOffSetX)
 
         e.Graphics.FillRectangle(oFill, MyRectBallon.Left + nOffSetX / 2, MyRectBallon.Top, MyRectBallon.Width - nOffSetX, nOffSetX)
-        e.Graphics.FillRectangle(oFill, MyRectBallon.Left + nOffSetX / 2, MyRectBallon.Height - nOffSetX, MyRectBallon.Width - nOffSetX, nOffSetX)
+        e.Graphics.FillRectangle(oFill, MyRectBallon.Left + nOffSetX / 2, MyRectBallon.Bottom - nOffSetX, MyRectBallon.Width - nOffSetX, nOffSetX)
         e.Graphics.FillRectangle(oFill, MyRectBallon.Left + 1, MyRectBallon.Top + nOffSetX / 2, MyRectBallon.Width - 1, MyRectBallon.Height - nOffSetX)
 
         e.Graphics.DrawArc(oColor, MyRectBallon.Left, MyRectBallon.Top, nOffSetX, nOffSetX, 180, 90)
-        e.Graphics.DrawArc(oColor, MyRectBallon.Left, MyRectBallon.Height - nOffSetX - 1, nOffSetX, nOffSetX, -180, -90)
-        e.Graphics.DrawArc(oColor, MyRectBallon.Width - nOffSetX - 1, MyRectBallon.Top, nOffSetX, nOffSetX, 0, -90)
-        e.Graphics.DrawArc(oColor, MyRectBallon.Width - nOffSetX - 1, MyRectBallon.Height - nOffSetX - 1, nOffSetX, nOffSetX, 0, 90)
+        e.Graphics.DrawArc(oColor, MyRectBallon.Left, MyRectBallon.Bottom - nOffSetX - 1, nOffSetX, nOffSetX, -180, -90)
+        e.Graphics.DrawArc(oColor, MyRectBallon.Right - nOffSetX - 1, MyRectBallon.Top, nOffSetX, nOffSetX, 0, -90)
+        e.Graphics.DrawArc(oColor, MyRectBallon.Right - nOffSetX - 1, MyRectBallon.Bottom - nOffSetX - 1, nOffSetX, nOffSetX, 0, 90)
         'linee
 
-        e.Graphics.DrawLine(oColor, MyRectBallon.Left + nOffSetX / 2, MyRectBallon.Top, MyRectBallon.Width - nOffSetX / 2, MyRectBallon.Top)
-        e.Graphics.DrawLine(oColor, MyRectBallon.Left + nOffSetX / 2, MyRectBallon.Height - 1, MyRectBallon.Width - nOffSetX / 2, MyRectBallon.Height - 1)
-        e.Graphics.DrawLine(oColor, MyRectBallon.Left, MyRectBallon.Top + nOffSetX / 2, MyRectBallon.Left, MyRectBallon.Height - nOffSetX / 2)
-        e.Graphics.DrawLine(oColor, MyRectBallon.Width - 1, MyRectBallon.Top + nOffSetX / 2, MyRectBallon.Width - 1, MyRectBallon.Height - nOffSetX / 2)
+        e.Graphics.DrawLine(oColor, MyRectBallon.Left + nOffSetX / 2, MyRectBallon.Top, MyRectBallon.Right - nOffSetX / 2, MyRectBallon.Top)
+        e.Graphics.DrawLine(oColor, MyRectBallon.Left + nOffSetX / 2, MyRectBallon.Bottom - 1, MyRectBallon.Right - nOffSetX / 2, MyRectBallon.Bottom - 1)
+        e.Graphics.DrawLine(oColor, MyRectBallon.Left, MyRectBallon.Top + nOffSetX / 2, MyRectBallon.Left, MyRectBallon.Bottom - nOffSetX / 2)
+        e.Graphics.DrawLine(oColor, MyRectBallon.Right - 1, MyRectBallon.Top + nOffSetX / 2, MyRectBallon.Right - 1, MyRectBallon.Bottom - nOffSetX / 2)
 
         Dim nY As Integer = MyClientRectangle.Top + 1
         Dim nX As Integer = MyClientRectangle.Left
@@ -207,9 +208,9 @@ Public Class frmToolTip
         For Each Msg As String In MyMessages
             If Not Msg Is Nothing Then
 
-                nX = MyClientRectangle.Left + (MyClientRectangle.Width - e.Graphics.MeasureString(Msg, Font).Width) / 2
-                e.Graphics.DrawString(Msg, Font, Brushes.Black, nX, nY)
-                nY += e.Graphics.MeasureString(Msg, Font).Height
+                nX = MyClientRectangle.Left + (MyClientRectangle.Width - e.Graphics.MeasureString(Msg, Font, MyClientRectangle.Width).Width) / 2
+                e.Graphics.DrawString(Msg, Font, Brushes.Black, New RectangleF(nX, nY, MyClientRectangle.Right - nX, Height))
+                nY += e.Graphics.MeasureString(Msg, Font, MyClientRectangle.Width).Height
             End If
         Next
 
