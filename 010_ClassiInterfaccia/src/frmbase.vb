@@ -203,8 +203,8 @@ Public Class frmBase
         ' A double click in the leftmost 30 pixels closes the form. Elsewhere it toggles maximize,
         ' but only for sizable border styles.
         If e.X > 30 Then
-            If FormBorderStyle = FormBorderStyle.Sizable _
-            Or FormBorderStyle = FormBorderStyle.SizableToolWindow Then
+            If ButtonsFormMaximizeEnabled AndAlso (FormBorderStyle = FormBorderStyle.Sizable _
+            Or FormBorderStyle = FormBorderStyle.SizableToolWindow) Then
                 ' Passing Nothing is fine because the click handlers ignore their arguments.
                 btnMax_Click(Nothing, Nothing)
             End If
