@@ -19,11 +19,14 @@ Public Module mdlBaseFunctions
         Next
         If chars.Count > 0 Then
             For Each chr In chars
-                For Each sw As String In ns.Split(chr)
+                Dim parts As String() = ns.Split(chr)
+                For i As Integer = 0 To parts.Length - 1
+                    Dim sw As String = parts(i)
                     If sw.Length > 0 Then
-                        ns = ns.Replace(sw, sw.Substring(0, 1).ToUpper & sw.Substring(1).ToLower)
+                        parts(i) = sw.Substring(0, 1).ToUpper & sw.Substring(1).ToLower
                     End If
                 Next
+                ns = String.Join(chr.ToString, parts)
             Next
         ElseIf ns.Length > 1 Then
             ns = ns.Substring(0, 1).ToUpper & ns.Substring(1).ToLower
