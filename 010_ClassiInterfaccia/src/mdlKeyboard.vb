@@ -3,8 +3,8 @@ Module mdlKeyboard
 
 
     Private Declare Sub keybd_event Lib "user32" (ByVal bVk As Byte, ByVal bScan As Byte, ByVal dwFlags As Integer, ByVal dwExtraInfo As Integer)
-    Private Declare Function GetKeyboardState Lib "user32" (ByVal pbKeyState As Byte) As Long
-    Private Declare Function SetKeyboardState Lib "user32" (ByVal lppbKeyState As Byte) As Long
+    Private Declare Function GetKeyboardState Lib "user32" (ByRef pbKeyState As Byte) As Long
+    Private Declare Function SetKeyboardState Lib "user32" (ByRef lppbKeyState As Byte) As Long
 
     Private Const VER_PLATFORM_WIN32_NT = 2     'Windows NT/2000
     Private Const VER_PLATFORM_WIN32_WINDOWS = 1    'Windows 95/98/ME
