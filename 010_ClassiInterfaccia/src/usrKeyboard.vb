@@ -4,6 +4,7 @@ Public Class usrKeyboard
 
 #Region " Private Variables "
 #Region " General Variables "
+    Private moForm As Form
 #End Region
 
 #End Region
@@ -91,6 +92,8 @@ Public Class usrKeyboard
         If oForm Is Nothing Then Exit Sub
         AddHandler oForm.KeyDown, AddressOf CaptureFormKeyDown
         AddHandler oForm.Activated, AddressOf CaptureFormActivated
+        moForm = oForm
+        AddHandler Me.Disposed, AddressOf CaptureDisposed
         ' KeyPreview lets the form see the caps lock key even while a child control has focus.
         oForm.KeyPreview = True
 
@@ -107,6 +110,13 @@ Public Class usrKeyboard
     ''' </summary>
     Private Sub CaptureFormActivated(ByVal sender As Object, ByVal e As EventArgs)
         If usrTastoCAPSLOCK.Checked <> My.Computer.Keyboard.CapsLock Then usrTastoCAPSLOCK.Checked = My.Computer.Keyboard.CapsLock
+    End Sub
+
+    Private Sub CaptureDisposed(ByVal sender As Object, ByVal e As EventArgs)
+        If moForm Is Nothing Then Exit Sub
+        RemoveHandler moForm.KeyDown, AddressOf CaptureFormKeyDown
+        RemoveHandler moForm.Activated, AddressOf CaptureFormActivated
+        moForm = Nothing
     End Sub
 
     Private Sub CaptureFormKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
