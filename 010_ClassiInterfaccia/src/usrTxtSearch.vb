@@ -113,7 +113,10 @@ Public Class usrTxtSearch
     End Sub
     Private Sub StopTimingMouseDown()
         Timing = False
-        txtSearch.BackColor = Color.White
+        ' From another thread the Timing setter has already painted the colours through Invoke.
+        If Not Me.InvokeRequired Then
+            txtSearch.BackColor = Color.White
+        End If
         If oTimer IsNot Nothing Then
             oTimer.Stop()
         End If
@@ -139,6 +142,10 @@ Public Class usrTxtSearch
         End If
     End Sub
     Private Sub Openkeyboard()
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New setTiminOnOff_ThreadSafe(AddressOf Openkeyboard))
+            Exit Sub
+        End If
         If oFrmK Is Nothing Then
             ' One keyboard form is kept and reused; ShowDialog does not dispose a form on Close.
             oFrmK = New frmKeyboard
