@@ -209,20 +209,24 @@ Public Class clsLabelTextUbicazione
             oBackColor = Color.FromArgb(alpha, MyBackColor.R, MyBackColor.G, MyBackColor.B)
             ' Standard draws a vertical gradient from the back colour to its RGB inverse at the
             ' same alpha; for example, (200,50,0) runs to (55,205,255).
-            If nFlatStyle = FlatStyle.Standard Then
+            If nFlatStyle = FlatStyle.Standard AndAlso textArea.Width > 0 AndAlso textArea.Height > 0 Then
                 Dim cStart As Color = Color.FromArgb(alpha, MyBackColor.R, MyBackColor.G, MyBackColor.B)
                 Dim cEnd As Color = Color.FromArgb(alpha, 255 - oBackColor.R, 255 - oBackColor.G, 255 - oBackColor.B)
                 ' The gradient brush needs a non-empty rectangle, and a control two pixels wide or
                 ' less gives the band zero width.
                 Dim LinearBrush As New Drawing2D.LinearGradientBrush(textArea, cStart, cEnd, Drawing2D.LinearGradientMode.Vertical)
                 e.Graphics.FillRectangle(LinearBrush, textArea)
+                LinearBrush.Dispose()
             Else
                 Dim oBrush As New SolidBrush(oBackColor)
                 e.Graphics.FillRectangle(oBrush, textArea)
+                oBrush.Dispose()
             End If
         End If
 
         e.Graphics.DrawString(MyBase.Text, MyBase.Font, oForeBrush, textArea, myFormat)
+        oForeBrush.Dispose()
+        myFormat.Dispose()
 
 
         ' A Solid border is plain dark grey, and any other dash style draws a zig-zag hatch.
@@ -234,6 +238,8 @@ Public Class clsLabelTextUbicazione
                 Dim oBrushBack As New Drawing2D.HatchBrush(Drawing2D.HatchStyle.ZigZag, Color.DarkGray)
                 Dim penBack As New Pen(oBrushBack)
                 e.Graphics.DrawRectangle(penBack, area)
+                penBack.Dispose()
+                oBrushBack.Dispose()
 
         End Select
 
