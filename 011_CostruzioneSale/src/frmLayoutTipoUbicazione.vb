@@ -490,6 +490,15 @@ Public Class frmLayoutTipoUbicazione
                 Me.lblStatoTesto.MyBackColor = oLayoutItem.BackColor
                 Me.lblStatoTesto.Opacity = oLayoutItem.Opacity
                 Me.lblStatoTesto.Text = oStatoUbicazione.ToString
+                ' The grid shows the label's image fields, so they are loaded from this state. Each
+                ' setter writes both fields back into the entry, hence the values are read first.
+                Dim oImageStato As Image = oLayoutItem.Image
+                Dim lImageVisible As Boolean = oLayoutItem.ImageVisible
+                Me.lblStatoTesto.ImageVisible = lImageVisible
+                Me.lblStatoTesto.ImageInside = oImageStato
+                ' clsPropertiesTextStato offers image visibility and image fields for a single
+                ' state, and no border fields.
+                Me.SetPropertyTextStatoObject(Me.lblStatoTesto)
                 If Not oLayoutItem.Image Is Nothing Then
                     Me.pnlImageStato.BackgroundImage = oLayoutItem.Image
                 Else
@@ -497,9 +506,6 @@ Public Class frmLayoutTipoUbicazione
                     Me.pnlImageStato.BackgroundImage = clsUbicazioneRenderer.GetStandardImageStato(oStatoUbicazione)
                 End If
                 Me.lblTitleProperties.Text = Me.btnStato.Text + ": " + DirectCast(sender, ClassiInterfaccia.clsBoxButton).Text
-                ' clsPropertiesTextStandard hides Posizione and Esteso, so a single state offers
-                ' image and border fields instead.
-                Me.SetPropertyTextStandardObject(Me.lblStatoTesto)
             End If
 
         Catch ex As Exception
@@ -1103,12 +1109,13 @@ Public Class frmLayoutTipoUbicazione
                         For Each oDictiaonary As DictionaryEntry In Me.TipoUbicazione.Layout.StatiLayout
                             ' Only an entry whose key equals lblStatoTesto's tag without its
                             ' STATE_ prefix receives the image; with no match nothing is stored.
-                            If oDictiaonary.Key.ToString = Me.lblStatoTesto.Tag.ToString.Replace("STATE_", "") Then
+                            If oDictiaonary.Key.ToString = Convert.ToString(Me.lblStatoTesto.Tag).Replace("STATE_", "") Then
                                 DirectCast(oDictiaonary.Value, clsTipoUbicazioneLayoutItem).Image = oImg
                                 Me.pnlImageStato.BackgroundImage = oImg
                                 Exit For
                             End If
                         Next
+                        If Not Me.pnlImageStato.BackgroundImage Is oImg Then oImg.Dispose()
 
                     Else
                         ' il drop e' avvenuto sulla schermo principale: l'immagine e'quella di base
