@@ -22,7 +22,6 @@ Public Class frmLoadSaveUbicazioni
         End If
     End Sub
     Public Sub SetMsg(ByVal Msg As String)
-        Me.Show()
         lblMsg.Text = Msg
         lblMsg.Refresh()
         If lFirstRefresh = False Then
