@@ -160,9 +160,10 @@ Public Class frmNumUbicazioni
             ' used together.
             chkCOLONNE.Checked = True
             ' The VisibleChanged handlers fired above have already added RIGA and COLONNA.
-            ' Collection.Add throws on a duplicate key, so the list is cleared first. This also
+            ' Collection.Add throws on a duplicate key, so those two keys are removed first. This also
             ' fixes the order as row then column.
-            oOrdineParti.Clear()
+            If oOrdineParti.Contains("RIGA") Then oOrdineParti.Remove("RIGA")
+            If oOrdineParti.Contains("COLONNA") Then oOrdineParti.Remove("COLONNA")
             oOrdineParti.Add("RIGA", "RIGA")
             oOrdineParti.Add("COLONNA", "COLONNA")
         Else
