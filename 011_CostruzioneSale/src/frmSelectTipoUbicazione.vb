@@ -173,6 +173,7 @@ Public Class frmSelectTipoUbicazione
             Me.ListViewTipiUbicazione.SelectedItems.Clear()
 
         Catch ex As Exception
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
             Exit Try
         End Try
 
