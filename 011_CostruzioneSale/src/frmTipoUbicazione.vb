@@ -367,20 +367,21 @@ Public Class frmTipoUbicazione
 
                     clsReadWriteBLOB.PutImageToFieldBlob(Me.Connection, "immagini_tipo_ubicazione", "esterna", "idtipo_ubicazione = " & TipoUbicazione.IdTipoUbicazione.ToString, TipoUbicazione.ImmagineEsterna)
                     clsReadWriteBLOB.PutImageToFieldBlob(Me.Connection, "immagini_tipo_ubicazione", "interna", "idtipo_ubicazione = " & TipoUbicazione.IdTipoUbicazione.ToString, TipoUbicazione.ImmagineInterna)
-                    If Not (TipoUbicazione.ImmagineEsterna Is Nothing) Then
-                        ' The small image is built only when there is an external image. Its size
+                    If Not (TipoUbicazione.ImmagineEsterna Is Nothing) AndAlso Not (TipoUbicazione.Layout Is Nothing) Then
+                        ' The small image is built only when there is an external image and a layout. Its size
                         ' is computed from the type's size and the standard border size.
                         clsReadWriteBLOB.PutImageToFieldBlob(Me.Connection, "immagini_tipo_ubicazione", "esterna_small", "idtipo_ubicazione = " & TipoUbicazione.IdTipoUbicazione.ToString, Me.CreateStreamSmallImageSize(TipoUbicazione.ImmagineEsterna, clsUbicazioneRenderer.CalcSmallImageSizeTipoUbicazione(TipoUbicazione.ImmagineEsterna, TipoUbicazione.Size, TipoUbicazione.Layout.Standard.BorderSize)))
                     End If
 
                     Me.Connection.ExecuteNonQuery("commit")
                 Catch ex1 As Exception
-
+                    BoxMsgBox.Message("Attenzione. Salvataggio immagini non effettuato." & vbCrLf & ex1.Message, MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
                 End Try
             End If
         Catch ex As Exception
             ' Only failures raised before the image block reach this rollback.
             Me.Connection.RollBack()
+            BoxMsgBox.Message("Attenzione. Salvataggio non effettuato." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
         End Try
     End Sub
     ''' <summary>
@@ -413,6 +414,7 @@ Public Class frmTipoUbicazione
                 NewGraphics.DrawImage(OriginalBitmap, New System.Drawing.Rectangle(0, 0, newWidth, newHeight), New System.Drawing.Rectangle(0, 0, OriginalBitmap.Width, OriginalBitmap.Height), Drawing.GraphicsUnit.Pixel)
                 NewGraphics.Dispose()
             End If
+            OriginalBitmap.Dispose()
         Catch ex As Exception
 
         End Try
