@@ -415,12 +415,10 @@ Public Class frmUbicazione
                         oPoint = PointToScreen(e.Location)
                         oPoint = PointToClient(oPoint)
                         ' PointToScreen and PointToClient both use the form, so oPoint starts as
-                        ' e.Location. The result is mouse + anchor + button location - button
-                        ' size. Example: button at (100,50), size 80x40, anchor (70,30), mouse
-                        ' (75,32) gives (165,72).
-                        oPoint.Offset(oLastMousePosition.X * 1, oLastMousePosition.Y * 1)
+                        ' e.Location. The result is mouse - anchor + button location. Example:
+                        ' button at (100,50), anchor (70,30), mouse (75,32) gives (105,52).
+                        oPoint.Offset(oLastMousePosition.X * -1, oLastMousePosition.Y * -1)
                         oPoint.Offset(oUbicazione.Location.X * 1, oUbicazione.Location.Y * 1)
-                        oPoint.Offset(oUbicazione.Width * -1, oUbicazione.Height * -1)
                         ' A GridSize of 0 turns snapping off. The track bar can reach 0.
                         If pnlFlowChild.GridSize > 0 Then
                             Dim nNum As Integer = 0
@@ -428,7 +426,7 @@ Public Class frmUbicazione
                             With oCurrentCell
                                 nNum = Math.Floor(oPoint.X / oSize)
                                 ' Cells start one pixel past each grid line. With GridSize 40,
-                                ' (165,72) snaps to (161,41). LoadUbicazioniFiglie relies on this
+                                ' (105,52) snaps to (81,41). LoadUbicazioniFiglie relies on this
                                 ' +1 to read the grid back from saved positions.
                                 oCurrentCell.X = nNum * oSize + 1
                                 nNum = Math.Floor(oPoint.Y / oSize)
@@ -512,6 +510,7 @@ Public Class frmUbicazione
                     ' which has no parent, is never deleted.
                     SelectedButton.Ubicazione.Enabled = False
                     pnlFlowChild.Controls.Remove(SelectedButton)
+                    SelectedButton = Nothing
                 End If
             ElseIf pnlFlowChild.SelectedControls.Count > 0 Then
                 For Each oControlSelected As ClassiGestionePosti.clsButtonUbicazione In pnlFlowChild.SelectedControls
