@@ -61,9 +61,11 @@ Public Module mdlMainCostruzioneSale
                         Case 1
                             Dim frmTipologia As New frmTipoUbicazione(oConnection)
                             frmTipologia.ShowDialog()
+                            frmTipologia.Dispose()
                         Case 2
                             Dim frmUbicazione As New frmUbicazione(oConnection)
                             frmUbicazione.ShowDialog()
+                            frmUbicazione.Dispose()
                     End Select
                 End While
                 oConnection.Close()
