@@ -394,6 +394,8 @@ Partial Public Class frmInventario
                     Else
                         Dim oFrmBoxMenu As New ClassiInterfaccia.frmBoxMenu With {.TopMost = True}
                         Dim Scelta As String = oFrmBoxMenu.MsgBoxMenu(False, "Aliquota " & oArticolo.Descr, "Selezionare l'aliquota da utilizzare", oListViewIva, False, Nothing, Nothing)
+                        oFrmBoxMenu.Close()
+                        oFrmBoxMenu.Dispose()
 
                         ' An empty choice means the menu was closed, and Nothing is returned.
                         If Scelta.Trim <> "" Then
