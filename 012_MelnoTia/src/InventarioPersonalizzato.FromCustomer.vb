@@ -215,13 +215,15 @@ Partial Public Class frmInventario
 
         lErrorLoadinArticoli = False
 
+        Dim oWait As ClassiInterfaccia.frmProgressBar = Nothing
+
         Try
             Dim strQuery As String = ""
             Dim oRecordArticoli As Priradex.Data.IRecordSet = Nothing
 
 
             Dim ListaMessaggi As New Collection
-            Dim oWait As New ClassiInterfaccia.frmProgressBar
+            oWait = New ClassiInterfaccia.frmProgressBar
             oWait.ApplyHourglassImage()
             oWait.InfoText = "Caricamento..."
             oWait.Show()
@@ -454,7 +456,12 @@ Partial Public Class frmInventario
             oRecordArticoli.Close()
 
         Catch ex As Exception
-
+            lErrorLoadinArticoli = True
+            If oWait IsNot Nothing AndAlso Not oWait.IsDisposed Then
+                oWait.Close()
+                oWait.Dispose()
+            End If
+            BoxMsgBox.Message("Errore caricamento articoli inventario." & ControlChars.CrLf & ex.ToString, MsgBoxStyle.OkOnly, System.Drawing.ContentAlignment.MiddleCenter)
         End Try
 
     End Sub
