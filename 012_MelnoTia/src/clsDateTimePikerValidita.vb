@@ -77,6 +77,7 @@ Public Class clsDateTimePikerValidita
         Dim Mywidth As Single = 0
         Mywidth = graphics.MeasureString(sText, Me.oFontButton, Me.ClientRectangle.Width).Width
         Dim MyWidth1 As Single = graphics.MeasureString(myFormat, Me.Font, Me.ClientRectangle.Width).Width
+        graphics.Dispose()
         Me.ResizeRedraw = True
         ' The minimum width is the date text plus the button caption plus 22 px for margins and
         ' the drop-down arrow. With a 90 px date and a 60 px caption this gives 172.
@@ -139,7 +140,9 @@ Public Class clsDateTimePikerValidita
         MyBase.WndProc(m)
         If m.Msg = 15 Then
             Try
-                Me.InvokePaint(Me, New PaintEventArgs(Me.CreateGraphics, Me.ClientRectangle))
+                Using g As Graphics = Me.CreateGraphics
+                    Me.InvokePaint(Me, New PaintEventArgs(g, Me.ClientRectangle))
+                End Using
             Catch ex As Exception
             End Try
         End If
@@ -183,7 +186,7 @@ Public Class clsDateTimePikerValidita
                 If Me.TranslateObject AndAlso Not Me.DesignMode Then
                     sText = ClassiInterfaccia.clsCulturMessages.Translate(sText)
                 End If
-                s = e.Graphics.MeasureString(sText, Me.Font, Me.ClientRectangle.Width).Width
+                s = e.Graphics.MeasureString(sText, Me.oFontButton, Me.ClientRectangle.Width).Width
                 Me.oRectInternalButton = New Rectangle(Me.ClientRectangle.Width - s - 18, -1, s, Me.ClientRectangle.Height + 2)
                 Dim sText2 As String = ""
                 Dim rectLabel As Rectangle = New Rectangle(0, 1, Me.ClientRectangle.Width - Me.oRectInternalButton.Width, Me.ClientRectangle.Height)
@@ -197,7 +200,7 @@ Public Class clsDateTimePikerValidita
                     sText2 = "Fino alla prossima modifica"
                 End If
                 If Me.TranslateObject AndAlso Not Me.DesignMode Then
-                    sText = ClassiInterfaccia.clsCulturMessages.Translate(sText)
+                    sText2 = ClassiInterfaccia.clsCulturMessages.Translate(sText2)
                 End If
                 ' The white fill hides the date the native control drew, leaving only the mode
                 ' label.
@@ -303,6 +306,7 @@ Public Class clsDateTimePikerValidita
                 End If
             End If
         Catch ex As Exception
+            Me.lAssignValue = False
             ex.ToString()
         End Try
     End Sub
