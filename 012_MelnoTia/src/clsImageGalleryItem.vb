@@ -14,7 +14,10 @@ Public Class clsImageGalleryItem
 
         ' Measured with the bold Tahoma font set above and wrapped at 50 pixels, then padded by
         ' 50. For example, text measuring 12 pixels gives a 62-pixel label.
-        Dim stringSize As System.Drawing.Size = Me.CreateGraphics().MeasureString(Indice.ToString(), Me.Font, 50).ToSize()
+        Dim stringSize As System.Drawing.Size
+        Using g As System.Drawing.Graphics = Me.CreateGraphics()
+            stringSize = g.MeasureString(Indice.ToString(), Me.Font, 50).ToSize()
+        End Using
         LabelIndice.Width = stringSize.Width + 50
 
         LabelIndice.BorderStyle = BorderStyle.FixedSingle
