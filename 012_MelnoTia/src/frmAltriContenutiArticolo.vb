@@ -221,19 +221,21 @@ Public Class frmAltriContenutiArticolo
         ''' </summary>
         Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
             MyBase.OnPaint(e)
+            Dim oForeBrush As New SolidBrush(MyClass.ForeColor)
             Try
                 Dim Area As New Rectangle(1, 1, MyClass.ClientRectangle.Width - 2, MyClass.ClientRectangle.Height - 2)
                 If MyClass.TipoItem = defTypeItemContenutiArticoli.Categoria AndAlso Not MyClass.Categoria Is Nothing AndAlso MyClass.Categoria.DescCategoriaContenuto.Trim <> "" Then
                     Dim NewRect As New RectangleF(0, 0, MyClass.ClientRectangle.Width, MyClass.ClientRectangle.Height)
-                    e.Graphics.FillRectangle(New SolidBrush(Color.DarkGray), NewRect)
+                    e.Graphics.FillRectangle(Brushes.DarkGray, NewRect)
                     e.Graphics.DrawImage(My.Resources.FolderBlack, New Rectangle(2, 2, Area.Width - 4, Area.Height - 4))
                     Dim OldStringFormat As New StringFormat
                     OldStringFormat.Alignment = StringAlignment.Center
                     OldStringFormat.LineAlignment = StringAlignment.Center
                     Dim cText As String = Categoria.DescCategoriaContenuto & _
                     CType(IIf(ListaContenuti.Count > 0, vbNewLine & ListaContenuti.Count.ToString, ""), String)
-                    e.Graphics.DrawString(cText, MyClass.Font, New SolidBrush(MyClass.ForeColor) _
+                    e.Graphics.DrawString(cText, MyClass.Font, oForeBrush _
                                             , NewRect, OldStringFormat)
+                    OldStringFormat.Dispose()
                     If ListaContenuti.Count > 0 Then
                         Dim x As Single = NewRect.X + 20
                         Dim w As Single = NewRect.Width - 40
@@ -248,10 +250,11 @@ Public Class frmAltriContenutiArticolo
                             e.Graphics.FillRectangle(Brushes.Gold, New RectangleF(x + ((i - 1) * wBox), NewRect.Height - wBox - 40, wBox - 5, wBox - 5))
                         Next
                     Else
-                        e.Graphics.FillRectangle(New HatchBrush(HatchStyle.DiagonalCross _
+                        Using oHatchBrush As New HatchBrush(HatchStyle.DiagonalCross _
                                                                   , Color.FromArgb(100, Color.DarkGray) _
-                                                                  , MyClass.BackColor) _
-                                                       , NewRect)
+                                                                  , MyClass.BackColor)
+                            e.Graphics.FillRectangle(oHatchBrush, NewRect)
+                        End Using
 
                     End If
                 ElseIf MyClass.TipoItem = defTypeItemContenutiArticoli.Contenuto AndAlso Not MyClass.Contenuto Is Nothing Then
@@ -259,7 +262,7 @@ Public Class frmAltriContenutiArticolo
                     Dim OldStringFormat As New StringFormat
                     OldStringFormat.Alignment = StringAlignment.Near
                     OldStringFormat.LineAlignment = StringAlignment.Near
-                    e.Graphics.DrawString(Contenuto.Ordine.ToString & " (ID " & Contenuto.IdContenuto.ToString & ")", MyClass.Font, New SolidBrush(MyClass.ForeColor), NewRect, OldStringFormat)
+                    e.Graphics.DrawString(Contenuto.Ordine.ToString & " (ID " & Contenuto.IdContenuto.ToString & ")", MyClass.Font, oForeBrush, NewRect, OldStringFormat)
 
                     OldStringFormat.Alignment = StringAlignment.Center
                     OldStringFormat.LineAlignment = StringAlignment.Center
@@ -270,7 +273,8 @@ Public Class frmAltriContenutiArticolo
                     If Not Contenuto.ContentType Is Nothing Then
                         cTextInfo &= CType(IIf(cTextInfo.Trim = "", "", vbNewLine) + Contenuto.ContentType.ContentType, String)
                     End If
-                    e.Graphics.DrawString(cTextInfo, MyClass.Font, New SolidBrush(MyClass.ForeColor), NewRect, OldStringFormat)
+                    e.Graphics.DrawString(cTextInfo, MyClass.Font, oForeBrush, NewRect, OldStringFormat)
+                    OldStringFormat.Dispose()
                 ElseIf MyClass.TipoItem = defTypeItemContenutiArticoli.ContenutoModificabile AndAlso Not MyClass.Contenuto Is Nothing Then
                     Dim NewRect As New RectangleF(2, 2, MyClass.ClientRectangle.Width - 4, MyClass.ClientRectangle.Height - 4)
                     If Not Me.Image Is Nothing Then
@@ -283,7 +287,7 @@ Public Class frmAltriContenutiArticolo
                     Dim OldStringFormat As New StringFormat
                     OldStringFormat.Alignment = StringAlignment.Near
                     OldStringFormat.LineAlignment = StringAlignment.Near
-                    e.Graphics.DrawString(Contenuto.Ordine.ToString & " (ID " & Contenuto.IdContenuto.ToString & ")", MyClass.Font, New SolidBrush(MyClass.ForeColor), NewRect, OldStringFormat)
+                    e.Graphics.DrawString(Contenuto.Ordine.ToString & " (ID " & Contenuto.IdContenuto.ToString & ")", MyClass.Font, oForeBrush, NewRect, OldStringFormat)
 
                     OldStringFormat.Alignment = StringAlignment.Center
                     If Not Image Is Nothing Then
@@ -300,7 +304,8 @@ Public Class frmAltriContenutiArticolo
                     If Not Contenuto.ContentType Is Nothing Then
                         cTextInfo &= CType(IIf(cTextInfo.Trim = "", "", vbNewLine) + Contenuto.ContentType.ContentType, String)
                     End If
-                    e.Graphics.DrawString(cTextInfo, MyClass.Font, New SolidBrush(MyClass.ForeColor), NewRect, OldStringFormat)
+                    e.Graphics.DrawString(cTextInfo, MyClass.Font, oForeBrush, NewRect, OldStringFormat)
+                    OldStringFormat.Dispose()
 
                 End If
 
@@ -333,6 +338,7 @@ Public Class frmAltriContenutiArticolo
             Catch ex As Exception
 
             End Try
+            oForeBrush.Dispose()
         End Sub
 
     End Class
@@ -559,6 +565,11 @@ Public Class frmAltriContenutiArticolo
             Try
                 Application.DoEvents()
                 InitPreviewBrowser(cXml, cXsl, oBrowser)
+                ' A page that never completes does not hold the form for more than 10 seconds.
+                Dim dLimite As Date = Date.Now.AddSeconds(10)
+                Do While oBrowser.ReadyState <> WebBrowserReadyState.Complete AndAlso oBrowser.ReadyState <> WebBrowserReadyState.Uninitialized AndAlso Date.Now < dLimite
+                    Application.DoEvents()
+                Loop
             Catch ex As Exception
             End Try
 
@@ -574,6 +585,7 @@ Public Class frmAltriContenutiArticolo
         CType(sender, WebBrowser).Invalidate()
         CType(sender, WebBrowser).Refresh()
 
+        If Not oItemSelected Is Nothing AndAlso Not oItemSelected.Image Is Nothing Then oItemSelected.Image.Dispose()
         CType(oItemSelected, clsItemContenuto).Image = Nothing
 
         oLastBitMap = GetImageBrowser()
@@ -599,6 +611,9 @@ Public Class frmAltriContenutiArticolo
             g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
             g.DrawImage(oImageToOrigin, 0, 0, oImageThumbBrowser.Width, oImageThumbBrowser.Height)
             bBitmap = New Bitmap(oImageThumbBrowser)
+            g.Dispose()
+            oImageThumbBrowser.Dispose()
+            oImageToOrigin.Dispose()
         Catch ex As Exception
         End Try
         Return bBitmap
@@ -774,6 +789,8 @@ Public Class frmAltriContenutiArticolo
                     Item.Contenuto.Contenuto = aNewXmlCurrentModello
                     If clsContenutoArticolo.SaveContenutoArticolo(IdArticolo, Item.Contenuto, Connection) Then
                         ShowPreviewPanel(Item)
+                    Else
+                        BoxMsgBox.Message("Errore nel salvataggio del contenuto.", MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
                     End If
                     CheckInitFormPreviewBrowseToImage()
                     CreatePreviewImage(Item, oBrowserToImage)
@@ -912,10 +929,11 @@ Public Class frmAltriContenutiArticolo
         ' selected (0 = 0). In either case the view goes back to the category list.
         Dim bAllItemSelected As Boolean = _col.Count = Me.pnlCategorie.Controls.Count
         For Each oItem As clsItemContenuto In _col
-            If clsContenutoArticolo.EliminaContenuto(oItem.Contenuto.IdContenuto, Connection) Then
+            If oItem.TipoItem <> clsItemContenuto.defTypeItemContenutiArticoli.Categoria AndAlso clsContenutoArticolo.EliminaContenuto(oItem.Contenuto.IdContenuto, Connection) Then
                 Dim nOriginalOrder As Long = 0
                 Dim nIdOrdered As New List(Of Long)
                 ItemCategoriaCorrente.ListaContenuti.Remove(oItem.Contenuto)
+                Contenuti.Remove(oItem.Contenuto)
                 ' Renumbers the current category's contents from 1 upward in ascending Ordine. The
                 ' outer loop only bounds the number of passes, and each pass takes the lowest
                 ' order not yet numbered.
@@ -945,7 +963,7 @@ Public Class frmAltriContenutiArticolo
         Next
         clsContenutoArticolo.ReorderCategorie(Me.IdArticolo, Connection)
         Contenuti = clsContenutoArticolo.LoadContenutiArticolo(Me.IdArticolo, Connection)
-        If bAllItemSelected Then
+        If bAllItemSelected OrElse ItemCategoriaCorrente Is Nothing Then
             Call LoadContenuti()
         Else
             Call LoadContenutiCategoria(ItemCategoriaCorrente)
