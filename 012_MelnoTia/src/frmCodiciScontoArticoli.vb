@@ -967,6 +967,7 @@ Public Class frmCodiciScontoArticoli
     ''' so one failing code does not stop the others.
     ''' </summary>
     Private Sub SaveCodiciScontoArticolo(ByVal IdArticolo As Long, ByVal oCodiciSconto As SortedList)
+        Dim exFirst As Exception = Nothing
         For Each oItem As DictionaryEntry In oCodiciSconto
             Try
                 Dim strSQL As String = ""
@@ -1025,9 +1026,10 @@ Public Class frmCodiciScontoArticoli
                     oRs.Close()
                 End If
             Catch ex As Exception
-
+                If exFirst Is Nothing Then exFirst = ex
             End Try
         Next
+        If exFirst IsNot Nothing Then Throw exFirst
     End Sub
 
     Private Sub btnTabSconti_Click(sender As System.Object, e As System.EventArgs) Handles btnTabSconti.Click
