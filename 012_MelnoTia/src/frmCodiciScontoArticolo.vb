@@ -193,6 +193,7 @@ Public Class frmCodiciScontoArticolo
                 ' starts at 0 instead.
                 If Me.dgvCodiciScontoArticolo.SelectedRows(0).Cells("PERC_MAX").Value < 0 Then
                     Me.numPercMax.Value = 0
+                    Me.dgvCodiciScontoArticolo.SelectedRows(0).Cells("PERC_MAX").Value = Me.numPercMax.Value
                 Else
                     Me.numPercMax.Value = Me.dgvCodiciScontoArticolo.SelectedRows(0).Cells("PERC_MAX").Value
                 End If
