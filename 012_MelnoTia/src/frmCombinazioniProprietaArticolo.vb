@@ -73,7 +73,10 @@ Public Class frmCombinazioniProprietaArticolo
                 ' Combinazioni reads the property back from the Tag.
                 oCheckComboBox.Tag = oNomeProprieta
 
-                Dim sz As SizeF = oCheckComboBox.CreateGraphics().MeasureString(stringa, Font)
+                Dim sz As SizeF
+                Using oGraphics As Graphics = oCheckComboBox.CreateGraphics()
+                    sz = oGraphics.MeasureString(stringa, Font)
+                End Using
 
 
                 ' Width is the measured text plus the scroll bar and 30 px of padding. For
@@ -345,13 +348,18 @@ Public Class frmCombinazioniProprietaArticolo
 
 
                 Dim sKey As String = ""
-                For Each oCounter As clsProprietaBase.clsCounterCombinazioniProprieta In oCombo.Value
+                For Each oNomeCol As clsNomeProprietaBase In Me.NomiProprieta
 
                     Dim oDGC As New DataGridViewTextBoxCell
-                    oDGC.Value = oCounter.SingleValue
+                    oDGC.Value = ""
+                    For Each oCounter As clsProprietaBase.clsCounterCombinazioniProprieta In oCombo.Value
+                        If oCounter.NomeProprieta Is oNomeCol Then
+                            oDGC.Value = oCounter.SingleValue
+                            sKey &= oCounter.SingleValue
+                            Exit For
+                        End If
+                    Next
                     oDGRow.Cells.Add(oDGC)
-
-                    sKey &= oCounter.SingleValue
 
                 Next
 
