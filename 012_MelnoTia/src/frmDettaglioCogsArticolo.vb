@@ -279,6 +279,14 @@ Public Class frmDettaglioCogsArticolo
                 End If
             End If
         Catch ex As Exception
+            ' Without all combination columns the rows are built with no combination cells.
+            Me.nCombinazioni = 0
+            For i As Integer = dgvRows.Columns.Count - 1 To 0 Step -1
+                If dgvRows.Columns(i).Name.StartsWith("COMBINAZIONE_") Then
+                    dgvRows.Columns.RemoveAt(i)
+                End If
+            Next
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
 
         ' dgvMedi mirrors the columns of dgvRows by name, visibility and freezing. This lets
@@ -364,6 +372,13 @@ Public Class frmDettaglioCogsArticolo
                     Next
                 End If
 
+                ' Without a currently valid cost list the cost is taken as zero.
+                If Me.oListinoCosto Is Nothing Then
+                    Me.oListinoCosto = New clsListino(0, Me.oConnection)
+                    Me.oListinoCosto.Lordo = 0
+                    Me.oListinoCosto.Netto = 0
+                End If
+
                 ' From here on oListinoCosto must be set, because GetRow, AddRowMedi and CalcMedie
                 ' read its Lordo and Netto.
                 Dim oRowCli As DataGridViewRow
@@ -414,7 +429,12 @@ Public Class frmDettaglioCogsArticolo
             End If
 
         Catch ex As Exception
-
+            ' This runs on the worker thread: the message is shown on the UI thread, and only while
+            ' the form is still open (closing it during the load makes Invoke throw).
+            Try
+                If Not Me.IsDisposed Then Me.BeginInvoke(New MethodInvoker(Sub() BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)))
+            Catch
+            End Try
         End Try
     End Sub
 
