@@ -75,8 +75,10 @@ Public Class frmDistintaBase
                             For Each oRiga As clsRigaDistintaBase In oArticolo.DistintaBase.Componenti
                                 ' Copied rows are numbered after the current highest RIGA_DISTINTA
                                 ' and appended to the rows already in the grid.
-                                Dim Row As DataGridViewRow = CreateRow(oRiga, True)
-                                dgvComponenti.Rows.Add(Row)
+                                If oRiga.Articolo.IdArticolo <> oArticoloPadre.IdArticolo AndAlso Not ExistComponente(oRiga.Articolo) Then
+                                    Dim Row As DataGridViewRow = CreateRow(oRiga, True)
+                                    dgvComponenti.Rows.Add(Row)
+                                End If
                             Next
                         End If
                     Else
@@ -1211,14 +1213,14 @@ Public Class frmDistintaBase
             If Not ArticoloComponente Is Nothing AndAlso nIdUdm <> 0 Then
                 ' GetLocationCell counts only displayed rows, so an off-screen row is scrolled in
                 ' before the editors are placed. For a row below the view, the first displayed row
-                ' becomes Index minus the rows shown: row 25 with 10 rows shown makes row 15 the
-                ' first.
+                ' becomes Index minus the rows shown plus one: row 25 with 10 rows shown makes row 16
+                ' the first.
                 If Not Row.Displayed Then
                     Try
                         If Row.Index < dgvComponenti.FirstDisplayedScrollingRowIndex Then
                             dgvComponenti.FirstDisplayedScrollingRowIndex = Row.Index
                         Else
-                            dgvComponenti.FirstDisplayedScrollingRowIndex = Row.Index - dgvComponenti.DisplayedRowCount(False)
+                            dgvComponenti.FirstDisplayedScrollingRowIndex = Row.Index - dgvComponenti.DisplayedRowCount(False) + 1
                         End If
                     Catch ex As Exception
                         MsgBox(ex.ToString)
@@ -1311,7 +1313,7 @@ Public Class frmDistintaBase
     End Sub
 
     ''' <summary>
-    ''' SIGLA receives the scale's Descr and SCALA_UDM its ScalaUdm; IDUDM stays as loaded.
+    ''' SIGLA receives the scale's Sigla and SCALA_UDM its ScalaUdm; IDUDM stays as loaded.
     ''' </summary>
     Private Sub cmbScalaUdm_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbScalaUdm.SelectedIndexChanged
         If cmbScalaUdm.Enabled AndAlso Not (cmbScalaUdm.SelectedItem Is Nothing) AndAlso cmbScalaUdm.Tag >= 0 Then
@@ -1320,7 +1322,7 @@ Public Class frmDistintaBase
                 Dim CellToChangeScalaUdm As DataGridViewTextBoxCell = GetCell(CInt(cmbScalaUdm.Tag), "SCALA_UDM")
                 If Not CellToChangeSigla Is Nothing AndAlso Not CellToChangeScalaUdm Is Nothing Then
                     Dim oScalaUdm As clsScalaUDM = cmbScalaUdm.SelectedItem
-                    CellToChangeSigla.Value = oScalaUdm.Descr
+                    CellToChangeSigla.Value = oScalaUdm.Sigla
                     CellToChangeScalaUdm.Value = oScalaUdm.ScalaUdm
                 End If
             Catch ex As Exception
