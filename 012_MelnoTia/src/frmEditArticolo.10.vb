@@ -430,7 +430,7 @@ Partial Public Class frmEditArticolo
                         Dim nIdfornitore As Long = CType(CType(cmbFornitore.SelectedItem, ClassiInterfaccia.clsItemComboStandard).Id, Long)
                         Dim oListinoAcquisto As clsListino = GetListinoCorrenteFromAnagrafica(nIdfornitore, 1, cIdValuta)
                         If Not oListinoAcquisto Is Nothing Then
-                            If oListinoVendita.Lordo > 0 AndAlso oListinoAcquisto.Lordo > 0 Then
+                            If oListinoVendita.Netto > 0 AndAlso oListinoAcquisto.Lordo > 0 Then
                                 ' Same formulas as above, with the supplier's purchase list in
                                 ' place of the component totals.
                                 Dim perc_cogs As Decimal = oListinoAcquisto.Netto / oListinoVendita.Netto * 100
