@@ -91,9 +91,12 @@ Partial Public Class frmEditArticolo
                                 iMaxRow += 1
                                 Dim oCella As ClassiInterfaccia.clsCell
                                 Dim oProprietaArticolo As ClassiArticolo.ClassiArticoli.clsProprietaBase = Nothing
-                                ' Both cells of a column are bound to this one freshly built
-                                ' property object, not to the entry in Articolo.Proprieta.
+                                ' Both cells of a column are bound to one property object: the
+                                ' entry in Articolo.Proprieta when present, else a freshly built one.
                                 oProprietaArticolo = New ClassiArticolo.ClassiArticoli.clsProprietaBase("PROPRIETA_ARTICOLI", "", 0, oProprieta)
+                                If Articolo.Proprieta IsNot Nothing AndAlso Articolo.Proprieta.ContainsKey(oProprieta.IdProprieta.ToString) Then
+                                    oProprietaArticolo = CType(Articolo.Proprieta(oProprieta.IdProprieta.ToString), clsProprietaBase)
+                                End If
 
                                 Dim oEditProprieta As usrEditValoreProprieta = New usrEditValoreProprieta
                                 oEditProprieta.Proprieta = oProprietaArticolo
@@ -418,8 +421,8 @@ Partial Public Class frmEditArticolo
     End Sub
 
     Private Sub InitForm()
-        ' Every error is swallowed. A failure part-way leaves the later lists empty and the later
-        ' defaults unset.
+        ' Every error is reported to the user. A failure part-way leaves the later lists empty and
+        ' the later defaults unset.
         Try
             Dim oUtil As New System.Text.StringBuilder
             Dim sSQL As String = ""
@@ -587,7 +590,7 @@ Partial Public Class frmEditArticolo
             Me.txtQtaScortaMinima.Number = 0
             Me.txtQtaScortaMassima.Number = 0
         Catch ex As Exception
-
+            BoxMsgBox.Message(False, ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
