@@ -10,7 +10,8 @@ Partial Public Class frmEditArticolo
     Inherits ClassiInterfaccia.frmBase
 
 #Region "Declaration"
-
+    ' The image this form last loaded from a file: only that one is disposed when another replaces it.
+    Private oImageDaFile As System.Drawing.Image = Nothing
 #End Region
 
     Public Function InitUDMStandard() As Boolean
@@ -39,6 +40,7 @@ Partial Public Class frmEditArticolo
                         For Each su As clsScalaUDM In cmbSCALA_UDM.Items
                             If su.IdUdm = IdUDM.IdUdm AndAlso su.ScalaUdm = IdUDM.ScalaUdm Then
                                 cmbSCALA_UDM.SelectedItem = su
+                                lResult = True
                                 Exit For
                             End If
                         Next
@@ -258,8 +260,11 @@ Partial Public Class frmEditArticolo
                 If System.IO.File.Exists(OpenFileDialogArticolo.FileName) = True Then
                     ' Image.FromFile keeps the file open for as long as the image exists. The
                     ' picture box and Articolo hold the same Image instance.
+                    Dim oldImage As System.Drawing.Image = oImageDaFile
                     pctARTICOLO.Image = System.Drawing.Image.FromFile(OpenFileDialogArticolo.FileName)
                     Articolo.Image = pctARTICOLO.Image
+                    oImageDaFile = pctARTICOLO.Image
+                    If oldImage IsNot Nothing Then oldImage.Dispose()
                 End If
             End If
         End If
@@ -413,10 +418,10 @@ Partial Public Class frmEditArticolo
             End If
         End If
 
-        If lResult Then
+        If lResult AndAlso Articolo.Codice.Trim <> "" Then
             If Articolo.IdArticolo = 0 Then
                 ' Unlike the description, a duplicate code blocks the save. It is counted over all
-                ' rows, whatever their idstato.
+                ' rows, whatever their idstato. An empty code confirmed by the user is not checked.
                 SQL = "select count(*) as numero from articoli where codice = '" & Articolo.Codice.Trim.ToUpper.Replace("'", "''") & "' "
             Else
                 SQL = "select count(*) as numero from articoli where codice = '" & Articolo.Codice.Trim.ToUpper.Replace("'", "''") & "' "
