@@ -144,7 +144,7 @@ Partial Public Class frmEditArticolo
                                     For Each oIva As clsIVA In cmbIVA.Items
                                         If oIva.IdIva = oLisinoCopy.Iva.IdIva Then
                                             cmbIVA.SelectedItem = oIva
-                                            oListino.Iva = New clsIVA(oIva.IdIva, Connection, False)
+                                            If oListino IsNot Nothing Then oListino.Iva = New clsIVA(oIva.IdIva, Connection, False)
                                             Exit For
                                         End If
                                     Next
@@ -218,7 +218,7 @@ Partial Public Class frmEditArticolo
                                 If oListinoCopy.TipoListino.Tipologia = clsTipoListino.TipologiaTipoListino.VENDITA AndAlso
                                     oListinoCopy.IdAnagrafica = oListinoArticolo.IdAnagrafica AndAlso oListinoCopy.TipoListino.IdTipoListino = oListinoArticolo.TipoListino.IdTipoListino Then
                                     Dim oLisinoCopy As clsListino = oListinoCopy.GetCurrentListino(Date.MinValue)
-                                    If cmbIVA.Items.Count > 0 AndAlso oLisinoCopy.Iva IsNot Nothing Then
+                                    If oLisinoCopy IsNot Nothing AndAlso cmbIVA.Items.Count > 0 AndAlso oLisinoCopy.Iva IsNot Nothing Then
                                         Dim bOldEnabled As Boolean = cmbIVA.Enabled
                                         cmbIVA.Enabled = False
                                         For Each oIva As clsIVA In cmbIVA.Items
@@ -232,7 +232,7 @@ Partial Public Class frmEditArticolo
                                     End If
                                     ' The result replaces oListino, so the fields below show the
                                     ' price as copied.
-                                    oListino = ModificaListinoArticolo(oListinoArticolo.TipoListino.IdTipoListino, oListinoArticolo.IdAnagrafica, 2, oLisinoCopy.Lordo)
+                                    If oLisinoCopy IsNot Nothing Then oListino = ModificaListinoArticolo(oListinoArticolo.TipoListino.IdTipoListino, oListinoArticolo.IdAnagrafica, 2, oLisinoCopy.Lordo)
                                 End If
                             Next
                         End If
@@ -288,7 +288,7 @@ Partial Public Class frmEditArticolo
                                 If oListinoCopy.TipoListino.Tipologia = clsTipoListino.TipologiaTipoListino.VENDITA AndAlso
                                     oListinoCopy.IdAnagrafica = oListinoArticolo.IdAnagrafica AndAlso oListinoCopy.TipoListino.IdTipoListino = oListinoArticolo.TipoListino.IdTipoListino Then
                                     Dim oLisinoCopy As clsListino = oListinoCopy.GetCurrentListino(Date.MinValue)
-                                    If cmbIVA.Items.Count > 0 AndAlso oLisinoCopy.Iva IsNot Nothing Then
+                                    If oLisinoCopy IsNot Nothing AndAlso cmbIVA.Items.Count > 0 AndAlso oLisinoCopy.Iva IsNot Nothing Then
                                         Dim bOldEnabled As Boolean = cmbIVA.Enabled
                                         cmbIVA.Enabled = False
                                         For Each oIva As clsIVA In cmbIVA.Items
@@ -300,7 +300,7 @@ Partial Public Class frmEditArticolo
                                         Next
                                         cmbIVA.Enabled = bOldEnabled
                                     End If
-                                    oListino = ModificaListinoArticolo(oListinoArticolo.TipoListino.IdTipoListino, oListinoArticolo.IdAnagrafica, 2, oLisinoCopy.Lordo)
+                                    If oLisinoCopy IsNot Nothing Then oListino = ModificaListinoArticolo(oListinoArticolo.TipoListino.IdTipoListino, oListinoArticolo.IdAnagrafica, 2, oLisinoCopy.Lordo)
                                 End If
                             Next
                         End If
@@ -407,7 +407,7 @@ Partial Public Class frmEditArticolo
                                     oListino.Netto = oListc.Netto
                                     oListino.Lordo = oListc.Lordo
                                     oListino.ValIva = oListc.ValIva
-                                    oListino.Iva = New clsIVA(oListc.Iva.IdIva, Connection, False)
+                                    If oListc.Iva IsNot Nothing Then oListino.Iva = New clsIVA(oListc.Iva.IdIva, Connection, False)
                                     oListino.QtaUni = oListc.QtaUni
                                     oListino.QtaMin = oListc.QtaMin
                                     oListino.QtaMax = oListc.QtaMax
