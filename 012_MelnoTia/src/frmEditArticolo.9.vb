@@ -395,8 +395,8 @@ Partial Public Class frmEditArticolo
     ''' <summary>
     ''' Applies a new VAT rate to every branch sale price list (type 0, anagrafica above 0) in the
     ''' given currency. Stored prices are closed and replaced by a new row that takes the main
-    ''' price's gross. Unsaved rows are updated in place. Any error ends the loop silently, and the
-    ''' result is False on every path.
+    ''' price's gross. Unsaved rows are updated in place. Any error ends the loop and is shown to the
+    ''' user, and the result is False on every path.
     ''' </summary>
     Private Function CheckModificaIVAFiliali(ByVal oListinoMain As clsListino, ByVal oValuta As clsValuta, ByVal nArrotondamento As Decimal, ByVal oIvaNew As clsIVA) As Boolean
         Dim bRet As Boolean = False
@@ -469,7 +469,7 @@ Partial Public Class frmEditArticolo
                 End If
             Next
         Catch ex As Exception
-
+            BoxMsgBox.Message(False, ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
         Return bRet
     End Function
@@ -562,6 +562,7 @@ Partial Public Class frmEditArticolo
                 ' Prices are reloaded only when the dialog ends with OK.
                 InitPrezziDaSelezione(Nothing)
             End If
+            frmEditListino.Dispose()
         Catch ex As Exception
 
         End Try
@@ -644,6 +645,7 @@ Partial Public Class frmEditArticolo
         oWait.Close()
         oWait.Dispose()
         oFrm.ShowDialog()
+        oFrm.Dispose()
 
 
         ' The category and item variants are reloaded whatever the dialog result.
@@ -659,6 +661,7 @@ Partial Public Class frmEditArticolo
         If Me.chkGIACENZA.Checked = True Then
             Dim oFrm As New frmGiacenze(Me.Connection, Me.Articolo)
             oFrm.ShowDialog()
+            oFrm.Dispose()
         End If
     End Sub
 
