@@ -71,6 +71,7 @@ Partial Public Class frmEditArticolo
         ' DoEvents lets the wait window paint before the rest of the constructor blocks the UI
         ' thread; without it the window would appear blank until loading ends.
         Application.DoEvents()
+        Try
         ' Each step adds a distinct key; Dictionary.Add throws on a duplicate key, so a new step
         ' needs a new name.
         Dim _Stopwatch As New Dictionary(Of String, TimeSpan)
@@ -120,12 +121,14 @@ Partial Public Class frmEditArticolo
             _Stopwatch.Add("Altro", Date.Now - d)
             d = Date.Now
         Catch ex As Exception
-
+            BoxMsgBox.Message(False, ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
-        ' Close and Dispose run after the Try block, so the wait message is removed whether or not
+        Finally
+        ' Close and Dispose run in the Finally block, so the wait message is removed whether or not
         ' the item loaded.
         oWait.Close()
         oWait.Dispose()
+        End Try
     End Sub
 
 
