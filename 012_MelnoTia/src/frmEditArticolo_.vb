@@ -54,7 +54,7 @@ Partial Public Class frmEditArticolo
         ToolTipEditArticolo.SetToolTip(chkCouponArticolo, "Abilitare l'emissione di un coupon (% dell'importo o valore fisso) quando viene emesso questo articolo.")
         ToolTipEditArticolo.SetToolTip(NumericUpDownCoupon, "Percentuale da applicare all'importo dello scontrino per determinare il valore del coupon da emettere.")
         ToolTipEditArticolo.SetToolTip(txtValCoupon, "Valore fisso da applicare nel coupon da emettere.")
-        ToolTipEditArticolo.SetToolTip(btnValiditaArticolo, IIf(Not oArticolo Is Nothing AndAlso Not oArticolo.ValiditaArticolo Is Nothing, oArticolo.ValiditaArticolo.GetDescrizione, ""))
+        ToolTipEditArticolo.SetToolTip(btnValiditaArticolo, If(Not oArticolo Is Nothing AndAlso Not oArticolo.ValiditaArticolo Is Nothing, oArticolo.ValiditaArticolo.GetDescrizione, ""))
         ToolTipEditArticolo.SetToolTip(UsrCodArt, "Codice Mnemonico dell'articolo. Premi freccia in basso per passare subito al prezzo.")
         ' The text reflects the codes present when this runs. It is not updated when CodiciSconto
         ' changes unless this method is called again.
