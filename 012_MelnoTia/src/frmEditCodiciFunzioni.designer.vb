@@ -196,7 +196,7 @@ Partial Class frmEditCodiciFunzioni
         '
         'OpenFileDialog
         '
-        Me.OpenFileDialog.Filter = "Libreria;.dll|"
+        Me.OpenFileDialog.Filter = "Libreria (*.dll)|*.dll"
         Me.OpenFileDialog.RestoreDirectory = True
         Me.OpenFileDialog.Title = "Selezionare la Dll relativa alla funzione da installare"
         '
