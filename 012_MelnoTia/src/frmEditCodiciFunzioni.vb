@@ -88,17 +88,20 @@ Public Class frmEditCodiciFunzioni
                                 cel.Value = ImageListBase.Images(0)
                             Else
                                 Dim mImage() As Byte = rs.Fields("image").Value
-                                Dim imm As System.Drawing.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(mImage))
-                                ' Every stored image is stretched to 48x48 to fit the 50-pixel row
-                                ' height, whatever its original size or aspect ratio.
-                                Dim imgConvertita As New Bitmap(48, 48)
-                                Dim cDraw As Graphics = Graphics.FromImage(imgConvertita)
-                                'e quindi lo ridimensionamento con una precisione maggiore 
-                                cDraw.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-                                cDraw.DrawImage(imm, New Rectangle(0, 0, 48, 48), New Rectangle(0, 0, imm.Width, imm.Height), GraphicsUnit.Pixel)
-                                cDraw.Dispose()
+                                Using ms As New IO.MemoryStream(mImage)
+                                    Using imm As System.Drawing.Image = System.Drawing.Image.FromStream(ms)
+                                        ' Every stored image is stretched to 48x48 to fit the 50-pixel row
+                                        ' height, whatever its original size or aspect ratio.
+                                        Dim imgConvertita As New Bitmap(48, 48)
+                                        Using cDraw As Graphics = Graphics.FromImage(imgConvertita)
+                                            'e quindi lo ridimensionamento con una precisione maggiore 
+                                            cDraw.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
+                                            cDraw.DrawImage(imm, New Rectangle(0, 0, 48, 48), New Rectangle(0, 0, imm.Width, imm.Height), GraphicsUnit.Pixel)
+                                        End Using
 
-                                cel.Value = imgConvertita
+                                        cel.Value = imgConvertita
+                                    End Using
+                                End Using
                             End If
                         Catch ex As Exception
 
@@ -119,7 +122,7 @@ Public Class frmEditCodiciFunzioni
 
             rs.Close()
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
