@@ -191,10 +191,11 @@ Public Class frmEditCodiciScontiArticoli
                 End If
             End If
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+            Return
         End Try
-        ' This reset, the view rebuild and the reload follow the Try block, so they run whether
-        ' the save succeeded or threw.
+        ' This reset, the view rebuild and the reload follow the Try block. A failed save returns
+        ' before them, so the edits stay on the form.
         lApp = False
         btnSave.Enabled = False
         txtDescr.Enabled = False
@@ -281,7 +282,7 @@ Public Class frmEditCodiciScontiArticoli
                 chkRighe.Enabled = True
             End If
         Catch ex As Exception
-
+            btnSave.Enabled = False
         End Try
     End Sub
 
