@@ -148,11 +148,11 @@ Public Class frmEditFornitoriAbitualiFilter
         Dim ds As DataView = New DataView(oTable)
         If cSearch.Trim <> "" Then
             If cOtherFilters <> "" Then
-                ' Spaces become wildcards, so "ros bi" turns into like '%ROS%BI%' and matches any
-                ' value containing ROS followed later by BI.
-                ds.RowFilter = cOtherFilters + " and " + String.Format(Me.cField.Trim.ToUpper + " like '%{0}%'", cSearch.Replace("'", "''").Replace(" ", "%").Trim.ToUpper)
+                ' Each space-separated word becomes its own like clause, so "ros bi" matches any
+                ' value containing both ROS and BI.
+                ds.RowFilter = cOtherFilters + " and " + BuildSearchFilter(cSearch)
             Else
-                ds.RowFilter = String.Format(Me.cField.Trim.ToUpper + " like '%{0}%'", cSearch.Replace("'", "''").Replace(" ", "%").Trim.ToUpper)
+                ds.RowFilter = BuildSearchFilter(cSearch)
             End If
         Else
             If cOtherFilters <> "" Then
@@ -177,6 +177,27 @@ Public Class frmEditFornitoriAbitualiFilter
             End If
         Next
     End Sub
+
+    Private Function BuildSearchFilter(ByVal cSearch As String) As String
+        Dim cResult As String = ""
+        For Each cWord As String In cSearch.Trim.ToUpper.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
+            Dim cEscaped As String = ""
+            For Each ch As Char In cWord
+                If ch = "*"c OrElse ch = "%"c OrElse ch = "["c OrElse ch = "]"c Then
+                    cEscaped += "[" + ch.ToString + "]"
+                Else
+                    cEscaped += ch.ToString
+                End If
+            Next
+            Dim cClause As String = Me.cField.Trim.ToUpper + " like '%" + cEscaped.Replace("'", "''") + "%'"
+            If cResult = "" Then
+                cResult = cClause
+            Else
+                cResult += " and " + cClause
+            End If
+        Next
+        Return cResult
+    End Function
 
     ''' <summary>
     ''' Evento di cambio selezione 
