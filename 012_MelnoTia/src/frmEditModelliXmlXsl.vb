@@ -42,8 +42,8 @@ Public Class frmEditModelliXmlXsl
             ' With no resolver, loading never fetches external DTDs or entities.
             DocXml.XmlResolver = Nothing
             ' Whitespace-only or empty input falls back to the model's own XML. Input that is
-            ' missing or invalid, or has no evo_root, leaves the tree empty, because the exception
-            ' is swallowed.
+            ' missing or invalid, or has no evo_root, leaves the tree empty and the error is
+            ' shown to the user.
             If cXml.Trim <> "" Then
                 DocXml.LoadXml(cXml)
             Else
@@ -58,7 +58,7 @@ Public Class frmEditModelliXmlXsl
             TreeView.Nodes.Add(oTreeNode)
             TreeView.ExpandAll()
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
     ' Popola il treeview.
@@ -139,7 +139,7 @@ Public Class frmEditModelliXmlXsl
                 AddHandler oEditorTabella.TableChanged, AddressOf Me.CaptureTableChanged
 
             Catch ex As Exception
-
+                ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             End Try
         ElseIf oNode.Name.StartsWith(TagLabel) OrElse _
                oNode.Name.StartsWith(TagText) Then
@@ -429,7 +429,9 @@ Public Class frmEditModelliXmlXsl
                 End If
                 oRow.ItemArray = Items
             Next
-            Table.Rows(0).ItemArray(Table.Columns.Count - 1) = oColumn.ColumnName
+            If Table.Rows.Count > 0 Then
+                Table.Rows(0).ItemArray(Table.Columns.Count - 1) = oColumn.ColumnName
+            End If
             '
             ' Gestione DataGridView.
             '
