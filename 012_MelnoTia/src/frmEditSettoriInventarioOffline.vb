@@ -357,7 +357,7 @@ Public Class frmEditSettoriInventarioOffline
     Dim nOk As Boolean = True
     ' First pass only checks names against SETTORI_INVENTARIO and inserts nothing, so one existing
     ' duplicate anywhere in the range stops the whole batch before any row is written.
-    For nCont As Integer = nIniziale To nFinale
+    For nCont As Integer = nIniziale To nFinale Step If(Me.numQTA.Value > 1 AndAlso Not Me.radioPARI_DISPARI.Checked, 2, 1)
 
       Dim cSettore As String = Me.txtPrefisso.Text.Trim
       If Me.numQTA.Value > 1 Then
@@ -393,7 +393,7 @@ Public Class frmEditSettoriInventarioOffline
 
       ' Second pass rebuilds each name exactly as the first pass did. Keep the two blocks
       ' identical, or the duplicate check will test different names from the ones inserted.
-      For nCont As Integer = nIniziale To nFinale
+      For nCont As Integer = nIniziale To nFinale Step If(Me.numQTA.Value > 1 AndAlso Not Me.radioPARI_DISPARI.Checked, 2, 1)
 
         Dim cSettore As String = Me.txtPrefisso.Text.Trim
 
@@ -583,7 +583,7 @@ Public Class frmEditSettoriInventarioOffline
 
             If BoxMsgBox.Message("Confermare il font" & Chr(13) & Chr(10) & cTitle & Chr(13) & Chr(10) & cBuffer & "?", MsgBoxStyle.YesNo, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
 
-              nFont = Integer.Parse(cBuffer)
+              nFont = CInt(cBuffer)
               oSizeBack.Width = nFont
               Exit Do
 
@@ -630,7 +630,7 @@ Public Class frmEditSettoriInventarioOffline
             If BoxMsgBox.Message("Confermare la larghezza" & Chr(13) & Chr(10) & cTitle & Chr(13) & Chr(10) & cBuffer & "?", MsgBoxStyle.YesNo, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
 
               lContinua = True
-              nLarghezza = Integer.Parse(cBuffer)
+              nLarghezza = CInt(cBuffer)
               oSizeBack.Width = nLarghezza
               ' Jumps to the height prompt in the same pass. lContinua marks that the width was
               ' confirmed.
@@ -671,7 +671,7 @@ Altezza:
 
               If BoxMsgBox.Message("Confermare l'altezza" & Chr(13) & Chr(10) & cTitle & Chr(13) & Chr(10) & cBuffer & "?", MsgBoxStyle.YesNo, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
 
-                nAltezza = Integer.Parse(cBuffer)
+                nAltezza = CInt(cBuffer)
                 oSizeBack.Height = nAltezza
                 Exit Do
 
@@ -738,20 +738,23 @@ Altezza:
 
       Dim oProcPdf As New Process
       oProcPdf.StartInfo.FileName = cFilePDF
-      oProcPdf.Start()
-      ' The temporary PDF is deleted only after the opened process exits. A failed delete is
-      ' ignored.
-      oProcPdf.WaitForExit()
-      Try
+      ' The temporary PDF is deleted after the opened process exits, when a process was started
+      ' (a viewer already running may still be opening it). A failed delete is ignored.
+      If oProcPdf.Start() Then
+        oProcPdf.WaitForExit()
+        Try
 
-        File.Delete(cFilePDF)
+          File.Delete(cFilePDF)
 
-      Catch ex As Exception
+        Catch ex As Exception
 
-      End Try
+        End Try
+      End If
       oProcPdf.Dispose()
 
     Catch ex As Exception
+
+      BoxMsgBox.Message(ex.Message, MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
 
     End Try
 
