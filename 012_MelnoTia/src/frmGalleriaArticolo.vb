@@ -140,6 +140,7 @@ Public Class frmGalleriaArticolo
         ' The handlers are detached before Clear so that discarded items no longer call back into
         ' the form.
         RemoveHandlerAllItemsImmagine()
+        btnChiudi.Enabled = True
 
         pnlImages.Controls.Clear()
         pnlImages.Location = New Point(0, 0)
@@ -227,6 +228,11 @@ Public Class frmGalleriaArticolo
             Next
 
         Catch ex As Exception
+            ' Chiudi would hand back the half-loaded list; the header's close button leaves
+            ' without it (Cancel), so the caller keeps its images.
+            btnChiudi.Enabled = False
+            ButtonsFormCloseEnabled = True
+            BoxMsgBox.Message(False, ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
 
 
@@ -313,7 +319,7 @@ Public Class frmGalleriaArticolo
                 Dim cFiles As String() = CType(e.Data.GetData(DataFormats.FileDrop), String())
 
                 If System.IO.File.Exists(cFiles(0)) Then
-                    Dim Immagine As Image = Image.FromFile(cFiles(0))
+                    Dim Immagine As Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(cFiles(0))))
 
                     Call AddImageToGallery(Immagine)
                 End If
@@ -344,7 +350,7 @@ Public Class frmGalleriaArticolo
                 Dim cFile As String = CType(ContextMenuStripITEM.Tag, String)
 
                 If File.Exists(cFile) Then
-                    Dim Immagine As Image = Image.FromFile(cFile)
+                    Dim Immagine As Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(cFile)))
 
                     Call AddImageToGallery(Immagine)
                 End If
@@ -362,7 +368,7 @@ Public Class frmGalleriaArticolo
 
                 If File.Exists(cFile) Then
                     If Not ItemSelected Is Nothing Then
-                        ItemSelected.Image = Image.FromFile(cFile)
+                        ItemSelected.Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(cFile)))
                     End If
                 End If
             Catch ex As Exception
@@ -424,7 +430,7 @@ Public Class frmGalleriaArticolo
                     For Each cFile As String In OpenFileDialog.FileNames
                         If System.IO.File.Exists(cFile) Then
                             Try
-                                Dim Immagine As Image = Image.FromFile(cFile)
+                                Dim Immagine As Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(cFile)))
 
                                 Call AddImageToGallery(Immagine)
                             Catch ex As Exception
@@ -436,7 +442,7 @@ Public Class frmGalleriaArticolo
                         Try
                             Dim cFile As String = OpenFileDialog.FileName
                             If System.IO.File.Exists(cFile) Then
-                                Dim Immagine As Image = Image.FromFile(cFile)
+                                Dim Immagine As Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(cFile)))
 
                                 Call AddImageToGallery(Immagine)
                             End If
@@ -452,7 +458,15 @@ Public Class frmGalleriaArticolo
 
     Private Sub btnDEL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDEL.Click
         If Not Me.ItemSelected Is Nothing Then
-            pnlImages.Controls.Remove(Me.ItemSelected)
+            Dim oItemDel As clsImageGalleryItem = Me.ItemSelected
+            RemoveHandlerItemImmagine(oItemDel)
+            pnlImages.Controls.Remove(oItemDel)
+            For Each oItem As clsImageGalleryItem In pnlImages.Controls
+                If oItem.Indice > oItemDel.Indice Then
+                    oItem.Indice -= 1
+                End If
+            Next
+            Me.ItemSelected = Nothing
         End If
     End Sub
 
@@ -473,6 +487,7 @@ Public Class frmGalleriaArticolo
 
                     Me.ItemSelected.Indice = lIndexOld
                     oItem.Indice = lIndexNew
+                    Me.ItemSelected = Me.ItemSelected
 
                     pnlImages.PerformLayout()
 
@@ -499,6 +514,7 @@ Public Class frmGalleriaArticolo
 
                     Me.ItemSelected.Indice = lIndexOld
                     oItem.Indice = lIndexNew
+                    Me.ItemSelected = Me.ItemSelected
 
                     pnlImages.PerformLayout()
 
