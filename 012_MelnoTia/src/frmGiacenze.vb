@@ -42,7 +42,7 @@ Public Class frmGiacenze
                 olstItem = New System.Windows.Forms.ListViewItem(rSet.Fields("idmov").Value.ToString())
 
                 olstSubItem = New System.Windows.Forms.ListViewItem.ListViewSubItem()
-                olstSubItem.Text = Format(rSet.Fields("data_ins").Value, "dd-MM-yyyy hh.mm.ss")
+                olstSubItem.Text = Format(rSet.Fields("data_ins").Value, "dd-MM-yyyy HH.mm.ss")
                 olstItem.SubItems.Add(olstSubItem)
 
                 olstSubItem = New System.Windows.Forms.ListViewItem.ListViewSubItem()
@@ -79,6 +79,7 @@ Public Class frmGiacenze
             rSet.Close()
 
         Catch ex As Exception
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Information, System.Drawing.ContentAlignment.MiddleCenter)
         End Try
 
     End Sub
