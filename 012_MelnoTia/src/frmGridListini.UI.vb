@@ -422,7 +422,7 @@ Partial Public Class frmGridLiistini
         oSB.Append(" order by ")
         oSB.Append(" X.CATEGORIA, ")
         oSB.Append(" X.ARTICOLO, ")
-        oSB.Append(" decode(X.IDANAGRAFICA, 1, 0, 1), ")
+        oSB.Append(" decode(X.IDANAGRAFICA, 0, 0, 1), ")
         oSB.Append(" X.ANAGRAFICA, ")
         oSB.Append(" X.INIZIO_IDPREZZO, ")
         oSB.Append(" X.FINE_IDPREZZO, ")
