@@ -183,8 +183,8 @@ Partial Public Class frmInventario
                             ' A line counts only if it has a numeric article id in characters 0-9,
                             ' "E" at index 10 and a decimal quantity in characters 11-27. The
                             ' quantity is parsed with the current culture. A line shorter than 28
-                            ' characters throws and ends the import at that point.
-                            If Long.TryParse(cRec.Substring(0, 10), nIdArticolo) AndAlso cRec.Substring(10, 1) = "E" AndAlso Decimal.TryParse(cRec.Substring(11, 17), nValore) Then
+                            ' characters is skipped.
+                            If cRec.Length >= 28 AndAlso Long.TryParse(cRec.Substring(0, 10), nIdArticolo) AndAlso cRec.Substring(10, 1) = "E" AndAlso Decimal.TryParse(cRec.Substring(11, 17), nValore) Then
                                 Dim bFound As Boolean = False
                                 For Each row As DataGridViewRow In Me.dgvInventario.Rows
                                     If Not row.Cells(nCorArticolo).Value Is Nothing Then
@@ -240,16 +240,16 @@ Partial Public Class frmInventario
                                     Try
                                         ' These fixed offsets are zero-based. A line too short for
                                         ' any of them throws, and that line's warning is skipped.
-                                        Dim cCodiceArticolo As String = cRec.Substring(27, 30).Trim
-                                        Dim cBarCodeArticolo As String = cRec.Substring(57, 30).Trim
-                                        Dim cBarCodeFornitore As String = cRec.Substring(87, 30).Trim
-                                        Dim cCodiceArticoloFornitore As String = cRec.Substring(117, 30).Trim
-                                        Dim cCodiceArticoloCatalogo As String = cRec.Substring(147, 30).Trim
-                                        Dim cSiglaArticolo As String = cRec.Substring(177, 10).Trim
-                                        Dim cCategoria As String = cRec.Substring(187, 30).Trim
-                                        ' The description runs from offset 212 to the end of the
+                                        Dim cCodiceArticolo As String = cRec.Substring(28, 30).Trim
+                                        Dim cBarCodeArticolo As String = cRec.Substring(58, 30).Trim
+                                        Dim cBarCodeFornitore As String = cRec.Substring(88, 30).Trim
+                                        Dim cCodiceArticoloFornitore As String = cRec.Substring(118, 30).Trim
+                                        Dim cCodiceArticoloCatalogo As String = cRec.Substring(148, 30).Trim
+                                        Dim cSiglaArticolo As String = cRec.Substring(178, 10).Trim
+                                        Dim cCategoria As String = cRec.Substring(188, 30).Trim
+                                        ' The description runs from offset 218 to the end of the
                                         ' line.
-                                        Dim cDescrizione As String = cRec.Substring(212).Trim
+                                        Dim cDescrizione As String = cRec.Substring(218).Trim
                                         ClassiInterfaccia.BoxMsgBox.Message("Articolo non trovato !" & vbNewLine _
                                                                                 & "Codice " & cCodiceArticolo & vbNewLine _
                                                                                 & "BarCode " & cBarCodeArticolo & vbNewLine _
