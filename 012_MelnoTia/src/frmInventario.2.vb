@@ -47,6 +47,7 @@ Partial Public Class frmInventario
                 oClientPc = Nothing
             End If
         Catch ex As Exception
+            oClientPc = Nothing
 
         End Try
 
