@@ -421,6 +421,11 @@ Partial Public Class frmInventario
         Catch ex As Exception
             nImportoLordoArticolo = Decimal.Zero
             nImportoNettoArticolo = Decimal.Zero
+            lValid = False
+            lErrorLoadinArticoli = True
+            btnOK.Enabled = False
+            dgvInventario.Enabled = False
+            ClassiInterfaccia.BoxMsgBox.Message("Attenzione !!! Errore nel caricamento dei costi dell'articolo " & oArticolo.Descr & "." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
 
         ' A zero gross cost also zeroes the net cost, even when the price list had a nonzero net.
