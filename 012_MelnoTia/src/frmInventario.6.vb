@@ -39,8 +39,10 @@ Partial Public Class frmInventario
             oConnection.ExecuteNonQuery(Query, False)
 
             oConnection.EndTransaction()
+            Return True
         Catch ex As Exception
             oConnection.RollBack()
+            Return False
         End Try
     End Function
     ''' <summary>
