@@ -215,20 +215,20 @@ Partial Public Class frmInventario
         txt &= vbCrLf & " SELECT"
         txt &= vbCrLf & " " & IdDoc.ToString & " AS IDINVENTARIO,"
         txt &= vbCrLf & " INV_ARTICOLI.IDARTICOLO,"
-        txt &= vbCrLf & " NVL(SUM(DISTINTA_BASE_ESPANSA.QTA * VENDITE.QTA),0) AS QTA_CONSUMATA "
+        txt &= vbCrLf & " NVL(SUM(DISTINTA_BASE_ESPANSA.QTA * VENDITE.QTA * POWER(10, VENDITE.SCALA_UDM - ARTICOLI.SCALA_UDM)),0) AS QTA_CONSUMATA "
         txt &= vbCrLf & " FROM"
         txt &= vbCrLf & " (SELECT DISTINCT IDINVENTARIO, IDARTICOLO, DATA_INVENTARIO, IDTIP_DOC_INVENTARIO, DATA_INVENTARIO_PRECEDENTE, IDINVENTARIO_PRECEDENTE FROM INV_ARTICOLI WHERE IDINVENTARIO = " & IdDoc.ToString & ") INV_ARTICOLI,"
         txt &= vbCrLf & " DOCUMENTI DOCUMENTI,"
-        txt &= vbCrLf & " VENDITE VENDITE,"
+        txt &= vbCrLf & " VENDITE VENDITE, ARTICOLI,"
         txt &= vbCrLf & " DISTINTA_BASE_ESPANSA"
         txt &= vbCrLf & " WHERE"
         txt &= vbCrLf & " (DOCUMENTI.IDTIP_DOC = 10 OR DOCUMENTI.IDTIP_DOC = 2)"
         txt &= vbCrLf & " AND"
         txt &= vbCrLf & " DOCUMENTI.DATA_INS >= INV_ARTICOLI.DATA_INVENTARIO_PRECEDENTE"
         txt &= vbCrLf & " AND"
-        ' The upper bound is inclusive here, while the movement queries use a strict bound. A
-        ' document inserted exactly at this count's time is counted.
-        txt &= vbCrLf & " DOCUMENTI.DATA_INS <= INV_ARTICOLI.DATA_INVENTARIO"
+        ' The upper bound is strict, as in the movement queries. A document inserted exactly
+        ' at this count's time is left for the next count.
+        txt &= vbCrLf & " DOCUMENTI.DATA_INS < INV_ARTICOLI.DATA_INVENTARIO"
         ' With flagScaricoImmediato set, the state filters are left out, so lines and
         ' documents of any IDSTATO are counted.
         If Not flagScaricoImmediato Then
@@ -240,7 +240,7 @@ Partial Public Class frmInventario
         txt &= vbCrLf & " AND"
         txt &= vbCrLf & " VENDITE.IDDOC = DOCUMENTI.IDDOC"
         txt &= vbCrLf & " AND"
-        txt &= vbCrLf & " VENDITE.IDARTICOLO = DISTINTA_BASE_ESPANSA.IDARTICOLO_PADRE"
+        txt &= vbCrLf & " VENDITE.IDARTICOLO = DISTINTA_BASE_ESPANSA.IDARTICOLO_PADRE AND VENDITE.IDARTICOLO = ARTICOLI.IDARTICOLO"
         txt &= vbCrLf & " AND"
         ' A bill-of-materials row applies only if the sale line's own DATA_INS falls in its
         ' validity range; a null FINE_VALIDITA leaves the range open. Any change here must be
@@ -295,7 +295,7 @@ Partial Public Class frmInventario
         txt &= vbCrLf & " AND"
         txt &= vbCrLf & " DOCUMENTI.DATA_INS >= INV_ARTICOLI.DATA_INVENTARIO_PRECEDENTE"
         txt &= vbCrLf & " AND"
-        txt &= vbCrLf & " DOCUMENTI.DATA_INS <= INV_ARTICOLI.DATA_INVENTARIO"
+        txt &= vbCrLf & " DOCUMENTI.DATA_INS < INV_ARTICOLI.DATA_INVENTARIO"
         If Not flagScaricoImmediato Then
             txt &= vbCrLf & " AND"
             txt &= vbCrLf & " VENDITE.IDSTATO = 0"
