@@ -121,13 +121,17 @@ Partial Public Class frmInventario
                                 ' Each scan adds one to the counted stock. For example, COSTO_NEW
                                 ' 2.50 and a new count of 4 give TOT_LORDO 10.00.
                                 .Cells(GetColumnIndex("GIACENZA_NEW")).Value += 1
+                                .Cells(GetColumnIndex("QTA_MOV")).Value = Math.Abs(.Cells(GetColumnIndex("GIACENZA")).Value - .Cells(GetColumnIndex("GIACENZA_NEW")).Value)
                                 Try
                                     .Cells(GetColumnIndex("TOT_LORDO")).Value = .Cells(GetColumnIndex("COSTO_NEW")).Value * .Cells(GetColumnIndex("GIACENZA_NEW")).Value
                                     .Cells(GetColumnIndex("TOT_NETTO")).Value = .Cells(GetColumnIndex("IMPONIBILE_NEW")).Value * .Cells(GetColumnIndex("GIACENZA_NEW")).Value
 
+                                    .Cells(GetColumnIndex("TOT_LORDO_DIFF")).Value = .Cells(GetColumnIndex("TOT_LORDO")).Value - .Cells(GetColumnIndex("TOT_LORDO_ATTESO")).Value
+                                    .Cells(GetColumnIndex("TOT_NETTO_DIFF")).Value = .Cells(GetColumnIndex("TOT_NETTO")).Value - .Cells(GetColumnIndex("TOT_NETTO_ATTESO")).Value
                                 Catch ex As Exception
 
                                 End Try
+                                CalcTotaleContato()
                                 RowSelected = dgvInventario.SelectedRows.Item(0)
                                 txtBarCode.Focus()
                                 pctBarCodeFound.Image = ImageListBarCodeSearch.Images(1)
