@@ -793,7 +793,9 @@ Public Class frmLinkFunzioniArticoli
                                     If LinkArticolo(Long.Parse(sIDFunzione)) Then
                                         dgvDati.Rows(oCel.RowIndex).Cells("VAL_IDFUNZIONE_" & sIDFunzione).Value = "SI"
                                     Else
+                                        oCel.Value = dgvDati.Rows(oCel.RowIndex).Cells("VAL_IDFUNZIONE_" & sIDFunzione).Value
                                         CloseEdit()
+                                        ClassiInterfaccia.BoxMsgBox.Message("Errore durante il collegamento dell'articolo.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
                                     End If
                                 ElseIf cmbMod.SelectedItem.ToString = "NO" Then
                                     If UnlinkArticolo(Long.Parse(sIDFunzione)) Then
