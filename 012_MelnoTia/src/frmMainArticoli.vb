@@ -150,7 +150,9 @@ Public Class frmMainArticoli
 #Region " WEB UPDATE "
     Private Sub CaptureAggiornamentoWebClicked(ByVal oUsrListaArticoli As usrListaArticoli)
         If CheckAskWebUpdate() Then
-            ExecuteWebUpdate()
+            If Not ExecuteWebUpdate() Then
+                BoxMsgBox.Message("Aggiornamento web non eseguito.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
+            End If
         End If
     End Sub
     Private Function CheckAskWebUpdate() As Boolean
@@ -299,17 +301,19 @@ Public Class frmMainArticoli
     End Sub
     Private Sub CaptureListiniPeriodoClicked(ByVal oUsrListaArticoli As usrListaArticoli)
         ' Time-based prices need a clicked article (IdArticoloClick above 0). Errors from the
-        ' editor are swallowed.
+        ' editor are shown to the user.
         If IsEditArticoliEnabled() AndAlso oUsrListaArticoli.IdArticoloClick > 0 Then
+            Dim oFrmPeriodi As libMultiCalendLISTINO.frmEditPrezziArticolo = Nothing
             Try
 
-                Dim oFrmPeriodi As New libMultiCalendLISTINO.frmEditPrezziArticolo(oConnection, oUsrListaArticoli.IdArticoloClick)
+                oFrmPeriodi = New libMultiCalendLISTINO.frmEditPrezziArticolo(oConnection, oUsrListaArticoli.IdArticoloClick)
                 oFrmPeriodi.TopMost = True
                 oFrmPeriodi.ShowDialog()
                 oFrmPeriodi.Close()
                 oFrmPeriodi.Dispose()
             Catch ex As Exception
-
+                If Not oFrmPeriodi Is Nothing AndAlso Not oFrmPeriodi.IsDisposed Then oFrmPeriodi.Dispose()
+                BoxMsgBox.Message(ex.Message, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
             End Try
         End If
     End Sub
@@ -470,7 +474,7 @@ Public Class frmMainArticoli
                         oComboLinkScontoArticolo.SelectedItem = Nothing
                     End If
                     Dim oRect As Rectangle = oFrmArticoliSconti.UsrSearchArticoloComponent.CurrentCell.DataGridView.GetCellDisplayRectangle(oFrmArticoliSconti.UsrSearchArticoloComponent.CurrentCell.ColumnIndex, oFrmArticoliSconti.UsrSearchArticoloComponent.CurrentCell.RowIndex, False)
-                    oComboLinkScontoArticolo.Location = oFrmArticoliSconti.UsrSearchArticoloComponent.CurrentCell.DataGridView.PointToScreen(oRect.Location)
+                    oComboLinkScontoArticolo.Location = oFrmArticoliSconti.PointToClient(oFrmArticoliSconti.UsrSearchArticoloComponent.CurrentCell.DataGridView.PointToScreen(oRect.Location))
                     ' The combo takes the size of the current cell's display rectangle.
                     oComboLinkScontoArticolo.Size = oRect.Size
                     oComboLinkScontoArticolo.Visible = True
@@ -502,6 +506,7 @@ Public Class frmMainArticoli
             Dim IdArticolo As Long = 0
             Dim IdSconto As Long = 0
             Dim ListToSave As New Dictionary(Of Long, Dictionary(Of Long, Decimal))
+            Dim oOldValues As New List(Of KeyValuePair(Of usrSearchArticolo.clsItemColonna, Object))
             Dim Art As DictionaryEntry
 
             ' IdArtsSelected is keyed by article id. Each value is a SortedList of clsItemColonna,
@@ -524,7 +529,8 @@ Public Class frmMainArticoli
                         IdSconto = Long.Parse(oItemColonna.Nome.Replace("DES_SCONTO_", ""))
 
                         ' Grid cells take the new text while the list is built, before the
-                        ' database is written.
+                        ' database is written, and get their previous text back on rollback.
+                        oOldValues.Add(New KeyValuePair(Of usrSearchArticolo.clsItemColonna, Object)(oItemColonna, oItemColonna.Cell.Value))
                         oItemColonna.Cell.Value = cValue
 
                         ' If the same discount column appears twice in one article's selection,
@@ -655,6 +661,9 @@ Public Class frmMainArticoli
                         oConnection.EndTransaction()
                     Else
                         oConnection.RollBack()
+                        For nOld As Integer = oOldValues.Count - 1 To 0 Step -1
+                            oOldValues(nOld).Key.Cell.Value = oOldValues(nOld).Value
+                        Next
                     End If
                 End Try
             End If
@@ -871,6 +880,7 @@ Public Class frmMainArticoli
                 oFrmBase.ButtonsFormEnabled = False
                 oFrmBase.StartPosition = FormStartPosition.Manual
                 oFrmBase.Location = New Point(0, 0)
+                Dim oFrm__ As frmEditArticolo = Nothing
                 ' An exception for one combination is swallowed and the loop moves on. Finally
                 ' always closes and disposes the combination window.
                 Try
@@ -935,7 +945,7 @@ Public Class frmMainArticoli
 
 
                     Dim IdCat As Long = UsrListaArticoli.IdCategoriaSelected
-                    Dim oFrm__ As New frmEditArticolo(0, oConnection)
+                    oFrm__ = New frmEditArticolo(0, oConnection)
                     oFrm__.FornitoreProposto = oFornitoreProposto
                     oFrm__.CostoLordoProposto = nCostoLordoProposto
                     Dim oListPropertys As New SortedList
@@ -987,6 +997,7 @@ Public Class frmMainArticoli
                 Catch ex As Exception
 
                 Finally
+                    If Not oFrm__ Is Nothing AndAlso Not oFrm__.IsDisposed Then oFrm__.Dispose()
                     oFrmBase.Close()
                     oFrmBase.Dispose()
                 End Try
@@ -1017,6 +1028,8 @@ Public Class frmMainArticoli
                 If oFrm.ShowDialog = Windows.Forms.DialogResult.OK Then
                     UsrListaArticoli.LoadArticoli("", IdArticolo, False)
                 End If
+                oFrm.Close()
+                oFrm.Dispose()
             Else
                 DuplicaArticoloProprieta(IdArticolo)
             End If
@@ -1196,7 +1209,7 @@ Public Class frmMainArticoli
 
             oListMenu.Add(New frmBoxMenu.BoxMsgBoxOptionMenu("Associazione Articoli e Scontrini di cortesia", "LINK"))
             oListMenu.Add(New frmBoxMenu.BoxMsgBoxOptionMenu("Codifica Scontrini di cortesia", "CODE"))
-            oListMenu.Add(New frmBoxMenu.BoxMsgBoxOptionMenu("Chiudi", "CODE"))
+            oListMenu.Add(New frmBoxMenu.BoxMsgBoxOptionMenu("Chiudi", "EXIT"))
 
             Dim oMenuF As New frmBoxMenu
             Dim nKeyChoice As String = oMenuF.MsgBoxMenu(True, "Scontrini di cortesia", "Menu:", oListMenu, True, Nothing, Nothing)
@@ -1318,8 +1331,9 @@ Public Class frmMainArticoli
                     Dim oFrmBarAttivita As New frmProgressBar
                     oFrmBarAttivita.MaxValue = oTable.Rows.Count
                     oFrmBarAttivita.Value = 0
-                    ' No transaction is opened here. Rows written before an exception stay
-                    ' written, and the remaining rows are skipped without a message.
+                    ' All rows are written in one transaction. An exception rolls back every
+                    ' row and is reported to the user.
+                    oConnection.BeginTransaction()
                     Try
                         Dim oParam As clsParameters = Nothing
                         For Each oRow As DataRow In oTable.Rows
@@ -1351,8 +1365,10 @@ Public Class frmMainArticoli
                             Next
 
                         Next
+                        oConnection.EndTransaction()
                     Catch ex As Exception
-
+                        oConnection.RollBack()
+                        BoxMsgBox.Message(ex.Message, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
                     End Try
                     oFrmBarAttivita.Close()
                     oFrmBarAttivita.Dispose()
@@ -1524,6 +1540,7 @@ Public Class frmMainArticoli
                                 oConnection.EndTransaction()
                             Catch ex As Exception
                                 oConnection.RollBack()
+                                BoxMsgBox.Message("Variante " & IdArt.ToString & ": " & ex.Message, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
                             End Try
                         Next
 
