@@ -21,9 +21,9 @@ Public Class frmModArticoliVariantiVendita
     Private Sub InitFormModArtVariantiVendita()
         Dim sSql As String = ""
         Dim oRs As IRecordSet = Nothing
-        Dim QtaMin As Long = 0
-        Dim QtaMax As Long = 0
-        ' nvl turns a null quantity into 0, so the CLng conversions below never see a null field.
+        Dim QtaMin As Decimal = 0
+        Dim QtaMax As Decimal = 0
+        ' nvl turns a null quantity into 0, so the CDec conversions below never see a null field.
         sSql = "select nvl(qta_minima,0) as qta_minima, nvl(qta_massima,0) as qta_massima from MOD_ARTICOLO_VARIANTI_VENDITA where "
         ' The category takes precedence: when IdCategoria is above 0 the article id is ignored in
         ' the filter.
@@ -32,8 +32,8 @@ Public Class frmModArticoliVariantiVendita
         oRs = oConnection.ExecuteQuery(sSql)
         ' With no matching row both spinners start at 0.
         If Not oRs.EOF Then
-            QtaMin = CLng(oRs.Fields("qta_minima").Value)
-            QtaMax = CLng(oRs.Fields("qta_massima").Value)
+            QtaMin = CDec(oRs.Fields("qta_minima").Value)
+            QtaMax = CDec(oRs.Fields("qta_massima").Value)
         End If
         oRs.Close()
         ' NumericUpDown throws if the stored value lies outside its Minimum and Maximum.
@@ -93,7 +93,7 @@ Public Class frmModArticoliVariantiVendita
             ' dialog.
             Me.DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
-
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 End Class
