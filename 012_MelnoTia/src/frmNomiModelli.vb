@@ -129,7 +129,7 @@ Public Class frmNomiModelli
 
             oRs.Close()
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, System.Drawing.ContentAlignment.MiddleCenter)
         End Try
 
 
@@ -265,6 +265,7 @@ Public Class frmNomiModelli
             ' Any failure, whether in the check or the write, returns False. The caller then keeps
             ' the edit flags and does not reload the grid.
             ret = False
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, System.Drawing.ContentAlignment.MiddleCenter)
 
         End Try
         Return ret
