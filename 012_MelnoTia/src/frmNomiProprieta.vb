@@ -944,12 +944,13 @@ Public Class frmNomiProprieta
             End If
 
         Catch ex As Exception
-
+            bOk = False
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
         End Try
 
 
-        ' bOk is False only after a failed check. An exception in the write leaves it True, so the
-        ' editor is still reset and the grid reloaded.
+        ' bOk is False after a failed check or an exception, so the editor then keeps its
+        ' content and the grid is not reloaded.
         If bOk Then
             Call Me.EditValoriReset()
             Call Me.LoadGridValori()
