@@ -18,8 +18,8 @@ Public Class frmSelectFilialiArticolo
     Private Sub InitFiliali()
         Me.chkFiliali.Items.Clear()
 
-        ' Any exception is swallowed, leaving only the rows added before it; the dialog still
-        ' opens.
+        ' On any exception the list is emptied, the error is shown and confirming is disabled;
+        ' the dialog still opens.
         Try
             Dim Qry As String = "select a.idanagrafica, a.descr from anagrafica a, categoria_anagrafica ca " & _
                                 "where a.idanagrafica_superiore = 1 and ca.tipo_anagrafica = 'AZ' " & _
@@ -42,7 +42,9 @@ Public Class frmSelectFilialiArticolo
             rs.Close()
 
         Catch ex As Exception
-
+            Me.chkFiliali.Items.Clear()
+            Me.btnOK.Enabled = False
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
         End Try
 
     End Sub
