@@ -38,6 +38,7 @@ Public Class frmSelectTipoListino
             oRsTL.Close()
         Catch ex As Exception
             'Errore caricamento listini
+            BoxMsgBox.Message("Errore caricamento listini: " & ex.Message, MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
         End Try
         ' This runs after the Catch too, so buttons added before a query error still respond to
         ' clicks.
