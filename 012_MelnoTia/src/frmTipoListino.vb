@@ -143,7 +143,9 @@ Public Class frmTipoListino
             ' the list is reloaded.
             IdTipoListinoSelected = -1
         Catch ex As Exception
-
+            dgvTIPO_LISTINO.DataSource = Nothing
+            oRSTipoListino = Nothing
+            Message("Errore durante il caricamento dei tipi listino.", MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
@@ -299,7 +301,9 @@ Public Class frmTipoListino
 
                 dgvFASCE.Refresh()
             Catch ex As Exception
-
+                Message("Errore durante il caricamento delle fasce orarie.", MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+                IdTipoListinoSelected = -1
+                Exit Sub
             End Try
         End If
         EnableDisableFasce(True)
@@ -310,7 +314,7 @@ Public Class frmTipoListino
     End Sub
 
     Private Function GetIdTipoListinoByRow() As Long
-        Dim oId As Long = 0
+        Dim oId As Long = -1
         Try
             If dgvTIPO_LISTINO.SelectedRows.Count > 0 Then
                 ' Cell 0 is the hidden IDTIPO_LISTINO column. If reading it fails, the result is
@@ -539,6 +543,7 @@ Public Class frmTipoListino
                 End If
             Catch ex As Exception
                 Connection.RollBack()
+                bOK = False
             End Try
 
             If bOK Then
@@ -953,7 +958,7 @@ Public Class frmTipoListino
                 ' stamping fine_validita, and the grid rows are then inserted again as the new
                 ' active set. A day left at DescFasciaUndefined gets no row, and the load query
                 ' shows it again as undefined.
-                Sql = "update listino_fasce set fine_validita = sysdate where idtipo_listino = " & IdTipoListinoSelected.ToString()
+                Sql = "update listino_fasce set fine_validita = sysdate where idtipo_listino = " & IdTipoListinoSelected.ToString() & " and fine_validita is null"
                 Connection.ExecuteNonQuery(Sql, False)
 
                 For Each row As DataGridViewRow In dgvFASCE.Rows
@@ -988,7 +993,7 @@ Public Class frmTipoListino
 
                 If bOK Then
                     Connection.EndTransaction()
-                    Message("Salvataggio terminato con successo!", MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+                    Message("Salvataggio terminato con successo!", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
                 Else
                     Connection.RollBack()
                     Message("Salvataggio terminato con errori!", MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
