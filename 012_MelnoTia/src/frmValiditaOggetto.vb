@@ -6,6 +6,7 @@ Public Class frmValiditaOggetto
     Private lAssign As Boolean = True
     Private lStopSimulazioneFutura As Boolean = False
     Private dGiornoValido As Date = Now
+    Private ReadOnly oLockValidita As New Object
 
     ''' <summary>
     ''' The controls are loaded only once the form is shown. This is also the point where lAssign
@@ -239,6 +240,7 @@ Public Class frmValiditaOggetto
     ''' </summary>
     Private Sub AssignValidita()
         If Not lAssign Then
+            SyncLock oLockValidita
             ' A picker left at its MinDate or MaxDate is stored as an open bound (Date.MinValue or
             ' Date.MaxValue.Date), not as that calendar date.
             oValidita.InizioPeriodo = IIf(dtINIZIO_PERIODO.Value.Date = dtINIZIO_PERIODO.MinDate.Date, Date.MinValue, dtINIZIO_PERIODO.Value.Date)
@@ -329,6 +331,7 @@ Public Class frmValiditaOggetto
 
             oValidita.FasciaOrariaInizio = dtOreIni.Value
             oValidita.FasciaOrariaFine = dtOreFin.Value
+            End SyncLock
 
             AssignDesc()
 
@@ -536,7 +539,11 @@ Public Class frmValiditaOggetto
             ' Stops 100 days short of Date.MaxValue so the AddDays(1) below can never go past the
             ' largest date, which would throw. Otherwise the loop runs until the stop flag is set.
             Do While Not lStopSimulazioneFutura AndAlso dCurrentDate < Date.MaxValue.AddDays(-100)
-                If oValidita.Valido(dCurrentDate) Then
+                Dim lValido As Boolean
+                SyncLock oLockValidita
+                    lValido = oValidita.Valido(dCurrentDate)
+                End SyncLock
+                If lValido Then
                     dGiornoValido = dCurrentDate
                     AddGiornoValido()
                 End If
