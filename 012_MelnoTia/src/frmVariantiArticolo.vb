@@ -254,11 +254,13 @@ Public Class frmVariantiArticolo
     Private Sub btnEXIT_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEXIT.Click
 
         If IsLinkedToCategoria Then
-            Dim oFrmWait As New ClassiInterfaccia.frmWaitMessage
-            oFrmWait.Show()
-            CategoriaLinked.SaveVarianti()
-            oFrmWait.Close()
-            oFrmWait.Dispose()
+            If Not CategoriaLinked Is Nothing Then
+                Dim oFrmWait As New ClassiInterfaccia.frmWaitMessage
+                oFrmWait.Show()
+                CategoriaLinked.SaveVarianti()
+                oFrmWait.Close()
+                oFrmWait.Dispose()
+            End If
         Else
             If Not ArticoloLink Is Nothing Then
                 ArticoloLink.SaveVarianti(oConnection)
@@ -366,7 +368,7 @@ Public Class frmVariantiArticolo
 
                 For Each oItem In cnt
 
-                    If oItem.TypeOfItem = clsNodeListViewItem.DefTypeOfItem.Articolo Then
+                    If oItem.TypeOfItem = clsNodeListViewItem.DefTypeOfItem.Articolo AndAlso CanInsertVariante(oItem.Articolo.IdArticolo) Then
                         Dim oArt As New clsArticolo(oItem.Articolo.IdArticolo, oConnection)
                         Dim oVariante As clsVarianteArticolo
 
@@ -444,7 +446,9 @@ Public Class frmVariantiArticolo
             End If
 
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, _
+                                                MsgBoxStyle.Critical, _
+                                                ContentAlignment.MiddleCenter)
         End Try
     End Sub
     Private Sub lstPLUS_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
