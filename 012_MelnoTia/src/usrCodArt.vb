@@ -196,6 +196,8 @@ Partial Public Class usrCodArt
         ' ignores a null selection.
         cmdTipoCodice.SelectedItem = Nothing
         lTipoCodiceLoaded = False
+        cActualCodice = ""
+        cActualCodicePfx = ""
         If Me.IdArticolo > 0 Then 'articolo già censito
             If lLoading Then
                 cmdTipoCodice.Enabled = False
@@ -205,9 +207,8 @@ Partial Public Class usrCodArt
             If cCodice.Trim <> "" Then ' gestione tipo codice
                 txtContatore.Text = cCodice
                 Dim nLunghezzaPiuLunga As Long = 0
-                ' The loop stops at the first item whose code starts the stored code. Items
-                ' come in DESCR order from InitTipoCodice, so with overlapping prefixes that
-                ' order decides the match.
+                ' The loop keeps the item with the longest code that starts the stored code,
+                ' whatever the DESCR order from InitTipoCodice.
                 For Each oItem As clsItemDropDown In cmdTipoCodice.Items
                     If cCodice.StartsWith(oItem.Codice) AndAlso nLunghezzaPiuLunga < oItem.Codice.Length Then
                         nLunghezzaPiuLunga = oItem.Codice.Length
@@ -215,7 +216,6 @@ Partial Public Class usrCodArt
                         cActualCodicePfx = oItem.Codice
                         cmdTipoCodice.SelectedItem = oItem
                         lTipoCodiceLoaded = True
-                        Exit For
                     End If
                 Next
                 ' Each item is tested against the category type and then the default type, so
@@ -405,6 +405,7 @@ Partial Public Class usrCodArt
                 Dim cQry As String = "delete from CODART_CONTATORI where CODICE = :pCODICE"
                 Connection.ExecuteNonQuery(cQry, New clsParameters(":pCODICE", cCodice), True)
             Next
+            InitTipoCodice()
         End If
     End Sub
 
@@ -480,6 +481,8 @@ Partial Public Class usrCodArt
                     oParameters.Add(":pLUNGHEZZA", nLunghezza)
                     Connection.ExecuteNonQuery(cQry, oParameters, True)
                 Catch ex As Exception
+                    ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
+                    Exit Sub
                 End Try
             Else
                 ' CODICE is the key. Changing the code text while editing targets the row with
