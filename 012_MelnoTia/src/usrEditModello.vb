@@ -809,7 +809,7 @@ Public Class usrEditModello
                         Dim uslWrk As usrEditValoreProprieta = CType(oItemCtrCellaC.CellValue, usrEditValoreProprieta)
                         Dim oNomeProprieta As ClassiArticolo.ClassiArticoli.clsNomeProprietaBase = CType(uslWrk.Proprieta.NomeProprieta, ClassiArticolo.ClassiArticoli.clsNomeProprietaBase)
 
-                        oModello.NomiProprieta.Add(oNomeProprieta)
+                        oModello.NomiProprieta.Add(oNomeProprieta, oNomeProprieta.IdProprieta.ToString)
                         oModello.TabsProprieta.Add(New ClassiArticolo.ClassiArticoli.clsCellProprieta(oItemCtrCellaC.MinRow, oItemCtrCellaC.MinCol, oItemCtrCellaC.RowSpan, oItemCtrCellaC.ColSpan, oNomeProprieta.IdProprieta, uslWrk.FlowDirection))
                         oCollNomiGia.Add(oNomeProprieta.IdProprieta, oNomeProprieta.IdProprieta)
                         Exit For
