@@ -106,7 +106,8 @@ Public Class usrEditValoreProprieta
         Dim SizeDesc As Size
         SizeDesc = lblDescrizione.Size
         Try
-            With lblDescrizione.CreateGraphics
+            Using gDesc As Graphics = lblDescrizione.CreateGraphics
+            With gDesc
                 Dim fmt As New StringFormat
                 Dim sw As Integer
                 ' ContentAlignment values are single bits (TopLeft = 1 up to BottomRight = 1024),
@@ -121,6 +122,7 @@ Public Class usrEditValoreProprieta
                 ' measured with the control's Font, inside the control's current size.
                 SizeDesc = .MeasureString(lblDescrizione.Text & "00", Font, z, fmt).ToSize
             End With
+            End Using
         Catch ex As Exception
             SizeDesc = lblDescrizione.Size
         End Try
@@ -267,6 +269,7 @@ Public Class usrEditValoreProprieta
         nScreenControl.Proprieta = Proprieta
         nImage = New Bitmap(nScreenControl.Width, nScreenControl.Height)
         nScreenControl.DrawToBitmap(nImage, nScreenControl.ClientRectangle)
+        nScreenControl.Dispose()
 
         Return nImage
     End Function
@@ -320,7 +323,7 @@ Public Class usrEditValoreProprieta
                         txtNumero.Visible = True
                         txtNumero.Mask = "###,###,##0"
                         If oProprieta.Value IsNot Nothing AndAlso IsNumeric(oProprieta.Value) Then
-                            txtNumero.Number = CDec(Long.Parse(oProprieta.Value))
+                            txtNumero.Number = CDec(CLng(oProprieta.Value))
                         Else
                             txtNumero.Number = 0
                         End If
