@@ -33,6 +33,13 @@ Public Class usrKeyT9
 
     End Sub
 
+    Private mOwnFont As Font
+    Private Sub SetOwnFont(ByVal f As Font)
+        txtValue.Font = f
+        If mOwnFont IsNot Nothing Then mOwnFont.Dispose()
+        mOwnFont = f
+    End Sub
+
     ''' <summary>
     ''' Fits the text to the box by changing the font size one point at a time. It shrinks to no
     ''' less than 8 pt and grows to no more than 72 pt. Measuring errors are swallowed, so
@@ -41,23 +48,22 @@ Public Class usrKeyT9
     Private Sub CaptureTextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             Try
-                Dim G As Drawing.Graphics
-                G = txtValue.CreateGraphics
+                Using G As Drawing.Graphics = txtValue.CreateGraphics
                 Dim sz As Drawing.Size = G.MeasureString(txtValue.Text, txtValue.Font).ToSize
                 If sz.Width > txtValue.ClientSize.Width OrElse sz.Height > txtValue.ClientSize.Height Then
                     Do Until (Not (txtValue.Font.Size > 8)) OrElse sz.Width <= txtValue.ClientSize.Width AndAlso sz.Height <= txtValue.ClientSize.Height
-                        txtValue.Font = New Font(txtValue.Font.FontFamily, txtValue.Font.Size - 1, txtValue.Font.Style)
+                        SetOwnFont(New Font(txtValue.Font.FontFamily, txtValue.Font.Size - 1, txtValue.Font.Style))
                         sz = G.MeasureString(txtValue.Text, txtValue.Font).ToSize
                     Loop
                 ElseIf txtValue.Font.Size < 72 AndAlso sz.Width < txtValue.ClientSize.Width AndAlso sz.Height < txtValue.ClientSize.Height Then
                     ' Growth stops at the first size where either the width or the height reaches
                     ' the client area.
                     Do While txtValue.Font.Size < 72 AndAlso (sz.Width < txtValue.ClientSize.Width AndAlso sz.Height < txtValue.ClientSize.Height)
-                        txtValue.Font = New Font(txtValue.Font.FontFamily, txtValue.Font.Size + 1, txtValue.Font.Style)
+                        SetOwnFont(New Font(txtValue.Font.FontFamily, txtValue.Font.Size + 1, txtValue.Font.Style))
                         sz = G.MeasureString(txtValue.Text, txtValue.Font).ToSize
                     Loop
                 End If
-                G.Dispose()
+                End Using
             Catch ex As Exception
             End Try
         Catch ex As Exception
