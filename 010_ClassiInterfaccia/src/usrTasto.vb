@@ -307,8 +307,8 @@ Public Class usrTasto
         ' percentage and drawn at (6, 6) instead of centred. Example with a 32x22 panel and a
         ' 64x16 image: nPerc = 3200 / 64 = 50, so it is drawn 32x8.
         If oSizeImage.Width <= PanelButton.Width And oSizeImage.Height <= PanelButton.Height Then
-          nX = (PanelButton.Width - oSizeImage.Width) / 2
-          nY = (PanelButton.Height - oSizeImage.Height) / 2
+          nX = PanelButton.Left + (PanelButton.Width - oSizeImage.Width) / 2
+          nY = PanelButton.Top + (PanelButton.Height - oSizeImage.Height) / 2
           nWidth = oSizeImage.Width
           nHeight = oSizeImage.Height
         ElseIf oSizeImage.Width > PanelButton.Width Or oSizeImage.Height > PanelButton.Height Then
@@ -340,7 +340,9 @@ Public Class usrTasto
       ' the side panels.
       Dim x As Single = PanelButton.Left + (PanelButton.Width - oSize.Width) / 2
       Dim y As Single = PanelButton.Top + (PanelButton.Height - oSize.Height) / 2
-            e.Graphics.DrawString(cValueText, Me.Font, New SolidBrush(oForeColorText), New PointF(x, y))
+            Using oBrushText As New SolidBrush(oForeColorText)
+                e.Graphics.DrawString(cValueText, Me.Font, oBrushText, New PointF(x, y))
+            End Using
 
       ' The small secondary label appears only when the secondary character differs from the main
       ' one, ignoring case and surrounding spaces, or when ValueChar is exactly "SYMBOL" in
@@ -348,12 +350,13 @@ Public Class usrTasto
       If cValue.Trim.ToUpper <> cValue2.Trim.ToUpper OrElse cValue = "SYMBOL" Then
         ' Two points smaller than the control font, so with the default Tahoma 6.75 it is 4.75; a
         ' control font of 2 points or less makes the Font constructor throw.
-        Dim oFont2 As Font = New Font(Me.Font.FontFamily, Me.Font.Size - 2, FontStyle.Regular)
+        Using oFont2 As Font = New Font(Me.Font.FontFamily, Me.Font.Size - 2, FontStyle.Regular)
         oSize = e.Graphics.MeasureString(cValueText2, oFont2).ToSize
         ' Top-right corner, 3 pixels from the right edge and 2 from the top of PanelButton.
         x = PanelButton.Right - oSize.Width - 3
         y = PanelButton.Top + 2
-                e.Graphics.DrawString(cValueText2, oFont2, New SolidBrush(Color.LightGray), New PointF(x, y))
+                e.Graphics.DrawString(cValueText2, oFont2, Brushes.LightGray, New PointF(x, y))
+        End Using
       End If
 
       ' Drawn last so the hover outline sits on top of the labels.
