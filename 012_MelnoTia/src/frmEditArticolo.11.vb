@@ -118,6 +118,7 @@ Partial Public Class frmEditArticolo
             If rectGradient.Height <= 0 Then rectGradient.Height = 1
             LinearGrBru = New LinearGradientBrush(rectGradient, colGrad1Begin, colGrad1End, LinearGradientMode.Vertical)
             pevent.Graphics.FillRectangle(LinearGrBru, rectGradient)
+            LinearGrBru.Dispose()
 
             If Not lPressed Then
 
@@ -149,52 +150,56 @@ Partial Public Class frmEditArticolo
             If rectGradient.Height <= 0 Then rectGradient.Height = 1
             LinearGrBru = New LinearGradientBrush(rectGradient, colGrad2Begin, colGrad2End, LinearGradientMode.Vertical)
             pevent.Graphics.FillRectangle(LinearGrBru, rectGradient)
+            LinearGrBru.Dispose()
 
-            pevent.Graphics.DrawRectangle(New Pen(Color.Black), 0, 0, _clientRectangle.Width, _clientRectangle.Height)
+            pevent.Graphics.DrawRectangle(Pens.Black, 0, 0, _clientRectangle.Width, _clientRectangle.Height)
 
             Dim _SelectedBorderColor As Color = New Color
+            Dim penSelected As Pen
             ' While hot, pressed or last pressed, NoBorder also gets a rectangular frame.
             ' Otherwise only RectangBorder and RoundRect draw one.
             If Me.MyPushButtonState = Windows.Forms.VisualStyles.PushButtonState.Hot Or Me.LastPressed Or Me.MyPushButtonState = Windows.Forms.VisualStyles.PushButtonState.Pressed Then
                 _SelectedBorderColor = Me.BorderColorSelected
+                penSelected = New Pen(_SelectedBorderColor)
 
                 If Me.BorderStyle = clsBoxButton.DefBorderStyle.NoBorder Or Me.BorderStyle = clsBoxButton.DefBorderStyle.RectangBorder Then
 
-                    pevent.Graphics.DrawRectangle(New Pen(_SelectedBorderColor), _clientRectangle)
+                    pevent.Graphics.DrawRectangle(penSelected, _clientRectangle)
 
                 ElseIf Me.BorderStyle = clsBoxButton.DefBorderStyle.RoundRect Then
 
-                    pevent.Graphics.DrawArc(New Pen(_SelectedBorderColor), _clientRectangle.X, _clientRectangle.Y, Radius, Radius, 180, 90)
-                    pevent.Graphics.DrawArc(New Pen(_SelectedBorderColor), _clientRectangle.X, _clientRectangle.Y, Radius, Radius, 180, 90)
-                    pevent.Graphics.DrawLine(New Pen(_SelectedBorderColor), _clientRectangle.X + Radius / 2, _clientRectangle.Y, _clientRectangle.Width - Radius / 2 - 1, _clientRectangle.Y)
-                    pevent.Graphics.DrawArc(New Pen(_SelectedBorderColor), _clientRectangle.Width - Radius - 1, _clientRectangle.Y, Radius, Radius, 0, -90)
-                    pevent.Graphics.DrawLine(New Pen(_SelectedBorderColor), _clientRectangle.Width - 1, _clientRectangle.Y + Radius / 2, _clientRectangle.Width - 1, _clientRectangle.Height - Radius / 2)
-                    pevent.Graphics.DrawArc(New Pen(_SelectedBorderColor), _clientRectangle.X, _clientRectangle.Height - Radius - 1, Radius, Radius, 90, 90)
-                    pevent.Graphics.DrawLine(New Pen(_SelectedBorderColor), _clientRectangle.X + Radius / 2, _clientRectangle.Height - 1, _clientRectangle.Width - Radius / 2 - 1, _clientRectangle.Height - 1)
-                    pevent.Graphics.DrawArc(New Pen(_SelectedBorderColor), _clientRectangle.Width - Radius - 1, _clientRectangle.Height - Radius - 1, Radius, Radius, 0, 90)
-                    pevent.Graphics.DrawLine(New Pen(_SelectedBorderColor), _clientRectangle.X, _clientRectangle.Y + Radius / 2, _clientRectangle.X, _clientRectangle.Height - Radius / 2 - 1)
+                    pevent.Graphics.DrawArc(penSelected, _clientRectangle.X, _clientRectangle.Y, Radius, Radius, 180, 90)
+                    pevent.Graphics.DrawArc(penSelected, _clientRectangle.X, _clientRectangle.Y, Radius, Radius, 180, 90)
+                    pevent.Graphics.DrawLine(penSelected, _clientRectangle.X + Radius / 2, _clientRectangle.Y, _clientRectangle.Width - Radius / 2 - 1, _clientRectangle.Y)
+                    pevent.Graphics.DrawArc(penSelected, _clientRectangle.Width - Radius - 1, _clientRectangle.Y, Radius, Radius, 0, -90)
+                    pevent.Graphics.DrawLine(penSelected, _clientRectangle.Width - 1, _clientRectangle.Y + Radius / 2, _clientRectangle.Width - 1, _clientRectangle.Height - Radius / 2)
+                    pevent.Graphics.DrawArc(penSelected, _clientRectangle.X, _clientRectangle.Height - Radius - 1, Radius, Radius, 90, 90)
+                    pevent.Graphics.DrawLine(penSelected, _clientRectangle.X + Radius / 2, _clientRectangle.Height - 1, _clientRectangle.Width - Radius / 2 - 1, _clientRectangle.Height - 1)
+                    pevent.Graphics.DrawArc(penSelected, _clientRectangle.Width - Radius - 1, _clientRectangle.Height - Radius - 1, Radius, Radius, 0, 90)
+                    pevent.Graphics.DrawLine(penSelected, _clientRectangle.X, _clientRectangle.Y + Radius / 2, _clientRectangle.X, _clientRectangle.Height - Radius / 2 - 1)
 
                 End If
 
             Else
 
                 _SelectedBorderColor = Me.BorderColor
+                penSelected = New Pen(_SelectedBorderColor)
 
                 If Me.BorderStyle = clsBoxButton.DefBorderStyle.RectangBorder Then
 
-                    pevent.Graphics.DrawRectangle(New Pen(_SelectedBorderColor), _clientRectangle)
+                    pevent.Graphics.DrawRectangle(penSelected, _clientRectangle)
 
                 ElseIf Me.BorderStyle = clsBoxButton.DefBorderStyle.RoundRect Then
 
-                    pevent.Graphics.DrawArc(New Pen(_SelectedBorderColor), _clientRectangle.X, _clientRectangle.Y, Radius, Radius, 180, 90)
-                    pevent.Graphics.DrawArc(New Pen(_SelectedBorderColor), _clientRectangle.X, _clientRectangle.Y, Radius, Radius, 180, 90)
-                    pevent.Graphics.DrawLine(New Pen(_SelectedBorderColor), _clientRectangle.X + Radius / 2, _clientRectangle.Y, _clientRectangle.Width - Radius / 2 - 1, _clientRectangle.Y)
-                    pevent.Graphics.DrawArc(New Pen(_SelectedBorderColor), _clientRectangle.Width - Radius - 1, _clientRectangle.Y, Radius, Radius, 0, -90)
-                    pevent.Graphics.DrawLine(New Pen(_SelectedBorderColor), _clientRectangle.Width - 1, _clientRectangle.Y + Radius / 2, _clientRectangle.Width - 1, _clientRectangle.Height - Radius / 2)
-                    pevent.Graphics.DrawArc(New Pen(_SelectedBorderColor), _clientRectangle.X, _clientRectangle.Height - Radius - 1, Radius, Radius, 90, 90)
-                    pevent.Graphics.DrawLine(New Pen(_SelectedBorderColor), _clientRectangle.X + Radius / 2, _clientRectangle.Height - 1, _clientRectangle.Width - Radius / 2 - 1, _clientRectangle.Height - 1)
-                    pevent.Graphics.DrawArc(New Pen(_SelectedBorderColor), _clientRectangle.Width - Radius - 1, _clientRectangle.Height - Radius - 1, Radius, Radius, 0, 90)
-                    pevent.Graphics.DrawLine(New Pen(_SelectedBorderColor), _clientRectangle.X, _clientRectangle.Y + Radius / 2, _clientRectangle.X, _clientRectangle.Height - Radius / 2 - 1)
+                    pevent.Graphics.DrawArc(penSelected, _clientRectangle.X, _clientRectangle.Y, Radius, Radius, 180, 90)
+                    pevent.Graphics.DrawArc(penSelected, _clientRectangle.X, _clientRectangle.Y, Radius, Radius, 180, 90)
+                    pevent.Graphics.DrawLine(penSelected, _clientRectangle.X + Radius / 2, _clientRectangle.Y, _clientRectangle.Width - Radius / 2 - 1, _clientRectangle.Y)
+                    pevent.Graphics.DrawArc(penSelected, _clientRectangle.Width - Radius - 1, _clientRectangle.Y, Radius, Radius, 0, -90)
+                    pevent.Graphics.DrawLine(penSelected, _clientRectangle.Width - 1, _clientRectangle.Y + Radius / 2, _clientRectangle.Width - 1, _clientRectangle.Height - Radius / 2)
+                    pevent.Graphics.DrawArc(penSelected, _clientRectangle.X, _clientRectangle.Height - Radius - 1, Radius, Radius, 90, 90)
+                    pevent.Graphics.DrawLine(penSelected, _clientRectangle.X + Radius / 2, _clientRectangle.Height - 1, _clientRectangle.Width - Radius / 2 - 1, _clientRectangle.Height - 1)
+                    pevent.Graphics.DrawArc(penSelected, _clientRectangle.Width - Radius - 1, _clientRectangle.Height - Radius - 1, Radius, Radius, 0, 90)
+                    pevent.Graphics.DrawLine(penSelected, _clientRectangle.X, _clientRectangle.Y + Radius / 2, _clientRectangle.X, _clientRectangle.Height - Radius / 2 - 1)
 
                 End If
 
@@ -297,7 +302,7 @@ Partial Public Class frmEditArticolo
                 Select Case Me.ImageAlign
 
                     Case ContentAlignment.BottomCenter : p1 = New Point((_clientRectangle.Width - ISDW) / 2, _clientRectangle.Height - ISDH - iHeightImageFit)
-                    Case ContentAlignment.BottomLeft : p1 = New Point(iHeightImageFit, _clientRectangle.Height - myImmagine.Height - iHeightImageFit)
+                    Case ContentAlignment.BottomLeft : p1 = New Point(iHeightImageFit, _clientRectangle.Height - ISDH - iHeightImageFit)
                     Case ContentAlignment.BottomRight : p1 = New Point(_clientRectangle.Width - ISDW - iHeightImageFit, _clientRectangle.Height - ISDH - iHeightImageFit)
                     Case ContentAlignment.MiddleCenter : p1 = New Point((_clientRectangle.Width - ISDW) / 2 + iHeightImageFit, (_clientRectangle.Height - ISDH) / 2 + iHeightImageFit)
                         p1 = New Point((_clientRectangle.Width - ISDW) / 2, (_clientRectangle.Height - ISDH) / 2)
@@ -308,6 +313,8 @@ Partial Public Class frmEditArticolo
                     Case ContentAlignment.TopRight : p1 = New Point(_clientRectangle.Width - ISDW - iHeightImageFit, iHeightImageFit)
 
                 End Select
+
+                If myImmagine IsNot Me.Image Then myImmagine.Dispose()
 
                 pevent.Graphics.DrawImage(Me.Image, p1.X, p1.Y, ISDW, ISDH)
 
@@ -396,10 +403,12 @@ Partial Public Class frmEditArticolo
 
             End Select
 
+            Dim brushText As New SolidBrush(If(Me.Enabled, Me.ForeColorEnabled, Me.ForeColorDisable))
+            Dim penText As New Pen(brushText.Color)
+
             If Me.Enabled Then
 
-                Dim oTextBrush As New SolidBrush(Me.ForeColorEnabled)
-                pevent.Graphics.DrawString(t, _FontToDraw, oTextBrush, p)
+                pevent.Graphics.DrawString(t, _FontToDraw, brushText, p)
 
                 If strFirstNoMnemonic.Trim <> "" Then
 
@@ -424,23 +433,24 @@ Partial Public Class frmEditArticolo
 
                     If strLeft = "" Then
 
-                        pevent.Graphics.DrawString(strFirstNoMnemonic, _FontMnemonicArea, oTextBrush, p)
+                        pevent.Graphics.DrawString(strFirstNoMnemonic, _FontMnemonicArea, brushText, p)
 
                     Else
 
                         Dim dPosX = pevent.Graphics.MeasureString(strLeft, _FontMnemonicArea)
                         Dim s1 = CInt(Math.Truncate(dPosX.Width))
 
-                        pevent.Graphics.DrawString(strFirstNoMnemonic, _FontMnemonicArea, oTextBrush, New Point(p.X + s1, p.Y))
+                        pevent.Graphics.DrawString(strFirstNoMnemonic, _FontMnemonicArea, brushText, New Point(p.X + s1, p.Y))
 
                     End If
 
+                    _FontMnemonicArea.Dispose()
+
                 End If
-                oTextBrush.Dispose()
 
             Else
 
-                pevent.Graphics.DrawString(t, _FontToDraw, New SolidBrush(Me.ForeColorDisable), p)
+                pevent.Graphics.DrawString(t, _FontToDraw, brushText, p)
 
             End If
 
@@ -448,7 +458,7 @@ Partial Public Class frmEditArticolo
 
                 ' The vertical separator is drawn in the text colour, so it dims together with the
                 ' text when disabled.
-                pevent.Graphics.DrawLine(New Pen(Me.ForeColorEnabled), AlternateRectangleImage.X, AlternateRectangleImage.Y, AlternateRectangleImage.X, AlternateRectangleImage.Bottom)
+                pevent.Graphics.DrawLine(penText, AlternateRectangleImage.X, AlternateRectangleImage.Y, AlternateRectangleImage.X, AlternateRectangleImage.Bottom)
 
                 ' The hover frame is inset by 1 on the left and top and shrunk by 4 in width and 3
                 ' in height. With RoundRect only the right corners are rounded, since the left
@@ -460,16 +470,16 @@ Partial Public Class frmEditArticolo
                     AlternateRectangleImage.Height = AlternateRectangleImage.Height - 3
                     If Me.BorderStyle = clsBoxButton.DefBorderStyle.RectangBorder Then
 
-                        pevent.Graphics.DrawRectangle(New Pen(_SelectedBorderColor), AlternateRectangleImage)
+                        pevent.Graphics.DrawRectangle(penSelected, AlternateRectangleImage)
 
                     ElseIf Me.BorderStyle = clsBoxButton.DefBorderStyle.RoundRect Then
 
-                        pevent.Graphics.DrawLine(New Pen(_SelectedBorderColor), AlternateRectangleImage.X, AlternateRectangleImage.Y, AlternateRectangleImage.Right - Radius / 2 - 1, AlternateRectangleImage.Y)
-                        pevent.Graphics.DrawArc(New Pen(_SelectedBorderColor), AlternateRectangleImage.Right - Radius - 1, AlternateRectangleImage.Y, Radius, Radius, 0, -90)
-                        pevent.Graphics.DrawLine(New Pen(_SelectedBorderColor), AlternateRectangleImage.Right - 1, AlternateRectangleImage.Y + Radius / 2, AlternateRectangleImage.Right - 1, AlternateRectangleImage.Bottom - Radius / 2)
-                        pevent.Graphics.DrawLine(New Pen(_SelectedBorderColor), AlternateRectangleImage.X, AlternateRectangleImage.Bottom - 1, AlternateRectangleImage.Right - Radius / 2 - 1, AlternateRectangleImage.Bottom - 1)
-                        pevent.Graphics.DrawArc(New Pen(_SelectedBorderColor), AlternateRectangleImage.Right - Radius - 1, AlternateRectangleImage.Bottom - Radius - 1, Radius, Radius, 0, 90)
-                        pevent.Graphics.DrawLine(New Pen(_SelectedBorderColor), AlternateRectangleImage.X, AlternateRectangleImage.Y, AlternateRectangleImage.X, AlternateRectangleImage.Bottom)
+                        pevent.Graphics.DrawLine(penSelected, AlternateRectangleImage.X, AlternateRectangleImage.Y, AlternateRectangleImage.Right - Radius / 2 - 1, AlternateRectangleImage.Y)
+                        pevent.Graphics.DrawArc(penSelected, AlternateRectangleImage.Right - Radius - 1, AlternateRectangleImage.Y, Radius, Radius, 0, -90)
+                        pevent.Graphics.DrawLine(penSelected, AlternateRectangleImage.Right - 1, AlternateRectangleImage.Y + Radius / 2, AlternateRectangleImage.Right - 1, AlternateRectangleImage.Bottom - Radius / 2)
+                        pevent.Graphics.DrawLine(penSelected, AlternateRectangleImage.X, AlternateRectangleImage.Bottom - 1, AlternateRectangleImage.Right - Radius / 2 - 1, AlternateRectangleImage.Bottom - 1)
+                        pevent.Graphics.DrawArc(penSelected, AlternateRectangleImage.Right - Radius - 1, AlternateRectangleImage.Bottom - Radius - 1, Radius, Radius, 0, 90)
+                        pevent.Graphics.DrawLine(penSelected, AlternateRectangleImage.X, AlternateRectangleImage.Y, AlternateRectangleImage.X, AlternateRectangleImage.Bottom)
 
                     End If
 
@@ -477,7 +487,7 @@ Partial Public Class frmEditArticolo
 
             Else
 
-                pevent.Graphics.DrawLine(New Pen(Me.ForeColorDisable), AlternateRectangleImage.X, AlternateRectangleImage.Y, AlternateRectangleImage.X, AlternateRectangleImage.Bottom)
+                pevent.Graphics.DrawLine(penText, AlternateRectangleImage.X, AlternateRectangleImage.Y, AlternateRectangleImage.X, AlternateRectangleImage.Bottom)
 
             End If
 
@@ -487,10 +497,15 @@ Partial Public Class frmEditArticolo
             pevent.Graphics.RotateTransform(Me.nAngle)
 
             If Me.Enabled Then
-                pevent.Graphics.DrawString(cAlternateDesc, _FontToDraw, New SolidBrush(Me.ForeColorEnabled), oPointText)
+                pevent.Graphics.DrawString(cAlternateDesc, _FontToDraw, brushText, oPointText)
             Else
-                pevent.Graphics.DrawString(cAlternateDesc, _FontToDraw, New SolidBrush(Me.ForeColorDisable), oPointText)
+                pevent.Graphics.DrawString(cAlternateDesc, _FontToDraw, brushText, oPointText)
             End If
+
+            brushText.Dispose()
+            penText.Dispose()
+            penSelected.Dispose()
+            If _FontToDraw IsNot Me.Font Then _FontToDraw.Dispose()
 
         End Sub
 
@@ -553,12 +568,20 @@ Partial Public Class frmEditArticolo
                 myRect.Inflate(-4, -4)
                 myRect.Offset(2, 2)
 
-                e.Graphics.DrawString(myText, FontNormal, New SolidBrush(myFillColorCategoria), myRect, sf)
+                Using brCategoria As New SolidBrush(myFillColorCategoria)
+                    e.Graphics.DrawString(myText, FontNormal, brCategoria, myRect, sf)
+                End Using
 
                 sf.Alignment = StringAlignment.Far
                 sf.LineAlignment = StringAlignment.Far
 
-                e.Graphics.DrawString(myTextCat, FontBold, New SolidBrush(myFillColorArticolo), myRect, sf)
+                Using brArticolo As New SolidBrush(myFillColorArticolo)
+                    e.Graphics.DrawString(myTextCat, FontBold, brArticolo, myRect, sf)
+                End Using
+
+                FontNormal.Dispose()
+                FontBold.Dispose()
+                sf.Dispose()
 
             Catch ex As Exception
 
