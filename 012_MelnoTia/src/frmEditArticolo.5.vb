@@ -80,7 +80,7 @@ Partial Public Class frmEditArticolo
                 cSQL &= " " & IIf(chkArrotonda5cent.Checked, "1", "0") & ","
                 ' When no validity is set, the Definizione of a new clsValiditaOggetto is written,
                 ' so the column is never built from a null object.
-                cSQL &= " " & "'" & IIf(Articolo.ValiditaArticolo IsNot Nothing, Articolo.ValiditaArticolo.Definizione, New clsValiditaOggetto().Definizione) & "',"
+                cSQL &= " " & "'" & If(Articolo.ValiditaArticolo IsNot Nothing, Articolo.ValiditaArticolo.Definizione, New clsValiditaOggetto().Definizione) & "',"
                 ' DATA_INS and DATA_AGG both come from the database clock, not the client.
                 cSQL &= " sysdate,"
                 cSQL &= " sysdate,"
@@ -136,7 +136,7 @@ Partial Public Class frmEditArticolo
                 cSQL &= " QTA_CONFEZIONE = " & txtQtaConfezione.Number.ToString.Replace(",", ".") & ","
                 cSQL &= " VALORE_BOLLATO = " & IIf(chkValoreBollato.Checked, "1", "0") & ","
                 cSQL &= " ARROTONDAMENTO_CENT = " & IIf(chkArrotonda5cent.Checked, "1", "0") & ","
-                cSQL &= " VALIDITA_ARTICOLO = '" & IIf(Articolo.ValiditaArticolo IsNot Nothing, Articolo.ValiditaArticolo.Definizione, New clsValiditaOggetto().Definizione) & "'"
+                cSQL &= " VALIDITA_ARTICOLO = '" & If(Articolo.ValiditaArticolo IsNot Nothing, Articolo.ValiditaArticolo.Definizione, New clsValiditaOggetto().Definizione) & "'"
                 cSQL &= " where "
                 cSQL &= " IDARTICOLO = " & Articolo.IdArticolo.ToString
                 Connection.ExecuteNonQuery(cSQL, False)
@@ -350,6 +350,7 @@ Partial Public Class frmEditArticolo
                         ' The image is first encoded as JPEG in memory; ImageResizer then
                         ' re-encodes it as JPEG for comparison.
                         immage.Save(immagineStream, System.Drawing.Imaging.ImageFormat.Jpeg)
+                        immagineStream.Position = 0
 
                         'inizio 03.04.2019
                         'resize immagine
@@ -535,6 +536,14 @@ Partial Public Class frmEditArticolo
                         Else
                             bUpdateStato = False
                             bUpdate = False
+                            bUpdateImponibile = False
+                            bUpdateLordo = False
+                            bUpdateValIva = False
+                            bUpdateAliquota = False
+                            bUpdateInizio = False
+                            bUpdateFine = False
+                            bUpdateQtaUni = False
+                            bUpdateArrotondamento = False
                             'inizio 15.03.2014
                             Dim bAggiornaStatoPrezzoPrecedente As Boolean = False
                             'fine 15.03.2014
@@ -544,54 +553,38 @@ Partial Public Class frmEditArticolo
                                 ' A stored state of 0 and an edited state of 0 means the price row
                                 ' is still live, so its fields are compared in a fixed order. That
                                 ' order is imponibile, idiva, importo, val_iva, inizio_idprezzo,
-                                ' fine_idprezzo, qta_uni, arrotondamento. Once bUpdate becomes
-                                ' True, the fields after it are not compared again, so only the
-                                ' first differing field's own flag is set in this pass.
-                                ' bUpdateImponibile is the exception and is always computed.
+                                ' fine_idprezzo, qta_uni, arrotondamento. Every field is compared,
+                                ' and each differing field sets its own flag and bUpdate.
                                 If oRecordSet.Fields("idstato").Value = 0 And oListino.IdStato = 0 Then 'in attivazione
                                     bUpdate = oRecordSet.Fields("imponibile").Value <> oListino.Netto
                                     'inizio 30.05.2016
                                     'per gestire il ricalcolo del lordo se cambia l'IVA dell'articolo(listino)
                                     bUpdateImponibile = oRecordSet.Fields("imponibile").Value <> oListino.Netto
                                     'fine 30.05.2016
-                                    If bUpdate = False Then
-                                        bUpdate = oRecordSet.Fields("idiva").Value <> oListino.Iva.IdIva
-                                        bUpdateAliquota = oRecordSet.Fields("idiva").Value <> oListino.Iva.IdIva
-                                    End If
-                                    If bUpdate = False Then
-                                        bUpdate = oRecordSet.Fields("importo").Value <> oListino.Lordo
-                                        bUpdateLordo = oRecordSet.Fields("importo").Value <> oListino.Lordo
-                                    End If
-                                    If bUpdate = False Then
-                                        bUpdate = oRecordSet.Fields("val_iva").Value <> oListino.ValIva
-                                        bUpdateValIva = oRecordSet.Fields("val_iva").Value <> oListino.ValIva
-                                    End If
-                                    If bUpdate = False Then
-                                        bUpdate = oRecordSet.Fields("inizio_idprezzo").Value <> oListino.InizioIdPrezzo
-                                        bUpdateInizio = oRecordSet.Fields("inizio_idprezzo").Value <> oListino.InizioIdPrezzo
-                                    End If
-                                    If bUpdate = False Then
-                                        ' A null stored end date counts as a change only when the
-                                        ' edited price now has an end date. Null on both sides is
-                                        ' no change.
-                                        If oRecordSet.Fields("fine_idprezzo").IsNull Then
-                                            If oListino.FineIdPrezzo <> Nothing Then
-                                                bUpdate = True
-                                                bUpdateFine = True
-                                            End If
-                                        Else
-                                            bUpdate = oRecordSet.Fields("fine_idprezzo").Value <> oListino.FineIdPrezzo
-                                            bUpdateFine = oRecordSet.Fields("fine_idprezzo").Value <> oListino.FineIdPrezzo
+                                    bUpdateAliquota = oRecordSet.Fields("idiva").Value <> oListino.Iva.IdIva
+                                    bUpdate = bUpdate OrElse bUpdateAliquota
+                                    bUpdateLordo = oRecordSet.Fields("importo").Value <> oListino.Lordo
+                                    bUpdate = bUpdate OrElse bUpdateLordo
+                                    bUpdateValIva = oRecordSet.Fields("val_iva").Value <> oListino.ValIva
+                                    bUpdate = bUpdate OrElse bUpdateValIva
+                                    bUpdateInizio = oRecordSet.Fields("inizio_idprezzo").Value <> oListino.InizioIdPrezzo
+                                    bUpdate = bUpdate OrElse bUpdateInizio
+                                    ' A null stored end date counts as a change only when the
+                                    ' edited price now has an end date. Null on both sides is
+                                    ' no change.
+                                    If oRecordSet.Fields("fine_idprezzo").IsNull Then
+                                        If oListino.FineIdPrezzo <> Nothing Then
+                                            bUpdate = True
+                                            bUpdateFine = True
                                         End If
+                                    Else
+                                        bUpdateFine = oRecordSet.Fields("fine_idprezzo").Value <> oListino.FineIdPrezzo
+                                        bUpdate = bUpdate OrElse bUpdateFine
                                     End If
-                                    If bUpdate = False Then
-                                        bUpdate = oRecordSet.Fields("qta_uni").Value <> oListino.QtaUni
-                                        bUpdateQtaUni = oRecordSet.Fields("qta_uni").Value <> oListino.QtaUni
-                                    End If
-                                    If bUpdate = False Then
-                                        bUpdate = oRecordSet.Fields("arrotondamento").Value <> oListino.Arrotondamento
-                                        bUpdateArrotondamento = oRecordSet.Fields("arrotondamento").Value <> oListino.Arrotondamento
-                                    End If
+                                    bUpdateQtaUni = oRecordSet.Fields("qta_uni").Value <> oListino.QtaUni
+                                    bUpdate = bUpdate OrElse bUpdateQtaUni
+                                    bUpdateArrotondamento = oRecordSet.Fields("arrotondamento").Value <> oListino.Arrotondamento
+                                    bUpdate = bUpdate OrElse bUpdateArrotondamento
                                     'inizio 15.03.2014
                                 ElseIf oRecordSet.Fields("idstato").Value = 0 And oListino.IdStato = 1 Then
                                     bUpdate = False
