@@ -34,4 +34,94 @@ Public Class ControlTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub BackspaceInAQuantityRemovesOnlyTheDigitBeforeTheCaret()
+        Dim oCulture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
+        Try
+            Using f As New Form, box As New clsTextBoxNumber With {.Width = 200}
+                f.Controls.Add(box)
+                f.Show()
+                For Each cMask In {"###,###,##0.00", "###,###,##0"}
+                    box.Mask = cMask
+                    box.Number = 12345
+                    ' the caret right of the 2 of 12.345
+                    box.SelectionStart = box.Text.IndexOf("2"c) + 1
+                    box.SelectionLength = 0
+                    Ui012.Invoke(box, "OnKeyDown", New KeyEventArgs(Keys.Back))
+                    Assert.Equal(1345D, box.Number)
+                Next
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = oCulture
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ADigitPastAFullBoxLeavesTheNumber()
+        Dim oCulture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
+        Try
+            Using f As New Form, box As New clsTextBoxNumber With {.Width = 200, .Mask = "#,##0"}
+                f.Controls.Add(box)
+                f.Show()
+                box.Number = 0
+                Ui012.Invoke(box, "OnClick", EventArgs.Empty)
+                For Each c In "12345"
+                    Ui012.Invoke(box, "OnKeyPress", New KeyPressEventArgs(c))
+                Next
+                Assert.Equal(1234D, box.Number)
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = oCulture
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WheelAfterADragScrollsOneStep()
+        Using f As New Form With {.ClientSize = New Size(200, 200)},
+              parent As New Panel With {.Size = New Size(100, 100)},
+              list As New Panel With {.Size = New Size(100, 400)},
+              row As New Panel With {.Size = New Size(100, 40)}
+            parent.Controls.Add(list)
+            list.Controls.Add(row)
+            f.Controls.Add(parent)
+            f.Show()
+            ' a till list whose rows hold other controls, as 013's receipt panels
+            Dim oScroller As New clsScroller With {.ScrollType = clsScroller.ScrollTypeDef.Vertical, .IsComplexControlInside = True, .ContainerToScroll = list}
+            Dim raise = Sub(c As Control, cName As String, e As MouseEventArgs) GetType(Control).GetMethod(cName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
+            ' the list is dragged 50 pixels up and let go
+            raise(row, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 20, 90, 0))
+            raise(row, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 20, 40, 0))
+            raise(row, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 20, 40, 0))
+            Assert.Equal(-50, list.Top)
+            ' one notch down on a row scrolls 10 pixels further
+            raise(row, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 20, 20, -SystemInformation.MouseWheelScrollDelta))
+            Assert.Equal(-60, list.Top)
+            oScroller.ContainerToScroll = Nothing
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PauseButtonRepaintsWhileItsTimeRunsDown()
+        Using f As New Form With {.ClientSize = New Size(200, 200)},
+              btn As New clsTimeSpanBoxButton With {.Size = New Size(100, 60), .TypeAnimation = clsTimeSpanBoxButton.DefTypeAnimation.Bar, .TypeAnimationSize = New Size(80, 10)}
+            f.Controls.Add(btn)
+            f.Show()
+            Dim nRepaints = 0
+            AddHandler btn.Invalidated, Sub() nRepaints += 1
+            btn.LastTime = Date.Now
+            btn.TotalTime = 10000
+            Application.DoEvents()
+            Dim nFirst = nRepaints
+            Dim dEnd = Date.Now.AddMilliseconds(1000)
+            While Date.Now < dEnd
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            End While
+            Assert.True(nRepaints > nFirst, nFirst & " repaints, none more")
+            btn.TotalTime = 0
+        End Using
+    End Sub
+
 End Class
