@@ -93,6 +93,26 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub KeyboardTypesTheKeysOwnCharacterOnceAltGrIsReleased()
+        Using f As New Form, kb As New usrStandardKeyboard, txt As New TextBox
+            f.Controls.Add(kb)
+            f.Controls.Add(txt)
+            f.Show()
+            ActivateWithoutWindowManager(f)
+            Dim key = Function(cName As String) Ui012.Find(Of clsTastoStandard)(kb, Function(k) k.Name = cName)
+            Dim press = Sub(k As clsTastoStandard)
+                            GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(k, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+                            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(k, {EventArgs.Empty})
+                        End Sub
+            ' AltGr on, then off again
+            press(key("btnAltGr"))
+            Assert.Equal("]", key("btnPLUS").Value)
+            press(key("btnAltGr"))
+            Assert.Equal("+", key("btnPLUS").Value)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GridMergesAndSplitsSelectedCells()
         Using grid As New clsGrid
             For nRow = 1 To 2
