@@ -748,11 +748,11 @@ Public Class frmGridEditDataTable
     ''' Setting the width on the other grid raises its own ColumnWidthChanged. The flag stops that
     ''' echo from bouncing back.
     ''' </summary>
-    Private Sub CaptureColumnWidthChanged(ByVal sender As DataGridView, ByVal e As DataGridViewColumnEventArgs)
+    Private Sub CaptureColumnWidthChanged(ByVal sender As Object, ByVal e As DataGridViewColumnEventArgs)
         If Not lMirroringGridProperties Then
             lMirroringGridProperties = True
             Try
-                GetTargetMirrorGrid(sender).Columns(e.Column.Index).Width = e.Column.Width
+                GetTargetMirrorGrid(CType(sender, DataGridView)).Columns(e.Column.Index).Width = e.Column.Width
             Catch ex As Exception
             End Try
             lMirroringGridProperties = False
