@@ -124,4 +124,9 @@ Public Class ControlTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub FirstCapUpperCapitalisesEachWordOnce()
+        Assert.Equal("Di Diana", FirstCapUpper("DI DIANA"))
+    End Sub
+
 End Class

@@ -134,4 +134,51 @@ Public Class DialogTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub HeaderDoubleClickLeavesAFormWithoutMaximizeAsItIs()
+        Using f As New frmBaseInstance With {.FormBorderStyle = FormBorderStyle.Sizable}
+            f.ButtonsFormMaximizeEnabled = False
+            f.Show()
+            Application.DoEvents()
+            Dim header = Ui012.Find(Of clsPanelTopForm)(f, Function(p) True)
+            Dim btnMax = Ui012.Find(Of clsButtonControlBox)(f, Function(b) b.StyleFunctionButton = clsButtonControlBox.StyleDef.MaxButton)
+            GetType(Control).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(header, {New MouseEventArgs(MouseButtons.Left, 2, 200, 10, 0)})
+            Application.DoEvents()
+            ' The maximize button would show the restore symbol once the form is maximized.
+            Assert.Equal(clsButtonControlBox.StyleDef.MaxButton, btnMax.StyleFunctionButton)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ToolTipAboveANarrowerBalloonIsCentredOnTheControl()
+        Using f As New Form With {.StartPosition = FormStartPosition.Manual, .Location = New Point(40, 250), .ClientSize = New Size(500, 100)},
+              btn As New Button With {.Location = New Point(0, 0), .Size = New Size(400, 40)}
+            f.Controls.Add(btn)
+            f.Show()
+            Application.DoEvents()
+            Using tip As New frmToolTip(btn, "Prezzo")
+                tip.ShowToolTip()
+                Application.DoEvents()
+                Dim rect = btn.RectangleToScreen(btn.ClientRectangle)
+                Assert.True(tip.Width < rect.Width)
+                Assert.InRange(tip.Left + tip.Width / 2 - (rect.Left + rect.Width / 2), -1, 1)
+                tip.Close()
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GridEditorTakesATableWithATrueFalseColumn()
+        Dim t As New DataTable
+        t.Columns.Add("CODICE", GetType(String))
+        t.Columns.Add("ATTIVO", GetType(Boolean))
+        t.Rows.Add("A1", True)
+        Using f As New frmGridEditDataTable
+            f.Table = t
+            f.AddColumn("CODICE", "Codice", True)
+            Assert.Equal(1, f.Table.Rows.Count)
+            Assert.Equal(0, f.TableDifference.Rows.Count)
+        End Using
+    End Sub
+
 End Class
