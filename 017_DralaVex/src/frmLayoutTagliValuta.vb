@@ -212,9 +212,9 @@ Public Class frmLayoutTagliValuta
                         aMoveToPoint = Me.PointToClient(New Point(aMoveToPoint.X, aMoveToPoint.Y))
 
 
-                        aMoveToPoint.Offset(myPointClicked.X * 1, myPointClicked.Y * 1)
+                        ' The piece moves by the mouse point minus the point first clicked.
+                        aMoveToPoint.Offset(myPointClicked.X * -1, myPointClicked.Y * -1)
                         aMoveToPoint.Offset(pct.Location.X * 1, pct.Location.Y * 1)
-                        aMoveToPoint.Offset(pct.Width * -1, pct.Height * -1)
                         ' Keeps the piece from going left of or above the panel origin.
                         If aMoveToPoint.X < 0 Then aMoveToPoint.X = 0
                         If aMoveToPoint.Y < 0 Then aMoveToPoint.Y = 0

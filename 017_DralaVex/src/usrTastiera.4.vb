@@ -140,15 +140,14 @@ Partial Public Class usrTastiera
             ' than the sender, and the code after the If block reads it.
             For Each aButton In aColPrec
                 ' Converting to screen and back through the same control returns e.X, e.Y
-                ' unchanged. The target is the mouse point plus myPointClicked plus the button
-                ' location minus the button size. Example: mouse (30,20), clicked (10,5), location
-                ' (100,80), size (60,40) give (80,65) before snapping.
+                ' unchanged. The target is the button location moved by the mouse point minus
+                ' myPointClicked. Example: mouse (30,20), clicked (10,5), location (100,80) give
+                ' (120,95) before snapping.
                 aMoveToPoint = Me.PointToScreen(New Point(e.X, e.Y))
                 aMoveToPoint = Me.PointToClient(New Point(aMoveToPoint.X, aMoveToPoint.Y))
                 '*** SPOSTO IL PUNTO IN BASE AL PUNTO DI PARTENZA CLICCATO
-                aMoveToPoint.Offset(myPointClicked.X * 1, myPointClicked.Y * 1)
+                aMoveToPoint.Offset(myPointClicked.X * -1, myPointClicked.Y * -1)
                 aMoveToPoint.Offset(aButton.Location.X * 1, aButton.Location.Y * 1)
-                aMoveToPoint.Offset(aButton.Width * -1, aButton.Height * -1)
 
                 '*** VALUTO SE FARE IL SNAP SULLA FIGURA
                 Dim aGridSize As Integer = 0
