@@ -174,4 +174,124 @@ Public Class CostruzioneSaleTests
         oConn.Close()
     End Sub
 
+    ''' <summary>The root place, made by the places editor when it is missing, with one child of a new type T011 SALA.</summary>
+    Private Shared Function RootWithChild(oConn As IConnection, cChild As String, nPosti As Integer) As Object
+        Dim oFrm0 As New frmUbicazione(oConn)
+        oFrm0.Dispose()
+        Dim nRoot = Db009.Scalar(oConn, "select IDUBICAZIONE from UBICAZIONE where IDTIPO_UBICAZIONE = 0 and IDPARENT = 0 and ORDINE = 0")
+        oConn.ExecuteNonQuery("insert into TIPO_UBICAZIONE (DESCR, POSTI, CAPACITA, FONT_NAME, FONT_SIZE, FONT_BOLD, FONT_ITALIC, FONT_UNDERLINE, FORE_COLOR, WIDTH, HEIGHT) values ('T011 SALA', " & nPosti & ", 0, 'Tahoma', 10, 0, 0, 0, 0, 100, 100)")
+        Dim oPar As New clsParameters(":pRoot", nRoot)
+        oPar.Add(":pTipo", IdTipo(oConn, "T011 SALA"))
+        oPar.Add(":pPosti", nPosti)
+        oPar.Add(":pNome", cChild)
+        oConn.ExecuteNonQuery("insert into UBICAZIONE (IDPARENT, IDTIPO_UBICAZIONE, POSTI, CAPACITA, NOME, ENABLED, IDANAGRAFICA, ORDINE, top, left, WIDTH, HEIGHT, LAYOUT) values (:pRoot, :pTipo, :pPosti, 0, :pNome, 1, 0, 9999, 0, 0, 100, 100, -1)", oPar)
+        Return nRoot
+    End Function
+
+    Private Shared Function ChildButton(oFrm As frmUbicazione, cNome As String) As ClassiGestionePosti.clsButtonUbicazione
+        Return Db008.Ctl(Of Control)(oFrm, "pnlFlowChild").Controls.OfType(Of ClassiGestionePosti.clsButtonUbicazione).First(Function(b) b.Ubicazione.Nome = cNome)
+    End Function
+
+    <Fact>
+    Public Sub NumbersWithRowsAndColumnsKeepTheProgressiveNumberInEachName()
+        Dim oConn = Seed()
+        Dim nRoot = RootWithChild(oConn, "P011 ALTRO", 1)
+        Dim oFrm As New frmNumUbicazioni(New ClassiGestionePosti.clsTipoUbicazione(CLng(IdTipo(oConn, "T011 SALA")), oConn), New ClassiGestionePosti.clsUbicazione(CLng(nRoot), oConn))
+        oFrm.Show()
+        Db008.Ctl(Of NumericUpDown)(oFrm, "txtQuantita").Value = 4
+        Db008.Ctl(Of TextBox)(oFrm, "txtNomePrefisso").Text = "P011-"
+        Db008.Ctl(Of CheckBox)(oFrm, "chkNUMERI").Checked = True
+        Db008.Ctl(Of CheckBox)(oFrm, "chkRIGHE").Checked = True
+        Db008.Ctl(Of TextBox)(oFrm, "txtNomeRiga").Text = "/"
+        Db008.Ctl(Of TextBox)(oFrm, "txtNomeColonna").Text = ""
+        Db008.Ctl(Of NumericUpDown)(oFrm, "NumUpDnColPerRiga").Value = 2
+        Ui012.Invoke(oFrm, "btnOk_Click", Nothing, EventArgs.Empty)
+        ' number, then row and column, two columns a row
+        Assert.Equal({"P011-11/1", "P011-21/2", "P011-32/1", "P011-42/2"}, Db008.Ctl(Of ListBox)(oFrm, "ListBoxNomi").Items.Cast(Of String))
+        oFrm.Close()
+        oFrm.Dispose()
+        oConn.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AChildDraggedInFreeLayoutMovesWithThePointer()
+        Dim oConn = Seed()
+        RootWithChild(oConn, "P011 DRAG", 1)
+        Dim oFrm As New frmUbicazione(oConn)
+        Ui012.Invoke(oFrm, "btnAlignFREE_Click", Nothing, EventArgs.Empty)
+        Dim pnl = DirectCast(Db008.Ctl(Of Control)(oFrm, "pnlFlowChild"), ClassiGestionePosti.clsPanelContainerUbicazioni)
+        If pnl.Blocked Then Ui012.Invoke(oFrm, "btnLockUnlock_Click", Nothing, EventArgs.Empty)
+        Assert.False(pnl.Blocked)
+        Db008.Ctl(Of TrackBar)(oFrm, "TrackBarGridSize").Value = 0
+        Ui012.Invoke(oFrm, "TrackBarGridSize_Scroll", Nothing, EventArgs.Empty)
+        Dim oBtn = ChildButton(oFrm, "P011 DRAG")
+        oBtn.Location = New Drawing.Point(100, 50)
+
+        ' grabbed at (10,10), then the pointer goes 20 right and 5 down, twice
+        Ui012.Invoke(oFrm, "CaptureChildButtonMouseMove", oBtn, New MouseEventArgs(MouseButtons.Left, 0, 10, 10, 0))
+        Ui012.Invoke(oFrm, "CaptureChildButtonMouseMove", oBtn, New MouseEventArgs(MouseButtons.Left, 0, 30, 15, 0))
+        Assert.Equal(New Drawing.Point(120, 55), oBtn.Location)
+        Ui012.Invoke(oFrm, "CaptureChildButtonMouseMove", oBtn, New MouseEventArgs(MouseButtons.Left, 0, 30, 15, 0))
+        Assert.Equal(New Drawing.Point(140, 60), oBtn.Location)
+        Ui012.Invoke(oFrm, "CaptureChildButtonMouseUp", oBtn, New MouseEventArgs(MouseButtons.Left, 0, 30, 15, 0))
+        Assert.Equal(140.0F, CSng(oBtn.Ubicazione.Left))
+        Assert.Equal(60.0F, CSng(oBtn.Ubicazione.Top))
+        oFrm.Dispose()
+        oConn.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ADeletedChildIsNotOpenedAfterwards()
+        Dim oConn = Seed()
+        RootWithChild(oConn, "P011 VIA", 1)
+        Dim oFrm As New frmUbicazione(oConn)
+        Dim oBtn = ChildButton(oFrm, "P011 VIA")
+        Ui012.Invoke(oFrm, "CaptureChildButtonClick", oBtn, EventArgs.Empty)
+        Ui012.Invoke(oFrm, "btnDEL_Click", Nothing, EventArgs.Empty)
+        Assert.False(oBtn.Ubicazione.Enabled)
+
+        ' Apri has nothing left to open: the editor stays on the root, where Salva is
+        Ui012.Invoke(oFrm, "btnOPEN_Click", Nothing, EventArgs.Empty)
+        Assert.True(Db008.Ctl(Of Control)(oFrm, "btnSAVE").Enabled)
+        Assert.False(Db008.Ctl(Of Control)(oFrm, "btnBack").Enabled)
+        oFrm.Dispose()
+        oConn.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ALabelWithoutTextPaintsItsStandardBand()
+        Using oLbl As New clsLabelTextUbicazione With {.Size = New Drawing.Size(100, 30), .Text = "", .MyFlatStyle = FlatStyle.Standard, .MyBackColor = Drawing.Color.Red},
+              oBmp As New Drawing.Bitmap(100, 30),
+              g As Drawing.Graphics = Drawing.Graphics.FromImage(oBmp)
+            Ui012.Invoke(oLbl, "OnPaint", New PaintEventArgs(g, oLbl.ClientRectangle))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ASingleStateOffersItsOwnImageFieldsAndNoBorder()
+        Dim oConn = Seed()
+        oConn.ExecuteNonQuery("insert into TIPO_UBICAZIONE (DESCR, POSTI, CAPACITA, FONT_NAME, FONT_SIZE, FONT_BOLD, FONT_ITALIC, FONT_UNDERLINE, FORE_COLOR, WIDTH, HEIGHT) values ('T011 TAVOLO', 0, 4, 'Tahoma', 10, 0, 0, 0, 0, 80, 60)")
+        Dim oTipo As New ClassiGestionePosti.clsTipoUbicazione(CLng(IdTipo(oConn, "T011 TAVOLO")), oConn)
+        Dim oOccupato = DirectCast(oTipo.Layout.StatiLayout(ClassiGestionePosti.clsUbicazioneInVendita.StatoRigaUbicazione.Occupato), ClassiGestionePosti.clsTipoUbicazioneLayoutItem)
+        Dim oImage = oOccupato.Image
+        Dim oFrm As New frmLayoutTipoUbicazione(oConn, oTipo)
+        oFrm.Show()
+
+        ' Stato, then Occupato: the grid edits that state
+        Ui012.Invoke(oFrm, "CaptureButtonItemSelected", Db008.Ctl(Of Control)(oFrm, "btnStato"), EventArgs.Empty)
+        Ui012.Invoke(oFrm, "CaptureStatoUbicazioneSelected", Db008.Ctl(Of Control)(oFrm, "pnlItemStato").Controls.Cast(Of Control).First(Function(b) b.Text = "Occupato"), EventArgs.Empty)
+        Dim oGridItem = Db008.Ctl(Of PropertyGrid)(oFrm, "PropertyGrid").SelectedObject
+        Dim oProps = System.ComponentModel.TypeDescriptor.GetProperties(oGridItem)
+        Assert.Null(oProps.Find("BorderSize", False))
+        Assert.True(CBool(oProps("ImageVisible").GetValue(oGridItem)))
+        Assert.Same(oImage, oProps("Image").GetValue(oGridItem))
+
+        ' switching the state's image off keeps its image
+        oProps("ImageVisible").SetValue(oGridItem, False)
+        Assert.Same(oImage, oOccupato.Image)
+        oFrm.Close()
+        oFrm.Dispose()
+        oConn.Close()
+    End Sub
+
 End Class
