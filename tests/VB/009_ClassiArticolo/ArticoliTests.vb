@@ -106,4 +106,22 @@ Public Class ArticoliTests
         Assert.False(oVal.Valido(New Date(2026, 12, 14, 12, 0, 0)))
     End Sub
 
+    <Fact>
+    Public Sub AnIntegerPropertyStoredWithAThousandsSeparatorIsEditedAsItsNumber()
+        Dim oCulture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
+        Try
+            Dim oProp As New clsProprietaBase("", "", 0, New clsNomeProprietaBase("", 0, "PEZZI", New clsTipoDato(clsTipoDato.DefTipoDato.Numero, Nothing), False))
+            oProp.Value = "1.234"
+            Using oEdit As New usrEditValoreProprieta
+                oEdit.Proprieta = oProp
+                Dim txtNumero = DirectCast(oEdit.Controls.Find("txtNumero", True).First(), ClassiInterfaccia.clsTextBoxNumber)
+                Assert.True(txtNumero.Visible)
+                Assert.Equal(1234D, txtNumero.Number)
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = oCulture
+        End Try
+    End Sub
+
 End Class
