@@ -49,4 +49,30 @@ Public Class CashLayoutTests
             End Sub))
         Assert.Empty(msgs)
     End Sub
+
+    <Fact> Public Sub APieceDraggedKeepsThePointItWasGrabbedBy()
+        Dim oSeed = Db009.OpenChecked()
+        For Each cSql In {"delete from LAYOUT_TAGLI_VALUTA where IDVALUTA = 'XTS'", "delete from IMMAGINI_VALUTA where IDVALUTA = 'XTS'",
+                          "delete from VALUTA where IDVALUTA = 'XTS'",
+                          "insert into VALUTA (IDVALUTA, DESCR, SIMBOLO, ARROTONDAMENTO, CAMBIO_FISSO) values ('XTS', 'PROVA', 'X', 2, 1)",
+                          "insert into IMMAGINI_VALUTA (IDVALUTA, VALORE, TIPO) values ('XTS', 5, 'B')"}
+            oSeed.ExecuteNonQuery(cSql)
+        Next
+        oSeed.Close()
+        Dim msgs = SettingsTests.Drive(Function(c) New DralaVex.frmLayoutTagliValuta(c),
+            Sub(f, c)
+                PickXts(f)
+                SettingsTests.Ctl(Of CheckBox)(f, "chkGrid").Checked = False
+                Dim pct = Taglio(f, "5")
+                pct.Location = New Drawing.Point(100, 100)
+                ' grabbed at (50,50) inside the 200x100 note, then the pointer goes 20 right and 10 down
+                Ui012.Invoke(f, "CaptureMouseMoveTaglio", pct, New MouseEventArgs(MouseButtons.Left, 0, 50, 50, 0))
+                Ui012.Invoke(f, "CaptureMouseMoveTaglio", pct, New MouseEventArgs(MouseButtons.Left, 0, 70, 60, 0))
+                Assert.Equal(New Drawing.Point(120, 110), pct.Location)
+                Ui012.Invoke(f, "CaptureMouseUpTaglio", pct, New MouseEventArgs(MouseButtons.Left, 0, 70, 60, 0))
+                c.ExecuteNonQuery("delete from IMMAGINI_VALUTA where IDVALUTA = 'XTS'")
+                c.ExecuteNonQuery("delete from VALUTA where IDVALUTA = 'XTS'")
+            End Sub)
+        Assert.Empty(msgs)
+    End Sub
 End Class
