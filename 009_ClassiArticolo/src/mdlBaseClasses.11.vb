@@ -117,13 +117,13 @@ Partial Public Module mdlBaseClasses
 
     ''' <summary>
     ''' Returns the component quantities used up by sales of parent articles on document types 10 or
-    ''' 2, exploded through DISTINTA_BASE_ESPANSA. Unlike the transfer and spoilage queries, this
-    ''' window includes documents stamped exactly at the current count.
+    ''' 2, exploded through DISTINTA_BASE_ESPANSA. As in the transfer and spoilage queries, a
+    ''' document stamped exactly at the current count is left for the next count.
     ''' </summary>
     Private Function QueryCreateInventarioINV_CONSUMI(IdTipDoc As Long, IdDoc As Long) As String
         Dim strSQL As String
 
-        ' Consumption is the BOM quantity times the quantity sold, with no unit scale conversion.
+        ' Consumption is the BOM quantity times the quantity sold, converted to the parent's scale.
         ' For example, 3 parents sold with a BOM quantity of 0.2 give 0.6 of the component. A BOM
         ' row applies when the sale date falls on or after INIZIO_VALIDITA, and on or before
         ' FINE_VALIDITA unless that is NULL. If two BOM rows for the same parent and component are
@@ -143,11 +143,11 @@ Partial Public Module mdlBaseClasses
         " SELECT" & vbNewLine &
         " " & IdDoc.ToString & " AS IDINVENTARIO," & vbNewLine &
         " INV_ARTICOLI.IDARTICOLO," & vbNewLine &
-        " NVL(SUM(DISTINTA_BASE_ESPANSA.QTA * VENDITE.QTA),0) AS QTA_CONSUMATA " & vbNewLine &
+        " NVL(SUM(DISTINTA_BASE_ESPANSA.QTA * VENDITE.QTA * POWER(10, VENDITE.SCALA_UDM - ARTICOLI.SCALA_UDM)),0) AS QTA_CONSUMATA " & vbNewLine &
          " FROM" & vbNewLine &
         " (SELECT DISTINCT IDINVENTARIO, IDARTICOLO, DATA_INVENTARIO, IDTIP_DOC_INVENTARIO, DATA_INVENTARIO_PRECEDENTE, IDINVENTARIO_PRECEDENTE FROM INV_ARTICOLI WHERE IDINVENTARIO = " & IdDoc.ToString & ") INV_ARTICOLI," & vbNewLine &
         " V_DOCUMENTI DOCUMENTI," & vbNewLine &
-        " V_VENDITE VENDITE," & vbNewLine &
+        " V_VENDITE VENDITE, ARTICOLI," & vbNewLine &
         " DISTINTA_BASE_ESPANSA" & vbNewLine &
         " WHERE" & vbNewLine &
         " (DOCUMENTI.IDTIP_DOC = 10 or DOCUMENTI.IDTIP_DOC = 2)" & vbNewLine &
@@ -156,13 +156,13 @@ Partial Public Module mdlBaseClasses
         " AND" & vbNewLine &
         " DOCUMENTI.DATA_INS >= INV_ARTICOLI.DATA_INVENTARIO_PRECEDENTE" & vbNewLine &
         " AND" & vbNewLine &
-        " DOCUMENTI.DATA_INS <= INV_ARTICOLI.DATA_INVENTARIO" & vbNewLine &
+        " DOCUMENTI.DATA_INS < INV_ARTICOLI.DATA_INVENTARIO" & vbNewLine &
         " AND" & vbNewLine &
         " VENDITE.IDSTATO = 0" & vbNewLine &
         " AND" & vbNewLine &
         " VENDITE.IDDOC = DOCUMENTI.IDDOC" & vbNewLine &
         " AND" & vbNewLine &
-        " VENDITE.IDARTICOLO = DISTINTA_BASE_ESPANSA.IDARTICOLO_PADRE" & vbNewLine &
+        " VENDITE.IDARTICOLO = DISTINTA_BASE_ESPANSA.IDARTICOLO_PADRE AND VENDITE.IDARTICOLO = ARTICOLI.IDARTICOLO" & vbNewLine &
         " AND" & vbNewLine &
         " VENDITE.DATA_INS >= DISTINTA_BASE_ESPANSA.INIZIO_VALIDITA" & vbNewLine &
         " AND" & vbNewLine &
@@ -184,7 +184,7 @@ Partial Public Module mdlBaseClasses
 
     ''' <summary>
     ''' Returns quantities sold directly on document types 10 or 2, summed as stored with no unit
-    ''' scale conversion. The window includes the current count's timestamp.
+    ''' scale conversion. A document stamped exactly at the current count is left for the next count.
     ''' </summary>
     Private Function QueryCreateInventarioINV_VENDUTO(IdTipDoc As Long, IdDoc As Long) As String
         Dim strSQL As String
@@ -216,7 +216,7 @@ Partial Public Module mdlBaseClasses
         " AND" & vbNewLine &
         " DOCUMENTI.DATA_INS >= INV_ARTICOLI.DATA_INVENTARIO_PRECEDENTE" & vbNewLine &
         " AND" & vbNewLine &
-        " DOCUMENTI.DATA_INS <= INV_ARTICOLI.DATA_INVENTARIO" & vbNewLine &
+        " DOCUMENTI.DATA_INS < INV_ARTICOLI.DATA_INVENTARIO" & vbNewLine &
         " AND" & vbNewLine &
         " VENDITE.IDSTATO = 0" & vbNewLine &
         " AND" & vbNewLine &
