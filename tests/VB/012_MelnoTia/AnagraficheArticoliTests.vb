@@ -34,6 +34,28 @@ Public Class AnagraficheArticoliTests
         oConn.Close()
     End Sub
 
+    ''' <summary>Sectors numbered "Solo PARI" from 5, four asked (5 to 8): only the even numbers are added.</summary>
+    <Fact>
+    Public Sub EvenOnlySectorsSkipTheOddNumbers()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        oConn.ExecuteNonQuery("delete from SETTORI_INVENTARIO where DESCR like 'SCAFFALE%'")
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.OK)
+        Using f As New frmEditSettoriInventarioOffline(oConn)
+            f.Show()
+            Application.DoEvents()
+            Press(f, "btnADD")
+            Ui012.Find(Of TextBox)(f, Function(t) t.Name = "txtPrefisso").Text = "SCAFFALE"
+            Ui012.Find(Of NumericUpDown)(f, Function(n) n.Name = "numQTA").Value = 4
+            Ui012.Find(Of NumericUpDown)(f, Function(n) n.Name = "numInizio").Value = 5
+            Ui012.Find(Of RadioButton)(f, Function(r) r.Name = "radioPARI").Checked = True
+            Press(f, "btnSAVE_ADD")
+        End Using
+        tmr.Stop()
+        Assert.Equal("SCAFFALE 6,SCAFFALE 8", CStr(Db009.Scalar(oConn, "select LISTAGG(DESCR, ',') WITHIN GROUP (ORDER BY DESCR) from SETTORI_INVENTARIO where DESCR like 'SCAFFALE%'")))
+        oConn.ExecuteNonQuery("delete from SETTORI_INVENTARIO where DESCR like 'SCAFFALE%'")
+        oConn.Close()
+    End Sub
+
     ''' <summary>A property name of a data type is added for the articles; the same name again is refused.</summary>
     <Fact>
     Public Sub PropertyNameIsAddedOnce()

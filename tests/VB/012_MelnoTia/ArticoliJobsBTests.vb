@@ -74,6 +74,23 @@ Public Class ArticoliJobsBTests
         oConn.Close()
     End Sub
 
+    ''' <summary>Stock: a movement made in the afternoon is listed at its time on the 24-hour clock.</summary>
+    <Fact>
+    Public Sub StockListsAnAfternoonMovementAtItsTime()
+        Dim oConn = Articolo(True)
+        Dim dMov = Today.AddHours(15).AddMinutes(30)
+        oConn.ExecuteNonQuery("insert into MOVIMENTI (IDMOV, IDARTICOLO, IDANAGRAFICA, IDCAT_GIACENZA, IDUDM, SCALA_UDM, QTA, TIPO, DATA_INS) values (0, 9502, 1, 2, 1, 0, 10, 'E', :pD)", New clsParameters(":pD", dMov))
+        Try
+            Using f As New frmGiacenze(oConn, New clsArticolo(9502, oConn))
+                Assert.Equal(dMov.ToString("dd-MM-yyyy") & " 15.30.00", Ui012.Find(Of ListView)(f).Items(0).SubItems(1).Text)
+            End Using
+        Finally
+            oConn.ExecuteNonQuery("delete from MOVIMENTI where IDARTICOLO = 9502")
+            oConn.ExecuteNonQuery("delete from GIACENZE where IDARTICOLO = 9502")
+            oConn.Close()
+        End Try
+    End Sub
+
     ''' <summary>Branches: a right click on "Vendibile" picks the branches selling the article; the save keeps the one ticked.</summary>
     <Fact>
     Public Sub BranchesPickedAreSaved()
