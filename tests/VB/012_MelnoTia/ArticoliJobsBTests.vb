@@ -266,4 +266,66 @@ Public Class ArticoliJobsBTests
         oConn.Close()
     End Sub
 
+    ''' <summary>Gallery: with the middle one of three images deleted, the last one moved up with "Su" takes the first place.</summary>
+    <Fact>
+    Public Sub GalleryImageMovedUpAfterADeleteTakesTheFreedPlace()
+        Dim oConn = Articolo(False)
+        Dim oImg = (From c In {Drawing.Color.Red, Drawing.Color.Green, Drawing.Color.Blue} Select New Drawing.Bitmap(8, 8)).ToList
+        Dim oList As New SortedList From {{1L, oImg(0)}, {2L, oImg(1)}, {3L, oImg(2)}}
+        Using g As New frmGalleriaArticolo(oConn, 9502, oList)
+            g.Show()
+            Application.DoEvents()
+            Dim oItems = Ui012.Find(Of Panel)(g, Function(p) p.Name = "pnlImages").Controls.OfType(Of clsImageGalleryItem).OrderBy(Function(i) i.Indice).ToList
+            g.ItemSelected = oItems(1)
+            Click(g, "btnDEL")
+            g.ItemSelected = oItems(2)
+            Click(g, "btnUP")
+            Click(g, "btnChiudi")
+            Assert.Equal(2, g.ListImageGallery.Count)
+            Assert.Same(oImg(2), g.ListImageGallery(1L))
+            Assert.Same(oImg(0), g.ListImageGallery(2L))
+        End Using
+        oConn.Close()
+    End Sub
+
+    ''' <summary>Other contents: Delete pressed on the category list (no category open) keeps the categories; deleting the
+    ''' middle one of three contents of a category numbers the other two 1 and 2.</summary>
+    <Fact>
+    Public Sub DeletedContentLeavesNoGapInTheOrder()
+        Dim oConn = Articolo(False)
+        oConn.ExecuteNonQuery("delete from CATCONT_ARTICOLI where IDCAT_CONTENUTO = 9506")
+        oConn.ExecuteNonQuery("delete from TIPCONT_ARTICOLI where IDTIP_CONTENUTO = 9507")
+        oConn.ExecuteNonQuery("insert into CATCONT_ARTICOLI (IDCAT_CONTENUTO, DESCR) values (9506, 'SCHEDE')")
+        oConn.ExecuteNonQuery("insert into TIPCONT_ARTICOLI (IDTIP_CONTENUTO, DESCR) values (9507, 'SCHEDA TECNICA')")
+        oConn.ExecuteNonQuery("insert into CONTENUTI_ARTCAT_ORDINE (IDARTICOLO, IDCAT_CONTENUTO, ORDINE_CATEGORIA) values (9502, 9506, 1)")
+        For i = 1 To 3
+            Dim oPar As New clsParameters(":pID", 9510 + i)
+            oPar.Add(":pORD", i)
+            oConn.ExecuteNonQuery("insert into CONTENUTI_ARTICOLI (IDCONTENUTO, IDARTICOLO, IDCAT_CONTENUTO, ORDINE, IDTIP_CONTENUTO, IDMODELLO, DATA_INS, CONTENT_TYPE) values (:pID, 9502, 9506, :pORD, 9507, 0, SYSDATE, 'text/plain')", oPar)
+        Next
+        Try
+            Using f As New frmAltriContenutiArticolo(oConn, 9502)
+                f.Show()
+                Application.DoEvents()
+                Dim pnl = Ui012.Find(Of FlowLayoutPanel)(f, Function(p) p.Name = "pnlCategorie")
+                Click(f, "btnElimina")
+                Dim oCat = pnl.Controls.OfType(Of frmAltriContenutiArticolo.clsItemContenuto).Single(Function(c) c.Categoria.IdCategoriaContenuto = 9506)
+                oCat.Selezionato = True
+                Click(f, "btnElimina")
+                oCat = pnl.Controls.OfType(Of frmAltriContenutiArticolo.clsItemContenuto).Single(Function(c) c.Categoria.IdCategoriaContenuto = 9506)
+                Ui012.Invoke(f, "CaptureMouseDoubleClick", oCat, EventArgs.Empty)
+                pnl.Controls.OfType(Of frmAltriContenutiArticolo.clsItemContenuto).Single(Function(c) c.Contenuto.IdContenuto = 9512).Selezionato = True
+                Click(f, "btnElimina")
+            End Using
+            Dim oList = clsContenutoArticolo.LoadContenutiArticolo(9502, oConn)
+            Assert.Equal("9511 1|9513 2", String.Join("|", oList.OrderBy(Function(c) c.IdContenuto).Select(Function(c) c.IdContenuto & " " & c.Ordine)))
+        Finally
+            oConn.ExecuteNonQuery("delete from CONTENUTI_ARTICOLI where IDARTICOLO = 9502")
+            oConn.ExecuteNonQuery("delete from CONTENUTI_ARTCAT_ORDINE where IDARTICOLO = 9502")
+            oConn.ExecuteNonQuery("delete from CATCONT_ARTICOLI where IDCAT_CONTENUTO = 9506")
+            oConn.ExecuteNonQuery("delete from TIPCONT_ARTICOLI where IDTIP_CONTENUTO = 9507")
+            oConn.Close()
+        End Try
+    End Sub
+
 End Class
