@@ -328,4 +328,41 @@ Public Class ArticoliJobsBTests
         End Try
     End Sub
 
+    ''' <summary>Properties laid out as a table (a template whose cells have no row and column): the editor shows the value
+    ''' stored for the article, and a value typed in it is saved with the article.</summary>
+    <Fact>
+    Public Sub TablePropertyShowsAndSavesTheArticleValue()
+        Dim oConn = Articolo(False)
+        For Each cSql In {"delete from MODELLI_ARTICOLI where IDMODELLO = 9620", "delete from NOMI_MODELLI_ARTICOLI where IDMODELLO = 9620", "delete from NOMI_PROPRIETA_ARTICOLI where IDPROPRIETA = 9621",
+                          "insert into NOMI_PROPRIETA_ARTICOLI (IDPROPRIETA, DESCR, IDTIPO_DATO, INTERVALLO, FLAG_RIPROPONI, IDSTATO_RIGA) values (9621, 'MARCA', 10, 0, 0, 0)",
+                          "insert into NOMI_MODELLI_ARTICOLI (IDMODELLO, DESCR) values (9620, 'SNACK')",
+                          "insert into MODELLI_ARTICOLI (IDMODELLO, IDPROPRIETA, FILA, COLONNA, NUM_FILE, NUM_COLONNE, FLOW_DIRECTION) values (9620, 9621, 0, 0, 0, 0, 0)",
+                          "update ARTICOLI set IDMODELLO_ARTICOLO = 9620 where IDARTICOLO = 9502",
+                          "insert into PROPRIETA_ARTICOLI (IDARTICOLO, IDPROPRIETA, VALORE) values (9502, 9621, 'ACME')"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Dim msgs As New List(Of String)
+        Try
+            Using f As New frmEditArticolo(9502, oConn)
+                f.Show()
+                Application.DoEvents()
+                Dim oEdit = Ui012.Find(Of ClassiInterfaccia.clsGrid)(f).Controls.OfType(Of ClassiInterfaccia.clsCell).Select(Function(c) TryCast(c.CellValue, usrEditValoreProprieta)).Single(Function(u) u IsNot Nothing AndAlso u.ControlEditVisible)
+                Dim txt = Ui012.Find(Of TextBox)(oEdit, Function(t) t.Name = "txtString")
+                Assert.Equal("ACME", txt.Text)
+                txt.Text = "ZETA"
+                Dim tmr = Ui012.AnswerBoxes(DialogResult.No, msgs)
+                Click(f, "btnSAVE")
+                tmr.Stop()
+                Assert.True(f.DialogResult = DialogResult.OK, String.Join("|", msgs))
+            End Using
+            Assert.Equal("ZETA", Db009.Scalar(oConn, "select VALORE from PROPRIETA_ARTICOLI where IDARTICOLO = 9502 and IDPROPRIETA = 9621"))
+        Finally
+            For Each cSql In {"delete from PROPRIETA_ARTICOLI where IDARTICOLO = 9502", "delete from MODELLI_ARTICOLI where IDMODELLO = 9620",
+                              "delete from NOMI_MODELLI_ARTICOLI where IDMODELLO = 9620", "delete from NOMI_PROPRIETA_ARTICOLI where IDPROPRIETA = 9621"}
+                oConn.ExecuteNonQuery(cSql)
+            Next
+            oConn.Close()
+        End Try
+    End Sub
+
 End Class
