@@ -801,7 +801,9 @@ Public Class frmLinkFunzioniArticoli
                                     If UnlinkArticolo(Long.Parse(sIDFunzione)) Then
                                         dgvDati.Rows(oCel.RowIndex).Cells("VAL_IDFUNZIONE_" & sIDFunzione).Value = "NO"
                                     Else
+                                        oCel.Value = dgvDati.Rows(oCel.RowIndex).Cells("VAL_IDFUNZIONE_" & sIDFunzione).Value
                                         CloseEdit()
+                                        ClassiInterfaccia.BoxMsgBox.Message("Errore durante lo scollegamento dell'articolo.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
                                     End If
                                 End If
                             End If
