@@ -229,6 +229,39 @@ Public Class ArticoliJobsATests
         oConn.Close()
     End Sub
 
+    ''' <summary>Property combinations with the first property left unticked: in the review each value stays under its own
+    ''' property's column, the unticked one's column empty.</summary>
+    <Fact>
+    Public Sub CombinationValuesStayUnderTheirProperty()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        For Each cSql In {"delete from PROPRIETA_ARTICOLI_VALORI where IDPROPRIETA in (9601, 9602)", "delete from NOMI_PROPRIETA_ARTICOLI where IDPROPRIETA in (9601, 9602)",
+                          "insert into NOMI_PROPRIETA_ARTICOLI (IDPROPRIETA, DESCR, INTERVALLO, IDSTATO_RIGA) values (9601, 'COLORE', 0, 0)",
+                          "insert into NOMI_PROPRIETA_ARTICOLI (IDPROPRIETA, DESCR, INTERVALLO, IDSTATO_RIGA) values (9602, 'TAGLIA', 0, 0)",
+                          "insert into PROPRIETA_ARTICOLI_VALORI (IDVALORE, IDPROPRIETA, VALORE, IDSTATO) values (9603, 9601, 'ROSSO', 0)",
+                          "insert into PROPRIETA_ARTICOLI_VALORI (IDVALORE, IDPROPRIETA, VALORE, IDSTATO) values (9606, 9602, 'S', 0)",
+                          "insert into PROPRIETA_ARTICOLI_VALORI (IDVALORE, IDPROPRIETA, VALORE, IDSTATO) values (9607, 9602, 'M', 0)"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Dim oNomi As New List(Of clsNomeProprietaBase) From {New clsNomeProprietaBase("NOMI_PROPRIETA_ARTICOLI", 9601, oConn), New clsNomeProprietaBase("NOMI_PROPRIETA_ARTICOLI", 9602, oConn)}
+        Using f As New frmCombinazioniProprietaArticolo(oConn, oNomi, 9101)
+            f.Show()
+            Application.DoEvents()
+            For Each lst In Ui012.Find(Of Panel)(f, Function(p) p.Name = "pnlMainLists").Controls.OfType(Of Panel).Select(Function(p) p.Controls.OfType(Of CheckedListBox).Single)
+                For i = 0 To lst.Items.Count - 1
+                    lst.SetItemChecked(i, lst.Items(i).ToString <> "ROSSO") ' only the sizes
+                Next
+            Next
+            Ui012.Invoke(f, "btnOK_Click", Ui012.Find(Of Control)(f, Function(b) b.Name = "btnOK"), EventArgs.Empty) ' to the review
+            Dim g = Ui012.Find(Of DataGridView)(f, Function(x) x.Name = "dgvResult")
+            Dim cRows = (From r As DataGridViewRow In g.Rows Select String.Join("/", From c As DataGridViewCell In r.Cells Skip 3 Select c.Value)).ToList
+            Assert.Equal({"/M", "/S"}, cRows.ToArray)
+        End Using
+        oConn.ExecuteNonQuery("delete from PROPRIETA_ARTICOLI_VALORI where IDPROPRIETA in (9601, 9602)")
+        oConn.ExecuteNonQuery("delete from NOMI_PROPRIETA_ARTICOLI where IDPROPRIETA in (9601, 9602)")
+        oConn.Close()
+    End Sub
+
     ''' <summary>Validity of an article (frmValiditaOggetto from the editor's button): Sunday unticked, saved with the article.</summary>
     <Fact>
     Public Sub ArticleValidityIsSaved()
