@@ -227,6 +227,30 @@ Public Class ArticoliJobsBTests
         oConn.Close()
     End Sub
 
+    ''' <summary>Discount codes of the article (frmCodiciScontoArticolo): a code switched from "Default" to the custom mode and
+    ''' confirmed as shown (custom, 0%) is handed back as custom 0, not with the default's marker.</summary>
+    <Fact>
+    Public Sub DiscountSwitchedToCustomIsHandedBackAsShown()
+        Dim oConn = Articolo(False)
+        For Each cSql In {"delete from CODICI_SCONTO where IDSCONTO = 9508",
+                          "insert into CODICI_SCONTO (IDSCONTO, DESCR, PERC, FLAG_RIGHE, QTA_MIN, QTA_SCONTATA, INIZIO_VALIDITA) values (9508, 'SCONTO SNACK', 10, 0, 0, 0, TO_DATE('01-01-2020','DD-MM-YYYY'))",
+                          "insert into CODICI_SCONTO_ARTICOLI (IDSCONTO, IDARTICOLO, PERC_MAX, INIZIO_VALIDITA) values (9508, 9502, -1, TO_DATE('01-01-2020','DD-MM-YYYY'))"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Using s As New frmCodiciScontoArticolo(New clsArticolo(9502, oConn))
+            s.Show()
+            Application.DoEvents()
+            Dim oGrid = Ui012.Find(Of DataGridView)(s, Function(g) g.Name = "dgvCodiciScontoArticolo")
+            oGrid.Rows.Cast(Of DataGridViewRow).Single(Function(r) CLng(r.Cells("IDSCONTO").Value) = 9508).Selected = True
+            Ui012.Find(Of ComboBox)(s, Function(c) c.Name = "cmbModSconto").SelectedItem = frmCodiciScontoArticolo.DescModPersonalizzato
+            Click(s, "btnOK")
+            Assert.Equal(0D, CType(s.EditedScontiArticolo(9508L), clsCodiceScontoArticolo).PercMax)
+        End Using
+        oConn.ExecuteNonQuery("delete from CODICI_SCONTO_ARTICOLI where IDARTICOLO = 9502")
+        oConn.ExecuteNonQuery("delete from CODICI_SCONTO where IDSCONTO = 9508")
+        oConn.Close()
+    End Sub
+
     ''' <summary>Other contents: a file dropped into a content category, with its type picked, is stored with its bytes and listed for the article.</summary>
     <Fact>
     Public Sub ContentFileIsStoredInItsCategory()
@@ -363,6 +387,22 @@ Public Class ArticoliJobsBTests
             Next
             oConn.Close()
         End Try
+    End Sub
+
+    ''' <summary>Table of a content model (frmEditModelliXmlXsl's table editor): after the user has deleted every row, the add
+    ''' column button still adds the column.</summary>
+    <Fact>
+    Public Sub ModelTableWithNoRowsTakesANewColumn()
+        Dim oTable As New DataTable("valori")
+        oTable.Columns.Add("col_1", GetType(String))
+        Using f As New Form
+            Dim oEditor As New frmEditModelliXmlXsl.clsEditorTabellaXml(oTable) With {.Dock = DockStyle.Fill}
+            f.Controls.Add(oEditor)
+            f.Show()
+            Application.DoEvents()
+            Ui012.Invoke(oEditor, "CaptureClickAdd", oEditor, EventArgs.Empty)
+            Assert.Equal({"col_1", "col_2"}, (From c As DataColumn In oEditor.Table.Columns Select c.ColumnName).ToArray)
+        End Using
     End Sub
 
 End Class
