@@ -134,4 +134,54 @@ Public Class EditArticoloTests
         oConn.Close()
     End Sub
 
+    ''' <summary>Cost detail of an article with a sale price but no current cost list: the sale price is listed, at no cost.</summary>
+    <Fact>
+    Public Sub CostDetailWithoutACostListStillListsTheSalePrice()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn) ' its sale price only
+        Using f As New frmDettaglioCogsArticolo(oConn, New clsArticolo(9101, oConn, True), 0, 0)
+            f.Show()
+            Dim oGrid = Ui012.Find(Of DataGridView)(f, Function(g) g.Name = "dgvRows")
+            Dim tEnd = Now.AddSeconds(5)
+            Do While oGrid.Rows.Count = 0 AndAlso Now < tEnd
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            Loop
+            Assert.Equal(1, oGrid.Rows.Count)
+            Dim oRow = oGrid.Rows(0)
+            Assert.Equal("2.05|0|0.00 %", String.Join("|", CDec(oRow.Cells("PREZZO_NETTO").Value), CDec(oRow.Cells("COSTO").Value), oRow.Cells("COGS").Value).Replace(",", "."))
+        End Using
+        oConn.Close()
+    End Sub
+
+    ''' <summary>Bill of materials imported ("Importa") from a product that holds the article itself: the article is not made a
+    ''' component of its own bill.</summary>
+    <Fact>
+    Public Sub BillImportLeavesOutTheArticleItself()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        oConn.ExecuteNonQuery("delete from DISTINTA_BASE where IDARTICOLO_PADRE in (9101, 9104)")
+        oConn.ExecuteNonQuery("insert into DISTINTA_BASE (IDDISTINTA, IDARTICOLO_PADRE, IDSERIALE_PADRE, RIGA_DISTINTA, IDARTICOLO, IDSERIALE, IDUDM, SCALA_UDM, QTA, INIZIO_VALIDITA) values (9190, 9104, 0, 1, 9101, 0, 1, 0, 1, TO_DATE('01-01-2020','DD-MM-YYYY'))")
+        Dim msgs As New List(Of String)
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.Yes, msgs)
+        Try
+            Using f As New frmDistintaBase(oConn, New clsArticolo(9101, oConn))
+                f.Show()
+                Application.DoEvents()
+                Ui012.Invoke(f, "frmDistintaBase_Activated", f, EventArgs.Empty) ' loads the article's bill, as the first activation does
+                Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) b.Name = "btnModificaDistinta").PerformClick()
+                Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) b.Name = "btnCOPY").PerformClick()
+                Ui012.Invoke(f, "CaptureArticoloSelected", 9104L) ' the product picked in the catalogue
+                Dim oGrid = Ui012.Find(Of DataGridView)(f, Function(g) g.Name = "dgvComponenti")
+                Dim nCol = oGrid.Columns.Cast(Of DataGridViewColumn).Single(Function(c) c.DataPropertyName = "IDARTICOLO").Index
+                Assert.Contains("Copia lista componenti", String.Join("|", msgs))
+                Assert.Equal(0, oGrid.Rows.Cast(Of DataGridViewRow).Count(Function(r) "9101".Equals(CStr(r.Cells(nCol).Value))))
+            End Using
+        Finally
+            tmr.Stop()
+        End Try
+        oConn.ExecuteNonQuery("delete from DISTINTA_BASE where IDARTICOLO_PADRE in (9101, 9104)")
+        oConn.Close()
+    End Sub
+
 End Class
