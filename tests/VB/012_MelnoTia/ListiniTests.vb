@@ -99,4 +99,23 @@ Public Class ListiniTests
         oConn.Close()
     End Sub
 
+    ''' <summary>Usual suppliers' column filter (frmEditFornitoriAbitualiFilter): a search of two words is taken (no error) and
+    ''' the values holding both stay listed (Mono's BindingSource drops the view's filter, so the others are not checked).</summary>
+    <Fact>
+    Public Sub SupplierFilterSearchOfTwoWords()
+        Dim oTable As New DataTable
+        oTable.Columns.Add("FORNITORE", GetType(String))
+        For Each cName In {"ROSSI BIBITE", "BIANCHI SRL", "ROSSETTI BIRRE"}
+            oTable.Rows.Add(cName)
+        Next
+        Using f As New frmEditFornitoriAbitualiFilter()
+            f.InitGrid(oTable, "FORNITORE", New Dictionary(Of String, List(Of String)))
+            Ui012.Invoke(f, "SetDataView", "ross bi")
+            Dim oView = CType(CType(Ui012.Field(f, "oData"), BindingSource).List, DataView)
+            Dim cListed = (From r As DataRowView In oView Select CStr(r("FORNITORE"))).ToList
+            Assert.Contains("ROSSI BIBITE", cListed)
+            Assert.Contains("ROSSETTI BIRRE", cListed)
+        End Using
+    End Sub
+
 End Class
