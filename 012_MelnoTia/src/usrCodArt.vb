@@ -264,7 +264,6 @@ Partial Public Class usrCodArt
                         Dim cPfx As String = oItem.Codice
                         cmdTipoCodice.SelectedItem = oItem
                         lTipoCodiceLoaded = True
-                        Exit For
                     End If
                 Next
             End If
