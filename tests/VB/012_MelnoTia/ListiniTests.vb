@@ -118,4 +118,63 @@ Public Class ListiniTests
         End Using
     End Sub
 
+    ''' <summary>Price-list types (frmTipoListino): saving the time bands of a type closes only its active bands; a band
+    ''' closed earlier keeps the end of validity it has.</summary>
+    <Fact>
+    Public Sub SavingTheBandsKeepsTheEndOfClosedBands()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        For Each cSql In {"delete from LISTINO_FASCE where IDTIPO_LISTINO = 9701", "delete from TIPO_LISTINO where IDTIPO_LISTINO = 9701",
+                          "insert into TIPO_LISTINO (IDTIPO_LISTINO, DESCR) values (9701, 'SERALE')",
+                          "insert into LISTINO_FASCE (IDTIPO_LISTINO, IDGIORNO, INIZIO_FASCIA, FINE_FASCIA, INIZIO_VALIDITA, FINE_VALIDITA) values (9701, 1, TO_DATE('01-01-2000 18.00','DD-MM-YYYY HH24.MI'), TO_DATE('01-01-2000 22.00','DD-MM-YYYY HH24.MI'), TO_DATE('01-01-2019','DD-MM-YYYY'), TO_DATE('01-01-2020','DD-MM-YYYY'))"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Dim msgs As New List(Of String)
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs)
+        Try
+            Using f As New frmTipoListino(oConn)
+                f.Show()
+                Application.DoEvents()
+                f.IdTipoListinoSelected = 9701
+                Ui012.Invoke(f, "btnSave_Click", f, EventArgs.Empty)
+                Application.DoEvents()
+            End Using
+        Finally
+            tmr.Stop()
+        End Try
+        Assert.Contains("Salvataggio terminato con successo!", msgs)
+        Assert.Equal("01-01-2020", Db009.Scalar(oConn, "select TO_CHAR(FINE_VALIDITA, 'DD-MM-YYYY') from LISTINO_FASCE where IDTIPO_LISTINO = 9701"))
+        oConn.ExecuteNonQuery("delete from LISTINO_FASCE where IDTIPO_LISTINO = 9701")
+        oConn.ExecuteNonQuery("delete from TIPO_LISTINO where IDTIPO_LISTINO = 9701")
+        oConn.Close()
+    End Sub
+
+    ''' <summary>Price-list types (frmTipoListino): "rename" with no type chosen opens no editing, so the sale type (0)
+    ''' cannot be renamed by mistake.</summary>
+    <Fact>
+    Public Sub RenameWithNoTypeChosenEditsNothing()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Using f As New frmTipoListino(oConn)
+            f.Show()
+            Application.DoEvents()
+            Ui012.Find(Of DataGridView)(f, Function(g) g.Name = "dgvTIPO_LISTINO").ClearSelection()
+            Ui012.Invoke(f, "btnRenameListino_Click", f, EventArgs.Empty)
+            Assert.False(Ui012.Find(Of Panel)(f, Function(p) p.Name = "pnlEditListino").Visible)
+        End Using
+        oConn.Close()
+    End Sub
+
+    ''' <summary>The price grid shows an active price (state 0) with its "Abilitato" box ticked.</summary>
+    <Fact>
+    Public Sub AnActivePriceShowsEnabled()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        Using f As New frmGridLiistini(oConn, 0, -1, -1, 9101)
+            f.Show()
+            Application.DoEvents()
+            Dim oPrezzo = Rows(f).Single(Function(r) r.Cells("IDPREZZO").Value = 9103)
+            Assert.Equal(CheckState.Checked, CType(oPrezzo.Cells("ABILITATO").Value, CheckState))
+        End Using
+        oConn.Close()
+    End Sub
+
 End Class
