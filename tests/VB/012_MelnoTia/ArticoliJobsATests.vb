@@ -296,4 +296,22 @@ Public Class ArticoliJobsATests
         oConn.Close()
     End Sub
 
+    ''' <summary>Variants on sale per category (frmModArticoliVariantiVendita): saving keeps a stored quantity with decimals.</summary>
+    <Fact>
+    Public Sub VariantQuantitiesKeepTheirDecimalsOnSave()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        oConn.ExecuteNonQuery("delete from MOD_ARTICOLO_VARIANTI_VENDITA where IDCATEGORIA = 9100")
+        oConn.ExecuteNonQuery("insert into MOD_ARTICOLO_VARIANTI_VENDITA (IDCATEGORIA, IDARTICOLO, QTA_MINIMA, QTA_MASSIMA) values (9100, 0, 1.5, 3)")
+        Using f As New frmModArticoliVariantiVendita(oConn, 9100, 0)
+            f.Show()
+            Application.DoEvents()
+            Ui012.Invoke(f, "btnSAVE_Click", f, EventArgs.Empty)
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+        End Using
+        Assert.Equal(1.5D, CDec(Db009.Scalar(oConn, "select QTA_MINIMA from MOD_ARTICOLO_VARIANTI_VENDITA where IDCATEGORIA = 9100")))
+        oConn.ExecuteNonQuery("delete from MOD_ARTICOLO_VARIANTI_VENDITA where IDCATEGORIA = 9100")
+        oConn.Close()
+    End Sub
+
 End Class

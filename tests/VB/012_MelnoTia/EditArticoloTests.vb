@@ -184,4 +184,29 @@ Public Class EditArticoloTests
         oConn.Close()
     End Sub
 
+    ''' <summary>An article's stored code is shown under the code type with the longest prefix it starts with, also when a
+    ''' shorter overlapping type comes first by description.</summary>
+    <Fact>
+    Public Sub StoredCodeGetsTheLongestMatchingCodeType()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        For Each cSql In {"delete from CODART_CONTATORI where CODICE in ('Q9', 'Q9X')",
+                          "insert into CODART_CONTATORI (CODICE, DESCR, LUNGHEZZA, CONTATORE) values ('Q9', 'A CORTO', 3, 0)",
+                          "insert into CODART_CONTATORI (CODICE, DESCR, LUNGHEZZA, CONTATORE) values ('Q9X', 'B LUNGO', 3, 1)",
+                          "update ARTICOLI set CODICE = 'Q9X001' where IDARTICOLO = 9101"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Try
+            Using u As New usrCodArt
+                u.SetUsrCodArt(oConn, New clsArticolo(9101, oConn), True, "")
+                Assert.Equal("Q9X", u.TipoCodice)
+                Assert.Equal("Q9X001", u.Codice)
+            End Using
+        Finally
+            oConn.ExecuteNonQuery("delete from CODART_CONTATORI where CODICE in ('Q9', 'Q9X')")
+            Db009.ArticoloDiProva(oConn)
+            oConn.Close()
+        End Try
+    End Sub
+
 End Class
