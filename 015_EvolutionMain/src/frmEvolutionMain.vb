@@ -555,10 +555,12 @@ Public Class frmEvolutionMain
                     Me.Hide()
                     clsEvWorking.OpenOperation(oConnection, "WEB_UPDATE")
                     ' CheckAskWebUpdate builds a provider instance only to test availability, and
-                    ' ExecuteWebUpdate builds its own. Any failure returns False without a
-                    ' message.
+                    ' ExecuteWebUpdate builds its own. A failure of the update is told to the
+                    ' user.
                     If CheckAskWebUpdate() Then
-                        ExecuteWebUpdate()
+                        If Not ExecuteWebUpdate() Then
+                            BoxMsgBox.Message("Aggiornamento web non eseguito.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
+                        End If
                     End If
                     clsEvWorking.CloseOperation(oConnection)
                     Me.Show()
