@@ -534,7 +534,9 @@ Partial Public Class usrTastiera
         If bSaveOk Then
             If CheckAskWebUpdate() Then
                 If ClassiInterfaccia.BoxMsgBox.Message("Aggiornare il Web ?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
-                    ExecuteWebUpdate()
+                    If Not ExecuteWebUpdate() Then
+                        ClassiInterfaccia.BoxMsgBox.Message("Aggiornamento web non eseguito.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
+                    End If
                 End If
             End If
         End If
