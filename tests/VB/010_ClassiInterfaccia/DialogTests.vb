@@ -93,6 +93,26 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub KeyboardTypesTheKeysOwnCharacterOnceAltGrIsReleased()
+        Using f As New Form, kb As New usrStandardKeyboard, txt As New TextBox
+            f.Controls.Add(kb)
+            f.Controls.Add(txt)
+            f.Show()
+            ActivateWithoutWindowManager(f)
+            Dim key = Function(cName As String) Ui012.Find(Of clsTastoStandard)(kb, Function(k) k.Name = cName)
+            Dim press = Sub(k As clsTastoStandard)
+                            GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(k, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+                            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(k, {EventArgs.Empty})
+                        End Sub
+            ' AltGr on, then off again
+            press(key("btnAltGr"))
+            Assert.Equal("]", key("btnPLUS").Value)
+            press(key("btnAltGr"))
+            Assert.Equal("+", key("btnPLUS").Value)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GridMergesAndSplitsSelectedCells()
         Using grid As New clsGrid
             For nRow = 1 To 2
@@ -111,6 +131,53 @@ Public Class DialogTests
             Assert.Equal(4, grid.Controls.Count)
             Assert.Empty(grid.SelectedCells)
             Assert.NotSame(grid.GetCell(1, 1), grid.GetCell(2, 2))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HeaderDoubleClickLeavesAFormWithoutMaximizeAsItIs()
+        Using f As New frmBaseInstance With {.FormBorderStyle = FormBorderStyle.Sizable}
+            f.ButtonsFormMaximizeEnabled = False
+            f.Show()
+            Application.DoEvents()
+            Dim header = Ui012.Find(Of clsPanelTopForm)(f, Function(p) True)
+            Dim btnMax = Ui012.Find(Of clsButtonControlBox)(f, Function(b) b.StyleFunctionButton = clsButtonControlBox.StyleDef.MaxButton)
+            GetType(Control).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(header, {New MouseEventArgs(MouseButtons.Left, 2, 200, 10, 0)})
+            Application.DoEvents()
+            ' The maximize button would show the restore symbol once the form is maximized.
+            Assert.Equal(clsButtonControlBox.StyleDef.MaxButton, btnMax.StyleFunctionButton)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ToolTipAboveANarrowerBalloonIsCentredOnTheControl()
+        Using f As New Form With {.StartPosition = FormStartPosition.Manual, .Location = New Point(40, 250), .ClientSize = New Size(500, 100)},
+              btn As New Button With {.Location = New Point(0, 0), .Size = New Size(400, 40)}
+            f.Controls.Add(btn)
+            f.Show()
+            Application.DoEvents()
+            Using tip As New frmToolTip(btn, "Prezzo")
+                tip.ShowToolTip()
+                Application.DoEvents()
+                Dim rect = btn.RectangleToScreen(btn.ClientRectangle)
+                Assert.True(tip.Width < rect.Width)
+                Assert.InRange(tip.Left + tip.Width / 2 - (rect.Left + rect.Width / 2), -1, 1)
+                tip.Close()
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GridEditorTakesATableWithATrueFalseColumn()
+        Dim t As New DataTable
+        t.Columns.Add("CODICE", GetType(String))
+        t.Columns.Add("ATTIVO", GetType(Boolean))
+        t.Rows.Add("A1", True)
+        Using f As New frmGridEditDataTable
+            f.Table = t
+            f.AddColumn("CODICE", "Codice", True)
+            Assert.Equal(1, f.Table.Rows.Count)
+            Assert.Equal(0, f.TableDifference.Rows.Count)
         End Using
     End Sub
 

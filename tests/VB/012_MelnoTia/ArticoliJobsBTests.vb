@@ -74,6 +74,23 @@ Public Class ArticoliJobsBTests
         oConn.Close()
     End Sub
 
+    ''' <summary>Stock: a movement made in the afternoon is listed at its time on the 24-hour clock.</summary>
+    <Fact>
+    Public Sub StockListsAnAfternoonMovementAtItsTime()
+        Dim oConn = Articolo(True)
+        Dim dMov = Today.AddHours(15).AddMinutes(30)
+        oConn.ExecuteNonQuery("insert into MOVIMENTI (IDMOV, IDARTICOLO, IDANAGRAFICA, IDCAT_GIACENZA, IDUDM, SCALA_UDM, QTA, TIPO, DATA_INS) values (0, 9502, 1, 2, 1, 0, 10, 'E', :pD)", New clsParameters(":pD", dMov))
+        Try
+            Using f As New frmGiacenze(oConn, New clsArticolo(9502, oConn))
+                Assert.Equal(dMov.ToString("dd-MM-yyyy") & " 15.30.00", Ui012.Find(Of ListView)(f).Items(0).SubItems(1).Text)
+            End Using
+        Finally
+            oConn.ExecuteNonQuery("delete from MOVIMENTI where IDARTICOLO = 9502")
+            oConn.ExecuteNonQuery("delete from GIACENZE where IDARTICOLO = 9502")
+            oConn.Close()
+        End Try
+    End Sub
+
     ''' <summary>Branches: a right click on "Vendibile" picks the branches selling the article; the save keeps the one ticked.</summary>
     <Fact>
     Public Sub BranchesPickedAreSaved()
@@ -210,6 +227,30 @@ Public Class ArticoliJobsBTests
         oConn.Close()
     End Sub
 
+    ''' <summary>Discount codes of the article (frmCodiciScontoArticolo): a code switched from "Default" to the custom mode and
+    ''' confirmed as shown (custom, 0%) is handed back as custom 0, not with the default's marker.</summary>
+    <Fact>
+    Public Sub DiscountSwitchedToCustomIsHandedBackAsShown()
+        Dim oConn = Articolo(False)
+        For Each cSql In {"delete from CODICI_SCONTO where IDSCONTO = 9508",
+                          "insert into CODICI_SCONTO (IDSCONTO, DESCR, PERC, FLAG_RIGHE, QTA_MIN, QTA_SCONTATA, INIZIO_VALIDITA) values (9508, 'SCONTO SNACK', 10, 0, 0, 0, TO_DATE('01-01-2020','DD-MM-YYYY'))",
+                          "insert into CODICI_SCONTO_ARTICOLI (IDSCONTO, IDARTICOLO, PERC_MAX, INIZIO_VALIDITA) values (9508, 9502, -1, TO_DATE('01-01-2020','DD-MM-YYYY'))"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Using s As New frmCodiciScontoArticolo(New clsArticolo(9502, oConn))
+            s.Show()
+            Application.DoEvents()
+            Dim oGrid = Ui012.Find(Of DataGridView)(s, Function(g) g.Name = "dgvCodiciScontoArticolo")
+            oGrid.Rows.Cast(Of DataGridViewRow).Single(Function(r) CLng(r.Cells("IDSCONTO").Value) = 9508).Selected = True
+            Ui012.Find(Of ComboBox)(s, Function(c) c.Name = "cmbModSconto").SelectedItem = frmCodiciScontoArticolo.DescModPersonalizzato
+            Click(s, "btnOK")
+            Assert.Equal(0D, CType(s.EditedScontiArticolo(9508L), clsCodiceScontoArticolo).PercMax)
+        End Using
+        oConn.ExecuteNonQuery("delete from CODICI_SCONTO_ARTICOLI where IDARTICOLO = 9502")
+        oConn.ExecuteNonQuery("delete from CODICI_SCONTO where IDSCONTO = 9508")
+        oConn.Close()
+    End Sub
+
     ''' <summary>Other contents: a file dropped into a content category, with its type picked, is stored with its bytes and listed for the article.</summary>
     <Fact>
     Public Sub ContentFileIsStoredInItsCategory()
@@ -247,6 +288,121 @@ Public Class ArticoliJobsBTests
         oConn.ExecuteNonQuery("delete from CATCONT_ARTICOLI where IDCAT_CONTENUTO = 9506")
         oConn.ExecuteNonQuery("delete from TIPCONT_ARTICOLI where IDTIP_CONTENUTO = 9507")
         oConn.Close()
+    End Sub
+
+    ''' <summary>Gallery: with the middle one of three images deleted, the last one moved up with "Su" takes the first place.</summary>
+    <Fact>
+    Public Sub GalleryImageMovedUpAfterADeleteTakesTheFreedPlace()
+        Dim oConn = Articolo(False)
+        Dim oImg = (From c In {Drawing.Color.Red, Drawing.Color.Green, Drawing.Color.Blue} Select New Drawing.Bitmap(8, 8)).ToList
+        Dim oList As New SortedList From {{1L, oImg(0)}, {2L, oImg(1)}, {3L, oImg(2)}}
+        Using g As New frmGalleriaArticolo(oConn, 9502, oList)
+            g.Show()
+            Application.DoEvents()
+            Dim oItems = Ui012.Find(Of Panel)(g, Function(p) p.Name = "pnlImages").Controls.OfType(Of clsImageGalleryItem).OrderBy(Function(i) i.Indice).ToList
+            g.ItemSelected = oItems(1)
+            Click(g, "btnDEL")
+            g.ItemSelected = oItems(2)
+            Click(g, "btnUP")
+            Click(g, "btnChiudi")
+            Assert.Equal(2, g.ListImageGallery.Count)
+            Assert.Same(oImg(2), g.ListImageGallery(1L))
+            Assert.Same(oImg(0), g.ListImageGallery(2L))
+        End Using
+        oConn.Close()
+    End Sub
+
+    ''' <summary>Other contents: Delete pressed on the category list (no category open) keeps the categories; deleting the
+    ''' middle one of three contents of a category numbers the other two 1 and 2.</summary>
+    <Fact>
+    Public Sub DeletedContentLeavesNoGapInTheOrder()
+        Dim oConn = Articolo(False)
+        oConn.ExecuteNonQuery("delete from CATCONT_ARTICOLI where IDCAT_CONTENUTO = 9506")
+        oConn.ExecuteNonQuery("delete from TIPCONT_ARTICOLI where IDTIP_CONTENUTO = 9507")
+        oConn.ExecuteNonQuery("insert into CATCONT_ARTICOLI (IDCAT_CONTENUTO, DESCR) values (9506, 'SCHEDE')")
+        oConn.ExecuteNonQuery("insert into TIPCONT_ARTICOLI (IDTIP_CONTENUTO, DESCR) values (9507, 'SCHEDA TECNICA')")
+        oConn.ExecuteNonQuery("insert into CONTENUTI_ARTCAT_ORDINE (IDARTICOLO, IDCAT_CONTENUTO, ORDINE_CATEGORIA) values (9502, 9506, 1)")
+        For i = 1 To 3
+            Dim oPar As New clsParameters(":pID", 9510 + i)
+            oPar.Add(":pORD", i)
+            oConn.ExecuteNonQuery("insert into CONTENUTI_ARTICOLI (IDCONTENUTO, IDARTICOLO, IDCAT_CONTENUTO, ORDINE, IDTIP_CONTENUTO, IDMODELLO, DATA_INS, CONTENT_TYPE) values (:pID, 9502, 9506, :pORD, 9507, 0, SYSDATE, 'text/plain')", oPar)
+        Next
+        Try
+            Using f As New frmAltriContenutiArticolo(oConn, 9502)
+                f.Show()
+                Application.DoEvents()
+                Dim pnl = Ui012.Find(Of FlowLayoutPanel)(f, Function(p) p.Name = "pnlCategorie")
+                Click(f, "btnElimina")
+                Dim oCat = pnl.Controls.OfType(Of frmAltriContenutiArticolo.clsItemContenuto).Single(Function(c) c.Categoria.IdCategoriaContenuto = 9506)
+                oCat.Selezionato = True
+                Click(f, "btnElimina")
+                oCat = pnl.Controls.OfType(Of frmAltriContenutiArticolo.clsItemContenuto).Single(Function(c) c.Categoria.IdCategoriaContenuto = 9506)
+                Ui012.Invoke(f, "CaptureMouseDoubleClick", oCat, EventArgs.Empty)
+                pnl.Controls.OfType(Of frmAltriContenutiArticolo.clsItemContenuto).Single(Function(c) c.Contenuto.IdContenuto = 9512).Selezionato = True
+                Click(f, "btnElimina")
+            End Using
+            Dim oList = clsContenutoArticolo.LoadContenutiArticolo(9502, oConn)
+            Assert.Equal("9511 1|9513 2", String.Join("|", oList.OrderBy(Function(c) c.IdContenuto).Select(Function(c) c.IdContenuto & " " & c.Ordine)))
+        Finally
+            oConn.ExecuteNonQuery("delete from CONTENUTI_ARTICOLI where IDARTICOLO = 9502")
+            oConn.ExecuteNonQuery("delete from CONTENUTI_ARTCAT_ORDINE where IDARTICOLO = 9502")
+            oConn.ExecuteNonQuery("delete from CATCONT_ARTICOLI where IDCAT_CONTENUTO = 9506")
+            oConn.ExecuteNonQuery("delete from TIPCONT_ARTICOLI where IDTIP_CONTENUTO = 9507")
+            oConn.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Properties laid out as a table (a template whose cells have no row and column): the editor shows the value
+    ''' stored for the article, and a value typed in it is saved with the article.</summary>
+    <Fact>
+    Public Sub TablePropertyShowsAndSavesTheArticleValue()
+        Dim oConn = Articolo(False)
+        For Each cSql In {"delete from MODELLI_ARTICOLI where IDMODELLO = 9620", "delete from NOMI_MODELLI_ARTICOLI where IDMODELLO = 9620", "delete from NOMI_PROPRIETA_ARTICOLI where IDPROPRIETA = 9621",
+                          "insert into NOMI_PROPRIETA_ARTICOLI (IDPROPRIETA, DESCR, IDTIPO_DATO, INTERVALLO, FLAG_RIPROPONI, IDSTATO_RIGA) values (9621, 'MARCA', 10, 0, 0, 0)",
+                          "insert into NOMI_MODELLI_ARTICOLI (IDMODELLO, DESCR) values (9620, 'SNACK')",
+                          "insert into MODELLI_ARTICOLI (IDMODELLO, IDPROPRIETA, FILA, COLONNA, NUM_FILE, NUM_COLONNE, FLOW_DIRECTION) values (9620, 9621, 0, 0, 0, 0, 0)",
+                          "update ARTICOLI set IDMODELLO_ARTICOLO = 9620 where IDARTICOLO = 9502",
+                          "insert into PROPRIETA_ARTICOLI (IDARTICOLO, IDPROPRIETA, VALORE) values (9502, 9621, 'ACME')"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Dim msgs As New List(Of String)
+        Try
+            Using f As New frmEditArticolo(9502, oConn)
+                f.Show()
+                Application.DoEvents()
+                Dim oEdit = Ui012.Find(Of ClassiInterfaccia.clsGrid)(f).Controls.OfType(Of ClassiInterfaccia.clsCell).Select(Function(c) TryCast(c.CellValue, usrEditValoreProprieta)).Single(Function(u) u IsNot Nothing AndAlso u.ControlEditVisible)
+                Dim txt = Ui012.Find(Of TextBox)(oEdit, Function(t) t.Name = "txtString")
+                Assert.Equal("ACME", txt.Text)
+                txt.Text = "ZETA"
+                Dim tmr = Ui012.AnswerBoxes(DialogResult.No, msgs)
+                Click(f, "btnSAVE")
+                tmr.Stop()
+                Assert.True(f.DialogResult = DialogResult.OK, String.Join("|", msgs))
+            End Using
+            Assert.Equal("ZETA", Db009.Scalar(oConn, "select VALORE from PROPRIETA_ARTICOLI where IDARTICOLO = 9502 and IDPROPRIETA = 9621"))
+        Finally
+            For Each cSql In {"delete from PROPRIETA_ARTICOLI where IDARTICOLO = 9502", "delete from MODELLI_ARTICOLI where IDMODELLO = 9620",
+                              "delete from NOMI_MODELLI_ARTICOLI where IDMODELLO = 9620", "delete from NOMI_PROPRIETA_ARTICOLI where IDPROPRIETA = 9621"}
+                oConn.ExecuteNonQuery(cSql)
+            Next
+            oConn.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Table of a content model (frmEditModelliXmlXsl's table editor): after the user has deleted every row, the add
+    ''' column button still adds the column.</summary>
+    <Fact>
+    Public Sub ModelTableWithNoRowsTakesANewColumn()
+        Dim oTable As New DataTable("valori")
+        oTable.Columns.Add("col_1", GetType(String))
+        Using f As New Form
+            Dim oEditor As New frmEditModelliXmlXsl.clsEditorTabellaXml(oTable) With {.Dock = DockStyle.Fill}
+            f.Controls.Add(oEditor)
+            f.Show()
+            Application.DoEvents()
+            Ui012.Invoke(oEditor, "CaptureClickAdd", oEditor, EventArgs.Empty)
+            Assert.Equal({"col_1", "col_2"}, (From c As DataColumn In oEditor.Table.Columns Select c.ColumnName).ToArray)
+        End Using
     End Sub
 
 End Class
