@@ -34,14 +34,13 @@ Public Class frmToolTip
         nMaxWidth = 0
         nNumMsg = 0
         ' Line widths are measured with the same Font used for line height and drawing.
-        MyFontMeasure = Font
 
         For Each im As String In MyMessages
             ' Nothing and blank lines add neither width nor a line count.
             If im <> Nothing Then
                 If im.Trim <> "" Then
                     nNumMsg += 1
-                    nMaxWidth = Math.Max(nMaxWidth, TextRenderer.MeasureText(im, MyFontMeasure).Width)
+                    nMaxWidth = Math.Max(nMaxWidth, TextRenderer.MeasureText(im, Font).Width)
                 End If
             End If
         Next
@@ -150,7 +149,6 @@ Public Class frmToolTip
     Private oControl As Windows.Forms.Control
     Private MySize As Size
     Private MyClientRectangle As Rectangle
-    Private MyFontMeasure As Font
     Private MyMessages() As String
     Private MyRectBallon As Rectangle
     Private MyAnchor As AnchorStyles = AnchorStyles.None

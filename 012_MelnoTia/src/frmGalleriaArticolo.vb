@@ -262,6 +262,14 @@ Public Class frmGalleriaArticolo
     End Sub
 
     ''' <summary>
+    ''' Loads a picture from a copy of the file's bytes, so the file is not kept locked while the
+    ''' picture is shown.
+    ''' </summary>
+    Private Shared Function ImmagineDaFile(ByVal cFile As String) As Image
+        Return Image.FromStream(New MemoryStream(File.ReadAllBytes(cFile)))
+    End Function
+
+    ''' <summary>
     ''' On an empty gallery this returns 1.
     ''' </summary>
     Private Function GetNewIndexImage() As Long
@@ -319,7 +327,7 @@ Public Class frmGalleriaArticolo
                 Dim cFiles As String() = CType(e.Data.GetData(DataFormats.FileDrop), String())
 
                 If System.IO.File.Exists(cFiles(0)) Then
-                    Dim Immagine As Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(cFiles(0))))
+                    Dim Immagine As Image = ImmagineDaFile(cFiles(0))
 
                     Call AddImageToGallery(Immagine)
                 End If
@@ -350,7 +358,7 @@ Public Class frmGalleriaArticolo
                 Dim cFile As String = CType(ContextMenuStripITEM.Tag, String)
 
                 If File.Exists(cFile) Then
-                    Dim Immagine As Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(cFile)))
+                    Dim Immagine As Image = ImmagineDaFile(cFile)
 
                     Call AddImageToGallery(Immagine)
                 End If
@@ -368,7 +376,7 @@ Public Class frmGalleriaArticolo
 
                 If File.Exists(cFile) Then
                     If Not ItemSelected Is Nothing Then
-                        ItemSelected.Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(cFile)))
+                        ItemSelected.Image = ImmagineDaFile(cFile)
                     End If
                 End If
             Catch ex As Exception
@@ -430,7 +438,7 @@ Public Class frmGalleriaArticolo
                     For Each cFile As String In OpenFileDialog.FileNames
                         If System.IO.File.Exists(cFile) Then
                             Try
-                                Dim Immagine As Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(cFile)))
+                                Dim Immagine As Image = ImmagineDaFile(cFile)
 
                                 Call AddImageToGallery(Immagine)
                             Catch ex As Exception
@@ -442,7 +450,7 @@ Public Class frmGalleriaArticolo
                         Try
                             Dim cFile As String = OpenFileDialog.FileName
                             If System.IO.File.Exists(cFile) Then
-                                Dim Immagine As Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(cFile)))
+                                Dim Immagine As Image = ImmagineDaFile(cFile)
 
                                 Call AddImageToGallery(Immagine)
                             End If

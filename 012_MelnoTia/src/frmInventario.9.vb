@@ -9,24 +9,32 @@ Partial Public Class frmInventario
         ' the box while it is disabled leaves the grid unchanged.
         If txtQta.Enabled = True AndAlso RowSelected Is Nothing = False Then
             RowSelected.Cells(GetColumnIndex("GIACENZA_NEW")).Value = txtQta.Number
-            ' The move is unsigned. Expected 10 and counted 7 give 3, and so do expected 7 and
-            ' counted 10.
-            RowSelected.Cells(GetColumnIndex("QTA_MOV")).Value = Math.Abs(RowSelected.Cells(GetColumnIndex("GIACENZA")).Value - RowSelected.Cells(GetColumnIndex("GIACENZA_NEW")).Value)
-            Try
-                ' Empty or non-numeric cells throw, and the totals after that point keep their old
-                ' values. For example, 7 × 2.50 gives 17.50, and with 25.00 expected
-                ' TOT_LORDO_DIFF is -7.50.
-                RowSelected.Cells(GetColumnIndex("TOT_LORDO")).Value = RowSelected.Cells(GetColumnIndex("COSTO_NEW")).Value * RowSelected.Cells(GetColumnIndex("GIACENZA_NEW")).Value
-                RowSelected.Cells(GetColumnIndex("TOT_NETTO")).Value = RowSelected.Cells(GetColumnIndex("IMPONIBILE_NEW")).Value * RowSelected.Cells(GetColumnIndex("GIACENZA_NEW")).Value
-
-
-                RowSelected.Cells(GetColumnIndex("TOT_LORDO_DIFF")).Value = RowSelected.Cells(GetColumnIndex("TOT_LORDO")).Value - RowSelected.Cells(GetColumnIndex("TOT_LORDO_ATTESO")).Value
-                RowSelected.Cells(GetColumnIndex("TOT_NETTO_DIFF")).Value = RowSelected.Cells(GetColumnIndex("TOT_NETTO")).Value - RowSelected.Cells(GetColumnIndex("TOT_NETTO_ATTESO")).Value
-            Catch ex As Exception
-
-            End Try
-            CalcTotaleContato()
+            CalcRigaContata(RowSelected)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Brings a row's move and totals, and the counted total, in line with its GIACENZA_NEW, after
+    ''' a typed quantity or a scan.
+    ''' </summary>
+    Private Sub CalcRigaContata(ByVal oRow As DataGridViewRow)
+        ' The move is unsigned. Expected 10 and counted 7 give 3, and so do expected 7 and
+        ' counted 10.
+        oRow.Cells(GetColumnIndex("QTA_MOV")).Value = Math.Abs(oRow.Cells(GetColumnIndex("GIACENZA")).Value - oRow.Cells(GetColumnIndex("GIACENZA_NEW")).Value)
+        Try
+            ' Empty or non-numeric cells throw, and the totals after that point keep their old
+            ' values. For example, 7 × 2.50 gives 17.50, and with 25.00 expected
+            ' TOT_LORDO_DIFF is -7.50.
+            oRow.Cells(GetColumnIndex("TOT_LORDO")).Value = oRow.Cells(GetColumnIndex("COSTO_NEW")).Value * oRow.Cells(GetColumnIndex("GIACENZA_NEW")).Value
+            oRow.Cells(GetColumnIndex("TOT_NETTO")).Value = oRow.Cells(GetColumnIndex("IMPONIBILE_NEW")).Value * oRow.Cells(GetColumnIndex("GIACENZA_NEW")).Value
+
+
+            oRow.Cells(GetColumnIndex("TOT_LORDO_DIFF")).Value = oRow.Cells(GetColumnIndex("TOT_LORDO")).Value - oRow.Cells(GetColumnIndex("TOT_LORDO_ATTESO")).Value
+            oRow.Cells(GetColumnIndex("TOT_NETTO_DIFF")).Value = oRow.Cells(GetColumnIndex("TOT_NETTO")).Value - oRow.Cells(GetColumnIndex("TOT_NETTO_ATTESO")).Value
+        Catch ex As Exception
+
+        End Try
+        CalcTotaleContato()
     End Sub
 
     Private Sub txtCosto_TextChanged(sender As Object, e As System.EventArgs) Handles txtCosto.TextChanged
@@ -121,17 +129,7 @@ Partial Public Class frmInventario
                                 ' Each scan adds one to the counted stock. For example, COSTO_NEW
                                 ' 2.50 and a new count of 4 give TOT_LORDO 10.00.
                                 .Cells(GetColumnIndex("GIACENZA_NEW")).Value += 1
-                                .Cells(GetColumnIndex("QTA_MOV")).Value = Math.Abs(.Cells(GetColumnIndex("GIACENZA")).Value - .Cells(GetColumnIndex("GIACENZA_NEW")).Value)
-                                Try
-                                    .Cells(GetColumnIndex("TOT_LORDO")).Value = .Cells(GetColumnIndex("COSTO_NEW")).Value * .Cells(GetColumnIndex("GIACENZA_NEW")).Value
-                                    .Cells(GetColumnIndex("TOT_NETTO")).Value = .Cells(GetColumnIndex("IMPONIBILE_NEW")).Value * .Cells(GetColumnIndex("GIACENZA_NEW")).Value
-
-                                    .Cells(GetColumnIndex("TOT_LORDO_DIFF")).Value = .Cells(GetColumnIndex("TOT_LORDO")).Value - .Cells(GetColumnIndex("TOT_LORDO_ATTESO")).Value
-                                    .Cells(GetColumnIndex("TOT_NETTO_DIFF")).Value = .Cells(GetColumnIndex("TOT_NETTO")).Value - .Cells(GetColumnIndex("TOT_NETTO_ATTESO")).Value
-                                Catch ex As Exception
-
-                                End Try
-                                CalcTotaleContato()
+                                CalcRigaContata(dgvInventario.SelectedRows.Item(0))
                                 RowSelected = dgvInventario.SelectedRows.Item(0)
                                 txtBarCode.Focus()
                                 pctBarCodeFound.Image = ImageListBarCodeSearch.Images(1)
