@@ -61,7 +61,7 @@ Public Class usrItemDerivato
                         For Each oNomeProprieta As clsNomeProprietaBase In ArticoloMacro.Modello.NomiProprieta
                             'controllo che non ne sia una uguale dei nomi proprieta
                             'appartenenti a me
-                            If Not ListaProprietaParents.ContainsKey(oNomeProprieta.IdProprieta) Then
+                            If Not ProprietaGiaUsata(oNomeProprieta) Then
                                 'nuova proprieta
                                 oProprieta = New clsProprietaBase(oNomeProprieta.Table, "IDARTICOLO", 0, oNomeProprieta, oNomeProprieta.Connection)
                                 Exit For
@@ -209,9 +209,9 @@ Public Class usrItemDerivato
 
             'controllo se l'articolo ha i nomiproprieta del mio parent
             '...se li ha aggiungo l'articolo al valore della proprieta
-            If Proprieta IsNot Nothing AndAlso Proprieta.NomeProprieta IsNot Nothing AndAlso Articolo.Proprieta IsNot Nothing AndAlso Articolo.Proprieta.ContainsKey(Proprieta.NomeProprieta.IdProprieta) AndAlso Articolo.Proprieta.Item(Proprieta.NomeProprieta.IdProprieta) IsNot Nothing Then
+            If Proprieta IsNot Nothing AndAlso Proprieta.NomeProprieta IsNot Nothing AndAlso oNewArticolo.Proprieta IsNot Nothing AndAlso oNewArticolo.Proprieta.ContainsKey(Proprieta.NomeProprieta.IdProprieta) AndAlso oNewArticolo.Proprieta.Item(Proprieta.NomeProprieta.IdProprieta) IsNot Nothing Then
                 'controllo il valore ...
-                If CType(Articolo.Proprieta.Item(Proprieta.NomeProprieta.IdProprieta), clsProprietaBase).Value = Proprieta.Value Then
+                If CType(oNewArticolo.Proprieta.Item(Proprieta.NomeProprieta.IdProprieta), clsProprietaBase).Value = Proprieta.Value Then
                     'ha la mia proprieta... le altre non mi riguardano...
                     'e' il mio
                     'cerco se contiene gia' la proprieta
@@ -220,9 +220,9 @@ Public Class usrItemDerivato
                     ' one child is chosen per call.
                     For Each oEntry As DictionaryEntry In Items
                         Dim oItemDerivato As clsItemDerivato = CType(oEntry.Value, clsItemDerivato)
-                        If oItemDerivato.Proprieta IsNot Nothing AndAlso oItemDerivato.Proprieta.NomeProprieta IsNot Nothing AndAlso Articolo.Proprieta IsNot Nothing AndAlso Articolo.Proprieta.ContainsKey(oItemDerivato.Proprieta.NomeProprieta.IdProprieta) AndAlso Articolo.Proprieta.Item(oItemDerivato.Proprieta.NomeProprieta.IdProprieta) IsNot Nothing Then
+                        If oItemDerivato.Proprieta IsNot Nothing AndAlso oItemDerivato.Proprieta.NomeProprieta IsNot Nothing AndAlso oNewArticolo.Proprieta IsNot Nothing AndAlso oNewArticolo.Proprieta.ContainsKey(oItemDerivato.Proprieta.NomeProprieta.IdProprieta) AndAlso oNewArticolo.Proprieta.Item(oItemDerivato.Proprieta.NomeProprieta.IdProprieta) IsNot Nothing Then
                             'controllo il valore
-                            If CType(Articolo.Proprieta.Item(oItemDerivato.Proprieta.NomeProprieta.IdProprieta), clsProprietaBase).Value = oItemDerivato.Proprieta.Value Then
+                            If CType(oNewArticolo.Proprieta.Item(oItemDerivato.Proprieta.NomeProprieta.IdProprieta), clsProprietaBase).Value = oItemDerivato.Proprieta.Value Then
                                 'trovato
                                 oItemCercato = oItemDerivato
                                 Exit For
@@ -236,27 +236,27 @@ Public Class usrItemDerivato
                         'l'articolo ha piu' proprieta di me
                         '...aggiungero' a me una lista con le sue proprieta'
                         '...altrimenti e' il mio articolo
-                        If Me.ListaProprieta.Count < Articolo.Proprieta.Count Then
+                        If Me.ListaProprieta.Count < oNewArticolo.Proprieta.Count Then
 
                             'è il mio item
                             oItemCercato = New clsItemDerivato(Me)
 
                             'setto ll'item il valore della proprieta
-                            If oItemCercato.Proprieta IsNot Nothing AndAlso oItemCercato.Proprieta.NomeProprieta IsNot Nothing AndAlso Articolo.Proprieta IsNot Nothing AndAlso Articolo.Proprieta.ContainsKey(oItemCercato.Proprieta.NomeProprieta.IdProprieta) AndAlso Articolo.Proprieta.Item(oItemCercato.Proprieta.NomeProprieta.IdProprieta) IsNot Nothing Then
+                            If oItemCercato.Proprieta IsNot Nothing AndAlso oItemCercato.Proprieta.NomeProprieta IsNot Nothing AndAlso oNewArticolo.Proprieta IsNot Nothing AndAlso oNewArticolo.Proprieta.ContainsKey(oItemCercato.Proprieta.NomeProprieta.IdProprieta) AndAlso oNewArticolo.Proprieta.Item(oItemCercato.Proprieta.NomeProprieta.IdProprieta) IsNot Nothing Then
                                 ' The new child takes the article's value, so later articles with
                                 ' the same value match it in the search loop above.
-                                oItemCercato.Proprieta.Value = CType(Articolo.Proprieta.Item(oItemCercato.Proprieta.NomeProprieta.IdProprieta), clsProprietaBase).Value
+                                oItemCercato.Proprieta.Value = CType(oNewArticolo.Proprieta.Item(oItemCercato.Proprieta.NomeProprieta.IdProprieta), clsProprietaBase).Value
                                 'lo aggiungo a me nella lista
                                 Items.Add(Items.Count, oItemCercato)
                                 'aggiungo a lui l'articolo
-                                bRet = oItemCercato.AddArticolo(Articolo)
+                                bRet = oItemCercato.AddArticolo(oNewArticolo)
                             End If
 
                         Else
                             'il len di Proprieta e' uguale del len delle proprie dell'articolo 
                             'ovvero è il MIO ARTICOLO
                             'Aggiungo a me
-                            oItemCercato = New clsItemDerivato(Articolo)
+                            oItemCercato = New clsItemDerivato(Me, Proprieta, oNewArticolo)
                             ' Keys come from Items.Count, so they stay unique and in insertion
                             ' order only while items are never removed.
                             Items.Add(Items.Count, oItemCercato)
@@ -270,11 +270,11 @@ Public Class usrItemDerivato
                         ElseIf oItemCercato.TipoItem = TipoItemDerivato.Combinazione Then
                             ' A Combinazione placeholder receives the article but keeps its
                             ' Combinazione type.
-                            oItemCercato.Articolo = Articolo
+                            oItemCercato.Articolo = oNewArticolo
                             bRet = True
                         Else
                             'se lo aveva gia' lo pasos a  chi l'ha instanziato
-                            bRet = oItemCercato.AddArticolo(Articolo)
+                            bRet = oItemCercato.AddArticolo(oNewArticolo)
                         End If
 
                     End If
@@ -283,6 +283,16 @@ Public Class usrItemDerivato
             End If
 
             Return bRet
+        End Function
+
+        Private Function ProprietaGiaUsata(ByVal oNomeProprieta As clsNomeProprietaBase) As Boolean
+            For Each oEntry As DictionaryEntry In ListaProprietaParents
+                Dim oProp As clsProprietaBase = CType(oEntry.Value, clsProprietaBase)
+                If oProp IsNot Nothing AndAlso oProp.NomeProprieta IsNot Nothing AndAlso Object.Equals(oProp.NomeProprieta.IdProprieta, oNomeProprieta.IdProprieta) Then
+                    Return True
+                End If
+            Next
+            Return False
         End Function
 
     End Class
