@@ -25,6 +25,7 @@ Public Class clsBufferedThreadLoadVariantiVendita
         oTastiera = Tastiera
         oTastieraBox = TastieraBox
         oConnection = Connection
+        lAbortReuqest = False
         If TastieraBox.CheckLoadBackGround Then
             oThread = New Threading.Thread(AddressOf LoadVariantiInVendita)
             oThread.Start()
@@ -75,7 +76,7 @@ Public Class clsBufferedThreadLoadVariantiVendita
                 Dim nIndexNodo As Long = 0
                 ' Depth-first walk without recursion. oDic holds visited node ids, so a node
                 ' reached again only moves on. Child indexes are 1-based.
-                While lContinue And Not lAbortReuqest AndAlso oThread.ThreadState <> Threading.ThreadState.AbortRequested AndAlso Not ClassiArticolo.clsStopThreadTastiera.StopThreads
+                While lContinue And Not lAbortReuqest AndAlso (oThread Is Nothing OrElse oThread.ThreadState <> Threading.ThreadState.AbortRequested) AndAlso Not ClassiArticolo.clsStopThreadTastiera.StopThreads
                     If Not oDic.Contains(oNodo.IdNodo.ToString) Then
                         oDic.Add(oNodo.IdNodo.ToString, oNodo.IdNodo.ToString)
                         If oNodo.TypeOfNode = clsNodeTastiera.DefTypeOfNodeTastiera.Articolo AndAlso Not oNodo.Articolo Is Nothing Then
