@@ -87,6 +87,7 @@ Public Class clsBufferedVariantiArticoliInVendita
     ''' </summary>
     Public Shared Function VarianteValida(ByVal IdVariante As Long, ByVal Connection As Priradex.Data.IConnection) As Boolean
         Dim lValid As Boolean = True
+        SyncLock oLockLists
         If Not ListVariantiEnabled.ContainsKey(IdVariante) Then
             Try
                 Dim sSql As String
@@ -103,6 +104,7 @@ Public Class clsBufferedVariantiArticoliInVendita
         Else
             lValid = ListVariantiEnabled(IdVariante)
         End If
+        End SyncLock
         Return lValid
     End Function
 
@@ -113,6 +115,7 @@ Public Class clsBufferedVariantiArticoliInVendita
     ''' </summary>
     Public Shared Function VarianteListinoValido(ByVal oVarianteArt As ClassiArticolo.ClassiArticoli.clsArticolo, ByVal oDocumento As ClassiArticolo.ClassiArticoli.clsDocumento) As Boolean
         Dim lValid As Boolean = True
+        SyncLock oLockLists
         If Not ListArtListinoValid.ContainsKey(oVarianteArt.IdArticolo) Then
             Dim oListino As ClassiArticolo.ClassiArticoli.clsListino = Nothing
             Try
@@ -142,6 +145,7 @@ Public Class clsBufferedVariantiArticoliInVendita
         Else
             lValid = ListArtListinoValid(oVarianteArt.IdArticolo)
         End If
+        End SyncLock
         Return lValid
     End Function
 
@@ -149,11 +153,13 @@ Public Class clsBufferedVariantiArticoliInVendita
     ''' Swaps in new empty lists; later lookups reload from the database.
     ''' </summary>
     Public Shared Sub ResetBuffers()
-        ListArt = New SortedList
-        ListImg = New SortedList
-        ListSize = New SortedList
-        ListVariantiEnabled = New SortedList
-        ListArtListinoValid = New SortedList
+        SyncLock oLockLists
+            ListArt = New SortedList
+            ListImg = New SortedList
+            ListSize = New SortedList
+            ListVariantiEnabled = New SortedList
+            ListArtListinoValid = New SortedList
+        End SyncLock
     End Sub
 
 End Class
