@@ -87,18 +87,20 @@ Public Class clsButtonVariantiRigaVendita
         ' and a bordered rectangle at (4,4) sized 93x73.
         Dim rBorderedRectangle As Rectangle = New Rectangle(rOutlineRectangle.X + nBorderWidth + 1, rOutlineRectangle.Y + nBorderWidth + 1, rOutlineRectangle.Width - nBorderWidth * 2, rOutlineRectangle.Height - nBorderWidth * 2)
         Dim nBorderRedColor As Color = Color.Gray
+        Dim oBorderPen As New Pen(nBorderRedColor)
 
         ' Four corner arcs of diameter nCornerRadius joined by straight edges; each edge starts
         ' and ends half a diameter in from the corner so it meets the arcs.
-        pevent.Graphics.DrawArc(New Pen(nBorderRedColor), rBorderedRectangle.X, rBorderedRectangle.Y, nCornerRadius, nCornerRadius, 180, 90)
+        pevent.Graphics.DrawArc(oBorderPen, rBorderedRectangle.X, rBorderedRectangle.Y, nCornerRadius, nCornerRadius, 180, 90)
 
-        pevent.Graphics.DrawLine(New Pen(nBorderRedColor), rBorderedRectangle.X + nCornerRadius / 2, rBorderedRectangle.Y, rBorderedRectangle.X + rBorderedRectangle.Width - nCornerRadius / 2 - 1, rBorderedRectangle.Y)
-        pevent.Graphics.DrawArc(New Pen(nBorderRedColor), rBorderedRectangle.X + rBorderedRectangle.Width - 1 - nCornerRadius, rBorderedRectangle.Y, nCornerRadius, nCornerRadius, 0, -90)
-        pevent.Graphics.DrawLine(New Pen(nBorderRedColor), rBorderedRectangle.X + rBorderedRectangle.Width - 1, rBorderedRectangle.Y + nCornerRadius / 2, rBorderedRectangle.X + rBorderedRectangle.Width - 1, rBorderedRectangle.Y + rBorderedRectangle.Height - nCornerRadius / 2)
-        pevent.Graphics.DrawArc(New Pen(nBorderRedColor), rBorderedRectangle.X, rBorderedRectangle.Y + rBorderedRectangle.Height - nCornerRadius - 1, nCornerRadius, nCornerRadius, 90, 90)
-        pevent.Graphics.DrawLine(New Pen(nBorderRedColor), rBorderedRectangle.X + nCornerRadius / 2, rBorderedRectangle.Y + rBorderedRectangle.Height - 1, rBorderedRectangle.X + rBorderedRectangle.Width - nCornerRadius / 2 - 1, rBorderedRectangle.Y + rBorderedRectangle.Height - 1)
-        pevent.Graphics.DrawArc(New Pen(nBorderRedColor), rBorderedRectangle.X + rBorderedRectangle.Width - nCornerRadius - 1, rBorderedRectangle.Y + rBorderedRectangle.Height - nCornerRadius - 1, nCornerRadius, nCornerRadius, 0, 90)
-        pevent.Graphics.DrawLine(New Pen(nBorderRedColor), rBorderedRectangle.X, rBorderedRectangle.Y + nCornerRadius / 2, rBorderedRectangle.X, rBorderedRectangle.Y + rBorderedRectangle.Height - nCornerRadius / 2 - 1)
+        pevent.Graphics.DrawLine(oBorderPen, rBorderedRectangle.X + nCornerRadius / 2, rBorderedRectangle.Y, rBorderedRectangle.X + rBorderedRectangle.Width - nCornerRadius / 2 - 1, rBorderedRectangle.Y)
+        pevent.Graphics.DrawArc(oBorderPen, rBorderedRectangle.X + rBorderedRectangle.Width - 1 - nCornerRadius, rBorderedRectangle.Y, nCornerRadius, nCornerRadius, 0, -90)
+        pevent.Graphics.DrawLine(oBorderPen, rBorderedRectangle.X + rBorderedRectangle.Width - 1, rBorderedRectangle.Y + nCornerRadius / 2, rBorderedRectangle.X + rBorderedRectangle.Width - 1, rBorderedRectangle.Y + rBorderedRectangle.Height - nCornerRadius / 2)
+        pevent.Graphics.DrawArc(oBorderPen, rBorderedRectangle.X, rBorderedRectangle.Y + rBorderedRectangle.Height - nCornerRadius - 1, nCornerRadius, nCornerRadius, 90, 90)
+        pevent.Graphics.DrawLine(oBorderPen, rBorderedRectangle.X + nCornerRadius / 2, rBorderedRectangle.Y + rBorderedRectangle.Height - 1, rBorderedRectangle.X + rBorderedRectangle.Width - nCornerRadius / 2 - 1, rBorderedRectangle.Y + rBorderedRectangle.Height - 1)
+        pevent.Graphics.DrawArc(oBorderPen, rBorderedRectangle.X + rBorderedRectangle.Width - nCornerRadius - 1, rBorderedRectangle.Y + rBorderedRectangle.Height - nCornerRadius - 1, nCornerRadius, nCornerRadius, 0, 90)
+        pevent.Graphics.DrawLine(oBorderPen, rBorderedRectangle.X, rBorderedRectangle.Y + nCornerRadius / 2, rBorderedRectangle.X, rBorderedRectangle.Y + rBorderedRectangle.Height - nCornerRadius / 2 - 1)
+        oBorderPen.Dispose()
 
         ' The fill is four corner pies plus a horizontal and a vertical band that overlap; with
         ' alternate filling the overlaps would be left empty.
@@ -111,7 +113,10 @@ Public Class clsButtonVariantiRigaVendita
         path.AddRectangle(New Rectangle(rBorderedRectangle.X, rBorderedRectangle.Y + nCornerRadius / 2, rBorderedRectangle.Width - 1, rBorderedRectangle.Height - nCornerRadius))
         path.AddRectangle(New Rectangle(rBorderedRectangle.X + nCornerRadius / 2, rBorderedRectangle.Y, rBorderedRectangle.Width - nCornerRadius + 1, rBorderedRectangle.Height - 1))
         path.AddPie(rBorderedRectangle.X + rBorderedRectangle.Width - nCornerRadius - 1, rBorderedRectangle.Y, nCornerRadius, nCornerRadius, 0, -90)
-        pevent.Graphics.FillPath(New SolidBrush(Me.BackColor), path)
+        Using oBackBrush As New SolidBrush(Me.BackColor)
+            pevent.Graphics.FillPath(oBackBrush, path)
+        End Using
+        path.Dispose()
 
         Dim rAreaRectangle As New Rectangle(rBorderedRectangle.X, rBorderedRectangle.Y, rBorderedRectangle.Width, rBorderedRectangle.Height)
 
@@ -214,7 +219,7 @@ Public Class clsButtonVariantiRigaVendita
                 Dim aString As String = Me.Text
                 Dim i As Integer
                 ' i starts at 0, so the first attempt is the full text plus "...".
-                While nTextWidth > rTextRectangle.Width And i < aString.Length
+                While nTextWidth > rTextRectangle.Width And i <= Me.Text.Length
                     aString = Me.Text.Substring(0, Me.Text.Length - i) & "..."
                     nTextWidth = pevent.Graphics.MeasureString(aString, Me.Font).Width
                     i = i + 1
@@ -259,7 +264,7 @@ Public Class clsButtonVariantiRigaVendita
                 For Each y As clsTextLine In ovws
                     If Not y.Added Then
                         lAddedOneWord = True
-                        If pevent.Graphics.MeasureString(sLine.Trim & IIf(sLine.Trim = "", "", " ") & y.Line.Trim, Me.Font).Width < rBorderedRectangle.Width Then
+                        If sLine.Trim = "" OrElse pevent.Graphics.MeasureString(sLine.Trim & IIf(sLine.Trim = "", "", " ") & y.Line.Trim, Me.Font).Width < rBorderedRectangle.Width Then
                             y.Added = True
                             ' Lines keep a leading space; the fit test measures the trimmed form.
                             sLine &= " " & y.Line
@@ -329,6 +334,8 @@ Public Class clsButtonVariantiRigaVendita
                 pevent.Graphics.FillRectangle(Brushes.Orange, rStringArea)
             End If
             pevent.Graphics.DrawString(sQta, fqta, Brushes.Yellow, rStringArea, sfString)
+            sfString.Dispose()
+            fqta.Dispose()
         Catch ex As Exception
 
         End Try
