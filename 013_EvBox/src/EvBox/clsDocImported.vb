@@ -143,10 +143,13 @@ Public Class clsDocImported
   Public Function SaveContens(ByVal FileName As String) As Boolean
     SaveContens = False
     Try
-      Dim fs As FileStream = File.Open(FileName, FileMode.Open)
+      Dim oContens As MemoryStream
+      Using fs As FileStream = File.Open(FileName, FileMode.Open)
       ' Files of 2 GB or more overflow this Integer conversion, and the catch returns False.
-      Dim oContens As New MemoryStream(CType(fs.Length, Integer))
+      oContens = New MemoryStream(CType(fs.Length, Integer))
+      oContens.SetLength(fs.Length)
       fs.Read(oContens.GetBuffer, 0, fs.Length)
+      End Using
       CType(Connection, Priradex.Data.oracle.CConnectionOracle).SaveStream("DOC_IMPORTED_DATA", "CONTENS", "IDIMPORT = " & Idimport.ToString, oContens)
       SaveContens = True
     Catch ex As Exception
