@@ -778,6 +778,7 @@ Public Class clsDocumentoOrdine
                 Else
                     oRiga.ValSconto = 0 'FILTRO OMAGGIO
                 End If
+                bSuccess = True
                 Exit For
             End If
         Next
