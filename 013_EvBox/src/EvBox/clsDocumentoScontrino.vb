@@ -28,6 +28,7 @@ Public Class clsDocumentoScontrino
         ResetScontrino()
         Me.Connection = Connection
         Me.IdDoc = IdDoc
+        InitScontrino()
     End Sub
 
 
@@ -64,6 +65,7 @@ Public Class clsDocumentoScontrino
             End If
             rs.Close()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
