@@ -168,11 +168,11 @@ Public Class clsOperatoreBox
     End Function
 
     Public Function TryLoginByCode(ByVal oCode As Object, ByVal Tipo As ClassiInterfaccia.clsTipoAccesso.DefTipoAccesso, ByVal Password As String, Optional ByVal IdOperatoreValue As Long = 0) As Boolean
-        Return Me.TryLoginByCode(False, oCode, Tipo, Password, Me.IdOperatore)
+        Return Me.TryLoginByCode(False, oCode, Tipo, Password, IdOperatoreValue)
     End Function
 
     Public Function TryLoginByCode(ByVal oCode As Object, ByVal Tipo As ClassiInterfaccia.clsTipoAccesso.DefTipoAccesso, Optional ByVal IdOperatoreValue As Long = 0) As Boolean
-        Return Me.TryLoginByCode(False, oCode, Tipo, "", Me.IdOperatore)
+        Return Me.TryLoginByCode(False, oCode, Tipo, "", IdOperatoreValue)
     End Function
 
     Public Function TryLoginByCode(ByVal DbLinkCinema As Boolean, ByVal oCode As Object, ByVal Tipo As ClassiInterfaccia.clsTipoAccesso.DefTipoAccesso, ByVal Password As String, Optional ByVal IdOperatoreValue As Long = 0) As Boolean
@@ -185,9 +185,9 @@ Public Class clsOperatoreBox
 
             If Tipo = ClassiInterfaccia.clsTipoAccesso.DefTipoAccesso.PIN Then
                 If Me.CheckTabPINOperatori(DbLinkCinema) Then
-                    cSql = "select idoperatore from operatori "
+                    cSql = "select idoperatore from operatori" & IIf(DbLinkCinema, "@dblink_cinema", "") & " "
                     cSql &= " where"
-                    cSql &= " idoperatore in (select idoperatore from PIN_OPERATORI where PIN = '" & oCode.ToString.Replace("'", "''").Replace(vbCrLf, "").Replace(vbCr, "").Replace(vbLf, "") & "')"
+                    cSql &= " idoperatore in (select idoperatore from PIN_OPERATORI" & IIf(DbLinkCinema, "@dblink_cinema", "") & " where PIN = '" & oCode.ToString.Replace("'", "''").Replace(vbCrLf, "").Replace(vbCr, "").Replace(vbLf, "") & "')"
                     bCheckTabCodiciOperatori = True
                 Else
                     bCheckTabCodiciOperatori = False
@@ -216,9 +216,9 @@ Public Class clsOperatoreBox
                     bRet = False
 
                     If Me.CheckTabPINOperatori(DbLinkCinema) Then
-                        cSql = "select idoperatore from operatori "
+                        cSql = "select idoperatore from operatori" & IIf(DbLinkCinema, "@dblink_cinema", "") & " "
                         cSql &= " where"
-                        cSql &= " idoperatore in (select idoperatore from PIN_OPERATORI where PIN = '" & oCode.ToString.Replace("'", "''").Replace(vbCrLf, "").Replace(vbCr, "").Replace(vbLf, "") & "')"
+                        cSql &= " idoperatore in (select idoperatore from PIN_OPERATORI" & IIf(DbLinkCinema, "@dblink_cinema", "") & " where PIN = '" & oCode.ToString.Replace("'", "''").Replace(vbCrLf, "").Replace(vbCr, "").Replace(vbLf, "") & "')"
                         bCheckTabCodiciOperatori = True
                     Else
                         bCheckTabCodiciOperatori = False
@@ -242,7 +242,7 @@ Public Class clsOperatoreBox
 
                 If bRet Then
                     If Password.Trim <> "" Then
-                        cSql = "select idoperatore from operatori where idoperatore = " & lIdOperatoreCheck.ToString
+                        cSql = "select idoperatore from operatori" & IIf(DbLinkCinema, "@dblink_cinema", "") & " where idoperatore = " & lIdOperatoreCheck.ToString
                         cSql &= " and password = '" & Password.Replace("'", "''") & "'"
                         rs = Me.oConnection.ExecuteQuery(cSql)
                         bRet = Not rs.BOF
