@@ -36,6 +36,7 @@ Public Class clsPanelMarginGradient : Inherits Panel
       brush = New LinearGradientBrush(New Rectangle(0, 0, ClientRectangle.Width, width), Color.WhiteSmoke, _
          Color.Black, LinearGradientMode.Vertical)
       e.Graphics.FillPolygon(brush, poly)
+      brush.Dispose()
 
 
       ' -------------------------------
@@ -51,6 +52,7 @@ Public Class clsPanelMarginGradient : Inherits Panel
       brush = New LinearGradientBrush(New Rectangle(0, ClientRectangle.Height - width, ClientRectangle.Width, width), _
          Color.WhiteSmoke, Color.Black, LinearGradientMode.Vertical)
       e.Graphics.FillPolygon(brush, poly)
+      brush.Dispose()
 
       ' -------------------------------
 
@@ -65,6 +67,7 @@ Public Class clsPanelMarginGradient : Inherits Panel
       brush = New LinearGradientBrush(New Rectangle(ClientRectangle.Width - width, 0, width, ClientRectangle.Height), _
          Color.WhiteSmoke, Color.Black, LinearGradientMode.Horizontal)
       e.Graphics.FillPolygon(brush, poly)
+      brush.Dispose()
 
       ' -------------------------------
 
@@ -80,6 +83,7 @@ Public Class clsPanelMarginGradient : Inherits Panel
       brush = New LinearGradientBrush(New Rectangle(0, 0, width, ClientRectangle.Height), _
          Color.WhiteSmoke, Color.Black, LinearGradientMode.Horizontal)
       e.Graphics.FillPolygon(brush, poly)
+      brush.Dispose()
    End Sub
 
    Protected Overrides Sub OnPaddingChanged(ByVal e As System.EventArgs)
