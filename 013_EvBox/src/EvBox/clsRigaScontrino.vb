@@ -109,7 +109,7 @@ Namespace EvBox
         End Get
         Set(ByVal value As clsArticolo)
             ' These setters reload values for the current IdPrezzo. A new price id is chosen only
-            ' in the constructors.
+            ' in the constructors and when the price list type changes.
             oArticolo = value
             InitValoriIdPrezzo()
         End Set
@@ -131,7 +131,7 @@ Namespace EvBox
         End Get
         Set(ByVal value As Long)
             nIdTipolistino = value
-            InitValoriIdPrezzo()
+            InitIdPrezzo()
         End Set
     End Property
 
@@ -199,7 +199,7 @@ Namespace EvBox
                     sSql = sSql & " and "
                     sSql = sSql & " la.idtipo_listino = " & IdTipoListino.ToString()
                     sSql = sSql & " and "
-                    sSql = sSql & " la.idvaluta = " & Valuta.IdValuta.ToString()
+                    sSql = sSql & " la.idvaluta = '" & Valuta.IdValuta.ToString().Replace("'", "''") & "'"
                     sSql = sSql & " and "
                     sSql = sSql & " la.idlistino = l.idlistino"
                     sSql = sSql & " and"
@@ -224,7 +224,7 @@ Namespace EvBox
                 End If
             End If
         Catch ex As Exception
-            InitIdPrezzo = False
+            Throw
         End Try
 
     End Function
@@ -263,7 +263,7 @@ Namespace EvBox
                 End If
             End If
         Catch ex As Exception
-            InitValoriIdPrezzo = False
+            Throw
         End Try
 
     End Function
