@@ -129,8 +129,9 @@ Public Class clsRigheOrdineCreator
             Next
         Catch ex As Exception
 
+            Throw
         End Try
-        ' If an exception occurs, the rows built up to that point are returned.
+        ' If an exception occurs, it is passed on to the caller.
         Return RigheDocumenti
     End Function
 End Class
@@ -362,7 +363,7 @@ Public Class clsRigaDaFatturareAccorpata
             Dim nTot As Decimal = 0
             For Each r As clsRigaPrincipaleDaFatturare In RigheDocumento
                 If r.Scontato Then
-                    nTot += r.Qta
+                    nTot += r.Riga.Qta
                 End If
             Next
             Return nTot
