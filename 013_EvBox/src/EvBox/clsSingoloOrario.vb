@@ -76,10 +76,14 @@ Public Class clsSingoloOrario
             vRct1 = New Rectangle(vRct.Left, CType(vRct.Top + Int(vRct.Height / 2), Integer), vRct.Width, CType(Int(vRct.Height / 2) + 1, Integer))
         End If
 
+        vBr.Dispose()
         vBr = New Drawing2D.LinearGradientBrush(vRct1, nColor1, nColor2, Drawing2D.LinearGradientMode.Vertical)
         pevent.Graphics.FillRectangle(vBr, vRct1)
+        vBr.Dispose()
 
-        pevent.Graphics.DrawRectangle(New Pen(Color.Black), 0, 0, Me.ClientRectangle.Width - 1, Me.ClientRectangle.Height)
+        Using penBorder As New Pen(Color.Black)
+            pevent.Graphics.DrawRectangle(penBorder, 0, 0, Me.ClientRectangle.Width - 1, Me.ClientRectangle.Height - 1)
+        End Using
         ' From here vRct is 3 pixels wider and taller than the client area, so a 50x40 button
         ' gives 53x43 for placing text.
         vRct.Inflate(2, 2)
@@ -118,6 +122,7 @@ Public Class clsSingoloOrario
         pnt = New Point(vRct.Width - sizeMinute.Width - iseparator, 2)
 
         pevent.Graphics.DrawString(sMinute, fntSmall, Brushes.Orange, pnt)
+        fntSmall.Dispose()
 
         ' The end time is drawn only once Fine has been set.
         If Fine <> DateTime.MinValue Then
@@ -137,19 +142,25 @@ Public Class clsSingoloOrario
             dColore = Color.OrangeRed
             Dim sbr As New SolidBrush(Color.FromArgb(255, dColore.R, dColore.G, dColore.B))
             pevent.Graphics.DrawString(sTxt, fntSmall_, sbr, pnt)
+            sbr.Dispose()
+            fntSmall_.Dispose()
         End If
 
         If lSelected = True Then
-            pevent.Graphics.DrawRectangle(New Pen(Color.FromArgb(255, 248, 180, 48)), 1, 1, Me.ClientRectangle.Width - 2, Me.ClientRectangle.Height - 2)
+            Using penSel As New Pen(Color.FromArgb(255, 248, 180, 48))
+                pevent.Graphics.DrawRectangle(penSel, 1, 1, Me.ClientRectangle.Width - 2, Me.ClientRectangle.Height - 2)
+            End Using
         Else
-            pevent.Graphics.DrawRectangle(New Pen(Color.Gray), 1, 1, Me.ClientRectangle.Width - 2, Me.ClientRectangle.Height - 2)
+            Using penSel As New Pen(Color.Gray)
+                pevent.Graphics.DrawRectangle(penSel, 1, 1, Me.ClientRectangle.Width - 2, Me.ClientRectangle.Height - 2)
+            End Using
         End If
 
         ' Any exception while drawing the progress pie is discarded, and the face drawn above
         ' stays on screen.
         Try
             If ViewTrackNow Then
-                Dim dtmNow As DateTime = Now.Date
+                Dim dtmNow As DateTime = Now
                 ' The pie appears only while the reference time lies inside the slot, both ends
                 ' included.
                 If dtmNow >= Inizio And dtmNow <= Fine Then
@@ -174,6 +185,8 @@ Public Class clsSingoloOrario
                     pevent.Graphics.FillEllipse(brushCircle, myRect.Left, myRect.Top, myRect.Width, myRect.Height)
                     ' Starting at -90 puts the sweep at twelve o'clock, running clockwise.
                     pevent.Graphics.FillPie(brushPie, myRect, -90, dPercent)
+                    brushCircle.Dispose()
+                    brushPie.Dispose()
                 End If
             End If
         Catch ex As Exception
