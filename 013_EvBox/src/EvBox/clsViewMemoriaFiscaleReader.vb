@@ -158,14 +158,16 @@ Public Class clsViewMemoriaFiscaleReader
                 gp.AddLine(rc.X, rc.Height - iSmoothValue / 2 - 1, rc.X, rc.Y + iSmoothValue / 2)
                 gp.AddArc(rc.X, rc.Y, iSmoothValue, iSmoothValue, 180, 90)
                 gp.CloseFigure()
-                e.Graphics.FillPath(New SolidBrush(Color.FromArgb(255, 201, 201, 201)), gp)
+                Using brBack As New SolidBrush(Color.FromArgb(255, 201, 201, 201))
+                    e.Graphics.FillPath(brBack, gp)
+                End Using
 
                 ' When Value or Maximum is zero or negative, only the empty bar is drawn, with no
                 ' percentage.
                 If Me.nValue > 0 And Me.nMaximum > 0 Then
                     ' For example, with rc.Width 298, Value 50 and Maximum 200, the fill is
                     ' 50*296/200 = 74 pixels.
-                    Dim nProgress As Integer = CInt((Me.nValue * (rc.Width - 2)) / Me.nMaximum)
+                    Dim nProgress As Integer = CInt((CLng(Me.nValue) * (rc.Width - 2)) / Me.nMaximum)
                     ' The fill stops at the inner width when Value exceeds Maximum.
                     If nProgress > rc.Width - 2 Then
                         nProgress = rc.Width - 2
@@ -173,16 +175,20 @@ Public Class clsViewMemoriaFiscaleReader
                     Dim rcProgress As New Rectangle(1, 1, nProgress, rc.Height - 2)
                     Dim gpProgress As New Drawing2D.GraphicsPath
                     gpProgress.AddRectangle(rcProgress)
-                    e.Graphics.FillPath(New SolidBrush(Color.FromArgb(255, 0, 211, 40)), gpProgress)
+                    Using brProgress As New SolidBrush(Color.FromArgb(255, 0, 211, 40))
+                        e.Graphics.FillPath(brProgress, gpProgress)
+                    End Using
+                    gpProgress.Dispose()
 
                     ' The text is not clamped, so Value 300 with Maximum 200 shows "150%". CInt
                     ' rounds half to even, so 12.5 shows as 12.
-                    Dim nPercent As Integer = CInt((Me.nValue * 100) / Me.nMaximum)
+                    Dim nPercent As Integer = CInt((CLng(Me.nValue) * 100) / Me.nMaximum)
                     Dim cPercent As String = nPercent.ToString & "%"
                     Dim strFormat As New StringFormat
                     strFormat.Alignment = StringAlignment.Center
                     strFormat.LineAlignment = StringAlignment.Center
                     e.Graphics.DrawString(cPercent, Me.Font, Brushes.Black, New RectangleF(rc.X, rc.Y, rc.Width, rc.Height), strFormat)
+                    strFormat.Dispose()
                 End If
 
                 ' A translucent highlight over the top quarter is drawn after the fill so it tints
@@ -194,6 +200,9 @@ Public Class clsViewMemoriaFiscaleReader
 
                 ' The outline is drawn last so it stays on top.
                 e.Graphics.DrawPath(Pens.DarkGray, gp)
+                gp.Dispose()
+                gpInner.Dispose()
+                brInner.Dispose()
             Catch ex As Exception
 
             End Try
@@ -263,19 +272,29 @@ Public Class clsViewMemoriaFiscaleReader
                 gp.AddLine(rc.X, rc.Height - iSmoothValue / 2 - 1, rc.X, rc.Y + iSmoothValue / 2)
                 gp.AddArc(rc.X, rc.Y, iSmoothValue, iSmoothValue, 180, 90)
                 gp.CloseFigure()
-                e.Graphics.FillPath(New SolidBrush(Me.BackColor), gp)
+                Using brBack As New SolidBrush(Me.BackColor)
+                    e.Graphics.FillPath(brBack, gp)
+                End Using
 
                 Dim gpInner As New Drawing2D.GraphicsPath
                 gpInner.AddRectangle(New Rectangle(rc.X + 3, rc.Y + 3, rc.Width - 10, CInt(rc.Height / 4)))
                 Dim brInner As New SolidBrush(Color.FromArgb(89, Color.WhiteSmoke.R, Color.WhiteSmoke.G, Color.WhiteSmoke.B))
                 e.Graphics.FillPath(brInner, gpInner)
 
-                e.Graphics.DrawPath(New Pen(Me.ForeColor), gp)
+                Using penBorder As New Pen(Me.ForeColor)
+                    e.Graphics.DrawPath(penBorder, gp)
+                End Using
+                gp.Dispose()
+                gpInner.Dispose()
+                brInner.Dispose()
 
                 Dim strFormat As New StringFormat
                 strFormat.Alignment = StringAlignment.Near
                 strFormat.LineAlignment = StringAlignment.Center
-                e.Graphics.DrawString(Me.cCaption, Me.Font, New SolidBrush(Me.ForeColor), New RectangleF(rc.X, rc.Y, rc.Width, rc.Height), strFormat)
+                Using brText As New SolidBrush(Me.ForeColor)
+                    e.Graphics.DrawString(Me.cCaption, Me.Font, brText, New RectangleF(rc.X, rc.Y, rc.Width, rc.Height), strFormat)
+                End Using
+                strFormat.Dispose()
 
             Catch ex As Exception
 
