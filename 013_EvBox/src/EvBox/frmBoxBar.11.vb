@@ -475,6 +475,8 @@ Partial Public Class frmBoxBar
                         ' From here the flag is rebuilt by the emission paths below, so it reports
                         ' the emission outcome. It stays False when no sale line gets far enough
                         ' to be checked, except for ATM requests, which are set just below.
+                        Dim lConnessioneOk As Boolean = lCheckIdVendCalendar
+
                         lCheckIdVendCalendar = False
 
                         Try
@@ -532,7 +534,7 @@ Partial Public Class frmBoxBar
                             ' For ATM requests the flag starts as the inverse of lErrorCinemaATM.
                             ' In the per-sale path, an ATM request in which no line is emitted
                             ' therefore still ends True and gets the "OK" message.
-                            If lRichiestaCinemaATM Then
+                            If lConnessioneOk AndAlso lRichiestaCinemaATM Then
 
                                 lCheckIdVendCalendar = Not lErrorCinemaATM
 
@@ -540,7 +542,7 @@ Partial Public Class frmBoxBar
                             End If
 
                             'Gestione errori ATM
-                            If Not lRichiestaCinemaATM Or Not lErrorCinemaATM Then
+                            If lConnessioneOk AndAlso (Not lRichiestaCinemaATM Or Not lErrorCinemaATM) Then
 
                                 ' Per-sale path: each sale line becomes its own receipt. When
                                 ' every id is 0, the single-document path below is used even if
@@ -1023,12 +1025,9 @@ Partial Public Class frmBoxBar
 
                                                                 End If
 
-                                                                ' Or keeps the flag set once any sale was
-                                                                ' borsellino, so every later sale in the same file
-                                                                ' also closes with lRichiestaCinemaPagaBorsellino
-                                                                ' True. Example: sales A (no), B (yes) and C (no)
-                                                                ' close as no, yes, yes.
-                                                                lIsBorsellino = lIsBorsellino Or oRichiestaCinema.IsBorsellino
+                                                                ' Each sale sets the flag from its own request, so
+                                                                ' it closes with its own payment mode.
+                                                                lIsBorsellino = oRichiestaCinema.IsBorsellino
 
                                                                 ' The request is listed even when its description
                                                                 ' could not be initialized. The key is IdRichiesta,
@@ -1256,8 +1255,8 @@ Partial Public Class frmBoxBar
                                 Else
 
                                     ' Single-document path: every sale line goes into one receipt,
-                                    ' always read in the four-field layout, ABBONAMENTO requests
-                                    ' included.
+                                    ' read in the four-field layout, or in the three-field one for
+                                    ' ABBONAMENTO requests.
                                     If Documento Is Nothing Then Call CreaDocumento(0)
                                     lCheckIdVendCalendar = Not Documento Is Nothing
 
@@ -1279,11 +1278,23 @@ Partial Public Class frmBoxBar
 
                                                 cNumVend = cIdOperatore(0)
 
-                                                cIdCinema = cIdOperatore(1)
+                                                If Not lRichiestaAbbonamento Then
 
-                                                cIdVend = cIdOperatore(2)
+                                                    cIdCinema = cIdOperatore(1)
 
-                                                cIdArticolo = cIdOperatore(3)
+                                                    cIdVend = cIdOperatore(2)
+
+                                                    cIdArticolo = cIdOperatore(3)
+
+                                                Else
+
+                                                    cIdCinema = ""
+
+                                                    cIdVend = cIdOperatore(1)
+
+                                                    cIdArticolo = cIdOperatore(2)
+
+                                                End If
 
                                                 If Not oDictUniqueIdVend.ContainsKey(cIdVend) Then
 
@@ -1294,7 +1305,7 @@ Partial Public Class frmBoxBar
 
                                                 ' Lines with a listed id or invalid fields add
                                                 ' nothing and show no message.
-                                                If IsNumeric(cNumVend) AndAlso IsNumeric(cIdVend) AndAlso cIdArticolo.Trim() <> "" AndAlso IsNumeric(cIdCinema) AndAlso Not oListIdVendBorsellino.ContainsKey(CLng(cIdVend)) Then
+                                                If IsNumeric(cNumVend) AndAlso IsNumeric(cIdVend) AndAlso cIdArticolo.Trim() <> "" AndAlso (lRichiestaAbbonamento OrElse IsNumeric(cIdCinema)) AndAlso Not oListIdVendBorsellino.ContainsKey(CLng(cIdVend)) Then
 
                                                     ' Only the first line containing ';' can set the
                                                     ' operator and clear the document. lIsFirst drops at
@@ -1323,7 +1334,7 @@ Partial Public Class frmBoxBar
 
                                                         nIdVend = cIdVend
 
-                                                        nIdCinema = cIdCinema
+                                                        If Not lRichiestaAbbonamento Then nIdCinema = cIdCinema Else nIdCinema = 0
 
                                                         oArt = Nothing
 
