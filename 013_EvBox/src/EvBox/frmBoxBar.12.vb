@@ -60,8 +60,9 @@ Partial Public Class frmBoxBar
                ' Only the CUSTOM_KUBE_DL model is driven, and only when the port is "COM" followed
                ' by a number, such as "COM3".
                If Me.cModelloDisplayNonFiscale.Trim = "CUSTOM_KUBE_DL" AndAlso IsNumeric(Me.cComPortDisplayNonFiscale.ToUpper.Replace("COM", "")) Then
+                  Dim oSerial As System.IO.Ports.SerialPort = Nothing
                   Try
-                     Dim oSerial As New System.IO.Ports.SerialPort(Me.cComPortDisplayNonFiscale)
+                     oSerial = New System.IO.Ports.SerialPort(Me.cComPortDisplayNonFiscale)
                      oSerial.BaudRate = 9600
                      oSerial.Parity = IO.Ports.Parity.None
                      oSerial.DataBits = 8
@@ -74,6 +75,7 @@ Partial Public Class frmBoxBar
                      oSerial.Write(nTotalePerVisoreNonFiscale.ToString("###,##0.00") & " Euro")
                      oSerial.Close()
                   Catch ex As Exception
+                     If Not oSerial Is Nothing Then oSerial.Dispose()
                      ' A failed open or write clears both settings to "". The read at 47 then
                      ' never runs again, because neither value is "-1" any more, and the check at
                      ' 78 skips every later send. After one serial error the customer display
@@ -264,74 +266,6 @@ Partial Public Class frmBoxBar
                   Dim nNewIdOperaz As Long = 0
                   Dim nValore As Decimal = 0
                   Dim lInsert As Boolean = True
-                  ' The transaction id comes from the first source that applies: the cinema
-                  ' request, then IdTransactionUnita, then a new sequence value.
-                  ' IdTransactionUnita is reset to 0 as soon as it is taken, so it serves one
-                  ' write only. When a row with the same IDTRANSACTION and the selected payment's
-                  ' external code already exists, its VALORE is increased instead of a new row
-                  ' being inserted.
-                  If lRichiestaCinemaInCorso Then
-                     If Not oRichiestaCinema Is Nothing Then
-                        nIdTransact = oRichiestaCinema.IdTransactionVenditaCinema
-                        cSql = "select IDOPERAZ, IDTRANSACTION from EVO_TRANSACTION where IDTRANSACTION = " & nIdTransact.ToString & " AND MOD_PAG = :pMOD_PAG"
-                        oRs = oConn.ExecuteQuery(cSql, New Priradex.Data.clsParameters(":pMOD_PAG", oModPagSelected.CodiceEsterno))
-                        lInsert = oRs.EOF
-                        If Not lInsert Then
-                           nNewIdOperaz = Long.Parse(oRs.Fields("idoperaz").Value.ToString)
-                        End If
-                        oRs.Close()
-                     Else
-                        If Me.IdTransactionUnita > 0 Then
-                           nIdTransact = Me.IdTransactionUnita
-                           Me.IdTransactionUnita = 0
-                           cSql = "select IDOPERAZ, IDTRANSACTION from EVO_TRANSACTION where IDTRANSACTION = " & nIdTransact.ToString & " AND MOD_PAG = :pMOD_PAG"
-                           oRs = oConn.ExecuteQuery(cSql, New Priradex.Data.clsParameters(":pMOD_PAG", oModPagSelected.CodiceEsterno))
-                           lInsert = oRs.EOF
-                           If Not lInsert Then
-                              nNewIdOperaz = Long.Parse(oRs.Fields("idoperaz").Value.ToString)
-                           End If
-                           oRs.Close()
-                        Else
-                           nIdTransact = GetNewIdTransactionCinema()
-                           lInsert = True
-                        End If
-
-                     End If
-                  Else
-                     'qui ci sono 2 casi, uno se il pagamento deve essere fatto con il borsellino, l'altro è tutto il resto
-                     If nIdTransactionPagamentoBorsellino > 0 Then
-                        nIdTransact = nIdTransactionPagamentoBorsellino
-                        cSql = "select IDOPERAZ, IDTRANSACTION from EVO_TRANSACTION where IDTRANSACTION = " & nIdTransact.ToString & " AND MOD_PAG = :pMOD_PAG"
-                        oRs = oConn.ExecuteQuery(cSql, New Priradex.Data.clsParameters(":pMOD_PAG", oModPagSelected.CodiceEsterno))
-                        lInsert = oRs.EOF
-                        If Not lInsert Then
-                           nNewIdOperaz = Long.Parse(oRs.Fields("idoperaz").Value.ToString)
-                        End If
-                        oRs.Close()
-                     Else
-                        If Me.IdTransactionUnita > 0 Then
-                           nIdTransact = Me.IdTransactionUnita
-                           Me.IdTransactionUnita = 0
-                           cSql = "select IDOPERAZ, IDTRANSACTION from EVO_TRANSACTION where IDTRANSACTION = " & nIdTransact.ToString & " AND MOD_PAG = :pMOD_PAG"
-                           oRs = oConn.ExecuteQuery(cSql, New Priradex.Data.clsParameters(":pMOD_PAG", oModPagSelected.CodiceEsterno))
-                           lInsert = oRs.EOF
-                           If Not lInsert Then
-                              nNewIdOperaz = Long.Parse(oRs.Fields("idoperaz").Value.ToString)
-                           End If
-                           oRs.Close()
-                        Else
-                           nIdTransact = GetNewIdTransactionCinema()
-                           lInsert = True
-                        End If
-                     End If
-                     ' The purse transaction id is used for a single write, then cleared.
-                     nIdTransactionPagamentoBorsellino = 0
-                  End If
-
-                  For Each oItemDettaglio As DictionaryEntry In oListItems
-                     Dim oItemWriteOnCinema As clsItemWriteOnCinema = oItemDettaglio.Value
-                     nValore += oItemWriteOnCinema.Value
-                  Next oItemDettaglio
                   ' MOD_PAG gets the shared external code only when every payment in every due
                   ' date has the same non-empty code. Two payments coded X give X. X and Y give
                   ' "CS". So does a due date with no Pagamenti, no Scadenze at all, or an empty
@@ -372,6 +306,74 @@ Partial Public Class frmBoxBar
                   If Not lModPagCS Then
                      cCodiceEstModPag = "CS"
                   End If
+                  ' The transaction id comes from the first source that applies: the cinema
+                  ' request, then IdTransactionUnita, then a new sequence value.
+                  ' IdTransactionUnita is reset to 0 as soon as it is taken, so it serves one
+                  ' write only. When a row with the same IDTRANSACTION and the MOD_PAG code
+                  ' computed above already exists, its VALORE is increased instead of a new row
+                  ' being inserted.
+                  If lRichiestaCinemaInCorso Then
+                     If Not oRichiestaCinema Is Nothing Then
+                        nIdTransact = oRichiestaCinema.IdTransactionVenditaCinema
+                        cSql = "select IDOPERAZ, IDTRANSACTION from EVO_TRANSACTION where IDTRANSACTION = " & nIdTransact.ToString & " AND MOD_PAG = :pMOD_PAG"
+                        oRs = oConn.ExecuteQuery(cSql, New Priradex.Data.clsParameters(":pMOD_PAG", cCodiceEstModPag))
+                        lInsert = oRs.EOF
+                        If Not lInsert Then
+                           nNewIdOperaz = Long.Parse(oRs.Fields("idoperaz").Value.ToString)
+                        End If
+                        oRs.Close()
+                     Else
+                        If Me.IdTransactionUnita > 0 Then
+                           nIdTransact = Me.IdTransactionUnita
+                           Me.IdTransactionUnita = 0
+                           cSql = "select IDOPERAZ, IDTRANSACTION from EVO_TRANSACTION where IDTRANSACTION = " & nIdTransact.ToString & " AND MOD_PAG = :pMOD_PAG"
+                           oRs = oConn.ExecuteQuery(cSql, New Priradex.Data.clsParameters(":pMOD_PAG", cCodiceEstModPag))
+                           lInsert = oRs.EOF
+                           If Not lInsert Then
+                              nNewIdOperaz = Long.Parse(oRs.Fields("idoperaz").Value.ToString)
+                           End If
+                           oRs.Close()
+                        Else
+                           nIdTransact = GetNewIdTransactionCinema()
+                           lInsert = True
+                        End If
+
+                     End If
+                  Else
+                     'qui ci sono 2 casi, uno se il pagamento deve essere fatto con il borsellino, l'altro è tutto il resto
+                     If nIdTransactionPagamentoBorsellino > 0 Then
+                        nIdTransact = nIdTransactionPagamentoBorsellino
+                        cSql = "select IDOPERAZ, IDTRANSACTION from EVO_TRANSACTION where IDTRANSACTION = " & nIdTransact.ToString & " AND MOD_PAG = :pMOD_PAG"
+                        oRs = oConn.ExecuteQuery(cSql, New Priradex.Data.clsParameters(":pMOD_PAG", cCodiceEstModPag))
+                        lInsert = oRs.EOF
+                        If Not lInsert Then
+                           nNewIdOperaz = Long.Parse(oRs.Fields("idoperaz").Value.ToString)
+                        End If
+                        oRs.Close()
+                     Else
+                        If Me.IdTransactionUnita > 0 Then
+                           nIdTransact = Me.IdTransactionUnita
+                           Me.IdTransactionUnita = 0
+                           cSql = "select IDOPERAZ, IDTRANSACTION from EVO_TRANSACTION where IDTRANSACTION = " & nIdTransact.ToString & " AND MOD_PAG = :pMOD_PAG"
+                           oRs = oConn.ExecuteQuery(cSql, New Priradex.Data.clsParameters(":pMOD_PAG", cCodiceEstModPag))
+                           lInsert = oRs.EOF
+                           If Not lInsert Then
+                              nNewIdOperaz = Long.Parse(oRs.Fields("idoperaz").Value.ToString)
+                           End If
+                           oRs.Close()
+                        Else
+                           nIdTransact = GetNewIdTransactionCinema()
+                           lInsert = True
+                        End If
+                     End If
+                     ' The purse transaction id is used for a single write, then cleared.
+                     nIdTransactionPagamentoBorsellino = 0
+                  End If
+
+                  For Each oItemDettaglio As DictionaryEntry In oListItems
+                     Dim oItemWriteOnCinema As clsItemWriteOnCinema = oItemDettaglio.Value
+                     nValore += oItemWriteOnCinema.Value
+                  Next oItemDettaglio
                   If lInsert Then
                      cSql = "insert into EVO_TRANSACTION "
                      cSql &= " ("
@@ -399,11 +401,6 @@ Partial Public Class frmBoxBar
                      oConn.ExecuteNonQuery(cSql, False)
                   End If
                   nLastIdOperazDetailsCinema = nNewIdOperaz
-                  Me.Documento.IdTransaction = nIdTransact
-                  cSql = "update MM_SESSIONI_DOCUMENTI set IDTRANSACTION = " & nIdTransact.ToString & " where IDDOC = " & Documento.IdDoc.ToString
-                  ' This update goes through Connection, not oConn, so the RollBack at 411 does
-                  ' not undo it.
-                  Connection.ExecuteNonQuery(cSql, False)
                   ' One row per department and VAT rate under the operation. If a row with the
                   ' same IDOPERAZ, REPARTO and PERC_IVA already exists, VALORE and IVA are added
                   ' to it, so repeated writes into one operation accumulate.
@@ -453,6 +450,11 @@ Partial Public Class frmBoxBar
                      oConn.ExecuteNonQuery(cSql, False)
                   Next oItemDettaglio
                   oConn.EndTransaction()
+                  Me.Documento.IdTransaction = nIdTransact
+                  cSql = "update MM_SESSIONI_DOCUMENTI set IDTRANSACTION = " & nIdTransact.ToString & " where IDDOC = " & Documento.IdDoc.ToString
+                  ' This update goes through Connection, not oConn, so it runs only after the
+                  ' commit.
+                  Connection.ExecuteNonQuery(cSql, False)
                Catch ex As Exception
                   oConn.RollBack()
                End Try
@@ -550,7 +552,7 @@ Partial Public Class frmBoxBar
                   cSql &= " (:pIDSESSIONE, :pIDTRANSACTION, :pMOD_PAG, :pVALORE, sysdate, 0)"
 
                   Dim oParameters As New Priradex.Data.clsParameters
-                  oParameters.Add(":pIDSESSIONE", If(Not Operatore Is Nothing, Operatore.IdOperatore, 0))
+                  oParameters.Add(":pIDSESSIONE", If(Not ClientPC.Sessione Is Nothing, ClientPC.Sessione.IdSessione, 0))
                   oParameters.Add(":pIDTRANSACTION", nIdTransact)
                   oParameters.Add(":pMOD_PAG", cCodiceEstMod_Pag)
                   oParameters.Add(":pVALORE", nValore)
