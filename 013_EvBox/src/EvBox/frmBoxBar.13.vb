@@ -91,7 +91,7 @@ Partial Public Class frmBoxBar
 
                 ' A non-numeric maximum counts as 0. The discount button is hidden only when the
                 ' maximum is 0 and line-only discount is also off.
-                Dim nPercScontoMax As Decimal = IIf(IsNumeric(strPercSconto), CDec(strPercSconto), 0)
+                Dim nPercScontoMax As Decimal = If(IsNumeric(strPercSconto), CDec(strPercSconto), 0D)
 
                 Dim lScontoSoloRighe As Boolean = (DirectCast(ClientPC, ClassiInterfaccia.ClientPC).GetProprieta("SCONTO_SOLO_RIGHE", "DISABILITATO") = "ABILITATO")
 
@@ -660,10 +660,10 @@ Partial Public Class frmBoxBar
                 ' code. Example: StartWith "AB" turns "AB1234" into "1234".
                 If Not PureCode Then
                     'Mi tolgo lo StartWith e l'EndWith
-                    If oTipoCard.StartWith.Trim <> "" Then
+                    If oTipoCard.StartWith.Trim <> "" AndAlso strCodeCardFinal.StartsWith(oTipoCard.StartWith) Then
                         strCodeCardFinal = strCodeCardFinal.Substring(oTipoCard.StartWith.Length)
                     End If
-                    If oTipoCard.EndWith.Trim <> "" Then
+                    If oTipoCard.EndWith.Trim <> "" AndAlso strCodeCardFinal.EndsWith(oTipoCard.EndWith) Then
                         strCodeCardFinal = strCodeCardFinal.Substring(0, strCodeCardFinal.Length - oTipoCard.EndWith.Length)
                     End If
                 End If
