@@ -693,10 +693,10 @@ Partial Public Class frmBoxBar
             If cLastMessageDisplay.Trim <> "" Then
                 Dim nSecondDiffScroll As TimeSpan = Now - dLastUpdateMessageDisplay
                 nSecondDiffScroll = nSecondDiffScroll.Duration
-                ' Milliseconds is the 0–999 part of the gap, not its total, so a gap of 1.2
-                ' seconds compares as 200. While under the limit the previous text is kept, which
+                ' TotalMilliseconds is the whole gap, so a gap of 1.2
+                ' seconds compares as 1200. While under the limit the previous text is kept, which
                 ' holds back scrolling that runs faster than the limit.
-                If nSecondDiffScroll.Milliseconds < nMessageFastScrollSeconds Then
+                If nSecondDiffScroll.TotalMilliseconds < nMessageFastScrollSeconds Then
                     cMsgFinal = cLastMessageDisplay
                 Else
                     dLastUpdateMessageDisplay = Date.Now
