@@ -484,10 +484,11 @@ Partial Public Class frmBoxBar
 
     Private Sub AssegnaNuovoPagamento(ByVal ModPag As clsModPag, ByVal ImportoPagato As Decimal)
         Dim ImpScad As Decimal = 0
+        Dim nDaAssegnare As Decimal = ImportoPagato
         For Each oScadenza As clsScadenza In Documento.Scadenze
-            If Not oScadenza.Saldata Then
+            If Not oScadenza.Saldata AndAlso nDaAssegnare <> 0 Then
 
-                ImpScad = Math.Min(oScadenza.Saldo, ImportoPagato)
+                ImpScad = Math.Min(oScadenza.Saldo, nDaAssegnare)
                 Dim oPag As clsPagamento
                 ' The card balance must cover Documento.ImportoScontato. The payment row is
                 ' created first because its IdPag is what the purse charge refers to.
@@ -521,6 +522,7 @@ Partial Public Class frmBoxBar
                                     If oBorsellinoCOM.FineEmissioneEvolution = "TRUE" Then
                                         lPagatoConBorsellino = True
                                         oScadenza.AggiungiPagamento(oPag)
+                                        nDaAssegnare -= ImpScad
                                     Else
                                         oBorsellinoCOM.FineEmissioneEvolution()
                                         oPag.EliminaRigaPagamento()
@@ -550,6 +552,7 @@ Partial Public Class frmBoxBar
 
                     oPag = New clsPagamento(oScadenza.IdScad, ModPag, "E", Now, ImpScad, Connection, ImportoPagato, False)
                     oScadenza.AggiungiPagamento(oPag)
+                    nDaAssegnare -= ImpScad
 
                     ' The provider receives the new payment id, and each provider is listed once
                     ' per Codice in oListModPagProvidersUsed.
