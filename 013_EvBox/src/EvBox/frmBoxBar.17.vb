@@ -30,6 +30,9 @@ Partial Public Class frmBoxBar
 
 #Region "DICHIARAZIONI"
 
+    Private cOcxEpsonKey As String = ""
+    Private oOcxEpsonConn As Object = Nothing
+
 #Region "PROPRIETA'"
     
 
@@ -120,18 +123,23 @@ Partial Public Class frmBoxBar
                                             Printer = New clsCustomKubeF_Romania(Me.oConnection, oStandardPrinter.IdPrint)
                                         ElseIf oStandardPrinter.Modello.ToUpper = "EPSON T90 F" Then
                                             ' The Epson instance is kept in oOcxEpson and reused
-                                            ' on later initialisations. lEpsonInited is True only
+                                            ' on later initialisations for the same model, printer
+                                            ' id and connection. lEpsonInited is True only
                                             ' when the instance is created in this call, and only
                                             ' then is the open, check and close sequence further
                                             ' down run.
-                                            If oOcxEpson Is Nothing Then
+                                            If oOcxEpson Is Nothing OrElse cOcxEpsonKey <> oStandardPrinter.Modello.ToUpper & "|" & Convert.ToString(oStandardPrinter.IdPrint) OrElse oOcxEpsonConn IsNot Me.oConnection Then
                                                 oOcxEpson = New clsEpsonTM90F(Me.oConnection, oStandardPrinter.IdPrint)
+                                                cOcxEpsonKey = oStandardPrinter.Modello.ToUpper & "|" & Convert.ToString(oStandardPrinter.IdPrint)
+                                                oOcxEpsonConn = Me.oConnection
                                                 lEpsonInited = True
                                             End If
                                             Printer = oOcxEpson
                                         ElseIf oStandardPrinter.Modello.ToUpper = "EPSON T90 F V.1" Then
-                                            If oOcxEpson Is Nothing Then
+                                            If oOcxEpson Is Nothing OrElse cOcxEpsonKey <> oStandardPrinter.Modello.ToUpper & "|" & Convert.ToString(oStandardPrinter.IdPrint) OrElse oOcxEpsonConn IsNot Me.oConnection Then
                                                 oOcxEpson = New clsEpsonTM90Fv1(Me.oConnection, oStandardPrinter.IdPrint)
+                                                cOcxEpsonKey = oStandardPrinter.Modello.ToUpper & "|" & Convert.ToString(oStandardPrinter.IdPrint)
+                                                oOcxEpsonConn = Me.oConnection
                                                 lEpsonInited = True
                                             End If
                                             Printer = oOcxEpson
@@ -141,6 +149,8 @@ Partial Public Class frmBoxBar
                                             Printer = New clsPrinterFiscaleVideo(Me.Connection, oStandardPrinter.IdPrint)
                                         ElseIf oStandardPrinter.Modello.ToUpper = "DUMMY FISCALE" Then
                                             Printer = New clsDummyPrinterFiscale(Me.Connection, oStandardPrinter.IdPrint)
+                                        ElseIf oStandardPrinter.Modello.ToUpper = "EPSON FP TCP" Then
+                                            Printer = New clsEpsonTCP(Me.Connection, oStandardPrinter.IdPrint)
                                         End If
 
                                         ' "COM4" or "com4" becomes port 4. A value that is not
@@ -190,9 +200,8 @@ Partial Public Class frmBoxBar
                             End If
                         Next
                     End If
-                    ' This fallback runs when no COM key was seen. It is the only path that builds
-                    ' "EPSON FP TCP", and it never stores an Epson instance in oOcxEpson or sets
-                    ' lEpsonInited.
+                    ' This fallback runs when no COM key was seen. It never stores an Epson
+                    ' instance in oOcxEpson or sets lEpsonInited.
                     If Printer Is Nothing Then
                         If oStandardPrinter.Modello.ToUpper = "CUSTOM KUBE F" Then
                             Printer = New clsCustomKubeFiscale(Me.oConnection, oStandardPrinter.IdPrint)
@@ -382,8 +391,8 @@ Partial Public Class frmBoxBar
 
                         Select Case sProperty
                             ' Val reads the leading digits after "COM" is removed: "COM3" gives 3.
-                            ' The replace is case-sensitive, so "com3" gives 0.
-                            Case "COM" : nCOM = Val(sValue.Replace("COM", ""))
+                            ' The value is uppercased first, so "com3" also gives 3.
+                            Case "COM" : nCOM = Val(sValue.ToUpper.Replace("COM", ""))
                             Case "BAUDRATE" : nBaudRate = Val(sValue)
                             ' The value must match a Parity name exactly, such as "Even". A digit
                             ' like "2" matches nothing and leaves None, unlike the fiscal parser,
