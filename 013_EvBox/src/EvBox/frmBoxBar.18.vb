@@ -201,8 +201,8 @@ NonFiscale:
 
             Application.DoEvents()
 
-            ' An exception from the check or the dialog is swallowed, and lSuccess keeps its last
-            ' value. The wait form is closed and disposed either way.
+            ' An exception from the check or the dialog is swallowed, and lSuccess is set to
+            ' False. The wait form is closed and disposed either way.
             Try
 
                 lSuccess = Printer.CheckStatusInStampa
@@ -227,7 +227,7 @@ RipetiScr1:
 
 
             Catch ex As Exception
-
+                lSuccess = False
             End Try
 
             frmWait.Close()
