@@ -111,6 +111,8 @@ Partial Public Class frmBoxBar
 		g.DrawString(cRet, oFont, Brushes.Black, r)
 
 		g.Flush()
+		g.Dispose()
+		oFont.Dispose()
 
 		' STAMPO L'IMAGE IN BIANCO NERO ( ottimizzato per couponing )
 		Dim Img As System.Drawing.Image = bmp.Clone(r, Imaging.PixelFormat.Format1bppIndexed)
@@ -302,7 +304,7 @@ Partial Public Class frmBoxBar
 
 			Dim oPars As New clsParameters
 			' Session id 0 is sent when there is no client session.
-			oPars.Add(":pIDSESSIONE", IIf(Me.ClientPC IsNot Nothing AndAlso Me.ClientPC.Sessione IsNot Nothing, Me.ClientPC.Sessione.IdSessione, 0))
+			oPars.Add(":pIDSESSIONE", If(Me.ClientPC IsNot Nothing AndAlso Me.ClientPC.Sessione IsNot Nothing, Me.ClientPC.Sessione.IdSessione, CObj(0)))
 			oPars.Add(":pIDTRANSACTION", Me.nLastIdTransUnitaCalcTotale)
 
 
@@ -395,7 +397,7 @@ Partial Public Class frmBoxBar
 	''' </summary>
 	Public Shared Sub LogTransFiscaliNonInserite(Message As String, IdDoc As Long, exInsert As Exception)
 		Try
-			File.AppendAllText(My.Application.Info.DirectoryPath & "\trans_fiscali_error.txt", Message & " " & IdDoc.ToString & IIf(exInsert IsNot Nothing, exInsert.ToString, ""))
+			File.AppendAllText(My.Application.Info.DirectoryPath & "\trans_fiscali_error.txt", Message & " " & IdDoc.ToString & If(exInsert IsNot Nothing, exInsert.ToString, ""))
 		Catch ex As Exception
 		End Try
 	End Sub
