@@ -219,7 +219,7 @@ Partial Public Class frmBoxBar
         PopTypeViewCalculator()
         '
         '
-        LoggerEvBox("CaptureRiapriDocumento" & IIf(Documento IsNot Nothing, " IDDOC = " & Documento.IdDoc.ToString, ""))
+        LoggerEvBox("CaptureRiapriDocumento" & If(Documento IsNot Nothing, " IDDOC = " & Documento.IdDoc.ToString, ""))
         '
         ListaCoupon.Clear()
         oLastCouponSelected = Nothing
@@ -313,7 +313,7 @@ Partial Public Class frmBoxBar
         '
         If lEmissioneCinema Then FineEmissioneCinema()
         '
-        LoggerEvBox("CaptureAnnullaDocumento" & IIf(Documento IsNot Nothing, " IDDOC = " & Documento.IdDoc.ToString, ""))
+        LoggerEvBox("CaptureAnnullaDocumento" & If(Documento IsNot Nothing, " IDDOC = " & Documento.IdDoc.ToString, ""))
         '
         If Documento IsNot Nothing AndAlso Documento.IdDoc > 0 AndAlso Documento.EliminaDocumento Then
             '
@@ -353,7 +353,7 @@ Partial Public Class frmBoxBar
                 Me.usrTastieraBox.NodeParent = Me.usrTastieraBox.NodeParent.NodoPadre
             End While
             '
-            Me.btnMenuBACK.Enabled = (Me.usrTastieraBox.NodeParent.IdNodo <> Me.usrTastieraBox.Tastiera.Root.IdNodo)
+            Me.btnMenuBACK.Enabled = ((Me.usrTastieraBox.Tastiera IsNot Nothing) AndAlso (Me.usrTastieraBox.NodeParent.IdNodo <> Me.usrTastieraBox.Tastiera.Root.IdNodo))
             '
         End If
 
