@@ -57,6 +57,7 @@ Partial Public Class frmBoxBar
                             End If
                         End If
                     End If
+                    oFS.Dispose()
                 End If
             End If
         End If
@@ -390,7 +391,7 @@ Partial Public Class frmBoxBar
         lEmissioneAutomaticaTerminata = False
 
         ' The card reader is taken back only outside cinema requests.
-        If Not lRichiestaCinemaInCorso AndAlso Not oBorsellinoCOM Is Nothing Then
+        If lRet AndAlso Not lRichiestaCinemaInCorso AndAlso Not oBorsellinoCOM Is Nothing Then
             PrendiControlloBorsellino()
             OpenBadgeReader()
             StartTimerPausaAutomatica()
