@@ -115,7 +115,8 @@ Partial Public Class frmBoxBar
     ''' <summary>
     ''' Returns the total after a discount without changing the document. Only top-level rows
     ''' (SubRiga = 0) count. With lFlagRighe each row gets its article's maximum percentage for
-    ''' IdSconto, and Percentuale only has to be positive. Otherwise Percentuale is applied once to
+    ''' IdSconto, or Percentuale while FLG_SCONTO_BORSELLINO_SEMPRE is "ABILITATO" (the default),
+    ''' and Percentuale only has to be positive. Otherwise Percentuale is applied once to
     ''' the whole total: 23.45 at 10% gives Math.Round(2.345, 2) = 2.34 (midpoint goes to even), so
     ''' the result is 21.11.
     ''' </summary>
@@ -129,6 +130,9 @@ Partial Public Class frmBoxBar
                 If Percentuale > 0 Then
                     If lFlagRighe AndAlso oRiga.Articolo IsNot Nothing AndAlso oRiga.Listino IsNot Nothing Then
                         Dim oPercMax As Object = oRiga.Articolo.GetPercMaxIdSconto(IdSconto)
+                        If ClientPC.ProprietaGenerali.GetProprieta("FLG_SCONTO_BORSELLINO_SEMPRE", "ABILITATO") = "ABILITATO" Then
+                            oPercMax = Percentuale
+                        End If
                         If oPercMax > 0 Then
                             ' Rounding happens per row, so the sum of row discounts can differ by
                             ' a cent from rounding the total once.
@@ -155,12 +159,12 @@ Partial Public Class frmBoxBar
             Exit Sub
         End If
         Dim lAdjustRighe As Boolean = False
+        Dim lHandlerRimossi As Boolean = False
         Try
             If oBorsellinoCOM IsNot Nothing AndAlso CBool(oBorsellinoCOM.InEmissione) Then
             Else
                 Dim lRefreshTotale As Boolean = False
                 Dim lModificato As Boolean = False
-                Dim lHandlerRimossi As Boolean = False
                 ' Handlers are detached so each row change does not fire document and receipt
                 ' events. They are reattached once all rows are done.
                 If lHandlerEventiDocumentoAdded Then
@@ -253,9 +257,9 @@ Partial Public Class frmBoxBar
                             Exit For
                         End If
                     Next
-                    ' A balance that is not numeric, or is below the document amount, cancels the
-                    ' discount: Percentuale 0 removes existing row discounts below.
-                    If Not IsNumeric(oBorsellinoCOM.Saldo) OrElse Decimal.Parse(oBorsellinoCOM.Saldo) < Documento.Importo Then
+                    ' A missing wallet, or a balance that is not numeric or is below the document
+                    ' amount, cancels the discount: Percentuale 0 removes existing row discounts below.
+                    If oBorsellinoCOM Is Nothing OrElse Not IsNumeric(oBorsellinoCOM.Saldo) OrElse Decimal.Parse(oBorsellinoCOM.Saldo) < Documento.Importo Then
                         Percentuale = 0
                     End If
                     ' Rows with a discount force a pass even when the percentage is unchanged, so
@@ -310,6 +314,10 @@ Partial Public Class frmBoxBar
                 End If
             End If
         Catch ex As Exception
+            If lHandlerRimossi Then
+                InitHandlerEventiDocumento()
+                Me.usrViewScontrino.InitHandlerScontrino()
+            End If
         End Try
         ' This sits outside the Try, so the layout and total refresh still run after a swallowed
         ' exception.
