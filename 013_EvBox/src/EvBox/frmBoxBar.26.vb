@@ -103,7 +103,7 @@ Partial Public Class frmBoxBar
                         Dim oSQL As New Text.StringBuilder
 
                         oSQL.Append("SELECT DISTINCT IDDOC FROM (")
-                        oSQL.Append(" TRANS_FISCALI.IDDOC, ")
+                        oSQL.Append(" SELECT TRANS_FISCALI.IDDOC, ")
                         oSQL.Append(" TRANS_FISCALI.IDVEND, ")
                         oSQL.Append(" TRANS_FISCALI.IDMOD_PAG ")
                         oSQL.Append(" FROM ")
@@ -474,6 +474,7 @@ Partial Public Class frmBoxBar
                                 Catch ex As Exception
                                     dataOraAttuale = Now()
                                 End Try
+                                dataOraAttuale = dataOraAttuale.AddTicks(-(dataOraAttuale.Ticks Mod TimeSpan.TicksPerMinute))
 
 
                                 datOraRes = Printer.GetDataOra()
@@ -530,6 +531,8 @@ Partial Public Class frmBoxBar
                 End If
             End If
         End If
+
+        Return lRet
 
     End Function
 
@@ -690,7 +693,7 @@ Partial Public Class frmBoxBar
                                                     ' Operator id 0 is stored when no operator is logged
                                                     ' in. The row is committed explicitly so the closure
                                                     ' is not repeated at the next start.
-                                                    cSQL = "insert into CHIUSURE_FISCALI_SESSIONE (IDSESSIONE, IDPOSTAZIONE, IDOPERATORE) values (" & nIDSessioneCheck.ToString & "," & oClientPc.ClientID.ToString & "," & IIf(Operatore Is Nothing, "0", Operatore.IdOperatore.ToString) & ")"
+                                                    cSQL = "insert into CHIUSURE_FISCALI_SESSIONE (IDSESSIONE, IDPOSTAZIONE, IDOPERATORE) values (" & nIDSessioneCheck.ToString & "," & oClientPc.ClientID.ToString & "," & If(Operatore Is Nothing, "0", Operatore.IdOperatore.ToString) & ")"
                                                     Me.Connection.ExecuteNonQuery(cSQL, False)
                                                     Me.Connection.ExecuteNonQuery("commit", False)
                                                     Exit While
@@ -724,7 +727,11 @@ Partial Public Class frmBoxBar
                                 Catch ex As Exception
                                     lNoError = False
                                 End Try
+                            Else
+                                lNoError = True
                             End If
+                        Else
+                            lNoError = True
                         End If
                     End If
                 End If
