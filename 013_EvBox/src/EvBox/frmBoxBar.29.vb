@@ -95,7 +95,7 @@ Partial Public Class frmBoxBar
 								' The sender is registry 1, and the note's currency comes from the
 								' sender. Each row uses the order's own currency.
 								oDocOrd.Mittente = New clsAnagrafica(1, Connection)
-								oDocOrd.Destinatario = New clsAnagrafica(IdDestMerceOrd, Connection)
+								oDocOrd.Destinatario = New clsAnagrafica(IdDestPadre, Connection)
 								oDocOrd.DestinatarioMerce = New clsAnagrafica(IdDestMerceOrd, Connection)
 								oDocOrd.Valuta = New clsValuta(oDocOrd.Mittente.Valuta.IdValuta, Connection)
 								If Operatore Is Nothing Then
@@ -296,7 +296,8 @@ Partial Public Class frmBoxBar
 											rsMovimentiGiacenza.Close()
 										Catch ex As Exception
 											lContinue = False
-											Exit Try
+											ClassiInterfaccia.BoxMsgBox.MessageExclamation("Errore !!! Impossibile finalizzare l'ordine." + vbNewLine + ex.ToString, MsgBoxStyle.Critical, Drawing.ContentAlignment.MiddleCenter)
+											Exit While
 										End Try
 										oRsArtMaptipoCaus.MoveNext()
 									End While
@@ -306,6 +307,9 @@ Partial Public Class frmBoxBar
 									ClassiInterfaccia.BoxMsgBox.MessageExclamation("Errore !!! Impossibile finalizzare l'ordine." + vbNewLine + ex.ToString, MsgBoxStyle.Critical, Drawing.ContentAlignment.MiddleCenter)
 									Exit Try
 								End Try
+								If Not lContinue Then
+									Exit For
+								End If
 							Next
 						End If
 						If lContinue Then
