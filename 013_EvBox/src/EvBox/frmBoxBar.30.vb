@@ -175,6 +175,7 @@ Partial Public Class frmBoxBar
                         Catch ex As Exception
 
                             oConnection.ExecuteNonQuery("ROLLBACK", False)
+                            BoxMsgBox.Message("Errore durante l'accettazione dell'integrazione di cassa." & vbNewLine & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
 
                         End Try
                     Else
@@ -646,6 +647,9 @@ Partial Public Class frmBoxBar
                                             End If
                                         Else
                                             oCodiceSconto = CodiceSconto.Clone
+                                            If lScontoOverArticolo = False Then
+                                                oCodiceSconto.Perc = nPercScontoRiga
+                                            End If
                                             oRigaScontrino.RigaScontrino.ValSconto = nValoreScontoRiga
                                             oRiga.IdSconto = oCodiceSconto.IdSconto
                                             oRiga.PercIdSconto = oCodiceSconto.Perc
