@@ -32,7 +32,7 @@ Partial Public Class frmBoxBar
             '-----------------------------------------------------------------------------
             'PERC SCONTO MSSSIMO GLOBALE
             '-----------------------------------------------------------------------------
-            Dim nMaxPercSconto As Decimal = IIf(IsNumeric(sPercMaxSconto), Convert.ToDecimal(sPercMaxSconto), 0)
+            Dim nMaxPercSconto As Decimal = If(IsNumeric(sPercMaxSconto), Convert.ToDecimal(sPercMaxSconto), 0D)
             If ClientPC.GetProprieta("SCONTO_SOLO_RIGHE", "DISABILITATO").ToUpper = "ABILITATO" Then
                 nMaxPercSconto = 0
             End If
@@ -41,7 +41,7 @@ Partial Public Class frmBoxBar
             'SCONTO DIPENDENTI
             '-----------------------------------------------------------------------------
             'PERC SCONTO 
-            Dim nPercSconto As Decimal = IIf(IsNumeric(sPercSconto), Convert.ToDecimal(sPercSconto), 0)
+            Dim nPercSconto As Decimal = If(IsNumeric(sPercSconto), Convert.ToDecimal(sPercSconto), 0D)
             Dim oRigaScontrino As usrViewRigaScontrino = Me.usrViewScontrino.GetLastSelectedViewRigaScontrino
 
 
@@ -58,6 +58,7 @@ Partial Public Class frmBoxBar
 
             Dim autorizzatoSconto As Boolean = False
             Dim continua As Boolean = True
+            Dim scontoGiaAutorizzato As Boolean = False
             Dim noteSconto As String = ""
 
 
@@ -120,6 +121,8 @@ Partial Public Class frmBoxBar
                                 End Try
                             End If
                         End If
+                        frmLoginSconto.Dispose()
+                        scontoGiaAutorizzato = continua
                     End If
 
 
@@ -259,7 +262,7 @@ Partial Public Class frmBoxBar
             End If
 
             If continua Then
-                If abilitaSconto Then
+                If abilitaSconto AndAlso Not scontoGiaAutorizzato Then
                     If Operatore Is Nothing Then
                         autorizzatoSconto = True
                     Else
@@ -291,7 +294,7 @@ Partial Public Class frmBoxBar
                         autorizzatoSconto = True
                     End If
                 End If
-                If autorizzatoSconto Then
+                If autorizzatoSconto AndAlso (bIsSconto_DIPENDENTE OrElse Not scontoGiaAutorizzato) Then
                     continua = False
                     Dim frmLoginSconto As frmLoginUser = New frmLoginUser(Me.oConnection, Me.ClientPC, 0, "")
                     If bIsSconto_DIPENDENTE Then
@@ -315,6 +318,7 @@ Partial Public Class frmBoxBar
                             End Try
                         End If
                     End If
+                    frmLoginSconto.Dispose()
                 End If
             End If
 
@@ -483,6 +487,7 @@ Partial Public Class frmBoxBar
                 End If
             End If
         Catch ex As Exception
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
 
         OpenBadgeReader()
@@ -507,6 +512,7 @@ Partial Public Class frmBoxBar
                 End If
             End If
         Catch ex As Exception
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
         Return oCodiceSconto
     End Function
@@ -584,6 +590,7 @@ Partial Public Class frmBoxBar
             End If
 
         Catch ex As Exception
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
         Me.StartReadBarCodeAlways()
     End Sub
