@@ -195,6 +195,7 @@ Partial Public Class frmBoxBar
                         ' The receipt view is detached while rows are added in bulk and reattached
                         ' to the document once the loop ends.
                         usrViewScontrino.Scontrino = Nothing
+                        Try
                         While Not oRs.EOF
 
                             lIdArticolo = oRs.Fields("idarticolo").Value
@@ -278,7 +279,9 @@ Partial Public Class frmBoxBar
                             End If
                             oRs.MoveNext()
                         End While
+                        Finally
                         usrViewScontrino.Scontrino = Me.Documento
+                        End Try
                     Else
                         mdlBoxSound.clsSound.SharedPlay(My.Resources.BarCodeError)
                         pctBarCodeFound.Image = ImageListBarCodeSearch.Images(2)
@@ -382,6 +385,8 @@ Partial Public Class frmBoxBar
                             If Not oArticolo Is Nothing Then
                                 lIdArticolo = oArticolo.IdArticolo
                                 CaptureArticoloPressed(oArticolo, Nothing)
+                                mdlBoxSound.clsSound.SharedPlay(My.Resources.BarCodeOK)
+                                lRet = True
                             End If
                         Else
                             lIdArticolo = oRs.Fields("idarticolo").Value
