@@ -437,6 +437,7 @@ Partial Public Class frmBoxBar
         File.AppendAllText(My.Application.Info.DirectoryPath & "\RichiestaComando.log", e.ChangeType.ToString & ControlChars.CrLf)
         If e.ChangeType = IO.WatcherChangeTypes.Created Then
 
+            Dim lComandiEseguiti As Boolean = False
             While True
                 Try
                     If Not File.Exists(cFileToMonitor) Then : Exit While : End If 'ESCO
@@ -461,6 +462,7 @@ Partial Public Class frmBoxBar
                     End While
 
                     If oFile IsNot Nothing AndAlso oFile.Length > 0 Then
+                        lComandiEseguiti = True
                         For Each cRiga In oFile
                             If cRiga.Trim.ToUpper = "1" Then
                                 'MI PORTO IN PRIMO PIANO
@@ -508,8 +510,9 @@ Partial Public Class frmBoxBar
                 Catch ex As Exception
                     File.AppendAllText(My.Application.Info.DirectoryPath & "\RichiestaComando.log", "ECCEZIONE " & ex.ToString & " " & e.FullPath & " " & Now.ToShortDateString & " " & Now.ToShortTimeString & " " & e.ChangeType.ToString & ControlChars.CrLf)
 
-                    ' The whole read is retried while the file still exists, so the loop ends only
-                    ' when a pass completes or the file is gone.
+                    ' The whole read is retried while the file still exists and no command has run
+                    ' yet; once commands have run, the loop ends and the file is deleted.
+                    If lComandiEseguiti Then Exit While
                     Continue While 'CON AVAST ATTIVO SCATTA A VOLTE UN ERRORE SU PERMESSO NEGATO E POI IL FILE ESISTE E LO STESSO NON LO CANCELLA
                 End Try
                 Exit While
@@ -598,6 +601,7 @@ Partial Public Class frmBoxBar
                             ' followed by the symbol in an English culture.
                             Me.lblLastPag.Text = Format(nValueChange, "#,##0.00") & " " & IIf(Not oValuta Is Nothing, IIf(oValuta.Simbolo.Trim = "", oValuta.IdValuta, oValuta.Simbolo), " €")
                         Catch ex As Exception
+                            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
                         End Try
                     End If
                 End If
