@@ -676,6 +676,7 @@ Partial Public Class frmBoxBar
                 If oRigaDocumento.SubRiga > 0 AndAlso oRigaDocumento.IdGruppo = RigaPrincipale.IdGruppo AndAlso oRigaDocumento.NumRiga = RigaPrincipale.NumRiga Then
                     Dim oRigaVariante As ClassiArticolo.ClassiArticoli.clsRigaDocumento = oRigaDocumento.Clone
                     Dim nQtaVar As Decimal = (oRigaDocumento.Qta / nQtaOld) * RigaPrincipale.Qta
+                    oRigaVariante.Qta = nQtaVar
                     ' Keyed by SubRiga, so variants are iterated in sub-row order. A repeated
                     ' SubRiga makes SortedDictionary.Add throw.
                     RigheVarianti.Add(oRigaDocumento.SubRiga, oRigaVariante)
