@@ -140,6 +140,7 @@ Partial Public Class frmBoxBar
             Catch ex As Exception
                 ' Any failure undoes all IdVend updates of this call together.
                 Connection.RollBack()
+                lRet = False
             End Try
 
             Return lRet
@@ -165,8 +166,8 @@ Partial Public Class frmBoxBar
                     Dim rsVend As IRecordSet = Connection.ExecuteQuery(cSql, _
                                                                         New Priradex.Data.clsParameters(":pCODICE", Codice))
                     lRet = Not rsVend.EOF
-                    ' oErr is set only when no seller matches. If the query throws, the result is
-                    ' False and GetException returns Nothing.
+                    ' oErr is set when no seller matches. If the query throws, the result is
+                    ' False and GetException returns the thrown exception.
                     If Not lRet Then
                         oErr = New Exception("Venditore non valido")
                     End If
@@ -174,6 +175,7 @@ Partial Public Class frmBoxBar
                     rsVend.Close()
                 End If
             Catch ex As Exception
+                oErr = ex
             End Try
             Return (lRet)
         End Function
@@ -235,8 +237,8 @@ Partial Public Class frmBoxBar
             Try
                 If nViewImageComande <> 0 Then
                     ' 0 draws no icon, 1 draws the TRUE image, and any other value draws the FALSE
-                    ' image. IIf loads both resources before choosing.
-                    Dim img As Image = IIf(nViewImageComande = 1, My.Resources.printVariantiTRUE, My.Resources.printVariantiFALSE)
+                    ' image. Only the chosen resource is loaded, and it is released after drawing.
+                    Using img As Image = If(nViewImageComande = 1, My.Resources.printVariantiTRUE, My.Resources.printVariantiFALSE)
                     Dim r As Rectangle = New Rectangle(0, 0, Me.ClientRectangle.Width, Me.ClientRectangle.Height)
                     ' The icon is drawn at half its size, 10 px from the left and vertically
                     ' centred. For example, a 40 px-high image on a 60 px button is drawn 20 px
@@ -246,6 +248,7 @@ Partial Public Class frmBoxBar
                     Dim RectPaddingLeft As Single = 10
                     Dim RectPaddingTop As Single = (r.Height - Height) / 2
                     pevent.Graphics.DrawImage(img, RectPaddingLeft, RectPaddingTop, Width, Height)
+                    End Using
                 End If
             Catch ex As Exception
             End Try
@@ -262,7 +265,9 @@ Partial Public Class frmBoxBar
 
             ' The label is drawn after the base painting, so it sits over it in the top-left
             ' corner at a fixed 7 pt, whatever the button's font size.
-            pevent.Graphics.DrawString("resto", New Font(Me.Font.FontFamily, 7, FontStyle.Bold), New SolidBrush(Me.ForeColor), 2, 2)
+            Using f As New Font(Me.Font.FontFamily, 7, FontStyle.Bold), b As New SolidBrush(Me.ForeColor)
+                pevent.Graphics.DrawString("resto", f, b, 2, 2)
+            End Using
         End Sub
     End Class
     '*********************************************************************
