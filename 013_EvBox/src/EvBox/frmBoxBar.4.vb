@@ -295,11 +295,11 @@ Partial Public Class frmBoxBar
         End Get
         Set(ByVal Value As Boolean)
             lCanOpenFormOrdini = Value
-            btnOrdini.Visible = lCanChangeOperatore
+            btnOrdini.Visible = lCanOpenFormOrdini
             pnlMove.BringToFront()
             ' Orders stay disabled until both the image and node loading threads of the keyboard
             ' have ended.
-            SetOrdiniEnabled(lCanChangeOperatore And _
+            SetOrdiniEnabled(lCanOpenFormOrdini And _
                              Me.usrTastieraBox.ThreadLoadingImagesTastieraEnded AndAlso _
                              Me.usrTastieraBox.ThreadLoadingNodesTastieraEnded)
         End Set
