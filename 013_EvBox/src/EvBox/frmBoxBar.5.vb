@@ -204,6 +204,7 @@ Partial Public Class frmBoxBar
                 lRet = ExecuteArticoloPressed(oArticolo, 0, 0, 0, 0, 0, 0, Nothing)
             End If
         Catch ex As Exception
+            lRet = False
         End Try
 
         If oButton IsNot Nothing Then
@@ -235,11 +236,11 @@ Partial Public Class frmBoxBar
         If usrTastieraBox IsNot Nothing AndAlso usrTastieraBox.FlagProponiMenu Then
 
             Try
-                ' While menus are still loading, the form opens in Attiva mode even when
-                ' lCanOpenForm is False.
+                ' While menus are still loading, the form opens in Attiva mode only when
+                ' lCanOpenForm is True.
                 If usrTastieraBox.LoadingProposizioneMenu Then
                     ProposizioneMenuOn()
-                    If usrTastieraBox.ModalitaProposizioneMenu = usrTastieraBox.DefModalitaProposizioneMenu.Attiva Then
+                    If lCanOpenForm AndAlso usrTastieraBox.ModalitaProposizioneMenu = usrTastieraBox.DefModalitaProposizioneMenu.Attiva Then
                         ProposizioneMenuOpenForm()
                     End If
                 Else
@@ -611,8 +612,11 @@ Partial Public Class frmBoxBar
             Try
                 LockArticoloGiacenza_SAVE_IMPEGNATO = LockArticoloGiacenza_INSERT_UPDATE(IdArticolo, IdMagazzino, IdCatGiacenza, Qta)
             Catch ex As Exception
-                oError = New Exception("Impossibile aggiornare l'impegnato del prodotto per il controllo/conteggio della giacenza.")
+                LockArticoloGiacenza_SAVE_IMPEGNATO = False
             End Try
+            If Not LockArticoloGiacenza_SAVE_IMPEGNATO Then
+                oError = New Exception("Impossibile aggiornare l'impegnato del prodotto per il controllo/conteggio della giacenza.")
+            End If
         End If
 
         Connection.EndTransaction()
@@ -691,9 +695,13 @@ Partial Public Class frmBoxBar
                 Dim IdArticolo As Long = oDR.Fields("idarticolo").Value
 
                 ' A failing article makes the result False, but the loop goes on with the rest.
-                ' Each call resets oError, so it reflects only the last article processed.
-                If Not LockArticoloGiacenza_DELETE_IMPEGNATO(IdArticolo, IdMagazzino, IdCatGiacenza, oError) Then
+                ' oError keeps the error of the first article that fails.
+                Dim oErrArticolo As System.Exception = Nothing
+                If Not LockArticoloGiacenza_DELETE_IMPEGNATO(IdArticolo, IdMagazzino, IdCatGiacenza, oErrArticolo) Then
                     LockArticoloGiacenza_RESET_IMPEGNATO = False
+                    If oError Is Nothing Then
+                        oError = oErrArticolo
+                    End If
                 End If
 
                 oDR.MoveNext()
