@@ -474,7 +474,7 @@ Partial Public Class frmBoxBar
                                         ' replaced by 10.
                                         Dim cToll As String = ClientPC.GetProprieta("TOLLERANZA_TOUCH", [ClientPC].ProprietaGenerali.GetProprieta("TOLLERANZA_TOUCH", "10"))
 
-                                        Dim nToll As Single = CSng(IIf(cToll = "0" OrElse Not IsNumeric(cToll), 10, Single.Parse(cToll)))
+                                        Dim nToll As Single = CSng(If(cToll = "0" OrElse Not IsNumeric(cToll), 10, Single.Parse(cToll)))
 
                                         Dim bScrollTouchEnable As Boolean = ClientPC.GetProprieta("TASTIERABOX_SCROLLTOUCH_ENABLED", [ClientPC].ProprietaGenerali.GetProprieta("TASTIERABOX_SCROLLTOUCH_ENABLED", "DISABILITATO")) = "ABILITATO"
 
@@ -560,6 +560,8 @@ Partial Public Class frmBoxBar
 
                                         End If
 
+                                        frmVar.Dispose()
+
                                         ' Rows already added before a failure stay on the
                                         ' document. Only the stock booking of the main article is
                                         ' undone.
@@ -577,7 +579,7 @@ Partial Public Class frmBoxBar
 
                                         Dim cToll As String = ClientPC.GetProprieta("TOLLERANZA_TOUCH", [ClientPC].ProprietaGenerali.GetProprieta("TOLLERANZA_TOUCH", "10"))
 
-                                        Dim nToll As Single = CSng(IIf(cToll = "0" OrElse Not IsNumeric(cToll), 10, Single.Parse(cToll)))
+                                        Dim nToll As Single = CSng(If(cToll = "0" OrElse Not IsNumeric(cToll), 10, Single.Parse(cToll)))
 
                                         Dim bScrollTouchEnable As Boolean = ClientPC.GetProprieta("TASTIERABOX_SCROLLTOUCH_ENABLED", [ClientPC].ProprietaGenerali.GetProprieta("TASTIERABOX_SCROLLTOUCH_ENABLED", "DISABILITATO")) = "ABILITATO"
 
@@ -600,6 +602,7 @@ Partial Public Class frmBoxBar
                                                 Ret = True
                                             End If
                                         End If
+                                        frmVar.Dispose()
                                         If Ret Then
                                             usrCALC.CanOpenCalcForm = True
                                             'prima la riga principale - eseguita dopo
@@ -611,7 +614,7 @@ Partial Public Class frmBoxBar
                                                 ' the newly counted one.
                                                 If IdGruppo > 0 OrElse NumRiga > 0 Then
                                                     NumRigaPrincipale = NumRiga
-                                                    Ret = AggiungiRigaDocumentoGruppo(oArticolo, QtaUnitariaListino, oListino.TipoListino.IdTipoListino, IdGruppo, NumRiga, 0, 0, FunzioniRiga)
+                                                    Ret = AggiungiRigaDocumentoGruppo(oArticolo, QtaUnitariaListino, oListino.TipoListino.IdTipoListino, If(IdGruppo > 0, IdGruppo, 1), NumRiga, 0, 0, FunzioniRiga)
                                                 Else
                                                     Ret = AggiungiRigaDocumentoGruppo(oArticolo, QtaUnitariaListino, oListino.TipoListino.IdTipoListino, 1, NumRigaPrincipale, 0, 0, FunzioniRiga)
                                                 End If
@@ -667,6 +670,9 @@ Partial Public Class frmBoxBar
                                                 Dim oArt As New clsArticolo(oItem.IdProdotto, Connection)
                                                 IdSubRiga += 1
                                                 Ret = AggiungiRigaDocumentoGruppo(oArt, QtaUnitariaListino, oListino.TipoListino.IdTipoListino, 1, NumRigaPrincipale, IdSubRiga, ScontoVarianti, Nothing)
+                                                If Not Ret Then
+                                                    Exit For
+                                                End If
                                             End If
                                         Next
                                     End If
@@ -722,10 +728,9 @@ Partial Public Class frmBoxBar
                                         ' SelectViewRigaXArticolo.
                                         If Me.usrViewScontrino.GetLastSelectedViewRigaScontrino.RigaScontrino.Articolo.IdArticolo = oArticolo.IdArticolo Then
                                             If Me.usrViewScontrino.GetLastSelectedViewRigaScontrino.RigaScontrino.IdPromo = 0 AndAlso Not Me.usrViewScontrino.GetIsRigaConVarianti(Me.usrViewScontrino.GetLastSelectedViewRigaScontrino) Then
-                                                bExec = False
-                                                ' For scale items, bExec is already False. So a
-                                                ' matching row blocks the new row and its quantity
-                                                ' is not increased either.
+                                                bExec = oArticolo.FlagBilancia
+                                                ' For scale items, bExec stays True. So a matching
+                                                ' row is left as it is and a new row is added.
                                                 If Not oArticolo.FlagBilancia Then
 
                                                     Me.usrViewScontrino.GetLastSelectedViewRigaScontrino.RigaScontrino.Qta += QtaUnitariaListino
@@ -737,7 +742,7 @@ Partial Public Class frmBoxBar
                                             usrCALC.CanOpenCalcForm = True
                                             If Me.usrViewScontrino.SelectViewRigaXArticolo(oArticolo, True) Then
                                                 If Me.usrViewScontrino.GetLastSelectedViewRigaScontrino.RigaScontrino.IdPromo = 0 AndAlso Not Me.usrViewScontrino.GetIsRigaConVarianti(Me.usrViewScontrino.GetLastSelectedViewRigaScontrino) Then
-                                                    bExec = False
+                                                    bExec = oArticolo.FlagBilancia
                                                     If Not oArticolo.FlagBilancia Then
 
                                                         Me.usrViewScontrino.GetLastSelectedViewRigaScontrino.RigaScontrino.Qta += QtaUnitariaListino
@@ -753,7 +758,7 @@ Partial Public Class frmBoxBar
                                         ' testing GetIsRigaConVarianti. Only the promo test
                                         ' applies.
                                         If IdGruppo = 0 AndAlso NumRiga = 0 AndAlso Me.usrViewScontrino.SelectViewRigaXArticolo(oArticolo, True) AndAlso Me.usrViewScontrino.GetLastSelectedViewRigaScontrino.RigaScontrino.IdPromo = 0 Then
-                                            bExec = False
+                                            bExec = oArticolo.FlagBilancia
                                             If Not oArticolo.FlagBilancia Then
 
                                                 Me.usrViewScontrino.GetLastSelectedViewRigaScontrino.RigaScontrino.Qta += QtaUnitariaListino
@@ -789,7 +794,7 @@ Partial Public Class frmBoxBar
                                                 ' not only its type.
                                                 Ret = AggiungiRigaDocumento(oArticolo, QtaArticolo, oListino)
                                             ElseIf IdGruppo > 0 OrElse NumRiga > 0 Then
-                                                Ret = AggiungiRigaDocumentoGruppo(oArticolo, QtaUnitariaListino, oListino.TipoListino.IdTipoListino, IdGruppo, NumRiga, 0, 0, Nothing)
+                                                Ret = AggiungiRigaDocumentoGruppo(oArticolo, QtaArticolo, oListino.TipoListino.IdTipoListino, IdGruppo, NumRiga, 0, 0, Nothing)
                                             Else
                                                 Ret = AggiungiRigaDocumento(oArticolo, QtaArticolo, oListino.TipoListino.IdTipoListino, 0)
                                             End If
@@ -1074,10 +1079,7 @@ Partial Public Class frmBoxBar
                                         Next
 
                                         If Not bReady Then
-                                            If Me.Must_CheckGiacenza Then
-                                                CheckGiacenza(oLastRigaDocumentoAppended.Articolo, -oLastRigaDocumentoAppended.Qta, oLastRigaDocumentoAppended)
-                                            End If
-                                            Documento.RemoveRiga(oLastRigaDocumentoAppended, True)
+                                            RimuoviRigaPadreConSubRighe(oLastRigaPadrePromo)
                                         End If
                                     End If
                                 Else
@@ -1170,10 +1172,7 @@ Partial Public Class frmBoxBar
 
                                         Next
                                         If Not bReady Then
-                                            If Me.Must_CheckGiacenza Then
-                                                CheckGiacenza(oLastRigaDocumentoAppended.Articolo, -oLastRigaDocumentoAppended.Qta, oLastRigaDocumentoAppended)
-                                            End If
-                                            Documento.RemoveRiga(oLastRigaDocumentoAppended, True)
+                                            RimuoviRigaPadreConSubRighe(oLastRiga)
                                         End If
                                     End If
                                     'Riga Non Varianti
@@ -1228,11 +1227,27 @@ Partial Public Class frmBoxBar
         End If
 
         ' Ret can be True even when no row was added. This happens for a variable price, when
-        ' there is no valid price list, when the DIBA view is declined, when the stock check at
-        ' 333 fails, or when the tap hits an existing row of a scale item. Callers must also read
+        ' there is no valid price list, when the DIBA view is declined, or when the stock check
+        ' at 333 fails. Callers must also read
         ' cExecuteArticoloPressedError and oLastRigaDocumentoAppended, not Ret alone.
         Return Ret
     End Function
+
+    Private Sub RimuoviRigaPadreConSubRighe(ByVal oRigaPadre As clsRigaDocumento)
+        Dim ListaRigheDaRimuovere As New List(Of clsRigaDocumento)
+        For Each oRigaDocumento As clsRigaDocumento In Documento.Righe
+            If oRigaDocumento.SubRiga > 0 AndAlso oRigaDocumento.IdGruppo = oRigaPadre.IdGruppo AndAlso oRigaDocumento.NumRiga = oRigaPadre.NumRiga Then
+                ListaRigheDaRimuovere.Add(oRigaDocumento)
+            End If
+        Next
+        ListaRigheDaRimuovere.Add(oRigaPadre)
+        For Each oRigaDaRimuovere As clsRigaDocumento In ListaRigheDaRimuovere
+            If Me.Must_CheckGiacenza Then
+                CheckGiacenza(oRigaDaRimuovere.Articolo, -oRigaDaRimuovere.Qta, Nothing)
+            End If
+            Documento.RemoveRiga(oRigaDaRimuovere, True)
+        Next
+    End Sub
 
 
 
