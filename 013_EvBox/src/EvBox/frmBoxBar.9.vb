@@ -291,12 +291,14 @@ Partial Public Class frmBoxBar
                 Next
             Catch ex As Exception
             End Try
+            If Not lScaleForm Then
             Try
                 For Each oControl As Control In Me.Controls
                     oControl.Scale(oScaleFactor)
                 Next
             Catch ex As Exception
             End Try
+            End If
             Try
                 ' The typed loop variable casts each control as it is read, so a control that is
                 ' not a clsLabel ends this loop through the outer Catch, and the labels after it
@@ -343,11 +345,10 @@ Partial Public Class frmBoxBar
                 If cModPagPreviste.Contains(",") Then
                     Dim aModPag() As String = cModPagPreviste.Split(","c)
                     For Each cModPag As String In aModPag
-                        If IsNumeric(cModPag) Then
-                            ' A repeated id in the list makes Collection.Add throw on the
-                            ' duplicate key, and the outer Catch then drops every id after it.
+                        If IsNumeric(cModPag) AndAlso Not oListModPagClientPc.Contains(cModPag.Trim()) Then
+                            ' A repeated id in the list is added only once.
                             ' Entries that are not numeric are skipped without a message.
-                            oListModPagClientPc.Add(CLng(cModPag), cModPag)
+                            oListModPagClientPc.Add(CLng(cModPag), cModPag.Trim())
                         End If
                     Next
                 ElseIf IsNumeric(cModPagPreviste) Then
@@ -480,10 +481,11 @@ Partial Public Class frmBoxBar
             oSqlPagamenti.Append("select idsconto from mod_pag where nvl(idsconto,0) > 0")
             Dim oRsPagamenti As IRecordSet = Me.Connection.ExecuteQuery(oSqlPagamenti.ToString())
             While Not oRsPagamenti.EOF
-                ' SortedList.Add throws on a key that is already present, so two payment methods
-                ' sharing one idsconto end this loop in the Catch, and the codes still unread are
-                ' not loaded.
-                oListCodiciScontoPagamenti.Add(Long.Parse(oRsPagamenti.Fields("idsconto").Value.ToString()), True)
+                ' An idsconto already loaded for another payment method is skipped.
+                Dim nIdScontoPag As Long = Long.Parse(oRsPagamenti.Fields("idsconto").Value.ToString())
+                If Not oListCodiciScontoPagamenti.ContainsKey(nIdScontoPag) Then
+                    oListCodiciScontoPagamenti.Add(nIdScontoPag, True)
+                End If
                 oRsPagamenti.MoveNext()
             End While
             oRsPagamenti.Close()
@@ -496,9 +498,12 @@ Partial Public Class frmBoxBar
             oSqlCards.Append("select idsconto from tipi_card where nvl(idsconto,0) > 0")
             Dim oRsCards As IRecordSet = Me.Connection.ExecuteQuery(oSqlCards.ToString())
             While Not oRsCards.EOF
-                ' Same rule as for payment methods: a repeated idsconto across card types stops
-                ' the load at that row.
-                oListCodiciScontoCards.Add(Long.Parse(oRsCards.Fields("idsconto").Value.ToString()), True)
+                ' Same rule as for payment methods: a repeated idsconto across card types is
+                ' skipped.
+                Dim nIdScontoCard As Long = Long.Parse(oRsCards.Fields("idsconto").Value.ToString())
+                If Not oListCodiciScontoCards.ContainsKey(nIdScontoCard) Then
+                    oListCodiciScontoCards.Add(nIdScontoCard, True)
+                End If
                 oRsCards.MoveNext()
             End While
             oRsCards.Close()
