@@ -143,18 +143,32 @@ Public Class frmCalend
             Next
             'casto il font
             l = CType(TableLayoutPanel.GetControlFromPosition(1, 1), Label)
+            Dim fOld As System.Drawing.Font = l.Font
             Dim fReset As System.Drawing.Font = CType(l.Font.Clone, Font)
+            Dim fNext As System.Drawing.Font = Nothing
             ' The font grows one point at a time until "00" is at least a quarter of a column
             ' wide. With lWidth = 84 it stops once "00" measures 21 pixels or more. It starts from
-            ' the labels' current font, so each pass can only keep or enlarge it.
-            While l.CreateGraphics.MeasureString("00", fReset).Width < lWidth / 4
-                fReset = New System.Drawing.Font(l.Font.FontFamily, fReset.Size + 1)
-            End While
+            ' the labels' current font, first shrinking it while it is already too wide.
+            Using gr As System.Drawing.Graphics = l.CreateGraphics
+                While gr.MeasureString("00", fReset).Width >= lWidth / 4 AndAlso fReset.Size > 1
+                    fNext = New System.Drawing.Font(l.Font.FontFamily, fReset.Size - 1)
+                    fReset.Dispose()
+                    fReset = fNext
+                End While
+                While gr.MeasureString("00", fReset).Width < lWidth / 4
+                    fNext = New System.Drawing.Font(l.Font.FontFamily, fReset.Size + 1)
+                    fReset.Dispose()
+                    fReset = fNext
+                End While
+            End Using
             ' This loop, and the one in DrawCurrentSelections, cast every grid control to Label,
             ' so only Labels may be added to TableLayoutPanel.
             For Each l In TableLayoutPanel.Controls
                 l.Font = fReset
             Next
+            If Not fOld Is TableLayoutPanel.Font Then
+                fOld.Dispose()
+            End If
         End If
         TableLayoutPanel.ResumeLayout()
     End Sub
