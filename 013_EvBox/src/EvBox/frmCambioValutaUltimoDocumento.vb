@@ -88,6 +88,9 @@ Public Class frmCambioValutaUltimoDocumento
 
         ' Currencies load off the UI thread. CaricaValue disables the grid first, so
         ' OpenGrigliaValute waits until every row is in.
+        ' The handle is created first so the loader's InvokeRequired checks marshal to this thread.
+        Dim hWnd As IntPtr = Me.Handle
+
         Dim oThread As New System.Threading.Thread(AddressOf CaricaValue)
 
         oThread.Start()
@@ -267,29 +270,38 @@ Public Class frmCambioValutaUltimoDocumento
 
     Private Sub CaricaValue()
 
+        Try
 
-        DisableGridValute()
+            DisableGridValute()
 
-        Dim cSQL As String = "select idvaluta, descr from valuta order by idvaluta"
+            Dim cSQL As String = "select idvaluta, descr from valuta order by idvaluta"
 
-        Dim oRecordSet As IRecordSet = oConnection.ExecuteQuery(cSQL)
+            Dim oRecordSet As IRecordSet = oConnection.ExecuteQuery(cSQL)
 
-        While Not oRecordSet.EOF
+            While Not oRecordSet.EOF
 
-            ' The row is passed through fields because MethodInvoker takes no arguments. Invoke is
-            ' synchronous, so the next record cannot overwrite them before the row is added.
-            cCodeValutaToAdd = oRecordSet.Fields("idvaluta").Value.ToString
-            cDescValutaToAdd = oRecordSet.Fields("descr").Value.ToString
+                ' The row is passed through fields because MethodInvoker takes no arguments. Invoke is
+                ' synchronous, so the next record cannot overwrite them before the row is added.
+                cCodeValutaToAdd = oRecordSet.Fields("idvaluta").Value.ToString
+                cDescValutaToAdd = oRecordSet.Fields("descr").Value.ToString
 
-            AddRowValuta()
+                AddRowValuta()
 
-            oRecordSet.MoveNext()
+                oRecordSet.MoveNext()
 
-        End While
+            End While
 
-        oRecordSet.Close()
+            oRecordSet.Close()
 
-        EnableGridValute()
+        Catch ex As Exception
+            ' A failed load leaves the list with the rows read so far.
+        End Try
+
+        Try
+            EnableGridValute()
+        Catch ex As Exception
+            ' The form was closed before the list could be enabled.
+        End Try
 
     End Sub
 
