@@ -92,7 +92,7 @@ Public Class frmCheckOperazioni
 
             oPnlTexts.Dock = Windows.Forms.DockStyle.Fill
             Me.Controls.Add(oPnlTexts)
-            oPicture.BringToFront()
+            oPnlTexts.BringToFront()
 
 
             oLabelDesc.Text = Me.Descrizione
