@@ -114,7 +114,7 @@ Public Class frmCoperti
     End Sub
 
     Private Sub btnRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemove.Click
-        NumeroCoperti -= 1
+        If NumeroCoperti > 0 Then NumeroCoperti -= 1
     End Sub
 
     Private Sub btnAbort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAbort.Click
