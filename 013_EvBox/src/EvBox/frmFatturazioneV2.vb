@@ -295,6 +295,7 @@ Partial Public Class frmFatturazione
                     End If
                 End If
             Next
+            If UsrVenditaUbicazioni.UbicazioniSelected.Count = 0 Then btnCreaFattura.Visible = False
         Else
             btnCreaFattura.Visible = False
         End If
