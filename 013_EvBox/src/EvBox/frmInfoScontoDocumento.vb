@@ -121,7 +121,9 @@ Public Class frmInfoScontoDocumento
 
                 Dim iWidthLabel
                 ' The width is measured with the form font plus 10 pixels of margin.
-                iWidthLabel = lblData.CreateGraphics.MeasureString(lblData.Text, Font, pnlItems.Width, oFormat).ToSize.Width + 10
+                Using oGraphics As Graphics = lblData.CreateGraphics
+                    iWidthLabel = oGraphics.MeasureString(lblData.Text, Font, pnlItems.Width, oFormat).ToSize.Width + 10
+                End Using
                 lblData.Width = iWidthLabel
                 If iWidthLabel > iMaxWidthItem Then iMaxWidthItem = iWidthLabel
                 Dim cntrl As System.Windows.Forms.Control = Nothing
