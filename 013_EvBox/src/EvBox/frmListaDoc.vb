@@ -1000,7 +1000,7 @@ Public Class frmListaDoc
             pnlGrid.Enabled = True
             pnlNumeroDoc.Visible = False
             If IsNumeric(lblSearchNumDoc.Text) Then
-                nIdDocFilter = Long.Parse(lblSearchNumDoc.Text)
+                Long.TryParse(lblSearchNumDoc.Text, nIdDocFilter)
             End If
             lblSearchNumDoc.Text = ""
             If nIdDocFilter > 0 Then
