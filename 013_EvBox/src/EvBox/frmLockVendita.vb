@@ -55,15 +55,16 @@ Public Class frmLockVendita
     End Property
 
     Private Sub btnUNLOCK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUNLOCK.Click
-        ' The lock form is TopMost and would otherwise sit over the login dialog. It is shown
-        ' again on failure, so sales stay blocked.
-        Me.Hide()
+        ' The lock form is TopMost and would otherwise sit over the login dialog. It stays open
+        ' and is made TopMost again on failure, so sales stay blocked.
+        Dim lTopMost As Boolean = Me.TopMost
+        Me.TopMost = False
         If Me.Login Then
             ' When the form is shown with ShowDialog, setting DialogResult closes it and unlocks
             ' the counter.
             DialogResult = DialogResult.OK
         Else
-            Me.Show()
+            Me.TopMost = lTopMost
         End If
     End Sub
     Private Function Login() As Boolean
