@@ -183,10 +183,10 @@ Public Class frmLoginUser
                     txtLOGIN.SelectionStart = txtLOGIN.TextLength
                     txtLOGIN.SelectionLength = 0
                 Else
-                    ' Replace swaps every occurrence of the selected text, not just the selection.
+                    ' Only the selected text is replaced by the key.
                     ' With the whole text selected, as GotFocus and MouseClick do, the first key
-                    ' restarts the field; with "abab" and "ab" selected, a key "X" gives "XX".
-                    txtLOGIN.Text = txtLOGIN.Text.Replace(txtLOGIN.SelectedText, [cChar])
+                    ' restarts the field.
+                    txtLOGIN.SelectedText = [cChar]
                     txtLOGIN.SelectionStart = txtLOGIN.TextLength
                     txtLOGIN.SelectionLength = 0
                 End If
@@ -198,7 +198,7 @@ Public Class frmLoginUser
                     txtPASSWORD.SelectionStart = txtPASSWORD.TextLength
                     txtPASSWORD.SelectionLength = 0
                 Else
-                    txtPASSWORD.Text = txtPASSWORD.Text.Replace(txtPASSWORD.SelectedText, [cChar])
+                    txtPASSWORD.SelectedText = [cChar]
                     txtPASSWORD.SelectionStart = txtPASSWORD.TextLength
                     txtPASSWORD.SelectionLength = 0
                 End If
@@ -389,9 +389,10 @@ Public Class frmLoginUser
                 End If
 
             Catch ex As Exception
-                ' Any exception only restores the cursor. No message is shown, and the dialog
+                ' Any exception restores the cursor and shows its message, and the dialog
                 ' stays open.
                 Me.Cursor = Cursors.Default
+                Me.lblHelp.Text = ex.Message
             End Try
         Else
             ' If no working connection can be had, no login is attempted.
