@@ -152,7 +152,11 @@ Partial Public Class frmMenuFunzioni
                                 ' passed over by the inner Catch.
                                 If .Enabled AndAlso .Tag IsNot Nothing AndAlso .Tag.ToString = Me.Operazione Then
                                     btn = CType(item, ClassiInterfaccia.clsBoxButton)
-                                    DirectCast(btn, Button).PerformClick()
+                                    Try
+                                        DirectCast(btn, Button).PerformClick()
+                                    Catch exClick As Exception
+                                        BoxMsgBox.Message(exClick.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
+                                    End Try
                                     Exit For
                                 End If
                             End With
@@ -175,7 +179,11 @@ Partial Public Class frmMenuFunzioni
                             With CType(item, ClassiInterfaccia.clsBoxButton)
                                 If .Enabled AndAlso .Tag IsNot Nothing AndAlso .Tag.ToString = Me.Operazione Then
                                     btn = CType(item, ClassiInterfaccia.clsBoxButton)
-                                    DirectCast(btn, Button).PerformClick()
+                                    Try
+                                        DirectCast(btn, Button).PerformClick()
+                                    Catch exClick As Exception
+                                        BoxMsgBox.Message(exClick.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
+                                    End Try
                                     Exit For
                                 End If
                             End With
@@ -197,7 +205,11 @@ Partial Public Class frmMenuFunzioni
                             With CType(item, ClassiInterfaccia.clsBoxButton)
                                 If .Enabled AndAlso .Tag IsNot Nothing AndAlso .Tag.ToString = Me.Operazione Then
                                     btn = CType(item, ClassiInterfaccia.clsBoxButton)
-                                    DirectCast(btn, Button).PerformClick()
+                                    Try
+                                        DirectCast(btn, Button).PerformClick()
+                                    Catch exClick As Exception
+                                        BoxMsgBox.Message(exClick.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
+                                    End Try
                                     Exit For
                                 End If
                             End With
@@ -219,7 +231,11 @@ Partial Public Class frmMenuFunzioni
                             With CType(item, ClassiInterfaccia.clsBoxButton)
                                 If .Enabled AndAlso .Tag IsNot Nothing AndAlso .Tag.ToString = Me.Operazione Then
                                     btn = CType(item, ClassiInterfaccia.clsBoxButton)
-                                    DirectCast(btn, Button).PerformClick()
+                                    Try
+                                        DirectCast(btn, Button).PerformClick()
+                                    Catch exClick As Exception
+                                        BoxMsgBox.Message(exClick.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
+                                    End Try
                                     Exit For
                                 End If
                             End With
