@@ -36,10 +36,9 @@ Partial Public Class frmMenuFunzioni
                     Dim pStopBit As IO.Ports.StopBits = IO.Ports.StopBits.One
 
                     ' Parametri holds semicolon-separated NAME=VALUE pairs, such as
-                    ' "COM=COM3;BAUDRATE=19200;PARITY=2". A string without any ";" skips this
-                    ' whole loop, even if it holds one valid pair, and the defaults below are
-                    ' used.
-                    If cParams.Contains(";") Then
+                    ' "COM=COM3;BAUDRATE=19200;PARITY=2". A string without any "=" skips this
+                    ' whole loop, and the defaults below are used.
+                    If cParams.Contains("=") Then
                         Dim aParams() As String = cParams.Split(";")
                         Dim cParamName As String = ""
                         Dim cParamVal As String = ""
@@ -70,6 +69,8 @@ Partial Public Class frmMenuFunzioni
                                             oPrinter = New clsEpsonTM90Fv1(oConnection, oStandardPrinter.IdPrint)
                                         ElseIf oStandardPrinter.Modello = "DEMO FISCALE" Then
                                             oPrinter = New clsPrinterFiscaleVideo(oConnection, oStandardPrinter.IdPrint)
+                                        ElseIf oStandardPrinter.Modello = "EPSON FP TCP" Then
+                                            oPrinter = New clsEpsonTCP(oConnection, oStandardPrinter.IdPrint)
                                         End If
 
                                         ' "COM3", "com3" and "3" all give port 3. Any non-numeric
@@ -134,7 +135,7 @@ Partial Public Class frmMenuFunzioni
                             End If
                                 ' Fine ciclo informazioni stampante standard fiscale
                         Next ' Fine ciclo Stringa parametri
-                    End If ' Controllo se ci sono più parametri separati da punto e virgola
+                    End If ' Controllo se ci sono parametri NOME=VALORE
 
                     ' Se non ci sono i parametri, inizializzo la stampante standard
                     If oPrinter Is Nothing Then
@@ -239,7 +240,7 @@ Partial Public Class frmMenuFunzioni
     ''' <summary>
     ''' Reads the tax departments. DoEvents lets the wait form paint before the blocking printer
     ''' calls. The Custom models get a 4-second pause before and after the read. Any error is
-    ''' swallowed, so the wait form is always closed.
+    ''' shown and the printer is closed, and the wait form is always closed.
     ''' </summary>
     Private Sub btnReparti_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReparti.Click
         If CheckFiscalPrinter() = True Then
@@ -269,6 +270,8 @@ Partial Public Class frmMenuFunzioni
                 ' The printer is closed after every operation in this menu.
                 CloseFiscalPrinter()
             Catch ex As Exception
+                CloseFiscalPrinter()
+                ClassiInterfaccia.BoxMsgBox.Message(ClassiInterfaccia.clsCulturMessages.Translate("Errore durante la lettura dei reparti:") & vbCrLf & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             End Try
 
             oWait.Close()
@@ -345,14 +348,15 @@ Partial Public Class frmMenuFunzioni
                 CloseFiscalPrinter()
 
             Catch ex As Exception
+                ClassiInterfaccia.BoxMsgBox.Message(ClassiInterfaccia.clsCulturMessages.Translate("Errore durante la chiusura giornata della stampante fiscale:") & vbCrLf & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             End Try
 
             oWait.Close()
             oWait.Dispose()
             My.Application.DoEvents()
 
-            ' The menu closes after a closure attempt whether or not it succeeded, because
-            ' exceptions above are swallowed.
+            ' The menu closes after a closure attempt whether or not it succeeded; an exception
+            ' above is reported to the operator first.
             CloseMenuFunzioni()
         End If
     End Sub
