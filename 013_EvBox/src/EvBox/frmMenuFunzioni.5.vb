@@ -51,13 +51,29 @@ Partial Public Class frmMenuFunzioni
                                     System.Threading.Thread.Sleep(4000)
                                 ElseIf Me.oPrinter.Modello = "EPSON T90 F" OrElse Me.oPrinter.Modello = "EPSON T90 F V.1" OrElse Me.oPrinter.Modello = "EPSON FP TCP" Then
                                     Try
-                                        Me.oPrinter.StampaGiornalePeriodo(oFrmGiornale.StartDate, oFrmGiornale.StopDate, cCommandGetData, lRet)
+                                        If Not Me.oPrinter.StampaGiornalePeriodo(oFrmGiornale.StartDate, oFrmGiornale.StopDate, cCommandGetData, lRet) Then
+                                            BoxMsgBox.Message(False, _
+                                                                clsCulturMessages.Translate("Errore nella richiesta stampa del giornale per periodo:") & vbCrLf & _
+                                                                "COMANDO: " & cCommandGetData & vbCrLf & _
+                                                                "ERRORE: " & lRet.ToString, _
+                                                                MsgBoxStyle.OkOnly, _
+                                                                ContentAlignment.MiddleCenter)
+                                        End If
                                     Catch oEx As Exception
+                                        BoxMsgBox.Message(clsCulturMessages.Translate("Errore nella richiesta stampa del giornale per periodo:") & vbCrLf & oEx.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
                                     End Try
                                 ElseIf Me.oPrinter.Modello = "DEMO FISCALE" Then
                                     Try
-                                        Me.oPrinter.StampaGiornalePeriodo(oFrmGiornale.StartDate, oFrmGiornale.StopDate, cCommandGetData, lRet)
+                                        If Not Me.oPrinter.StampaGiornalePeriodo(oFrmGiornale.StartDate, oFrmGiornale.StopDate, cCommandGetData, lRet) Then
+                                            BoxMsgBox.Message(False, _
+                                                                clsCulturMessages.Translate("Errore nella richiesta stampa del giornale per periodo:") & vbCrLf & _
+                                                                "COMANDO: " & cCommandGetData & vbCrLf & _
+                                                                "ERRORE: " & lRet.ToString, _
+                                                                MsgBoxStyle.OkOnly, _
+                                                                ContentAlignment.MiddleCenter)
+                                        End If
                                     Catch oEx As Exception
+                                        BoxMsgBox.Message(clsCulturMessages.Translate("Errore nella richiesta stampa del giornale per periodo:") & vbCrLf & oEx.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
                                     End Try
                                 End If
 
@@ -73,6 +89,7 @@ Partial Public Class frmMenuFunzioni
                 oFrmGiornale.Dispose()
             Catch ex As Exception
             End Try
+            CloseFiscalPrinter()
             ' Reached even when an exception was swallowed, so the menu always comes back.
             Me.Show()
         End If
@@ -226,6 +243,7 @@ Partial Public Class frmMenuFunzioni
 
                         ' The non-fiscal receipt is printed only if the printer check passes. The
                         ' saved and paid document stays either way.
+                        Try
                         If CheckFiscalPrinter() Then
                             Me.oPrinter.DocNonFiscaleOPEN(oDocumentoDaPagare.IdDoc)
                             Me.oPrinter.DocNonFiscaleINTESTAZIONE(oDocumentoDaPagare.IdDoc)
@@ -245,6 +263,9 @@ Partial Public Class frmMenuFunzioni
                             Me.oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDocumentoDaPagare.IdDoc, 0, clsCulturMessages.Translate("Totale Pagato"), oDocumentoDaPagare.Importo, Printers.IPrinterFiscale.TypeFont.Font1)
                             Me.oPrinter.DocNonFiscaleCLOSE(oDocumentoDaPagare.IdDoc)
                         End If
+                        Catch exStampa As Exception
+                            BoxMsgBox.Message(clsCulturMessages.Translate("Errore durante la stampa della ricevuta di pagamento.") & vbCrLf & exStampa.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
+                        End Try
                         CloseFiscalPrinter()
                     End If
                 End If
@@ -252,6 +273,7 @@ Partial Public Class frmMenuFunzioni
                 oFrmScegliSpettacolo.Dispose()
             End If
         Catch ex As Exception
+            BoxMsgBox.Message(clsCulturMessages.Translate("Errore durante il pagamento delle vincite.") & vbCrLf & ex.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
         End Try
         Me.Show()
     End Sub
@@ -264,7 +286,7 @@ Partial Public Class frmMenuFunzioni
 
         Dim lValid As Boolean = False
 
-        If Me.oClientPC.Sessione IsNot Nothing AndAlso Me.lPrinterFiscale AndAlso Me.oPrinter IsNot Nothing Then
+        If Me.oClientPC IsNot Nothing AndAlso Me.oClientPC.Sessione IsNot Nothing AndAlso Me.lPrinterFiscale AndAlso Me.oPrinter IsNot Nothing Then
 
             Try
 
