@@ -271,6 +271,7 @@ Partial Public Class frmMenuFunzioni
 
             Catch ex As Exception
                 'ERRORE GENERICO
+                ClassiInterfaccia.BoxMsgBox.Message("Errore durante il Prelievo BANCOMAT." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
             End Try
         End If
     End Sub
@@ -438,7 +439,7 @@ Partial Public Class frmMenuFunzioni
                                 End If
 
                             Catch ex As Exception
-
+                                ClassiInterfaccia.BoxMsgBox.Message("Errore durante la stampa del Listino Prezzi." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
                             End Try
                             oPrinter.DocNonFiscaleCLOSE(0)
                         End If
@@ -590,6 +591,7 @@ Partial Public Class frmMenuFunzioni
                         End If
                     Catch ex As Exception
                         'Errore durante l'incasso operatore
+                        ClassiInterfaccia.BoxMsgBox.Message("Errore durante l'elaborazione degli Incassi." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
                     End Try
                     frmW.Close()
                     frmW.Dispose()
@@ -601,6 +603,7 @@ Partial Public Class frmMenuFunzioni
 
             Catch ex As Exception
                 'ERRORE PARTENZA MODULO INCASSO
+                ClassiInterfaccia.BoxMsgBox.Message("Errore durante l'avvio degli Incassi Operatore." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
             End Try
 
             Me.Show()
