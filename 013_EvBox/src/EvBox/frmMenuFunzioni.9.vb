@@ -128,11 +128,12 @@ Partial Public Class frmMenuFunzioni
             rsData.Close()
 
             Threading.Thread.Sleep(4000)
-            ' This runs whether or not anything was printed. An exception earlier skips both this
-            ' call and rsData.Close.
+            ' This runs whether or not anything was printed. After an exception the Catch closes
+            ' the printer instead.
             CloseFiscalPrinter()
         Catch ex As Exception
             vRet = False
+            CloseFiscalPrinter()
         End Try
         Return vRet
     End Function
@@ -379,7 +380,7 @@ Partial Public Class frmMenuFunzioni
                 Dim vBaudRate As Integer = 0
                 Dim vParity As System.IO.Ports.Parity = IO.Ports.Parity.None
                 Dim vDataBits As Integer = 0
-                Dim vStopBits As System.IO.Ports.StopBits = IO.Ports.StopBits.None
+                Dim vStopBits As System.IO.Ports.StopBits = IO.Ports.StopBits.One
 
                 'COM=COM4;BAUDRATE=9200;PARITY=NONE;DATABITS=8;STOPBITS=1.AND.STOPBITS=2
 
@@ -408,9 +409,9 @@ Partial Public Class frmMenuFunzioni
                             vDataBits = Val(vValue)
                         ElseIf vKey = "STOPBITS" Then
                             For Each oPar As IO.Ports.StopBits In System.Enum.GetValues(GetType(System.IO.Ports.StopBits))
-                                ' As with parity, only an exact StopBits member name is taken;
-                                ' otherwise StopBits.None is passed on.
-                                If oPar.ToString = vValue Then
+                                ' An exact StopBits member name or its numeric value is taken;
+                                ' otherwise StopBits.One is kept.
+                                If oPar.ToString = vValue OrElse CInt(oPar).ToString = vValue Then
                                     vStopBits = oPar
                                     Exit For
                                 End If
