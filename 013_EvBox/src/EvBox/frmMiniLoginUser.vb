@@ -166,6 +166,7 @@ Public Class frmMiniLoginUser
 
         Catch ex As Exception
             Me.Cursor = Cursors.Default
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
 
     End Sub
