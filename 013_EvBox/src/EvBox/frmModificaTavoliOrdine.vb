@@ -121,6 +121,7 @@ Public Class frmModificaTavoliOrdine
                     ' form.
                     RemoveHandlerButtonTavolo(oBtn)
                     pnlTavoliSelected.Controls.Remove(oBtn)
+                    oBtn.Dispose()
                     Exit Sub
                 End If
             Next
