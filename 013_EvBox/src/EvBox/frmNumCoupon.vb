@@ -135,7 +135,7 @@ Public Class frmNumCoupon
                 End If
             End If
         Catch ex As Exception
-
+            bRetVal = False
         End Try
 
         Return bRetVal
