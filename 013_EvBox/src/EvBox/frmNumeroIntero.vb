@@ -16,7 +16,8 @@ Public Class frmNumeroIntero
             If IsNumeric(oTasto.ValueChar) Then
                 Dim sNew As String
                 sNew = Me.lblNumCoupon.Text & oTasto.ValueChar
-                If IsNumeric(sNew) Then
+                Dim nNew As Long
+                If Long.TryParse(sNew, nNew) Then
                     ' A MaxNumber of 0 means no cap. Otherwise the digit is dropped if the new
                     ' value would exceed it: with MaxNumber 50 and "5" shown, pressing 1 gives 51
                     ' and is ignored.
@@ -74,7 +75,8 @@ Public Class frmNumeroIntero
         If IsNumeric(e.KeyChar) Then
             Dim sNew As String
             sNew = Me.lblNumCoupon.Text & e.KeyChar
-            If IsNumeric(sNew) Then
+            Dim nNew As Long
+            If Long.TryParse(sNew, nNew) Then
                 If nMaxNumber = 0 OrElse Long.Parse(sNew) <= nMaxNumber Then
                     Me.lblNumCoupon.Text &= e.KeyChar
                 End If
