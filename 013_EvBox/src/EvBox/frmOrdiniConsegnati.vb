@@ -114,10 +114,6 @@ Public Class frmOrdiniConsegnati
                         ' a bad entry clears the proposed document without reloading the grid.
                         If Long.TryParse(cFilter, nIdDocProposed) Then
                             LoadGridORDINI()
-                            ' After a search the document type falls back to the default 16 in
-                            ' LoadGridORDINI, so later searches no longer keep the type passed to
-                            ' the constructor.
-                            nIdTipDocProposed = 0
                         End If
                     ElseIf cModRicerca = "VENDITE" Then
                         If Long.TryParse(cFilter, nIdVendProposed) Then
@@ -339,7 +335,7 @@ Public Class frmOrdiniConsegnati
                 Sql &= " order by d.data_ins, d.iddoc"
 
 
-                ' Any query error is swallowed, and the grid keeps whatever rows were added before
+                ' Any query error is reported, and the grid keeps whatever rows were added before
                 ' it.
                 Dim oRS As Priradex.Data.IRecordSet = oConnection.ExecuteQuery(Sql)
                 Do While Not oRS.EOF
@@ -348,6 +344,7 @@ Public Class frmOrdiniConsegnati
                 Loop
                 oRS.Close()
             Catch ex As Exception
+                ClassiInterfaccia.BoxMsgBox.Message("Errore durante il caricamento degli ordini." & vbCrLf & ex.Message, MsgBoxStyle.Critical, Drawing.ContentAlignment.MiddleCenter)
 
             End Try
         End If
@@ -447,6 +444,7 @@ Public Class frmOrdiniConsegnati
                 Loop
                 oRS.Close()
             Catch ex As Exception
+                ClassiInterfaccia.BoxMsgBox.Message("Errore durante il caricamento delle righe dell'ordine." & vbCrLf & ex.Message, MsgBoxStyle.Critical, Drawing.ContentAlignment.MiddleCenter)
 
             End Try
         End If
@@ -458,7 +456,7 @@ Public Class frmOrdiniConsegnati
             Dim nIndex As Integer = dgvORDINI.CurrentRow.Index
             If nIndex > 0 Then
                 dgvORDINI.ClearSelection()
-                dgvORDINI.CurrentCell = dgvORDINI.Rows(nIndex - 1).Cells(2)
+                dgvORDINI.CurrentCell = dgvORDINI.Rows(nIndex - 1).Cells(GetColumnIndex("DATA_ORA"))
                 dgvORDINI.Rows(nIndex - 1).Selected = True
                 dgvORDINI.Refresh()
             End If
@@ -473,7 +471,7 @@ Public Class frmOrdiniConsegnati
             Dim nIndex As Integer = dgvORDINI.CurrentRow.Index
             If nIndex < dgvORDINI.RowCount - 1 Then
                 dgvORDINI.ClearSelection()
-                dgvORDINI.CurrentCell = dgvORDINI.Rows(nIndex + 1).Cells(2)
+                dgvORDINI.CurrentCell = dgvORDINI.Rows(nIndex + 1).Cells(GetColumnIndex("DATA_ORA"))
                 dgvORDINI.Rows(nIndex + 1).Selected = True
                 dgvORDINI.Refresh()
             End If
