@@ -99,6 +99,7 @@ Public Class frmOrdiniDaFatturare
                         row.Visible = True
                         row.Cells(Me.GetColumnIndex("IMAGE_INDEX")).Value = 1
                         row.Cells(Me.GetColumnIndex("IMAGE")).Value = Me.ImageListFLAG.Images(1)
+                        Me.IdGruppo = row.Cells(Me.GetColumnIndex("IDGRUPPO")).Value
                         Me.IdOrdine = row.Cells(Me.GetColumnIndex("IDORDINE")).Value
                     ElseIf row.Cells(Me.GetColumnIndex("IDORDINE")).Value.ToString.StartsWith(Me.cFilter.Trim, StringComparison.Ordinal) Then
                         row.Visible = True
@@ -294,7 +295,7 @@ Public Class frmOrdiniDaFatturare
             ' Operators come from an inline view with an extra row 0 'Nessun Operatore', so sales
             ' lines without an operator still join. The name falls back to login when nome is
             ' 'NONE' or null, and a 'NONE' or null cognome adds nothing.
-            cSql = "select v.iddoc, v.idgruppo, min(v.data_ins) as data_ins, o.descrizione from vendite v, documenti d, (select 0 as idoperatore, 'Nessun Operatore' as descrizione from dual union all select idoperatore, decode(nome,'NONE',login,null,login,nome)||' '||decode(cognome,'NONE','',null,'',cognome) as descrizione from operatori) o"
+            cSql = "select v.iddoc, v.idgruppo, min(v.data_ins) as data_ins, min(o.descrizione) as descrizione from vendite v, documenti d, (select 0 as idoperatore, 'Nessun Operatore' as descrizione from dual union all select idoperatore, decode(nome,'NONE',login,null,login,nome)||' '||decode(cognome,'NONE','',null,'',cognome) as descrizione from operatori) o"
             cSql = cSql & " where"
 
             ' Every optional condition ends with " and ", so the fixed conditions below always
@@ -333,7 +334,7 @@ Public Class frmOrdiniDaFatturare
             cSql = cSql & " v.iddoc = d.iddoc"
             ' One grid row per order and group, and data_ins is the earliest insert time among its
             ' lines.
-            cSql = cSql & " group by v.iddoc, v.idgruppo, o.descrizione"
+            cSql = cSql & " group by v.iddoc, v.idgruppo"
             cSql = cSql & " order by v.iddoc, v.idgruppo"
 
             Dim oRs As Priradex.Data.IRecordSet = Me.oConnection.ExecuteQuery(cSql)
@@ -362,9 +363,9 @@ Public Class frmOrdiniDaFatturare
             oRs.Close()
 
         Catch ex As Exception
-            ' Errors are swallowed: rows added before the failure stay in the grid and no message
-            ' is shown.
+            ' Rows added before the failure stay in the grid and a message is shown.
             Dim err As Exception = ex
+            Call ClassiInterfaccia.BoxMsgBox.Message("Errore durante il caricamento degli ordini.", MsgBoxStyle.Critical, System.Drawing.ContentAlignment.MiddleCenter)
         End Try
 
         ' Deseleziona tutto
@@ -508,6 +509,7 @@ Public Class frmOrdiniDaFatturare
                 oRs.Close()
             Catch ex As Exception
                 Dim err As Exception = ex
+                Call ClassiInterfaccia.BoxMsgBox.Message("Errore durante il caricamento delle righe.", MsgBoxStyle.Critical, System.Drawing.ContentAlignment.MiddleCenter)
             End Try
         End If
     End Sub
@@ -521,17 +523,17 @@ Public Class frmOrdiniDaFatturare
         ' current cell. The grid has no scroll bars, so these buttons are the only way to scroll,
         ' and setting CurrentCell brings the row into view.
         Try
-            nCurrRow = Me.dgvORDINI.CurrentRow.Index
-            If nCurrRow > 0 Then
+            nCurrRow = Me.dgvORDINI.Rows.GetPreviousRow(Me.dgvORDINI.CurrentRow.Index, Windows.Forms.DataGridViewElementStates.Visible)
+            If nCurrRow >= 0 Then
 
                 ' Deseleziona tutte le righe
                 Me.dgvORDINI.ClearSelection()
 
                 ' Sposta la cella corrente sulla riga precedente
-                Me.dgvORDINI.CurrentCell = Me.dgvORDINI.Rows(nCurrRow - 1).Cells(2)
+                Me.dgvORDINI.CurrentCell = Me.dgvORDINI.Rows(nCurrRow).Cells(2)
 
                 ' Seleziona la riga precedente
-                Me.dgvORDINI.Rows(nCurrRow - 1).Selected = True
+                Me.dgvORDINI.Rows(nCurrRow).Selected = True
                 Me.dgvORDINI.Refresh()
             End If
         Catch ex As System.Exception
@@ -544,17 +546,17 @@ Public Class frmOrdiniDaFatturare
         Dim nCurrRow As Integer = 0
 
         Try
-            nCurrRow = Me.dgvORDINI.CurrentRow.Index
-            If nCurrRow < Me.dgvORDINI.RowCount - 1 Then
+            nCurrRow = Me.dgvORDINI.Rows.GetNextRow(Me.dgvORDINI.CurrentRow.Index, Windows.Forms.DataGridViewElementStates.Visible)
+            If nCurrRow >= 0 Then
 
                 ' Deseleziona tutte le righe
                 Me.dgvORDINI.ClearSelection()
 
                 ' Sposta la cella corrente sulla riga successiva
-                Me.dgvORDINI.CurrentCell = Me.dgvORDINI.Rows(nCurrRow + 1).Cells(2)
+                Me.dgvORDINI.CurrentCell = Me.dgvORDINI.Rows(nCurrRow).Cells(2)
 
                 ' Seleziona la riga successiva
-                Me.dgvORDINI.Rows(nCurrRow + 1).Selected = True
+                Me.dgvORDINI.Rows(nCurrRow).Selected = True
                 Me.dgvORDINI.Refresh()
             End If
         Catch ex As System.Exception
@@ -626,6 +628,7 @@ Public Class frmOrdiniDaFatturare
             ' of the previously chosen group.
             Me.IdGruppo = Me.dgvORDINI.SelectedRows(0).Cells(Me.GetColumnIndex("IDGRUPPO")).Value
             Me.IdOrdine = Me.dgvORDINI.SelectedRows(0).Cells(Me.GetColumnIndex("IDORDINE")).Value
+            If Me.Orders.Count = 0 Then Me.IdOrdine = 0
         End If
         Me.dgvORDINI.Refresh()
         System.Windows.Forms.Application.DoEvents()
