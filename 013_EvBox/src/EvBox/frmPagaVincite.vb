@@ -34,7 +34,10 @@ Public Class frmPagaVincite
                 End If
             Case "-", "CANC_CE"
                 If Not SelectedRow Is Nothing Then
-                    pnlRows.Controls.Remove(SelectedRow)
+                    Dim oRemoved As Label = SelectedRow
+                    pnlRows.Controls.Remove(oRemoved)
+                    RemoveHandlerRiga(oRemoved)
+                    oRemoved.Dispose()
                     SelectedRow = Nothing
                     ' Restacks the remaining rows to close the gap, then refreshes the total and
                     ' the OK state.
@@ -42,7 +45,13 @@ Public Class frmPagaVincite
                 End If
             Case "CANC"
                 SelectedRow = Nothing
+                Dim aOld(pnlRows.Controls.Count - 1) As Label
+                pnlRows.Controls.CopyTo(aOld, 0)
                 pnlRows.Controls.Clear()
+                For Each oOld As Label In aOld
+                    RemoveHandlerRiga(oOld)
+                    oOld.Dispose()
+                Next
                 PerformLayoutRows()
                 CalcTotale()
         End Select
@@ -178,6 +187,7 @@ Public Class frmPagaVincite
         ' The scroll buttons work only while the rows are taller than the visible area; otherwise
         ' the list snaps back to the top.
         If pnlRows.Height > pnlRowScroll.ClientRectangle.Height Then
+            pnlRows.Top = Math.Max(pnlRows.Top, pnlRowScroll.ClientRectangle.Height - pnlRows.Height)
             btnUP.Enabled = True
             btnDN.Enabled = True
         Else
@@ -201,7 +211,7 @@ Public Class frmPagaVincite
         If nDelta > 0 Then
             If Math.Abs(pnlRows.Top) < nDelta Then
                 With pnlRows
-                    .Top -= FixedSizeRow
+                    .Top = Math.Max(-nDelta, .Top - FixedSizeRow)
                 End With
             Else
                 pnlRows.Top = -nDelta
