@@ -78,7 +78,7 @@ Public Class frmPreferitiBox
     Private Sub InitArticoliPreferiti()
         Try
 
-            Me.IndexLoad = 0
+            Me.IndexLoad = Me.pnlScrollArticolipreferiti.Controls.Count
 
             ' The loop runs until the panel holds one button per favourite. If neither owner is
             ' set, PreferitiInternal is Nothing and the exception is swallowed by the Catch.
@@ -180,6 +180,7 @@ Public Class frmPreferitiBox
 
             End If
         End If
+        oFrmArticolo.Dispose()
 
 
     End Sub
@@ -300,10 +301,10 @@ Public Class frmPreferitiBox
         ' used by AssignSortedItems.
         Me.nLastTypeSort = Me.btnArtOrdName.SortType
         For Each btnArt As clsButtonArticoloPreferito In Me.pnlScrollArticolipreferiti.Controls
-            ' Buttons whose description is already a key are not added to oSort, so after the sort
-            ' only the first button for each description is put back in the panel.
-            If oSort.ContainsKey(btnArt.Articolo.Descr) = False Then
-                oSort.Add(btnArt.Articolo.Descr, btnArt)
+            ' The key pairs the description with the padded ID, so buttons sharing a description
+            ' are all kept and still sorted by name.
+            If oSort.ContainsKey(btnArt.Articolo.Descr & vbTab & btnArt.Articolo.IdArticolo.ToString("000000000000")) = False Then
+                oSort.Add(btnArt.Articolo.Descr & vbTab & btnArt.Articolo.IdArticolo.ToString("000000000000"), btnArt)
             End If
         Next
         Call AssignSortedItems(oSort)
@@ -346,6 +347,7 @@ Public Class frmPreferitiBox
         Me.pnlScrollArticolipreferiti.Controls.Clear()
         For Each fn As DictionaryEntry In oSort
             Dim btn As clsButtonArticoloPreferito = DirectCast(fn.Value, clsButtonArticoloPreferito)
+            AddHandler btn.Click, AddressOf CaptureArticoloPreferitoPressed
 
             Me.pnlScrollArticolipreferiti.Controls.Add(btn)
             btn.Visible = True
