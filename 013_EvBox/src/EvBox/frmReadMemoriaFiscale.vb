@@ -18,6 +18,26 @@ Public Class frmReadMemoriaFiscale
         AddHandler clsMemoriaFiscale.ProgressChanged, AddressOf CaptureProgressChanged
     End Sub
 
+    Private Sub frmReadMemoriaFiscale_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        ' Subscribes again when the same window is shown another time after being closed.
+        RemoveSharedHandlers()
+        AddHandler clsMemoriaFiscale.ExecutionEnded, AddressOf CaptureExecutionEnded
+        AddHandler clsMemoriaFiscale.Message, AddressOf CaptureMessage
+        AddHandler clsMemoriaFiscale.PeriodChanged, AddressOf CapturePeriodChanged
+        AddHandler clsMemoriaFiscale.ProgressChanged, AddressOf CaptureProgressChanged
+    End Sub
+
+    Private Sub frmReadMemoriaFiscale_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        RemoveSharedHandlers()
+    End Sub
+
+    Private Sub RemoveSharedHandlers()
+        RemoveHandler clsMemoriaFiscale.ExecutionEnded, AddressOf CaptureExecutionEnded
+        RemoveHandler clsMemoriaFiscale.Message, AddressOf CaptureMessage
+        RemoveHandler clsMemoriaFiscale.PeriodChanged, AddressOf CapturePeriodChanged
+        RemoveHandler clsMemoriaFiscale.ProgressChanged, AddressOf CaptureProgressChanged
+    End Sub
+
     Private Sub btnStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStop.Click
         SetStopDisabled()
         ' Stop only raises a flag; the close button stays disabled until ExecutionEnded arrives.
