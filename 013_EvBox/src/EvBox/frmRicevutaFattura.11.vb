@@ -59,6 +59,7 @@ Namespace EvBox
                 ' printer.
                 If oPrinterKube.ControlloQuasiFineCarta Then
                     bContinue = (ClassiInterfaccia.BoxMsgBox.Message("Carta quasi finita, proseguire comunque ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, System.Drawing.ContentAlignment.MiddleCenter) = MsgBoxResult.Yes)
+                    If Not bContinue Then oPrinterKube.Close()
                     bStampaEseguita = True
                 End If
             End If
@@ -69,6 +70,7 @@ Namespace EvBox
                 bContinue = (oPrinterKube.ErrorMessage.Trim = "")
                 If Not bContinue Then
                     ClassiInterfaccia.BoxMsgBox.Message(oPrinterKube.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+                    oPrinterKube.Close()
                 End If
             End If
 
