@@ -347,8 +347,8 @@ Partial Public Class frmRicevutaFattura
                 Dim oSlPaginaCurrent As SortedList = Nothing
                 Dim nIdxPaginaCurrent As Long = 1
                 For Each command As String In oBill.print_commands
-                    ' Only the first "Tav:" command is sent in bold. The flag is never reset,
-                    ' including before a reprint.
+                    ' Only the first "Tav:" command is sent in bold. The flag is reset before a
+                    ' reprint.
                     If Not bLabelTavolo AndAlso (command.StartsWith("Tav:")) Then
                         bLabelTavolo = True
 
@@ -430,6 +430,7 @@ Partial Public Class frmRicevutaFattura
                                     Dim entry As DictionaryEntry
                                     Dim oValPagina As SortedList
                                     Dim val As DictionaryEntry
+                                    bLabelTavolo = False
                                     For Each entry In oSlPagine
                                         If CLng(entry.Key) >= nPaginaDa Then
                                             oValPagina = DirectCast(entry.Value, SortedList)
@@ -476,6 +477,10 @@ Partial Public Class frmRicevutaFattura
                 oStampanteKubeEvo.Close()
             End If
             oStampanteKubeEvo = Nothing
+        End If
+
+        If oStampanteKubeEvo IsNot Nothing AndAlso oStampanteKubeEvo.ComPort.IsOpen Then
+            oStampanteKubeEvo.Close()
         End If
 
         Return bSuccesso
