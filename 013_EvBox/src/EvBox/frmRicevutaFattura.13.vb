@@ -66,6 +66,8 @@ Partial Public Class frmRicevutaFattura
             End If
         End If
 
+        If Not Risultato AndAlso oEpson IsNot Nothing AndAlso oEpson.ComPort.IsOpen Then oEpson.Close()
+
         If Risultato Then
 
             Dim voDupl As Boolean = True
