@@ -49,6 +49,7 @@ Partial Public Class frmRicevutaFattura
             End If
         End If
 
+        Try
         If bRitorno Then
             ' Low paper only asks. Answering Yes goes on printing, and answering No ends with
             ' False and no further message.
@@ -254,6 +255,9 @@ Partial Public Class frmRicevutaFattura
 
             oStampante = Nothing
         End If
+        Finally
+            If oStampante IsNot Nothing AndAlso oStampante.ComPort.IsOpen Then oStampante.Close()
+        End Try
 
 
         Return bRitorno
