@@ -17,7 +17,7 @@ Partial Public Class frmRicevutaFattura
 
     ''' <summary>
     ''' Loads every order in NumeriOrdini, builds one button per table, queues the billable rows and
-    ''' fills the sales panel. Any exception is swallowed, so loading stops part way, but the panel
+    ''' fills the sales panel. Any exception is shown to the user and loading stops part way, but the panel
     ''' is re-enabled and the wait form closed anyway.
     ''' </summary>
     Private Sub InitRigheOrdiniInternal()
@@ -220,7 +220,7 @@ Partial Public Class frmRicevutaFattura
                 End If
             End If
         Catch ex As Exception
-
+            BoxMsgBox.TopMostMessage(ex.Message, MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
         End Try
 
 
@@ -289,6 +289,7 @@ Partial Public Class frmRicevutaFattura
                 End While
                 rsData.Close()
             Catch ex As Exception
+                BoxMsgBox.TopMostMessage(ex.Message, MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
 
             End Try
 
@@ -350,6 +351,7 @@ Partial Public Class frmRicevutaFattura
                     Else
                         oRigaOrdine = New clsRigaDocumento(oRigaOriginaleDaFatturare.Riga.Articolo, oValutaDefault, oListinoDefault, oRigaOriginaleDaFatturare.Riga.Qta, Me.Connection, 0)
                     End If
+                    oRigaOrdine.ValSconto = oRigaOriginaleDaFatturare.Riga.ValSconto
 
 
                     nValPunto = clsRigaDocumento.CalcValRigaScontato(oRigaOrdine, 0, Nothing)
@@ -399,8 +401,8 @@ Partial Public Class frmRicevutaFattura
 
         Else
             ' For example, rows totalling 100.00 with a fixed discount of 10.00 give 90.00 to pay.
-            Me.nTotaleDaSaldare = nTotaleDocOriginale - Me.nScontoRicevuta
-            Me.lblRICEVUTA.Text = Format(nTotaleDocOriginale - Me.nScontoRicevuta, "#,##0.00") & " " & oValutaDefault.Simbolo
+            Me.nTotaleDaSaldare = Me.nTotaleDaSaldare - Me.nScontoRicevuta
+            Me.lblRICEVUTA.Text = Format(Me.nTotaleDaSaldare, "#,##0.00") & " " & oValutaDefault.Simbolo
         End If
 
 
