@@ -16,7 +16,7 @@ Partial Public Class frmRicevutaFattura
 
         Dim sSconto As String = oClientPc.GetProprieta("PERC_MAX_SCONTO_DOCUMENTO", "0")
         Dim bScontoXOperatore As Boolean = (oClientPc.GetProprieta("SCONTO_PER_OPERATORE", "DISABILITATO") = "ABILITATO")
-        Dim nMaxSconto As Decimal = CType(IIf(IsNumeric(sSconto), CType(sSconto, Decimal), 0), Decimal)
+        Dim nMaxSconto As Decimal = CType(If(IsNumeric(sSconto), CType(sSconto, Decimal), 0D), Decimal)
         If nMaxSconto <= 0 Then
             Return
         End If
@@ -61,6 +61,8 @@ Partial Public Class frmRicevutaFattura
                         bRet = False
                     End Try
                 End If
+                oFrm.Close()
+                oFrm.Dispose()
             End If
         End If
 
@@ -134,8 +136,10 @@ Partial Public Class frmRicevutaFattura
                             Else
                                 oRiga.Qta += oRig.Riga.Qta
                                 oRiga.ValSconto += oRig.Riga.ValSconto
-                                dctImportiIvaScontabili(oRiga.Iva.IdIva) += oRig.Riga.ImportoScontato
-                                nImportoScontabileTotale += oRig.Riga.ImportoScontato
+                                If Not oRiga.Iva Is Nothing Then
+                                    dctImportiIvaScontabili(oRiga.Iva.IdIva) += oRig.Riga.ImportoScontato
+                                    nImportoScontabileTotale += oRig.Riga.ImportoScontato
+                                End If
                             End If
                         End If
                     Next
