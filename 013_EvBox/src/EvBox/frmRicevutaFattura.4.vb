@@ -229,6 +229,8 @@ Namespace EvBox
                                 Me.oConnection.EndTransaction()
                             Catch ex As Exception
                                 Me.oConnection.RollBack()
+                                lRet = False
+                                BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
                             End Try
                         End If
                     End If
@@ -363,7 +365,7 @@ Namespace EvBox
 
         ''' <summary>
         ''' With both panels empty the form closes at once. Otherwise every unprocessed line from
-        ''' both panels is collected into RigheNonElaborate before the question is asked, because
+        ''' both panels is collected into RigheNonElaborate once the question is confirmed, because
         ''' their orders cannot be closed.
         ''' </summary>
         Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
@@ -371,18 +373,18 @@ Namespace EvBox
                 Me.pnlItemRicevuta.Controls.Count = 0 Then
                 Me.DialogResult = Windows.Forms.DialogResult.OK
             Else
-                For Each oUsrRiga As usrRigaOrdineDaFatturare In Me.pnlItemVendite.Controls
-                    For Each oRigaDocumento As clsRigaPrincipaleDaFatturare In oUsrRiga.RigaAccorpata.RigheDocumento
-                        Me.RigheNonElaborate.Add(oRigaDocumento.Riga, Nothing, Nothing, Nothing)
-                    Next
-                Next
-                For Each oUsrRiga As usrRigaOrdineDaFatturare In Me.pnlItemRicevuta.Controls
-                    For Each oRigaDocumento As clsRigaPrincipaleDaFatturare In oUsrRiga.RigaAccorpata.RigheDocumento
-                        Me.RigheNonElaborate.Add(oRigaDocumento.Riga, Nothing, Nothing, Nothing)
-                    Next
-                Next
                 If BoxMsgBox.Message("Attenzione non tutti i prodotti sono stati elaborati," & vbCrLf & _
                                      "i relativi Ordini non possono essere chiusi, proseguire ?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
+                    For Each oUsrRiga As usrRigaOrdineDaFatturare In Me.pnlItemVendite.Controls
+                        For Each oRigaDocumento As clsRigaPrincipaleDaFatturare In oUsrRiga.RigaAccorpata.RigheDocumento
+                            Me.RigheNonElaborate.Add(oRigaDocumento.Riga, Nothing, Nothing, Nothing)
+                        Next
+                    Next
+                    For Each oUsrRiga As usrRigaOrdineDaFatturare In Me.pnlItemRicevuta.Controls
+                        For Each oRigaDocumento As clsRigaPrincipaleDaFatturare In oUsrRiga.RigaAccorpata.RigheDocumento
+                            Me.RigheNonElaborate.Add(oRigaDocumento.Riga, Nothing, Nothing, Nothing)
+                        Next
+                    Next
                     Me.DialogResult = Windows.Forms.DialogResult.OK
                 End If
             End If
@@ -438,7 +440,7 @@ Namespace EvBox
             Loop
             ' Rows with a quantity selection move entirely when their quantity is 1, otherwise one
             ' unit at a time.
-            For Each oUsrRiga As usrRigaOrdineDaFatturare In Me.pnlItemVendite.Controls
+            For Each oUsrRiga As usrRigaOrdineDaFatturare In New ArrayList(Me.pnlItemVendite.Controls)
                 If oUsrRiga.SelectedQta AndAlso oUsrRiga.Qta = 1 Then
                     Me.MoveOrdineToRicevuta(oUsrRiga, True)
                 Else
