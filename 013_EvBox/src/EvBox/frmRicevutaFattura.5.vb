@@ -175,6 +175,7 @@ Partial Public Class frmRicevutaFattura
                     oCalculator.Close()
                     oCalculator.Dispose()
                 ElseIf Me.ModPagSelected.IsTicketRestaurant Then
+                    Dim nSaldoPrecedente As Decimal = Me.nTotaleDaSaldare
 
                     ' When meal tickets are the only enabled mode, the whole remaining balance is
                     ' taken without asking for an amount.
@@ -224,6 +225,10 @@ Partial Public Class frmRicevutaFattura
                         If oFattura.ShowDialog = Windows.Forms.DialogResult.OK Then
                             oIdAnagraficaToCheck = oFattura.IdAnagrafica
                             lAcquisito = True
+                        Else
+                            lAcquisito = False
+                            Me.nTotaleDaSaldare = nSaldoPrecedente
+                            Me.nTotalePagato -= nValoreSelezionato
                         End If
                         oFattura.Close()
                         oFattura.Dispose()
@@ -411,9 +416,9 @@ Partial Public Class frmRicevutaFattura
                     If lRet Then
 
                         Dim lTrovato As Boolean = False
-                        ' A line whose key is already in RigheOrdiniTolte has its quantity added
+                        ' A line whose key is already in RigheOrdiniEliminate has its quantity added
                         ' there instead of being listed again.
-                        For Each oTolto As clsRigaDocumento In Me.RigheOrdiniTolte
+                        For Each oTolto As clsRigaDocumento In Me.RigheOrdiniEliminate
                             If oTolto.KeyRiga = oItem.Riga.KeyRiga Then
                                 oTolto.Qta += oItem.Riga.Qta
                                 lTrovato = True
@@ -570,7 +575,8 @@ Partial Public Class frmRicevutaFattura
                 RefreshTotali()
 
             Catch ex As Exception
-
+                lRet = False
+                RefreshTotali()
             End Try
         End If
 
