@@ -207,11 +207,11 @@ Partial Public Class frmRicevutaFattura
 
 
             Catch ex As Exception
-
+                EseguiFatturazioneElettronica = False
+                oListReferenceFatturaElettronica = Nothing
             End Try
             ' This runs after the Try block, so the wait form closes even when an exception was
-            ' caught. After an exception, the return value and reference keep whatever they last
-            ' held.
+            ' caught. After an exception, the function returns False and the reference is Nothing.
             oFrmWait.Close()
             oFrmWait.Dispose()
         End If
