@@ -8,8 +8,8 @@ Partial Public Class frmRicevutaFattura
 
     ''' <summary>
     ''' Builds, saves, numbers and prints one document from the chosen order lines, and returns
-    ''' whether it went through. It starts True, and the outer Catch is empty, so an exception keeps
-    ''' whatever value Emissione last held.
+    ''' whether it went through. It starts True, and an exception reaching the outer Catch makes it
+    ''' return False.
     ''' </summary>
     Private Function Emissione() As Boolean
 
@@ -248,11 +248,10 @@ Partial Public Class frmRicevutaFattura
 
                         For Each oRigaPr As clsRigaPrincipaleDaFatturare In oItem.RigaAccorpata.RigheDocumento
 
-                            ' Emissione is reassigned for each main row, so after the loop it
-                            ' holds the result of the last row handled. Sub-rows are updated only
-                            ' if their main row succeeded, and the first failing sub-row stops the
-                            ' rest of them.
-                            Emissione = oRigaPr.Riga.UpdateStatoAvanzamento(nStatoAvanzamento)
+                            ' Once a row fails, Emissione stays False and no further rows are
+                            ' updated. Sub-rows are updated only if their main row succeeded, and
+                            ' the first failing sub-row stops the rest of them.
+                            Emissione = Emissione AndAlso oRigaPr.Riga.UpdateStatoAvanzamento(nStatoAvanzamento)
 
                             If Emissione = True Then
 
@@ -301,9 +300,6 @@ Partial Public Class frmRicevutaFattura
 
                     End If
 
-                    ' Added before SaveDocumento runs, so the running total includes this document
-                    ' whatever the save returns.
-                    nTotaleElaborato += nTotImporto
                     If Not oClientPc Is Nothing AndAlso Not oClientPc.Sessione Is Nothing Then
                         oNewDoc.IdSessione = oClientPc.Sessione.IdSessione
                     End If
@@ -390,6 +386,9 @@ Partial Public Class frmRicevutaFattura
                         End If
 
                     End If
+
+                    ' The running total includes this document only once it is saved and numbered.
+                    If Emissione = True Then nTotaleElaborato += nTotImporto
 
                     If Emissione = True AndAlso oNewDoc.TipoDocumento.IdTipoDocumento = 2 Then
                         ' Set for every saved invoice, even when there is no electronic invoice
@@ -721,6 +720,7 @@ Partial Public Class frmRicevutaFattura
 
                                         InitStampanteFISCALE_DaStandard(New Printers.mdlPrintDef.clsPrinter(nIdPtr, Connection), oPrFis)
 
+                                        Try
                                         If Emissione = True Then
                                             Emissione = oPrFis.DocNonFiscaleOPEN(oNewDoc.IdDoc)
                                         End If
@@ -758,10 +758,12 @@ Partial Public Class frmRicevutaFattura
 
                                         End If
 
+                                        Finally
                                         ' Close and CloseComPort run even when open or header
                                         ' failed, so the port is released on every path.
                                         oPrFis.DocNonFiscaleCLOSE(oNewDoc.IdDoc)
                                         oPrFis.CloseComPort()
+                                        End Try
 
 
                                     End If
@@ -809,6 +811,7 @@ Partial Public Class frmRicevutaFattura
 
                                     InitStampanteFISCALE_DaStandard(New Printers.mdlPrintDef.clsPrinter(nIdPtr, Connection), oPrFis)
 
+                                    Try
                                     If Emissione = True Then
                                         Emissione = oPrFis.DocNonFiscaleOPEN(oNewDoc.IdDoc)
                                     End If
@@ -850,7 +853,7 @@ Partial Public Class frmRicevutaFattura
                                         ' Same layout as the voucher with width 36. "1.234,56" has
                                         ' 8 characters, so "VALORE" pads to 29 and the line is 38
                                         ' characters.
-                                        oPrFis.DocNonFiscaleRIGA(oNewDoc.IdDoc, 0, "VALORE".PadRight(36 - Format(oNewDoc.ImportoScontato, "#,##0.00").Trim.Length + 1) & " " & Format(oNewDoc.ImportoScontato, "#,##0.00").Trim, Printers.IPrinterFiscale.TypeFont.BIG_POS)
+                                        oPrFis.DocNonFiscaleRIGA(oNewDoc.IdDoc, 0, "VALORE".PadRight(36 - Format(oNewDoc.ImportoACredito, "#,##0.00").Trim.Length + 1) & " " & Format(oNewDoc.ImportoACredito, "#,##0.00").Trim, Printers.IPrinterFiscale.TypeFont.BIG_POS)
 
                                         oPrFis.DocNonFiscaleRIGA(oNewDoc.IdDoc, 0, " ", Printers.IPrinterFiscale.TypeFont.BIG_POS)
 
@@ -862,8 +865,10 @@ Partial Public Class frmRicevutaFattura
                                     End If
 
 
+                                    Finally
                                     oPrFis.DocNonFiscaleCLOSE(oNewDoc.IdDoc)
                                     oPrFis.CloseComPort()
+                                    End Try
 
 
                                 End If
@@ -872,16 +877,18 @@ Partial Public Class frmRicevutaFattura
                             End If
                         End If
 
-                        ' Cleared only when Emissione was True and a printer was found. Otherwise
-                        ' payments and coupons stay for the next call.
-                        ListaCoupon.Clear()
-                        oListaPagamenti.Clear()
-
                     End If
 
 
                     'Svuotamento Pagamenti e totali
+                    ListaCoupon.Clear()
+                    oListaPagamenti.Clear()
+                    Dim aCtlRiga(pnlItemRicevuta.Controls.Count - 1) As System.Windows.Forms.Control
+                    pnlItemRicevuta.Controls.CopyTo(aCtlRiga, 0)
                     pnlItemRicevuta.Controls.Clear()
+                    For Each oCtlRiga As System.Windows.Forms.Control In aCtlRiga
+                        oCtlRiga.Dispose()
+                    Next
                     ' Panel lines and discounts are cleared once rows were built and states
                     ' updated, even if saving, numbering or printing then failed.
                     nPercScontoRicevuta = 0
@@ -920,7 +927,7 @@ Partial Public Class frmRicevutaFattura
             InitNextNumeroFattura()
 
         Catch ex As Exception
-
+            Emissione = False
         End Try
 
 
