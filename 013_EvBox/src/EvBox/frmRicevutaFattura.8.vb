@@ -20,7 +20,7 @@ Partial Public Class frmRicevutaFattura
         Dim oArticolo As ClassiArticolo.ClassiArticoli.clsArticolo = Nothing
         Try
             Dim csArticoloCoperto As String = oClientPc.ProprietaGenerali.GetProprieta("ARTICOLO_PAGAMENTO_PER_PERSONA", "0")
-            nIdArticoloCoperto = CLng(IIf(IsNumeric(csArticoloCoperto), Long.Parse(csArticoloCoperto), 0))
+            nIdArticoloCoperto = CLng(If(IsNumeric(csArticoloCoperto), Long.Parse(csArticoloCoperto), 0L))
             If nIdArticoloCoperto > 0 Then
                 oArticolo = New ClassiArticolo.ClassiArticoli.clsArticolo(nIdArticoloCoperto, oConnection)
                 bEsito = oArticolo IsNot Nothing
@@ -75,9 +75,8 @@ Partial Public Class frmRicevutaFattura
                         nIdAnagrafica = oPanelRigaScalare.IdAnagrafica
                     End If
 
-                    ' The entry is removed before the document is saved, so an entry whose
-                    ' document later fails is no longer in the list.
-                    oListaDocumentiContoScalare.RemoveAt(0)
+                    ' The entry is removed only after its document is saved, so an entry whose
+                    ' document fails stays in the list.
 
                     oDocToEmit.Mittente = New ClassiArticolo.ClassiArticoli.clsAnagrafica(1, Me.Connection)
                     oDocToEmit.Destinatario = New ClassiArticolo.ClassiArticoli.clsAnagrafica(nIdAnagrafica, Me.Connection)
@@ -106,11 +105,15 @@ Partial Public Class frmRicevutaFattura
 
                     If bEsito Then
                         bEsito = oDocToEmit.SaveDocumento(False, False)
-                        Me.AssegnaNuovoPagamento(oDocToEmit, oDocToEmit.ModPag, oDocToEmit.ImportoScontato)
                         If bEsito Then
+                            oListaDocumentiContoScalare.RemoveAt(0)
+                            Me.AssegnaNuovoPagamento(oDocToEmit, oDocToEmit.ModPag, oDocToEmit.ImportoScontato)
+                            Me.DocumentiEmessi.Add(oDocToEmit, oDocToEmit.IdDoc.ToString)
                             bEsito = oDocToEmit.SaveContatoreDocumento(False, 0)
                         End If
-                        Me.DocumentiEmessi.Add(oDocToEmit, oDocToEmit.IdDoc.ToString)
+                    End If
+
+                    If bEsito Then
 
                         Dim dctParametriFatturazione As Dictionary(Of Long, Dictionary(Of String, Object)) = Nothing
                         ' Only type 2 documents go to the checking modules. The first module that
@@ -235,13 +238,13 @@ Partial Public Class frmRicevutaFattura
                                 If RigaToUpdate.Riga.IdVend > 0 Then
                                     ' The comma is replaced so the quantity is a valid SQL
                                     ' decimal, e.g. 1,5 becomes 1.5. Each row is committed on its
-                                    ' own, and a failing row is skipped silently.
+                                    ' own, and a failing row marks the emission as failed.
                                     sSQL = "update vendite set qta = qta - " & RigaToUpdate.Qta.ToString.Replace(",", ".") & " where idvend = " & RigaToUpdate.Riga.IdVend.ToString
                                     Me.Connection.ExecuteNonQuery(sSQL, False)
                                     Me.Connection.ExecuteNonQuery("commit", False)
                                 End If
                             Catch
-
+                                bEsito = False
                             End Try
                         Next
                     Else
