@@ -23,6 +23,7 @@ Partial Public Class frmRicevutaFattura
 
         Dim nCount As Long = 0
 
+        Try
         Dim oDoc As New ClassiArticolo.ClassiArticoli.clsDocumento(IdDoc, Me.Connection)
 
         ' Payment schedules must be loaded here, because the payment section walks oDoc.Scadenze
@@ -166,15 +167,16 @@ Partial Public Class frmRicevutaFattura
             ' are skipped, and an exception on one entry is swallowed.
             If bRet AndAlso oListReferenceFatturaElettronica IsNot Nothing AndAlso oListReferenceFatturaElettronica.Count > 0 Then
                 For Each oDatiFiscali In oListReferenceFatturaElettronica
+                    If oDatiFiscali.Value Is Nothing Then Continue For
                     For Each oElm In oDatiFiscali.Value
-                        If oElm.Key.StartsWith("PRINT_") AndAlso oElm.Value IsNot Nothing Then
+                        If bRet AndAlso oElm.Key.StartsWith("PRINT_") AndAlso oElm.Value IsNot Nothing Then
                             Try
                                 Dim strKeyPrint As String = oElm.Key.Substring(6)
                                 Dim strKeyValue As String = oElm.Value.ToString
 
                                 If Not String.IsNullOrEmpty(strKeyValue) Then
                                     bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, strKeyPrint, IPrinterFiscale.TypeFont.Normal)
-                                    bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, strKeyValue, IPrinterFiscale.TypeFont.Normal)
+                                    If bRet Then bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, strKeyValue, IPrinterFiscale.TypeFont.Normal)
                                 End If
                             Catch ex As Exception
 
@@ -558,10 +560,11 @@ Partial Public Class frmRicevutaFattura
                 End If
             End If
 
-            ' The follow-up invoice notice is printed whenever a credit customer id is set. A
+            ' The follow-up invoice notice is printed on receipts, while every earlier checked
+            ' step succeeded, whenever a credit customer id is set. A
             ' failure loading the customer or printing is swallowed, so the receipt continues
             ' without it. The notice prints VAT number, then tax code.
-            If nIdAnagraficaACredito > 0 Then
+            If bRet = True AndAlso oDoc.TipoDocumento.IdTipoDocumento <> 2 AndAlso nIdAnagraficaACredito > 0 Then
                 Try
                     Dim oAnaACredito As New ClassiArticolo.ClassiArticoli.clsAnagrafica(nIdAnagraficaACredito, Me.Connection)
 
@@ -661,6 +664,7 @@ Partial Public Class frmRicevutaFattura
         End If
 
 
+        Finally
         ' The port is closed on every path, success or failure, once printing ends.
         If Not oPrinter Is Nothing Then
             If oPrinter.IsOpen Then
@@ -669,6 +673,7 @@ Partial Public Class frmRicevutaFattura
 
             oPrinter = Nothing
         End If
+        End Try
 
         Return bRet
     End Function
