@@ -62,7 +62,9 @@ Public Class frmRicevutaFatturaCambioPrezzo
                             lblPrezzo.Text = oRiga.Riga.Listino.Lordo.ToString("#,##0.00")
                             ' The width fits the sample amount, so prices with up to nine integer
                             ' digits stay on one line.
-                            lblPrezzo.Width = CInt(lblPrezzo.CreateGraphics.MeasureString("000.000.000,00", lblPrezzo.Font).Width + 2)
+                            Using oGraphics As Graphics = lblPrezzo.CreateGraphics
+                                lblPrezzo.Width = CInt(oGraphics.MeasureString("000.000.000,00", lblPrezzo.Font).Width + 2)
+                            End Using
                             lblPrezzo.Dock = DockStyle.Right
                             ' The price label is the only child of a row whose Tag is set.
                             ' GetLabelPrezzo and GetLabelPrezzoSelected find it that way, and the
