@@ -15,9 +15,9 @@ Public Class frmRicevutaFatturaContoPerPersona
         lblNumCoperti.Text = nCoperti.ToString.Trim
         lblValTotale.Text = nTotaleDaSaldare.ToString("#,##0.00") & " €"
         lblValPerPersona.Text = nTotaleDaSaldarePerPersona.ToString("#,##0.00") & " €"
-        ' Only a positive remainder shows the extra rows. When rounding goes up, e.g. 100,00 over
-        ' 6 gives 16,67 and -0,02, the shorter layout is used.
-        If nRimanenza > 0 Then
+        ' Any nonzero remainder shows the extra rows. When rounding goes up, e.g. 100,00 over
+        ' 6 gives 16,67 and -0,02, the last person pays 16,65.
+        If nRimanenza <> 0 Then
             pnlInfo.Height = 216
             Me.Height = 344
             If nCoperti - 1 > 1 Then
