@@ -196,12 +196,11 @@ Public Class frmRicevutaFatturaContoScalare
         ' Rows are never removed, so Count + 1 gives a unique 1-based number. It is stored as
         ' TabIndex, which is how rows are found and ordered everywhere else.
         Dim nID As Long = Me.panelItems.Controls.Count + 1
-        ' Saldo is read here before oLastPanel moves to the new row. At this point the previous
-        ' trailing row is still the excluded one.
+        ' oLastPanel moves to the new row before Saldo is read, so the previous trailing row
+        ' now counts toward the balance.
+        Me.oLastPanel = oPanel
         Dim oPanelTag As Object = New clsPanelRigaScalare(Me.Saldo, nDefPrevistaDocumento, nID, Nothing)
         Dim nBorderSx As Long = 20
-
-        Me.oLastPanel = oPanel
 
         oPanel.BackColor = Color.WhiteSmoke
         oPanel.Padding = New Padding(2)
@@ -236,7 +235,7 @@ Public Class frmRicevutaFatturaContoScalare
         oRadioPreconto.TextAlign = ContentAlignment.BottomCenter
         oRadioPreconto.Dock = DockStyle.Left
         oRadioPreconto.Font = oFont
-        oRadioPreconto.Width = (oRadioPreconto.CreateGraphics.MeasureString(oRadioPreconto.Text, oRadioPreconto.Font).ToSize.Width + nBorderSx)
+        oRadioPreconto.Width = (MisuraLarghezza(oRadioPreconto, oRadioPreconto.Text, oRadioPreconto.Font) + nBorderSx)
 
         oRadioScontrino.TabIndex = 2
         oRadioScontrino.Enabled = Me.ScontrinoDisponibile
@@ -246,7 +245,7 @@ Public Class frmRicevutaFatturaContoScalare
         oRadioScontrino.TextAlign = ContentAlignment.BottomCenter
         oRadioScontrino.Dock = DockStyle.Left
         oRadioScontrino.Font = oFont
-        oRadioScontrino.Width = (oRadioScontrino.CreateGraphics.MeasureString(oRadioScontrino.Text, oRadioScontrino.Font).ToSize.Width + nBorderSx)
+        oRadioScontrino.Width = (MisuraLarghezza(oRadioScontrino, oRadioScontrino.Text, oRadioScontrino.Font) + nBorderSx)
 
 
         oRadioRicevuta.TabIndex = 3
@@ -257,7 +256,7 @@ Public Class frmRicevutaFatturaContoScalare
         oRadioRicevuta.CheckAlign = ContentAlignment.TopCenter
         oRadioRicevuta.TextAlign = ContentAlignment.BottomCenter
         oRadioRicevuta.Font = oFont
-        oRadioRicevuta.Width = (oRadioRicevuta.CreateGraphics.MeasureString(oRadioRicevuta.Text, oRadioRicevuta.Font).ToSize.Width + nBorderSx)
+        oRadioRicevuta.Width = (MisuraLarghezza(oRadioRicevuta, oRadioRicevuta.Text, oRadioRicevuta.Font) + nBorderSx)
 
 
         oRadioFattura.TabIndex = 4
@@ -268,7 +267,7 @@ Public Class frmRicevutaFatturaContoScalare
         oRadioFattura.CheckAlign = ContentAlignment.TopCenter
         oRadioFattura.TextAlign = ContentAlignment.BottomCenter
         oRadioFattura.Font = oFont
-        oRadioFattura.Width = (oRadioFattura.CreateGraphics.MeasureString(oRadioFattura.Text, oRadioFattura.Font).ToSize.Width + nBorderSx)
+        oRadioFattura.Width = (MisuraLarghezza(oRadioFattura, oRadioFattura.Text, oRadioFattura.Font) + nBorderSx)
 
 
         oRadioNoFatturare.TabIndex = 5
@@ -278,7 +277,7 @@ Public Class frmRicevutaFatturaContoScalare
         oRadioNoFatturare.CheckAlign = ContentAlignment.TopCenter
         oRadioNoFatturare.TextAlign = ContentAlignment.BottomCenter
         oRadioNoFatturare.Font = oFont
-        oRadioNoFatturare.Width = (oRadioNoFatturare.CreateGraphics.MeasureString(oRadioNoFatturare.Text, oRadioNoFatturare.Font).ToSize.Width + nBorderSx)
+        oRadioNoFatturare.Width = (MisuraLarghezza(oRadioNoFatturare, oRadioNoFatturare.Text, oRadioNoFatturare.Font) + nBorderSx)
 
 
         ' Left-docked controls are laid out in reverse of their add order, so adding them
@@ -322,7 +321,7 @@ Public Class frmRicevutaFatturaContoScalare
         oPrezzo.Text = Me.Saldo
         oPrezzo.Dock = DockStyle.Fill
 
-        oPrezzo.Width = (oPrezzo.CreateGraphics.MeasureString("000.000,00", oPrezzo.Font).ToSize.Width + nBorderSx)
+        oPrezzo.Width = (MisuraLarghezza(oPrezzo, "000.000,00", oPrezzo.Font) + nBorderSx)
 
         oPanel.Controls.Add(oPrezzo)
         oPrezzo.Visible = True
@@ -334,7 +333,7 @@ Public Class frmRicevutaFatturaContoScalare
 
         oPanel.Controls.Add(oModPag)
         oModPag.Visible = True
-        oModPag.Width = (oModPag.CreateGraphics.MeasureString("0".PadRight(20, "0"c), oModPag.Font).ToSize.Width + nBorderSx)
+        oModPag.Width = (MisuraLarghezza(oModPag, "0".PadRight(20, "0"c), oModPag.Font) + nBorderSx)
 
         oPanel.Width = Me.panelItemMain.Width - 6
         oPanel.Height = 50
@@ -377,6 +376,12 @@ Public Class frmRicevutaFatturaContoScalare
         ' clicks can also run here.
         My.Application.DoEvents()
     End Sub
+
+    Private Function MisuraLarghezza(ByVal oCtrl As Control, ByVal sTesto As String, ByVal oFnt As Font) As Integer
+        Using g As Graphics = oCtrl.CreateGraphics
+            Return g.MeasureString(sTesto, oFnt).ToSize.Width
+        End Using
+    End Function
 
     ''' <summary>
     ''' Loads the payment conditions for the row's document type. It then keeps the row's payment
