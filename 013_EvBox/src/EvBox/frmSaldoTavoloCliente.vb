@@ -190,7 +190,9 @@ Public Class frmSaldoTavoloCliente
 
 
         Catch ex As Exception
-
+            lblValSaldo.Text = ""
+            lblValSaldoTot.Text = ""
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
