@@ -28,7 +28,7 @@ Friend Class frmSconto
 
         Me.PercMode = True
         Me.lFirstTime = True
-        Me.PercSconto = 0D
+        If Me.TipoSconto = DefScontoRigaTotale.SuTotale AndAlso Me.Documento.PercSconto = 0D Then Me.PercSconto = 0D
         Me.lPercFisso = PercFix
         ' This must follow the TipoSconto assignment, because the PercSconto setter branches on
         ' the type, and under the default SuRiga it would read RigaDocumento, which is Nothing
@@ -365,7 +365,11 @@ Friend Class frmSconto
                     ' The exact Tag strings below must be tested before the generic IsNumeric
                     ' branch, which handles the single digits.
                     If oBtn.Tag = "CANC" Then
-                        Me.ValSconto() = 0
+                        If Me.TipoSconto = DefScontoRigaTotale.SuTotale Then
+                            Me.PercSconto() = 0D
+                        Else
+                            Me.ValSconto() = 0
+                        End If
                         Me.lDecimal = False
                     ElseIf oBtn.Tag = "." Then
 
@@ -413,11 +417,11 @@ Friend Class frmSconto
                                 Me.PercSconto() = (Me.PercSconto() * 10D + Val(oBtn.Tag))
                             End If
                         ElseIf Me.lDecimal Then
-                            ' After the point, a digit is added as tenths to the rounded whole
-                            ' amount: 12, point, 3 gives 12.3. Only one decimal place can be
+                            ' After the point, a digit is added as tenths to the whole part of
+                            ' the amount: 12, point, 3 gives 12.3. Only one decimal place can be
                             ' typed.
-                            If Math.Round(Me.ValSconto, 0) + (Val(oBtn.Tag) / 10D) <= Me.RigaDocumento.Importo Then
-                                Me.ValSconto() = Math.Round(Me.ValSconto, 0) + (Val(oBtn.Tag) / 10D)
+                            If Math.Truncate(Me.ValSconto) + (Val(oBtn.Tag) / 10D) <= Me.RigaDocumento.Importo Then
+                                Me.ValSconto() = Math.Truncate(Me.ValSconto) + (Val(oBtn.Tag) / 10D)
                             End If
                         Else
                             ' Digits shift left, so 1 then 5 gives 15. The result is bounded by
