@@ -403,9 +403,8 @@ Public Class clsUbicazioneRenderer
                 Dim PosY As Single = 0
                 ' The text is shortened one character at a time from the end of the untrimmed
                 ' Text, with "..." added, e.g. "Tavolo 12" then "Tavolo 1...". The loop stops when
-                ' the text fits or the trimmed length is used up, so the result may still be too
-                ' wide.
-                While nWidth > ClientRectangle.Width And i < oTextRendered.Length
+                ' the text fits or all of Text is cut, leaving "...".
+                While nWidth > ClientRectangle.Width And i <= Text.Length
                     oTextRendered = Text.Substring(0, Text.Length - i) & "..."
                     oTextSize = Graphic.MeasureString(oTextRendered, Font).ToSize()
                     nWidth = oTextSize.Width

@@ -199,9 +199,9 @@ Public Class clsButtonTipoUbicazione
             Dim ToStr As String = Text
             Dim i As Integer = 0
             ' The first pass keeps the whole text and adds the dots. Each later pass drops one
-            ' more trailing character of Text, until the measured width fits the strip or the pass
-            ' count reaches the current string length.
-            While nLargStr > oRettangoloToStr.Width And i < ToStr.Length
+            ' more trailing character of Text, until the measured width fits the strip or all of
+            ' Text is cut, leaving the dots.
+            While nLargStr > oRettangoloToStr.Width And i <= Text.Length
                 ToStr = Text.Substring(0, Text.Length - i) & "..."
                 nLargStr = CInt(pevent.Graphics.MeasureString(ToStr, Font).Width)
                 i += 1
