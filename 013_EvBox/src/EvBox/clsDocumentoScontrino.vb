@@ -44,6 +44,7 @@ Public Class clsDocumentoScontrino
         ResetScontrino()
         Me.Connection = Connection
         Me.IdDoc = IdDoc
+        InitScontrino()
     End Sub
 
     Private Sub ResetScontrino()
