@@ -73,4 +73,36 @@ Public Class TillLoginTests
         oConn.Close()
     End Sub
 
+    ''' <summary>For an operation (STORNO_CASSA_BAR, as the till asks it), a PIN whose operator may not do it is
+    ''' refused on the form, and the PIN of an operator who may (admin, group with ALL), typed next on the same
+    ''' form, authorises it.</summary>
+    <Fact>
+    Public Sub SecondOperatorsPinAuthorisesAfterARefusedOne()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        ClasseOperatore.clsOperatore.CheckDatabase(oConn, True)
+        Dim pc = Setup(oConn, "PIN")
+        If Db009.Scalar(oConn, "select IDOPERAZIONE from OPERAZIONI where IDOPERAZIONE = 'STORNO_CASSA_BAR'") Is Nothing Then
+            oConn.ExecuteNonQuery("insert into OPERAZIONI (IDOPERAZIONE, DESCRIZIONE) values ('STORNO_CASSA_BAR', 'Storno cassa bar')")
+        End If
+        oConn.ExecuteNonQuery("delete from PIN_OPERATORI where IDOPERATORE = 9150 or PIN in ('90139', '90140')")
+        oConn.ExecuteNonQuery("insert into PIN_OPERATORI (IDOPERATORE, PIN, DATA_INS) values (9150, '90139', SYSDATE)")
+        oConn.ExecuteNonQuery("insert into PIN_OPERATORI (IDOPERATORE, PIN, DATA_INS) values (1, '90140', SYSDATE)")
+        Try
+            Using f As New EvBox.frmLoginUser(oConn, pc, 0, "STORNO_CASSA_BAR")
+                f.Show()
+                Ui012.Invoke(f, "OnActivated", EventArgs.Empty)
+                CType(Till013.TillCtl(f, "txtTipoAccesso"), TextBox).Text = "90139"
+                Assert.Equal(DialogResult.None, Login(f))
+                Assert.Equal("Operazione non consentita.", CType(Till013.TillCtl(f, "lblHelp"), Control).Text)
+                CType(Till013.TillCtl(f, "txtTipoAccesso"), TextBox).Text = "90140"
+                Assert.Equal(DialogResult.OK, Login(f))
+                Assert.Equal(1L, f.Operatore.IdOperatore)
+            End Using
+        Finally
+            oConn.ExecuteNonQuery("delete from PIN_OPERATORI where PIN = '90140'")
+            oConn.ExecuteNonQuery("delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'TIPO_ACCESSO'", New clsParameters(":pID", pc.ClientID))
+        End Try
+        oConn.Close()
+    End Sub
+
 End Class
