@@ -407,7 +407,7 @@ Public Class frmSelectTraListaArticoli
                         If Pr.Added = False Then
                             ContinueMain = True
                             szFont = pevent.Graphics.MeasureString(Str.Trim & IIf(Str.Trim = "", "", " ") & Pr.Line.Trim, Font)
-                            If szFont.Width < rectANormal.Width Then
+                            If Str.Trim = "" OrElse szFont.Width < rectANormal.Width Then
                                 Pr.Added = True
                                 Str &= " " & Pr.Line
                             Else
