@@ -93,12 +93,11 @@ Partial Public Class frmRicevutaFattura
       Dim nIdMod_Pag As String = Me.oClientPc.GetProprieta("MODALITA_PAGAMENTO_PREVISTE", "").Trim()
       If nIdMod_Pag <> "" Then
         If nIdMod_Pag.Contains(",") = True Then
-          ' Non-numeric entries are dropped. A repeated id makes Add throw, and the Catch below
-          ' keeps only the ids added before it.
+          ' Non-numeric entries are dropped. A repeated id is added only once.
           Dim nIdModPag_List() As String = nIdMod_Pag.Split(",")
           For Each sIdModPag As String In nIdModPag_List
-            If IsNumeric(sIdModPag) = True Then
-              oListModPagClientPc.Add(CLng(sIdModPag), sIdModPag)
+            If IsNumeric(sIdModPag) = True AndAlso oListModPagClientPc.Contains(sIdModPag.Trim()) = False Then
+              oListModPagClientPc.Add(CLng(sIdModPag), sIdModPag.Trim())
             End If
           Next
         Else
