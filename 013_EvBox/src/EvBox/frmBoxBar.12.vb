@@ -535,16 +535,6 @@ Partial Public Class frmBoxBar
                   oRs.Close()
                End If
 
-               ' Errors here are ignored, and the update runs on Connection, outside the oConn
-               ' transaction.
-               Try
-                  Me.Documento.IdTransaction = nIdTransact
-                  cSql = "update MM_SESSIONI_DOCUMENTI set IDTRANSACTION = " & nIdTransact.ToString & " where IDDOC = " & Documento.IdDoc.ToString
-                  Me.Connection.ExecuteNonQuery(cSql, False)
-               Catch ex As Exception
-
-               End Try
-
                If lInsert Then
                   cSql = "insert into EVO_TRANSACTION "
                   cSql &= " (IDSESSIONE, IDTRANSACTION, MOD_PAG, VALORE, DATA_TRANS, ATOMIC)"
@@ -569,6 +559,15 @@ Partial Public Class frmBoxBar
                   oConn.ExecuteNonQuery(cSql, oParameters, False)
                End If
                oConn.EndTransaction()
+               ' Errors here are ignored, and the update runs on Connection, only after the oConn
+               ' commit.
+               Try
+                  Me.Documento.IdTransaction = nIdTransact
+                  cSql = "update MM_SESSIONI_DOCUMENTI set IDTRANSACTION = " & nIdTransact.ToString & " where IDDOC = " & Documento.IdDoc.ToString
+                  Me.Connection.ExecuteNonQuery(cSql, False)
+               Catch ex As Exception
+
+               End Try
             Catch ex As Exception
                oConn.RollBack()
             End Try
