@@ -447,4 +447,32 @@ Public Class TillSaleTests
         oConn.Close()
     End Sub
 
+    ''' <summary>The station's payment list repeats an id (MODALITA_PAGAMENTO_PREVISTE '9141,9141,9142,9143'): the methods after the
+    ''' repeated id are still offered on the payment panel.</summary>
+    <Fact>
+    Public Sub PaymentListWithRepeatedIdOffersEveryMethod()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        oConn.ExecuteNonQuery("update POSTAZIONI_PROPRIETA set VALORE = '9141,9141,9142,9143' where IDPOSTAZIONE = :pID and PROPRIETA = 'MODALITA_PAGAMENTO_PREVISTE'", New clsParameters(":pID", pc.ClientID))
+        pc = Till013.NewPc(oConn)
+        Dim msgs As New List(Of String)
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs)
+        Try
+            Dim f = Till013.Open(oConn, pc)
+            Try
+                Till013.PressArticleKey(f)
+                f.ExecuteBtnEMETTI()
+                Till013.Pump(3)
+                For Each cModPag In {"CONTANTI CASSA", "CARTA DI CREDITO", "COUPON"}
+                    Assert.NotNull(Ui012.Find(Of Button)(Till013.TillCtl(f, "UsrModPag"), Function(x) x.Text = cModPag))
+                Next
+            Finally
+                Till013.CloseTill(f)
+            End Try
+        Finally
+            tmr.Stop()
+        End Try
+        oConn.Close()
+    End Sub
+
 End Class
