@@ -388,9 +388,9 @@ Partial Public Class frmBoxBar
                                                oClientPc.ProprietaGenerali.GetProprieta("TASTIERABOX_SCROLLTOUCH_ENABLED", "DISABILITATO")) = "ABILITATO"
 
             'Valore del PC associato proprieta` TOLLERANZA_TOUCH (tastiera box)
-            Me.usrTastieraBox.TouchTollerance = _
-                                    CSng(oClientPc.GetProprieta("TOLLERANZA_TOUCH", _
-                                               oClientPc.ProprietaGenerali.GetProprieta("TOLLERANZA_TOUCH", "0")))
+            Dim cTollTouch As String = oClientPc.GetProprieta("TOLLERANZA_TOUCH", _
+                                               oClientPc.ProprietaGenerali.GetProprieta("TOLLERANZA_TOUCH", "0"))
+            Me.usrTastieraBox.TouchTollerance = If(IsNumeric(cTollTouch), CSng(cTollTouch), 0)
 
             RemoveHandler oTrack.NodeAdded, AddressOf CaptureLoaderNodeAdded
             oTrack.Dispose()
