@@ -190,4 +190,20 @@ Public Class TillSaleExtrasTests
         oConn.Close()
     End Sub
 
+    ''' <summary>The same variant sale with a touch tolerance on the workstation that is not a number (TOLLERANZA_TOUCH 'X'):
+    ''' the till opens its keyboard, and the key still opens the variant dialog and adds the article with its variant.</summary>
+    <Fact>
+    Public Sub VariantSaleWithNonNumericTouchTolerance()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        Exec(oConn, pc, "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'TOLLERANZA_TOUCH'",
+             "insert into POSTAZIONI_PROPRIETA (IDPOSTAZIONE, PROPRIETA, VALORE) values (:pID, 'TOLLERANZA_TOUCH', 'X')")
+        Try
+            VariantChosenInDialogIsAddedAsSubRow()
+        Finally
+            Exec(oConn, pc, "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'TOLLERANZA_TOUCH'")
+            oConn.Close()
+        End Try
+    End Sub
+
 End Class
