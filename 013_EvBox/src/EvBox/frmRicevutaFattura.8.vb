@@ -287,14 +287,15 @@ Partial Public Class frmRicevutaFattura
         ' With a positive total, only unsettled installments get a payment; with a zero or
         ' negative total, every installment gets one.
         If Documento.ImportoScontato > Decimal.Zero Then
+            Dim nDaAssegnare As Decimal = ImportoPagato
             For Each Scad As clsScadenza In Documento.Scadenze
-                If Not Scad.Saldata Then
-                    ' ImportoPagato is not reduced between installments, so each one gets up to
-                    ' the full amount. For example, balances of 30 and 50 with 40 paid give
-                    ' payments of 30 and 40.
-                    ImportoScadenza = Math.Min(Scad.Saldo, ImportoPagato)
+                If Not Scad.Saldata AndAlso nDaAssegnare <> 0 Then
+                    ' What is left of ImportoPagato goes to each installment in turn. For example,
+                    ' balances of 30 and 50 with 40 paid give payments of 30 and 10.
+                    ImportoScadenza = Math.Min(Scad.Saldo, nDaAssegnare)
                     Dim NewPagamento As New clsPagamento(Scad.IdScad, ModPag, "E", Now, ImportoScadenza, Connection, ImportoPagato, False)
                     Scad.AggiungiPagamento(NewPagamento)
+                    nDaAssegnare -= ImportoScadenza
                 End If
             Next
         Else
