@@ -393,7 +393,7 @@ Partial Public Class frmMenuFunzioni
 
                         If vKey = "COM" Then
                             ' "COM4" gives port number 4.
-                            vCom = Val(vValue.Replace("COM", ""))
+                            vCom = Val(vValue.ToUpper.Replace("COM", ""))
                         ElseIf vKey = "BAUDRATE" Then
                             vBaudRate = Val(vValue)
                         ElseIf vKey = "PARITY" Then

@@ -476,7 +476,7 @@ Public Class frmMenuFunzioniRicFat
                         Select Case sVar
                             Case "COM"
                                 ' "COM=COM3" gives port 3. Val makes a non-numeric value 0.
-                                nComPort = Val(sVal.Replace("COM", ""))
+                                nComPort = Val(sVal.ToUpper.Replace("COM", ""))
                             Case "BAUDRATE"
                                 nBaudRate = Val(sVal)
                             Case "PARITY"
@@ -1427,7 +1427,7 @@ Public Class frmMenuFunzioniRicFat
 
                         Select Case sVar
                             Case "COM"
-                                nComPort = Val(sVal.Replace("COM", ""))
+                                nComPort = Val(sVal.ToUpper.Replace("COM", ""))
                             Case "BAUDRATE"
                                 nBaudRate = Val(sVal)
                             Case "PARITY"

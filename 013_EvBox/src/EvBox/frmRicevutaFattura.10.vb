@@ -106,9 +106,9 @@ Partial Public Class frmRicevutaFattura
                         lNome = lParametriConnessione(0)
                         lValore = lParametriConnessione(1)
                         If (lNome = "COM") Then
-                            ' "COM3" becomes 3. The replace is case-sensitive, so "com3" gives
-                            ' Val("com3") = 0.
-                            lCOM = Val(lValore.Replace("COM", ""))
+                            ' "COM3" becomes 3. The value is uppercased first, so "com3" also
+                            ' gives 3.
+                            lCOM = Val(lValore.ToUpper.Replace("COM", ""))
                         ElseIf (lNome = "BAUDRATE") Then
                             lBAUDRATE = Val(lValore)
                         ElseIf (lNome = "PARITY") Then

@@ -365,7 +365,7 @@ Partial Public Class frmRicevutaFattura
                         Select Case Campo
                             Case "COM"
                                 ' "COM3" becomes port number 3.
-                                com = Val(Valore.Replace("COM", ""))
+                                com = Val(Valore.ToUpper.Replace("COM", ""))
                             Case "BAUDRATE"
                                 baudrate = Val(Valore)
                             Case "PARITY"

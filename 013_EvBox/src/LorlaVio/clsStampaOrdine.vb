@@ -2933,9 +2933,9 @@ Public Class clsStampaOrdine
                         Select Case strTmpNomePropriet
                             Case "COM"
                                 ' Val reads leading digits, so "COM4" gives 4 and text with no
-                                ' leading number gives 0. The COM prefix is removed only when
-                                ' written in upper case, so "com4" gives 0.
-                                Porta = Math.Round(Val(strTmpValorePropriet.Replace("COM", "")))
+                                ' leading number gives 0. The value is uppercased first, so
+                                ' "com4" also gives 4.
+                                Porta = Math.Round(Val(strTmpValorePropriet.ToUpper.Replace("COM", "")))
                             Case "BAUDRATE"
                                 nBaudRate = Math.Round(Val(strTmpValorePropriet))
                             Case "PARITY"
@@ -2989,7 +2989,7 @@ Public Class clsStampaOrdine
                         strTmpValorePropriet = sTmp(1)
                         Select Case strTmpNomePropriet
                             Case "COM"
-                                Porta = Math.Round(Val(strTmpValorePropriet.Replace("COM", "")))
+                                Porta = Math.Round(Val(strTmpValorePropriet.ToUpper.Replace("COM", "")))
                             Case "BAUDRATE"
                                 nBaudRate = Math.Round(Val(strTmpValorePropriet))
                             Case "PARITY"
