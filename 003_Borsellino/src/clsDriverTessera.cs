@@ -1882,7 +1882,7 @@ namespace Borsellino
 
 
 
-									FiscalPrinter.ComPort = int.Parse(cVal.Replace("COM", ""));
+									FiscalPrinter.ComPort = int.Parse(cVal.ToUpper().Replace("COM", ""));
 										break;
 									case "BAUDRATE":
 										nBaudRate = int.Parse(cVal);
