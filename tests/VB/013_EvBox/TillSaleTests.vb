@@ -475,4 +475,42 @@ Public Class TillSaleTests
         oConn.Close()
     End Sub
 
+    ''' <summary>Payment condition 1 in two due dates of 50% (1.25 and 1.25 for the 2.50 article): 2.00 tendered in cash pays 1.25 and 0.75,
+    ''' so the receipt stays open with 0.50 due; paying it prints the receipt with 2.50 paid in all.</summary>
+    <Fact>
+    Public Sub OnePaymentIsSpreadOverTwoDueDates()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        oConn.ExecuteNonQuery("update FRAZIONI_COND_PAG set PERC = 50 where IDCOND_PAG = 1 and RIGA = 1")
+        oConn.ExecuteNonQuery("insert into FRAZIONI_COND_PAG (IDCOND_PAG, RIGA, IDMOD_PAG, TIPO_SCADENZA, GIORNI, PERC, FINE_MESE) select 1, 2, IDMOD_PAG, 'S', 0, 50, 0 from MOD_PAG where IDMOD_PAG in (9141, 9142, 9143)")
+        clsSingletonCollection.Reset()
+        Dim msgs As New List(Of String), receipts As New List(Of String)
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs), tmrR = Till013.ReadReceipts(receipts)
+        Try
+            Dim f = Till013.Open(oConn, pc)
+            Try
+                Till013.PressArticleKey(f)
+                Till013.EmitAndChoose(f, "CONTANTI CASSA")
+                Dim nIdDoc As Long = f.Documento.IdDoc
+                Assert.Equal(2, f.Documento.Scadenze.Count)
+                Till013.Tender(f, 2D)
+                Assert.Equal(nIdDoc, f.Documento.IdDoc)
+                Assert.Equal(0.5D, f.Documento.Saldo)
+                Assert.Empty(receipts)
+                Till013.Choose(f, "CONTANTI CASSA")
+                Till013.Tender(f, 0.5D)
+                Assert.Equal(1, receipts.Count)
+                Assert.Equal(2.5D, CDec(Till013.Scalar(oConn, "select sum(P.IMPORTO) from PAGAMENTI P, SCADENZE S where S.IDDOC = :pIDDOC and P.IDSCAD = S.IDSCAD", nIdDoc)))
+            Finally
+                Till013.CloseTill(f)
+            End Try
+        Finally
+            tmr.Stop() : tmrR.Stop()
+            oConn.ExecuteNonQuery("delete from FRAZIONI_COND_PAG where IDCOND_PAG = 1 and RIGA = 2")
+            oConn.ExecuteNonQuery("update FRAZIONI_COND_PAG set PERC = 100 where IDCOND_PAG = 1 and RIGA = 1")
+            clsSingletonCollection.Reset()
+        End Try
+        oConn.Close()
+    End Sub
+
 End Class
