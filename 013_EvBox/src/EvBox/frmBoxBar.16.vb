@@ -628,7 +628,7 @@ Partial Public Class frmBoxBar
                 While usrTastieraBox.Tastiera IsNot Nothing AndAlso usrTastieraBox.NodeParent.NodoPadre IsNot Nothing
                     usrTastieraBox.NodeParent = usrTastieraBox.NodeParent.NodoPadre
                 End While
-                btnMenuBACK.Enabled = usrTastieraBox.NodeParent.IdNodo <> usrTastieraBox.Tastiera.Root.IdNodo
+                btnMenuBACK.Enabled = usrTastieraBox.Tastiera IsNot Nothing AndAlso usrTastieraBox.NodeParent.IdNodo <> usrTastieraBox.Tastiera.Root.IdNodo
             End If
 
         End If
