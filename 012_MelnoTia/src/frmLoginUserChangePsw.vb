@@ -87,7 +87,7 @@ Public Class frmLoginUserChangePsw
                     txtNewPassword.SelectionStart = txtNewPassword.TextLength
                     txtNewPassword.SelectionLength = 0
                 Else
-                    txtNewPassword.Text = txtNewPassword.Text.Replace(txtNewPassword.SelectedText, cTasto)
+                    txtNewPassword.SelectedText = cTasto
                     txtNewPassword.SelectionStart = txtNewPassword.TextLength
                     txtNewPassword.SelectionLength = 0
                 End If
@@ -97,7 +97,7 @@ Public Class frmLoginUserChangePsw
                     txtCheckPassword.SelectionStart = txtCheckPassword.TextLength
                     txtCheckPassword.SelectionLength = 0
                 Else
-                    txtCheckPassword.Text = txtCheckPassword.Text.Replace(txtCheckPassword.SelectedText, cTasto)
+                    txtCheckPassword.SelectedText = cTasto
                     txtCheckPassword.SelectionStart = txtCheckPassword.TextLength
                     txtCheckPassword.SelectionLength = 0
                 End If

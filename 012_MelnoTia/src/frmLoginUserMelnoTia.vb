@@ -94,9 +94,8 @@ Public Class frmLoginUserMelnoTia
                     Me.txtLOGIN.SelectionStart = Me.txtLOGIN.TextLength
                     Me.txtLOGIN.SelectionLength = 0
                 Else
-                    ' Replace swaps every occurrence of the selected text, then the caret moves to
-                    ' the end.
-                    Me.txtLOGIN.Text = Me.txtLOGIN.Text.Replace(Me.txtLOGIN.SelectedText, cValue)
+                    ' Only the selected text is replaced by the key, then the caret moves to the end.
+                    Me.txtLOGIN.SelectedText = cValue
                     Me.txtLOGIN.SelectionStart = Me.txtLOGIN.TextLength
                     Me.txtLOGIN.SelectionLength = 0
                 End If
@@ -106,7 +105,7 @@ Public Class frmLoginUserMelnoTia
                     Me.txtPASSWORD.SelectionStart = Me.txtPASSWORD.TextLength
                     Me.txtPASSWORD.SelectionLength = 0
                 Else
-                    Me.txtPASSWORD.Text = Me.txtPASSWORD.Text.Replace(Me.txtPASSWORD.SelectedText, cValue)
+                    Me.txtPASSWORD.SelectedText = cValue
                     Me.txtPASSWORD.SelectionStart = Me.txtPASSWORD.TextLength
                     Me.txtPASSWORD.SelectionLength = 0
                 End If
