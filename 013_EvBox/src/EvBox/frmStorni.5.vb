@@ -149,7 +149,7 @@ Partial Public Class frmStorni
             pnlNumeroDoc.Visible = False
 
             If IsNumeric(lblSearchNumDoc.Text) Then
-                nIdDocFilter = Long.Parse(lblSearchNumDoc.Text)
+                Long.TryParse(lblSearchNumDoc.Text, nIdDocFilter)
             End If
             lblSearchNumDoc.Text = ""
             ' Zero or an entry that is not a number closes the panel without reloading the grid.
