@@ -105,4 +105,26 @@ Public Class TillLoginTests
         oConn.Close()
     End Sub
 
+    ''' <summary>A typo in the login ("casca013") is mended on the on-screen keyboard: the wrong "c" selected and the
+    ''' key "s" pressed give "cassa013", and the operator logs in.</summary>
+    <Fact>
+    Public Sub KeyReplacesOnlyTheSelectedText()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Setup(oConn, "")
+        Using f As New EvBox.frmLoginUser(oConn, pc, 0, "")
+            f.Show()
+            Ui012.Invoke(f, "OnActivated", EventArgs.Empty)
+            Dim txtLogin = CType(Till013.TillCtl(f, "txtLOGIN"), TextBox)
+            txtLogin.Text = "casca013"
+            Ui012.Invoke(f, "txtLOGIN_GotFocus", txtLogin, EventArgs.Empty)
+            txtLogin.Select(3, 1)
+            Dim k = Ui012.Find(Of ClassiInterfaccia.usrTasto)(f, Function(x) x.ValueChar = "s")
+            Ui012.Invoke(k, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+            Assert.Equal("cassa013", txtLogin.Text)
+            CType(Till013.TillCtl(f, "txtPASSWORD"), TextBox).Text = "segreta"
+            Assert.Equal(DialogResult.OK, Login(f))
+        End Using
+        oConn.Close()
+    End Sub
+
 End Class
