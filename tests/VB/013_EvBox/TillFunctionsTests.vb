@@ -345,4 +345,59 @@ Public Class TillFunctionsTests
         oConn.Close()
     End Sub
 
+    ''' <summary>Picking up a ready order line (OpenRitiroVendite, as its 9998 code does) and confirming it makes the
+    ''' delivery note: its recipient is the order's recipient (2), its goods recipient the order's goods recipient (15).</summary>
+    <Fact>
+    Public Sub PickupNoteKeepsTheOrdersRecipient()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        Dim oOrd As New clsDocumento(oConn)
+        oOrd.TipoDocumento = New clsTipoDocumento(16, oConn)
+        oOrd.Mittente = New clsAnagrafica(1, oConn)
+        oOrd.Destinatario = New clsAnagrafica(2, oConn)
+        oOrd.DestinatarioMerce = New clsAnagrafica(15, oConn)
+        oOrd.Valuta = clsValuta.GetValutaDefault(oConn)
+        oOrd.AddRiga(New clsArticolo(9101, oConn), 1, 0)
+        Assert.True(oOrd.SaveDocumento())
+        Dim oPar As New clsParameters(":pIDDOC", oOrd.IdDoc)
+        oConn.ExecuteNonQuery("update VENDITE set IDSTATO_AVANZAMENTO = " & CLng(clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Pronto) & " where IDDOC = :pIDDOC", oPar)
+        ' the note's rows take the article's purchase price list (type 1): 1.00
+        ' no outgoing cause left on the article by other tests: the note moves no stock
+        Exec(oConn, "delete from LISTINO where IDLISTINO = 9460", "delete from LISTINI_ARTICOLI where IDLISTINO = 9460", "delete from ARTICOLI_TIPO_CAUSALE where IDARTICOLO = 9101 and TIPO_MOVIMENTO = 'U'",
+             "insert into LISTINI_ARTICOLI (IDLISTINO, IDARTICOLO, IDANAGRAFICA, IDTIPO_LISTINO, IDVARIANTE, IDVALUTA) values (9460, 9101, 0, 1, 0, 'EUR')",
+             "insert into LISTINO (IDPREZZO, IDLISTINO, IDSTATO, IDIVA, IMPORTO, IMPONIBILE, VAL_IVA, ARROTONDAMENTO, PREZZO_VARIABILE, QTA_MIN, QTA_MAX, QTA_UNI, INIZIO_IDPREZZO) values (9461, 9460, 0, 1, 1, 0.82, 0.18, 2, 0, 0, 0, 1, TO_DATE('01-01-2020','DD-MM-YYYY'))")
+        Dim nIdVend As Long = CLng(Db009.Scalar(oConn, "select max(IDVEND) from VENDITE where IDDOC = :pIDDOC", oPar))
+        Dim msgs As New List(Of String)
+        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.Yes, msgs)
+        Dim tmr As New Timer With {.Interval = 150}
+        AddHandler tmr.Tick, Sub()
+                                 For Each d In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible).ToList
+                                     If TypeOf d Is frmRitiroVendite Then
+                                         ' the line of the code read is already marked for delivery
+                                         Ui012.Invoke(d, "btnOK_Click", d, EventArgs.Empty)
+                                         If d.DialogResult = DialogResult.None Then d.DialogResult = DialogResult.Abort
+                                     ElseIf d.GetType.Name = "MainForm" Then
+                                         d.Close()
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Try
+            Dim f = Till013.Open(oConn, Till013.NewPc(oConn))
+            Try
+                Ui012.Invoke(f, "OpenRitiroVendite", nIdVend)
+            Finally
+                Till013.CloseTill(f)
+            End Try
+        Finally
+            tmr.Stop() : tmrBox.Stop()
+            Exec(oConn, "delete from LISTINO where IDLISTINO = 9460", "delete from LISTINI_ARTICOLI where IDLISTINO = 9460")
+        End Try
+        Assert.Contains("Aggiornamento terminato con successo.", msgs)
+        Dim p As New clsParameters(":pIDVEND", nIdVend)
+        Assert.Equal(2D, Db009.Scalar(oConn, "select D.IDDEST from DOCUMENTI D, VENDITE V where V.IDVEND_PREC = :pIDVEND and V.IDDOC = D.IDDOC", p))
+        Assert.Equal(15D, Db009.Scalar(oConn, "select D.IDDEST_MERCE from DOCUMENTI D, VENDITE V where V.IDVEND_PREC = :pIDVEND and V.IDDOC = D.IDDOC", p))
+        oConn.Close()
+    End Sub
+
 End Class
