@@ -283,4 +283,23 @@ Public Class TillFatturazioneTests
         Assert.Equal("", Quote(oConn, nIdOrdine))
         oConn.Close()
     End Sub
+
+    ''' <summary>A discount on the order's row: of the bill of 5.00 with 1.00 off its row, 4.00 is to be paid, as the
+    ''' receipt issued bills it.</summary>
+    <Fact>
+    Public Sub ABillAsksTheOrderRowsDiscountedAmount()
+        Dim oConn = Db009.OpenChecked()
+        Dim oPc = Postazione(oConn)
+        Dim nIdOrdine = Ordine(oConn, 2)
+        oConn.ExecuteNonQuery("update VENDITE set VAL_SCONTO = 1 where IDDOC = :pID", New clsParameters(":pID", nIdOrdine), True)
+        Dim receipts As New List(Of String), msgs As New List(Of String)
+        Dim nDaSaldare As Decimal = -1
+        Assert.True(Conto(oConn, oPc, Sub(f)
+                                          nDaSaldare = CDec(Field(f, "nTotaleDaSaldare"))
+                                          TillTablesTests.Btn(f, "btnEMETTI").PerformClick()
+                                      End Sub, receipts, msgs))
+        Assert.Equal(4D, nDaSaldare)
+        Assert.Equal(1, receipts.Count)
+        oConn.Close()
+    End Sub
 End Class
