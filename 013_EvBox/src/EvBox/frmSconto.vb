@@ -408,7 +408,11 @@ Friend Class frmSconto
                         ' so typing replaces the preloaded discount.
                         If Me.lFirstTime Then
                             Me.lFirstTime = False
-                            Me.ValSconto() = 0D
+                            If Me.TipoSconto = DefScontoRigaTotale.SuTotale Then
+                                Me.PercSconto() = 0D
+                            Else
+                                Me.ValSconto() = 0D
+                            End If
                         End If
                         If Me.PercMode Then
                             ' Percentages shift the same way and stop at 100. The PercSconto
