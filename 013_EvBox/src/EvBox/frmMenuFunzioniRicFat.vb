@@ -823,6 +823,7 @@ Public Class frmMenuFunzioniRicFat
 
                             'far partire la carta dopo fine vecchio stampato
                             oStmp.AvanzaPagina()
+                            PrimoTavoloStampato = False
 
                             For Each oTavoloCur As DictionaryEntry In sTavoli
                                 ' Every page from the chosen one to the last is resent, not just
@@ -830,9 +831,8 @@ Public Class frmMenuFunzioniRicFat
                                 If oTavoloCur.Key >= nPagRistampa Then
                                     For Each oCur As DictionaryEntry In oTavoloCur.Value
                                         Dim sTmp As String = oCur.Value
-                                        ' PrimoTavoloStampato is not reset before a reprint. If
-                                        ' the first pass already printed a "Tav:" line in bold,
-                                        ' the reprinted pages carry no bold line.
+                                        ' PrimoTavoloStampato is reset before a reprint, so the
+                                        ' first reprinted "Tav:" line is bold as on the first pass.
                                         If Not PrimoTavoloStampato AndAlso sTmp.StartsWith("Tav:") Then
                                             PrimoTavoloStampato = True
                                             oStmp.FontBoldEnable()
@@ -1132,6 +1132,7 @@ Public Class frmMenuFunzioniRicFat
 
                                 'far partire la carta dopo fine vecchio stampato
                                 oStmp.AvanzaPagina()
+                                PrimoTavoloStampato = False
 
                                 For Each oTavoloCur As DictionaryEntry In sTavoli
                                     If oTavoloCur.Key >= nPagRistampa Then

@@ -344,6 +344,7 @@ Namespace EvBox
                                 If nNumPaginaDaRistampare >= 1 And nNumPaginaDaRistampare <= oListPagine.Count Then
                                     ' The paper is advanced before the reprint.
                                     oPrinterKube.AvanzaPagina()
+                                    bTavoloStampato = False
                                     'ristampo solo dalla pagina indicata in poi
                                     For Each oEntry As Collections.DictionaryEntry In oListPagine
                                         ' The chosen page and all later pages are resent with the
@@ -354,8 +355,8 @@ Namespace EvBox
                                             For Each oEntryComando As Collections.DictionaryEntry In oListComandiPagina
                                                 Dim sCmd As String = oEntryComando.Value.ToString()
 
-                                                ' The flag is still set from the first pass, so a
-                                                ' reprinted table line is sent without bold.
+                                                ' The flag is reset before the reprint, so the first
+                                                ' reprinted table line is bold as on the first pass.
                                                 If Not bTavoloStampato AndAlso sCmd.StartsWith("Tav:") Then
                                                     bTavoloStampato = True
                                                     oPrinterKube.FontBoldEnable()
