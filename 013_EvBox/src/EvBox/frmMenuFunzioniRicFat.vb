@@ -559,6 +559,7 @@ Public Class frmMenuFunzioniRicFat
             ' Answering No ends the routine with False before anything is printed, and the caller
             ' rolls back.
             bError = BoxMsgBox.Message("Carta quasi finita, proseguire comunque ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes
+            If Not bError Then oStmp.Close()
             bClose = True
         End If
 
@@ -568,6 +569,7 @@ Public Class frmMenuFunzioniRicFat
             bError = oStmp.ErrorMessage.Trim() = ""
             If Not bError Then
                 BoxMsgBox.Message(oStmp.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+                oStmp.Close()
             End If
         End If
 
@@ -917,6 +919,8 @@ Public Class frmMenuFunzioniRicFat
             End If
         End If
 
+        If Not bError AndAlso oStmp IsNot Nothing AndAlso oStmp.ComPort.IsOpen Then oStmp.Close()
+
         If bError Then
 
             Dim bDitta As Boolean = True
@@ -1205,6 +1209,8 @@ Public Class frmMenuFunzioniRicFat
                 BoxMsgBox.Message(oStmp.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             End If
         End If
+
+        If Not bError AndAlso oStmp IsNot Nothing AndAlso oStmp.ComPort.IsOpen Then oStmp.Close()
 
         If bError Then
 
@@ -1510,6 +1516,8 @@ Public Class frmMenuFunzioniRicFat
                 BoxMsgBox.Message(oStmp.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             End If
         End If
+
+        If Not bError AndAlso oStmp IsNot Nothing AndAlso oStmp.ComPort.IsOpen Then oStmp.Close()
 
         If bError Then
 

@@ -526,6 +526,7 @@ Public Class clsStampaOrdine
                 ClassiInterfaccia.BoxMsgBox.Message(oPrinter.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             End If
         End If
+        If Not StampaOrdine_CustomKubeSeriale AndAlso oPrinter IsNot Nothing AndAlso oPrinter.ComPort.IsOpen Then oPrinter.Close()
 
         If StampaOrdine_CustomKubeSeriale Then
             oPrinter.Sound()
@@ -727,6 +728,7 @@ Public Class clsStampaOrdine
                 ClassiInterfaccia.BoxMsgBox.Message(oPrinter.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             End If
         End If
+        If Not StampaOrdine_EpsonSerialeImpatto AndAlso oPrinter IsNot Nothing AndAlso oPrinter.ComPort.IsOpen Then oPrinter.Close()
         If StampaOrdine_EpsonSerialeImpatto Then
             Dim nLen As Long = 33
             Dim TotAddizioni As Decimal = 0
@@ -2440,6 +2442,7 @@ Public Class clsStampaOrdine
         oProgress.Value = 3
         If StampaOrdine_CustomKubeRete And lAbilitaStampanteSeSpenta AndAlso oPrinter.ControlloQuasiFineCarta Then
             StampaOrdine_CustomKubeRete = ClassiInterfaccia.BoxMsgBox.Message("Carta quasi finita, proseguire comunque ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes
+            If Not StampaOrdine_CustomKubeRete Then oPrinter.Close()
         End If
         If StampaOrdine_CustomKubeRete Then
             oPrinter.Sound()
