@@ -302,4 +302,28 @@ Public Class TillFatturazioneTests
         Assert.Equal(1, receipts.Count)
         oConn.Close()
     End Sub
+
+    ''' <summary>Scalar bill: the first row holds the whole bill of 5.00 (made a receipt), and a type ticked on the empty
+    ''' trailing row after it (nothing left to pay) adds no second document: one receipt of 5.00 is issued.</summary>
+    <Fact>
+    Public Sub ATypeOnTheEmptyTrailingRowOfAScalarBillIssuesNothing()
+        Dim oConn = Db009.OpenChecked()
+        Dim oPc = Postazione(oConn)
+        Dim nIdOrdine = Ordine(oConn, 2)
+        Dim receipts As New List(Of String), msgs As New List(Of String)
+        TillTablesTests.WhenShown(Of EvBox.frmRicevutaFatturaContoScalare)(
+            Sub(f)
+                Find(Of ClassiInterfaccia.clsBoxCheckBox)(Righe(f)(0), Function(c) c.Tag.ToString = "S").PerformClick()
+                Find(Of ClassiInterfaccia.clsBoxCheckBox)(Righe(f)(1), Function(c) c.Tag.ToString = "R").PerformClick()
+                TillTablesTests.Btn(f, "btnOK").PerformClick()
+            End Sub, Function(f) Righe(f).Count = 2)
+        Assert.True(Conto(oConn, oPc, Sub(f)
+                                          TillTablesTests.Btn(f, "btnFunctionRICEVUTA").PerformClick()
+                                          TillTablesTests.Btn(f, "btnContoScalare").PerformClick()
+                                      End Sub, receipts, msgs))
+        Assert.Empty(msgs)
+        Assert.Equal(1, receipts.Count)
+        Assert.Equal("10:5.00", Quote(oConn, nIdOrdine))
+        oConn.Close()
+    End Sub
 End Class

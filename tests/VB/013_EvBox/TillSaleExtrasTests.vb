@@ -245,4 +245,44 @@ Public Class TillSaleExtrasTests
         oConn.Close()
     End Sub
 
+    ''' <summary>The discount dialog opened again on a receipt discounted by 10% shows that 10%: confirmed untouched, the
+    ''' receipt keeps its discount.</summary>
+    <Fact>
+    Public Sub DiscountDialogReopenedKeepsTheReceiptDiscount()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        Exec(oConn, pc, "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'PERC_MAX_SCONTO_DOCUMENTO'",
+             "insert into POSTAZIONI_PROPRIETA (IDPOSTAZIONE, PROPRIETA, VALORE) values (:pID, 'PERC_MAX_SCONTO_DOCUMENTO', '20')")
+        Dim msgs As New List(Of String)
+        Dim nShown As Integer = 0
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs)
+        Dim tmrM = OnForm("frmBoxMenu", Sub(d) Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(d, Function(b) b.Text = "Sconto Libero").PerformClick())
+        Dim tmrS = OnForm("frmSconto", Sub(d)
+                                           nShown += 1
+                                           If nShown = 1 Then Ui012.Invoke(Ui012.Find(Of EvBox.clsNumberButtonSconto)(d, Function(b) "10%".Equals(b.Tag)), "OnClick", EventArgs.Empty)
+                                           Ui012.Invoke(d, "btnOK_Click", Nothing, Nothing)
+                                       End Sub)
+        Try
+            Dim f = Till013.Open(oConn, Till013.NewPc(oConn))
+            Try
+                Till013.PressArticleKey(f)
+                Ui012.Invoke(Till013.TillCtl(f, "btnSconto"), "OnClick", EventArgs.Empty)
+                Till013.Pump(3)
+                Assert.Equal(10D, f.Documento.PercSconto)
+                Ui012.Invoke(Till013.TillCtl(f, "btnSconto"), "OnClick", EventArgs.Empty)
+                Till013.Pump(3)
+                Assert.Equal(2, nShown)
+                Assert.Equal(10D, f.Documento.PercSconto)
+                Assert.Equal(2.25D, f.Documento.ImportoScontato)
+            Finally
+                Till013.CloseTill(f)
+            End Try
+        Finally
+            tmr.Stop() : tmrM.Stop() : tmrS.Stop()
+            Exec(oConn, pc, "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'PERC_MAX_SCONTO_DOCUMENTO'")
+        End Try
+        Assert.Empty(msgs)
+        oConn.Close()
+    End Sub
+
 End Class
