@@ -285,4 +285,47 @@ Public Class TillSaleExtrasTests
         oConn.Close()
     End Sub
 
+    ''' <summary>A row whose price list allows a 100% discount: on the row's discount dialog, in amount mode, 1 . 7 then 3
+    ''' replaces the tenths, so the row is discounted by 1.30 (not 2.30).</summary>
+    <Fact>
+    Public Sub RowDiscountTypedWithTenthsReplacesTheTenths()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        Exec(oConn, pc, "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'PERC_MAX_SCONTO_DOCUMENTO'")
+        Dim msgs As New List(Of String)
+        Dim lShown As Boolean = False
+        Dim nIdListino As Long = 0
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs)
+        Dim tmrM = OnForm("frmBoxMenu", Sub(d) Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(d, Function(b) b.Text = "Sconto Libero").PerformClick())
+        Dim tmrS = OnForm("frmSconto", Sub(d)
+                                           lShown = True
+                                           Ui012.Invoke(d, "btnVal_Click", Nothing, Nothing)
+                                           For Each k In {"1", ".", "7", "3"}
+                                               Ui012.Invoke(Ui012.Find(Of EvBox.clsNumberButtonSconto)(d, Function(b) k.Equals(b.Tag)), "OnClick", EventArgs.Empty)
+                                           Next
+                                           Ui012.Invoke(d, "btnOK_Click", Nothing, Nothing)
+                                       End Sub)
+        Try
+            Dim f = Till013.Open(oConn, Till013.NewPc(oConn))
+            Try
+                Till013.PressArticleKey(f)
+                Dim oRiga As clsRigaDocumento = f.Documento.Righe(1)
+                nIdListino = CLng(Db009.Scalar(oConn, "select IDLISTINO from LISTINO where IDPREZZO = " & oRiga.Listino.IdPrezzo.ToString))
+                Exec(oConn, pc, "delete from SCONTI_LISTINO where IDLISTINO = " & nIdListino.ToString,
+                     "insert into SCONTI_LISTINO (IDLISTINO, PERC_SCONTO) values (" & nIdListino.ToString & ", 100)", "commit")
+                Ui012.Invoke(Till013.TillCtl(f, "btnSconto"), "OnClick", EventArgs.Empty)
+                Till013.Pump(3)
+                Assert.True(lShown)
+                Assert.Equal(1.3D, oRiga.ValSconto)
+            Finally
+                Till013.CloseTill(f)
+            End Try
+        Finally
+            tmr.Stop() : tmrM.Stop() : tmrS.Stop()
+            If nIdListino > 0 Then Exec(oConn, pc, "delete from SCONTI_LISTINO where IDLISTINO = " & nIdListino.ToString, "commit")
+        End Try
+        Assert.Empty(msgs)
+        oConn.Close()
+    End Sub
+
 End Class
