@@ -379,7 +379,7 @@ Partial Public Class frmBoxBar
                 Dim nBaudRate As Integer = 0
                 Dim nParity As Parity = Parity.None
                 Dim nDataBits As Integer = 0
-                Dim nStopBits As StopBits = StopBits.None
+                Dim nStopBits As StopBits = StopBits.One
 
                 For Each sParameter In str
 
@@ -404,9 +404,9 @@ Partial Public Class frmBoxBar
                                     End If
                                 Next
                             Case "DATABITS" : nDataBits = Val(sValue)
-                            ' The value must be an exact StopBits name. Anything else keeps None.
+                            ' An exact StopBits name or its number is taken. Anything else keeps One.
                             Case "STOPBITS" : For Each sto As StopBits In System.Enum.GetValues(GetType(StopBits))
-                                    If sto.ToString = sValue Then
+                                    If sto.ToString = sValue OrElse CInt(sto).ToString = sValue Then
                                         nStopBits = sto
                                         Exit For
                                     End If

@@ -463,7 +463,7 @@ Public Class frmMenuFunzioniRicFat
                 Dim nBaudRate As Integer = 0
                 Dim oParity As Parity = Parity.None
                 Dim nDataBits As Integer = 0
-                Dim oStopBits As StopBits = StopBits.None
+                Dim oStopBits As StopBits = StopBits.One
 
                 For Each sCur In sTmp
                     If sCur.Contains("=") Then
@@ -493,7 +493,7 @@ Public Class frmMenuFunzioniRicFat
                                 nDataBits = Val(sVal)
                             Case "STOPBITS"
                                 For Each oStopBitCur As StopBits In [Enum].GetValues(GetType(StopBits))
-                                    If oStopBitCur.ToString() = sVal Then
+                                    If oStopBitCur.ToString() = sVal OrElse CInt(oStopBitCur).ToString = sVal Then
                                         oStopBits = oStopBitCur
                                         Exit For
                                     End If
@@ -1422,7 +1422,7 @@ Public Class frmMenuFunzioniRicFat
                 Dim nBaudRate As Integer = 0
                 Dim oParity As Parity = Parity.None
                 Dim nDataBits As Integer = 0
-                Dim oStopBits As StopBits = StopBits.None
+                Dim oStopBits As StopBits = StopBits.One
 
                 For Each sCur In sTmp
                     If sCur.Contains("=") Then
@@ -1448,7 +1448,7 @@ Public Class frmMenuFunzioniRicFat
                                 nDataBits = Val(sVal)
                             Case "STOPBITS"
                                 For Each oStopBitCur As StopBits In [Enum].GetValues(GetType(StopBits))
-                                    If oStopBitCur.ToString() = sVal Then
+                                    If oStopBitCur.ToString() = sVal OrElse CInt(oStopBitCur).ToString = sVal Then
                                         oStopBits = oStopBitCur
                                         Exit For
                                     End If

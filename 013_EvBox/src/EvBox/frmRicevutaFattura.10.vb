@@ -99,7 +99,7 @@ Partial Public Class frmRicevutaFattura
                 Dim lBAUDRATE As Integer = 0
                 Dim lPARITY As System.IO.Ports.Parity = Parity.None
                 Dim lDATABITS As Integer = 0
-                Dim lSTOPBITS As System.IO.Ports.StopBits = StopBits.None
+                Dim lSTOPBITS As System.IO.Ports.StopBits = StopBits.One
                 For Each lRiga In lParametri
                     If (lRiga.Contains("=")) Then
                         Dim lParametriConnessione() As String = lRiga.Split("=")
@@ -123,10 +123,10 @@ Partial Public Class frmRicevutaFattura
                         ElseIf (lNome = "DATABITS") Then
                             lDATABITS = Val(lValore)
                         ElseIf (lNome = "STOPBITS") Then
-                            ' Only the exact enum name matches, such as "One". If nothing matches,
-                            ' the value stays StopBits.None.
+                            ' The exact enum name or its number matches, such as "One" or "1". If
+                            ' nothing matches, the value stays StopBits.One.
                             For Each sSB As System.IO.Ports.StopBits In [Enum].GetValues(GetType(System.IO.Ports.StopBits))
-                                If (sSB.ToString() = lValore) Then
+                                If (sSB.ToString() = lValore OrElse CInt(sSB).ToString = lValore) Then
                                     lSTOPBITS = sSB
                                     Exit For
                                 End If

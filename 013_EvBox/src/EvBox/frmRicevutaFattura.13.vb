@@ -349,7 +349,7 @@ Partial Public Class frmRicevutaFattura
                 Dim baudrate As Integer = 0
                 Dim parity As Parity = Parity.None
                 Dim databit As Integer = 0
-                Dim stopbit As StopBits = StopBits.None
+                Dim stopbit As StopBits = StopBits.One
 
                 For Each par In Elems
 
@@ -370,8 +370,8 @@ Partial Public Class frmRicevutaFattura
                                 baudrate = Val(Valore)
                             Case "PARITY"
 
-                                ' Parity and stop bits must match an enum name exactly, including
-                                ' case. Otherwise they stay at None.
+                                ' Parity must match an enum name exactly, including case. Otherwise
+                                ' it stays at None; stop bits also take the number and default to One.
                                 For Each p As Parity In [Enum].GetValues(GetType(Parity))
                                     If p.ToString = Valore Then
                                         parity = p
@@ -383,7 +383,7 @@ Partial Public Class frmRicevutaFattura
                                 databit = Val(Valore)
                             Case "STOPBITS"
                                 For Each s As StopBits In [Enum].GetValues(GetType(StopBits))
-                                    If s.ToString = Valore Then
+                                    If s.ToString = Valore OrElse CInt(s).ToString = Valore Then
                                         stopbit = s
                                         Exit For
                                     End If

@@ -2927,7 +2927,7 @@ Public Class clsStampaOrdine
                 Dim nBaudRate As Integer = 0
                 Dim nParityNumero As System.IO.Ports.Parity = System.IO.Ports.Parity.None
                 Dim nDataBits As Integer = 0
-                Dim nStopBits As System.IO.Ports.StopBits = IO.Ports.StopBits.None
+                Dim nStopBits As System.IO.Ports.StopBits = IO.Ports.StopBits.One
                 For Each strTmp In s
                     If strTmp.Contains("=") Then
                         Dim sTmp() As String = strTmp.Split(CChar("="))
@@ -2954,7 +2954,7 @@ Public Class clsStampaOrdine
                                 nDataBits = Math.Round(Val(strTmpValorePropriet))
                             Case "STOPBITS"
                                 For Each stpbits As System.IO.Ports.StopBits In [Enum].GetValues(GetType(System.IO.Ports.StopBits))
-                                    If stpbits.ToString = strTmpValorePropriet Then
+                                    If stpbits.ToString = strTmpValorePropriet OrElse CInt(stpbits).ToString = strTmpValorePropriet Then
                                         nStopBits = stpbits
                                         Exit For
                                     End If
@@ -2984,7 +2984,7 @@ Public Class clsStampaOrdine
                 Dim nBaudRate As Integer = 0
                 Dim nParityNumero As System.IO.Ports.Parity = System.IO.Ports.Parity.None
                 Dim nDataBits As Integer = 0
-                Dim nStopBits As System.IO.Ports.StopBits = IO.Ports.StopBits.None
+                Dim nStopBits As System.IO.Ports.StopBits = IO.Ports.StopBits.One
                 For Each strTmp In s
                     If strTmp.Contains("=") Then
                         Dim sTmp() As String = strTmp.Split(CChar("="))
@@ -3006,7 +3006,7 @@ Public Class clsStampaOrdine
                                 nDataBits = Math.Round(Val(strTmpValorePropriet))
                             Case "STOPBITS"
                                 For Each stpbits As System.IO.Ports.StopBits In [Enum].GetValues(GetType(System.IO.Ports.StopBits))
-                                    If stpbits.ToString = strTmpValorePropriet Then
+                                    If stpbits.ToString = strTmpValorePropriet OrElse CInt(stpbits).ToString = strTmpValorePropriet Then
                                         nStopBits = stpbits
                                         Exit For
                                     End If
