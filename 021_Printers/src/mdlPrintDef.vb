@@ -684,7 +684,7 @@ Public Module mdlPrintDef
                     Dim nBaudRate As Integer = 0
                     Dim nParity As Parity = Parity.None
                     Dim nDataBits As Integer = 0
-                    Dim nStopBits As StopBits = System.IO.Ports.StopBits.None
+                    Dim nStopBits As StopBits = System.IO.Ports.StopBits.One
 
                     For Each cToken In Tokens
                         If cToken.Contains("=") = True Then
@@ -701,9 +701,9 @@ Public Module mdlPrintDef
                                     nBaudRate = Val(cValueToken)
                                 Case "PARITY"
 
-                                    ' Parity and stop bits are matched only by exact enum name,
-                                    ' such as "Odd" or "OnePointFive". Digits are not accepted
-                                    ' here, and an unknown value keeps None.
+                                    ' Parity is matched only by exact enum name, such as "Odd";
+                                    ' digits are not accepted and an unknown value keeps None.
+                                    ' Stop bits also take the digit and otherwise keep One.
                                     For Each _Parity As Parity In System.Enum.GetValues(GetType(Parity))
                                         If _Parity.ToString = cValueToken Then
                                             nParity = _Parity
@@ -714,7 +714,7 @@ Public Module mdlPrintDef
                                     nDataBits = Val(cValueToken)
                                 Case "STOPBITS"
                                     For Each _StopBits As StopBits In System.Enum.GetValues(GetType(StopBits))
-                                        If _StopBits.ToString = cValueToken Then
+                                        If _StopBits.ToString = cValueToken OrElse CInt(_StopBits).ToString = cValueToken Then
                                             nStopBits = _StopBits
                                             Exit For
                                         End If
