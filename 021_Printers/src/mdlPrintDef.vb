@@ -461,8 +461,7 @@ Public Module mdlPrintDef
                                             ' The driver is created when the COM token is read.
                                             ' The BAUDRATE, PARITY, DATABITS and STOPBITS cases
                                             ' write straight to that driver, so those keys depend
-                                            ' on COM appearing earlier in the string. "EPSON FP
-                                            ' TCP" has no case here.
+                                            ' on COM appearing earlier in the string.
                                             If oStandardPrinter.Modello = "CUSTOM KUBE F" Then
                                                 'CustomKubeFiscale -- clsCustomKubeFiscale
                                                 oDispositivoStampa = New clsCustomKubeFiscale(Connection, oStandardPrinter.IdPrint)
@@ -481,6 +480,8 @@ Public Module mdlPrintDef
                                                 oDispositivoStampa = New clsPrinterFiscaleVideo(Connection, oStandardPrinter.IdPrint)
                                             ElseIf oStandardPrinter.Modello = "DUMMY FISCALE" Then
                                                 oDispositivoStampa = New clsDummyPrinterFiscale(Connection, oStandardPrinter.IdPrint)
+                                            ElseIf oStandardPrinter.Modello = "EPSON FP TCP" Then
+                                                oDispositivoStampa = New clsEpsonTCP(Connection, oStandardPrinter.IdPrint)
                                             End If
 
                                             ' Accepts "COM3", "com3" or "3": the value is
@@ -548,7 +549,7 @@ Public Module mdlPrintDef
                         End If
 
                         ' Reached when no COM token created a driver, which includes every
-                        ' Parametri without ";" and every "EPSON FP TCP" record. Here the serial
+                        ' Parametri without ";". Here the serial
                         ' values gathered above, or their defaults, are applied together. When the
                         ' loop built the driver, only the keys present in the string were
                         ' assigned, and the rest keep the driver's own defaults.
