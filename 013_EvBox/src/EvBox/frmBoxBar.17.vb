@@ -90,10 +90,10 @@ Partial Public Class frmBoxBar
                     Dim nDataBits As Integer = 8
                     Dim nStopBit As StopBits = StopBits.One
 
-                    ' A settings string with no ';' is not parsed at all, even a single
-                    ' "COM=COM2". The fallback below then builds the printer with the 9600 8N1
+                    ' A settings string with no '=' is not parsed at all; a single "COM=COM2" is.
+                    ' Otherwise the fallback below builds the printer with the 9600 8N1
                     ' defaults, and ComPort keeps the class's own value.
-                    If ParametriPrinter.Contains(";") Then
+                    If ParametriPrinter.Contains("=") Then
                         Dim str As String() = ParametriPrinter.Split(New Char() {";"c})
                         Dim sProperty As String = ""
                         Dim sValue As String = ""

@@ -55,10 +55,10 @@ Namespace EvBox
                         Dim iDataBit As Integer = 8
                         Dim oStopBit As System.IO.Ports.StopBits = IO.Ports.StopBits.One
 
-                        ' The settings are read only when the string holds a ";", for example
-                        ' "COM=COM3;BAUDRATE=19200;PARITY=Even". Otherwise the defaults above are
-                        ' used.
-                        If sParametri.Contains(";") Then
+                        ' The settings are read only when the string holds a "=", for example
+                        ' "COM=COM3;BAUDRATE=19200;PARITY=Even" or "COM=COM3". Otherwise the
+                        ' defaults above are used.
+                        If sParametri.Contains("=") Then
                             Dim Param() As String
                             Param = sParametri.Split(";")
                             Dim sKey As String = ""
