@@ -421,10 +421,10 @@ Public Module mdlPrintDef
                         Dim nDataBits As Integer = 8
                         Dim nStopBits As StopBits = System.IO.Ports.StopBits.One
 
-                        ' Tokens are read only when Parametri holds at least one ";". A single
-                        ' setting such as "COM=3" skips the loop, and the driver is then built
+                        ' Tokens are read only when Parametri holds at least one "=", so a single
+                        ' setting such as "COM=3" is read too. Otherwise the driver is built
                         ' below with 9600 baud, no parity, 8 data bits and one stop bit.
-                        If Parametri.Contains(";") = True Then
+                        If Parametri.Contains("=") = True Then
                             'entro nella stampante seriale o di rete
                             'PARAMETRI
                             '	- COM=1					numero della COM
@@ -549,7 +549,7 @@ Public Module mdlPrintDef
                         End If
 
                         ' Reached when no COM token created a driver, which includes every
-                        ' Parametri without ";". Here the serial
+                        ' Parametri without "=". Here the serial
                         ' values gathered above, or their defaults, are applied together. When the
                         ' loop built the driver, only the keys present in the string were
                         ' assigned, and the rest keep the driver's own defaults.
