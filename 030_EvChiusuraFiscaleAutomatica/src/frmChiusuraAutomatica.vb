@@ -792,9 +792,9 @@ Public Class frmChiusuraAutomatica
 
                     ' Parametri is a list of KEY=VALUE pairs separated by ';'. For example,
                     ' "COM=COM3;BAUDRATE=19200;PARITY=Even" gives port 3, 19200 baud and even
-                    ' parity. A string with no ';', even a single pair, is not parsed and the
-                    ' defaults above apply.
-                    If cValues.Contains(";") Then
+                    ' parity. A single pair needs no ';'; a string with no '=' is not parsed
+                    ' and the defaults above apply.
+                    If cValues.Contains("=") Then
 
                         Dim cValori() As String = cValues.Split(";")
 
