@@ -453,11 +453,11 @@ Public Class frmOrdiniConsegnati
 
     Private Sub btnORDINI_UP_Click(sender As System.Object, e As System.EventArgs) Handles btnORDINI_UP.Click
         Try
-            Dim nIndex As Integer = dgvORDINI.CurrentRow.Index
-            If nIndex > 0 Then
+            Dim nIndex As Integer = dgvORDINI.Rows.GetPreviousRow(dgvORDINI.CurrentRow.Index, DataGridViewElementStates.Visible)
+            If nIndex >= 0 Then
                 dgvORDINI.ClearSelection()
-                dgvORDINI.CurrentCell = dgvORDINI.Rows(nIndex - 1).Cells(GetColumnIndex("DATA_ORA"))
-                dgvORDINI.Rows(nIndex - 1).Selected = True
+                dgvORDINI.CurrentCell = dgvORDINI.Rows(nIndex).Cells(GetColumnIndex("DATA_ORA"))
+                dgvORDINI.Rows(nIndex).Selected = True
                 dgvORDINI.Refresh()
             End If
         Catch ex As Exception
@@ -468,11 +468,11 @@ Public Class frmOrdiniConsegnati
 
     Private Sub btnORDINI_DN_Click(sender As System.Object, e As System.EventArgs) Handles btnORDINI_DN.Click
         Try
-            Dim nIndex As Integer = dgvORDINI.CurrentRow.Index
-            If nIndex < dgvORDINI.RowCount - 1 Then
+            Dim nIndex As Integer = dgvORDINI.Rows.GetNextRow(dgvORDINI.CurrentRow.Index, DataGridViewElementStates.Visible)
+            If nIndex >= 0 Then
                 dgvORDINI.ClearSelection()
-                dgvORDINI.CurrentCell = dgvORDINI.Rows(nIndex + 1).Cells(GetColumnIndex("DATA_ORA"))
-                dgvORDINI.Rows(nIndex + 1).Selected = True
+                dgvORDINI.CurrentCell = dgvORDINI.Rows(nIndex).Cells(GetColumnIndex("DATA_ORA"))
+                dgvORDINI.Rows(nIndex).Selected = True
                 dgvORDINI.Refresh()
             End If
         Catch ex As Exception
