@@ -400,4 +400,38 @@ Public Class TillFunctionsTests
         oConn.Close()
     End Sub
 
+    ''' <summary>Orders to invoice (frmOrdiniDaFatturare as OPENFORM_ORDINI_DA_FATTURARE opens it, every order picked): an
+    ''' order group whose lines were taken by two operators is one row, and the picked orders are read.</summary>
+    <Fact>
+    Public Sub OrdersToInvoiceListAGroupOfTwoOperatorsOnce()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Till013.Setup(oConn)
+        Dim oOrd As New clsDocumento(oConn)
+        oOrd.TipoDocumento = New clsTipoDocumento(16, oConn)
+        oOrd.Mittente = New clsAnagrafica(1, oConn)
+        oOrd.Destinatario = New clsAnagrafica(2, oConn)
+        oOrd.DestinatarioMerce = oOrd.Destinatario
+        oOrd.Valuta = clsValuta.GetValutaDefault(oConn)
+        oOrd.AddRiga(New clsArticolo(9101, oConn), 1, 0)
+        oOrd.AddRiga(New clsArticolo(9101, oConn), 2, 0)
+        Assert.True(oOrd.SaveDocumento())
+        Dim oPar As New clsParameters(":pIDDOC", oOrd.IdDoc)
+        oConn.ExecuteNonQuery("update VENDITE set IDSTATO_AVANZAMENTO = 22, IDGRUPPO = 1, IDOPERATORE = null where IDDOC = :pIDDOC", oPar)
+        Dim nIdVend = CLng(Db009.Scalar(oConn, "select max(IDVEND) from VENDITE where IDDOC = :pIDDOC", oPar))
+        oConn.ExecuteNonQuery("update VENDITE set IDOPERATORE = 1 where IDVEND = " & nIdVend.ToString)
+        Dim msgs As New List(Of String)
+        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.OK, msgs)
+        Try
+            Using f As New frmOrdiniDaFatturare(oConn, oOrd.IdDoc, 0, 0, True)
+                Dim oOrders As SortedList = f.Orders
+                Assert.Equal(1, oOrders.Count)
+                Assert.Equal(oOrd.IdDoc.ToString & "/1", oOrders.GetKey(0))
+            End Using
+        Finally
+            tmrBox.Stop()
+        End Try
+        Assert.Empty(msgs)
+        oConn.Close()
+    End Sub
+
 End Class
