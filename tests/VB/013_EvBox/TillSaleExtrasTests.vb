@@ -328,4 +328,40 @@ Public Class TillSaleExtrasTests
         oConn.Close()
     End Sub
 
+    ''' <summary>The till's favourites (ApriPreferiti, frmPreferitiBox): after sorting them by name, touching a favourite still
+    ''' picks it, and it is sold on the receipt.</summary>
+    <Fact>
+    Public Sub FavouriteSortedByNameIsStillPickedAndSold()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        Dim msgs As New List(Of String)
+        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.OK, msgs)
+        Dim lTouched As Boolean = False
+        Dim tmr = OnForm("frmPreferitiBox", Sub(d)
+                                                If lTouched Then d.DialogResult = DialogResult.Abort : Exit Sub
+                                                lTouched = True
+                                                Ui012.Invoke(d, "btnArtOrdName_Click", d, EventArgs.Empty)
+                                                Dim b = Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(d, Function(x) x.Parent IsNot Nothing AndAlso x.Parent.Name = "pnlScrollArticolipreferiti" AndAlso CType(x.GetType.GetField("Articolo").GetValue(x), clsArticolo).IdArticolo = 9101)
+                                                b.PerformClick()
+                                            End Sub)
+        Try
+            Dim f = Till013.Open(oConn, pc)
+            Try
+                f.oThreadLoadPreferiti.Join(20000)
+                f.AddNewArticoloPreferito(9101)
+                Ui012.Invoke(f, "ApriPreferiti")
+                Till013.Pump(3)
+                Assert.True(lTouched)
+                Assert.Equal(1, f.Documento.Righe.Count)
+                Assert.Equal(9101L, CType(f.Documento.Righe(1), clsRigaDocumento).Articolo.IdArticolo)
+            Finally
+                Till013.CloseTill(f)
+            End Try
+        Finally
+            tmr.Stop() : tmrBox.Stop()
+        End Try
+        Assert.Empty(msgs)
+        oConn.Close()
+    End Sub
+
 End Class
