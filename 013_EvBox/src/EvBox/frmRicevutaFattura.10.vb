@@ -169,7 +169,7 @@ Partial Public Class frmRicevutaFattura
                     Dim nDataBits As Integer = 8
                     Dim nStopBits As System.IO.Ports.StopBits = StopBits.One
 
-                    If (lParametri.Contains(";")) Then
+                    If (lParametri.Contains("=")) Then
                         'Cerco i parametri per risalire all'ID
                         Dim lParametriStampante() As String = lParametri.Split(";")
                         Dim lNome As String = ""

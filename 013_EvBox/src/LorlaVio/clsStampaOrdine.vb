@@ -1026,8 +1026,8 @@ Public Class clsStampaOrdine
                     ' Parametri is a list of NAME=VALUE entries separated by ";". The object is
                     ' created when the COM entry is read, so COM must come before BAUDRATE,
                     ' PARITY, DATABITS and STOPBITS; an entry read before it finds oPrinterFiscale
-                    ' still Nothing. A string without ";" is not parsed at all.
-                    If strParametri.Contains(";") Then
+                    ' still Nothing. A string without "=" is not parsed at all.
+                    If strParametri.Contains("=") Then
                         Dim s() As String = strParametri.Split(CChar(";"))
                         Dim strTmpNomePropriet As String = ""
                         Dim strTmpValorePropriet As String = ""
