@@ -421,10 +421,10 @@ Public Module mdlPrintDef
                         Dim nDataBits As Integer = 8
                         Dim nStopBits As StopBits = System.IO.Ports.StopBits.One
 
-                        ' Tokens are read only when Parametri holds at least one ";". A single
-                        ' setting such as "COM=3" skips the loop, and the driver is then built
+                        ' Tokens are read only when Parametri holds at least one "=", so a single
+                        ' setting such as "COM=3" is read too. Otherwise the driver is built
                         ' below with 9600 baud, no parity, 8 data bits and one stop bit.
-                        If Parametri.Contains(";") = True Then
+                        If Parametri.Contains("=") = True Then
                             'entro nella stampante seriale o di rete
                             'PARAMETRI
                             '	- COM=1					numero della COM
@@ -461,8 +461,7 @@ Public Module mdlPrintDef
                                             ' The driver is created when the COM token is read.
                                             ' The BAUDRATE, PARITY, DATABITS and STOPBITS cases
                                             ' write straight to that driver, so those keys depend
-                                            ' on COM appearing earlier in the string. "EPSON FP
-                                            ' TCP" has no case here.
+                                            ' on COM appearing earlier in the string.
                                             If oStandardPrinter.Modello = "CUSTOM KUBE F" Then
                                                 'CustomKubeFiscale -- clsCustomKubeFiscale
                                                 oDispositivoStampa = New clsCustomKubeFiscale(Connection, oStandardPrinter.IdPrint)
@@ -481,6 +480,8 @@ Public Module mdlPrintDef
                                                 oDispositivoStampa = New clsPrinterFiscaleVideo(Connection, oStandardPrinter.IdPrint)
                                             ElseIf oStandardPrinter.Modello = "DUMMY FISCALE" Then
                                                 oDispositivoStampa = New clsDummyPrinterFiscale(Connection, oStandardPrinter.IdPrint)
+                                            ElseIf oStandardPrinter.Modello = "EPSON FP TCP" Then
+                                                oDispositivoStampa = New clsEpsonTCP(Connection, oStandardPrinter.IdPrint)
                                             End If
 
                                             ' Accepts "COM3", "com3" or "3": the value is
@@ -548,7 +549,7 @@ Public Module mdlPrintDef
                         End If
 
                         ' Reached when no COM token created a driver, which includes every
-                        ' Parametri without ";" and every "EPSON FP TCP" record. Here the serial
+                        ' Parametri without "=". Here the serial
                         ' values gathered above, or their defaults, are applied together. When the
                         ' loop built the driver, only the keys present in the string were
                         ' assigned, and the rest keep the driver's own defaults.
@@ -684,7 +685,7 @@ Public Module mdlPrintDef
                     Dim nBaudRate As Integer = 0
                     Dim nParity As Parity = Parity.None
                     Dim nDataBits As Integer = 0
-                    Dim nStopBits As StopBits = System.IO.Ports.StopBits.None
+                    Dim nStopBits As StopBits = System.IO.Ports.StopBits.One
 
                     For Each cToken In Tokens
                         If cToken.Contains("=") = True Then
@@ -701,9 +702,9 @@ Public Module mdlPrintDef
                                     nBaudRate = Val(cValueToken)
                                 Case "PARITY"
 
-                                    ' Parity and stop bits are matched only by exact enum name,
-                                    ' such as "Odd" or "OnePointFive". Digits are not accepted
-                                    ' here, and an unknown value keeps None.
+                                    ' Parity is matched only by exact enum name, such as "Odd";
+                                    ' digits are not accepted and an unknown value keeps None.
+                                    ' Stop bits also take the digit and otherwise keep One.
                                     For Each _Parity As Parity In System.Enum.GetValues(GetType(Parity))
                                         If _Parity.ToString = cValueToken Then
                                             nParity = _Parity
@@ -714,7 +715,7 @@ Public Module mdlPrintDef
                                     nDataBits = Val(cValueToken)
                                 Case "STOPBITS"
                                     For Each _StopBits As StopBits In System.Enum.GetValues(GetType(StopBits))
-                                        If _StopBits.ToString = cValueToken Then
+                                        If _StopBits.ToString = cValueToken OrElse CInt(_StopBits).ToString = cValueToken Then
                                             nStopBits = _StopBits
                                             Exit For
                                         End If

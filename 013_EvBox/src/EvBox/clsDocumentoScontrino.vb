@@ -28,6 +28,7 @@ Public Class clsDocumentoScontrino
         ResetScontrino()
         Me.Connection = Connection
         Me.IdDoc = IdDoc
+        InitScontrino()
     End Sub
 
 
@@ -43,6 +44,7 @@ Public Class clsDocumentoScontrino
         ResetScontrino()
         Me.Connection = Connection
         Me.IdDoc = IdDoc
+        InitScontrino()
     End Sub
 
     Private Sub ResetScontrino()
@@ -64,6 +66,7 @@ Public Class clsDocumentoScontrino
             End If
             rs.Close()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -295,11 +295,11 @@ Partial Public Class frmBoxBar
         End Get
         Set(ByVal Value As Boolean)
             lCanOpenFormOrdini = Value
-            btnOrdini.Visible = lCanChangeOperatore
+            btnOrdini.Visible = lCanOpenFormOrdini
             pnlMove.BringToFront()
             ' Orders stay disabled until both the image and node loading threads of the keyboard
             ' have ended.
-            SetOrdiniEnabled(lCanChangeOperatore And _
+            SetOrdiniEnabled(lCanOpenFormOrdini And _
                              Me.usrTastieraBox.ThreadLoadingImagesTastieraEnded AndAlso _
                              Me.usrTastieraBox.ThreadLoadingNodesTastieraEnded)
         End Set
@@ -388,9 +388,9 @@ Partial Public Class frmBoxBar
                                                oClientPc.ProprietaGenerali.GetProprieta("TASTIERABOX_SCROLLTOUCH_ENABLED", "DISABILITATO")) = "ABILITATO"
 
             'Valore del PC associato proprieta` TOLLERANZA_TOUCH (tastiera box)
-            Me.usrTastieraBox.TouchTollerance = _
-                                    CSng(oClientPc.GetProprieta("TOLLERANZA_TOUCH", _
-                                               oClientPc.ProprietaGenerali.GetProprieta("TOLLERANZA_TOUCH", "0")))
+            Dim cTollTouch As String = oClientPc.GetProprieta("TOLLERANZA_TOUCH", _
+                                               oClientPc.ProprietaGenerali.GetProprieta("TOLLERANZA_TOUCH", "0"))
+            Me.usrTastieraBox.TouchTollerance = If(IsNumeric(cTollTouch), CSng(cTollTouch), 0)
 
             RemoveHandler oTrack.NodeAdded, AddressOf CaptureLoaderNodeAdded
             oTrack.Dispose()

@@ -463,7 +463,7 @@ Public Class frmMenuFunzioniRicFat
                 Dim nBaudRate As Integer = 0
                 Dim oParity As Parity = Parity.None
                 Dim nDataBits As Integer = 0
-                Dim oStopBits As StopBits = StopBits.None
+                Dim oStopBits As StopBits = StopBits.One
 
                 For Each sCur In sTmp
                     If sCur.Contains("=") Then
@@ -476,7 +476,7 @@ Public Class frmMenuFunzioniRicFat
                         Select Case sVar
                             Case "COM"
                                 ' "COM=COM3" gives port 3. Val makes a non-numeric value 0.
-                                nComPort = Val(sVal.Replace("COM", ""))
+                                nComPort = Val(sVal.ToUpper.Replace("COM", ""))
                             Case "BAUDRATE"
                                 nBaudRate = Val(sVal)
                             Case "PARITY"
@@ -493,7 +493,7 @@ Public Class frmMenuFunzioniRicFat
                                 nDataBits = Val(sVal)
                             Case "STOPBITS"
                                 For Each oStopBitCur As StopBits In [Enum].GetValues(GetType(StopBits))
-                                    If oStopBitCur.ToString() = sVal Then
+                                    If oStopBitCur.ToString() = sVal OrElse CInt(oStopBitCur).ToString = sVal Then
                                         oStopBits = oStopBitCur
                                         Exit For
                                     End If
@@ -559,6 +559,7 @@ Public Class frmMenuFunzioniRicFat
             ' Answering No ends the routine with False before anything is printed, and the caller
             ' rolls back.
             bError = BoxMsgBox.Message("Carta quasi finita, proseguire comunque ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes
+            If Not bError Then oStmp.Close()
             bClose = True
         End If
 
@@ -568,6 +569,7 @@ Public Class frmMenuFunzioniRicFat
             bError = oStmp.ErrorMessage.Trim() = ""
             If Not bError Then
                 BoxMsgBox.Message(oStmp.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+                oStmp.Close()
             End If
         End If
 
@@ -823,6 +825,7 @@ Public Class frmMenuFunzioniRicFat
 
                             'far partire la carta dopo fine vecchio stampato
                             oStmp.AvanzaPagina()
+                            PrimoTavoloStampato = False
 
                             For Each oTavoloCur As DictionaryEntry In sTavoli
                                 ' Every page from the chosen one to the last is resent, not just
@@ -830,9 +833,8 @@ Public Class frmMenuFunzioniRicFat
                                 If oTavoloCur.Key >= nPagRistampa Then
                                     For Each oCur As DictionaryEntry In oTavoloCur.Value
                                         Dim sTmp As String = oCur.Value
-                                        ' PrimoTavoloStampato is not reset before a reprint. If
-                                        ' the first pass already printed a "Tav:" line in bold,
-                                        ' the reprinted pages carry no bold line.
+                                        ' PrimoTavoloStampato is reset before a reprint, so the
+                                        ' first reprinted "Tav:" line is bold as on the first pass.
                                         If Not PrimoTavoloStampato AndAlso sTmp.StartsWith("Tav:") Then
                                             PrimoTavoloStampato = True
                                             oStmp.FontBoldEnable()
@@ -916,6 +918,8 @@ Public Class frmMenuFunzioniRicFat
                 BoxMsgBox.Message(oStmp.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             End If
         End If
+
+        If Not bError AndAlso oStmp IsNot Nothing AndAlso oStmp.ComPort.IsOpen Then oStmp.Close()
 
         If bError Then
 
@@ -1132,6 +1136,7 @@ Public Class frmMenuFunzioniRicFat
 
                                 'far partire la carta dopo fine vecchio stampato
                                 oStmp.AvanzaPagina()
+                                PrimoTavoloStampato = False
 
                                 For Each oTavoloCur As DictionaryEntry In sTavoli
                                     If oTavoloCur.Key >= nPagRistampa Then
@@ -1204,6 +1209,8 @@ Public Class frmMenuFunzioniRicFat
                 BoxMsgBox.Message(oStmp.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             End If
         End If
+
+        If Not bError AndAlso oStmp IsNot Nothing AndAlso oStmp.ComPort.IsOpen Then oStmp.Close()
 
         If bError Then
 
@@ -1415,7 +1422,7 @@ Public Class frmMenuFunzioniRicFat
                 Dim nBaudRate As Integer = 0
                 Dim oParity As Parity = Parity.None
                 Dim nDataBits As Integer = 0
-                Dim oStopBits As StopBits = StopBits.None
+                Dim oStopBits As StopBits = StopBits.One
 
                 For Each sCur In sTmp
                     If sCur.Contains("=") Then
@@ -1427,7 +1434,7 @@ Public Class frmMenuFunzioniRicFat
 
                         Select Case sVar
                             Case "COM"
-                                nComPort = Val(sVal.Replace("COM", ""))
+                                nComPort = Val(sVal.ToUpper.Replace("COM", ""))
                             Case "BAUDRATE"
                                 nBaudRate = Val(sVal)
                             Case "PARITY"
@@ -1441,7 +1448,7 @@ Public Class frmMenuFunzioniRicFat
                                 nDataBits = Val(sVal)
                             Case "STOPBITS"
                                 For Each oStopBitCur As StopBits In [Enum].GetValues(GetType(StopBits))
-                                    If oStopBitCur.ToString() = sVal Then
+                                    If oStopBitCur.ToString() = sVal OrElse CInt(oStopBitCur).ToString = sVal Then
                                         oStopBits = oStopBitCur
                                         Exit For
                                     End If
@@ -1509,6 +1516,8 @@ Public Class frmMenuFunzioniRicFat
                 BoxMsgBox.Message(oStmp.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             End If
         End If
+
+        If Not bError AndAlso oStmp IsNot Nothing AndAlso oStmp.ComPort.IsOpen Then oStmp.Close()
 
         If bError Then
 

@@ -99,16 +99,16 @@ Partial Public Class frmRicevutaFattura
                 Dim lBAUDRATE As Integer = 0
                 Dim lPARITY As System.IO.Ports.Parity = Parity.None
                 Dim lDATABITS As Integer = 0
-                Dim lSTOPBITS As System.IO.Ports.StopBits = StopBits.None
+                Dim lSTOPBITS As System.IO.Ports.StopBits = StopBits.One
                 For Each lRiga In lParametri
                     If (lRiga.Contains("=")) Then
                         Dim lParametriConnessione() As String = lRiga.Split("=")
                         lNome = lParametriConnessione(0)
                         lValore = lParametriConnessione(1)
                         If (lNome = "COM") Then
-                            ' "COM3" becomes 3. The replace is case-sensitive, so "com3" gives
-                            ' Val("com3") = 0.
-                            lCOM = Val(lValore.Replace("COM", ""))
+                            ' "COM3" becomes 3. The value is uppercased first, so "com3" also
+                            ' gives 3.
+                            lCOM = Val(lValore.ToUpper.Replace("COM", ""))
                         ElseIf (lNome = "BAUDRATE") Then
                             lBAUDRATE = Val(lValore)
                         ElseIf (lNome = "PARITY") Then
@@ -123,10 +123,10 @@ Partial Public Class frmRicevutaFattura
                         ElseIf (lNome = "DATABITS") Then
                             lDATABITS = Val(lValore)
                         ElseIf (lNome = "STOPBITS") Then
-                            ' Only the exact enum name matches, such as "One". If nothing matches,
-                            ' the value stays StopBits.None.
+                            ' The exact enum name or its number matches, such as "One" or "1". If
+                            ' nothing matches, the value stays StopBits.One.
                             For Each sSB As System.IO.Ports.StopBits In [Enum].GetValues(GetType(System.IO.Ports.StopBits))
-                                If (sSB.ToString() = lValore) Then
+                                If (sSB.ToString() = lValore OrElse CInt(sSB).ToString = lValore) Then
                                     lSTOPBITS = sSB
                                     Exit For
                                 End If
@@ -169,7 +169,7 @@ Partial Public Class frmRicevutaFattura
                     Dim nDataBits As Integer = 8
                     Dim nStopBits As System.IO.Ports.StopBits = StopBits.One
 
-                    If (lParametri.Contains(";")) Then
+                    If (lParametri.Contains("=")) Then
                         'Cerco i parametri per risalire all'ID
                         Dim lParametriStampante() As String = lParametri.Split(";")
                         Dim lNome As String = ""

@@ -59,6 +59,7 @@ Namespace EvBox
                 ' printer.
                 If oPrinterKube.ControlloQuasiFineCarta Then
                     bContinue = (ClassiInterfaccia.BoxMsgBox.Message("Carta quasi finita, proseguire comunque ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, System.Drawing.ContentAlignment.MiddleCenter) = MsgBoxResult.Yes)
+                    If Not bContinue Then oPrinterKube.Close()
                     bStampaEseguita = True
                 End If
             End If
@@ -69,6 +70,7 @@ Namespace EvBox
                 bContinue = (oPrinterKube.ErrorMessage.Trim = "")
                 If Not bContinue Then
                     ClassiInterfaccia.BoxMsgBox.Message(oPrinterKube.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+                    oPrinterKube.Close()
                 End If
             End If
 
@@ -342,6 +344,7 @@ Namespace EvBox
                                 If nNumPaginaDaRistampare >= 1 And nNumPaginaDaRistampare <= oListPagine.Count Then
                                     ' The paper is advanced before the reprint.
                                     oPrinterKube.AvanzaPagina()
+                                    bTavoloStampato = False
                                     'ristampo solo dalla pagina indicata in poi
                                     For Each oEntry As Collections.DictionaryEntry In oListPagine
                                         ' The chosen page and all later pages are resent with the
@@ -352,8 +355,8 @@ Namespace EvBox
                                             For Each oEntryComando As Collections.DictionaryEntry In oListComandiPagina
                                                 Dim sCmd As String = oEntryComando.Value.ToString()
 
-                                                ' The flag is still set from the first pass, so a
-                                                ' reprinted table line is sent without bold.
+                                                ' The flag is reset before the reprint, so the first
+                                                ' reprinted table line is bold as on the first pass.
                                                 If Not bTavoloStampato AndAlso sCmd.StartsWith("Tav:") Then
                                                     bTavoloStampato = True
                                                     oPrinterKube.FontBoldEnable()

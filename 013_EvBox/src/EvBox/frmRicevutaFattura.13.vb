@@ -66,6 +66,8 @@ Partial Public Class frmRicevutaFattura
             End If
         End If
 
+        If Not Risultato AndAlso oEpson IsNot Nothing AndAlso oEpson.ComPort.IsOpen Then oEpson.Close()
+
         If Risultato Then
 
             Dim voDupl As Boolean = True
@@ -347,7 +349,7 @@ Partial Public Class frmRicevutaFattura
                 Dim baudrate As Integer = 0
                 Dim parity As Parity = Parity.None
                 Dim databit As Integer = 0
-                Dim stopbit As StopBits = StopBits.None
+                Dim stopbit As StopBits = StopBits.One
 
                 For Each par In Elems
 
@@ -363,13 +365,13 @@ Partial Public Class frmRicevutaFattura
                         Select Case Campo
                             Case "COM"
                                 ' "COM3" becomes port number 3.
-                                com = Val(Valore.Replace("COM", ""))
+                                com = Val(Valore.ToUpper.Replace("COM", ""))
                             Case "BAUDRATE"
                                 baudrate = Val(Valore)
                             Case "PARITY"
 
-                                ' Parity and stop bits must match an enum name exactly, including
-                                ' case. Otherwise they stay at None.
+                                ' Parity must match an enum name exactly, including case. Otherwise
+                                ' it stays at None; stop bits also take the number and default to One.
                                 For Each p As Parity In [Enum].GetValues(GetType(Parity))
                                     If p.ToString = Valore Then
                                         parity = p
@@ -381,7 +383,7 @@ Partial Public Class frmRicevutaFattura
                                 databit = Val(Valore)
                             Case "STOPBITS"
                                 For Each s As StopBits In [Enum].GetValues(GetType(StopBits))
-                                    If s.ToString = Valore Then
+                                    If s.ToString = Valore OrElse CInt(s).ToString = Valore Then
                                         stopbit = s
                                         Exit For
                                     End If

@@ -526,6 +526,7 @@ Public Class clsStampaOrdine
                 ClassiInterfaccia.BoxMsgBox.Message(oPrinter.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             End If
         End If
+        If Not StampaOrdine_CustomKubeSeriale AndAlso oPrinter IsNot Nothing AndAlso oPrinter.ComPort.IsOpen Then oPrinter.Close()
 
         If StampaOrdine_CustomKubeSeriale Then
             oPrinter.Sound()
@@ -727,6 +728,7 @@ Public Class clsStampaOrdine
                 ClassiInterfaccia.BoxMsgBox.Message(oPrinter.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             End If
         End If
+        If Not StampaOrdine_EpsonSerialeImpatto AndAlso oPrinter IsNot Nothing AndAlso oPrinter.ComPort.IsOpen Then oPrinter.Close()
         If StampaOrdine_EpsonSerialeImpatto Then
             Dim nLen As Long = 33
             Dim TotAddizioni As Decimal = 0
@@ -1024,8 +1026,8 @@ Public Class clsStampaOrdine
                     ' Parametri is a list of NAME=VALUE entries separated by ";". The object is
                     ' created when the COM entry is read, so COM must come before BAUDRATE,
                     ' PARITY, DATABITS and STOPBITS; an entry read before it finds oPrinterFiscale
-                    ' still Nothing. A string without ";" is not parsed at all.
-                    If strParametri.Contains(";") Then
+                    ' still Nothing. A string without "=" is not parsed at all.
+                    If strParametri.Contains("=") Then
                         Dim s() As String = strParametri.Split(CChar(";"))
                         Dim strTmpNomePropriet As String = ""
                         Dim strTmpValorePropriet As String = ""
@@ -2440,6 +2442,7 @@ Public Class clsStampaOrdine
         oProgress.Value = 3
         If StampaOrdine_CustomKubeRete And lAbilitaStampanteSeSpenta AndAlso oPrinter.ControlloQuasiFineCarta Then
             StampaOrdine_CustomKubeRete = ClassiInterfaccia.BoxMsgBox.Message("Carta quasi finita, proseguire comunque ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes
+            If Not StampaOrdine_CustomKubeRete Then oPrinter.Close()
         End If
         If StampaOrdine_CustomKubeRete Then
             oPrinter.Sound()
@@ -2924,7 +2927,7 @@ Public Class clsStampaOrdine
                 Dim nBaudRate As Integer = 0
                 Dim nParityNumero As System.IO.Ports.Parity = System.IO.Ports.Parity.None
                 Dim nDataBits As Integer = 0
-                Dim nStopBits As System.IO.Ports.StopBits = IO.Ports.StopBits.None
+                Dim nStopBits As System.IO.Ports.StopBits = IO.Ports.StopBits.One
                 For Each strTmp In s
                     If strTmp.Contains("=") Then
                         Dim sTmp() As String = strTmp.Split(CChar("="))
@@ -2933,9 +2936,9 @@ Public Class clsStampaOrdine
                         Select Case strTmpNomePropriet
                             Case "COM"
                                 ' Val reads leading digits, so "COM4" gives 4 and text with no
-                                ' leading number gives 0. The COM prefix is removed only when
-                                ' written in upper case, so "com4" gives 0.
-                                Porta = Math.Round(Val(strTmpValorePropriet.Replace("COM", "")))
+                                ' leading number gives 0. The value is uppercased first, so
+                                ' "com4" also gives 4.
+                                Porta = Math.Round(Val(strTmpValorePropriet.ToUpper.Replace("COM", "")))
                             Case "BAUDRATE"
                                 nBaudRate = Math.Round(Val(strTmpValorePropriet))
                             Case "PARITY"
@@ -2951,7 +2954,7 @@ Public Class clsStampaOrdine
                                 nDataBits = Math.Round(Val(strTmpValorePropriet))
                             Case "STOPBITS"
                                 For Each stpbits As System.IO.Ports.StopBits In [Enum].GetValues(GetType(System.IO.Ports.StopBits))
-                                    If stpbits.ToString = strTmpValorePropriet Then
+                                    If stpbits.ToString = strTmpValorePropriet OrElse CInt(stpbits).ToString = strTmpValorePropriet Then
                                         nStopBits = stpbits
                                         Exit For
                                     End If
@@ -2981,7 +2984,7 @@ Public Class clsStampaOrdine
                 Dim nBaudRate As Integer = 0
                 Dim nParityNumero As System.IO.Ports.Parity = System.IO.Ports.Parity.None
                 Dim nDataBits As Integer = 0
-                Dim nStopBits As System.IO.Ports.StopBits = IO.Ports.StopBits.None
+                Dim nStopBits As System.IO.Ports.StopBits = IO.Ports.StopBits.One
                 For Each strTmp In s
                     If strTmp.Contains("=") Then
                         Dim sTmp() As String = strTmp.Split(CChar("="))
@@ -2989,7 +2992,7 @@ Public Class clsStampaOrdine
                         strTmpValorePropriet = sTmp(1)
                         Select Case strTmpNomePropriet
                             Case "COM"
-                                Porta = Math.Round(Val(strTmpValorePropriet.Replace("COM", "")))
+                                Porta = Math.Round(Val(strTmpValorePropriet.ToUpper.Replace("COM", "")))
                             Case "BAUDRATE"
                                 nBaudRate = Math.Round(Val(strTmpValorePropriet))
                             Case "PARITY"
@@ -3003,7 +3006,7 @@ Public Class clsStampaOrdine
                                 nDataBits = Math.Round(Val(strTmpValorePropriet))
                             Case "STOPBITS"
                                 For Each stpbits As System.IO.Ports.StopBits In [Enum].GetValues(GetType(System.IO.Ports.StopBits))
-                                    If stpbits.ToString = strTmpValorePropriet Then
+                                    If stpbits.ToString = strTmpValorePropriet OrElse CInt(stpbits).ToString = strTmpValorePropriet Then
                                         nStopBits = stpbits
                                         Exit For
                                     End If

@@ -283,4 +283,47 @@ Public Class TillFatturazioneTests
         Assert.Equal("", Quote(oConn, nIdOrdine))
         oConn.Close()
     End Sub
+
+    ''' <summary>A discount on the order's row: of the bill of 5.00 with 1.00 off its row, 4.00 is to be paid, as the
+    ''' receipt issued bills it.</summary>
+    <Fact>
+    Public Sub ABillAsksTheOrderRowsDiscountedAmount()
+        Dim oConn = Db009.OpenChecked()
+        Dim oPc = Postazione(oConn)
+        Dim nIdOrdine = Ordine(oConn, 2)
+        oConn.ExecuteNonQuery("update VENDITE set VAL_SCONTO = 1 where IDDOC = :pID", New clsParameters(":pID", nIdOrdine), True)
+        Dim receipts As New List(Of String), msgs As New List(Of String)
+        Dim nDaSaldare As Decimal = -1
+        Assert.True(Conto(oConn, oPc, Sub(f)
+                                          nDaSaldare = CDec(Field(f, "nTotaleDaSaldare"))
+                                          TillTablesTests.Btn(f, "btnEMETTI").PerformClick()
+                                      End Sub, receipts, msgs))
+        Assert.Equal(4D, nDaSaldare)
+        Assert.Equal(1, receipts.Count)
+        oConn.Close()
+    End Sub
+
+    ''' <summary>Scalar bill: the first row holds the whole bill of 5.00 (made a receipt), and a type ticked on the empty
+    ''' trailing row after it (nothing left to pay) adds no second document: one receipt of 5.00 is issued.</summary>
+    <Fact>
+    Public Sub ATypeOnTheEmptyTrailingRowOfAScalarBillIssuesNothing()
+        Dim oConn = Db009.OpenChecked()
+        Dim oPc = Postazione(oConn)
+        Dim nIdOrdine = Ordine(oConn, 2)
+        Dim receipts As New List(Of String), msgs As New List(Of String)
+        TillTablesTests.WhenShown(Of EvBox.frmRicevutaFatturaContoScalare)(
+            Sub(f)
+                Find(Of ClassiInterfaccia.clsBoxCheckBox)(Righe(f)(0), Function(c) c.Tag.ToString = "S").PerformClick()
+                Find(Of ClassiInterfaccia.clsBoxCheckBox)(Righe(f)(1), Function(c) c.Tag.ToString = "R").PerformClick()
+                TillTablesTests.Btn(f, "btnOK").PerformClick()
+            End Sub, Function(f) Righe(f).Count = 2)
+        Assert.True(Conto(oConn, oPc, Sub(f)
+                                          TillTablesTests.Btn(f, "btnFunctionRICEVUTA").PerformClick()
+                                          TillTablesTests.Btn(f, "btnContoScalare").PerformClick()
+                                      End Sub, receipts, msgs))
+        Assert.Empty(msgs)
+        Assert.Equal(1, receipts.Count)
+        Assert.Equal("10:5.00", Quote(oConn, nIdOrdine))
+        oConn.Close()
+    End Sub
 End Class

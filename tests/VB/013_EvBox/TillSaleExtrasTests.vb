@@ -190,4 +190,178 @@ Public Class TillSaleExtrasTests
         oConn.Close()
     End Sub
 
+    ''' <summary>The same variant sale with a touch tolerance on the workstation that is not a number (TOLLERANZA_TOUCH 'X'):
+    ''' the till opens its keyboard, and the key still opens the variant dialog and adds the article with its variant.</summary>
+    <Fact>
+    Public Sub VariantSaleWithNonNumericTouchTolerance()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        Exec(oConn, pc, "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'TOLLERANZA_TOUCH'",
+             "insert into POSTAZIONI_PROPRIETA (IDPOSTAZIONE, PROPRIETA, VALORE) values (:pID, 'TOLLERANZA_TOUCH', 'X')")
+        Try
+            VariantChosenInDialogIsAddedAsSubRow()
+        Finally
+            Exec(oConn, pc, "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'TOLLERANZA_TOUCH'")
+            oConn.Close()
+        End Try
+    End Sub
+
+    ''' <summary>An employee discount left blank in the general properties (PERC_SCONTO_DIPENDENTI with no value) counts
+    ''' as none: SCONTO still opens the discount dialog of the workstation's PERC_MAX_SCONTO_DOCUMENTO 20.</summary>
+    <Fact>
+    Public Sub BlankEmployeeDiscountStillOpensTheDiscountDialog()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        Exec(oConn, pc, "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'PERC_MAX_SCONTO_DOCUMENTO'",
+             "insert into POSTAZIONI_PROPRIETA (IDPOSTAZIONE, PROPRIETA, VALORE) values (:pID, 'PERC_MAX_SCONTO_DOCUMENTO', '20')",
+             "delete from PROPRIETA_GENERALI where PROPRIETA = 'PERC_SCONTO_DIPENDENTI'",
+             "insert into PROPRIETA_GENERALI (PROPRIETA, VALORE) values ('PERC_SCONTO_DIPENDENTI', NULL)")
+        Dim msgs As New List(Of String)
+        Dim lShown As Boolean = False
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs)
+        Dim tmrM = OnForm("frmBoxMenu", Sub(d) Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(d, Function(b) b.Text = "Sconto Libero").PerformClick())
+        Dim tmrS = OnForm("frmSconto", Sub(d)
+                                           lShown = True
+                                           Ui012.Invoke(Ui012.Find(Of EvBox.clsNumberButtonSconto)(d, Function(b) "10%".Equals(b.Tag)), "OnClick", EventArgs.Empty)
+                                           Ui012.Invoke(d, "btnOK_Click", Nothing, Nothing)
+                                       End Sub)
+        Try
+            Dim f = Till013.Open(oConn, Till013.NewPc(oConn))
+            Try
+                Till013.PressArticleKey(f)
+                Ui012.Invoke(Till013.TillCtl(f, "btnSconto"), "OnClick", EventArgs.Empty)
+                Till013.Pump(3)
+                Assert.True(lShown)
+                Assert.Equal(10D, f.Documento.PercSconto)
+            Finally
+                Till013.CloseTill(f)
+            End Try
+        Finally
+            tmr.Stop() : tmrM.Stop() : tmrS.Stop()
+            Exec(oConn, pc, "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'PERC_MAX_SCONTO_DOCUMENTO'",
+                 "delete from PROPRIETA_GENERALI where PROPRIETA = 'PERC_SCONTO_DIPENDENTI'")
+        End Try
+        Assert.Empty(msgs)
+        oConn.Close()
+    End Sub
+
+    ''' <summary>The discount dialog opened again on a receipt discounted by 10% shows that 10%: confirmed untouched, the
+    ''' receipt keeps its discount.</summary>
+    <Fact>
+    Public Sub DiscountDialogReopenedKeepsTheReceiptDiscount()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        Exec(oConn, pc, "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'PERC_MAX_SCONTO_DOCUMENTO'",
+             "insert into POSTAZIONI_PROPRIETA (IDPOSTAZIONE, PROPRIETA, VALORE) values (:pID, 'PERC_MAX_SCONTO_DOCUMENTO', '20')")
+        Dim msgs As New List(Of String)
+        Dim nShown As Integer = 0
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs)
+        Dim tmrM = OnForm("frmBoxMenu", Sub(d) Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(d, Function(b) b.Text = "Sconto Libero").PerformClick())
+        Dim tmrS = OnForm("frmSconto", Sub(d)
+                                           nShown += 1
+                                           If nShown = 1 Then Ui012.Invoke(Ui012.Find(Of EvBox.clsNumberButtonSconto)(d, Function(b) "10%".Equals(b.Tag)), "OnClick", EventArgs.Empty)
+                                           Ui012.Invoke(d, "btnOK_Click", Nothing, Nothing)
+                                       End Sub)
+        Try
+            Dim f = Till013.Open(oConn, Till013.NewPc(oConn))
+            Try
+                Till013.PressArticleKey(f)
+                Ui012.Invoke(Till013.TillCtl(f, "btnSconto"), "OnClick", EventArgs.Empty)
+                Till013.Pump(3)
+                Assert.Equal(10D, f.Documento.PercSconto)
+                Ui012.Invoke(Till013.TillCtl(f, "btnSconto"), "OnClick", EventArgs.Empty)
+                Till013.Pump(3)
+                Assert.Equal(2, nShown)
+                Assert.Equal(10D, f.Documento.PercSconto)
+                Assert.Equal(2.25D, f.Documento.ImportoScontato)
+            Finally
+                Till013.CloseTill(f)
+            End Try
+        Finally
+            tmr.Stop() : tmrM.Stop() : tmrS.Stop()
+            Exec(oConn, pc, "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'PERC_MAX_SCONTO_DOCUMENTO'")
+        End Try
+        Assert.Empty(msgs)
+        oConn.Close()
+    End Sub
+
+    ''' <summary>A row whose price list allows a 100% discount: on the row's discount dialog, in amount mode, 1 . 7 then 3
+    ''' replaces the tenths, so the row is discounted by 1.30 (not 2.30).</summary>
+    <Fact>
+    Public Sub RowDiscountTypedWithTenthsReplacesTheTenths()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        Exec(oConn, pc, "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'PERC_MAX_SCONTO_DOCUMENTO'")
+        Dim msgs As New List(Of String)
+        Dim lShown As Boolean = False
+        Dim nIdListino As Long = 0
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs)
+        Dim tmrM = OnForm("frmBoxMenu", Sub(d) Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(d, Function(b) b.Text = "Sconto Libero").PerformClick())
+        Dim tmrS = OnForm("frmSconto", Sub(d)
+                                           lShown = True
+                                           Ui012.Invoke(d, "btnVal_Click", Nothing, Nothing)
+                                           For Each k In {"1", ".", "7", "3"}
+                                               Ui012.Invoke(Ui012.Find(Of EvBox.clsNumberButtonSconto)(d, Function(b) k.Equals(b.Tag)), "OnClick", EventArgs.Empty)
+                                           Next
+                                           Ui012.Invoke(d, "btnOK_Click", Nothing, Nothing)
+                                       End Sub)
+        Try
+            Dim f = Till013.Open(oConn, Till013.NewPc(oConn))
+            Try
+                Till013.PressArticleKey(f)
+                Dim oRiga As clsRigaDocumento = f.Documento.Righe(1)
+                nIdListino = CLng(Db009.Scalar(oConn, "select IDLISTINO from LISTINO where IDPREZZO = " & oRiga.Listino.IdPrezzo.ToString))
+                Exec(oConn, pc, "delete from SCONTI_LISTINO where IDLISTINO = " & nIdListino.ToString,
+                     "insert into SCONTI_LISTINO (IDLISTINO, PERC_SCONTO) values (" & nIdListino.ToString & ", 100)", "commit")
+                Ui012.Invoke(Till013.TillCtl(f, "btnSconto"), "OnClick", EventArgs.Empty)
+                Till013.Pump(3)
+                Assert.True(lShown)
+                Assert.Equal(1.3D, oRiga.ValSconto)
+            Finally
+                Till013.CloseTill(f)
+            End Try
+        Finally
+            tmr.Stop() : tmrM.Stop() : tmrS.Stop()
+            If nIdListino > 0 Then Exec(oConn, pc, "delete from SCONTI_LISTINO where IDLISTINO = " & nIdListino.ToString, "commit")
+        End Try
+        Assert.Empty(msgs)
+        oConn.Close()
+    End Sub
+
+    ''' <summary>The till's favourites (ApriPreferiti, frmPreferitiBox): after sorting them by name, touching a favourite still
+    ''' picks it, and it is sold on the receipt.</summary>
+    <Fact>
+    Public Sub FavouriteSortedByNameIsStillPickedAndSold()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        Dim msgs As New List(Of String)
+        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.OK, msgs)
+        Dim lTouched As Boolean = False
+        Dim tmr = OnForm("frmPreferitiBox", Sub(d)
+                                                If lTouched Then d.DialogResult = DialogResult.Abort : Exit Sub
+                                                lTouched = True
+                                                Ui012.Invoke(d, "btnArtOrdName_Click", d, EventArgs.Empty)
+                                                Dim b = Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(d, Function(x) x.Parent IsNot Nothing AndAlso x.Parent.Name = "pnlScrollArticolipreferiti" AndAlso CType(x.GetType.GetField("Articolo").GetValue(x), clsArticolo).IdArticolo = 9101)
+                                                b.PerformClick()
+                                            End Sub)
+        Try
+            Dim f = Till013.Open(oConn, pc)
+            Try
+                f.oThreadLoadPreferiti.Join(20000)
+                f.AddNewArticoloPreferito(9101)
+                Ui012.Invoke(f, "ApriPreferiti")
+                Till013.Pump(3)
+                Assert.True(lTouched)
+                Assert.Equal(1, f.Documento.Righe.Count)
+                Assert.Equal(9101L, CType(f.Documento.Righe(1), clsRigaDocumento).Articolo.IdArticolo)
+            Finally
+                Till013.CloseTill(f)
+            End Try
+        Finally
+            tmr.Stop() : tmrBox.Stop()
+        End Try
+        Assert.Empty(msgs)
+        oConn.Close()
+    End Sub
+
 End Class
