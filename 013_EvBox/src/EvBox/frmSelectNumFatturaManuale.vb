@@ -16,8 +16,8 @@ Public Class frmSelectNumFatturaManuale
 
         ' Add any initialization after the InitializeComponent() call.
         Me.oConnection = Connection
-        Me.NumeroFattura = nNumFattura
         nNumFatturaDefault = ClassiArticolo.ClassiArticoli.clsProgressivoDocumento.GetProgressivoDocumentoReadOnly(oConnection, 2, 0)
+        Me.NumeroFattura = nNumFattura
         'Non permetto di modificare il numero fattura, se non nel caso che si torni indietro
         lFirstPress = True
     End Sub
