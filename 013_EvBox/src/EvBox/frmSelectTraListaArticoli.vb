@@ -103,17 +103,17 @@ Public Class frmSelectTraListaArticoli
             ' 150x150 need 225000, which fits a 1000x600 area (600000) and selects the grid.
             Dim SingleSquare As Double = (iWidth * iHeight * oListaIdArticoli.Count)
 
-            If SingleSquare < FullSquare Then  ' sta su mi trovo in modalita sezionamento
+            If SingleSquare < FullSquare AndAlso Math.Floor(FullWidth / iWidth) * Math.Floor(FullHeight / iHeight) >= oListaIdArticoli.Count Then  ' sta su mi trovo in modalita sezionamento
                 Dim Incremento As Double = SingleSquare
                 ' 1 ridimmensiono per riempire lo spazio vuoto
                 If iWidth > iHeight Then
                     ' The cell becomes square on its longer side only if that still fits the total
-                    ' area.
-                    If iWidth * iWidth * oListaIdArticoli.Count < FullSquare Then
+                    ' area and the whole-cell grid.
+                    If iWidth * iWidth * oListaIdArticoli.Count < FullSquare AndAlso Math.Floor(FullWidth / iWidth) * Math.Floor(FullHeight / iWidth) >= oListaIdArticoli.Count Then
                         iHeight = iWidth
                     End If
                 Else
-                    If iHeight * iHeight * oListaIdArticoli.Count < FullSquare Then
+                    If iHeight * iHeight * oListaIdArticoli.Count < FullSquare AndAlso Math.Floor(FullWidth / iHeight) * Math.Floor(FullHeight / iHeight) >= oListaIdArticoli.Count Then
                         iWidth = iHeight
                     End If
                 End If
@@ -244,20 +244,22 @@ Public Class frmSelectTraListaArticoli
             Dim rectANormal As New Rectangle(rectExt.X + Pixel + 1, rectExt.Y + Pixel + 1, rectExt.Width - ((Pixel * 2)), rectExt.Height - ((Pixel * 2)))
             Dim MainColor As Color = Color.Gray
 
-            pevent.Graphics.DrawArc(New Pen(MainColor), rectANormal.X, rectANormal.Y, lRoundRect, lRoundRect, 180, 90)
-            pevent.Graphics.DrawLine(New Pen(MainColor), rectANormal.X + lRoundRect / 2, rectANormal.Y, rectANormal.X + rectANormal.Width - lRoundRect / 2 - 1, rectANormal.Y)
-            pevent.Graphics.DrawArc(New Pen(MainColor), rectANormal.X + rectANormal.Width - lRoundRect - 1, rectANormal.Y, lRoundRect, lRoundRect, 0, -90)
-            pevent.Graphics.DrawLine(New Pen(MainColor), rectANormal.X + rectANormal.Width - 1, rectANormal.Y + lRoundRect / 2, rectANormal.X + rectANormal.Width - 1, rectANormal.Y + rectANormal.Height - lRoundRect / 2)
-            pevent.Graphics.DrawArc(New Pen(MainColor), rectANormal.X, rectANormal.Y + rectANormal.Height - lRoundRect - 1, lRoundRect, lRoundRect, 90, 90)
-            pevent.Graphics.DrawLine(New Pen(MainColor), rectANormal.X + lRoundRect / 2, rectANormal.Y + rectANormal.Height - 1, rectANormal.X + rectANormal.Width - lRoundRect / 2 - 1, rectANormal.Y + rectANormal.Height - 1)
-            pevent.Graphics.DrawArc(New Pen(MainColor), rectANormal.X + rectANormal.Width - lRoundRect - 1, rectANormal.Y + rectANormal.Height - lRoundRect - 1, lRoundRect, lRoundRect, 0, 90)
-            pevent.Graphics.DrawLine(New Pen(MainColor), rectANormal.X, rectANormal.Y + lRoundRect / 2, rectANormal.X, rectANormal.Y + rectANormal.Height - lRoundRect / 2 - 1)
+            Using oPen As New Pen(MainColor)
+                pevent.Graphics.DrawArc(oPen, rectANormal.X, rectANormal.Y, lRoundRect, lRoundRect, 180, 90)
+                pevent.Graphics.DrawLine(oPen, rectANormal.X + lRoundRect / 2, rectANormal.Y, rectANormal.X + rectANormal.Width - lRoundRect / 2 - 1, rectANormal.Y)
+                pevent.Graphics.DrawArc(oPen, rectANormal.X + rectANormal.Width - lRoundRect - 1, rectANormal.Y, lRoundRect, lRoundRect, 0, -90)
+                pevent.Graphics.DrawLine(oPen, rectANormal.X + rectANormal.Width - 1, rectANormal.Y + lRoundRect / 2, rectANormal.X + rectANormal.Width - 1, rectANormal.Y + rectANormal.Height - lRoundRect / 2)
+                pevent.Graphics.DrawArc(oPen, rectANormal.X, rectANormal.Y + rectANormal.Height - lRoundRect - 1, lRoundRect, lRoundRect, 90, 90)
+                pevent.Graphics.DrawLine(oPen, rectANormal.X + lRoundRect / 2, rectANormal.Y + rectANormal.Height - 1, rectANormal.X + rectANormal.Width - lRoundRect / 2 - 1, rectANormal.Y + rectANormal.Height - 1)
+                pevent.Graphics.DrawArc(oPen, rectANormal.X + rectANormal.Width - lRoundRect - 1, rectANormal.Y + rectANormal.Height - lRoundRect - 1, lRoundRect, lRoundRect, 0, 90)
+                pevent.Graphics.DrawLine(oPen, rectANormal.X, rectANormal.Y + lRoundRect / 2, rectANormal.X, rectANormal.Y + rectANormal.Height - lRoundRect / 2 - 1)
+            End Using
 
             ' disegna il rettangolo interno (vettore bordo esterno)
 
             ' disegna il riempimento del rettangolo interno
 
-            Dim graspRect As New Drawing2D.GraphicsPath
+            Using graspRect As New Drawing2D.GraphicsPath
             ' Winding fill makes the overlapping pies and rectangles fill as one shape instead of
             ' cancelling where they overlap.
             graspRect.FillMode = Drawing2D.FillMode.Winding
@@ -268,7 +270,10 @@ Public Class frmSelectTraListaArticoli
             graspRect.AddRectangle(New Rectangle(rectANormal.X, rectANormal.Y + lRoundRect / 2, rectANormal.Width - 1, rectANormal.Height - lRoundRect))
             graspRect.AddRectangle(New Rectangle(rectANormal.X + lRoundRect / 2, rectANormal.Y, rectANormal.Width - lRoundRect + 1, rectANormal.Height - 1))
             graspRect.AddPie(rectANormal.X + rectANormal.Width - lRoundRect - 1, rectANormal.Y, lRoundRect, lRoundRect, 0, -90)
-            pevent.Graphics.FillPath(New SolidBrush(BackColor), graspRect)
+            Using oBrush As New SolidBrush(BackColor)
+                pevent.Graphics.FillPath(oBrush, graspRect)
+            End Using
+            End Using
 
             ' disegna il riempimento del rettangolo interno
 
@@ -365,7 +370,7 @@ Public Class frmSelectTraListaArticoli
                     Dim Str As String = Text
 
                     Dim c As Integer = 0
-                    While szW > TextRect.Width And c < Str.Length
+                    While szW > TextRect.Width And c <= Text.Length
                         Str = Text.Substring(0, Text.Length - c) & "..."
                         szFont = pevent.Graphics.MeasureString(Str, Font)
                         szW = szFont.Width
@@ -508,8 +513,12 @@ Public Class frmSelectTraListaArticoli
     Public Function CalcSize(ByVal Text As String, ByVal Image As Image) As Size
         Dim lRet As New Size(128, 128)
         Try
-            Dim oClsButtonScelta As New clsButtonScelta(Nothing, Image)
-            Dim szCol As Size = TextRenderer.MeasureText(Text, oClsButtonScelta.Font, New Size(400, 128), TextFormatFlags.Bottom)
+            Dim szCol As Size
+            Using oClsButtonScelta As New clsButtonScelta(Nothing, Image)
+                Using oFont As Font = oClsButtonScelta.Font
+                    szCol = TextRenderer.MeasureText(Text, oFont, New Size(400, 128), TextFormatFlags.Bottom)
+                End Using
+            End Using
 
             szCol.Width += 8
             Dim ViewImageSize As Size = If(Image Is Nothing, New Size(0, 0), New Size(Math.Min(Image.Width, 128), Math.Min(Image.Height, 128)))
