@@ -32,10 +32,10 @@ Public Class frmSelezioneOperatore
     Private Sub InitOperatori()
         Try
             Dim oRecordSet As IRecordSet
-            Dim sqlQuery As String = "select idoperatore, cognome, nome from operatori order by cognome, nome"
+            Dim sqlQuery As String = "select idoperatore, cognome, nome, login from operatori order by cognome, nome"
             oRecordSet = oConnection.ExecuteQuery(sqlQuery)
 
-            Dim ListOperatori As New SortedList
+            Dim ListOperatori As New System.Collections.Specialized.OrderedDictionary
             Dim nome As String
             While Not oRecordSet.EOF
                 nome = ""
@@ -51,7 +51,7 @@ Public Class frmSelezioneOperatore
                 Else
                     nome = oRecordSet.Fields("idoperatore").Value.ToString
                 End If
-                ' Keys are Integer, so buttons come out in id order, not the query's surname
+                ' Entries keep insertion order, so buttons follow the query's surname
                 ' order. A duplicate id or a non-Int32 value throws, and loading stops with only
                 ' the buttons added so far.
                 ListOperatori.Add(Integer.Parse(oRecordSet.Fields("idoperatore").Value.ToString), nome)
@@ -98,7 +98,7 @@ Public Class frmSelezioneOperatore
 
             End If
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
