@@ -147,6 +147,10 @@ Public Class frmStartApplication
             Try
                 ' This has no effect until the first paint has built the path.
                 If (Me.oPath IsNot Nothing) Then
+                    If (Me.oBrush IsNot Nothing) Then
+                        Me.oBrush.Dispose()
+                        Me.oBrush = Nothing
+                    End If
                     Me.oBrush = New System.Drawing.Drawing2D.PathGradientBrush(Me.oPath)
                     oBrush.CenterColor = Color.FromArgb(nAlphaValue, Me.ForeColor.R, Me.ForeColor.G, Me.ForeColor.B)
 
