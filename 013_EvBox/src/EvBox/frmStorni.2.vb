@@ -398,8 +398,9 @@ Partial Public Class frmStorni
                 LoadDocumento(oRSDocumenti.Fields("Iddoc").Value)
             End If
 
-        Catch
-
+        Catch ex As Exception
+            dgvDoc.DataSource = Nothing
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
         Finally
             Me.UseWaitCursor = False
             vScrollDoc.SizeView = dgvDoc.Height - dgvDoc.ColumnHeadersHeight
