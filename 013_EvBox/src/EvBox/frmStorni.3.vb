@@ -56,7 +56,7 @@ Partial Public Class frmStorni
                     lblRifNumDoc.Text = IdDoc.ToString()
                     If Not oRs.Fields("data_ins").IsNull Then
                         lblRifDatDoc.Text = Format(oRs.Fields("data_ins").Value, "dd-MM-yyyy")
-                        lblRifOraDoc.Text = Format(oRs.Fields("data_ins").Value, "hh.mm")
+                        lblRifOraDoc.Text = Format(oRs.Fields("data_ins").Value, "HH.mm")
                     End If
                     If Not oRs.Fields("perc_sconto").IsNull Then
                         nPercSconto = CType(oRs.Fields("perc_sconto").Value, Decimal)
