@@ -10,9 +10,9 @@ Partial Public Class frmStorni
 
 #Region "FiltroSerie"
     Private Sub btnCassa_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCassa.Click
-        ' While either restriction flag is set, the till filter cannot be changed and only a
+        ' While any restriction flag is set, the till filter cannot be changed and only a
         ' message is shown.
-        If lCanStornoDocumentiStessaSESSIONE Or lCanStornoDocumentiStessoOPERATORE Then
+        If lCanStornoDocumentiStessaSESSIONE Or lCanStornoDocumentiStessoOPERATORE Or lCanStornoDocumentiStessaPOSTAZIONE Then
             Dim cMessTemp As String = ""
             ' The session message is shown only when the session restriction is on and a session
             ' exists. Every other case gets the till message, including when only the operator
