@@ -210,9 +210,9 @@ Namespace EvBox
                                 oPrinterFiscale.RigaBarCode(IdDoc, 0, 4, "BRS" & oCpDoc.IdCoupon.ToString.Trim.PadLeft(10, CChar("0")), True)
 
                             End If
-                            ' CLOSE runs even when OPEN or the header failed, and its result alone
-                            ' decides whether the retry prompt is shown.
-                            bRet = oPrinterFiscale.DocNonFiscaleCLOSE(IdDoc)
+                            ' CLOSE runs even when OPEN or the header failed; the retry prompt is
+                            ' shown when any of them failed.
+                            bRet = oPrinterFiscale.DocNonFiscaleCLOSE(IdDoc) AndAlso bRet
                         Catch ex As Exception
                             ClassiInterfaccia.BoxMsgBox.Message("Errore durante la stampa del buono." & vbCrLf & ex.ToString, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
                             bRet = False
@@ -221,8 +221,10 @@ Namespace EvBox
                     Loop While (Not (bRet)) AndAlso (ClassiInterfaccia.BoxMsgBox.Message("Si sono verificati errori durante la stampa del buono.Se il buono non è uscito correttamente riprovare." & vbCrLf & "Riprovare a stampare il buono ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, ContentAlignment.MiddleCenter) <> MsgBoxResult.No)
                 End If
 
+                Return bRet
             Catch ex As Exception
-
+                ClassiInterfaccia.BoxMsgBox.Message("Errore durante l'emissione del buono." & vbCrLf & ex.ToString, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+                Return False
             End Try
         End Function
 
