@@ -62,7 +62,7 @@ Partial Public Class frmStorni
                 ' printer skip the check.
                 If nIdPrinterFiscale = 0 Then
                     bRet = EseguiControlloStampanteFiscale()
-                ElseIf nIdPrinterFiscale = oPrinterFiscale.IdPrinter Then
+                ElseIf oPrinterFiscale IsNot Nothing AndAlso nIdPrinterFiscale = oPrinterFiscale.IdPrinter Then
                     bRet = EseguiControlloStampanteFiscale()
                 Else
                     bRet = True
@@ -246,6 +246,7 @@ Partial Public Class frmStorni
                             ListReferenceData = Nothing
                         End If
                     Catch ex As Exception
+                        bRet = False
                     End Try
 
                     oMsg.Close()
@@ -356,8 +357,8 @@ Partial Public Class frmStorni
                                     Next
                                 End If
                                 ' The discount is printed once per VAT rate. An exception on one
-                                ' rate is swallowed so the other rates still print. bRet reflects
-                                ' only the last rate that did not throw.
+                                ' rate is swallowed so the other rates still print. A rate the
+                                ' printer rejects stops the loop and leaves bRet False.
                                 If bRet AndAlso (oNtc.PercSconto > 0) Then
                                     Dim objLstRiepIVA As SortedList = oNtc.GetTotaliIVA(Connection)
                                     Dim Ent As DictionaryEntry
@@ -367,6 +368,7 @@ Partial Public Class frmStorni
                                             RigaIva = CType(Ent.Value, clsRigaRiepilogoIvaDocumento)
 
                                             bRet = oPrinterFiscale.RigaScontoRepartoFiscale(oNtc.IdDoc, 0, RigaIva.Iva.Reparto, "Sconto " & oNtc.PercSconto.ToString.Trim & "% su " & Format(RigaIva.TotaleImportoPerAliquota, "#,##0.00"), RigaIva.ValScontoImporto)
+                                            If Not bRet Then Exit For
                                         Catch ex As Exception
                                         End Try
                                     Next
@@ -510,7 +512,7 @@ Partial Public Class frmStorni
                 End If
                 ' Both fiscal-printer branches leave the Try, so this branch runs only when the
                 ' document is routed to a different printer.
-                If bRet AndAlso nIdPrinterFiscale > 0 AndAlso nIdPrinterFiscale <> oPrinterFiscale.IdPrinter Then
+                If bRet AndAlso nIdPrinterFiscale > 0 AndAlso (oPrinterFiscale Is Nothing OrElse nIdPrinterFiscale <> oPrinterFiscale.IdPrinter) Then
                     'STAMPA SU A4 LASSER
                     nValoreStornato = oNtc.ImportoScontato
                     If oNtc.SplitPayment Then nValoreStornato = oNtc.TotaleImponibileScontato
