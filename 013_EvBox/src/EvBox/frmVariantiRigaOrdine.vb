@@ -78,12 +78,14 @@ Public Class frmVariantiRigaOrdine
 
             Dim BrushBackTotals2 As New Drawing.Drawing2D.LinearGradientBrush(New Drawing.Rectangle(0, 0, Me.Width, Me.Height / 2), Color1Totals, Color2Totals, Drawing.Drawing2D.LinearGradientMode.Vertical)
             pevent.Graphics.FillRectangle(BrushBackTotals2, New Drawing.Rectangle(0, 0, Me.Width, Me.Height / 2))
+            BrushBackTotals2.Dispose()
 
             Color1Totals = Drawing.Color.FromArgb(140, 10, 10, 10) ' Grigio da Settare nelle Proprietà
             Color2Totals = Drawing.Color.FromArgb(140, 2, 2, 2) ' Grigio da Settare nelle Proprietà
 
             BrushBackTotals2 = New Drawing.Drawing2D.LinearGradientBrush(New Drawing.Rectangle(0, 0, Me.Width, Me.Height / 2), Color1Totals, Color2Totals, Drawing.Drawing2D.LinearGradientMode.Vertical)
             pevent.Graphics.FillRectangle(BrushBackTotals2, New Drawing.Rectangle(0, Me.Height / 2, Me.Width, Me.Height / 2))
+            BrushBackTotals2.Dispose()
 
             Dim DimString As New Drawing.Size
             DimString = pevent.Graphics.MeasureString(Me.Text, Me.Font, New Drawing.SizeF(Me.ClientSize.Width, Me.ClientSize.Height)).ToSize
@@ -473,6 +475,8 @@ Public Class frmVariantiRigaOrdine
                 pnlDEL_TARGET.Controls.Remove(oBtn)
             End If
         End If
+        ' Released after the click that removed it has finished its own handling.
+        Me.BeginInvoke(New MethodInvoker(AddressOf oBtn.Dispose))
     End Sub
 
     Private Sub AddHandlerButtonVariante(ByVal oButton As Windows.Forms.Control)
