@@ -57,7 +57,9 @@ Public Class frmVariantiRigaVendita
                         Dim rect As New Rectangle(CInt(Me.ClientRectangle.Width / 4), CInt((Me.ClientRectangle.Height - 30) / 2), CInt(Me.ClientRectangle.Width / 2), 30)
                         ' The fill width is proportional: 3 of 6 on a 389 px bar gives 194 px.
                         Dim rectp As New Rectangle(rect.Location, New Size(CInt(rect.Width * nCount / nMaxCount), rect.Height))
-                        e.Graphics.FillRectangle(New SolidBrush(Me.BackColor), rect)
+                        Using oBackBrush As New SolidBrush(Me.BackColor)
+                            e.Graphics.FillRectangle(oBackBrush, rect)
+                        End Using
                         e.Graphics.FillRectangle(Brushes.Green, rectp)
                         e.Graphics.DrawRectangle(Pens.Gray, rect)
                     End If
@@ -198,7 +200,12 @@ Public Class frmVariantiRigaVendita
         For Each oButtonVarianti As clsButtonVariantiRigaVendita In pnlMenuVarianti.Controls
             RemoveHandlerCheckBoxVariante(oButtonVarianti)
         Next
+        Dim oOldButtons(pnlMenuVarianti.Controls.Count - 1) As Control
+        pnlMenuVarianti.Controls.CopyTo(oOldButtons, 0)
         pnlMenuVarianti.Controls.Clear()
+        For Each oOldButton As Control In oOldButtons
+            oOldButton.Dispose()
+        Next
     End Sub
     Private Property Loading()
         Get
@@ -581,7 +588,9 @@ Public Class frmVariantiRigaVendita
         If pnlMenuVarianti.Controls.Count = 0 Then
             Try
                 If lLoading Then
-                    TextRenderer.DrawText(e.Graphics, "Caricamento...", New Font("Tahoma", 10, FontStyle.Bold), e.ClipRectangle, Color.Black, Color.WhiteSmoke, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
+                    Using oLoadingFont As New Font("Tahoma", 10, FontStyle.Bold)
+                        TextRenderer.DrawText(e.Graphics, "Caricamento...", oLoadingFont, e.ClipRectangle, Color.Black, Color.WhiteSmoke, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
+                    End Using
                 End If
             Catch ex As Exception
 
