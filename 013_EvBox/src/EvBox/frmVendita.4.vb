@@ -130,6 +130,7 @@ Partial Public Class frmVendita : Inherits frmBase
                                 lReturn = False
                             End Try
                         End If
+                        oFrmLogin.Dispose()
 
                     End If
                 Else
@@ -147,6 +148,8 @@ Partial Public Class frmVendita : Inherits frmBase
                         oRistampaOrdine.Documento.PercSconto = oFrmScon.PercSconto
                         oRistampaOrdine.Documento.ValSconto = oFrmScon.ValSconto
                     End If
+                    oFrmScon.Close()
+                    oFrmScon.Dispose()
                     If lReturn Then
                         Me.oConnection.BeginTransaction()
                         Try
@@ -160,14 +163,13 @@ Partial Public Class frmVendita : Inherits frmBase
                                 ' done only when it is above 0.
                                 lReturn = (Long.Parse(Me.oConnection.ExecuteNonQuery(SQL, False)) > 0)
                             End If
-                            oFrmScon.Close()
-                            oFrmScon.Dispose()
                             If lReturn Then
                                 Dim oStampaOrd As New clsStampaOrdine(Me.Connection, oRistampaOrdine, Me.ClientPC, clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.STANDARD, False)
                                 lReturn = oStampaOrd.RiStampaOrdineCompleto(True, 0)
                             End If
                         Catch ex As Exception
-
+                            lReturn = False
+                            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
                         End Try
                         ' The commit runs only when lReturn is still true after the update and the
                         ' bill reprint. Otherwise the stored discount is rolled back.
@@ -197,13 +199,15 @@ Partial Public Class frmVendita : Inherits frmBase
                     Dim oIdGruppis As New SortedList
                     oBoxMenuIntest = New Collection
                     Dim nGruppo As Object = Nothing
-                    ' lCont is used as a lower bound on the group id, not as a position. 0 means
-                    ' no bound, so the loop asks for the smallest held group above 0, 1, 2 …
-                    ' nCountGruppi. For held groups 1, 2 and 3 the count is 3 and the calls return
-                    ' 1, 2, 3 and then 0. Repeated answers are dropped through oIdGruppis.
+                    Dim nUltimoGruppo As Long = 0
+                    ' lCont only numbers the menu keys. Each call asks for the smallest held group
+                    ' above the last one found, starting with 0, which means no bound. For held
+                    ' groups 2, 5 and 9 the count is 3 and the calls return 2, 5, 9 and then 0.
+                    ' Repeated answers are dropped through oIdGruppis.
                     For lCont As Long = 0 To nCountGruppi
-                        nGruppo = GetMinIdGruppoPerStatoAvanzamento(IdOrdine, clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.INSERTING_BY_CASSA, lCont)
+                        nGruppo = GetMinIdGruppoPerStatoAvanzamento(IdOrdine, clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.INSERTING_BY_CASSA, nUltimoGruppo)
                         If nGruppo > 0 Then
+                            nUltimoGruppo = nGruppo
                             If Not oIdGruppis.ContainsKey(nGruppo) Then
                                 oIdGruppis.Add(nGruppo, nGruppo)
                                 oBoxMenuIntest.Add(New ClassiInterfaccia.frmBoxMenu.BoxMsgBoxOptionMenu("Invia Portata n° " & nGruppo.ToString, nGruppo.ToString), lCont)
@@ -461,6 +465,8 @@ Partial Public Class frmVendita : Inherits frmBase
                 End If
                 Me.UsrVenditaUbicazioni.TimersRefreshEnabled = True
             End If
+        Else
+            Me.UsrVenditaUbicazioni.TimersRefreshEnabled = True
         End If
     End Sub
     ''' <summary>
