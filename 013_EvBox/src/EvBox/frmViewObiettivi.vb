@@ -361,6 +361,9 @@ Public Class frmViewObiettivi
         End Get
         Set(ByVal value As KeyValuePair(Of Date, Decimal))
             oObiettivoRaggiunto = value
+            If oObiettivo IsNot Nothing AndAlso value.Key <> Date.MinValue Then
+                oLabel.Text = "Obiettivo Raggiunto" & vbCrLf & vbCrLf & "Incasso Giornaliero " & oObiettivo.Totale.ToString("#,##0.00") & " €"
+            End If
         End Set
     End Property
 
@@ -386,6 +389,7 @@ Public Class frmViewObiettivi
         ' The gauge is pre-rendered into a bitmap and shown as a plain Image while the box grows.
         ' Giorno is still MinValue here, so OnPaint adds nothing yet.
         usrViewScontrino.DrawGaugeObiettivo(oG, New RectangleF(0, 0, oBMP.Width, oBMP.Height), ObiettivoRaggiunto.Value, ObiettivoRaggiunto.Key.ToShortDateString, oObiettivo.Totale, oPicture.FontGauge, True, Nothing)
+        oG.Dispose()
         oPicture.Image = oBMP
         oPicture.Width = 0
         oPicture.Height = 0
@@ -435,7 +439,7 @@ Public Class frmViewObiettivi
 
         ' Clearing Giorno returns OnPaint to plain PictureBox drawing before the shrink.
         oPicture.Giorno = Nothing
-        oPicture.Image = oPicture.Image
+        If oPicture.Image Is Nothing Then oPicture.Image = oPicture.oBitMap
 
         ' The box shrinks back to the same 10x5 start size it grows from.
         Do While oPicture.Width > 10 Or oPicture.Height > 5
@@ -491,7 +495,7 @@ Public Class frmViewObiettivi
 
                 Dim vX As Single = 0
                 vX = oBarra.X
-                Do While vX + oBMP.Width < oBarra.Width
+                Do While vX + oBMP.Width < oBarra.Right
                     pe.Graphics.DrawImage(oBMP, New Point(vX, oBarra.Y))
                     vX += oBMP.Width + 1
                 Loop
@@ -499,7 +503,10 @@ Public Class frmViewObiettivi
                 Dim oSF As New StringFormat
                 oSF.Alignment = StringAlignment.Center
                 oSF.LineAlignment = StringAlignment.Center
-                pe.Graphics.DrawString("GOAL", FontGauge, New SolidBrush(oLastColor), oBarra, oSF)
+                Using oBrush As New SolidBrush(oLastColor)
+                    pe.Graphics.DrawString("GOAL", FontGauge, oBrush, oBarra, oSF)
+                End Using
+                oSF.Dispose()
 
                 ' The colour flips on every paint, so GOAL flashes as the loops repaint.
                 If oLastColor = Color.Black Then
@@ -508,6 +515,7 @@ Public Class frmViewObiettivi
                     oLastColor = Color.Black
                 End If
                 pe.Graphics.ResetClip()
+                oBMP.Dispose()
             End If
         End Sub
 
