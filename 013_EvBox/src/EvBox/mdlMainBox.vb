@@ -84,7 +84,7 @@ Public Module MdlMainBox
                 cReturn &= vbCrLf & oDT1.Ref & " " & oDT1.Milliseconds.ToString
             Next
             If oDebugTimes.Count > 0 Then
-                cReturn &= vbCrLf & " TOT=" & CType(oDebugTimes.Item(oDebugTimes.Count), clsDebugTimeItem).MillisecondsTotal.ToString
+                cReturn &= vbCrLf & " TOT=" & CType(oDebugTimes.GetByIndex(oDebugTimes.Count - 1), clsDebugTimeItem).MillisecondsTotal.ToString
             End If
 
         End If
@@ -107,7 +107,7 @@ Public Module MdlMainBox
             For Each cArg As String In My.Application.CommandLineArgs
                 ' The last LANG= argument wins.
                 If cArg.ToUpper.StartsWith("LANG=") Then
-                    cLang = cArg.Replace("LANG=", "")
+                    cLang = cArg.Substring("LANG=".Length)
                     bLangParameter = True
                 End If
             Next
@@ -855,20 +855,25 @@ Public Module MdlMainBox
         Dim cProcessName2Kill As String = cCommand
         Dim oFIProcessName As System.IO.FileInfo = Nothing
         Dim cArgs As String = ""
+        Dim cAppDir As String = ""
 
         Dim oProcess2Kill As Process = Nothing
         Dim oProcesses As Process() = System.Diagnostics.Process.GetProcesses
         If bKillExecute Then
             cProcessName2Kill = cProcessName2Kill.Replace("%KILL_APPLICATION%=", "")
         ElseIf bAppDirExecute Then
-            cProcessName2Kill = cProcessName2Kill.Replace("%APP_DIR%", New System.IO.FileInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).DirectoryName)
+            cAppDir = New System.IO.FileInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).DirectoryName
+            cProcessName2Kill = cProcessName2Kill.Replace("%APP_DIR%", cAppDir)
         End If
 
-        ' Splitting is on the first space, so the executable path must not contain spaces.
-        ' Everything after it is passed as arguments.
+        ' Splitting is on the first space after the application directory, so the rest of the
+        ' executable path must not contain spaces. Everything after it is passed as arguments.
         If cProcessName2Kill.Contains(" ") Then
-            cArgs = cProcessName2Kill.Replace(cProcessName2Kill.Split(" "c)(0), "").Trim
-            cProcessName2Kill = cProcessName2Kill.Split(" "c)(0)
+            Dim nSpace As Integer = cProcessName2Kill.IndexOf(" "c, If(cProcessName2Kill.StartsWith(cAppDir), cAppDir.Length, 0))
+            If nSpace >= 0 Then
+                cArgs = cProcessName2Kill.Substring(nSpace + 1).Trim
+                cProcessName2Kill = cProcessName2Kill.Substring(0, nSpace)
+            End If
         End If
 
         oFIProcessName = New System.IO.FileInfo(cProcessName2Kill)
