@@ -135,7 +135,7 @@ Public Class usrArticoloRigaOrdine
     Private Function GetQta() As Decimal
         Dim nQta As Decimal = 0
         For Each oRiga As clsRigaDocumento In Documento.GetRigheGruppoNumRiga(IdGruppo, NumRiga, False)
-            If oRiga.Articolo.IdArticolo = oArticolo.IdArticolo AndAlso oRiga.NumRiga = NumRiga AndAlso oRiga.SubRiga = 0 Then
+            If oArticolo IsNot Nothing AndAlso oRiga.Articolo.IdArticolo = oArticolo.IdArticolo AndAlso oRiga.NumRiga = NumRiga AndAlso oRiga.SubRiga = 0 Then
                 nQta = oRiga.Qta
                 Exit For
             End If
