@@ -277,7 +277,7 @@ Public Class usrCalculator
                             ' The display font is shrunk 1 point at a time until a "#" measured at
                             ' that font fits the text box height. The font is never enlarged
                             ' again.
-                            Dim gr As Graphics = Me.txtDISPLAY.CreateGraphics
+                            Using gr As Graphics = Me.txtDISPLAY.CreateGraphics
 
                             Dim fn As Font = Me.txtDISPLAY.Font
                             Dim [dim] As Single = fn.Size
@@ -293,10 +293,11 @@ Public Class usrCalculator
                                     fn = New Font(txtDISPLAY.Font.FontFamily, [dim], txtDISPLAY.Font.Style)
                                     Me.txtDISPLAY.Font = New Font(txtDISPLAY.Font.FontFamily, [dim], txtDISPLAY.Font.Style)
 
-                                    size = Me.txtDISPLAY.CreateGraphics().MeasureString("#", fn, txtDISPLAY.Width).ToSize
+                                    size = gr.MeasureString("#", fn, txtDISPLAY.Width).ToSize
                                 End While
 
                             End If
+                            End Using
                         Catch ex As Exception
 
                         End Try
@@ -414,7 +415,7 @@ Public Class usrCalculator
 
 
 
-                            If Not IsNothing(oArticoloPassed) AndAlso oArticoloPassed.FlagBilancia Then
+                            If Not IsNothing(oArticoloPassed) AndAlso oArticoloPassed.FlagBilancia AndAlso Not IsNothing(oArticoloPassed.ScalaUdm) Then
 
                                 Symbol = oArticoloPassed.ScalaUdm.Sigla
                                 SymbolDisplayed = True
@@ -846,7 +847,15 @@ Public Class usrCalculator
 
         End If
 
+        Dim oOldLabels(Me.pnlProposeValues.Controls.Count - 1) As Control
+        Me.pnlProposeValues.Controls.CopyTo(oOldLabels, 0)
         Me.pnlProposeValues.Controls.Clear()
+
+        For Each oOldLabel As Control In oOldLabels
+            Dim oOldFont As Font = oOldLabel.Font
+            oOldLabel.Dispose()
+            oOldFont.Dispose()
+        Next
 
         btnDropDownValori.Enabled = oProposeValues.Count > 0
         btnDropDownValori.Visible = btnDropDownValori.Enabled
@@ -971,7 +980,11 @@ Public Class usrCalculator
 
             ' The event carries the total of all rows, not the text just shown; after an operator
             ' key the display shows Total(True) while this reports Total(False).
-            RaiseEvent TotalChanged(CalcValue)
+            Try
+                RaiseEvent TotalChanged(CalcValue)
+            Catch ex As DivideByZeroException
+
+            End Try
 
             If Not oExternalControl Is Nothing Then
                 Try
@@ -1140,7 +1153,9 @@ Public Class usrCalculator
 
 
         cValue = nValue.ToString
-        nDecimals = cValue.Substring(cValue.LastIndexOf(clsSingleKeyPressed.OperCOMMA) + 1).Length
+        If cValue.LastIndexOf(clsSingleKeyPressed.OperCOMMA) >= 0 Then
+            nDecimals = cValue.Substring(cValue.LastIndexOf(clsSingleKeyPressed.OperCOMMA) + 1).Length
+        End If
 
         If nDecimals > 0 Then
             Return Format(nValue, "#,##0." & Space(nDecimals).Replace(" ", "0"))
@@ -1239,7 +1254,7 @@ Public Class usrCalculator
                 AddNumberCurrentRow(cLbl)
 
                 'qui intercetta e gestisce un elemento per volta
-                RaiseEvent KeyPressed(cLbl, False)
+                RaiseEvent KeyPressed(cLbl, True)
 
             Else
 
