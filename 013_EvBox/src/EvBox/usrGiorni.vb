@@ -162,6 +162,7 @@ Public Class usrGiorni
             bRes = True
 
             btnClose.Visible = Days.Count > 0
+            btnClose.Enabled = Days.Count > 0
 
         End If
 
@@ -192,6 +193,7 @@ Public Class usrGiorni
                 If btn.Tag = dDay Then
                     RemoveHandler btn.MouseClick, AddressOf CaptureDayClick
                     pnlInside.Controls.Remove(btn)
+                    btn.Dispose()
                     Days.Remove(dDay.ToShortDateString)
                     bRes = True
                 End If
@@ -245,7 +247,11 @@ Public Class usrGiorni
             For Each button In pnlInside.Controls
                 button.LastPressed = False
                 button.VisualInternalStyle = clsBoxButton.DefVisualInternalStyle.DoubleColor
-                button.Font = New Font(button.Font, FontStyle.Regular)
+                If button.Font.Bold Then
+                    Dim oldFont As Font = button.Font
+                    button.Font = New Font(oldFont, FontStyle.Regular)
+                    If oldFont IsNot pnlInside.Font Then oldFont.Dispose()
+                End If
             Next
 
             If Not value = Nothing Then
@@ -267,7 +273,9 @@ Public Class usrGiorni
                                 dDaySelected = value
                                 button.LastPressed = True
                                 button.VisualInternalStyle = clsBoxButton.DefVisualInternalStyle.Pressed
-                                button.Font = New Font(button.Font, FontStyle.Bold)
+                                Dim oldFont As Font = button.Font
+                                button.Font = New Font(oldFont, FontStyle.Bold)
+                                If oldFont IsNot pnlInside.Font Then oldFont.Dispose()
 
                                 ' pnlInside.Left is zero or negative, so f1..f2 is the visible
                                 ' slice of pnlInside. With Left -100 and width 300 the slice is
