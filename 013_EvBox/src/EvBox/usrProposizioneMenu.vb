@@ -199,11 +199,17 @@ Public Class usrProposizioneMenu
     Public Function GetMaxVerticalSizeTitoli() As Single
         Dim MaxH As Single = 0
         Dim MyActualSize As Size
-        MyActualSize = lblMENU.CreateGraphics.MeasureString(lblMENU.Text, lblMENU.Font, New SizeF(lblMENU.Width, lblMENU.Height)).ToSize
+        Using g As Graphics = lblMENU.CreateGraphics
+            MyActualSize = g.MeasureString(lblMENU.Text, lblMENU.Font, New SizeF(lblMENU.Width, lblMENU.Height)).ToSize
+        End Using
         MaxH = MyActualSize.Height
-        MyActualSize = lblSCONTRINO.CreateGraphics.MeasureString(lblSCONTRINO.Text, lblSCONTRINO.Font, New SizeF(lblSCONTRINO.Width, lblSCONTRINO.Height)).ToSize
+        Using g As Graphics = lblSCONTRINO.CreateGraphics
+            MyActualSize = g.MeasureString(lblSCONTRINO.Text, lblSCONTRINO.Font, New SizeF(lblSCONTRINO.Width, lblSCONTRINO.Height)).ToSize
+        End Using
         If MyActualSize.Height > MaxH Then MaxH = MyActualSize.Height
-        MyActualSize = lblPROPOSTI.CreateGraphics.MeasureString(lblPROPOSTI.Text, lblPROPOSTI.Font, New SizeF(lblPROPOSTI.Width, lblPROPOSTI.Height)).ToSize
+        Using g As Graphics = lblPROPOSTI.CreateGraphics
+            MyActualSize = g.MeasureString(lblPROPOSTI.Text, lblPROPOSTI.Font, New SizeF(lblPROPOSTI.Width, lblPROPOSTI.Height)).ToSize
+        End Using
         If MyActualSize.Height > MaxH Then MaxH = MyActualSize.Height
 
         Return MaxH
@@ -225,7 +231,9 @@ Public Class usrProposizioneMenu
         If pnlScontrinoInsideALTRO.Visible Then oCol.Add(lblScontrinoValALTRO)
         oCol.Add(lblScontrinoValTOTALE)
         For Each oLblc As Label In oCol
-            MyActualSize = oLblc.CreateGraphics.MeasureString(oLblc.Text, oLblc.Font, New SizeF(oLblc.Width, oLblc.Height)).ToSize
+            Using g As Graphics = oLblc.CreateGraphics
+                MyActualSize = g.MeasureString(oLblc.Text, oLblc.Font, New SizeF(oLblc.Width, oLblc.Height)).ToSize
+            End Using
             If MyActualSize.Width > MyMax.Width Then MyMax.Width = MyActualSize.Width
             If MyActualSize.Height > MyMax.Height Then MyMax.Height = MyActualSize.Height
             If oLblc.Text.Length > cText.Length Then cText = oLblc.Text
