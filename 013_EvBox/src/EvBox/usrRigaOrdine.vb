@@ -302,11 +302,15 @@ Public Class usrRigaOrdine
         'Procedo a rimuovere i controlli
         pnlItems.SuspendLayout()
         If oRigheGruppo.Count = 0 Then
+            While pnlItems.Controls.Count > 0
+                pnlItems.Controls(0).Dispose()
+            End While
             pnlItems.Controls.Clear()
         Else
             If oControlliDaRimuovere.Count > 0 Then
                 For Each oRigaUsrArticoloRigaOrdine In oControlliDaRimuovere
                     pnlItems.Controls.Remove(oRigaUsrArticoloRigaOrdine)
+                    oRigaUsrArticoloRigaOrdine.Dispose()
                 Next
             End If
         End If
@@ -590,14 +594,19 @@ Public Class usrRigaOrdine
     End Sub
 
     ''' <summary>
-    ''' Above one unit, the row with the highest NumRiga of this article in the group is removed;
-    ''' that lookup takes no state. The cover count never drops below 1 here, and at one unit the
+    ''' Above one unit, the top-level row with the highest NumRiga of this article in the group and
+    ''' this state is removed. The cover count never drops below 1 here, and at one unit the
     ''' cover article is never deleted.
     ''' </summary>
     Private Sub RimuoviQtaDaRiga()
         If Me.Documento IsNot Nothing AndAlso Me.Articolo IsNot Nothing Then
             If Me.Qta > 1 Then
-                Dim nNumRiga As Long = Me.Documento.GetMaxNumRigaArticoloGruppo(Me.IdGruppo, Me.Articolo.IdArticolo)
+                Dim nNumRiga As Long = 0
+                For Each oRigaMax As clsRigaDocumento In Me.Documento.GetRigheGruppo(Me.IdGruppo, Me.IdStatoAvanzamento)
+                    If oRigaMax.Articolo.IdArticolo = Me.Articolo.IdArticolo And oRigaMax.SubRiga = 0 And oRigaMax.NumRiga > nNumRiga Then
+                        nNumRiga = oRigaMax.NumRiga
+                    End If
+                Next
                 If nNumRiga > 0 Then
                     If Me.Documento.ArticoloCoperto IsNot Nothing Then
                         If Me.Documento.ArticoloCoperto.IdArticolo = Me.Articolo.IdArticolo Then
@@ -781,8 +790,14 @@ Public Class usrRigaOrdine
                 btnRistampa.ImageIndex = 0
             End If
 
+            Dim oRigheArticolo As Collection = Documento.GetRigheGruppo(IdGruppo, Me.Articolo, IdStatoAvanzamento)
             For Each oRiga As clsRigaDocumento In Documento.GetRigheGruppo(IdGruppo, IdStatoAvanzamento)
-                oRiga.DaStampare = oRigaArticolo.DaStampare
+                For Each oRigaArt As clsRigaDocumento In oRigheArticolo
+                    If oRigaArt.NumRiga = oRiga.NumRiga Then
+                        oRiga.DaStampare = oRigaArticolo.DaStampare
+                        Exit For
+                    End If
+                Next
             Next
         End If
     End Sub
