@@ -99,7 +99,7 @@ Public Class usrRigaOrdineDaFatturare
             End Select
 
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, System.Drawing.ContentAlignment.MiddleCenter)
         End Try
 
     End Sub
@@ -132,7 +132,7 @@ Public Class usrRigaOrdineDaFatturare
             End Select
 
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, System.Drawing.ContentAlignment.MiddleCenter)
 
         End Try
 
@@ -340,8 +340,7 @@ Public Class usrRigaOrdineDaFatturare
             Me.lblImporto.Text _
                 = Format(Me.Importo, "#,##0.00") & " " & clsValuta.GetValutaDefault(Me.oConnection).Simbolo
 
-            ' When RigheDocumento is Nothing, lblSconto keeps whatever text and visibility it had
-            ' before.
+            ' When RigheDocumento is Nothing, lblSconto is hidden and its text cleared.
             If Me.oRigaAccorpata.RigheDocumento IsNot Nothing Then
 
                 Dim nScontoTotale As Decimal = 0
@@ -377,6 +376,9 @@ Public Class usrRigaOrdineDaFatturare
                     Me.lblSconto.Visible = False
                     Me.lblSconto.Text = ""
                 End If
+            Else
+                Me.lblSconto.Visible = False
+                Me.lblSconto.Text = ""
             End If
         Else
 
