@@ -79,6 +79,7 @@ Public Class usrTastieraBox
             Me.RigaDocumento = Item.RigaDocumento
             Me.Prezzo = Item.Prezzo
             Me.Differenza = Item.Differenza
+            Me.Modo = Item.Modo
 
             For Each oItemScan As clsItemMenuProposto In Item.Items
                 Dim oItem As New clsItemMenuProposto(oItemScan)
@@ -1133,10 +1134,10 @@ Public Class usrTastieraBox
 
                                 Dim Qta As Decimal = oRiga.Qta
                                 For Each oItemComp As clsItemMenuProposto In oItemProdotto.Items
-                                    ' Each row contributes to at most one component, the first one
-                                    ' with the same article id, and only while its quantity is
-                                    ' positive.
-                                    If Qta > Decimal.Zero AndAlso oItemComp.IdProdotto = oRiga.Articolo.IdArticolo Then
+                                    ' Each row contributes to at most one component, the first
+                                    ' still unmatched one with the same article id, and only while
+                                    ' its quantity is positive.
+                                    If Qta > Decimal.Zero AndAlso Not oItemComp.Flag AndAlso oItemComp.IdProdotto = oRiga.Articolo.IdArticolo Then
                                         Qta = Qta - Decimal.One
                                         oItemComp.Flag = True
                                         oItemComp.RigaDocumento = oRiga
@@ -1362,11 +1363,12 @@ Public Class usrTastieraBox
     ''' <remarks></remarks>
     Private Sub LoadTastieraBox()
 
+        Dim oProgress As ClassiInterfaccia.frmProgressBar = Nothing
         Try
 
             If Not Me.oTastiera Is Nothing Then
 
-                Dim oProgress As New ClassiInterfaccia.frmProgressBar
+                oProgress = New ClassiInterfaccia.frmProgressBar
                 oProgress.InfoText = "Caricamento..."
                 oProgress.ApplyHourglassImage()
                 oProgress.Show()
@@ -1686,6 +1688,10 @@ Public Class usrTastieraBox
 
         Catch ex As Exception
             LogLoadingTastiera("LoadTastieraBox ERR", ex)
+            If Not oProgress Is Nothing AndAlso Not oProgress.IsDisposed Then
+                oProgress.Close()
+                oProgress.Dispose()
+            End If
         End Try
 
     End Sub
@@ -2020,11 +2026,11 @@ Public Class usrTastieraBox
 
         Next
 
-        ' All four keys are always added, even when no visible button was found for a corner.
-        oAppRet.Add(PriorityToRet_TOPLFT, "TOPLFT")
-        oAppRet.Add(PriorityToRet_TOPRGH, "TOPRGH")
-        oAppRet.Add(PriorityToRet_BOTLFT, "BOTLFT")
-        oAppRet.Add(PriorityToRet_BOTRGH, "BOTRGH")
+        ' A key is added only for a corner where a visible button was found.
+        If Not PriorityToRet_TOPLFT Is Nothing Then oAppRet.Add(PriorityToRet_TOPLFT, "TOPLFT")
+        If Not PriorityToRet_TOPRGH Is Nothing Then oAppRet.Add(PriorityToRet_TOPRGH, "TOPRGH")
+        If Not PriorityToRet_BOTLFT Is Nothing Then oAppRet.Add(PriorityToRet_BOTLFT, "BOTLFT")
+        If Not PriorityToRet_BOTRGH Is Nothing Then oAppRet.Add(PriorityToRet_BOTRGH, "BOTRGH")
 
         Return oAppRet
 
@@ -2438,7 +2444,7 @@ Public Class usrTastieraBox
                 End If
             ElseIf Me.pnlButtonsTastiera.Top < Me.nTopDestination Then
                 If Me.pnlButtonsTastiera.Top + nIncMove > Me.nTopDestination Then
-                    Me.pnlButtonsTastiera.Top = CInt(Me.pnlButtonsTastiera.Top + nIncMove)
+                    Me.pnlButtonsTastiera.Top = CInt(Me.nTopDestination)
                 Else
                     Me.pnlButtonsTastiera.Top = CInt(Me.pnlButtonsTastiera.Top + nIncMove)
                 End If
@@ -2457,7 +2463,7 @@ Public Class usrTastieraBox
                 End If
 
             ElseIf Me.pnlButtonsTastiera.Left < Me.nLftDestination Then
-                If Me.pnlButtonsTastiera.Left - nIncMove > Me.nLftDestination Then
+                If Me.pnlButtonsTastiera.Left + nIncMove > Me.nLftDestination Then
                     Me.pnlButtonsTastiera.Left = CInt(Me.nLftDestination)
                 Else
                     Me.pnlButtonsTastiera.Left = CInt(Me.pnlButtonsTastiera.Left + nIncMove)
