@@ -545,7 +545,7 @@ Public Class usrVariantiTastieraOrdine
         If nPosizione > dgvVarianti.RowCount - 1 Then nPosizione = dgvVarianti.RowCount - 1
         dgvVarianti.ClearSelection()
 
-        If nPosizione >= 0 AndAlso nPosizione <= dgvVarianti.RowCount - 1 Then
+        If nPosizione >= 0 AndAlso nPosizione <= dgvVarianti.RowCount - 1 AndAlso dgvVarianti.Rows(nPosizione).Visible Then
             ' Column 2 is the first visible one. The hidden columns 0 and 1 cannot hold the
             ' current cell.
             dgvVarianti.CurrentCell = dgvVarianti.Rows(nPosizione).Cells(2)
