@@ -591,10 +591,16 @@ Public Class usrVenditaUbicazioni
             Next
             nCountElement = 0
             WaitForm_UpdateCounter(nCountElement)
-            ' Controls.Clear detaches the buttons without disposing them.
+            ' Controls.Clear detaches the buttons, which are then disposed.
+            Dim oOldButtons(pnlVenditaUbicazioni.Controls.Count - 1) As System.Windows.Forms.Control
+            pnlVenditaUbicazioni.Controls.CopyTo(oOldButtons, 0)
             pnlVenditaUbicazioni.Controls.Clear()
+            For Each oOldButton As System.Windows.Forms.Control In oOldButtons
+                oOldButton.Dispose()
+            Next
             WaitForm_Close()
         End If
+        If pnlVenditaUbicazioni IsNot Nothing Then pnlVenditaUbicazioni.Dispose()
         pnlVenditaUbicazioni = Nothing
         ' The main container is emptied so the next load can add a fresh panel.
         pnlMainVenditaUbicazioni.Controls.Clear()
@@ -649,15 +655,17 @@ Public Class usrVenditaUbicazioni
             ' used exactly as given.
             If OrarioSelected.Inizio.Date = Date.MinValue Then
                 ' GetSysDate returns Date.MinValue when the database time cannot be read. In that
-                ' case the window is DaySelected plus the slot's start and end hours and minutes.
-                If dDataOraSysDate = Date.MinValue Then
+                ' case, for another day than the database's or for a slot within one day, the
+                ' window is DaySelected plus the slot's start and end hours and minutes.
+                If dDataOraSysDate = Date.MinValue OrElse DaySelected.Date <> dDataOraSysDate.Date OrElse
+                    OrarioSelected.Fine.Date = OrarioSelected.Inizio.Date Then
                     dDataOraInizio = DaySelected.Date.AddHours(OrarioSelected.Inizio.Hour).AddMinutes(OrarioSelected.Inizio.Minute)
                     dDataOraTermin = DaySelected.Date.AddHours(OrarioSelected.Fine.Hour).AddMinutes(OrarioSelected.Fine.Minute)
                 Else
-                    ' Places are loaded for a business day that starts at 04:00. Before 04:00 the
-                    ' window belongs to the previous day: a database time of 02:30 gives 04:00 of
-                    ' the day before through 03:59 of today. At 15:00 it gives 04:00 today through
-                    ' 03:59 tomorrow. This window follows the database clock, not DaySelected.
+                    ' The whole-day slot on the database's day loads the business day, which starts
+                    ' at 04:00. Before 04:00 the window belongs to the previous day: a database time
+                    ' of 02:30 gives 04:00 of the day before through 03:59 of today. At 15:00 it
+                    ' gives 04:00 today through 03:59 tomorrow.
                     If (dDataOraSysDate.Hour < 4) Then
                         dDataOraInizio = dDataOraSysDate.Date.AddDays(-1).AddHours(4)
                         dDataOraTermin = dDataOraInizio.AddDays(1).AddMinutes(-1)
@@ -1288,10 +1296,10 @@ Public Class usrVenditaUbicazioni
     Private Sub RefreshCurrentPage()
         If lCanRefreshCurrentPage AndAlso pnlVenditaUbicazioni IsNot Nothing Then
             dLastTimeRefreshed = Now
+            Dim oSelectedButtonUbicazione As New Collection
             Try
                 ' The selection is saved, cleared with handlers detached, and restored after the
                 ' rows are refreshed, so selected places survive the refresh.
-                Dim oSelectedButtonUbicazione As New Collection
                 If UbicazioniSelected.Count > 0 Then
                     For Each oButtonUbicazioneInVendita As clsButtonVenditaUbicazione In UbicazioniSelected
                         oSelectedButtonUbicazione.Add(oButtonUbicazioneInVendita)
@@ -1308,6 +1316,10 @@ Public Class usrVenditaUbicazioni
                     oStatiOrdiniPresentiCurrentUbicazione.Clear()
 
                     oUbicazioneInVendita.UbicazioneInvendita.RefreshRigaUbicazione()
+                    If Not oUbicazioneInVendita.UbicazioneInvendita.Ubicazione.GestionePosti AndAlso
+                        oUbicazioneInVendita.UbicazioneInvendita.IdPrenota > 0 Then
+                        oStatiOrdiniPresentiCurrentUbicazione = GetStatiOrdine(oUbicazioneInVendita.UbicazioneInvendita)
+                    End If
 
                     If Not oStatiTavoliPresenti.Contains(oUbicazioneInVendita.UbicazioneInvendita.IdStato.ToString) Then
                         oStatiTavoliPresenti.Add(oUbicazioneInVendita.UbicazioneInvendita.IdStato.ToString,
@@ -1332,9 +1344,13 @@ Public Class usrVenditaUbicazioni
                     oUbicazioneInVendita.Selected = True
                 Next
             Catch ex As Exception
-
+                For Each oUbicazioneInVendita As clsButtonVenditaUbicazione In oSelectedButtonUbicazione
+                    If Not oUbicazioneInVendita.Selected Then oUbicazioneInVendita.Selected = True
+                Next
+                System.Diagnostics.Debug.WriteLine(ex.ToString)
+                Exit Sub
             End Try
-            ' Raised even when the refresh failed part way, because errors above are swallowed.
+            ' Raised only when every row was refreshed.
             RaiseEvent Refreshed(Me)
         End If
     End Sub
