@@ -108,7 +108,7 @@ Public Class usrViewScontrino
                 RemoveHandlerUsrViewRigheScontrino()
                 RemoveHandlerScontrino()
 
-                PanelContainer.Controls.Clear()
+                ClearViewsRigheScontrino()
             End If
 
 
@@ -120,6 +120,9 @@ Public Class usrViewScontrino
                 ' RigaDocumentoAdded fires.
                 If oScontrino.Righe.Count > 0 Then
                     InitViewScontrino()
+                Else
+                    panelTopScontrino.Visible = False
+                    AdjustViewRigheScontrino()
                 End If
             Else
                 ' With no receipt the container height drops to 0.
@@ -226,12 +229,12 @@ Public Class usrViewScontrino
             If oObiettivi Is Nothing And value Is Nothing Then
             ElseIf oObiettivi Is Nothing Then
                 oObiettivi = value
-                oBitmapsObiettivi.Clear()
+                ClearBitmapsObiettivi()
                 Invalidate()
 
             ElseIf value Is Nothing Then
                 oObiettivi = value
-                oBitmapsObiettivi.Clear()
+                ClearBitmapsObiettivi()
                 Invalidate()
             Else
 
@@ -239,12 +242,19 @@ Public Class usrViewScontrino
                 ' ones. Any real change drops every cached bitmap, because targets may differ.
                 If oObiettivi.Equals(value) = False Then
                     oObiettivi = value
-                    oBitmapsObiettivi.Clear()
+                    ClearBitmapsObiettivi()
                     Invalidate()
                 End If
             End If
         End Set
     End Property
+
+    Private Sub ClearBitmapsObiettivi()
+        For Each oBmp As Bitmap In oBitmapsObiettivi.Values
+            oBmp.Dispose()
+        Next
+        oBitmapsObiettivi.Clear()
+    End Sub
 #End Region
 
 
@@ -307,9 +317,11 @@ Public Class usrViewScontrino
         ' shrinks from 18 pt until a line fits the 30 px label, down to 11 pt at least.
         Do While oSizeF.Height > 30 And nSize >= 12
             nSize = nSize - 1
+            oFont.Dispose()
             oFont = New Font("Tahoma", nSize, FontStyle.Bold)
             oSizeF = oGrafica.MeasureString(lblValueProposedMultiplo.Text, oFont)
         Loop
+        oGrafica.Dispose()
         lblValueProposedMultiplo.Font = oFont
 
         lblHelpProposedMultiplo.Text = "Digita la Q.tà, Premi X e Seleziona il prodotto"
@@ -738,7 +750,7 @@ Public Class usrViewScontrino
         ' Handlers come off before the views are cleared, so the removed views no longer call into
         ' this control.
         RemoveHandlerUsrViewRigheScontrino()
-        PanelContainer.Controls.Clear()
+        ClearViewsRigheScontrino()
 
         AdjustViewRigheScontrino()
         If oScontrino IsNot Nothing Then
@@ -806,9 +818,11 @@ Public Class usrViewScontrino
         Dim nNewHeightRigaParent As Single = 0
         Dim nNextBottom As Single = 0
 
-        SuspendLayout()
-        PanelScrollContainer.SuspendLayout()
-        PanelContainer.SuspendLayout()
+        If SuspendApplicationDoEvents = False Then
+            SuspendLayout()
+            PanelScrollContainer.SuspendLayout()
+            PanelContainer.SuspendLayout()
+        End If
 
         Dim oViewRigaScontrino As usrViewRigaScontrino = Nothing
 
@@ -945,7 +959,8 @@ Public Class usrViewScontrino
         ' Non-variant rows, or variants with no parent view, remove every view with the same group
         ' and row number.
         If oViewRigaScontrinoGiaExist Is Nothing Then
-            For Each oViewRigaScontrino As usrViewRigaScontrino In PanelContainer.Controls
+            For nIndex As Integer = PanelContainer.Controls.Count - 1 To 0 Step -1
+                Dim oViewRigaScontrino As usrViewRigaScontrino = PanelContainer.Controls(nIndex)
                 If oViewRigaScontrino.RigaScontrino.IdGruppo = oRiga.IdGruppo _
                 AndAlso oViewRigaScontrino.RigaScontrino.NumRiga = oRiga.NumRiga Then
                     RemoveHandlerUsrViewRigaScontrino(oViewRigaScontrino)
@@ -1197,6 +1212,15 @@ Public Class usrViewScontrino
         Next
     End Sub
 
+    Private Sub ClearViewsRigheScontrino()
+        Dim oOldViews(PanelContainer.Controls.Count - 1) As Control
+        PanelContainer.Controls.CopyTo(oOldViews, 0)
+        PanelContainer.Controls.Clear()
+        For Each oOldView As Control In oOldViews
+            oOldView.Dispose()
+        Next
+    End Sub
+
     Public Sub RemoveHandlerUsrViewRigheScontrino()
         Dim oViewRiga As usrViewRigaScontrino
         For Each oViewRiga In PanelContainer.Controls
@@ -1417,6 +1441,7 @@ Public Class usrViewScontrino
 
 
                 oSize = 8
+                oFont.Dispose()
                 oFont = New Font(Font.FontFamily, oSize, Drawing.FontStyle.Regular)
                 oText = "Esempio Software " & GetVersion()
                 If oCouponProxScontrino IsNot Nothing Then
@@ -1431,13 +1456,18 @@ Public Class usrViewScontrino
                 e.Graphics.RotateTransform(-90)
                 If BackGroundMessage.Trim <> "" Then
                     oSize = 10
+                    oFont.Dispose()
                     oFont = New Font(Font.FontFamily, oSize, Drawing.FontStyle.Bold)
-                    Dim oSizeTxt As SizeF = e.Graphics.MeasureString(BackGroundMessage, Font)
-                    e.Graphics.DrawString(BackGroundMessage.Trim, oFont, New SolidBrush(Color.Red), (Me.ClientRectangle.Width - oSizeTxt.Width) / 2, (Me.ClientRectangle.Height - oSizeTxt.Height) / 2)
+                    Dim oSizeTxt As SizeF = e.Graphics.MeasureString(BackGroundMessage.Trim, oFont)
+                    Using oBrushMessage As New SolidBrush(Color.Red)
+                        e.Graphics.DrawString(BackGroundMessage.Trim, oFont, oBrushMessage, (Me.ClientRectangle.Width - oSizeTxt.Width) / 2, (Me.ClientRectangle.Height - oSizeTxt.Height) / 2)
+                    End Using
 
                 End If
                 ' Later drawing in this paint pass uses unrotated coordinates.
                 e.Graphics.ResetTransform()
+                oFont.Dispose()
+                oBrush.Dispose()
             End If
         End If
 
@@ -1597,7 +1627,9 @@ Public Class usrViewScontrino
         Dim oRect As New RectangleF(0, 0, nWidth, nHeight)
         Dim oBmp As New Bitmap(CInt(nWidth), CInt(nHeight))
         Dim oFont As Font = New Font(Font.FontFamily, 10, FontStyle.Bold)
-        DrawGaugeObiettivo(Graphics.FromImage(oBmp), oRect, nObiettivo, Desc, 0, oFont, True, Nothing)
+        Using oGraphicsBmp As Graphics = Graphics.FromImage(oBmp)
+            DrawGaugeObiettivo(oGraphicsBmp, oRect, nObiettivo, Desc, 0, oFont, True, Nothing)
+        End Using
         Return oBmp
     End Function
 
