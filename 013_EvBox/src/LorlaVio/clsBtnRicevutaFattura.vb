@@ -175,8 +175,9 @@ Public Class clsBtnRicevutaFattura
 
                 Dim nPosX As Single = 3
                 Dim nPosY As Single = 3
-                Dim oSolidBrushName As System.Drawing.SolidBrush = New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(100, System.Drawing.Color.Green.R, System.Drawing.Color.Green.G, System.Drawing.Color.Green.B))
-                pevent.Graphics.FillRectangle(oSolidBrushName, New Rectangle(nPosX, nPosY, nValRef, nLenHeigth))
+                Using oSolidBrushName As System.Drawing.SolidBrush = New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(100, System.Drawing.Color.Green.R, System.Drawing.Color.Green.G, System.Drawing.Color.Green.B))
+                    pevent.Graphics.FillRectangle(oSolidBrushName, New Rectangle(nPosX, nPosY, nValRef, nLenHeigth))
+                End Using
 
             End If
         Catch oEx As Exception
