@@ -154,7 +154,7 @@ Namespace EvBox
             If Text.Length > 1 Then
                 Text = Text.Substring(0, Text.Length - 1)
 
-                Value = CDec(Text.Replace(OperPOINT, OperCOMMA))
+                If Text = OperMINUS Then Value = 0D Else Value = CDec(Text.Replace(OperPOINT, OperCOMMA))
 
             ElseIf Text.Length = 1 Then
                 Text = Text.Substring(0, Text.Length - 1)
