@@ -1332,13 +1332,13 @@ Public Class clsStampaOrdine
                     End If
                 End If
             End If
-            If StampaOrdine_PrinterFiscale AndAlso oRigaCoperto IsNot Nothing Then
+            If StampaOrdine_PrinterFiscale AndAlso lSonoConnesso AndAlso oRigaCoperto IsNot Nothing Then
                 StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA(Documento.Documento.IdDoc, 0, PadCenter(oRigaCoperto.Articolo.Descr & " " & oRigaCoperto.Qta.ToString, 42), Printers.IPrinterFiscale.TypeFont.Piccola)
                 If Not StampaOrdine_PrinterFiscale Then
                     ClassiInterfaccia.BoxMsgBox.Message(oPrinter.ErrorDescription, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
                 End If
             End If
-            If StampaOrdine_PrinterFiscale Then
+            If StampaOrdine_PrinterFiscale And lSonoConnesso Then
                 If UbicazioniInVendita.Count > 1 Then
                     For Each oUbiInVend As ClassiGestionePosti.clsUbicazioneInVendita In UbicazioniInVendita
                         StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA(Documento.Documento.IdDoc, 0, PadCenter(oUbiInVend.Ubicazione.Nome, 42), Printers.IPrinterFiscale.TypeFont.Normale)
@@ -1391,10 +1391,10 @@ Public Class clsStampaOrdine
                         'STAMPA portate
                         If oRigaDocumento.SubRiga = 0 Then
                             If oRigaDocumento.StatoAvanzamento IsNot Nothing AndAlso oRigaDocumento.StatoAvanzamento.IdStato = 21 Then
-                                StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA(Documento.Documento.IdDoc, 0, "Eliminare:", Printers.IPrinterFiscale.TypeFont.Piccola)
+                                If lSonoConnesso Then StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA(Documento.Documento.IdDoc, 0, "Eliminare:", Printers.IPrinterFiscale.TypeFont.Piccola)
                                 lAddizioniDaEliminare = True
                             Else
-                                If lAddizioniDaEliminare Then
+                                If lAddizioniDaEliminare AndAlso lSonoConnesso Then
                                     StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA(Documento.Documento.IdDoc, 0, "_".PadRight(42, CChar("_")), Printers.IPrinterFiscale.TypeFont.Piccola)
                                     StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA(Documento.Documento.IdDoc, 0, "Aggiungere:", Printers.IPrinterFiscale.TypeFont.Piccola)
                                     lAddizioniDaEliminare = False
@@ -1407,7 +1407,7 @@ Public Class clsStampaOrdine
                             oGruppoStampato = oRigaDocumento.IdGruppo
                             ' A " Turno n" heading is printed whenever the group changes between
                             ' consecutive lines.
-                            StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA(Documento.Documento.IdDoc, 0, " Turno " & oRigaDocumento.IdGruppo.ToString.Trim, Printers.IPrinterFiscale.TypeFont.Piccola)
+                            If lSonoConnesso Then StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA(Documento.Documento.IdDoc, 0, " Turno " & oRigaDocumento.IdGruppo.ToString.Trim, Printers.IPrinterFiscale.TypeFont.Piccola)
                         End If
                         StringaInLavorazione = ""
                         If oRigaDocumento.SubRiga > 0 Then
@@ -1443,9 +1443,9 @@ Public Class clsStampaOrdine
                         End If
                         ' A pre-bill prints each line with its discounted amount; an order ticket
                         ' prints the text only, in the normal font.
-                        If lPreConto Then
+                        If lPreConto AndAlso lSonoConnesso Then
                             StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA_VALORIZZATA(Documento.Documento.IdDoc, 0, StringaInLavorazione, oRigaDocumento.ImportoScontato, Printers.IPrinterFiscale.TypeFont.Piccola)
-                        Else
+                        ElseIf lSonoConnesso Then
                             StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA(Documento.Documento.IdDoc, 0, StringaInLavorazione, Printers.IPrinterFiscale.TypeFont.Normale)
                         End If
                         If Not StampaOrdine_PrinterFiscale Then
@@ -1518,13 +1518,20 @@ Public Class clsStampaOrdine
             End If
             Try
 
-                ' The port is closed only when a connection was made.
+                ' The port is closed when a connection was made or is still open.
                 If lSonoConnesso Then
                     StampaOrdine_PrinterFiscale = oPrinter.CloseComPort
+                ElseIf oPrinter IsNot Nothing AndAlso oPrinter.IsOpen Then
+                    oPrinter.CloseComPort()
                 End If
             Catch ex As Exception
             End Try
             oPrinter = Nothing
+        Else
+            Try
+                If oPrinter IsNot Nothing AndAlso oPrinter.IsOpen Then oPrinter.CloseComPort()
+            Catch ex As Exception
+            End Try
         End If
         oProgress.Value = 6
         oProgress.Close()
@@ -1556,7 +1563,14 @@ Public Class clsStampaOrdine
                     Case "CUSTOM KUBE"
                         oPrinter = InitStampanteOrdineCustomKube(oItem.Printer.Parametri)
                     Case "EPSON IMPATTO"
-                        StampaOrdine_PrinterNonFiscale = StampaOrdine_EpsonSerialeImpatto(Documento.Documento, oItem, oRigaCoperto, oItem.Printer.Nome, lPreConto)
+                        Dim nStatoSalvato As DefStatiAvanzamentoRigaOrdine = nStatoRigaSeOrdinato
+                        If Not lCambiaStatoRighe Then nStatoRigaSeOrdinato = 0
+                        Try
+                            StampaOrdine_PrinterNonFiscale = StampaOrdine_EpsonSerialeImpatto(Documento.Documento, oItem, oRigaCoperto, oItem.Printer.Nome, lPreConto)
+                        Finally
+                            nStatoRigaSeOrdinato = nStatoSalvato
+                        End Try
+                        Exit Function
                     Case "DEMO NON FISCALE"
                         oPrinter = New Printers.clsPrinterNonFiscaleVideo
                 End Select
@@ -1776,7 +1790,7 @@ Public Class clsStampaOrdine
                     If StampaOrdine_PrinterNonFiscale And lSonoConnesso Then
                         StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldEnable AndAlso oPrinter.FontSize(2)
                     End If
-                    If StampaOrdine_PrinterNonFiscale Then
+                    If StampaOrdine_PrinterNonFiscale And lSonoConnesso Then
                         ' Several locations are joined with commas into centred lines of at most
                         ' 42 characters. The length test counts the comma, so a name starts a new
                         ' line when line, comma and name together would exceed 42. Example: "T1",
@@ -2248,7 +2262,7 @@ Public Class clsStampaOrdine
                     ' Final feed, partial cut and drawer opening; the drawer opens a second time
                     ' when a row in 21 was printed.
                     If StampaOrdine_PrinterNonFiscale And lSonoConnesso Then
-                        oPrinter.AvanzaLinea(10)
+                        StampaOrdine_PrinterNonFiscale = oPrinter.AvanzaLinea(10)
                         If Not StampaOrdine_PrinterNonFiscale Then
                             ClassiInterfaccia.BoxMsgBox.Message(oItem.Printer.Nome & vbCrLf & oPrinter.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
                         Else
@@ -2287,6 +2301,12 @@ Public Class clsStampaOrdine
                 End If
                 oProgress.Value = 6
                 oProgress.Close()
+            Catch ex As Exception
+            End Try
+        End If
+        If oPrinter IsNot Nothing Then
+            Try
+                oPrinter.Close()
             Catch ex As Exception
             End Try
         End If
