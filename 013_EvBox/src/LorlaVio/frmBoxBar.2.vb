@@ -350,7 +350,7 @@ Partial Public Class frmBoxBar
             End If
 
             'in base alla parametrizzazione verifico se bisogna arrotondare gli importi della riga alla centesima
-            If nPrezzo = 0 AndAlso oArticolo.ArrotondamentoCent = 1 Then
+            If nPrezzo = 0 AndAlso oArticolo.ArrotondamentoCent = 1 AndAlso Not oRigaDocumento Is Nothing Then
 
                 Dim nScontoCalcolato As Decimal = GetScontoArrotondamentoCentesimi(oRigaDocumento.Importo)
 
