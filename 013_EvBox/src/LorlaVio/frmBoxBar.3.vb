@@ -226,7 +226,11 @@ Partial Public Class frmBoxBar
                         oColMenu.Add(New ClassiInterfaccia.frmBoxMenu.BoxMsgBoxOptionMenu("Abbandona", "EXIT"))
 
                         Dim oFrmMFrase As New ClassiInterfaccia.frmBoxMenu
-                        sValueRes = oFrmMFrase.MsgBoxMenu(False, "Tipo di Codice/Lettoree", "Selezionare come immettere il codice", oColMenu, False, New Font("Tahoma", 10, FontStyle.Bold), Nothing)
+                        Dim oFontMenu As New Font("Tahoma", 10, FontStyle.Bold)
+                        sValueRes = oFrmMFrase.MsgBoxMenu(False, "Tipo di Codice/Lettoree", "Selezionare come immettere il codice", oColMenu, False, oFontMenu, Nothing)
+                        oFrmMFrase.Close()
+                        oFrmMFrase.Dispose()
+                        oFontMenu.Dispose()
                     Else
                         sValueRes = "MANUALE"
                     End If
