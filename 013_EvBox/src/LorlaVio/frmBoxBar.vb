@@ -327,7 +327,7 @@ Partial Public Class frmBoxBar
         If Not lPressedHandled Then
             ' Only codes not matched above reach the external modules. The first module whose
             ' Codice matches is created and run, and the search then stops whether it ran or not.
-            ' Any exception from creating or running it is swallowed, so no message is shown.
+            ' Any exception from creating or running it is reported in a message.
             If Not ClassiArticoli.clsFunzioneTastieraExternalAssembly.Modules Is Nothing Then
                 If ClassiArticoli.clsFunzioneTastieraExternalAssembly.Modules.Count > 0 Then
                     Dim oEnum As IDictionaryEnumerator = ClassiArticoli.clsFunzioneTastieraExternalAssembly.Modules.GetEnumerator()
@@ -337,13 +337,13 @@ Partial Public Class frmBoxBar
                         If oFunzioneTastieraExternalAssembly.Codice = oFunzioneTastiera.Codice Then
                             Try
                                 Dim oFunzioneTastieraExternal As ClassiArticoli.IFunzioneTastieraExternal = ClassiArticoli.clsFunzioneTastieraExternalAssembly.CreateInstance(Me.Connection, oFunzioneTastieraExternalAssembly.Codice)
-                                If Not oFunzioneTastieraExternalAssembly Is Nothing AndAlso oFunzioneTastieraExternal.Execute(Me) Then
+                                If Not oFunzioneTastieraExternal Is Nothing AndAlso oFunzioneTastieraExternal.Execute(Me) Then
                                     ' Modules whose Execute returns True are kept in
                                     ' oListFunzioniTastieraExternDocumento.
                                     oListFunzioniTastieraExternDocumento.Add(oFunzioneTastieraExternal)
                                 End If
                             Catch ex As Exception
-
+                                ClassiInterfaccia.BoxMsgBox.Message("Errore nell'esecuzione della funzione.", MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
                             End Try
                             Exit Do
                         End If
@@ -417,6 +417,8 @@ Partial Public Class frmBoxBar
         Dim oDocumento As ClassiArticolo.ClassiArticoli.clsDocumento
         Dim bAbbandona As Boolean
         Dim bCheckGiacenza As Boolean
+        ' Rows of the sale before the import; a failed import undoes the sale only when it added rows.
+        Dim nRigheIniziali As Integer = If(Me.Documento Is Nothing, 0, Me.Documento.Righe.Count)
 
 
         Try
@@ -539,15 +541,15 @@ Partial Public Class frmBoxBar
 
             Next
 
-            ' An exception anywhere in the import ends it without a message and Undo() is not
-            ' called, so rows added before the exception remain. Only an explicit abandon reaches
-            ' this call.
+            ' An exception anywhere in the import ends it with a message, and Undo() is called in
+            ' the Catch when rows were already added. Only an explicit abandon reaches this call.
             If bAbbandona Then
                 Me.Undo()
             End If
 
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message("Errore nell'importazione dello scontrino sospeso.", MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
+            If Me.Documento IsNot Nothing AndAlso Me.Documento.Righe.Count > nRigheIniziali Then Me.Undo()
         End Try
 
     End Sub
