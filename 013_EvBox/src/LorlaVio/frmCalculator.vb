@@ -85,15 +85,15 @@ Partial Public Class frmCalculator
         ' Disabilito il Bottone della modalità di letura del peso
         btnIMAGE.Enabled = False
         pnlBUTTONS.Enabled = False
-        ' The timer is stopped first so that only one reading runs at a time; a failed reading
-        ' starts it again.
+        ' The timer is stopped first so that only one reading runs at a time; a zero or unread
+        ' weight starts it again.
         TimerBilancia.Stop()
         lblMessage.Text = "Lettura del peso..."
         ' Lets the message paint before the scale call, which holds the UI thread.
         Application.DoEvents()
         If oBilancia IsNot Nothing Then
-            ' If an exception is thrown, the timer is not restarted and btnIMAGE and the keypad
-            ' stay disabled.
+            ' If an exception is thrown, its message is shown and btnIMAGE and the keypad are
+            ' enabled again.
             Try
                 If oBilancia.OpenComunication() Then
                     ' The price per kg is set to zero before nPrezzoAlKg is written.
@@ -101,9 +101,12 @@ Partial Public Class frmCalculator
                     oBilancia.PriceKg = 0
                     oBilancia.PriceKg = nPrezzoAlKg
                     ' Calcolo del peso
-                    oBilancia.TakeTheWeight()
-                    Number = oBilancia.WeightKg
-                    oBilancia.CloseComunication()
+                    Try
+                        oBilancia.TakeTheWeight()
+                        Number = oBilancia.WeightKg
+                    Finally
+                        oBilancia.CloseComunication()
+                    End Try
                     ' An error or a zero weight retries after the timer interval, 1000 ms, with
                     ' the keypad still disabled.
                     If oBilancia.Error OrElse Number = 0 Then
@@ -120,8 +123,14 @@ Partial Public Class frmCalculator
                         btnIMAGE.Enabled = True
                         pnlBUTTONS.Enabled = True
                     End If
+                Else
+                    lblMessage.Text = "Bilancia non disponibile, nuovo tentativo..."
+                    TimerBilancia.Start()
                 End If
             Catch ex As Exception
+                lblMessage.Text = ex.Message
+                btnIMAGE.Enabled = True
+                pnlBUTTONS.Enabled = True
             End Try
         End If
     End Sub
