@@ -1220,6 +1220,7 @@ Public Class frmOrdine
                 nCopertiToSet = Me.Coperti
                 Do While nCopertiToSet > 0 AndAlso UbicazioniInVendita.Count > 0
                     For Each oUbicazione As clsUbicazioneInVendita In UbicazioniInVendita
+                        If nCopertiToSet <= 0 Then Exit For
                         nCopertiToSet -= 1
                         oUbicazione.Occupa(Documento.Documento.IdDoc, oUbicazione.IdUbicazione, oUbicazione.Qta + 1)
                         oUbicazione.Qta += 1
