@@ -469,7 +469,6 @@ Public Class frmRitiroVendite
     ''' </summary>
     Private Sub TryLoad()
         Dim nIdVend As Long = 0
-        txtCodice.SelectAll()
         InitGrid()
         If txtCodice.Text.Trim.StartsWith("9998") AndAlso txtCodice.Text.Trim.Length > 5 Then
             nIdVend = ClassiArticolo.ClassiArticoli.clsRigaDocumento.CheckIdVendRitiro(txtCodice.Text.Trim)
