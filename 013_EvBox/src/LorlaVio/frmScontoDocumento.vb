@@ -165,6 +165,13 @@ Friend Class frmScontoDocumento
             ElseIf oButton.Tag = "." Then
                 ' A second press of the point goes straight to hundredths, and any further press
                 ' does nothing. Percent entry never reads nDecimal.
+                If Me.lFirstTime Then
+                    Me.lFirstTime = False
+                    Me.PercSconto = 0
+                    Me.ValSconto = 0
+                    Me.Pagamento = 0
+                    Me.nExpDieci = 0
+                End If
                 If Me.nDecimal = 0 Then
                     Me.nDecimal = 1
                 ElseIf Me.nDecimal = 1 Then
@@ -235,7 +242,7 @@ Friend Class frmScontoDocumento
                     ElseIf Me.nDecimal = 1 Then
                         imp = Convert.ToDouble(Math.Round(Me.Pagamento, 0)) + Val(oButton.Tag) / 10
                     ElseIf Me.nDecimal = 2 Then
-                        imp = Convert.ToDouble(Math.Round(Me.Pagamento, 1)) + Val(oButton.Tag) / 100
+                        imp = Convert.ToDouble(Math.Truncate(Me.Pagamento * 10) / 10) + Val(oButton.Tag) / 100
                     End If
                     ' A digit that would push the amount above Importo is dropped, and the entry
                     ' counters stay as they were.
@@ -258,7 +265,7 @@ Friend Class frmScontoDocumento
                     ElseIf Me.nDecimal = 1 Then
                         imp = Convert.ToDouble(Math.Round(Me.ValSconto, 0)) + Val(oButton.Tag) / 10
                     ElseIf Me.nDecimal = 2 Then
-                        imp = Convert.ToDouble(Math.Round(Me.ValSconto, 1)) + Val(oButton.Tag) / 100
+                        imp = Convert.ToDouble(Math.Truncate(Me.ValSconto * 10) / 10) + Val(oButton.Tag) / 100
                     End If
                     If Me.Importo >= imp Then
                         If Me.nDecimal = 0 Then
