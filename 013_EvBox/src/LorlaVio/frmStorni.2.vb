@@ -218,15 +218,15 @@ Partial Public Class frmStorni
                                 End With
 
                                 ' Instalments are trimmed until their active total is no higher
-                                ' than the new discounted document total. The gap is taken from
-                                ' the first instalment big enough to absorb it. Smaller
+                                ' than the new discounted document total, or reaches zero. The gap is
+                                ' taken from the first instalment big enough to absorb it. Smaller
                                 ' instalments are zeroed along the way. Example: final 90.00 with
                                 ' instalments 5.00 and 100.00 gives a gap of 15.00, so the 5.00
                                 ' one goes to 0 and the total becomes 100.00. The gap is then
                                 ' 10.00 and the 100.00 one becomes 90.00. The query has no ORDER
                                 ' BY, so which instalment is cut first depends on the order the
                                 ' database returns.
-                                While nTotaleScadenze > nValoreFinale
+                                While nTotaleScadenze > nValoreFinale AndAlso nTotaleScadenze > 0
 
                                     cSQL = _
                                         "select idscad, importo from scadenze where importo > 0 and idstato = 0" & _
@@ -330,11 +330,11 @@ Partial Public Class frmStorni
                                                 ' gap, the query is reopened and the walk repeats.
                                                 While nSommaPagamenti > nImportoScadenza
 
-                                                    ' This query has no state filter, so any payment of
-                                                    ' the instalment can be trimmed, while the sum it is
-                                                    ' checked against counts only idstato = 1.
+                                                    ' Only payments with idstato = 1 are trimmed, the
+                                                    ' same ones counted by the sum they are
+                                                    ' checked against.
                                                     cSQL = _
-                                                            "select idpag, importo from pagamenti where idscad = :pIDSCAD"
+                                                            "select idpag, importo from pagamenti where idstato = 1 and idscad = :pIDSCAD"
 
                                                     Dim oRsPag As IRecordSet = Connection.ExecuteQuery(cSQL, New clsParameters(":pIDSCAD", .Fields("idscad").Value))
 
@@ -392,7 +392,7 @@ Partial Public Class frmStorni
 
                                         ' Re-reading the instalment total here drives the outer
                                         ' While; it ends once the total is not above
-                                        ' nValoreFinale.
+                                        ' nValoreFinale or is zero.
                                         cSQL = _
                                             "select nvl(sum(importo),0) as totale_scadenze from scadenze " & _
                                             "where idstato = 0 " & _
