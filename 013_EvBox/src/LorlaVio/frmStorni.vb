@@ -277,8 +277,8 @@ Partial Public Class frmStorni
                     ' The setting defaults to "DISABILITATO". Only the exact value "ABILITATO"
                     ' turns on cost writing.
                     If oClientPc.ProprietaGenerali.GetProprieta("FLG_GENERA_COSTI_VENDITE", "DISABILITATO") = "ABILITATO" Then
-                        ' A failure while writing costs is caught here and goes no further, so the
-                        ' movements above still commit even if only some cost rows were written.
+                        ' A failure while writing costs is passed on to the handler below, so the
+                        ' movements and any cost rows already written are rolled back together.
                         Try
                             Dim oSQLCosti As New System.Text.StringBuilder
                             oSQLCosti.Append("SELECT ")
@@ -343,7 +343,7 @@ Partial Public Class frmStorni
                                 oRsVenW.MoveNext()
                             End While
                         Catch cOsteErr As Exception
-
+                            Throw
                         End Try
                     End If
 
@@ -351,6 +351,7 @@ Partial Public Class frmStorni
                 Catch ex As Exception
                     ' This rolls back only the stock and cost transaction. lOK is not changed.
                     Me.Connection.RollBack()
+                    BoxMsgBox.Message("Errore durante la movimentazione di magazzino della nota di credito.", MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
                 End Try
             End If
 
