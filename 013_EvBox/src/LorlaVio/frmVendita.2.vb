@@ -103,7 +103,7 @@ Namespace EvBox
                                             ' There is no fallback here, unlike DATABITS, so
                                             ' BAUDRATE must be an integer.
                                             iBaudRate = CType(sVal, Integer)
-                                            oPrinterFiscale.BaudRate = iBaudRate
+                                            If Not oPrinterFiscale Is Nothing Then oPrinterFiscale.BaudRate = iBaudRate
                                         Case "PARITY"
                                             Select Case sVal
                                                 ' Each value is accepted either as the enum name or
@@ -123,14 +123,14 @@ Namespace EvBox
                                                 Case Else
                                                     oParity = IO.Ports.Parity.None
                                             End Select
-                                            oPrinterFiscale.Parity = oParity
+                                            If Not oPrinterFiscale Is Nothing Then oPrinterFiscale.Parity = oParity
                                         Case "DATABITS"
                                             If IsNumeric(sVal) Then
                                                 iDataBit = CType(sVal, Integer)
                                             Else
                                                 iDataBit = 8
                                             End If
-                                            oPrinterFiscale.DataBits = iDataBit
+                                            If Not oPrinterFiscale Is Nothing Then oPrinterFiscale.DataBits = iDataBit
                                         Case "STOPBITS"
                                             Select Case sVal
                                                 ' The names and numbers follow the StopBits enum. An
@@ -146,7 +146,7 @@ Namespace EvBox
                                                 Case Else
                                                     oStopBit = IO.Ports.StopBits.One
                                             End Select
-                                            oPrinterFiscale.StopBit = oStopBit
+                                            If Not oPrinterFiscale Is Nothing Then oPrinterFiscale.StopBit = oStopBit
 
 
                                     End Select
