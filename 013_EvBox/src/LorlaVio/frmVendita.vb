@@ -373,9 +373,9 @@ Partial Class frmVendita
                     frmfatturalocale.Dispose()
 
                 Catch ex As Exception
-
+                    BoxMsgBox.Message("Errore durante l'operazione: " & ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
                 End Try
-                ' Exceptions from the bill form or the closing loop are not reported. The
+                ' Exceptions from the bill form or the closing loop are shown to the operator. The
                 ' selection is still cleared and the screen refreshed here.
                 UsrVenditaUbicazioni.ClearUbicazioniInVenditaSelected()
                 UsrVenditaUbicazioni.RefreshUbicazioniInVendita()
