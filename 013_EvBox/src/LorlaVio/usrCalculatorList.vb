@@ -201,6 +201,9 @@ Partial Public Class usrCalculatorList
     End Sub
     Private Sub ClearLines()
         SuspendLayout()
+        For i As Integer = pnlROWS.Controls.Count - 1 To 0 Step -1
+            pnlROWS.Controls(i).Dispose()
+        Next
         pnlROWS.Controls.Clear()
         ' The total is blanked as well, so a hidden or unlinked list shows no stale total.
         lblTotal.Text = ""
@@ -224,7 +227,9 @@ Partial Public Class usrCalculatorList
         Dim oldColor As Color = Color.WhiteSmoke
         ' Alpha 128 paints WhiteSmoke at half opacity over the client area.
         Dim newColor As Color = Color.FromArgb(128, oldColor.R, oldColor.G, oldColor.B)
-        e.Graphics.FillRectangle(New SolidBrush(newColor), Me.ClientRectangle)
+        Using oBrush As New SolidBrush(newColor)
+            e.Graphics.FillRectangle(oBrush, Me.ClientRectangle)
+        End Using
 
     End Sub
 
