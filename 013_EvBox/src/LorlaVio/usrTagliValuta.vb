@@ -35,7 +35,7 @@ Public Class usrTagliValuta
         'Carico i tagli valuta
         If Me.cIdValuta <> cIdValuta Then
             ' The id is stored before loading, so a later call with the same id reuses the
-            ' existing buttons and only redoes the layout; the connection is still replaced on
+            ' existing buttons (unless loading failed) and only redoes the layout; the connection is still replaced on
             ' every call.
             Me.cIdValuta = cIdValuta
             LoadTagliValuta(Me.cIdValuta)
@@ -215,7 +215,13 @@ Public Class usrTagliValuta
             RemoveHandler rButtonMoney.Click, AddressOf CaptureButtonValueClick
         Next
 
+        Dim aOldButtons(FlowLayoutPanelMoney.Controls.Count - 1) As Control
+        FlowLayoutPanelMoney.Controls.CopyTo(aOldButtons, 0)
         FlowLayoutPanelMoney.Controls.Clear()
+        For Each oOldButton As Control In aOldButtons
+            If oOldButton.BackgroundImage IsNot Nothing Then oOldButton.BackgroundImage.Dispose()
+            oOldButton.Dispose()
+        Next
         'Costruzione della querystring per l'estraazione delle immagini
         Try
             cSql = "select * from immagini_valuta where idvaluta = '" & cIdValuta.Replace("'", "''") & "' order by valore"
@@ -300,7 +306,8 @@ Public Class usrTagliValuta
                 AddHandler rButtonMoney.Click, AddressOf CaptureButtonValueClick
             Next
         Catch ex As Exception
-
+            Me.cIdValuta = ""
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical)
         End Try
     End Sub
 
