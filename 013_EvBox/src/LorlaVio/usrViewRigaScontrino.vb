@@ -219,7 +219,9 @@ Public Class usrViewRigaScontrino
             o.LineAlignment = StringAlignment.Near
             ' The panel height follows the wrapped text's measured height, so every line of extras
             ' stays visible. Empty text hides the panel instead.
-            pnlVarianti.Height = CreateGraphics.MeasureString(cvalue, lblvarianti.Font, Me.Width, o).Height
+            Using g As Graphics = CreateGraphics()
+                pnlVarianti.Height = g.MeasureString(cvalue, lblvarianti.Font, lblvarianti.Width, o).Height
+            End Using
             pnlVarianti.Visible = True
             Call InitLayoutScontoVarianti()
         Else
@@ -445,6 +447,17 @@ Public Class usrViewRigaScontrino
                 MyBase.OnPaint(e)
             End If
         End Sub
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing Then
+                If Not BrushVenditore Is Nothing Then BrushVenditore.Dispose()
+                If Not FontOrdine Is Nothing Then FontOrdine.Dispose()
+                If Not FontVenditore Is Nothing Then FontVenditore.Dispose()
+                BrushVenditore = Nothing
+                FontOrdine = Nothing
+                FontVenditore = Nothing
+            End If
+            MyBase.Dispose(disposing)
+        End Sub
     End Class
 
 
@@ -454,12 +467,13 @@ Public Class usrViewRigaScontrino
         Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
             Try
                 If Not Me.RigaScontrino Is Nothing AndAlso Me.RigaScontrino.IdPromo > 0 Then
-                    Dim img As Image = My.Resources.miniStar
+                    Using img As Image = My.Resources.miniStar
                     ' On the 28-pixel row, (28 - 30) / 2 = -1, so the 30x30 star overhangs the
                     ' label by one pixel top and bottom. It is drawn with a 2-pixel right margin,
                     ' before the base paint, so the amount text lands on top of it.
                     Dim sz As New Size(Int(30), Int(30))
                     e.Graphics.DrawImage(img, New Rectangle((Me.ClientRectangle.Width - sz.Width - 2), (Me.ClientRectangle.Height - sz.Height) / 2, sz.Width, sz.Height))
+                    End Using
                 End If
             Catch ex As Exception
 
