@@ -121,6 +121,7 @@ Partial Public Module MdlDocEntrataUscita
                     End If
 
                     If FlgConnectFiliale Then
+                        Dim oFrmWaitCorrente As frmWaitMessage = Nothing
                         Try
                             ' Caricamento dell'ordine del fornitore della Filiale
                             Dim oDocMitt As New ClassiArticolo.ClassiArticoli.clsDocumento(IdDocOrdine, oConnectionFilialeRichiedente)
@@ -134,6 +135,7 @@ Partial Public Module MdlDocEntrataUscita
                             ' themselves.
                             If OrdineRichiedenteIdDestAnagraficaFiliale Then
                                 Dim oFrmWait As New frmWaitMessage
+                                oFrmWaitCorrente = oFrmWait
                                 oFrmWait.Message = "Generazione Ordine Cliente sulla filiale destinataria dell'ordine..."
                                 oFrmWait.Title = "Connessione..."
                                 oFrmWait.Show()
@@ -279,6 +281,7 @@ Partial Public Module MdlDocEntrataUscita
                             If FlgConnectFiliale Then
                                 ' Conferma dell'Ordine della Filiale richiedente
                                 Dim oFrmWait As New frmWaitMessage
+                                oFrmWaitCorrente = oFrmWait
                                 oFrmWait.Message = "Conferma Ordine Richiedente"
                                 oFrmWait.Title = "Connessione..."
                                 oFrmWait.Show()
@@ -461,6 +464,11 @@ Partial Public Module MdlDocEntrataUscita
                                 Application.DoEvents()
                             End If
                         Catch ex As Exception
+                            If oFrmWaitCorrente IsNot Nothing AndAlso Not oFrmWaitCorrente.IsDisposed Then
+                                oFrmWaitCorrente.Close()
+                                oFrmWaitCorrente.Dispose()
+                                Application.DoEvents()
+                            End If
                             ' Any exception anywhere in the sequence ends in rollback of both
                             ' connections.
                             BoxMsgBox.MessageExclamation("Errore, impossibile procedere:" & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
