@@ -302,7 +302,7 @@ REOPEN:
         ' The search stops at the first match. If several rows share sender and type, only the
         ' first is used.
         If oNewListinoInsert Is Nothing OrElse oNewListinoInsert.IdListino = 0 Then
-            ' GetNewIDLISTINO returns 0 when its query fails, and that 0 is inserted as the id.
+            ' When the GetNewIDLISTINO query fails, its exception reaches the caller and nothing is inserted.
             oNewListinoInsert = New clsListinoArticolo(GetNewIDLISTINO(Documento.Connection), Documento.IdTipoListinoDefault, Documento.Mittente.IdAnagrafica, 0, Documento.Valuta.IdValuta, Documento.Connection)
             oNewListinoInsert.IdArticolo = oArticolo.IdArticolo
             cSQL = "insert into listini_articoli"
@@ -400,7 +400,7 @@ REOPEN:
 
     ''' <summary>
     ''' Takes the next value of seq_idlistino, so every call uses up a number even if the id is
-    ''' never inserted. Returns 1 when no row or a null comes back, and 0 when the query throws.
+    ''' never inserted. Returns 1 when no row or a null comes back, and passes on any exception from the query.
     ''' </summary>
     Private Function GetNewIDLISTINO(ByVal Connection As IConnection) As Long
         Dim iRet As Long = 0
@@ -419,7 +419,7 @@ REOPEN:
             End If
             oRS.Close()
         Catch ex As Exception
-
+            Throw
         End Try
         Return iRet
     End Function
