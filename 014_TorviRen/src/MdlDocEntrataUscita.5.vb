@@ -19,8 +19,8 @@ Partial Public Module MdlDocEntrataUscita
 
         Dim GoOn As Boolean = True
 
-        ' Both preview document types must be enabled for the procedure to start at all.
-        If Not clsTipoDocumento.TipoDocumentoAbilitato(clsDocumento.DefTipiDocumento.DocSottoscortaAnteprima, Connection) OrElse Not clsTipoDocumento.TipoDocumentoAbilitato(clsDocumento.DefTipiDocumento.InventarioAnteprima, Connection) Then
+        ' At least one preview document type must be enabled for the procedure to start at all.
+        If Not clsTipoDocumento.TipoDocumentoAbilitato(clsDocumento.DefTipiDocumento.DocSottoscortaAnteprima, Connection) AndAlso Not clsTipoDocumento.TipoDocumentoAbilitato(clsDocumento.DefTipiDocumento.InventarioAnteprima, Connection) Then
             GoOn = False
             BoxMsgBox.Message("Nessun documento Inventario abilitato.", MsgBoxStyle.Information)
         End If
@@ -521,7 +521,7 @@ Partial Public Module MdlDocEntrataUscita
                     End If
 
                 Catch ex As Exception
-
+                    BoxMsgBox.Message("Errore durante l'inventario. Impossibile procedere." & vbNewLine & ex.Message, MsgBoxStyle.Critical)
                 End Try
 
             End If
