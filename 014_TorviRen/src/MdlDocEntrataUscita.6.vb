@@ -183,7 +183,7 @@ Partial Public Module MdlDocEntrataUscita
                 Dim cDesrTipoDoc As String = GetDescrTipoDocumento(Connection, nIdTipDoc)
                 cDesrTipoDoc = CStr(IIf(cDesrTipoDoc.Trim = "", "Documento", cDesrTipoDoc))
 
-                Dim oMail As New Net.Mail.MailMessage()
+                Using oMail As New Net.Mail.MailMessage()
                 oMail.From = New Net.Mail.MailAddress(cMailMitt)
                 ' Recipients are separated by ";" and empty entries are skipped. For example,
                 ' "a@x;;b@y;" yields two addresses.
@@ -210,6 +210,7 @@ Partial Public Module MdlDocEntrataUscita
                 Else
                     oSmtp = New Net.Mail.SmtpClient(cSMTPServer, cSMTPPort)
                 End If
+                Using oSmtp
 
                 ' UseDefaultCredentials is assigned before Credentials because setting it replaces
                 ' Credentials. Reversing the order would discard the stored user and password.
@@ -244,6 +245,8 @@ Partial Public Module MdlDocEntrataUscita
                     oSmtp.Send(oMail)
                     bRet = True
                 End If
+                End Using
+                End Using
             End If
         End If
         rs.Close()
@@ -289,7 +292,7 @@ Partial Public Module MdlDocEntrataUscita
                             cDesrTipoDoc = cDesrTipoDoc & " " & DataDoc.Day.ToString("00") & "-" & DataDoc.Month.ToString("00") & "-" & DataDoc.Year.ToString("0000") & " " & DataDoc.Hour.ToString("00") & "." & DataDoc.Minute.ToString("00")
                         End If
 
-                        Dim oMail As New Net.Mail.MailMessage()
+                        Using oMail As New Net.Mail.MailMessage()
                         oMail.From = New Net.Mail.MailAddress(cMailMitt)
                         If cMailDest.Contains(";") Then
                             Dim arrDest() As String = cMailDest.Split(";")
@@ -347,6 +350,7 @@ Partial Public Module MdlDocEntrataUscita
                             oSmtp.Send(oMail)
                             bRet = True
                         End If
+                        End Using
                     End If
                 End If
                 rs.Close()
