@@ -116,8 +116,9 @@ Partial Public Module MdlDocEntrataUscita
                             Documento.AddRiga(newRiga)
                         End If
                     Catch ex As Exception
-                        ' Any error on a row stops the loop and skips the save. sMsg stays empty
-                        ' here, so no message is shown for this case.
+                        ' Any error on a row stops the loop and skips the save. sMsg carries
+                        ' the error so the user is told why.
+                        sMsg = "Errore durante la lettura delle righe: " & ex.Message
                         bRet = False
                         Exit For
                     End Try
@@ -223,7 +224,7 @@ Partial Public Module MdlDocEntrataUscita
                             End If
                         Next
                     Catch ex As Exception
-
+                        sMsg = "Vendite precedenti non aggiornate: " & ex.Message
                     End Try
 
                 End If
@@ -234,7 +235,9 @@ Partial Public Module MdlDocEntrataUscita
             System.Windows.Forms.Application.DoEvents()
 
             If bOk Then
-                If bRet Then
+                If bRet AndAlso sMsg.Trim <> "" Then
+                    BoxMsgBox.Message("Salvataggio terminato con avvisi. " & sMsg, MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
+                ElseIf bRet Then
                     BoxMsgBox.Message("Salvataggio terminato con Successo.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
                 Else
                     BoxMsgBox.Message("Salvataggio non completato.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
