@@ -101,9 +101,15 @@ Partial Public Module MdlDocEntrataUscita
                                     'carico la giacenza del documento
                                     mGiacenza2 = Articolo.GetGiacenza(Documento.Mittente.IdAnagrafica, 2)
                                     ' Each grid row is checked against the sender's whole category
-                                    ' 2 stock on its own. Two rows of the same article are not
-                                    ' summed here, unlike the component check.
-                                    If mGiacenza2 < Qta Then
+                                    ' 2 stock, together with the lines of the same article already
+                                    ' added, as in the component check.
+                                    Dim mQtaArticoloInDoc As Decimal = 0
+                                    For Each oRigaDoc As clsRigaDocumento In Documento.Righe
+                                        If Not oRigaDoc.Articolo Is Nothing AndAlso oRigaDoc.Articolo.IdArticolo = Articolo.IdArticolo Then
+                                            mQtaArticoloInDoc += oRigaDoc.Qta
+                                        End If
+                                    Next
+                                    If mGiacenza2 < mQtaArticoloInDoc + Qta Then
                                         Result = False
                                         ClassiInterfaccia.BoxMsgBox.Message("Attenzione !!! L'articolo " & vbCrLf &
                                                                             Articolo.Descr & vbCrLf &
@@ -140,7 +146,8 @@ Partial Public Module MdlDocEntrataUscita
                                     row.ScalaUdm = ScalaUdm
 
                                     'carico la causale
-                                    Dim mIdCausale As Long = CLng(GetIdCausaleFromTipoCausale(row.Articolo.TipoCausaleUsc.IdTipoCausale, Documento.Connection))
+                                    Dim mIdCausale As Long = 0
+                                    If Not row.Articolo.TipoCausaleUsc Is Nothing Then mIdCausale = CLng(GetIdCausaleFromTipoCausale(row.Articolo.TipoCausaleUsc.IdTipoCausale, Documento.Connection))
                                     ' If the article's exit causale type maps to no causale, the
                                     ' document type's default causale is used.
                                     If mIdCausale = 0 Then mIdCausale = Documento.TipoDocumento.IdCausale
@@ -164,9 +171,10 @@ Partial Public Module MdlDocEntrataUscita
 
                             End If
                         Catch ex As Exception
-                            ' Any exception drops the whole build with no message. Because
-                            ' IsTransactionSaving stays False, the final success or failure
-                            ' message is not shown either.
+                            ' Any exception drops the whole build after showing its message.
+                            ' Because IsTransactionSaving stays False, the final success or
+                            ' failure message is not shown.
+                            ClassiInterfaccia.BoxMsgBox.Message("Attenzione !!! Errore durante il caricamento delle righe." & vbCrLf & ex.Message, MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
                             Result = False
                             Exit For
                         End Try
@@ -344,7 +352,7 @@ Partial Public Module MdlDocEntrataUscita
                                     End If
                                 End If
                             Catch ex As Exception
-                                ' Same as the first pass: an exception ends the expansion
+                                ' Unlike the first pass, an exception ends the expansion
                                 ' silently, and nothing is saved.
                                 Result = False
                                 Exit For
