@@ -104,8 +104,9 @@ Partial Public Module MdlDocEntrataUscita
                             End If
                         Catch exRigaDocumento As Exception
                             ' One failing row stops the whole loop. The document is then not
-                            ' saved, and because MessaggioErrore stays empty no message is shown.
+                            ' saved, and the error text is shown to the user.
                             OperazionePerfettamenteRiuscita = False
+                            MessaggioErrore = "Errore durante la creazione delle righe del documento: " & exRigaDocumento.Message
                             Exit For
                         End Try
                     End If
