@@ -60,6 +60,7 @@ Public Class clsReportScaricoVendite
     Me.lScaricoEseguito = False
     Me.lErrorCreateScarico = False
     Me.lErrorScarico = False
+    Me.lErrorCreateEntrataAutomatica = False
     ' An open provisional inventory blocks all unloading. Any positive document id counts as
     ' open.
     Me.lErrorInventarioProvvisorioAperto = (ClassiArticolo.ClassiArticoli.clsTipoDocumento.GetIdDocInventarioProvvosorioAperto(Me.oConnection) > 0)
@@ -277,6 +278,7 @@ Public Class clsReportScaricoVendite
     Catch ex As Exception
       ' An exception anywhere in the flow returns False. Any report or mail not yet produced at
       ' that point is skipped.
+      oException = ex
       lRet = False
     End Try
 
@@ -1050,7 +1052,9 @@ Public Class clsReportScaricoVendite
       ' The report is sent both as the HTML body and as an attachment.
       cEmailBody = IO.File.ReadAllText(cFileReportScarico)
 
+      Dim oEccezioneScarico As Exception = oException
       SendMail(cEmailMitt, cEmailDest, cEmailSmtpServer, nEmailSmtpPort, cEmailUsername, cEmailPassword, cEmailSubject, cEmailBody, cFileReportScarico)
+      If oEccezioneScarico IsNot Nothing Then oException = oEccezioneScarico
     End If
   End Sub
   ''' <summary>
@@ -1070,11 +1074,11 @@ Public Class clsReportScaricoVendite
   Public Function SendMail(ByVal cMailMitt As String, ByVal cMailDest As String, ByVal cSmtpSrvr As String, ByVal nSmtpPort As Integer, ByVal cMailUser As String, ByVal cMailPswd As String, ByVal cOggetto As String, ByVal cMessaggio As String, ByVal cFileAllegato As String) As Boolean
     Dim lRet As Boolean = False
 
-    ' This clears oException, so after a report is mailed, Errore and Exception hold only the
-    ' mail outcome. A message set earlier by CreateReportScaricoVendite is no longer there.
+    ' This clears oException, so Errore and Exception hold the mail outcome. SendMailReport
+    ' puts back an error set earlier by CreateReportScaricoVendite.
     oException = Nothing
     Try
-      Dim cMsg As New System.Net.Mail.MailMessage
+      Using cMsg As New System.Net.Mail.MailMessage
       cMsg.From = New System.Net.Mail.MailAddress(cMailMitt)
 
       ' Several recipients are separated by semicolons, and empty pieces are skipped. One
@@ -1095,7 +1099,7 @@ Public Class clsReportScaricoVendite
       cMsg.IsBodyHtml = True
 
       If cFileAllegato.Trim <> "" Then
-        If IO.File.Exists(cFileAllegato) Then
+        If cFileAllegato.Contains(";") OrElse IO.File.Exists(cFileAllegato) Then
           If cFileAllegato.Contains(";") Then
             For Each cFile As String In cFileAllegato.Split(";"c)
               If IO.File.Exists(cFile) Then
@@ -1126,8 +1130,11 @@ Public Class clsReportScaricoVendite
         Client.Credentials = New System.Net.NetworkCredential(cMailUser, cMailPswd)
       End If
 
-      Client.Send(cMsg)
+      Using Client
+        Client.Send(cMsg)
+      End Using
       lRet = True
+      End Using
     Catch ex As Exception
       ' The mail error is kept for Errore and Exception; the method itself returns only False.
       oException = ex
