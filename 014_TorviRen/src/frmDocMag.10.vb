@@ -59,6 +59,7 @@ Partial Public Class frmDocMag
                             Else
                                 oCurrentGridEdit.Rows(nRiga).Cells("NUM_CONFEZIONI").Value += 1
                             End If
+                            SetRow_TOTALI(oCurrentGridEdit.Rows(nRiga))
                         Else
                             If oCurrentGridEdit.Rows(nRiga).Cells("QTA").Value IsNot Nothing Then
                                 oCurrentGridEdit.Rows(nRiga).Cells("QTA").Value += 1
