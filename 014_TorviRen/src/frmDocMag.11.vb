@@ -346,6 +346,7 @@ Partial Public Class frmDocMag
             End If
 
         Catch ex As Exception
+            Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
@@ -615,6 +616,7 @@ Partial Public Class frmDocMag
 
 
         Catch ex As Exception
+            Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         Finally
             ' Runs on every path, including when an exception ends the handler before the panel is
             ' closed.
