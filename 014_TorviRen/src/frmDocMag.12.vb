@@ -120,7 +120,6 @@ Partial Public Class frmDocMag
             ' here only when no id was requested or the id search found nothing.
             If nIdPrezzo = 0 OrElse oListinoEscluso Is Nothing Then
 
-                If lCanEditListino Then
                     oListinoArticoloEscluso = GetListinoArticolo(oArticolo, oAnagrafica)
                     If oListinoArticoloEscluso IsNot Nothing Then
                         oListinoEscluso = oListinoArticoloEscluso.GetCurrentListino(GetDataOraCorrente())
@@ -140,7 +139,6 @@ Partial Public Class frmDocMag
                             oListinoArticoloEscluso.Listini.Add(oListinoEscluso)
                         End If
                     End If
-                End If
 
             End If
         End If
