@@ -569,7 +569,7 @@ Partial Public Class frmDocMag
                 Loop
                 rs.Close()
             Catch ex As Exception
-
+                ClassiInterfaccia.BoxMsgBox.Message("Importazione articoli non completata:" & vbCrLf & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             End Try
             ' The bar is closed and disposed after the Try, so it goes away even when the query or
             ' an insert fails.
