@@ -192,7 +192,7 @@ Partial Public Class frmDocMag
             rsRits.Close()
 
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message("Importazione articoli non completata:" & vbCrLf & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
