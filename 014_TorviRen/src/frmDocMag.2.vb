@@ -148,7 +148,8 @@ Partial Public Class frmDocMag
 
     Private Function Save() As Boolean
         Dim bResult As Boolean = True
-        Dim dDataMinima As Date
+        Dim dDataMinima As Date = Me.dMinDate
+        If Me.dtDoc.Value < dDataMinima Then bResult = False
 
 
         If Not bResult Then
@@ -210,6 +211,8 @@ Partial Public Class frmDocMag
                 Me.btnOK.Enabled = True
             End If
         Catch ex As Exception
+            BoxMsgBox.Message("Errore durante il salvataggio del documento:" + ControlChars.NewLine + ex.Message,
+                              MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             Me.btnOK.Enabled = True
         End Try
     End Sub
