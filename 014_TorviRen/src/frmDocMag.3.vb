@@ -61,11 +61,13 @@ Partial Public Class frmDocMag
                 cQuery = "SELECT IDCATEGORIA, DESCR FROM CATEGORIE_GIACENZA WHERE IDCATEGORIA = 2 ORDER BY DESCR"
             End If
 
-            ' Lists each category that has at least one GIACENZE row with IDSTATO = 1, once,
-            ' sorted by description.
+            ' Lists each permitted category that has at least one GIACENZE row with IDSTATO = 1,
+            ' once, sorted by description.
             cQuery = "SELECT DISTINCT CATEGORIE_GIACENZA.IDCATEGORIA, CATEGORIE_GIACENZA.DESCR" & _
                         " FROM CATEGORIE_GIACENZA, GIACENZE" & _
-                        " WHERE GIACENZE.IDSTATO = 1 AND GIACENZE.IDCAT_GIACENZA = CATEGORIE_GIACENZA.IDCATEGORIA ORDER BY CATEGORIE_GIACENZA.DESCR"
+                        " WHERE GIACENZE.IDSTATO = 1 AND GIACENZE.IDCAT_GIACENZA = CATEGORIE_GIACENZA.IDCATEGORIA" & _
+                        IIf(lCanChanhePacking, " AND CATEGORIE_GIACENZA.IDCATEGORIA > 2", " AND CATEGORIE_GIACENZA.IDCATEGORIA = 2") & _
+                        " ORDER BY CATEGORIE_GIACENZA.DESCR"
 
             Dim rs As IRecordSet = Connection.ExecuteQuery(cQuery)
             While Not rs.EOF
