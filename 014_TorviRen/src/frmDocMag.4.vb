@@ -36,8 +36,8 @@ Partial Public Class frmDocMag
         Dim extChooseList As Boolean = False
         Dim filialiEnabled As Boolean = False
 
-        ' Both flags are fields and keep their value across calls. Only the type-32 branch resets
-        ' lSoloSuFiliali. Nothing here sets lFornitoriAbituali back to False.
+        ' Both flags are fields and keep their value across calls unless the type-32 branch or
+        ' an answer of the type-38 menu sets them.
         If Documento.TipoDocumento.IdTipoDocumento = 32 Then
             'In questo caso solo filiali e interessa solo l'idanagrafica
             lSoloSuFiliali = (ClientPc.ProprietaGenerali.GetProprieta("TRASFERIMENTO_SOLO_FILIALI", "DISABILITATO") = "ABILITATO")
@@ -45,7 +45,7 @@ Partial Public Class frmDocMag
             extChooseList = clsArticolo.CheckFornitoriAbituali(Connection)
             filialiEnabled = clsArticolo.CheckExistsFiliali(Connection)
             lCanSelectAnagrafica = extChooseList
-            If lFornitoriAbituali OrElse filialiEnabled Then
+            If extChooseList OrElse filialiEnabled Then
                 Dim oCollBox As Collection = New Collection
                 If extChooseList Then
                     oCollBox.Add(New ClassiInterfaccia.frmBoxMenu.BoxMsgBoxOptionMenu("Fornitori Abituali", "FORNITORI_ABITUALI"))
@@ -59,12 +59,17 @@ Partial Public Class frmDocMag
                 Dim Risposta As String = oFrmBoxMsg.MsgBoxMenu(False, "Tipo di Fornitore", "Selezionare il tipo di fornitore", oCollBox, True, Nothing, Nothing)
                 oFrmBoxMsg.Close()
                 oFrmBoxMsg.Dispose()
-                ' Any other answer, including "FORNITORI", leaves the flags as they were.
+                ' Any answer outside the menu leaves both flags as they were.
                 If Risposta = "FILIALI" Then
                     lSoloSuFiliali = True
+                    lFornitoriAbituali = False
                     lCanSelectAnagrafica = False
                 ElseIf Risposta = "FORNITORI_ABITUALI" Then
+                    lSoloSuFiliali = False
                     lFornitoriAbituali = True
+                ElseIf Risposta = "FORNITORI" Then
+                    lSoloSuFiliali = False
+                    lFornitoriAbituali = False
                 End If
             End If
         End If
