@@ -363,12 +363,12 @@ Partial Public Class frmDocMag
                     ' fresh placeholder is added at the bottom.
                     If oEmptyRow Is Nothing Then
                         oEmptyRow = GetLastEmptyRow()
-                        dgvDoc.Rows.Add(GetLastEmptyRow())
+                        dgvDoc.Rows.Add(oEmptyRow)
                     Else
                         If oEmptyRow.Index < dgvDoc.RowCount - 1 Then
                             dgvDoc.Rows.Remove(oEmptyRow)
                             oEmptyRow = GetLastEmptyRow()
-                            dgvDoc.Rows.Add(GetLastEmptyRow())
+                            dgvDoc.Rows.Add(oEmptyRow)
                         End If
                     End If
 
@@ -385,12 +385,12 @@ Partial Public Class frmDocMag
 
                     If oEmptyRow Is Nothing Then
                         oEmptyRow = GetLastEmptyRow()
-                        dgvDiba.Rows.Add(GetLastEmptyRow())
+                        dgvDiba.Rows.Add(oEmptyRow)
                     Else
                         If oEmptyRow.Index < dgvDiba.RowCount - 1 Then
                             dgvDiba.Rows.Remove(oEmptyRow)
                             oEmptyRow = GetLastEmptyRow()
-                            dgvDiba.Rows.Add(GetLastEmptyRow())
+                            dgvDiba.Rows.Add(oEmptyRow)
                         End If
                     End If
 
