@@ -40,8 +40,10 @@ Partial Public Class frmDocMag
                 Dim oIva As clsIVA = New clsIVA(CLng(oRs.Fields("IDIVA").Value), Connection, False)
                 oCmbIva.Items.Add(New ClassiInterfaccia.clsItemComboStandard(oIva.IdIva, oIva.Descr))
 
-                Dim szSize As Size = oCmbIva.CreateGraphics().MeasureString(oIva.Descr, oCmbIva.Font).ToSize()
-                If szSize.Width > nMaxSizeIva Then nMaxSizeIva = szSize.Width
+                Using oGr As Graphics = oCmbIva.CreateGraphics()
+                    Dim szSize As Size = oGr.MeasureString(oIva.Descr, oCmbIva.Font).ToSize()
+                    If szSize.Width > nMaxSizeIva Then nMaxSizeIva = szSize.Width
+                End Using
 
                 oRs.MoveNext()
             Loop
@@ -151,7 +153,7 @@ Partial Public Class frmDocMag
                 oRectCell = dgvDiba.GetCellDisplayRectangle(dgvDiba.SelectedCells(0).ColumnIndex, dgvDiba.SelectedCells(0).RowIndex, True)
                 ' The cell rectangle is relative to dgvDiba. Adding the grid's Top converts it to
                 ' pnlDiba coordinates.
-                oRectCell.Y += dgvDiba.Top
+                If oRectCell <> New Rectangle Then oRectCell.Y += dgvDiba.Top
 
             End If
         Catch ex As Exception
@@ -195,7 +197,7 @@ Partial Public Class frmDocMag
                     Me.oCmbIva.Focus()
                 Case "QTA", "NUM_CONFEZIONI"
                     Me.lEditOpened = True
-                    Me.oTxtEditValue.Location = New Point(oRectCell.X, CInt(oRectCell.Y + (oRectCell.Height - Me.oCmbIva.Height) / 2))
+                    Me.oTxtEditValue.Location = New Point(oRectCell.X, CInt(oRectCell.Y + (oRectCell.Height - Me.oTxtEditValue.Height) / 2))
                     Me.oTxtEditValue.Width = oRectCell.Width
                     Me.SetTxtValue(Me.SelectedRow)
                     Me.oTxtEditValue.Visible = True
@@ -204,7 +206,7 @@ Partial Public Class frmDocMag
                     Me.oTxtEditValue.Focus()
                 Case "PREZZO_LORDO", "PREZZO_NETTO", "PRC_SCONTO1", "PRC_SCONTO2"
                     Me.lEditOpened = True
-                    Me.oTxtEditValue.Location = New Point(oRectCell.X, CInt(oRectCell.Y + (oRectCell.Height - Me.oCmbIva.Height) / 2))
+                    Me.oTxtEditValue.Location = New Point(oRectCell.X, CInt(oRectCell.Y + (oRectCell.Height - Me.oTxtEditValue.Height) / 2))
                     Me.oTxtEditValue.Width = oRectCell.Width
                     Me.SetTxtValue(Me.SelectedRow)
                     Me.oTxtEditValue.Visible = True
@@ -226,7 +228,7 @@ Partial Public Class frmDocMag
         Try
             Dim oCell As DataGridViewTextBoxCell = Me.SelectedCell
             If oCell IsNot Nothing Then
-                Me.oUsrEditArticolo.Value = oCell.Value.ToString
+                Me.oUsrEditArticolo.Value = Convert.ToString(oCell.Value)
                 ' Tag records the source column for the editor's handlers.
                 Me.oUsrEditArticolo.Tag = oCell.OwningColumn.Name
                 Me.oUsrEditArticolo.txtEdit.SelectAll()
