@@ -37,7 +37,7 @@ Partial Public Class frmDocMag
                     cSql = New StringBuilder
                     ' The "BAR_CODE <> :pVALUE" condition leaves the statement with nothing to
                     ' update when the item already holds this barcode.
-                    cSql.Append("UPDATE ARTICOLI SET BAR_CODE = :pVALUE WHERE IDARTICOLO = :pIDARTICOLO AND BAR_CODE <> :pVALUE")
+                    cSql.Append("UPDATE ARTICOLI SET BAR_CODE = :pVALUE WHERE IDARTICOLO = :pIDARTICOLO AND (BAR_CODE <> :pVALUE OR BAR_CODE IS NULL)")
                     oPars = New clsParameters
                     oPars.Add(":pVALUE", cValBarCode)
                     oPars.Add(":pIDARTICOLO", nIdArticolo)
@@ -76,12 +76,12 @@ Partial Public Class frmDocMag
                         ' supplier barcode, then the catalogue code, then the item barcode,
                         ' and last the item's own code. For example, blank supplier code,
                         ' blank supplier barcode and catalogue "X1" store "X1".
-                        If cValCodFornitore.Trim = "" Then
-                            If cValBarCodeFornitore.Trim <> "" Then
+                        If (cValCodFornitore & "").Trim = "" Then
+                            If (cValBarCodeFornitore & "").Trim <> "" Then
                                 cValCodFornitore = cValBarCodeFornitore
-                            ElseIf cValCatalogo.Trim <> "" Then
+                            ElseIf (cValCatalogo & "").Trim <> "" Then
                                 cValCodFornitore = cValCatalogo
-                            ElseIf cValBarCode.Trim <> "" Then
+                            ElseIf (cValBarCode & "").Trim <> "" Then
                                 cValCodFornitore = cValBarCode
                             Else
                                 cValCodFornitore = oArt.Codice
@@ -178,7 +178,7 @@ Partial Public Class frmDocMag
             Dim nDisplayIndex As Integer = -1
             If oRow Is Nothing = False AndAlso oCell Is Nothing = False Then
                 For Each oC As DataGridViewColumn In oCurrentGridEdit.Columns
-                    If oC.DisplayIndex < oCell.OwningColumn.DisplayIndex AndAlso oCurrentGridEdit.Columns(oC.DisplayIndex).Visible = True AndAlso IsCellReadOnly(oRow.Cells(oC.DisplayIndex)) = False Then
+                    If oC.DisplayIndex < oCell.OwningColumn.DisplayIndex AndAlso oCurrentGridEdit.Columns(oC.Index).Visible = True AndAlso IsCellReadOnly(oRow.Cells(oC.Index)) = False Then
                         If nDisplayIndex = -1 OrElse oC.DisplayIndex > nDisplayIndex Then
                             'se il numero dellla colonna è > dell'ultima assegnata la prendo
                             If oC.Name = "NUM_CONFEZIONI" Then
@@ -295,7 +295,7 @@ Partial Public Class frmDocMag
                 'bisogna far scorrere la vista 
                 If SelectedRow Is Nothing = False Then
                     ' A column to the left of the view becomes the first displayed one.
-                    If Index <= oCurrentGridEdit.FirstDisplayedCell.OwningColumn.DisplayIndex Then
+                    If oCurrentGridEdit.Columns(Index).DisplayIndex <= oCurrentGridEdit.FirstDisplayedCell.OwningColumn.DisplayIndex Then
                         oCurrentGridEdit.FirstDisplayedCell = SelectedRow.Cells(Index)
                     Else
                         Dim oRect As Rectangle = oCurrentGridEdit.GetCellDisplayRectangle(Index, SelectedRow.Index, False)
@@ -305,7 +305,7 @@ Partial Public Class frmDocMag
                         ' shows.
                         If oRect2.Width = 0 Then
                             Do While oRect2.Width = 0
-                                oCurrentGridEdit.FirstDisplayedCell = SelectedRow.Cells(oCurrentGridEdit.FirstDisplayedCell.OwningColumn.DisplayIndex + 1)
+                                oCurrentGridEdit.FirstDisplayedCell = SelectedRow.Cells(oCurrentGridEdit.Columns.GetNextColumn(oCurrentGridEdit.FirstDisplayedCell.OwningColumn, DataGridViewElementStates.Visible, DataGridViewElementStates.None).Index)
                                 oRect = oCurrentGridEdit.GetCellDisplayRectangle(Index, SelectedRow.Index, False)
                                 oRect2 = oCurrentGridEdit.GetCellDisplayRectangle(Index, SelectedRow.Index, True)
                             Loop
@@ -469,6 +469,9 @@ Partial Public Class frmDocMag
             If oCella.OwningColumn.Name = "PREZZO_LORDO" OrElse oCella.OwningColumn.Name = "PREZZO_NETTO" Then
                 If oRiga.Cells("ARTICOLO").Value Is Nothing = False Then
                     oArticolo = DirectCast(oRiga.Cells("ARTICOLO").Value, clsArticolo)
+                End If
+                If oRiga.Cells("LISTINO").Value Is Nothing = False Then
+                    oListino = DirectCast(oRiga.Cells("LISTINO").Value, clsListino)
                 End If
                 If oRiga.Cells("IVA").Value Is Nothing = False Then
                     oIva = DirectCast(oRiga.Cells("IVA").Value, clsIVA)
