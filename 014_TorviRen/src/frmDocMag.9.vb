@@ -11,7 +11,7 @@ Partial Public Class frmDocMag
 
     ''' <summary>
     ''' Opens the article search prefiltered on the barcode and returns the chosen articles, keyed
-    ''' by IdArticolo, with cost and discounts for each.
+    ''' by IdArticolo (by selection order for an outbound selection), with cost and discounts for each.
     ''' </summary>
     Private Function GetArticolo(ByVal cBarCode As String, ByRef nIdCosto As Long, ByRef nPrcSconto1 As Decimal, ByRef nPrcSconto2 As Decimal) As SortedList
 
@@ -243,7 +243,7 @@ Partial Public Class frmDocMag
                                     oArTmp = New clsArticolo(New clsArticolo(nIdArticolo, Connection), False)
                                     oArTmp.LoadListiniArticolo(True)
                                     oArTmp.LoadDistintaBase(0)
-                                    oListArs.Add(oArTmp.IdArticolo, New clsItemGetArticolo(oArTmp, nIdCosto, nPrcSconto1, nPrcSconto2))
+                                    oListArs.Add(oListArs.Count, New clsItemGetArticolo(oArTmp, nIdCosto, nPrcSconto1, nPrcSconto2))
                                 ElseIf (Not Documento Is Nothing AndAlso Not Documento.TipoDocumento Is Nothing AndAlso Documento.TipoDocumento.IdTipoDocumento = clsTipoDocumento.enumTipoDocumenti.RientroDanni) Then
                                     oArTmp = New clsArticolo(New clsArticolo(nIdArticolo, Connection), False)
                                     oArTmp.LoadListiniArticolo(True)
@@ -256,7 +256,7 @@ Partial Public Class frmDocMag
                                     ' The article is added only when its outbound unload type is
                                     ' "C" and a cost was found; otherwise it is silently left out.
                                     If oArTmp.TipoCausaleUsc.Scarico.Tipo = "C" And nIdCosto > 0 Then
-                                        oListArs.Add(oArTmp.IdArticolo, New clsItemGetArticolo(oArTmp, nIdCosto, nPrcSconto1, nPrcSconto2))
+                                        oListArs.Add(oListArs.Count, New clsItemGetArticolo(oArTmp, nIdCosto, nPrcSconto1, nPrcSconto2))
                                     End If
                                 End If
                             End If
