@@ -134,6 +134,7 @@ Partial Public Class frmDocMagazzino
                 ImportArticoliDaAltroDocumento(nIdDocToImport, False)
             End If
         Catch ex As Exception
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
 
         End Try
 
@@ -326,7 +327,7 @@ Partial Public Class frmDocMagazzino
 
                         ' When the recipient is the source document's sender, the source line's
                         ' price list is reused as is.
-                        If usrDestinatario.Anagrafica.IdAnagrafica = rs.Fields("IDMITT").Value Then
+                        If usrDestinatario.Anagrafica IsNot Nothing AndAlso usrDestinatario.Anagrafica.IdAnagrafica = rs.Fields("IDMITT").Value Then
                             oListinoToDocToAssign = oListinoFromDocOrigen
                         Else
                             'cerco con l'anagrafica scelta come prezzo di ingresso da Lista Prezzi
@@ -360,7 +361,7 @@ Partial Public Class frmDocMagazzino
                         Dim nIdUDM As Long = rs.Fields("idudm").Value
                         Dim nIdScalaUDM As Long = rs.Fields("scala_udm").Value
                         Dim oScUdm As New clsScalaUDM(nIdUDM, nIdScalaUDM, Connection)
-                        tr = GetNewRow(0, oArticolo, oCategoria, 0, oListinoFromDocOrigen, oScUdm)
+                        tr = GetNewRow(0, oArticolo, oCategoria, 0, oListinoToDocToAssign, oScUdm)
                         If tr IsNot Nothing Then
                             If lImportQta Then
                                 tr.Cells(dgvROWS.Columns("QTA").Index).Value = rs.Fields("QTA").Value
@@ -390,7 +391,7 @@ Partial Public Class frmDocMagazzino
             Loop
             rs.Close()
         Catch ex As Exception
-
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
         ' This runs after the Try, so the wait form closes even when the load fails part way.
         frmWaitMessage.Close()
