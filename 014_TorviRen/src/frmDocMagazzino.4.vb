@@ -95,6 +95,7 @@ Partial Public Class frmDocMagazzino
             End While
             oRs.Close()
         Catch exApp As System.Exception
+            BoxMsgBox.Message(exApp.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
         frmWait.Close()
         frmWait.Dispose()
@@ -202,6 +203,7 @@ Partial Public Class frmDocMagazzino
             End While
             oRs.Close()
         Catch exApp As System.Exception
+            BoxMsgBox.Message(exApp.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
@@ -334,7 +336,7 @@ Partial Public Class frmDocMagazzino
             End While
             oRs.Close()
         Catch exApp As System.Exception
-
+            BoxMsgBox.Message(exApp.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
@@ -421,6 +423,21 @@ Partial Public Class frmDocMagazzino
                                     End If
                                 End If
                             Next
+                            If oListino Is Nothing Then
+                                For Each ListinoArticolo As clsListinoArticolo In Articolo.ListiniArticolo
+                                    If ListinoArticolo.TipoListino.IdTipoListino = Documento.IdTipoListinoDefault And ListinoArticolo.Valuta.IdValuta = Me.Documento.Valuta.IdValuta Then
+                                        For Each Listino As clsListino In ListinoArticolo.Listini
+                                            If Listino.IdPrezzo.ToString = oSelected Then
+                                                oListino = Listino
+                                                Exit For
+                                            End If
+                                        Next
+                                    End If
+                                    If Not oListino Is Nothing Then
+                                        Exit For
+                                    End If
+                                Next
+                            End If
                         End If
                     Else
                         For Each ListinoArticolo As clsListinoArticolo In Articolo.ListiniArticolo
