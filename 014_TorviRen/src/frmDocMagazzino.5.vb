@@ -184,7 +184,9 @@ Partial Public Class frmDocMagazzino
                         If oListino Is Nothing Then Exit Select ' lascio le celle vuote e non assegnate
                         oTextCell.Value = oListino
                     Case "CARICO"
-                        oTextCell.Value = Articolo.TipoCausaleEnt.Carico.Tipo
+                        If Not Articolo.TipoCausaleEnt Is Nothing AndAlso Not Articolo.TipoCausaleEnt.Carico Is Nothing Then
+                            oTextCell.Value = Articolo.TipoCausaleEnt.Carico.Tipo
+                        End If
                     Case "SCARICO"
                         oTextCell.Value = Articolo.TipoCausaleUsc.Scarico.Tipo
                     Case "ARTICOLO_DESCR"
