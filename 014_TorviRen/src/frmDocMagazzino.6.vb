@@ -283,7 +283,7 @@ Partial Public Class frmDocMagazzino
                 Me.txtQta.Enabled = False
                 Me.txtQta.Visible = False
                 Me.cmbUDM.Enabled = False
-                Me.cmbUDM.Enabled = False
+                Me.cmbUDM.Visible = False
                 Me.txtPrezzo.Enabled = False
                 Me.txtPrezzo.Visible = False
             End If
@@ -535,6 +535,7 @@ Partial Public Class frmDocMagazzino
                     oListino = New ClassiArticolo.ClassiArticoli.clsListino(0, oListino.Iva.IdIva, Me.Connection)
                     oListino.TipoListino = New ClassiArticolo.ClassiArticoli.clsTipoListino(Me.Documento.IdTipoListinoDefault, Me.Connection)
                     oListino.Valuta = New ClassiArticolo.ClassiArticoli.clsValuta(Me.Documento.Valuta.IdValuta, Me.Connection)
+                    Me.SelectedRow.Cells("LISTINO").Value = oListino
                 End If
                 oListino.Lordo = decPrezzo
             End If
