@@ -113,8 +113,8 @@ Partial Public Class frmDocMagazzino
         Dim ok As Boolean = True
         Try
             Dim sSQL As New System.Text.StringBuilder
-            sSQL.Append("select ")
-            sSQL.Append(" MAX(DOCUMENTI.DATA_INS) as DATA_INS")
+            sSQL.Append("select MAX(DATA_INS) as DATA_INS from (select ")
+            sSQL.Append(" DOCUMENTI.DATA_INS as DATA_INS")
             sSQL.Append(" from ")
             sSQL.Append(" V_DOCUMENTI DOCUMENTI")
             sSQL.Append(" where ")
@@ -130,6 +130,7 @@ Partial Public Class frmDocMagazzino
             sSQL.Append(" select * from SCARICO_VENDITE_ARK")
             sSQL.Append(" )")
             sSQL.Append(" where DATA_INS >= :pDATA_INVENTARIO")
+            sSQL.Append(" )")
 
             ' Only the first row is read, and the MAX aggregate always yields at least one row.
             Dim rec As IRecordSet = Connection.ExecuteQuery(sSQL.ToString, New clsParameters(":pDATA_INVENTARIO", DataOra))
@@ -229,7 +230,7 @@ Partial Public Class frmDocMagazzino
     Private Sub CaptureSearchKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
         ' Enter picks the topmost row still visible after filtering, not the highlighted one.
         If e.KeyData = Keys.Return OrElse e.KeyData = Keys.Return Then
-            If dgvSearch.FirstDisplayedCell.Visible Then
+            If Not dgvSearch.FirstDisplayedCell Is Nothing AndAlso dgvSearch.FirstDisplayedCell.Visible Then
                 ' Clearing the selection fires SelectionChanged with no selected rows, which that
                 ' handler ignores.
                 dgvSearch.ClearSelection()
