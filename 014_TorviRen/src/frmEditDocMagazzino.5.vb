@@ -344,7 +344,7 @@ Partial Public Class frmEditDocmagazzino
                 If Row.Index < dgvROWS.FirstDisplayedScrollingRowIndex Then
                     dgvROWS.FirstDisplayedScrollingRowIndex = Row.Index
                 Else
-                    dgvROWS.FirstDisplayedScrollingRowIndex = Row.Index - dgvROWS.DisplayedRowCount(False)
+                    dgvROWS.FirstDisplayedScrollingRowIndex = Row.Index - dgvROWS.DisplayedRowCount(False) + 1
                 End If
             Catch ex As Exception
 
@@ -487,7 +487,7 @@ Partial Public Class frmEditDocmagazzino
                 txtQta.Visible = False
 
                 cmbUDM.Enabled = False
-                cmbUDM.Enabled = False
+                cmbUDM.Visible = False
 
                 txtPrezzo.Enabled = False
                 txtPrezzo.Visible = False
@@ -799,6 +799,7 @@ Partial Public Class frmEditDocmagazzino
                 End If
 
                 Listino.Lordo = nPrezzo
+                SelectedRow.Cells("LISTINO").Value = Listino
 
             End If
 
