@@ -114,8 +114,8 @@ Partial Public Class frmEditDocmagazzino
 
         CloseEdit()
 
-        ' Nothing is asked or deleted unless a row is currently selected.
-        If Me.SelectedRow IsNot Nothing Then
+        ' Nothing is asked or deleted unless the grid holds at least two rows.
+        If dgvROWS.Rows.Count > 1 Then
             If ClassiInterfaccia.BoxMsgBox.Message("Eliminare tutte le righe ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
                 Me.dgvROWS.ClearSelection()
                 InitGridRows()
