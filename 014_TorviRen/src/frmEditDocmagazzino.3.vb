@@ -134,7 +134,7 @@ Partial Public Class frmEditDocmagazzino
 
     ''' <summary>
     ''' Adds every active item (IDSTATO = 0) tied to the document's movement type, grouped under one
-    ''' header row per category. Any error ends the import silently, keeping the rows added so far.
+    ''' header row per category. Any error ends the import with a message, keeping the rows added so far.
     ''' </summary>
     Private Sub ImportArticoliMagazzino()
         Dim frm As New ClassiInterfaccia.frmWaitMessage
@@ -209,7 +209,7 @@ Partial Public Class frmEditDocmagazzino
             Loop
             rec.Close()
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message("Caricamento articoli a magazzino interrotto: " & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
         ' The wait form is closed even when the import fails, because the exception is caught
         ' above.
@@ -358,7 +358,7 @@ Partial Public Class frmEditDocmagazzino
             Sql &= " A.DESCR AS ARTICOLO"
             Sql &= " from"
             Sql &= " ARTICOLI A, ARTICOLI_TIPO_CAUSALE ATC, TIPO_CAUSALE TC, CATEGORIA_ARTICOLI CA"
-            If chkArticoliMittente.Checked Then
+            If chkArticoliMittente.Checked AndAlso usrMittente.AnagraficaIsValid(False) = True Then
                 Sql &= ", ARTICOLI_ANAGRAFICA AA"
             End If
             Sql &= " where "
@@ -554,7 +554,7 @@ Partial Public Class frmEditDocmagazzino
             Loop
             rec.Close()
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message("Caricamento delle righe del documento incompleto: " & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
