@@ -67,8 +67,7 @@ Partial Public Class frmEditDocmagazzino
 
             ' The second pass runs only when no price list is current at DataIns. It offers every
             ' period of each matching price list, with its validity range. The loops further down
-            ' take only current price lists, so a list filled here yields no oListino unless the
-            ' menu pick matches.
+            ' look up the chosen period, or take the only one when a single option is offered.
             If lsListini.Count = 0 Then
 
                 For Each oListinoArticolo As clsListinoArticolo In Articolo.ListiniArticolo
@@ -130,13 +129,22 @@ Partial Public Class frmEditDocmagazzino
 
 
                                         ' This compares against the key returned by MsgBoxMenu.
-                                        ' Only price lists current at DataIns are checked here.
+                                        ' The price list current at DataIns is checked first, then every period.
                                         If oSubListino.IdPrezzo.ToString = msg Then
                                             'listino trovato
                                             oListino = oSubListino
                                             Exit For
 
                                         End If
+                                    End If
+                                    If oListino Is Nothing Then
+                                        For Each oPeriodo As clsListino In oListinoArticolo.Listini
+                                            If oPeriodo.IdPrezzo.ToString = msg Then
+                                                oListino = oPeriodo
+                                                Exit For
+                                            End If
+                                        Next
+                                        If Not oListino Is Nothing Then Exit For
                                     End If
                                 End If
                             Next
@@ -160,6 +168,9 @@ Partial Public Class frmEditDocmagazzino
                                 End If
                             End If
                         Next
+                        If oListino Is Nothing Then
+                            oListino = GetPrimoPeriodoListino(Articolo)
+                        End If
 
                     End If
 
@@ -174,6 +185,9 @@ Partial Public Class frmEditDocmagazzino
                             End If
                         End If
                     Next
+                    If oListino Is Nothing AndAlso lsListini.Count = 1 Then
+                        oListino = GetPrimoPeriodoListino(Articolo)
+                    End If
 
                 End If
 
@@ -235,6 +249,18 @@ Partial Public Class frmEditDocmagazzino
 
         Return strReturn
 
+    End Function
+
+    Private Function GetPrimoPeriodoListino(ByVal Articolo As clsArticolo) As clsListino
+        For Each oListinoArticolo As clsListinoArticolo In Articolo.ListiniArticolo
+            If oListinoArticolo.TipoListino.IdTipoListino = Me.Documento.IdTipoListinoDefault And
+               oListinoArticolo.Valuta.IdValuta = Me.Documento.Valuta.IdValuta Then
+                For Each oSubListino As clsListino In oListinoArticolo.Listini
+                    Return oSubListino
+                Next
+            End If
+        Next
+        Return Nothing
     End Function
 
     Private Function GetDefaultIvaArticolo(ByVal Articolo As ClassiArticoli.clsArticolo) As clsIVA
@@ -424,7 +450,9 @@ Partial Public Class frmEditDocmagazzino
                             oCell.Value = oListino
                         End If
                     Case "CARICO"
-                        oCell.Value = Articolo.TipoCausaleEnt.Carico.Tipo
+                        If Not Articolo.TipoCausaleEnt Is Nothing AndAlso Not Articolo.TipoCausaleEnt.Carico Is Nothing Then
+                            oCell.Value = Articolo.TipoCausaleEnt.Carico.Tipo
+                        End If
                     Case "SCARICO"
                         oCell.Value = Articolo.TipoCausaleUsc.Scarico.Tipo
                     Case "ARTICOLO_DESCR"
