@@ -158,7 +158,7 @@ Partial Public Class frmEditDocmagazzino
             End If
 
         Catch ex As Exception
-
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
 
     End Sub
@@ -182,8 +182,10 @@ Partial Public Class frmEditDocmagazzino
         base = Me.CheckData(Me.dtDATA_DOCUMENTO.Value, minDataOra)
 
         If base = False Then
-            BoxMsgBox.Message("Attenzione !!! La data del documento non può essere inferiore a" & vbCrLf _
-                              & Format(minDataOra, "dddd dd-MM-yyyy HH.mm.ss"), MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
+            If minDataOra <> Nothing Then
+                BoxMsgBox.Message("Attenzione !!! La data del documento non può essere inferiore a" & vbCrLf _
+                                  & Format(minDataOra, "dddd dd-MM-yyyy HH.mm.ss"), MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
+            End If
 
             Return False
 
@@ -207,7 +209,8 @@ Partial Public Class frmEditDocmagazzino
         Dim Base As Boolean = True
         Try
             Dim SQL As New System.Text.StringBuilder
-            SQL.Append("select ")
+            SQL.Append("select MAX(DATA_INS) as DATA_INS from (")
+            SQL.Append(" select ")
             SQL.Append(" MAX(DOCUMENTI.DATA_INS) as DATA_INS")
             SQL.Append(" from ")
             SQL.Append(" V_DOCUMENTI DOCUMENTI")
@@ -224,12 +227,13 @@ Partial Public Class frmEditDocmagazzino
             SQL.Append(" select * from SCARICO_VENDITE_ARK")
             SQL.Append(" )")
             SQL.Append(" where DATA_INS >= :pDATA_INVENTARIO")
+            SQL.Append(" )")
 
 
             ' The date is bound as a named parameter rather than concatenated into the SQL.
             Dim rs As IRecordSet = Me.Connection.ExecuteQuery(SQL.ToString, New clsParameters(":pDATA_INVENTARIO", DataOra))
-            ' Only the first returned row is read. The aggregate part yields one row, null when no
-            ' document matches, and a null leaves the date accepted.
+            ' The outer aggregate yields one row holding the latest date of documents and sales,
+            ' null when nothing matches, and a null leaves the date accepted.
             If rs.EOF Then
                 Base = True
             Else
@@ -242,6 +246,7 @@ Partial Public Class frmEditDocmagazzino
         Catch ex As Exception
             ' Any query error blocks the save. DataMin then keeps whatever value the caller passed
             ' in.
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             Base = False
         End Try
 
