@@ -277,13 +277,14 @@ Public Class frmEntrataMerce
         Me.chkCategoria.Enabled = False
 
         Me.InitGrid()
+        Dim oFormProgress As ClassiInterfaccia.frmProgressBar = Nothing
         Try
             Dim cSql As String = ""
             Dim rsTmp As Priradex.Data.IRecordSet = Nothing
             Dim aListArticoli As New Collection
 
 
-            Dim oFormProgress As New ClassiInterfaccia.frmProgressBar
+            oFormProgress = New ClassiInterfaccia.frmProgressBar
 
 
             oFormProgress.ApplyHourglassImage()
@@ -419,12 +420,16 @@ Public Class frmEntrataMerce
                 rsTmp.MoveNext()
             Loop
 
-            oFormProgress.Close()
-            oFormProgress.Dispose()
-
             rsTmp.Close()
 
         Catch ex As Exception
+            Me.dgvEntrata.Rows.Clear()
+            ClassiInterfaccia.BoxMsgBox.Message("Errore durante il caricamento degli articoli" & vbCrLf & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+        Finally
+            If oFormProgress IsNot Nothing Then
+                oFormProgress.Close()
+                oFormProgress.Dispose()
+            End If
         End Try
         ' Clearing the selection keeps the editors closed until the user picks a row.
         Me.dgvEntrata.ClearSelection()
@@ -510,12 +515,12 @@ Public Class frmEntrataMerce
         If Not Me.RowSelected.Displayed Then
             Try
                 ' A row above the view becomes the first visible row; otherwise the first visible
-                ' index is set to its index minus the visible row count, e.g. row 40 with 15 rows
-                ' shown gives 25. Errors are shown in a message box.
+                ' index is set to its index minus the visible row count plus one, e.g. row 40 with
+                ' 15 rows shown gives 26, never below 0. Errors are shown in a message box.
                 If Me.RowSelected.Index < Me.dgvEntrata.FirstDisplayedScrollingRowIndex Then
                     Me.dgvEntrata.FirstDisplayedScrollingRowIndex = Me.RowSelected.Index
                 Else
-                    Me.dgvEntrata.FirstDisplayedScrollingRowIndex = Me.RowSelected.Index - Me.dgvEntrata.DisplayedRowCount(False)
+                    Me.dgvEntrata.FirstDisplayedScrollingRowIndex = Math.Max(0, Me.RowSelected.Index - Me.dgvEntrata.DisplayedRowCount(False) + 1)
                 End If
             Catch ex As Exception
                 MsgBox(ex.ToString)
@@ -931,6 +936,7 @@ Public Class frmEntrataMerce
             ' Any exception gives False, so the dialog stays open; the wait cursor is reset in
             ' Finally either way.
             lReturn = False
+            ClassiInterfaccia.BoxMsgBox.Message("Errore durante la creazione del documento" & vbCrLf & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         Finally
             Me.UseWaitCursor = False
             My.Application.DoEvents()
