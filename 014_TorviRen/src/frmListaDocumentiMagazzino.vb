@@ -623,6 +623,11 @@ Public Class frmListaDocumentiMagazzino
     Private Sub LoadGridDoc()
         ' Reset before starting, so a stop request left over from an earlier load does not cancel
         ' this one.
+        lStopLoadDoc = True
+        While lLoadingDocs
+            System.Threading.Thread.Sleep(100)
+            System.Windows.Forms.Application.DoEvents()
+        End While
         lStopLoadDoc = False
         lLoadingDocs = True
 
@@ -632,9 +637,9 @@ Public Class frmListaDocumentiMagazzino
             Dim oThread As New System.Threading.Thread(AddressOf LoadGridDocInternal)
             oThread.Start()
         Catch ex As Exception
+            lLoadingDocs = False
         End Try
 
-        lLoadingDocs = False
     End Sub
 
 
@@ -664,9 +669,10 @@ Public Class frmListaDocumentiMagazzino
                     Else
                         oPars = New Priradex.Data.clsParameters(":pIDTIP_DOC", CType(IdTipDoc, Long))
                     End If
+                End If
 
-                    ' Filter parameters are bound only for types other than Inventario, while
-                    ' QueryListaDocumenti adds the matching placeholders for every type. The two
+                    ' Filter parameters are bound for every type, as QueryListaDocumenti adds the
+                    ' matching placeholders for every type. The two
                     ' blocks have to change together and keep the same conditions and parameter
                     ' names.
                     If Not Filter Is Nothing Then
@@ -698,7 +704,6 @@ Public Class frmListaDocumentiMagazzino
                             oPars.Add(":pIDDOC_FILTER", CType(Filter.IdDoc, Long))
                         End If
                     End If
-                End If
 
                 oRS = Me.oConnection.ExecuteQuery(cQuery, oPars)
                 ' The stop flag is checked before each record, so a stop takes effect after the
@@ -711,10 +716,16 @@ Public Class frmListaDocumentiMagazzino
             End If
         Catch ex As Exception
         End Try
+        lLoadingDocs = False
 
     End Sub
 
     Private Sub LoadGridRow()
+        lStopLoadRow = True
+        While lLoadingRows
+            System.Threading.Thread.Sleep(100)
+            System.Windows.Forms.Application.DoEvents()
+        End While
         lStopLoadRow = False
         lLoadingRows = True
 
@@ -722,9 +733,9 @@ Public Class frmListaDocumentiMagazzino
             Dim oThread As New System.Threading.Thread(AddressOf LoadGridRowInternal)
             oThread.Start()
         Catch ex As Exception
+            lLoadingRows = False
         End Try
 
-        lLoadingRows = False
     End Sub
 
     Private Sub LoadGridRowInternal()
@@ -750,6 +761,7 @@ Public Class frmListaDocumentiMagazzino
             End Try
 
         End If
+        lLoadingRows = False
 
     End Sub
 
@@ -1208,8 +1220,9 @@ Public Class frmListaDocumentiMagazzino
 
         lStopLoadRow = True
         lStopLoadDoc = True
-        While lLoadingDocs OrElse lLoadingDocs
+        While lLoadingDocs OrElse lLoadingRows
             System.Threading.Thread.Sleep(100)
+            System.Windows.Forms.Application.DoEvents()
         End While
         ' Closes the dialog with Abort, the same result btnNew_Click gives when the definitive
         ' inventory is confirmed.
@@ -1245,8 +1258,9 @@ Public Class frmListaDocumentiMagazzino
 
                         lStopLoadRow = True
                         lStopLoadDoc = True
-                        While lLoadingDocs OrElse lLoadingDocs
+                        While lLoadingDocs OrElse lLoadingRows
                             System.Threading.Thread.Sleep(100)
+                            System.Windows.Forms.Application.DoEvents()
                         End While
                         Me.DialogResult = Windows.Forms.DialogResult.Abort
                         Exit Sub
@@ -1269,8 +1283,9 @@ Public Class frmListaDocumentiMagazzino
 
                             lStopLoadRow = True
                             lStopLoadDoc = True
-                            While lLoadingDocs OrElse lLoadingDocs
+                            While lLoadingDocs OrElse lLoadingRows
                                 System.Threading.Thread.Sleep(100)
+                                System.Windows.Forms.Application.DoEvents()
                             End While
                             Me.DialogResult = Windows.Forms.DialogResult.OK
                             Exit Sub
@@ -1285,8 +1300,9 @@ Public Class frmListaDocumentiMagazzino
 
                 lStopLoadRow = True
                 lStopLoadDoc = True
-                While lLoadingDocs OrElse lLoadingDocs
+                While lLoadingDocs OrElse lLoadingRows
                     System.Threading.Thread.Sleep(100)
+                    System.Windows.Forms.Application.DoEvents()
                 End While
                 Me.DialogResult = Windows.Forms.DialogResult.OK
                 Exit Sub
@@ -1299,8 +1315,9 @@ Public Class frmListaDocumentiMagazzino
 
             lStopLoadRow = True
             lStopLoadDoc = True
-            While lLoadingDocs OrElse lLoadingDocs
+            While lLoadingDocs OrElse lLoadingRows
                 System.Threading.Thread.Sleep(100)
+                System.Windows.Forms.Application.DoEvents()
             End While
             Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
@@ -1321,8 +1338,9 @@ Public Class frmListaDocumentiMagazzino
 
             lStopLoadRow = True
             lStopLoadDoc = True
-            While lLoadingDocs OrElse lLoadingDocs
+            While lLoadingDocs OrElse lLoadingRows
                 System.Threading.Thread.Sleep(100)
+                System.Windows.Forms.Application.DoEvents()
             End While
             Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
@@ -1422,8 +1440,8 @@ Public Class frmListaDocumentiMagazzino
 
         btnExit.Enabled = True
         btnStampa.Enabled = True
-        btnNew.Enabled = Not lDaSede
-        btnEdit.Enabled = lCheckEditProvvisorio AndAlso Not lDaSede
+        btnNew.Enabled = Not lDaSede AndAlso Not lSoloPerSelezione
+        btnEdit.Enabled = lCheckEditProvvisorio AndAlso Not lDaSede AndAlso Not lSoloPerSelezione
         btnEmail.Enabled = True
     End Sub
 
@@ -1520,6 +1538,7 @@ Public Class frmListaDocumentiMagazzino
                 End If
 
             Catch ex As Exception
+                lCheckCancellabile = False
             End Try
 
             If lCheckCancellabile Then
@@ -1533,8 +1552,9 @@ Public Class frmListaDocumentiMagazzino
 
                 lStopLoadRow = True
                 lStopLoadDoc = True
-                While lLoadingDocs OrElse lLoadingDocs
+                While lLoadingDocs OrElse lLoadingRows
                     System.Threading.Thread.Sleep(100)
+                    System.Windows.Forms.Application.DoEvents()
                 End While
                 Me.DialogResult = Windows.Forms.DialogResult.OK
             End If
@@ -1684,6 +1704,8 @@ Public Class frmListaDocumentiMagazzino
 
                     If lSend Then
                         Dim MailMessage As New System.Net.Mail.MailMessage
+                        Dim smtp As System.Net.Mail.SmtpClient = Nothing
+                        Try
                         MailMessage.From = New System.Net.Mail.MailAddress(cMAIL_Mitt)
                         ' Several recipients are separated by ";" and blank entries are skipped,
                         ' so "A;;B" gives two.
@@ -1702,7 +1724,6 @@ Public Class frmListaDocumentiMagazzino
                         If cAllegato.Trim <> "" AndAlso System.IO.File.Exists(cAllegato) Then
                             MailMessage.Attachments.Add(New System.Net.Mail.Attachment(cAllegato))
                         End If
-                        Dim smtp As System.Net.Mail.SmtpClient
                         ' Port 0 or a missing port uses the client's default port.
                         If cSMTP_Port = 0 Then
                             smtp = New System.Net.Mail.SmtpClient(cSMTP_Server)
@@ -1753,6 +1774,12 @@ Public Class frmListaDocumentiMagazzino
                             ClassiInterfaccia.BoxMsgBox.MessageExclamation("Errore durante la spedizione.",
                                                                            MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
                         End If
+                        Finally
+                            If Not smtp Is Nothing Then
+                                smtp.Dispose()
+                            End If
+                            MailMessage.Dispose()
+                        End Try
 
                     End If
 
@@ -1764,8 +1791,8 @@ Public Class frmListaDocumentiMagazzino
 
         btnExit.Enabled = True
         btnStampa.Enabled = True
-        btnNew.Enabled = Not lDaSede
-        btnEdit.Enabled = lCheckEditProvvisorio AndAlso Not lDaSede
+        btnNew.Enabled = Not lDaSede AndAlso Not lSoloPerSelezione
+        btnEdit.Enabled = lCheckEditProvvisorio AndAlso Not lDaSede AndAlso Not lSoloPerSelezione
         btnEmail.Enabled = True
     End Sub
 
