@@ -39,11 +39,11 @@ Partial Public Class frmMagazzino
         ' The menu comes back as soon as the call returns, so it stays hidden only while the
         ' procedure blocks.
         Me.Hide()
-        ' Any exception is discarded so that Me.Show always runs and the menu reappears.
+        ' Any exception is caught and reported so that Me.Show always runs and the menu reappears.
         Try
             BollaDiUscitaMerce(oConnection, Nothing, oClientPc, False)
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
         Me.Show()
     End Sub
@@ -58,11 +58,11 @@ Partial Public Class frmMagazzino
 
     Private Sub btnScaricoVendite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnScaricoVendite.Click
         Me.Hide()
-        ' Failures are discarded here too, so the menu always returns.
+        ' Failures are caught and reported here too, so the menu always returns.
         Try
             ScaricoVendite(oConnection, True, Nothing, True)
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
         Me.Show()
     End Sub
@@ -72,7 +72,7 @@ Partial Public Class frmMagazzino
         Try
             BollaDiEntrataMerce(oConnection, oClientPc, Nothing, Nothing, False)
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
         Me.Show()
     End Sub
