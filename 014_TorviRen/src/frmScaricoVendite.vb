@@ -269,7 +269,7 @@ Public Class frmScaricoVendite
         If oRS.Fields("ultimo_inventario").IsNull Then
             oCell.Value = "Nessuno"
         Else
-            oCell.Value = Date.Parse(oRS.Fields("ultimo_inventario").Value.ToString).ToString("dd-MM-yy hh.mm")
+            oCell.Value = Date.Parse(oRS.Fields("ultimo_inventario").Value.ToString).ToString("dd-MM-yy HH.mm")
         End If
         oCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
         oRow.Cells.Add(oCell)
@@ -279,7 +279,7 @@ Public Class frmScaricoVendite
         If oRS.Fields("prima_vendita").IsNull Then
             oCell.Value = "Nessuna"
         Else
-            oCell.Value = Date.Parse(oRS.Fields("prima_vendita").Value.ToString).ToString("dd-MM-yy hh.mm")
+            oCell.Value = Date.Parse(oRS.Fields("prima_vendita").Value.ToString).ToString("dd-MM-yy HH.mm")
         End If
         oCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
         oRow.Cells.Add(oCell)
@@ -289,7 +289,7 @@ Public Class frmScaricoVendite
         If oRS.Fields("ultima_vendita").IsNull Then
             oCell.Value = "Nessuna"
         Else
-            oCell.Value = Date.Parse(oRS.Fields("ultima_vendita").Value.ToString).ToString("dd-MM-yy hh.mm")
+            oCell.Value = Date.Parse(oRS.Fields("ultima_vendita").Value.ToString).ToString("dd-MM-yy HH.mm")
         End If
         oCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
         oRow.Cells.Add(oCell)
@@ -322,7 +322,7 @@ Public Class frmScaricoVendite
     End Function
 
     ''' <summary>
-    ''' Loading runs on the UI thread. Errors inside are swallowed, and the wait form is closed and
+    ''' Loading runs on the UI thread. Errors inside are shown and enable Exit, and the wait form is closed and
     ''' disposed on every path.
     ''' </summary>
     Private Sub StartScarico()
@@ -398,15 +398,15 @@ Public Class frmScaricoVendite
                 cSql &= " svd.idarticolo,"
                 cSql &= " sva.ultimo_inventario,"
                 cSql &= " min(svd.data_vend) as prima_vendita,"
-                cSql &= " min(svd.data_vend) as ultima_vendita,"
+                cSql &= " max(svd.data_vend) as ultima_vendita,"
                 ' qta_scarico counts only sales timed at or after the article's last inventory;
                 ' with no inventory it is 0. Example: inventory at 10:00, a sale of 3 at 12:00 and
                 ' a sale of 2 at 09:00 give qta_scarico 3 and qta_non_scarico 2.
                 cSql &= " sum(decode(sva.ultimo_inventario, null, 0               , decode(greatest(svd.data_vend, sva.ultimo_inventario), svd.data_vend        , svd.qta_articolo, 0))) as qta_scarico,"
                 ' This is the mirror of qta_scarico: it counts sales before the last inventory, or
-                ' every sale when there is none. A sale timed exactly at the inventory matches
-                ' both decodes, so it is counted in both sums.
-                cSql &= " sum(decode(sva.ultimo_inventario, null, svd.qta_articolo, decode(greatest(svd.data_vend, sva.ultimo_inventario), sva.ultimo_inventario, svd.qta_articolo, 0))) as qta_non_scarico,"
+                ' every sale when there is none. A sale timed exactly at the inventory is counted
+                ' only in qta_scarico.
+                cSql &= " sum(decode(sva.ultimo_inventario, null, svd.qta_articolo, decode(greatest(svd.data_vend, sva.ultimo_inventario), svd.data_vend        , 0, svd.qta_articolo))) as qta_non_scarico,"
                 cSql &= " sum(svd.qta) as qta_venduta"
                 cSql &= " from"
                 cSql &= " scarico_vendite_dettaglio svd,"
@@ -570,6 +570,9 @@ Public Class frmScaricoVendite
             End If
 
         Catch ex As Exception
+
+            Me.btnExit.Enabled = True
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
 
         End Try
 
@@ -813,7 +816,7 @@ Public Class frmScaricoVendite
     End Sub
 
     '<<sezione gestione dettagli
-    Private oQueueRecordSetDetails As New Queue
+    Private oQueueRecordSetDetails As Queue = Queue.Synchronized(New Queue)
 
     Private nPercLoadingDetails As Decimal = 0
     Private lStoppedDetails As Boolean = False
@@ -847,7 +850,7 @@ Public Class frmScaricoVendite
         ' The worker has finished here. The timer keeps ticking until it has drained what is left
         ' in the queue.
         lLoadingDetails = False
-        lStoppedDetails = False
+        lStoppedDetails = BackgroundWorkerDetails.CancellationPending
 
         Me.btnDettaglioGlobale.Enabled = True
         Me.btnDettaglioComponente.Enabled = True
@@ -1251,13 +1254,13 @@ Public Class frmScaricoVendite
 
                         bCollection.Clear()
 
-                    ElseIf bCollection.Contains(oRS.Fields("INDICE_PARENT").Value.ToString) = False Then
+                    ElseIf bCollection.Contains(CLng(oRS.Fields("INDICE_PARENT").Value)) = False Then
 
-                        bCollection.Add(oRS.Fields("INDICE_PARENT").Value.ToString, oRS.Fields("INDICE_PARENT").Value.ToString)
+                        bCollection.Add(CLng(oRS.Fields("INDICE_PARENT").Value), oRS.Fields("INDICE_PARENT").Value.ToString)
 
                     Else
 
-                        nIndex = bCollection.IndexOfKey(oRS.Fields("INDICE_PARENT").Value.ToString)
+                        nIndex = bCollection.IndexOfKey(CLng(oRS.Fields("INDICE_PARENT").Value))
 
                         If (bCollection.Count - 1) <> nIndex Then
 
@@ -1325,9 +1328,12 @@ Public Class frmScaricoVendite
 
         Catch ex As Exception
 
+            lStoppedDetails = True
+            Me.BackgroundWorkerDetails.CancelAsync()
+
         End Try
 
-        Me.dgvDettagli.UseWaitCursor = False
+        If Not Me.dgvDettagli.InvokeRequired Then Me.dgvDettagli.UseWaitCursor = False
         lLoadingDetails = False
         nPercLoadingDetails = 100
 
