@@ -328,7 +328,7 @@ Public Class frmUscitaMerce
     Private Sub InitArticoli()
         Dim oDataSet As Priradex.Data.IRecordSet = Nothing
         Dim sSql As String = ""
-        Dim dsoProgressBar As ClassiInterfaccia.frmProgressBar
+        Dim dsoProgressBar As ClassiInterfaccia.frmProgressBar = Nothing
 
         Dim coll As New Collection
         Dim art As ClassiArticolo.ClassiArticoli.clsArticolo
@@ -451,12 +451,15 @@ Public Class frmUscitaMerce
 
             Loop
 
-            dsoProgressBar.Close()
-            dsoProgressBar.Dispose()
-
             oDataSet.Close()
 
         Catch ex As Exception
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+        Finally
+            If Not dsoProgressBar Is Nothing Then
+                dsoProgressBar.Close()
+                dsoProgressBar.Dispose()
+            End If
         End Try
 
     End Sub
@@ -484,6 +487,7 @@ Public Class frmUscitaMerce
 
     Private Function CreaDocumentoUscitaMerce() As Boolean
         Dim bRet As Boolean = False
+        Dim bDocumentoSalvato As Boolean = False
 
         Try
 
@@ -573,6 +577,7 @@ Public Class frmUscitaMerce
                     ' Movements are written only after the document save returns True. A failed
                     ' save leaves bRet False and the form open.
                     bRet = docScarico.SaveDocumento(False, False)
+                    bDocumentoSalvato = bRet
 
                     If bRet Then
                         Dim sSql As String = ""
@@ -642,8 +647,10 @@ Public Class frmUscitaMerce
             End If
 
         Catch ex As Exception
-            ' Any exception returns False, so btnOK_Click leaves the form open.
-            bRet = False
+            ' An exception before the document is stored returns False, so btnOK_Click leaves the
+            ' form open. Once the document is stored, True closes the form so it is not stored again.
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+            bRet = bDocumentoSalvato
         Finally
             UseWaitCursor = False
             Application.DoEvents()
