@@ -143,7 +143,12 @@ Public Module mdlDocMovimentiMagazzino
                             oSmtp.Credentials = New System.Net.NetworkCredential(cUSER, cPASSWORD)
                         End If
                         '----------------------------------------------------
-                        oSmtp.Send(oMessage)
+                        Try
+                            oSmtp.Send(oMessage)
+                        Finally
+                            oMessage.Dispose()
+                            oSmtp.Dispose()
+                        End Try
                     End If
                 End If
                 oRs.Close()
@@ -1375,6 +1380,7 @@ Public Module mdlDocMovimentiMagazzino
                         frmDoc1.Dispose()
                     End If
                 End If
+                IdDocPreSelectIMPORT = 0
                 oAnagrafica = Nothing
                 If bOk Then
                     '------------------------------------
@@ -1555,6 +1561,7 @@ Public Module mdlDocMovimentiMagazzino
                 bOk = True
             End If
         Catch ex As Exception
+            bOk = False
         End Try
 
         Return bOk
@@ -1629,7 +1636,7 @@ Public Module mdlDocMovimentiMagazzino
         While bMustChoiceTypeDoc
             Dim nIdDocImportFrom As Long = 0
             Dim oPrintDocProvider As frmListaDocumentiMagazzino.IPrintDocMagProvider = New clsPrintDocProvider
-            Dim oFilter As frmListaDocumentiMagazzino.clsListaDocumentiFilter
+            Dim oFilter As frmListaDocumentiMagazzino.clsListaDocumentiFilter = Nothing
             If IdDocPreSelect > 0 Then
                 oFilter = New frmListaDocumentiMagazzino.clsListaDocumentiFilter
                 oFilter.IdDoc = IdDocPreSelect
@@ -1664,6 +1671,7 @@ Public Module mdlDocMovimentiMagazzino
                 oListaDocumentoMagazzino.Dispose()
             End If
             IdDocPreSelectIMPORT = 0
+            bMustChoiceTypeDoc = bOk
             If bOk Then
                 Dim oFormWait As New ClassiInterfaccia.frmWaitMessage
                 oFormWait.Title = "Caricamento"
@@ -1723,7 +1731,7 @@ Public Module mdlDocMovimentiMagazzino
         If clsTipoDocumento.TipoDocumentoAbilitato(clsDocumento.DefTipiDocumento.FattureDaPagare, Connection) Then
             butts.Add(New ClassiInterfaccia.frmBoxMenu.BoxMsgBoxOptionMenu("Fatture", CType(clsDocumento.DefTipiDocumento.FattureDaPagare, clsDocumento.DefTipiDocumento).ToString), Nothing, Nothing, Nothing)
         End If
-        If clsTipoDocumento.TipoDocumentoAbilitato(clsDocumento.DefTipiDocumento.FattureDaPagare, Connection) Then
+        If clsTipoDocumento.TipoDocumentoAbilitato(clsDocumento.DefTipiDocumento.NotaDiCreditoAccredito, Connection) Then
             butts.Add(New ClassiInterfaccia.frmBoxMenu.BoxMsgBoxOptionMenu("Note di Credito", CType(clsDocumento.DefTipiDocumento.NotaDiCreditoAccredito, clsDocumento.DefTipiDocumento).ToString), Nothing, Nothing, Nothing)
         End If
 
@@ -1732,7 +1740,8 @@ Public Module mdlDocMovimentiMagazzino
 
             Dim cRes As String = ClassiInterfaccia.BoxMsgBox.MessageMenuFreeResult("Fatture/Note di credito", "Selezionare il tipo di documento", butts, True)
             If cRes.TrimEnd = "" OrElse cRes = "EXIT" Then
-
+                ' Abbandona ends the job; a menu closed without a choice still lists the invoices.
+                bOk = cRes <> "EXIT"
             Else
                 bOk = True
                 If cRes = CType(clsDocumento.DefTipiDocumento.FattureDaPagare, clsDocumento.DefTipiDocumento).ToString Then
@@ -1743,7 +1752,7 @@ Public Module mdlDocMovimentiMagazzino
             End If
         End If
 
-        bOk = IdTipidoc > 0
+        bOk = bOk AndAlso IdTipidoc > 0
 
         Dim oFatturaElettronicaProviderStandard As ClassiAnagrafica.ICheckDatiAnagrafici = Nothing
         Dim delegateGetStringPdfStandard As ClassiAnagrafica.delegateGetStringPdf = Nothing
