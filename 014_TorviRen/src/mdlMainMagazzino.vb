@@ -18,7 +18,7 @@ Module MdlMainMagazzino
         ' are several, the last one wins.
         If My.Application.CommandLineArgs IsNot Nothing AndAlso My.Application.CommandLineArgs.Count > 0 Then
             For Each NomeArg As String In My.Application.CommandLineArgs
-                If NomeArg.ToUpper.StartsWith("LANG=") Then lang = NomeArg.Replace("LANG=", "")
+                If NomeArg.ToUpper.StartsWith("LANG=") Then lang = NomeArg.Substring(5)
             Next
         End If
 
@@ -31,6 +31,7 @@ Module MdlMainMagazzino
                 Try
                     lOk = oConnection.Open()
                 Catch ex As Exception
+                    lOk = False
                 End Try
             End If
         Else
@@ -46,7 +47,7 @@ Module MdlMainMagazzino
             If lResDial <> Windows.Forms.DialogResult.OK Then
                 lOk = False
             End If
-            lOk = oConnection.Open()
+            If lOk Then lOk = oConnection.Open()
             If lOk Then
                 Dim oPUpdate As New CyreRix.clsUpdatePackeg(oConnection)
 
@@ -96,7 +97,7 @@ Module MdlMainMagazzino
         oStartAppForm.Hide()
 
         oClientPC = New ClassiInterfaccia.ClientPC(oConnection)
-        lOk = oClientPC.Login()
+        If lOk Then lOk = oClientPC.Login()
         If lOk = True Then
             ClassiArticolo.ClassiArticoli.clsLoadArticoloListinoArchive.LoadArticoloListinoArchive = True
             ' The menu is held as Object, so ShowDialog is bound at run time. It blocks until the
