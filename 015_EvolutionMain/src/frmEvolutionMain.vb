@@ -367,7 +367,6 @@ Public Class frmEvolutionMain
                                 oGestioneOperatori.Close()
                                 oGestioneOperatori.Dispose()
                                 oGestioneOperatori = Nothing
-                                oConnection.Close()
                             Catch ex As Exception
                             End Try
                         Else
@@ -384,7 +383,6 @@ Public Class frmEvolutionMain
                                     oGestioneOperatori.Close()
                                     oGestioneOperatori.Dispose()
                                     oGestioneOperatori = Nothing
-                                    oConnection.Close()
                                 End If
                                 oConnectionCinema.Close()
 
@@ -471,6 +469,8 @@ Public Class frmEvolutionMain
 
                     Dim oFrmStampanti As New DralaVex.frmStampanti(oConnection)
                     oFrmStampanti.ShowDialog()
+                    oFrmStampanti.Close()
+                    oFrmStampanti.Dispose()
                     clsEvWorking.CloseOperation(oConnection)
                     Me.Show()
                     InitMenuRegia()
@@ -481,6 +481,8 @@ Public Class frmEvolutionMain
 
                     Dim oFrmPostazioni As New DralaVex.frmPostazioni(oConnection)
                     oFrmPostazioni.ShowDialog()
+                    oFrmPostazioni.Close()
+                    oFrmPostazioni.Dispose()
                     clsEvWorking.CloseOperation(oConnection)
 
                     Me.Show()
@@ -593,9 +595,10 @@ Public Class frmEvolutionMain
                 Case "02_CODIFICA_ANAGRAFICA"
                     Me.Hide()
                     clsEvWorking.OpenOperation(oConnection, "EDIT_ANAGRAFICA")
-                    ' The edit flag comes from ClientPC's properties and defaults to ABILITATO.
+                    ' The edit flag comes from ClientPC's properties, or from the database when there
+                    ' is no ClientPC, and defaults to ABILITATO.
                     ' GetProprietaGenerale instead reads from the database each time.
-                    Dim oFrmAnagrafica As New frmAnagrafica(oConnection, ClientPC.ProprietaGenerali.GetProprieta("FLG_EDIT_ANAGRAFICA", "ABILITATO") = "ABILITATO")
+                    Dim oFrmAnagrafica As New frmAnagrafica(oConnection, If(ClientPC Is Nothing, GetProprietaGenerale(oConnection, "FLG_EDIT_ANAGRAFICA", "ABILITATO"), ClientPC.ProprietaGenerali.GetProprieta("FLG_EDIT_ANAGRAFICA", "ABILITATO")) = "ABILITATO")
                     oFrmAnagrafica.ShowDialog()
                     oFrmAnagrafica.Close()
                     oFrmAnagrafica.Dispose()
@@ -793,10 +796,10 @@ Public Class frmEvolutionMain
                             If lOk Then
                                 ClassiArticolo.mdlPropagazione.PropagaDatProssimoInventario(oConnection)
                             End If
-                            clsEvWorking.CloseOperation(oConnection)
                         Catch ex As Exception
-
+                            BoxMsgBox.Message("Errore durante l'aggiornamento della data inventario:" & vbCrLf & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
                         End Try
+                        clsEvWorking.CloseOperation(oConnection)
                     Else
                         BoxMsgBox.Message("Funzione non abilitata.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
                     End If
@@ -828,7 +831,7 @@ Public Class frmEvolutionMain
                                         oConnection.ExecuteNonQuery("UPDATE PROPRIETA_GENERALI SET VALORE = 'ABILITATO' WHERE PROPRIETA = 'INVENTARIO_PROPONI_QTA_ATTESA'", False)
                                     End If
                                 Catch ex As Exception
-                                    ex.ToString()
+                                    BoxMsgBox.Message("Errore durante la modifica della modalità inventario:" & vbCrLf & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
                                 End Try
                             End If
                         End If
