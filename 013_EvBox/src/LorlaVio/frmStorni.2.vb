@@ -742,6 +742,7 @@ Partial Public Class frmStorni
                                     End With
 
                                 Catch ex As Exception
+                                    Throw
                                 End Try
 
                             End If
@@ -751,6 +752,7 @@ Partial Public Class frmStorni
                         Catch ex As Exception
 
                             Connection.RollBack()
+                            BoxMsgBox.Message("Errore durante la movimentazione di magazzino della nota di credito.", MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
 
                         End Try
 
