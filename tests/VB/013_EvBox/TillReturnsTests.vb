@@ -89,4 +89,24 @@ Public Class TillReturnsTests
         End Try
     End Sub
 
+    ''' <summary>A receipt issued in the afternoon shows its time on the 24-hour clock.</summary>
+    <Fact>
+    Public Sub AnAfternoonReceiptShowsItsTimeOnThe24HourClock()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim oPc = TillMenu013.Postazione(oConn)
+        Dim nIdDoc = Scontrino(oConn, oPc)
+        Dim oPar As New clsParameters(":pDATA", Today.AddHours(15.5))
+        oPar.Add(":pIDDOC", nIdDoc)
+        oConn.ExecuteNonQuery("update DOCUMENTI set DATA_INS = :pDATA where IDDOC = :pIDDOC", oPar)
+        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.Yes)
+        Try
+            Using f = Storni(oConn, oPc, nIdDoc)
+                Assert.Equal("15.30", Ui012.Find(Of Label)(f, Function(l) l.Name = "lblRifOraDoc").Text)
+            End Using
+        Finally
+            tmrBox.Stop()
+            oConn.Close()
+        End Try
+    End Sub
+
 End Class
