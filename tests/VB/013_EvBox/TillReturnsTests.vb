@@ -109,4 +109,29 @@ Public Class TillReturnsTests
         End Try
     End Sub
 
+    ''' <summary>A receipt of 5.00 under a fixed discount of 4.00: voiding one line leaves a total below zero, and the
+    ''' void still ends, the line voided and the instalment brought to zero.</summary>
+    <Fact>
+    Public Sub VoidingALineUnderAFixedDiscountLargerThanTheRestEnds()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim oPc = TillMenu013.Postazione(oConn)
+        Dim nIdDoc = Scontrino(oConn, oPc)
+        Dim oPar As New clsParameters(":pIDDOC", nIdDoc)
+        oConn.ExecuteNonQuery("update DOCUMENTI set VAL_SCONTO = 4, IMPORTO_SCONTATO = 1 where IDDOC = :pIDDOC", oPar)
+        oConn.ExecuteNonQuery("update SCADENZE set IMPORTO = 1 where IDDOC = :pIDDOC", oPar)
+        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.Yes)
+        Dim tmr = TillMenu013.Dialoghi(New List(Of String), cNota:="Reso")
+        Try
+            Using f = Storni(oConn, oPc, nIdDoc)
+                CType(Ui012.Field(f, "oListIdVendSelected"), SortedList).Add(CLng(Db009.Scalar(oConn, "select min(IDVEND) from VENDITE where IDDOC = :pIDDOC", oPar)), True)
+                Ui012.Invoke(f, "btnStornoVendita_Click", f, EventArgs.Empty)
+                Assert.Equal("1/0", Db009.Scalar(oConn, "select (select count(*) from VENDITE where IDDOC = :pIDDOC and IDSTATO = 0) || '/' || (select count(*) from SCADENZE where IDDOC = :pIDDOC and IMPORTO > 0) from DUAL", oPar).ToString)
+            End Using
+        Finally
+            tmr.Stop()
+            tmrBox.Stop()
+            oConn.Close()
+        End Try
+    End Sub
+
 End Class
