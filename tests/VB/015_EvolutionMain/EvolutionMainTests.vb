@@ -600,4 +600,22 @@ Public Class EvolutionMainTests
         End Try
         Assert.Equal({"Modalità inventario:" & vbCrLf & "Quantita attesa" & vbCrLf & "Modificarla ?", "Passare alla Modalità inventario:" & vbCrLf & "Conta libera" & vbCrLf & "?"}, aMessages)
     End Sub
+
+    ''' <summary>Operators managed on the main connection leave it open, so the operation is closed in the work log.</summary>
+    <Fact>
+    Public Sub OperatorsOnTheMainConnectionLeaveItOpen()
+        OpenMain()
+        CType(Ui012.Field(oMain, "oThreadExistCinema"), Threading.Thread).Join()
+        oMain.GetType.GetField("lExistCinema", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(oMain, False)
+        tmrBoxes = Ui012.AnswerBoxes(DialogResult.No, aMessages)
+        tmrClose.Start()
+        Try
+            Choose("02_OPERATORI")
+        Finally
+            tmrClose.Stop()
+            tmrBoxes.Stop()
+        End Try
+        Assert.Equal(System.Data.ConnectionState.Open, oConn.State)
+        Assert.True(CType(oConn.ExecuteQuery("select * from EV_WORKING_DETAIL where IDWORK = :pW and FINE is null", New clsParameters(":pW", clsEvWorking.IdWork)), IRecordSet).EOF)
+    End Sub
 End Class
