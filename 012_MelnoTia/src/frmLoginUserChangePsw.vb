@@ -214,7 +214,7 @@ Public Class frmLoginUserChangePsw
             pnlComplex.Refresh()
 
         Catch ex As Exception
-
+            lblError.Text = ex.Message
         End Try
 
     End Function
@@ -240,6 +240,7 @@ Public Class frmLoginUserChangePsw
             End If
         Catch ex As Exception
             CheckNewpassword = False
+            BoxMsgBox.MessageExclamation(ex.Message, MsgBoxStyle.Exclamation, System.Drawing.ContentAlignment.MiddleCenter)
         End Try
     End Function
 
