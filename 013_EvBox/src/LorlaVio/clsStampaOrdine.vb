@@ -1780,7 +1780,7 @@ Public Class clsStampaOrdine
                     End If
 
 
-                    If lPreConto Then
+                    If lPreConto AndAlso lSonoConnesso Then
                         StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(PadCenter(ClassiInterfaccia.clsCulturMessages.Translate("NON FISCALE"), 42))
                         If Not StampaOrdine_PrinterNonFiscale Then
                             ClassiInterfaccia.BoxMsgBox.Message(oItem.Printer.Nome & vbCrLf & oPrinter.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
@@ -1901,7 +1901,7 @@ Public Class clsStampaOrdine
                     If StampaOrdine_PrinterNonFiscale And lSonoConnesso Then
                         StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldEnable AndAlso oPrinter.FontSize(1)
                     End If
-                    If StampaOrdine_PrinterNonFiscale AndAlso oRigaCoperto IsNot Nothing Then
+                    If StampaOrdine_PrinterNonFiscale AndAlso lSonoConnesso AndAlso oRigaCoperto IsNot Nothing Then
                         StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(PadCenter(oRigaCoperto.Articolo.Descr & " " & oRigaCoperto.Qta.ToString, 42))
                         If Not StampaOrdine_PrinterNonFiscale Then
                             ClassiInterfaccia.BoxMsgBox.Message(oItem.Printer.Nome & vbCrLf & oPrinter.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
@@ -1950,7 +1950,7 @@ Public Class clsStampaOrdine
                             ' counter or description changes from one row to the next; the last
                             ' open block is closed after the loop. Start banners are padded on the
                             ' right with "*" and end banners on the left, each to 42 characters.
-                            If oDescrPromoRiga.Trim <> "" Then
+                            If oDescrPromoRiga.Trim <> "" AndAlso lSonoConnesso Then
                                 If oIdPromo <> oRigaOdinata.IdPromo OrElse oContatorePromo <> oRigaOdinata.ContatorePromo OrElse oRigaOdinata.DescPromoRiga <> oDescrPromoRiga Then
                                     'Chiudo promozione precedente
                                     StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldEnable AndAlso oPrinter.FontSize(1) AndAlso oPrinter.FontNegativeDisable
@@ -1972,7 +1972,7 @@ Public Class clsStampaOrdine
                                         StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldEnable AndAlso oPrinter.FontSize(1)
                                     End If
 
-                                    StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine("Eliminare:")
+                                    If lSonoConnesso Then StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine("Eliminare:")
                                     lAddizioniDaEliminare = True
                                     lSbloccatoCassetto = True
                                 Else
@@ -1982,8 +1982,8 @@ Public Class clsStampaOrdine
                                             StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldEnable AndAlso oPrinter.FontSize(1)
                                         End If
 
-                                        oPrinter.PrintLine("_".PadRight(42, CChar("_")))
-                                        oPrinter.PrintLine("Aggiungere:")
+                                        If lSonoConnesso Then oPrinter.PrintLine("_".PadRight(42, CChar("_")))
+                                        If lSonoConnesso Then oPrinter.PrintLine("Aggiungere:")
                                         lAddizioniDaEliminare = False
                                     End If
                                     ' Totals: main rows not in 21 add both amount and pieces,
@@ -2009,21 +2009,21 @@ Public Class clsStampaOrdine
                                 lStampaPortata = False
                                 If oGruppoStampato <> oRigaOdinata.IdGruppo Then
                                     oGruppoStampato = oRigaOdinata.IdGruppo
-                                    StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(PadCenter("PREPARARE Portata " & oRigaOdinata.IdGruppo.ToString.Trim, 42))
+                                    If lSonoConnesso Then StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(PadCenter("PREPARARE Portata " & oRigaOdinata.IdGruppo.ToString.Trim, 42))
                                 End If
                             Else
                                 If oGruppoStampato <> oRigaOdinata.IdGruppo Then
                                     oGruppoStampato = oRigaOdinata.IdGruppo
                                     If lPreConto Then
-                                        StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(("Portata " & oRigaOdinata.IdGruppo.ToString.Trim).PadLeft(42, CChar("-")))
+                                        If lSonoConnesso Then StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(("Portata " & oRigaOdinata.IdGruppo.ToString.Trim).PadLeft(42, CChar("-")))
                                     Else
                                         ' On an order ticket the group heading reads "AGGIUNTA su
                                         ' Portata" when VerificaSeEvidenziareAggiuntaSuPortata
                                         ' returns True for the group.
                                         If VerificaSeEvidenziareAggiuntaSuPortata(oDocumento, oGruppoStampato, oRigaCoperto) Then
-                                            StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(("AGGIUNTA su Portata " & oRigaOdinata.IdGruppo.ToString.Trim).PadLeft(42, CChar("-")))
+                                            If lSonoConnesso Then StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(("AGGIUNTA su Portata " & oRigaOdinata.IdGruppo.ToString.Trim).PadLeft(42, CChar("-")))
                                         Else
-                                            StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(("Portata " & oRigaOdinata.IdGruppo.ToString.Trim).PadLeft(42, CChar("-")))
+                                            If lSonoConnesso Then StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(("Portata " & oRigaOdinata.IdGruppo.ToString.Trim).PadLeft(42, CChar("-")))
                                         End If
                                     End If
                                 End If
@@ -2067,7 +2067,7 @@ Public Class clsStampaOrdine
                                             StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldEnable AndAlso oPrinter.FontSize(1) AndAlso oPrinter.FontNegativeDisable
                                         End If
 
-                                        StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine((" Inizio " & oDescrPromoRiga & " ").PadRight(42, CChar("*")))
+                                        If lSonoConnesso Then StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine((" Inizio " & oDescrPromoRiga & " ").PadRight(42, CChar("*")))
                                     End If
                                 End If
 
@@ -2120,7 +2120,7 @@ Public Class clsStampaOrdine
                                     StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(StringaInLavorazione)
                                 End If
                             End If
-                            oPrinter.FontNegativeDisable()
+                            If lSonoConnesso Then oPrinter.FontNegativeDisable()
                             If StampaOrdine_PrinterNonFiscale And lSonoConnesso Then
 
                                 StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldDisable AndAlso oPrinter.FontSize(0)
@@ -2155,7 +2155,7 @@ Public Class clsStampaOrdine
                             End If
 
                         Next
-                        If oDescrPromoRiga.Trim <> "" Then
+                        If oDescrPromoRiga.Trim <> "" AndAlso lSonoConnesso Then
                             'Chiudo promozione precedente
                             StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldEnable AndAlso oPrinter.FontSize(1) AndAlso oPrinter.FontNegativeDisable
                             StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine((" Fine " & oDescrPromoRiga & " ").PadLeft(42, CChar("*")))
@@ -2171,7 +2171,7 @@ Public Class clsStampaOrdine
                         End If
                         ' ValSconto takes precedence; PercSconto is used only when there is no
                         ' value discount.
-                        If lPreConto Then
+                        If lPreConto AndAlso lSonoConnesso Then
                             If StampaOrdine_PrinterNonFiscale And lSonoConnesso Then
                                 Dim StringaTotPezzi As String = "Tot.Pz. " & nTotPezzi.ToString.Trim
                                 StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(StringaTotPezzi & ("IMPORTO " & nTotImp.ToString("#,##0.00").Trim.PadLeft(10)).PadLeft(42 - StringaTotPezzi.Length))
@@ -2217,7 +2217,7 @@ Public Class clsStampaOrdine
                             StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine("Tot.Pz. " & nTotPezzi.ToString.Trim)
                         End If
                     End If
-                    If StampaOrdine_PrinterNonFiscale AndAlso lPreConto = False Then
+                    If StampaOrdine_PrinterNonFiscale AndAlso lSonoConnesso AndAlso lPreConto = False Then
                         StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldDisable AndAlso oPrinter.FontSize(0)
                         If Not StampaOrdine_PrinterNonFiscale Then
                             ClassiInterfaccia.BoxMsgBox.Message(oItem.Printer.Nome & vbCrLf & oPrinter.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
@@ -2237,7 +2237,7 @@ Public Class clsStampaOrdine
                             End If
                         End If
                     End If
-                    If StampaOrdine_PrinterNonFiscale Then
+                    If StampaOrdine_PrinterNonFiscale And lSonoConnesso Then
                         If lPreConto Then
                             StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldDisable AndAlso oPrinter.FontSize(0)
                             If Not StampaOrdine_PrinterNonFiscale Then
