@@ -497,7 +497,7 @@ Public Module mdlPrintDef
                                             ' function has no Try, so the exception reaches the
                                             ' caller.
                                             nBaudRate = CInt(cValueToken)
-                                            oDispositivoStampa.BaudRate = nBaudRate
+                                            If Not oDispositivoStampa Is Nothing Then oDispositivoStampa.BaudRate = nBaudRate
                                         Case "PARITY"
                                             ' Matching is case-sensitive. "Odd" or "1" gives
                                             ' Parity.Odd, while "ODD" falls to Case Else and gives
@@ -517,14 +517,14 @@ Public Module mdlPrintDef
                                                 Case Else
                                                     nParity = Parity.None
                                             End Select
-                                            oDispositivoStampa.Parity = nParity
+                                            If Not oDispositivoStampa Is Nothing Then oDispositivoStampa.Parity = nParity
                                         Case "DATABITS"
                                             If IsNumeric(cValueToken) Then
                                                 nDataBits = CInt(cValueToken)
                                             Else
                                                 nDataBits = 8
                                             End If
-                                            oDispositivoStampa.DataBits = nDataBits
+                                            If Not oDispositivoStampa Is Nothing Then oDispositivoStampa.DataBits = nDataBits
                                         Case "STOPBITS"
                                             ' Same rule as parity: "Two" or "2" selects
                                             ' StopBits.Two, and any other spelling falls back to
@@ -541,7 +541,7 @@ Public Module mdlPrintDef
                                                 Case Else
                                                     nStopBits = StopBits.One
                                             End Select
-                                            oDispositivoStampa.StopBit = nStopBits
+                                            If Not oDispositivoStampa Is Nothing Then oDispositivoStampa.StopBit = nStopBits
                                     End Select
                                 End If
                             Next
