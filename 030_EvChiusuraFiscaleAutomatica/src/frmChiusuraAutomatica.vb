@@ -862,7 +862,7 @@ Public Class frmChiusuraAutomatica
 
                                     Case "BAUDRATE"
                                         nBaudRate = CInt(cValore)
-                                        Printer.BaudRate = nBaudRate
+                                        If Not Printer Is Nothing Then Printer.BaudRate = nBaudRate
 
                                     Case "PARITY"
                                         ' Accepts either the enum name or its number 0 to 4.
@@ -881,14 +881,14 @@ Public Class frmChiusuraAutomatica
                                             Case Else
                                                 eParity = IO.Ports.Parity.None
                                         End Select
-                                        Printer.Parity = eParity
+                                        If Not Printer Is Nothing Then Printer.Parity = eParity
                                     Case "DATABITS"
                                         If IsNumeric(cValore) Then
                                             nDataBit = CInt(cValore)
                                         Else
                                             nDataBit = 8
                                         End If
-                                        Printer.DataBits = nDataBit
+                                        If Not Printer Is Nothing Then Printer.DataBits = nDataBit
                                     Case "STOPBITS"
                                         ' "3" maps to OnePointFive. Unknown values give One.
                                         Select Case cValore
@@ -903,7 +903,7 @@ Public Class frmChiusuraAutomatica
                                             Case Else
                                                 eStopBit = IO.Ports.StopBits.One
                                         End Select
-                                        Printer.StopBit = eStopBit
+                                        If Not Printer Is Nothing Then Printer.StopBit = eStopBit
                                 End Select
 
                             End If
