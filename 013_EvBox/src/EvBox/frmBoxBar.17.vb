@@ -164,7 +164,7 @@ Partial Public Class frmBoxBar
                                         ' A baud rate that is not numeric throws out of this
                                         ' method.
                                         nBaudRate = CType(sValue, Integer)
-                                        Printer.BaudRate = nBaudRate
+                                        If Not Printer Is Nothing Then Printer.BaudRate = nBaudRate
 
                                     Case "PARITY"
                                         ' Both the enum name and its numeric value are accepted,
@@ -177,7 +177,7 @@ Partial Public Class frmBoxBar
                                             Case "Space", "4" : nParity = System.IO.Ports.Parity.Space
                                             Case Else : nParity = System.IO.Ports.Parity.None
                                         End Select
-                                        Printer.Parity = nParity
+                                        If Not Printer Is Nothing Then Printer.Parity = nParity
 
                                     Case "DATABITS"
                                         If IsNumeric(sValue) Then
@@ -185,7 +185,7 @@ Partial Public Class frmBoxBar
                                         Else : nDataBits = 8
                                         End If
                                         ' A value that is not numeric falls back to 8 data bits.
-                                        Printer.DataBits = CType(nDataBits, Byte)
+                                        If Not Printer Is Nothing Then Printer.DataBits = CType(nDataBits, Byte)
 
                                     Case "STOPBITS"
                                         Select Case sValue
@@ -195,7 +195,7 @@ Partial Public Class frmBoxBar
                                             Case "OnePointFive", "3" : nStopBit = System.IO.Ports.StopBits.OnePointFive
                                             Case Else : nStopBit = System.IO.Ports.StopBits.One
                                         End Select
-                                        Printer.StopBit = nStopBit
+                                        If Not Printer Is Nothing Then Printer.StopBit = nStopBit
                                 End Select
                             End If
                         Next

@@ -83,7 +83,7 @@ Partial Public Class frmMenuFunzioni
 
                                     Case "BAUDRATE"
                                         iBaudRate = CInt(cParamVal)
-                                        oPrinter.BaudRate = iBaudRate
+                                        If Not oPrinter Is Nothing Then oPrinter.BaudRate = iBaudRate
 
                                     Case "PARITY"
                                         ' Accepts either the enum name or its number, for example
@@ -103,7 +103,7 @@ Partial Public Class frmMenuFunzioni
                                             Case Else
                                                 pParity = System.IO.Ports.Parity.None
                                         End Select
-                                        oPrinter.Parity = pParity
+                                        If Not oPrinter Is Nothing Then oPrinter.Parity = pParity
 
                                     Case "DATABITS"
                                         ' A non-numeric value falls back to 8 data bits.
@@ -112,7 +112,7 @@ Partial Public Class frmMenuFunzioni
                                         Else
                                             iDataBit = 8
                                         End If
-                                        oPrinter.DataBits = iDataBit
+                                        If Not oPrinter Is Nothing Then oPrinter.DataBits = iDataBit
 
                                     Case "STOPBITS"
                                         ' Same rule as PARITY: name or number, and unknown text
@@ -129,7 +129,7 @@ Partial Public Class frmMenuFunzioni
                                             Case Else
                                                 pStopBit = IO.Ports.StopBits.One
                                         End Select
-                                        oPrinter.StopBit = pStopBit
+                                        If Not oPrinter Is Nothing Then oPrinter.StopBit = pStopBit
 
                                 End Select
                             End If

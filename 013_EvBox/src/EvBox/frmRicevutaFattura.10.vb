@@ -182,8 +182,8 @@ Partial Public Class frmRicevutaFattura
                                 lValore = lParametriConnessione(1)
                                 ' The printer object is created only when a COM entry is read, and
                                 ' later entries set properties on it. So COM must come before
-                                ' BAUDRATE, PARITY, DATABITS and STOPBITS, or those lines run
-                                ' against Nothing. A second COM entry builds a new object and
+                                ' BAUDRATE, PARITY, DATABITS and STOPBITS, or those lines are
+                                ' skipped. A second COM entry builds a new object and
                                 ' drops earlier settings.
                                 If lNome = "COM" Then
                                     If (oStandardPrinter.Modello = "CUSTOM KUBE F") Then
@@ -213,7 +213,7 @@ Partial Public Class frmRicevutaFattura
                                     ' numeric. A text value throws here, and nothing in this
                                     ' method catches it.
                                     nBaudRate = lValore
-                                    oPrinterFiscale.BaudRate = nBaudRate
+                                    If Not oPrinterFiscale Is Nothing Then oPrinterFiscale.BaudRate = nBaudRate
                                 ElseIf lNome = "PARITY" Then
                                     ' Accepts either the enum name or its numeric value: None=0,
                                     ' Odd=1, Even=2, Mark=3, Space=4. Anything else falls back to
@@ -232,14 +232,14 @@ Partial Public Class frmRicevutaFattura
                                         Case Else
                                             nParity = IO.Ports.Parity.None
                                     End Select
-                                    oPrinterFiscale.Parity = nParity
+                                    If Not oPrinterFiscale Is Nothing Then oPrinterFiscale.Parity = nParity
                                 ElseIf lNome = "DATABITS" Then
                                     If (IsNumeric(lValore)) Then
                                         nDataBits = lValore
                                     Else
                                         nDataBits = 8
                                     End If
-                                    oPrinterFiscale.DataBits = CByte(nDataBits)
+                                    If Not oPrinterFiscale Is Nothing Then oPrinterFiscale.DataBits = CByte(nDataBits)
                                 ElseIf lNome = "STOPBITS" Then
                                     ' Accepts either the name or the numeric value of StopBits:
                                     ' None=0, One=1, Two=2, OnePointFive=3. Anything else falls
@@ -256,7 +256,7 @@ Partial Public Class frmRicevutaFattura
                                         Case Else
                                             nStopBits = StopBits.One
                                     End Select
-                                    oPrinterFiscale.StopBit = nStopBits
+                                    If Not oPrinterFiscale Is Nothing Then oPrinterFiscale.StopBit = nStopBits
                                 End If
                             End If
                         Next

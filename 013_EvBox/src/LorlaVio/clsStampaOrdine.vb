@@ -1025,7 +1025,7 @@ Public Class clsStampaOrdine
                     Dim nStopBits As System.IO.Ports.StopBits = IO.Ports.StopBits.One
                     ' Parametri is a list of NAME=VALUE entries separated by ";". The object is
                     ' created when the COM entry is read, so COM must come before BAUDRATE,
-                    ' PARITY, DATABITS and STOPBITS; an entry read before it finds oPrinterFiscale
+                    ' PARITY, DATABITS and STOPBITS; an entry read before it is skipped, as oPrinterFiscale is
                     ' still Nothing. A string without "=" is not parsed at all.
                     If strParametri.Contains("=") Then
                         Dim s() As String = strParametri.Split(CChar(";"))
@@ -1063,7 +1063,7 @@ Public Class clsStampaOrdine
                                         End If
                                     Case "BAUDRATE"
                                         nBaudRate = CInt(strTmpValorePropriet)
-                                        oPrinterFiscale.BaudRate = nBaudRate
+                                        If Not oPrinterFiscale Is Nothing Then oPrinterFiscale.BaudRate = nBaudRate
                                     Case "PARITY"
                                         Select Case strTmpValorePropriet
                                             ' Both names and the numbers 0 to 4 are accepted;
@@ -1081,14 +1081,14 @@ Public Class clsStampaOrdine
                                             Case Else
                                                 nParityNumero = IO.Ports.Parity.None
                                         End Select
-                                        oPrinterFiscale.Parity = nParityNumero
+                                        If Not oPrinterFiscale Is Nothing Then oPrinterFiscale.Parity = nParityNumero
                                     Case "DATABITS"
                                         If IsNumeric(strTmpValorePropriet) Then
                                             nDataBits = CInt(strTmpValorePropriet)
                                         Else
                                             nDataBits = 8
                                         End If
-                                        oPrinterFiscale.DataBits = nDataBits
+                                        If Not oPrinterFiscale Is Nothing Then oPrinterFiscale.DataBits = nDataBits
                                     Case "STOPBITS"
                                         Select Case strTmpValorePropriet
                                             ' Unrecognised text falls back to one stop bit, not to
@@ -1104,7 +1104,7 @@ Public Class clsStampaOrdine
                                             Case Else
                                                 nStopBits = IO.Ports.StopBits.One
                                         End Select
-                                        oPrinterFiscale.StopBit = nStopBits
+                                        If Not oPrinterFiscale Is Nothing Then oPrinterFiscale.StopBit = nStopBits
                                 End Select
                             End If
                         Next
