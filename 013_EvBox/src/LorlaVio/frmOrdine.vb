@@ -1600,6 +1600,7 @@ Public Class frmOrdine
             ' again from 1. Example: 6 covers on 3 tables give each table 2.
             Do While nCounter > 0 AndAlso oForm.UbicazioniSelezionate.Count > 0
                 For Each oUbicazione As clsUbicazioneInVendita In oForm.UbicazioniSelezionate
+                    If nCounter <= 0 Then Exit For
                     oUbicazione.Occupa(Me.Documento.Documento.IdDoc, oUbicazione.IdUbicazione, oUbicazione.Qta + 1)
                     oUbicazione.Qta += 1
                     nCounter = nCounter - 1
