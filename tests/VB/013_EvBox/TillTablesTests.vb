@@ -218,4 +218,43 @@ Public Class TillTablesTests
             oVendita.Close()
         End Using
     End Sub
+
+    ''' <summary>With a cover article (FASCE_TIPO_LISTINO_ORDINI), an order of 3 covers on tables T1 and T2 saved from the
+    ''' order screen occupies 3 seats (2 + 1), not one per table per pass (2 + 2).</summary>
+    <Fact>
+    Public Sub ThreeCoversOnTwoTablesOccupyThreeSeats()
+        Dim oConn = Db009.OpenChecked()
+        Dim oPc = Postazione(oConn)
+        Dim nIdTastiera = TastieraEStampante(oConn)
+        oConn.ExecuteNonQuery("delete from PROPRIETA_GENERALI where PROPRIETA = 'FASCE_TIPO_LISTINO_ORDINI'")
+        oConn.ExecuteNonQuery("insert into PROPRIETA_GENERALI (PROPRIETA, VALORE) values ('FASCE_TIPO_LISTINO_ORDINI', 'INIZIO=01-01-2000 00.00#FINE=23.59#TIPOLISTINO=0#VALUTA=EUR#IVA=1#COPERTO=9136')")
+        oConn.ExecuteNonQuery("commit")
+        Try
+            Using oVendita = Vendita(oConn, oPc)
+                oVendita.IdTastiera = nIdTastiera
+                oVendita.Show()
+                Application.DoEvents()
+                Dim tmrBoxes = AnswerBoxes(DialogResult.OK)
+                Try
+                    WhenShown(Of EvBox.frmCoperti)(Sub(f)
+                                                       f.NumeroCoperti = 3
+                                                       Btn(f, "btnOK").PerformClick()
+                                                   End Sub)
+                    WhenShown(Of EvBox.frmOrdine)(Sub(f) Btn(f, "btnSAVE").PerformClick())
+                    WhenShown(Of Printers.frmDemoPrinter)(Sub(f) f.DialogResult = DialogResult.OK)
+                    Tavolo(oVendita, ID_T1).Selected = True
+                    Tavolo(oVendita, ID_T2).Selected = True
+                    Btn(oVendita, "btnOccupa").PerformClick()
+                Finally
+                    tmrBoxes.Stop()
+                    StopDrivers()
+                End Try
+                oVendita.Close()
+            End Using
+        Finally
+            oConn.ExecuteNonQuery("delete from PROPRIETA_GENERALI where PROPRIETA = 'FASCE_TIPO_LISTINO_ORDINI'")
+            oConn.ExecuteNonQuery("commit")
+        End Try
+        Assert.Equal(3D, Db009.Scalar(oConn, "select sum(QTA) from OCCUPAZIONE where IDUBICAZIONE in (9134, 9135) and IDSTATO = 300"))
+    End Sub
 End Class
