@@ -44,4 +44,17 @@ Public Class TillBillingTests
             Assert.Equal("", Invoke(oMenu, "GetNomiTavoli", oOrdine.IdDoc))
         End Using
     End Sub
+
+    ''' <summary>The bill's discount dialog (frmScontoDocumento) in value mode: typing ".5" gives a discount of 0.50, not 5.00.</summary>
+    <Fact>
+    Public Sub ADiscountTypedFromThePointIsADecimal()
+        Dim t = GetType(EvBox.frmVendita).Assembly.GetType("EvBox.frmScontoDocumento")
+        Using f = CType(Activator.CreateInstance(t, 0D, 0D, 100D), Windows.Forms.Form)
+            Invoke(f, "btnVal_Click", f, EventArgs.Empty)
+            For Each cKey In {".", "5"}
+                Invoke(f, "CaptureNumberButtonPressed", Find(Of EvBox.clsNumberButtonSconto)(f, Function(b) cKey.Equals(b.Tag)), EventArgs.Empty)
+            Next
+            Assert.Equal(0.5D, CDec(t.GetProperty("ValSconto").GetValue(f)))
+        End Using
+    End Sub
 End Class
