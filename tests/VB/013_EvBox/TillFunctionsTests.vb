@@ -434,4 +434,17 @@ Public Class TillFunctionsTests
         oConn.Close()
     End Sub
 
+    ''' <summary>A pickup code typed into frmRitiroVendite's code box (keyboard or scanner, each key replacing the
+    ''' selection) builds up character by character.</summary>
+    <Fact>
+    Public Sub APickupCodeTypedInTheBoxBuildsUp()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Using f As New frmRitiroVendite(oConn, clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Pronto, clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Consegnato, 0L)
+            Dim txt = Ui012.Find(Of TextBox)(f, Function(t) t.Name = "txtCodice")
+            For Each c In "99980"
+                txt.SelectedText = c
+            Next
+            Assert.Equal("99980", txt.Text)
+        End Using
+    End Sub
 End Class
