@@ -240,4 +240,41 @@ Public Class DocMagazzinoTests
             oConn.Close()
         End Try
     End Sub
+
+    ''' <summary>Goods out refuses two rows of one article (the user kept the duplicate) that together, not each, exceed its stock.</summary>
+    <Fact>
+    Public Sub GoodsOutNoteRefusesTwoRowsOfOneArticleBeyondItsStock()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Try
+            Dim oOrdine = OrdineDiProva(oConn)
+            oConn.ExecuteNonQuery("delete from GIACENZE where IDARTICOLO = 9101")
+            oConn.ExecuteNonQuery("insert into GIACENZE (IDARTICOLO, IDSERIALE, IDANAGRAFICA, IDCAT_GIACENZA, QTA, IDSTATO, INIZIO_GIACENZA) values (9101, 0, 1, 2, 6, 1, SYSDATE - 1)")
+            Dim nBefore = LastDoc(oConn, 26)
+            Dim msgs As New List(Of String)
+            Dim tmr = Answer(DialogResult.Yes, msgs)
+            Try
+                Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.BollaDiUscita, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderUscitaMerce)
+                    ' a second row of the order's 4 x 9101
+                    Dim dgv = DirectCast(Ctl(ofrm, "dgvROWS"), DataGridView)
+                    Dim r = dgv.Rows.Cast(Of DataGridViewRow).First(Function(x) TypeOf x.Cells("ARTICOLO").Value Is clsArticolo)
+                    Dim r2 = DirectCast(r.Clone(), DataGridViewRow)
+                    For Each c As DataGridViewCell In r.Cells
+                        r2.Cells(c.ColumnIndex).Value = c.Value
+                    Next
+                    dgv.Rows.Add(r2)
+                    Ctl(ofrm, "txtNUM_DOC").Text = "U-017"
+                    Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+                    Assert.NotEqual(DialogResult.OK, ofrm.DialogResult)
+                End Using
+            Finally
+                tmr.Stop()
+            End Try
+            Assert.Equal(nBefore, LastDoc(oConn, 26))
+            Assert.Equal(6D, New clsArticolo(9101, oConn).GetGiacenza(1, 2))
+            Assert.True(msgs.Any(Function(m) m.Contains("ha una giacenza di 6")), String.Join(" | ", msgs))
+        Finally
+            oConn.Close()
+        End Try
+    End Sub
+
 End Class
