@@ -408,4 +408,40 @@ Public Class OrdineFornitoreFilialeTests
             oConn.Close()
         End Try
     End Sub
+
+    ''' <summary>A bar code typed into the BAR_CODE cell of a row whose article has none yet is stored on the article.</summary>
+    <Fact>
+    Public Sub BarCodeTypedForAnArticleWithoutOneIsStored()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Try
+            PrezzoDiAcquisto(oConn, 3)
+            Using ofrm As New frmDocMag(oConn, New ClassiInterfaccia.ClientPC(oConn))
+                Dim oDoc As New clsDocumento(0, oConn)
+                oDoc.TipoDocumento = New clsTipoDocumento(38, oConn)
+                oDoc.IdTipoListinoDefault = 1
+                oDoc.Mittente = New clsAnagrafica(1, oConn)
+                oDoc.Valuta = clsValuta.GetValutaDefault(oConn)
+                oDoc.DataIns = CDate(Db009.Scalar(oConn, "select SYSDATE from DUAL"))
+                oDoc.DataDocumento = oDoc.DataIns
+                ofrm.Documento = oDoc
+                Ui012.Invoke(ofrm, "InitForm")
+                oDoc.Destinatario = New clsAnagrafica(3, oConn)
+                GetType(frmDocMag).GetProperty("AnagraficaArticoli", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(ofrm, oDoc.Destinatario)
+                Ui012.Invoke(ofrm, "InsertArticoloDirect", 9101L, 0L, 1L, 0L, 4D, 0D, 2.5D, 1L, 0D, 0D)
+                ' the row's bar code cell selected, its editor open on it and the code typed
+                Dim dgv = DirectCast(DocMagazzinoTests.Ctl(ofrm, "dgvDoc"), DataGridView)
+                dgv.ClearSelection()
+                dgv.Rows(0).Cells("BAR_CODE").Selected = True
+                dgv.Rows(0).Cells("BAR_CODE").Value = "8009101"
+                Dim oEdit = DirectCast(Ui012.Field(ofrm, "oUsrEditArticolo"), Control)
+                oEdit.Tag = "BAR_CODE"
+                oEdit.Enabled = True
+                Ui012.Invoke(ofrm, "CaptureUsrEditGoToNextControl", oEdit)
+            End Using
+            Assert.Equal("8009101", Convert.ToString(Db009.Scalar(oConn, "select BAR_CODE from ARTICOLI where IDARTICOLO = 9101")))
+        Finally
+            oConn.ExecuteNonQuery("update ARTICOLI set BAR_CODE = NULL where IDARTICOLO = 9101")
+            oConn.Close()
+        End Try
+    End Sub
 End Class
