@@ -61,7 +61,7 @@ Public Class clsItemPianificazione
 								MyStringDays = MyStringDays.Substring(0, MyStringDays.Length - 10)
 							End If
 							Me.Text = oPianificazione.GetDescOnlyPERIODO & " " & MyStringMarkDesc & " " & oPianificazione.GetDescOnlyMESI & " " & MyStringDays
-							oSize = MyListView.CreateGraphics.MeasureString(Me.Text, Me.Font, 190)
+							oSize = .MeasureString(Me.Text, Me.Font, 190)
 							myHeight = oSize.Height
 						Loop
 						' "..." is added only to a part that was actually shortened.
