@@ -167,7 +167,7 @@ Partial Public Class frmDocMagazzino
                 If Row.Index < Me.dgvROWS.FirstDisplayedScrollingRowIndex Then
                     Me.dgvROWS.FirstDisplayedScrollingRowIndex = Row.Index
                 Else
-                    Me.dgvROWS.FirstDisplayedScrollingRowIndex = Row.Index - Me.dgvROWS.DisplayedRowCount(False)
+                    Me.dgvROWS.FirstDisplayedScrollingRowIndex = Row.Index - Me.dgvROWS.DisplayedRowCount(False) + 1
                 End If
             Catch ex As Exception
             End Try
