@@ -103,9 +103,8 @@ Partial Public Class frmDocMagazzino
 
     Private Sub btnDelALL_Click(sender As Object, e As EventArgs) Handles btnDelALL.Click
         CloseEdit()
-        ' Deleting all rows asks for confirmation only while some row is selected; otherwise the
-        ' click does nothing.
-        If (SelectedRow IsNot Nothing) Then
+        ' Deleting all rows asks for confirmation whenever the grid holds rows besides the entry row.
+        If dgvROWS.Rows.Count > 1 Then
             If ClassiInterfaccia.BoxMsgBox.Message("Eliminare tutte le righe ?", vbYesNo + vbQuestion, ContentAlignment.MiddleCenter) = vbYes Then
                 dgvROWS.ClearSelection()
                 ' The grid is reinitialised rather than emptied row by row.
