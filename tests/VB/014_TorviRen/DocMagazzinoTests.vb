@@ -277,4 +277,36 @@ Public Class DocMagazzinoTests
         End Try
     End Sub
 
+
+    ''' <summary>A price typed over an imported row's stored price is the price the saved note's row carries.</summary>
+    <Fact>
+    Public Sub GoodsInNoteSavesThePriceTypedOverAStoredPrice()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Try
+            Dim oOrdine = OrdineDiProva(oConn)
+            Dim msgs As New List(Of String)
+            Dim tmr = Answer(DialogResult.Yes, msgs)
+            Dim oCulture = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
+            Try
+                Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.Bolla_Di_Entrata_Merce, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderEntrataMerce)
+                    Dim dgv = DirectCast(Ctl(ofrm, "dgvROWS"), DataGridView)
+                    Dim oRow = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) TypeOf r.Cells("ARTICOLO").Value Is clsArticolo)
+                    dgv.ClearSelection()
+                    oRow.Selected = True
+                    Assert.True(CBool(Ui012.Invoke(ofrm, "OpenEdit", oRow)))
+                    DirectCast(Ctl(ofrm, "txtPrezzo"), ClassiInterfaccia.clsTextBoxNumber).Number = 3.75D
+                    Ctl(ofrm, "txtNUM_DOC").Text = "B-017"
+                    Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+                    Assert.True(ofrm.DialogResult = DialogResult.OK, String.Join(" | ", msgs))
+                End Using
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = oCulture
+                tmr.Stop()
+            End Try
+            Assert.Equal(3.75D, CDec(Db009.Scalar(oConn, "select L.IMPORTO from VENDITE V, LISTINO L where V.IDPREZZO = L.IDPREZZO and V.IDARTICOLO = 9101 and V.IDDOC = :pD", New clsParameters(":pD", LastDoc(oConn, 22)))))
+        Finally
+            oConn.Close()
+        End Try
+    End Sub
 End Class
