@@ -309,4 +309,30 @@ Public Class DocMagazzinoTests
             oConn.Close()
         End Try
     End Sub
+
+    ''' <summary>A goods-in note dated before a later sales unload is refused, also when no later document exists.</summary>
+    <Fact>
+    Public Sub GoodsInNoteDatedBeforeALaterSalesUnloadIsNotSaved()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Try
+            Dim oOrdine = OrdineDiProva(oConn)
+            Dim nBefore = LastDoc(oConn, 22)
+            oConn.ExecuteNonQuery("insert into SCARICO_VENDITE (IDSCARICO, STATO, DATA_INS) values (9171, 0, :pD)", New clsParameters(":pD", Now.AddDays(1)))
+            Dim msgs As New List(Of String)
+            Dim tmr = Answer(DialogResult.Yes, msgs)
+            Try
+                Using ofrm = Editor(oConn, clsDocumento.DefTipiDocumento.Bolla_Di_Entrata_Merce, oOrdine.IdDoc, New MdlDocEntrataUscita.clsSaverProviderEntrataMerce)
+                    Ctl(ofrm, "txtNUM_DOC").Text = "B-018"
+                    Ui012.Invoke(ofrm, "btnOK_Click", Nothing, EventArgs.Empty)
+                    Assert.NotEqual(DialogResult.OK, ofrm.DialogResult)
+                End Using
+            Finally
+                tmr.Stop()
+                oConn.ExecuteNonQuery("delete from SCARICO_VENDITE where IDSCARICO = 9171")
+            End Try
+            Assert.Equal(nBefore, LastDoc(oConn, 22))
+        Finally
+            oConn.Close()
+        End Try
+    End Sub
 End Class
