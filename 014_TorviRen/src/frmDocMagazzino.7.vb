@@ -90,7 +90,7 @@ Partial Public Class frmDocMagazzino
         ' the document untouched.
         ret = CheckData(dtDATA_DOCUMENTO.Value, dDataMinima)
         If Not ret Then
-            ClassiInterfaccia.BoxMsgBox.Message("Attenzione !!! La data del documento non può essere inferiore a" & Chr(13) & Chr(10) & Format(dDataMinima, "dddd dd-MM-yyyy HH.mm.ss"), MsgBoxStyle.Information, System.Drawing.ContentAlignment.MiddleCenter)
+            If dDataMinima <> Nothing Then ClassiInterfaccia.BoxMsgBox.Message("Attenzione !!! La data del documento non può essere inferiore a" & Chr(13) & Chr(10) & Format(dDataMinima, "dddd dd-MM-yyyy HH.mm.ss"), MsgBoxStyle.Information, System.Drawing.ContentAlignment.MiddleCenter)
             Return False
         End If
         ret = False
@@ -146,6 +146,7 @@ Partial Public Class frmDocMagazzino
 
         Catch ex As Exception
             ' A failed query counts as a refusal, so the document is not saved.
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, System.Drawing.ContentAlignment.MiddleCenter)
             ok = False
         End Try
         Return ok
