@@ -230,4 +230,23 @@ Public Class FattureStoricoTests
             oConn.Close()
         End Try
     End Sub
+
+    ''' <summary>Abbandona in the Fatture/Note di credito menu ends the job: no list opens.</summary>
+    <Fact>
+    Public Sub GivingUpTheInvoiceMenuOpensNoList()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Try
+            Dim nLists = 0
+            Drive(Sub() mdlDocMovimentiMagazzino.VisualizzaFattureNoteDiCredito(oConn, New ClassiInterfaccia.ClientPC(oConn)),
+                  New Dictionary(Of String, Action(Of Form)) From {
+                    {"frmBoxMenu", Sub(f) Click(f, "Abbandona")},
+                    {"frmListaDocumentiMagazzino", Sub(f)
+                                                       nLists += 1
+                                                       f.Close()
+                                                   End Sub}})
+            Assert.Equal(0, nLists)
+        Finally
+            oConn.Close()
+        End Try
+    End Sub
 End Class
