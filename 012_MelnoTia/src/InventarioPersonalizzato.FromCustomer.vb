@@ -13,10 +13,9 @@ Partial Public Class frmInventario
                 If RowSelected.Index < dgvInventario.FirstDisplayedScrollingRowIndex Then
                     dgvInventario.FirstDisplayedScrollingRowIndex = RowSelected.Index
                 Else
-                    ' Makes the rows before the selected one fill the view: index 30 with 10 rows
-                    ' shown scrolls to row 20. A negative result throws and is reported by the
-                    ' message box below.
-                    dgvInventario.FirstDisplayedScrollingRowIndex = RowSelected.Index - dgvInventario.DisplayedRowCount(False)
+                    ' Makes the selected row the last one fully shown: index 30 with 10 rows
+                    ' shown scrolls to row 21. Errors are reported by the message box below.
+                    dgvInventario.FirstDisplayedScrollingRowIndex = RowSelected.Index - dgvInventario.DisplayedRowCount(False) + 1
                 End If
             Catch ex As Exception
                 MsgBox(ex.ToString)
