@@ -73,8 +73,8 @@ Partial Public Class frmEditArticolo
             Dim oRs As IRecordSet = Connection.ExecuteQuery(cSql)
             If Not (oRs.EOF) Then
                 If Not (oRs.Fields("idlistino").IsNull) Then
-                    ' Returns the sequence value. Returns 1 when no row or a null comes back, and 0
-                    ' when the query throws.
+                    ' Returns the sequence value. Returns 1 when no row or a null comes back; an
+                    ' exception of the query reaches the caller.
                     lReturn = CLng(oRs.Fields("idlistino").Value)
                 Else
                     lReturn = 1
@@ -85,6 +85,7 @@ Partial Public Class frmEditArticolo
             oRs.Close()
 
         Catch ex As Exception
+            Throw
         End Try
 
         Return lReturn

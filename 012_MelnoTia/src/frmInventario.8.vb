@@ -419,7 +419,7 @@ Partial Public Class frmInventario
 
     ''' <summary>
     ''' Reads the next value of the Oracle sequence seq_idlistino. Gives 1 when no row or a null
-    ''' comes back, and 0 when the query throws.
+    ''' comes back; an exception of the query reaches the caller.
     ''' </summary>
     Private Function GetNewIDLISTINO() As Long
         Dim nID As Long = 0
@@ -439,6 +439,7 @@ Partial Public Class frmInventario
             End If
             RecordSet.Close()
         Catch ex As Exception
+            Throw
         End Try
 
         Return nID

@@ -1161,7 +1161,7 @@ Public Class frmEntrataMerce
     Private Function GetNewIDLISTINO() As Long
         Dim lReturn As Long = 0
         Try
-            ' Ids come from seq_idlistino; a missing or null value gives 1, an exception gives 0.
+            ' Ids come from seq_idlistino; a missing or null value gives 1, an exception reaches the caller.
             Dim cSql As String = "select seq_idlistino.nextval as idlistino from dual"
             Dim rs As Priradex.Data.IRecordSet = Me.Connection.ExecuteQuery(cSql)
             If rs.EOF = False Then
@@ -1175,6 +1175,7 @@ Public Class frmEntrataMerce
             End If
             rs.Close()
         Catch ex As Exception
+            Throw
         End Try
         Return lReturn
 

@@ -341,7 +341,7 @@ Public Module mdlDocMovimentiMagazzino
             End If
             oRs.Close()
         Catch ex As Exception
-
+            Throw
         End Try
         Return nIDLISTINO
     End Function
