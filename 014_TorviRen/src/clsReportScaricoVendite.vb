@@ -552,7 +552,7 @@ Public Class clsReportScaricoVendite
     ' whole quantity goes to qta_non_scarico. Example: inventory on day 10, sales of 3 on day 8
     ' and 5 on day 12, giving qta_scarico 5 and qta_non_scarico 3.
     oSB.Append(" sum(decode(sva.ultimo_inventario, null, 0               , decode(greatest(svd.data_vend, sva.ultimo_inventario), svd.data_vend        , svd.qta_articolo, 0))) as qta_scarico,")
-    oSB.Append(" sum(decode(sva.ultimo_inventario, null, svd.qta_articolo, decode(greatest(svd.data_vend, sva.ultimo_inventario), sva.ultimo_inventario, svd.qta_articolo, 0))) as qta_non_scarico,")
+    oSB.Append(" sum(decode(sva.ultimo_inventario, null, svd.qta_articolo, decode(greatest(svd.data_vend, sva.ultimo_inventario), svd.data_vend        , 0, svd.qta_articolo))) as qta_non_scarico,")
     ' qta_venduta sums the qta column, while the two totals above sum qta_articolo.
     oSB.Append(" sum(svd.qta) as qta_venduta")
     oSB.Append(" from")
