@@ -257,4 +257,40 @@ Public Class TillTablesTests
         End Try
         Assert.Equal(3D, Db009.Scalar(oConn, "select sum(QTA) from OCCUPAZIONE where IDUBICAZIONE in (9134, 9135) and IDSTATO = 300"))
     End Sub
+
+    ''' <summary>An order holding courses 2, 5 and 9: "Invia altre Portate" of its reprint menu lists all three.</summary>
+    <Fact>
+    Public Sub EveryHeldCourseIsListedForSending()
+        Dim oConn = Db009.OpenChecked()
+        Dim oPc = Postazione(oConn)
+        Articolo(oConn)
+        oConn.ExecuteNonQuery("delete from VENDITE where IDDOC = 9139")
+        For Each nGruppo In {2, 5, 9}
+            oConn.ExecuteNonQuery("insert into VENDITE (IDSTATO, DATA_INS, IDDOC, NUM_RIGA, SUB_RIGA, IDGRUPPO, IDSTATO_AVANZAMENTO, IDARTICOLO, QTA, IDUDM, SCALA_UDM) values (0, SYSDATE, 9139, :pG, 0, :pG, 36, 9136, 1, 1, 0)", New clsParameters(":pG", nGruppo))
+        Next
+        Dim oPortate As New List(Of String)
+        ' first menu: "Invia altre Portate"; second menu: the courses it lists are kept, then Abbandona
+        WhenShown(Of ClassiInterfaccia.frmBoxMenu)(Sub(m)
+                                                       Dim btnAltre = Find(Of ClassiInterfaccia.clsBoxButton)(m, Function(b) "ALTRI_GRUPPI_SOSPESI".Equals(b.Tag))
+                                                       If btnAltre Is Nothing Then
+                                                           Find(Of ClassiInterfaccia.clsBoxButton)(m, Function(b)
+                                                                                                          If IsNumeric(b.Tag) Then oPortate.Add(CStr(b.Tag))
+                                                                                                          Return False
+                                                                                                      End Function)
+                                                           Find(Of ClassiInterfaccia.clsBoxButton)(m, Function(b) "EXIT".Equals(b.Tag)).PerformClick()
+                                                       Else
+                                                           btnAltre.PerformClick()
+                                                       End If
+                                                   End Sub)
+        Try
+            Using oVendita = Vendita(oConn, oPc)
+                Invoke(oVendita, "RistampaOrdine", 9139L)
+            End Using
+        Finally
+            StopDrivers()
+            oConn.ExecuteNonQuery("delete from VENDITE where IDDOC = 9139")
+            oConn.ExecuteNonQuery("commit")
+        End Try
+        Assert.Equal({"2", "5", "9"}, oPortate.OrderBy(Function(c) CInt(c)))
+    End Sub
 End Class
