@@ -90,7 +90,7 @@ Partial Public Class frmDocMagazzino
         ' the document untouched.
         ret = CheckData(dtDATA_DOCUMENTO.Value, dDataMinima)
         If Not ret Then
-            ClassiInterfaccia.BoxMsgBox.Message("Attenzione !!! La data del documento non può essere inferiore a" & Chr(13) & Chr(10) & Format(dDataMinima, "dddd dd-MM-yyyy HH.mm.ss"), MsgBoxStyle.Information, System.Drawing.ContentAlignment.MiddleCenter)
+            If dDataMinima <> Nothing Then ClassiInterfaccia.BoxMsgBox.Message("Attenzione !!! La data del documento non può essere inferiore a" & Chr(13) & Chr(10) & Format(dDataMinima, "dddd dd-MM-yyyy HH.mm.ss"), MsgBoxStyle.Information, System.Drawing.ContentAlignment.MiddleCenter)
             Return False
         End If
         ret = False
@@ -113,8 +113,8 @@ Partial Public Class frmDocMagazzino
         Dim ok As Boolean = True
         Try
             Dim sSQL As New System.Text.StringBuilder
-            sSQL.Append("select ")
-            sSQL.Append(" MAX(DOCUMENTI.DATA_INS) as DATA_INS")
+            sSQL.Append("select MAX(DATA_INS) as DATA_INS from (select ")
+            sSQL.Append(" DOCUMENTI.DATA_INS as DATA_INS")
             sSQL.Append(" from ")
             sSQL.Append(" V_DOCUMENTI DOCUMENTI")
             sSQL.Append(" where ")
@@ -130,6 +130,7 @@ Partial Public Class frmDocMagazzino
             sSQL.Append(" select * from SCARICO_VENDITE_ARK")
             sSQL.Append(" )")
             sSQL.Append(" where DATA_INS >= :pDATA_INVENTARIO")
+            sSQL.Append(" )")
 
             ' Only the first row is read, and the MAX aggregate always yields at least one row.
             Dim rec As IRecordSet = Connection.ExecuteQuery(sSQL.ToString, New clsParameters(":pDATA_INVENTARIO", DataOra))
@@ -145,6 +146,7 @@ Partial Public Class frmDocMagazzino
 
         Catch ex As Exception
             ' A failed query counts as a refusal, so the document is not saved.
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, System.Drawing.ContentAlignment.MiddleCenter)
             ok = False
         End Try
         Return ok
@@ -229,7 +231,7 @@ Partial Public Class frmDocMagazzino
     Private Sub CaptureSearchKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
         ' Enter picks the topmost row still visible after filtering, not the highlighted one.
         If e.KeyData = Keys.Return OrElse e.KeyData = Keys.Return Then
-            If dgvSearch.FirstDisplayedCell.Visible Then
+            If Not dgvSearch.FirstDisplayedCell Is Nothing AndAlso dgvSearch.FirstDisplayedCell.Visible Then
                 ' Clearing the selection fires SelectionChanged with no selected rows, which that
                 ' handler ignores.
                 dgvSearch.ClearSelection()

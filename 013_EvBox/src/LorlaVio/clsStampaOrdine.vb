@@ -1025,7 +1025,7 @@ Public Class clsStampaOrdine
                     Dim nStopBits As System.IO.Ports.StopBits = IO.Ports.StopBits.One
                     ' Parametri is a list of NAME=VALUE entries separated by ";". The object is
                     ' created when the COM entry is read, so COM must come before BAUDRATE,
-                    ' PARITY, DATABITS and STOPBITS; an entry read before it finds oPrinterFiscale
+                    ' PARITY, DATABITS and STOPBITS; an entry read before it is skipped, as oPrinterFiscale is
                     ' still Nothing. A string without "=" is not parsed at all.
                     If strParametri.Contains("=") Then
                         Dim s() As String = strParametri.Split(CChar(";"))
@@ -1063,7 +1063,7 @@ Public Class clsStampaOrdine
                                         End If
                                     Case "BAUDRATE"
                                         nBaudRate = CInt(strTmpValorePropriet)
-                                        oPrinterFiscale.BaudRate = nBaudRate
+                                        If Not oPrinterFiscale Is Nothing Then oPrinterFiscale.BaudRate = nBaudRate
                                     Case "PARITY"
                                         Select Case strTmpValorePropriet
                                             ' Both names and the numbers 0 to 4 are accepted;
@@ -1081,14 +1081,14 @@ Public Class clsStampaOrdine
                                             Case Else
                                                 nParityNumero = IO.Ports.Parity.None
                                         End Select
-                                        oPrinterFiscale.Parity = nParityNumero
+                                        If Not oPrinterFiscale Is Nothing Then oPrinterFiscale.Parity = nParityNumero
                                     Case "DATABITS"
                                         If IsNumeric(strTmpValorePropriet) Then
                                             nDataBits = CInt(strTmpValorePropriet)
                                         Else
                                             nDataBits = 8
                                         End If
-                                        oPrinterFiscale.DataBits = nDataBits
+                                        If Not oPrinterFiscale Is Nothing Then oPrinterFiscale.DataBits = nDataBits
                                     Case "STOPBITS"
                                         Select Case strTmpValorePropriet
                                             ' Unrecognised text falls back to one stop bit, not to
@@ -1104,7 +1104,7 @@ Public Class clsStampaOrdine
                                             Case Else
                                                 nStopBits = IO.Ports.StopBits.One
                                         End Select
-                                        oPrinterFiscale.StopBit = nStopBits
+                                        If Not oPrinterFiscale Is Nothing Then oPrinterFiscale.StopBit = nStopBits
                                 End Select
                             End If
                         Next
@@ -1332,13 +1332,13 @@ Public Class clsStampaOrdine
                     End If
                 End If
             End If
-            If StampaOrdine_PrinterFiscale AndAlso oRigaCoperto IsNot Nothing Then
+            If StampaOrdine_PrinterFiscale AndAlso lSonoConnesso AndAlso oRigaCoperto IsNot Nothing Then
                 StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA(Documento.Documento.IdDoc, 0, PadCenter(oRigaCoperto.Articolo.Descr & " " & oRigaCoperto.Qta.ToString, 42), Printers.IPrinterFiscale.TypeFont.Piccola)
                 If Not StampaOrdine_PrinterFiscale Then
                     ClassiInterfaccia.BoxMsgBox.Message(oPrinter.ErrorDescription, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
                 End If
             End If
-            If StampaOrdine_PrinterFiscale Then
+            If StampaOrdine_PrinterFiscale And lSonoConnesso Then
                 If UbicazioniInVendita.Count > 1 Then
                     For Each oUbiInVend As ClassiGestionePosti.clsUbicazioneInVendita In UbicazioniInVendita
                         StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA(Documento.Documento.IdDoc, 0, PadCenter(oUbiInVend.Ubicazione.Nome, 42), Printers.IPrinterFiscale.TypeFont.Normale)
@@ -1391,10 +1391,10 @@ Public Class clsStampaOrdine
                         'STAMPA portate
                         If oRigaDocumento.SubRiga = 0 Then
                             If oRigaDocumento.StatoAvanzamento IsNot Nothing AndAlso oRigaDocumento.StatoAvanzamento.IdStato = 21 Then
-                                StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA(Documento.Documento.IdDoc, 0, "Eliminare:", Printers.IPrinterFiscale.TypeFont.Piccola)
+                                If lSonoConnesso Then StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA(Documento.Documento.IdDoc, 0, "Eliminare:", Printers.IPrinterFiscale.TypeFont.Piccola)
                                 lAddizioniDaEliminare = True
                             Else
-                                If lAddizioniDaEliminare Then
+                                If lAddizioniDaEliminare AndAlso lSonoConnesso Then
                                     StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA(Documento.Documento.IdDoc, 0, "_".PadRight(42, CChar("_")), Printers.IPrinterFiscale.TypeFont.Piccola)
                                     StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA(Documento.Documento.IdDoc, 0, "Aggiungere:", Printers.IPrinterFiscale.TypeFont.Piccola)
                                     lAddizioniDaEliminare = False
@@ -1407,7 +1407,7 @@ Public Class clsStampaOrdine
                             oGruppoStampato = oRigaDocumento.IdGruppo
                             ' A " Turno n" heading is printed whenever the group changes between
                             ' consecutive lines.
-                            StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA(Documento.Documento.IdDoc, 0, " Turno " & oRigaDocumento.IdGruppo.ToString.Trim, Printers.IPrinterFiscale.TypeFont.Piccola)
+                            If lSonoConnesso Then StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA(Documento.Documento.IdDoc, 0, " Turno " & oRigaDocumento.IdGruppo.ToString.Trim, Printers.IPrinterFiscale.TypeFont.Piccola)
                         End If
                         StringaInLavorazione = ""
                         If oRigaDocumento.SubRiga > 0 Then
@@ -1443,9 +1443,9 @@ Public Class clsStampaOrdine
                         End If
                         ' A pre-bill prints each line with its discounted amount; an order ticket
                         ' prints the text only, in the normal font.
-                        If lPreConto Then
+                        If lPreConto AndAlso lSonoConnesso Then
                             StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA_VALORIZZATA(Documento.Documento.IdDoc, 0, StringaInLavorazione, oRigaDocumento.ImportoScontato, Printers.IPrinterFiscale.TypeFont.Piccola)
-                        Else
+                        ElseIf lSonoConnesso Then
                             StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA(Documento.Documento.IdDoc, 0, StringaInLavorazione, Printers.IPrinterFiscale.TypeFont.Normale)
                         End If
                         If Not StampaOrdine_PrinterFiscale Then
@@ -1518,13 +1518,20 @@ Public Class clsStampaOrdine
             End If
             Try
 
-                ' The port is closed only when a connection was made.
+                ' The port is closed when a connection was made or is still open.
                 If lSonoConnesso Then
                     StampaOrdine_PrinterFiscale = oPrinter.CloseComPort
+                ElseIf oPrinter IsNot Nothing AndAlso oPrinter.IsOpen Then
+                    oPrinter.CloseComPort()
                 End If
             Catch ex As Exception
             End Try
             oPrinter = Nothing
+        Else
+            Try
+                If oPrinter IsNot Nothing AndAlso oPrinter.IsOpen Then oPrinter.CloseComPort()
+            Catch ex As Exception
+            End Try
         End If
         oProgress.Value = 6
         oProgress.Close()
@@ -1556,7 +1563,14 @@ Public Class clsStampaOrdine
                     Case "CUSTOM KUBE"
                         oPrinter = InitStampanteOrdineCustomKube(oItem.Printer.Parametri)
                     Case "EPSON IMPATTO"
-                        StampaOrdine_PrinterNonFiscale = StampaOrdine_EpsonSerialeImpatto(Documento.Documento, oItem, oRigaCoperto, oItem.Printer.Nome, lPreConto)
+                        Dim nStatoSalvato As DefStatiAvanzamentoRigaOrdine = nStatoRigaSeOrdinato
+                        If Not lCambiaStatoRighe Then nStatoRigaSeOrdinato = 0
+                        Try
+                            StampaOrdine_PrinterNonFiscale = StampaOrdine_EpsonSerialeImpatto(Documento.Documento, oItem, oRigaCoperto, oItem.Printer.Nome, lPreConto)
+                        Finally
+                            nStatoRigaSeOrdinato = nStatoSalvato
+                        End Try
+                        Exit Function
                     Case "DEMO NON FISCALE"
                         oPrinter = New Printers.clsPrinterNonFiscaleVideo
                 End Select
@@ -1766,7 +1780,7 @@ Public Class clsStampaOrdine
                     End If
 
 
-                    If lPreConto Then
+                    If lPreConto AndAlso lSonoConnesso Then
                         StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(PadCenter(ClassiInterfaccia.clsCulturMessages.Translate("NON FISCALE"), 42))
                         If Not StampaOrdine_PrinterNonFiscale Then
                             ClassiInterfaccia.BoxMsgBox.Message(oItem.Printer.Nome & vbCrLf & oPrinter.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
@@ -1776,7 +1790,7 @@ Public Class clsStampaOrdine
                     If StampaOrdine_PrinterNonFiscale And lSonoConnesso Then
                         StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldEnable AndAlso oPrinter.FontSize(2)
                     End If
-                    If StampaOrdine_PrinterNonFiscale Then
+                    If StampaOrdine_PrinterNonFiscale And lSonoConnesso Then
                         ' Several locations are joined with commas into centred lines of at most
                         ' 42 characters. The length test counts the comma, so a name starts a new
                         ' line when line, comma and name together would exceed 42. Example: "T1",
@@ -1887,7 +1901,7 @@ Public Class clsStampaOrdine
                     If StampaOrdine_PrinterNonFiscale And lSonoConnesso Then
                         StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldEnable AndAlso oPrinter.FontSize(1)
                     End If
-                    If StampaOrdine_PrinterNonFiscale AndAlso oRigaCoperto IsNot Nothing Then
+                    If StampaOrdine_PrinterNonFiscale AndAlso lSonoConnesso AndAlso oRigaCoperto IsNot Nothing Then
                         StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(PadCenter(oRigaCoperto.Articolo.Descr & " " & oRigaCoperto.Qta.ToString, 42))
                         If Not StampaOrdine_PrinterNonFiscale Then
                             ClassiInterfaccia.BoxMsgBox.Message(oItem.Printer.Nome & vbCrLf & oPrinter.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
@@ -1936,7 +1950,7 @@ Public Class clsStampaOrdine
                             ' counter or description changes from one row to the next; the last
                             ' open block is closed after the loop. Start banners are padded on the
                             ' right with "*" and end banners on the left, each to 42 characters.
-                            If oDescrPromoRiga.Trim <> "" Then
+                            If oDescrPromoRiga.Trim <> "" AndAlso lSonoConnesso Then
                                 If oIdPromo <> oRigaOdinata.IdPromo OrElse oContatorePromo <> oRigaOdinata.ContatorePromo OrElse oRigaOdinata.DescPromoRiga <> oDescrPromoRiga Then
                                     'Chiudo promozione precedente
                                     StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldEnable AndAlso oPrinter.FontSize(1) AndAlso oPrinter.FontNegativeDisable
@@ -1958,7 +1972,7 @@ Public Class clsStampaOrdine
                                         StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldEnable AndAlso oPrinter.FontSize(1)
                                     End If
 
-                                    StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine("Eliminare:")
+                                    If lSonoConnesso Then StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine("Eliminare:")
                                     lAddizioniDaEliminare = True
                                     lSbloccatoCassetto = True
                                 Else
@@ -1968,8 +1982,8 @@ Public Class clsStampaOrdine
                                             StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldEnable AndAlso oPrinter.FontSize(1)
                                         End If
 
-                                        oPrinter.PrintLine("_".PadRight(42, CChar("_")))
-                                        oPrinter.PrintLine("Aggiungere:")
+                                        If lSonoConnesso Then oPrinter.PrintLine("_".PadRight(42, CChar("_")))
+                                        If lSonoConnesso Then oPrinter.PrintLine("Aggiungere:")
                                         lAddizioniDaEliminare = False
                                     End If
                                     ' Totals: main rows not in 21 add both amount and pieces,
@@ -1995,21 +2009,21 @@ Public Class clsStampaOrdine
                                 lStampaPortata = False
                                 If oGruppoStampato <> oRigaOdinata.IdGruppo Then
                                     oGruppoStampato = oRigaOdinata.IdGruppo
-                                    StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(PadCenter("PREPARARE Portata " & oRigaOdinata.IdGruppo.ToString.Trim, 42))
+                                    If lSonoConnesso Then StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(PadCenter("PREPARARE Portata " & oRigaOdinata.IdGruppo.ToString.Trim, 42))
                                 End If
                             Else
                                 If oGruppoStampato <> oRigaOdinata.IdGruppo Then
                                     oGruppoStampato = oRigaOdinata.IdGruppo
                                     If lPreConto Then
-                                        StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(("Portata " & oRigaOdinata.IdGruppo.ToString.Trim).PadLeft(42, CChar("-")))
+                                        If lSonoConnesso Then StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(("Portata " & oRigaOdinata.IdGruppo.ToString.Trim).PadLeft(42, CChar("-")))
                                     Else
                                         ' On an order ticket the group heading reads "AGGIUNTA su
                                         ' Portata" when VerificaSeEvidenziareAggiuntaSuPortata
                                         ' returns True for the group.
                                         If VerificaSeEvidenziareAggiuntaSuPortata(oDocumento, oGruppoStampato, oRigaCoperto) Then
-                                            StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(("AGGIUNTA su Portata " & oRigaOdinata.IdGruppo.ToString.Trim).PadLeft(42, CChar("-")))
+                                            If lSonoConnesso Then StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(("AGGIUNTA su Portata " & oRigaOdinata.IdGruppo.ToString.Trim).PadLeft(42, CChar("-")))
                                         Else
-                                            StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(("Portata " & oRigaOdinata.IdGruppo.ToString.Trim).PadLeft(42, CChar("-")))
+                                            If lSonoConnesso Then StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(("Portata " & oRigaOdinata.IdGruppo.ToString.Trim).PadLeft(42, CChar("-")))
                                         End If
                                     End If
                                 End If
@@ -2053,7 +2067,7 @@ Public Class clsStampaOrdine
                                             StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldEnable AndAlso oPrinter.FontSize(1) AndAlso oPrinter.FontNegativeDisable
                                         End If
 
-                                        StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine((" Inizio " & oDescrPromoRiga & " ").PadRight(42, CChar("*")))
+                                        If lSonoConnesso Then StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine((" Inizio " & oDescrPromoRiga & " ").PadRight(42, CChar("*")))
                                     End If
                                 End If
 
@@ -2106,7 +2120,7 @@ Public Class clsStampaOrdine
                                     StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(StringaInLavorazione)
                                 End If
                             End If
-                            oPrinter.FontNegativeDisable()
+                            If lSonoConnesso Then oPrinter.FontNegativeDisable()
                             If StampaOrdine_PrinterNonFiscale And lSonoConnesso Then
 
                                 StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldDisable AndAlso oPrinter.FontSize(0)
@@ -2141,7 +2155,7 @@ Public Class clsStampaOrdine
                             End If
 
                         Next
-                        If oDescrPromoRiga.Trim <> "" Then
+                        If oDescrPromoRiga.Trim <> "" AndAlso lSonoConnesso Then
                             'Chiudo promozione precedente
                             StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldEnable AndAlso oPrinter.FontSize(1) AndAlso oPrinter.FontNegativeDisable
                             StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine((" Fine " & oDescrPromoRiga & " ").PadLeft(42, CChar("*")))
@@ -2157,7 +2171,7 @@ Public Class clsStampaOrdine
                         End If
                         ' ValSconto takes precedence; PercSconto is used only when there is no
                         ' value discount.
-                        If lPreConto Then
+                        If lPreConto AndAlso lSonoConnesso Then
                             If StampaOrdine_PrinterNonFiscale And lSonoConnesso Then
                                 Dim StringaTotPezzi As String = "Tot.Pz. " & nTotPezzi.ToString.Trim
                                 StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine(StringaTotPezzi & ("IMPORTO " & nTotImp.ToString("#,##0.00").Trim.PadLeft(10)).PadLeft(42 - StringaTotPezzi.Length))
@@ -2203,7 +2217,7 @@ Public Class clsStampaOrdine
                             StampaOrdine_PrinterNonFiscale = oPrinter.PrintLine("Tot.Pz. " & nTotPezzi.ToString.Trim)
                         End If
                     End If
-                    If StampaOrdine_PrinterNonFiscale AndAlso lPreConto = False Then
+                    If StampaOrdine_PrinterNonFiscale AndAlso lSonoConnesso AndAlso lPreConto = False Then
                         StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldDisable AndAlso oPrinter.FontSize(0)
                         If Not StampaOrdine_PrinterNonFiscale Then
                             ClassiInterfaccia.BoxMsgBox.Message(oItem.Printer.Nome & vbCrLf & oPrinter.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
@@ -2223,7 +2237,7 @@ Public Class clsStampaOrdine
                             End If
                         End If
                     End If
-                    If StampaOrdine_PrinterNonFiscale Then
+                    If StampaOrdine_PrinterNonFiscale And lSonoConnesso Then
                         If lPreConto Then
                             StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldDisable AndAlso oPrinter.FontSize(0)
                             If Not StampaOrdine_PrinterNonFiscale Then
@@ -2248,7 +2262,7 @@ Public Class clsStampaOrdine
                     ' Final feed, partial cut and drawer opening; the drawer opens a second time
                     ' when a row in 21 was printed.
                     If StampaOrdine_PrinterNonFiscale And lSonoConnesso Then
-                        oPrinter.AvanzaLinea(10)
+                        StampaOrdine_PrinterNonFiscale = oPrinter.AvanzaLinea(10)
                         If Not StampaOrdine_PrinterNonFiscale Then
                             ClassiInterfaccia.BoxMsgBox.Message(oItem.Printer.Nome & vbCrLf & oPrinter.ErrorMessage, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
                         Else
@@ -2287,6 +2301,12 @@ Public Class clsStampaOrdine
                 End If
                 oProgress.Value = 6
                 oProgress.Close()
+            Catch ex As Exception
+            End Try
+        End If
+        If oPrinter IsNot Nothing Then
+            Try
+                oPrinter.Close()
             Catch ex As Exception
             End Try
         End If
