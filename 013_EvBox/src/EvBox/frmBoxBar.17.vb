@@ -115,6 +115,7 @@ Partial Public Class frmBoxBar
                                     ' key builds a new instance and drops the values applied
                                     ' before it.
                                     Case "COM"
+                                        Dim cEpsonKey As String = oStandardPrinter.Modello.ToUpper & "|" & Convert.ToString(oStandardPrinter.IdPrint)
                                         If oStandardPrinter.Modello.ToUpper = "CUSTOM KUBE F" Then
                                             Printer = New clsCustomKubeFiscale(Me.oConnection, oStandardPrinter.IdPrint)
                                         ElseIf oStandardPrinter.Modello.ToUpper = "CUSTOM KUBE F WIN7GREATER" Then
@@ -128,17 +129,17 @@ Partial Public Class frmBoxBar
                                             ' when the instance is created in this call, and only
                                             ' then is the open, check and close sequence further
                                             ' down run.
-                                            If oOcxEpson Is Nothing OrElse cOcxEpsonKey <> oStandardPrinter.Modello.ToUpper & "|" & Convert.ToString(oStandardPrinter.IdPrint) OrElse oOcxEpsonConn IsNot Me.oConnection Then
+                                            If oOcxEpson Is Nothing OrElse cOcxEpsonKey <> cEpsonKey OrElse oOcxEpsonConn IsNot Me.oConnection Then
                                                 oOcxEpson = New clsEpsonTM90F(Me.oConnection, oStandardPrinter.IdPrint)
-                                                cOcxEpsonKey = oStandardPrinter.Modello.ToUpper & "|" & Convert.ToString(oStandardPrinter.IdPrint)
+                                                cOcxEpsonKey = cEpsonKey
                                                 oOcxEpsonConn = Me.oConnection
                                                 lEpsonInited = True
                                             End If
                                             Printer = oOcxEpson
                                         ElseIf oStandardPrinter.Modello.ToUpper = "EPSON T90 F V.1" Then
-                                            If oOcxEpson Is Nothing OrElse cOcxEpsonKey <> oStandardPrinter.Modello.ToUpper & "|" & Convert.ToString(oStandardPrinter.IdPrint) OrElse oOcxEpsonConn IsNot Me.oConnection Then
+                                            If oOcxEpson Is Nothing OrElse cOcxEpsonKey <> cEpsonKey OrElse oOcxEpsonConn IsNot Me.oConnection Then
                                                 oOcxEpson = New clsEpsonTM90Fv1(Me.oConnection, oStandardPrinter.IdPrint)
-                                                cOcxEpsonKey = oStandardPrinter.Modello.ToUpper & "|" & Convert.ToString(oStandardPrinter.IdPrint)
+                                                cOcxEpsonKey = cEpsonKey
                                                 oOcxEpsonConn = Me.oConnection
                                                 lEpsonInited = True
                                             End If

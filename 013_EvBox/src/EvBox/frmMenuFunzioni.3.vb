@@ -152,11 +152,6 @@ Partial Public Class frmMenuFunzioni
                                 ' passed over by the inner Catch.
                                 If .Enabled AndAlso .Tag IsNot Nothing AndAlso .Tag.ToString = Me.Operazione Then
                                     btn = CType(item, ClassiInterfaccia.clsBoxButton)
-                                    Try
-                                        DirectCast(btn, Button).PerformClick()
-                                    Catch exClick As Exception
-                                        BoxMsgBox.Message(exClick.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
-                                    End Try
                                     Exit For
                                 End If
                             End With
@@ -171,7 +166,7 @@ Partial Public Class frmMenuFunzioni
                 End Try
 
             End If
-            ' Later groups are searched only while no button has been clicked.
+            ' Later groups are searched only while no button has been found.
             If btn Is Nothing Then
                 Try
                     For Each item In Me.grpREPORTS.Controls
@@ -179,11 +174,6 @@ Partial Public Class frmMenuFunzioni
                             With CType(item, ClassiInterfaccia.clsBoxButton)
                                 If .Enabled AndAlso .Tag IsNot Nothing AndAlso .Tag.ToString = Me.Operazione Then
                                     btn = CType(item, ClassiInterfaccia.clsBoxButton)
-                                    Try
-                                        DirectCast(btn, Button).PerformClick()
-                                    Catch exClick As Exception
-                                        BoxMsgBox.Message(exClick.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
-                                    End Try
                                     Exit For
                                 End If
                             End With
@@ -205,11 +195,6 @@ Partial Public Class frmMenuFunzioni
                             With CType(item, ClassiInterfaccia.clsBoxButton)
                                 If .Enabled AndAlso .Tag IsNot Nothing AndAlso .Tag.ToString = Me.Operazione Then
                                     btn = CType(item, ClassiInterfaccia.clsBoxButton)
-                                    Try
-                                        DirectCast(btn, Button).PerformClick()
-                                    Catch exClick As Exception
-                                        BoxMsgBox.Message(exClick.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
-                                    End Try
                                     Exit For
                                 End If
                             End With
@@ -231,11 +216,6 @@ Partial Public Class frmMenuFunzioni
                             With CType(item, ClassiInterfaccia.clsBoxButton)
                                 If .Enabled AndAlso .Tag IsNot Nothing AndAlso .Tag.ToString = Me.Operazione Then
                                     btn = CType(item, ClassiInterfaccia.clsBoxButton)
-                                    Try
-                                        DirectCast(btn, Button).PerformClick()
-                                    Catch exClick As Exception
-                                        BoxMsgBox.Message(exClick.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
-                                    End Try
                                     Exit For
                                 End If
                             End With
@@ -249,6 +229,14 @@ Partial Public Class frmMenuFunzioni
 
                 End Try
 
+            End If
+            ' The button found is clicked once; an error of its job is shown, not swallowed.
+            If btn IsNot Nothing Then
+                Try
+                    DirectCast(btn, Button).PerformClick()
+                Catch exClick As Exception
+                    BoxMsgBox.Message(exClick.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
+                End Try
             End If
 
         End If
