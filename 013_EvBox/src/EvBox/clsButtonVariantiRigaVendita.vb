@@ -264,7 +264,7 @@ Public Class clsButtonVariantiRigaVendita
                 For Each y As clsTextLine In ovws
                     If Not y.Added Then
                         lAddedOneWord = True
-                        If sLine.Trim = "" OrElse pevent.Graphics.MeasureString(sLine.Trim & IIf(sLine.Trim = "", "", " ") & y.Line.Trim, Me.Font).Width < rBorderedRectangle.Width Then
+                        If sLine.Trim = "" OrElse pevent.Graphics.MeasureString(sLine.Trim & " " & y.Line.Trim, Me.Font).Width < rBorderedRectangle.Width Then
                             y.Added = True
                             ' Lines keep a leading space; the fit test measures the trimmed form.
                             sLine &= " " & y.Line

@@ -21,7 +21,7 @@ Public Class frmNumeroIntero
                     ' A MaxNumber of 0 means no cap. Otherwise the digit is dropped if the new
                     ' value would exceed it: with MaxNumber 50 and "5" shown, pressing 1 gives 51
                     ' and is ignored.
-                    If nMaxNumber = 0 OrElse Long.Parse(sNew) <= nMaxNumber Then
+                    If nMaxNumber = 0 OrElse nNew <= nMaxNumber Then
                         Me.lblNumCoupon.Text &= oTasto.ValueChar
                     End If
 
@@ -77,7 +77,7 @@ Public Class frmNumeroIntero
             sNew = Me.lblNumCoupon.Text & e.KeyChar
             Dim nNew As Long
             If Long.TryParse(sNew, nNew) Then
-                If nMaxNumber = 0 OrElse Long.Parse(sNew) <= nMaxNumber Then
+                If nMaxNumber = 0 OrElse nNew <= nMaxNumber Then
                     Me.lblNumCoupon.Text &= e.KeyChar
                 End If
 

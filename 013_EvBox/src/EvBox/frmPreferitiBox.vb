@@ -339,15 +339,10 @@ Public Class frmPreferitiBox
 
     Private Sub AssignSortedItems(oSort As SortedList)
 
-        For Each btn As clsButtonArticoloPreferito In Me.pnlScrollArticolipreferiti.Controls
-            RemoveHandler btn.Click, AddressOf CaptureArticoloPreferitoPressed
-        Next
-
-        ' Clear only detaches the buttons. They stay alive in oSort and are re-added below.
+        ' Clear only detaches the buttons. They keep their Click handler, stay alive in oSort and are re-added below.
         Me.pnlScrollArticolipreferiti.Controls.Clear()
         For Each fn As DictionaryEntry In oSort
             Dim btn As clsButtonArticoloPreferito = DirectCast(fn.Value, clsButtonArticoloPreferito)
-            AddHandler btn.Click, AddressOf CaptureArticoloPreferitoPressed
 
             Me.pnlScrollArticolipreferiti.Controls.Add(btn)
             btn.Visible = True

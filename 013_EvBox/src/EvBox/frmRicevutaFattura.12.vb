@@ -472,11 +472,6 @@ Partial Public Class frmRicevutaFattura
                 ' The port is still closed below even when printing throws.
                 bSuccesso = False
             End Try
-
-            If oStampanteKubeEvo.ComPort.IsOpen Then
-                oStampanteKubeEvo.Close()
-            End If
-            oStampanteKubeEvo = Nothing
         End If
 
         If oStampanteKubeEvo IsNot Nothing AndAlso oStampanteKubeEvo.ComPort.IsOpen Then

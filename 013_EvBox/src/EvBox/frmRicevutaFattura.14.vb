@@ -249,11 +249,6 @@ Partial Public Class frmRicevutaFattura
                     oStampante.SendCommand(sCmd, False)
                 End If
             Next
-
-            ' Close is skipped when the port is already closed.
-            If (oStampante.ComPort.IsOpen) Then oStampante.Close()
-
-            oStampante = Nothing
         End If
         Finally
             If oStampante IsNot Nothing AndAlso oStampante.ComPort.IsOpen Then oStampante.Close()

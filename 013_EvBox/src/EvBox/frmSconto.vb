@@ -28,7 +28,6 @@ Friend Class frmSconto
 
         Me.PercMode = True
         Me.lFirstTime = True
-        If Me.TipoSconto = DefScontoRigaTotale.SuTotale AndAlso Me.Documento.PercSconto = 0D Then Me.PercSconto = 0D
         Me.lPercFisso = PercFix
         ' This must follow the TipoSconto assignment, because the PercSconto setter branches on
         ' the type, and under the default SuRiga it would read RigaDocumento, which is Nothing

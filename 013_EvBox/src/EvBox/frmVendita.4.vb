@@ -196,22 +196,17 @@ Partial Public Class frmVendita : Inherits frmBase
             ElseIf SelectionIntest = "ALTRI_GRUPPI_SOSPESI" Then
                 nCountGruppi = CountGruppiPerStatoAvanzamento(IdOrdine, clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.INSERTING_BY_CASSA, 0)
                 If nCountGruppi > 0 Then
-                    Dim oIdGruppis As New SortedList
                     oBoxMenuIntest = New Collection
                     Dim nGruppo As Object = Nothing
                     Dim nUltimoGruppo As Long = 0
                     ' lCont only numbers the menu keys. Each call asks for the smallest held group
                     ' above the last one found, starting with 0, which means no bound. For held
                     ' groups 2, 5 and 9 the count is 3 and the calls return 2, 5, 9 and then 0.
-                    ' Repeated answers are dropped through oIdGruppis.
                     For lCont As Long = 0 To nCountGruppi
                         nGruppo = GetMinIdGruppoPerStatoAvanzamento(IdOrdine, clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.INSERTING_BY_CASSA, nUltimoGruppo)
                         If nGruppo > 0 Then
                             nUltimoGruppo = nGruppo
-                            If Not oIdGruppis.ContainsKey(nGruppo) Then
-                                oIdGruppis.Add(nGruppo, nGruppo)
-                                oBoxMenuIntest.Add(New ClassiInterfaccia.frmBoxMenu.BoxMsgBoxOptionMenu("Invia Portata n° " & nGruppo.ToString, nGruppo.ToString), lCont)
-                            End If
+                            oBoxMenuIntest.Add(New ClassiInterfaccia.frmBoxMenu.BoxMsgBoxOptionMenu("Invia Portata n° " & nGruppo.ToString, nGruppo.ToString), lCont)
                         End If
                     Next
                     ' Keys in the loop run from 0 to nCountGruppi, so nCountGruppi + 1 cannot

@@ -305,7 +305,6 @@ Public Class usrRigaOrdine
             While pnlItems.Controls.Count > 0
                 pnlItems.Controls(0).Dispose()
             End While
-            pnlItems.Controls.Clear()
         Else
             If oControlliDaRimuovere.Count > 0 Then
                 For Each oRigaUsrArticoloRigaOrdine In oControlliDaRimuovere

@@ -591,13 +591,7 @@ Public Class usrVenditaUbicazioni
             Next
             nCountElement = 0
             WaitForm_UpdateCounter(nCountElement)
-            ' Controls.Clear detaches the buttons, which are then disposed.
-            Dim oOldButtons(pnlVenditaUbicazioni.Controls.Count - 1) As System.Windows.Forms.Control
-            pnlVenditaUbicazioni.Controls.CopyTo(oOldButtons, 0)
-            pnlVenditaUbicazioni.Controls.Clear()
-            For Each oOldButton As System.Windows.Forms.Control In oOldButtons
-                oOldButton.Dispose()
-            Next
+            ' The buttons are disposed with the panel below.
             WaitForm_Close()
         End If
         If pnlVenditaUbicazioni IsNot Nothing Then pnlVenditaUbicazioni.Dispose()
