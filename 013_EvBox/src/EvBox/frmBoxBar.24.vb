@@ -308,12 +308,9 @@ Partial Public Class frmBoxBar
                         End If
                     End If
                 End If
-                If lHandlerRimossi Then
-                    InitHandlerEventiDocumento()
-                    Me.usrViewScontrino.InitHandlerScontrino()
-                End If
             End If
         Catch ex As Exception
+        Finally
             If lHandlerRimossi Then
                 InitHandlerEventiDocumento()
                 Me.usrViewScontrino.InitHandlerScontrino()

@@ -49,20 +49,7 @@ Partial Public Class frmMenuFunzioni
                                     Catch oEx As Exception
                                     End Try
                                     System.Threading.Thread.Sleep(4000)
-                                ElseIf Me.oPrinter.Modello = "EPSON T90 F" OrElse Me.oPrinter.Modello = "EPSON T90 F V.1" OrElse Me.oPrinter.Modello = "EPSON FP TCP" Then
-                                    Try
-                                        If Not Me.oPrinter.StampaGiornalePeriodo(oFrmGiornale.StartDate, oFrmGiornale.StopDate, cCommandGetData, lRet) Then
-                                            BoxMsgBox.Message(False, _
-                                                                clsCulturMessages.Translate("Errore nella richiesta stampa del giornale per periodo:") & vbCrLf & _
-                                                                "COMANDO: " & cCommandGetData & vbCrLf & _
-                                                                "ERRORE: " & lRet.ToString, _
-                                                                MsgBoxStyle.OkOnly, _
-                                                                ContentAlignment.MiddleCenter)
-                                        End If
-                                    Catch oEx As Exception
-                                        BoxMsgBox.Message(clsCulturMessages.Translate("Errore nella richiesta stampa del giornale per periodo:") & vbCrLf & oEx.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
-                                    End Try
-                                ElseIf Me.oPrinter.Modello = "DEMO FISCALE" Then
+                                ElseIf Me.oPrinter.Modello = "EPSON T90 F" OrElse Me.oPrinter.Modello = "EPSON T90 F V.1" OrElse Me.oPrinter.Modello = "EPSON FP TCP" OrElse Me.oPrinter.Modello = "DEMO FISCALE" Then
                                     Try
                                         If Not Me.oPrinter.StampaGiornalePeriodo(oFrmGiornale.StartDate, oFrmGiornale.StopDate, cCommandGetData, lRet) Then
                                             BoxMsgBox.Message(False, _

@@ -572,12 +572,10 @@ Partial Public Class frmRicevutaFattura
                     PanelRighe.Controls.Clear()
                 End If
 
-                RefreshTotali()
-
             Catch ex As Exception
                 lRet = False
-                RefreshTotali()
             End Try
+            RefreshTotali()
         End If
 
         Return lRet

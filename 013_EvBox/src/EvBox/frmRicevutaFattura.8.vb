@@ -75,9 +75,6 @@ Partial Public Class frmRicevutaFattura
                         nIdAnagrafica = oPanelRigaScalare.IdAnagrafica
                     End If
 
-                    ' The entry is removed only after its document is saved, so an entry whose
-                    ' document fails stays in the list.
-
                     oDocToEmit.Mittente = New ClassiArticolo.ClassiArticoli.clsAnagrafica(1, Me.Connection)
                     oDocToEmit.Destinatario = New ClassiArticolo.ClassiArticoli.clsAnagrafica(nIdAnagrafica, Me.Connection)
                     oDocToEmit.DestinatarioMerce = New ClassiArticolo.ClassiArticoli.clsAnagrafica(nIdAnagrafica, Me.Connection)
@@ -106,6 +103,8 @@ Partial Public Class frmRicevutaFattura
                     If bEsito Then
                         bEsito = oDocToEmit.SaveDocumento(False, False)
                         If bEsito Then
+                            ' The entry is removed only after its document is saved, so an entry whose
+                            ' document fails stays in the list.
                             oListaDocumentiContoScalare.RemoveAt(0)
                             Me.AssegnaNuovoPagamento(oDocToEmit, oDocToEmit.ModPag, oDocToEmit.ImportoScontato)
                             Me.DocumentiEmessi.Add(oDocToEmit, oDocToEmit.IdDoc.ToString)

@@ -340,10 +340,9 @@ Public Class usrRigaOrdineDaFatturare
             Me.lblImporto.Text _
                 = Format(Me.Importo, "#,##0.00") & " " & clsValuta.GetValutaDefault(Me.oConnection).Simbolo
 
-            ' When RigheDocumento is Nothing, lblSconto is hidden and its text cleared.
+            ' When RigheDocumento is Nothing, the total stays 0, so lblSconto is hidden and its text cleared.
+            Dim nScontoTotale As Decimal = 0
             If Me.oRigaAccorpata.RigheDocumento IsNot Nothing Then
-
-                Dim nScontoTotale As Decimal = 0
 
                 For Each oRigaDaFatturarePrincipale As clsRigaPrincipaleDaFatturare In Me.oRigaAccorpata.RigheDocumento
 
@@ -361,21 +360,18 @@ Public Class usrRigaOrdineDaFatturare
 
                     End If
                 Next
+            End If
 
-                If nScontoTotale > 0 Then
+            If nScontoTotale > 0 Then
 
-                    Me.lblSconto.Text _
-                        = Format(-nScontoTotale, "#,##0.00") & " " & clsValuta.GetValutaDefault(Me.oConnection).Simbolo
+                Me.lblSconto.Text _
+                    = Format(-nScontoTotale, "#,##0.00") & " " & clsValuta.GetValutaDefault(Me.oConnection).Simbolo
 
-                    Me.lblSconto.Visible = True
-                    ' fa vedere se si sovrappone al nome
-                    ' occhio a quello che si sovrappone, nella 
-                    ' formattazione del componente
-                    Me.lblSconto.BringToFront()
-                Else
-                    Me.lblSconto.Visible = False
-                    Me.lblSconto.Text = ""
-                End If
+                Me.lblSconto.Visible = True
+                ' fa vedere se si sovrappone al nome
+                ' occhio a quello che si sovrappone, nella 
+                ' formattazione del componente
+                Me.lblSconto.BringToFront()
             Else
                 Me.lblSconto.Visible = False
                 Me.lblSconto.Text = ""
