@@ -199,7 +199,7 @@ Namespace EvBox
                     sSql = sSql & " and "
                     sSql = sSql & " la.idtipo_listino = " & IdTipoListino.ToString()
                     sSql = sSql & " and "
-                    sSql = sSql & " la.idvaluta = '" & Valuta.IdValuta.ToString().Replace("'", "''") & "'"
+                    sSql = sSql & " la.idvaluta = :pIDVALUTA"
                     sSql = sSql & " and "
                     sSql = sSql & " la.idlistino = l.idlistino"
                     sSql = sSql & " and"
@@ -213,7 +213,7 @@ Namespace EvBox
 
                     ' If several rows are valid, only the first returned is used. If none is
                     ' valid, IdPrezzo stays 0 and the prices stay 0.
-                    oRs = Connection.ExecuteQuery(sSql)
+                    oRs = Connection.ExecuteQuery(sSql, New clsParameters(":pIDVALUTA", Valuta.IdValuta))
                     If Not oRs.EOF Then
                         ' This goes through the property, not the field, so the setter loads the
                         ' prices and VAT and recalculates.

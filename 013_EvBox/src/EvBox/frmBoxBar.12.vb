@@ -450,11 +450,15 @@ Partial Public Class frmBoxBar
                      oConn.ExecuteNonQuery(cSql, False)
                   Next oItemDettaglio
                   oConn.EndTransaction()
-                  Me.Documento.IdTransaction = nIdTransact
-                  cSql = "update MM_SESSIONI_DOCUMENTI set IDTRANSACTION = " & nIdTransact.ToString & " where IDDOC = " & Documento.IdDoc.ToString
                   ' This update goes through Connection, not oConn, so it runs only after the
-                  ' commit.
-                  Connection.ExecuteNonQuery(cSql, False)
+                  ' commit; its errors are ignored here, not rolled back on oConn.
+                  Try
+                     Me.Documento.IdTransaction = nIdTransact
+                     cSql = "update MM_SESSIONI_DOCUMENTI set IDTRANSACTION = " & nIdTransact.ToString & " where IDDOC = " & Documento.IdDoc.ToString
+                     Connection.ExecuteNonQuery(cSql, False)
+                  Catch ex As Exception
+
+                  End Try
                Catch ex As Exception
                   oConn.RollBack()
                End Try
