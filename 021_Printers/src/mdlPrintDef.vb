@@ -674,8 +674,8 @@ Public Module mdlPrintDef
 
                 If Parametri.Contains(";") = True Then
                     ' Unlike the Ethernet variant, this one needs a ";" in Parametri, and without
-                    ' one the result is Nothing. The defaults here are 0 and None, not the 9600, 8
-                    ' and One used on the fiscal path.
+                    ' one the result is Nothing. The defaults here are 0 and no parity, not the 9600
+                    ' and 8 used on the fiscal path; stop bits default to One on both.
                     Dim Tokens As String() = Parametri.Split(";")
                     Dim cTypeToken As String = ""
                     Dim cValueToken As String = ""

@@ -689,7 +689,7 @@ Public Class clsStampaOrdine
     ''' change only when lConfermaOrdineSenzaStampare is True. On any failure the user may confirm
     ''' the order without printing, which applies the same state changes.
     ''' </summary>
-    Private Function StampaOrdine_EpsonSerialeImpatto(ByVal oDocumento As ClassiArticolo.ClassiArticoli.clsDocumento, ByVal oItem As clsIdPrintRiga, ByVal oRigaCoperto As ClassiArticolo.ClassiArticoli.clsRigaDocumento, ByVal NomeStampante As String, ByVal lPreConto As Boolean) As Boolean
+    Private Function StampaOrdine_EpsonSerialeImpatto(ByVal oDocumento As ClassiArticolo.ClassiArticoli.clsDocumento, ByVal oItem As clsIdPrintRiga, ByVal oRigaCoperto As ClassiArticolo.ClassiArticoli.clsRigaDocumento, ByVal NomeStampante As String, ByVal lPreConto As Boolean, ByVal lCambiaStatoRighe As Boolean) As Boolean
         StampaOrdine_EpsonSerialeImpatto = True
         Dim oID As Long = oDocumento.IdDoc
         Dim lConfermaOrdineSenzaStampare As Boolean = False
@@ -698,11 +698,11 @@ Public Class clsStampaOrdine
         For Each oRigaDocumento1 As ClassiArticolo.ClassiArticoli.clsRigaDocumento In oItem.RigheDaStampare
             For Each oRigaDocumento As ClassiArticolo.ClassiArticoli.clsRigaDocumento In Documento.GetRigheGruppoNumRiga(oRigaDocumento1.IdGruppo, oRigaDocumento1.NumRiga, False)
                 If oRigaDocumento.StatoAvanzamento IsNot Nothing AndAlso (oRigaDocumento.StatoAvanzamento.IdStato = 15 OrElse oRigaDocumento.StatoAvanzamento.IdStato = 21) Then
-                    ' This is True when at least one line to print is in 15 or 21 and
-                    ' nStatoRigaSeOrdinato is not 0. With the short constructor it stays False, so
+                    ' This is True when at least one line to print is in 15 or 21, lCambiaStatoRighe
+                    ' is True and nStatoRigaSeOrdinato is not 0. With the short constructor it stays False, so
                     ' this routine then never changes states, not even after the
                     ' confirm-without-printing prompt.
-                    lConfermaOrdineSenzaStampare = nStatoRigaSeOrdinato <> 0
+                    lConfermaOrdineSenzaStampare = lCambiaStatoRighe AndAlso nStatoRigaSeOrdinato <> 0
                 End If
             Next
         Next
@@ -1563,13 +1563,7 @@ Public Class clsStampaOrdine
                     Case "CUSTOM KUBE"
                         oPrinter = InitStampanteOrdineCustomKube(oItem.Printer.Parametri)
                     Case "EPSON IMPATTO"
-                        Dim nStatoSalvato As DefStatiAvanzamentoRigaOrdine = nStatoRigaSeOrdinato
-                        If Not lCambiaStatoRighe Then nStatoRigaSeOrdinato = 0
-                        Try
-                            StampaOrdine_PrinterNonFiscale = StampaOrdine_EpsonSerialeImpatto(Documento.Documento, oItem, oRigaCoperto, oItem.Printer.Nome, lPreConto)
-                        Finally
-                            nStatoRigaSeOrdinato = nStatoSalvato
-                        End Try
+                        StampaOrdine_PrinterNonFiscale = StampaOrdine_EpsonSerialeImpatto(Documento.Documento, oItem, oRigaCoperto, oItem.Printer.Nome, lPreConto, lCambiaStatoRighe)
                         Exit Function
                     Case "DEMO NON FISCALE"
                         oPrinter = New Printers.clsPrinterNonFiscaleVideo
@@ -2931,8 +2925,8 @@ Public Class clsStampaOrdine
 
     ''' <summary>
     ''' Parses NAME=VALUE entries separated by ";" into serial settings. A string without ";" gives
-    ''' Nothing, and so does any exception. Missing entries stay at 0 and StopBits.None, unlike the
-    ''' fiscal defaults of 9600 baud, 8 data bits and one stop bit.
+    ''' Nothing, and so does any exception. Missing entries stay at 0, with one stop bit, unlike the
+    ''' fiscal defaults of 9600 baud and 8 data bits.
     ''' </summary>
     Private Function InitStampanteOrdineCustomKube(ByVal Parametri As String) As Printers.clsCustomKubeCOM
         InitStampanteOrdineCustomKube = Nothing
@@ -2962,8 +2956,8 @@ Public Class clsStampaOrdine
                             Case "BAUDRATE"
                                 nBaudRate = Math.Round(Val(strTmpValorePropriet))
                             Case "PARITY"
-                                ' Parity and StopBits must match the enum name exactly, such as
-                                ' "Even" or "Two". Numbers and other spellings keep the default.
+                                ' Parity must match the enum name exactly, such as "Even"; StopBits
+                                ' also takes its number, such as "2". Other spellings keep the default.
                                 For Each parit As System.IO.Ports.Parity In [Enum].GetValues(GetType(System.IO.Ports.Parity))
                                     If parit.ToString = strTmpValorePropriet Then
                                         nParityNumero = parit
