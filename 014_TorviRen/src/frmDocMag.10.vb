@@ -59,18 +59,15 @@ Partial Public Class frmDocMag
                             Else
                                 oCurrentGridEdit.Rows(nRiga).Cells("NUM_CONFEZIONI").Value += 1
                             End If
-                            SetRow_TOTALI(oCurrentGridEdit.Rows(nRiga))
                         Else
                             If oCurrentGridEdit.Rows(nRiga).Cells("QTA").Value IsNot Nothing Then
                                 oCurrentGridEdit.Rows(nRiga).Cells("QTA").Value += 1
-
-                                SetRow_TOTALI(oCurrentGridEdit.Rows(nRiga))
                             Else
                                 oCurrentGridEdit.Rows(nRiga).Cells("QTA").Value = 1
-                                SetRow_TOTALI(oCurrentGridEdit.Rows(nRiga))
                             End If
 
                         End If
+                        SetRow_TOTALI(oCurrentGridEdit.Rows(nRiga))
 
                         ' Errors while selecting or opening the editor are swallowed here, so the
                         ' count already added stays and isMissingRow stays False, which means no

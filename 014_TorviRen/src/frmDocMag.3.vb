@@ -53,13 +53,7 @@ Partial Public Class frmDocMag
         ' Any error is swallowed and both category combos stay empty. The preselection loops below
         ' then select nothing.
         Try
-            Dim cQuery As Object = "SELECT IDCATEGORIA, DESCR FROM CATEGORIE_GIACENZA ORDER BY DESCR"
-
-            If lCanChanhePacking Then
-                cQuery = "SELECT IDCATEGORIA, DESCR FROM CATEGORIE_GIACENZA WHERE IDCATEGORIA > 2 ORDER BY DESCR"
-            Else
-                cQuery = "SELECT IDCATEGORIA, DESCR FROM CATEGORIE_GIACENZA WHERE IDCATEGORIA = 2 ORDER BY DESCR"
-            End If
+            Dim cQuery As Object
 
             ' Lists each permitted category that has at least one GIACENZE row with IDSTATO = 1,
             ' once, sorted by description.

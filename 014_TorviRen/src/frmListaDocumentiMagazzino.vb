@@ -1218,12 +1218,7 @@ Public Class frmListaDocumentiMagazzino
         btnStampa.Enabled = False
         btnNew.Enabled = False
 
-        lStopLoadRow = True
-        lStopLoadDoc = True
-        While lLoadingDocs OrElse lLoadingRows
-            System.Threading.Thread.Sleep(100)
-            System.Windows.Forms.Application.DoEvents()
-        End While
+        StopLoadersAndWait()
         ' Closes the dialog with Abort, the same result btnNew_Click gives when the definitive
         ' inventory is confirmed.
         Me.DialogResult = Windows.Forms.DialogResult.Abort
@@ -1256,12 +1251,7 @@ Public Class frmListaDocumentiMagazzino
                         btnNew.Enabled = False
                         btnEdit.Enabled = False
 
-                        lStopLoadRow = True
-                        lStopLoadDoc = True
-                        While lLoadingDocs OrElse lLoadingRows
-                            System.Threading.Thread.Sleep(100)
-                            System.Windows.Forms.Application.DoEvents()
-                        End While
+                        StopLoadersAndWait()
                         Me.DialogResult = Windows.Forms.DialogResult.Abort
                         Exit Sub
 
@@ -1281,12 +1271,7 @@ Public Class frmListaDocumentiMagazzino
                             btnNew.Enabled = False
                             btnEdit.Enabled = False
 
-                            lStopLoadRow = True
-                            lStopLoadDoc = True
-                            While lLoadingDocs OrElse lLoadingRows
-                                System.Threading.Thread.Sleep(100)
-                                System.Windows.Forms.Application.DoEvents()
-                            End While
+                            StopLoadersAndWait()
                             Me.DialogResult = Windows.Forms.DialogResult.OK
                             Exit Sub
                         End If
@@ -1298,12 +1283,7 @@ Public Class frmListaDocumentiMagazzino
                 btnNew.Enabled = False
                 btnEdit.Enabled = False
 
-                lStopLoadRow = True
-                lStopLoadDoc = True
-                While lLoadingDocs OrElse lLoadingRows
-                    System.Threading.Thread.Sleep(100)
-                    System.Windows.Forms.Application.DoEvents()
-                End While
+                StopLoadersAndWait()
                 Me.DialogResult = Windows.Forms.DialogResult.OK
                 Exit Sub
             End If
@@ -1313,12 +1293,7 @@ Public Class frmListaDocumentiMagazzino
             btnNew.Enabled = False
             btnEdit.Enabled = False
 
-            lStopLoadRow = True
-            lStopLoadDoc = True
-            While lLoadingDocs OrElse lLoadingRows
-                System.Threading.Thread.Sleep(100)
-                System.Windows.Forms.Application.DoEvents()
-            End While
+            StopLoadersAndWait()
             Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
     End Sub
@@ -1336,12 +1311,7 @@ Public Class frmListaDocumentiMagazzino
             btnNew.Enabled = False
             btnEdit.Enabled = False
 
-            lStopLoadRow = True
-            lStopLoadDoc = True
-            While lLoadingDocs OrElse lLoadingRows
-                System.Threading.Thread.Sleep(100)
-                System.Windows.Forms.Application.DoEvents()
-            End While
+            StopLoadersAndWait()
             Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
     End Sub
@@ -1502,6 +1472,18 @@ Public Class frmListaDocumentiMagazzino
         End Get
     End Property
 
+    ''' <summary>
+    ''' Asks both loader threads to stop and waits, pumping messages, until neither is loading.
+    ''' </summary>
+    Private Sub StopLoadersAndWait()
+        lStopLoadRow = True
+        lStopLoadDoc = True
+        While lLoadingDocs OrElse lLoadingRows
+            System.Threading.Thread.Sleep(100)
+            System.Windows.Forms.Application.DoEvents()
+        End While
+    End Sub
+
     Private Sub btnSelezione_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelezione.Click
         If lSoloPerSelezione AndAlso IdDocSelected > 0 Then
             Me.DialogResult = Windows.Forms.DialogResult.OK
@@ -1550,12 +1532,7 @@ Public Class frmListaDocumentiMagazzino
                 btnNew.Enabled = False
                 btnEdit.Enabled = False
 
-                lStopLoadRow = True
-                lStopLoadDoc = True
-                While lLoadingDocs OrElse lLoadingRows
-                    System.Threading.Thread.Sleep(100)
-                    System.Windows.Forms.Application.DoEvents()
-                End While
+                StopLoadersAndWait()
                 Me.DialogResult = Windows.Forms.DialogResult.OK
             End If
         End If
