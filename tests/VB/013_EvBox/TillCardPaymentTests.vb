@@ -14,57 +14,7 @@ Public Class TillCardPaymentTests
     ''' the card (type and code) on the receipt.</summary>
     <Fact>
     Public Sub ACardIsReadThroughTheCOMCaptureWindow()
-        Dim oConn As IConnection = Db009.OpenChecked()
-        Dim pc = Till013.Setup(oConn)
-        Dim p As New clsParameters(":pID", TillMenu013.Postazione(oConn).ClientID)
-        Dim oListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        oListener.Start()
-        Environment.SetEnvironmentVariable("EV_SERIAL_COM9", "127.0.0.1:" & DirectCast(oListener.LocalEndpoint, Net.IPEndPoint).Port)
-        For Each cSql In {"delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA in ('BADGE_READER_CASSA', 'BADGE_READER_PARAMS', 'BAR_CODE_CASSA')",
-                          "insert into POSTAZIONI_PROPRIETA (IDPOSTAZIONE, PROPRIETA, VALORE) values (:pID, 'BADGE_READER_CASSA', 'BADGEREADER_COM')",
-                          "insert into POSTAZIONI_PROPRIETA (IDPOSTAZIONE, PROPRIETA, VALORE) values (:pID, 'BADGE_READER_PARAMS', 'COM=9;START_SENTINEL=%;END_SENTINEL=?')"}
-            oConn.ExecuteNonQuery(cSql, p)
-        Next
-        oConn.ExecuteNonQuery("delete from TIPI_CARD where IDTIPO_CARD = 9380")
-        oConn.ExecuteNonQuery("insert into TIPI_CARD (IDTIPO_CARD, DESCR, ENABLED, IDSCONTO, START_WITH, LEN_CODE, SCONTO_OVER_ARTICOLO) values (9380, 'CARD COM 013', 1, 0, 'C9', 0, 0)")
-        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.OK)
-        Dim lines As New List(Of Net.Sockets.TcpClient)
-        Try
-            Using f = Till013.Open(oConn, pc)
-                Dim tLine = oListener.AcceptTcpClientAsync()
-                Assert.True(tLine.Wait(5000), "the till did not open its badge reader")
-                lines.Add(tLine.Result)
-                ' the card-type menu (when other types are there too), then the way the code comes in
-                TillTablesTests.WhenShown(Of ClassiInterfaccia.frmBoxMenu)(Sub(m) Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(m, Function(b) b.Text = "CARD COM 013" OrElse b.Text = "Badge Reader").PerformClick())
-                ' the window opens the reader it is lent when shown: the swipe
-                TillTablesTests.WhenShown(Of EvBox.frmCOMCapture)(Sub(c)
-                                                                      Dim t = oListener.AcceptTcpClientAsync()
-                                                                      Assert.True(t.Wait(5000), "the capture window did not open the reader")
-                                                                      lines.Add(t.Result)
-                                                                      ' the till may have opened its reader again meanwhile (each time it
-                                                                      ' takes the reader back): the capture's line is the newest
-                                                                      Do While oListener.Pending()
-                                                                          lines.Add(oListener.AcceptTcpClient())
-                                                                      Loop
-                                                                      Dim b = Text.Encoding.ASCII.GetBytes("%C9456?")
-                                                                      lines.Last.GetStream().Write(b, 0, b.Length)
-                                                                  End Sub)
-                DirectCast(Till013.TillCtl(f, "btnCards"), Button).PerformClick()
-                TillMenu013.Attendi(Function() f.Documento.Cards IsNot Nothing AndAlso f.Documento.Cards.List.Count > 0, 10)
-                Dim oCard = DirectCast(f.Documento.Cards.List(1), clsCard)
-                Assert.Equal(9380L, oCard.TipoCard.IdTipoCard)
-                Assert.Equal("456", oCard.CardCode)
-                Till013.CloseTill(f)
-            End Using
-        Finally
-            tmrBox.Stop()
-            TillTablesTests.StopDrivers()
-            For Each l In lines : l.Close() : Next
-            oListener.Stop()
-            oConn.ExecuteNonQuery("delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA in ('BADGE_READER_CASSA', 'BADGE_READER_PARAMS')", p)
-            oConn.ExecuteNonQuery("delete from TIPI_CARD where IDTIPO_CARD = 9380")
-            oConn.Close()
-        End Try
+        SwipeThroughTheCOMCaptureWindow("%C9456?")
     End Sub
 
     ''' <summary>The receipts on the Epson control's stand-in (EPSON T90 F on COM6), the till's and the wallet's: the journal
@@ -298,6 +248,12 @@ Public Class TillCardPaymentTests
     ''' the card on the receipt with its whole code 456, not with its first two characters cut.</summary>
     <Fact>
     Public Sub ACardSwipedWithoutItsPrefixKeepsItsWholeCode()
+        SwipeThroughTheCOMCaptureWindow("%456?")
+    End Sub
+
+    ''' <summary>Swipes cSwipe through the COM capture window of CARTE, "CARD COM 013" (START_WITH C9), "Badge Reader": the
+    ''' card on the receipt is of that type with code 456.</summary>
+    Private Shared Sub SwipeThroughTheCOMCaptureWindow(cSwipe As String)
         Dim oConn As IConnection = Db009.OpenChecked()
         Dim pc = Till013.Setup(oConn)
         Dim p As New clsParameters(":pID", TillMenu013.Postazione(oConn).ClientID)
@@ -318,15 +274,19 @@ Public Class TillCardPaymentTests
                 Dim tLine = oListener.AcceptTcpClientAsync()
                 Assert.True(tLine.Wait(5000), "the till did not open its badge reader")
                 lines.Add(tLine.Result)
+                ' the card-type menu (when other types are there too), then the way the code comes in
                 TillTablesTests.WhenShown(Of ClassiInterfaccia.frmBoxMenu)(Sub(m) Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(m, Function(b) b.Text = "CARD COM 013" OrElse b.Text = "Badge Reader").PerformClick())
+                ' the window opens the reader it is lent when shown: the swipe
                 TillTablesTests.WhenShown(Of EvBox.frmCOMCapture)(Sub(c)
                                                                       Dim t = oListener.AcceptTcpClientAsync()
                                                                       Assert.True(t.Wait(5000), "the capture window did not open the reader")
                                                                       lines.Add(t.Result)
+                                                                      ' the till may have opened its reader again meanwhile (each time it
+                                                                      ' takes the reader back): the capture's line is the newest
                                                                       Do While oListener.Pending()
                                                                           lines.Add(oListener.AcceptTcpClient())
                                                                       Loop
-                                                                      Dim b = Text.Encoding.ASCII.GetBytes("%456?")
+                                                                      Dim b = Text.Encoding.ASCII.GetBytes(cSwipe)
                                                                       lines.Last.GetStream().Write(b, 0, b.Length)
                                                                   End Sub)
                 DirectCast(Till013.TillCtl(f, "btnCards"), Button).PerformClick()

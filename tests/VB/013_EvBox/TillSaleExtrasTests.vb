@@ -212,37 +212,14 @@ Public Class TillSaleExtrasTests
     Public Sub BlankEmployeeDiscountStillOpensTheDiscountDialog()
         Dim oConn As IConnection = Db009.OpenChecked()
         Dim pc = Till013.Setup(oConn)
-        Exec(oConn, pc, "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'PERC_MAX_SCONTO_DOCUMENTO'",
-             "insert into POSTAZIONI_PROPRIETA (IDPOSTAZIONE, PROPRIETA, VALORE) values (:pID, 'PERC_MAX_SCONTO_DOCUMENTO', '20')",
-             "delete from PROPRIETA_GENERALI where PROPRIETA = 'PERC_SCONTO_DIPENDENTI'",
+        Exec(oConn, pc, "delete from PROPRIETA_GENERALI where PROPRIETA = 'PERC_SCONTO_DIPENDENTI'",
              "insert into PROPRIETA_GENERALI (PROPRIETA, VALORE) values ('PERC_SCONTO_DIPENDENTI', NULL)")
-        Dim msgs As New List(Of String)
-        Dim lShown As Boolean = False
-        Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs)
-        Dim tmrM = OnForm("frmBoxMenu", Sub(d) Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(d, Function(b) b.Text = "Sconto Libero").PerformClick())
-        Dim tmrS = OnForm("frmSconto", Sub(d)
-                                           lShown = True
-                                           Ui012.Invoke(Ui012.Find(Of EvBox.clsNumberButtonSconto)(d, Function(b) "10%".Equals(b.Tag)), "OnClick", EventArgs.Empty)
-                                           Ui012.Invoke(d, "btnOK_Click", Nothing, Nothing)
-                                       End Sub)
         Try
-            Dim f = Till013.Open(oConn, Till013.NewPc(oConn))
-            Try
-                Till013.PressArticleKey(f)
-                Ui012.Invoke(Till013.TillCtl(f, "btnSconto"), "OnClick", EventArgs.Empty)
-                Till013.Pump(3)
-                Assert.True(lShown)
-                Assert.Equal(10D, f.Documento.PercSconto)
-            Finally
-                Till013.CloseTill(f)
-            End Try
+            DiscountDialogDiscountsTheReceipt()
         Finally
-            tmr.Stop() : tmrM.Stop() : tmrS.Stop()
-            Exec(oConn, pc, "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'PERC_MAX_SCONTO_DOCUMENTO'",
-                 "delete from PROPRIETA_GENERALI where PROPRIETA = 'PERC_SCONTO_DIPENDENTI'")
+            Exec(oConn, pc, "delete from PROPRIETA_GENERALI where PROPRIETA = 'PERC_SCONTO_DIPENDENTI'")
+            oConn.Close()
         End Try
-        Assert.Empty(msgs)
-        oConn.Close()
     End Sub
 
     ''' <summary>The discount dialog opened again on a receipt discounted by 10% shows that 10%: confirmed untouched, the
