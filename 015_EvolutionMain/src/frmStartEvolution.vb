@@ -29,6 +29,7 @@ Public Class frmStartEvolution
         Private Sub CreateBrush()
             Try
                 If oPath IsNot Nothing Then
+                    If oBrush IsNot Nothing Then oBrush.Dispose()
                     oBrush = New PathGradientBrush(oPath)
                     oBrush.CenterColor = Color.FromArgb(nAlphaValue _
                                                         , Me.ForeColor.R, Me.ForeColor.G, Me.ForeColor.B)
@@ -94,7 +95,7 @@ Public Class frmStartEvolution
             StartEvolutiuon(Me)
 
         Catch e As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message("Errore durante l'avvio:" & vbCrLf & e.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
         ' StartEvolutiuon runs synchronously inside this constructor. When it returns or throws,
         ' the form is disposed and End stops the whole process, so the constructor never hands a
