@@ -119,8 +119,9 @@ Public Class frmTranslate
     End Function
 
     Private Sub LoadGrid()
+        Dim oWait As ClassiInterfaccia.frmWaitMessage = Nothing
         Try
-            Dim oWait As New ClassiInterfaccia.frmWaitMessage
+            oWait = New ClassiInterfaccia.frmWaitMessage
             oWait.UseWaitCursor = True
             oWait.Title = "Caricamento..."
             oWait.Message = "Caricamento..."
@@ -139,6 +140,7 @@ Public Class frmTranslate
 
             oWait.Close()
             oWait.Dispose()
+            oWait = Nothing
 
             dgvLingue.Refresh()
 
@@ -159,7 +161,11 @@ Public Class frmTranslate
 
 
         Catch ex As Exception
-
+            If oWait IsNot Nothing Then
+                oWait.Close()
+                oWait.Dispose()
+            End If
+            ClassiInterfaccia.BoxMsgBox.Message("Errore durante il caricamento dei messaggi:" & vbCrLf & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
 
 
@@ -205,11 +211,11 @@ Public Class frmTranslate
                         ' Row height is the line count times the header height, e.g. 3 lines with
                         ' a 23 px header gives 69 px. Splitting CrLf text on Cr counts each line
                         ' once.
-                        nMaxHeight = Math.Max(dgvColt.Value.ToString.Split(CType(vbCr, Char)).Length * nHeight, dgvRow.Height)
+                        nMaxHeight = Math.Max(dgvColt.Value.ToString.Split(CType(vbCr, Char)).Length * nHeight, nMaxHeight)
                     ElseIf dgvColt.Value.ToString.Contains(vbCr) Then
-                        nMaxHeight = Math.Max(dgvColt.Value.ToString.Split(CType(vbCr, Char)).Length * nHeight, dgvRow.Height)
+                        nMaxHeight = Math.Max(dgvColt.Value.ToString.Split(CType(vbCr, Char)).Length * nHeight, nMaxHeight)
                     ElseIf dgvColt.Value.ToString.Contains(vbLf) Then
-                        nMaxHeight = Math.Max(dgvColt.Value.ToString.Split(CType(vbLf, Char)).Length * nHeight, dgvRow.Height)
+                        nMaxHeight = Math.Max(dgvColt.Value.ToString.Split(CType(vbLf, Char)).Length * nHeight, nMaxHeight)
                     End If
                 End If
 
@@ -471,6 +477,7 @@ Public Class frmTranslate
             ' Any failure rolls back every row and leaves the form open.
             oConnecion.RollBack()
             lOk = False
+            ClassiInterfaccia.BoxMsgBox.Message("Errore durante il salvataggio:" & vbCrLf & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
 
 
