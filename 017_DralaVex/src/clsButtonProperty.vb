@@ -101,7 +101,7 @@ Public Class clsButtonProperty
 
             ' The image is disposed before the reference is dropped, so its resources are released
             ' at once; any other reference to the same Image becomes unusable afterwards.
-            If Not oButton.Image Is Nothing Then
+            If Not bEnabled AndAlso Not oButton.Image Is Nothing Then
 
                 oButton.Image.Dispose()
                 oButton.Image = Nothing
@@ -212,7 +212,7 @@ Public Class clsButtonPropertyArticolo
 
             ' Same disposal as in clsButtonProperty; other references to this Image become
             ' unusable.
-            If Not oButton.Image Is Nothing Then
+            If Not bEnabled AndAlso Not oButton.Image Is Nothing Then
 
                 oButton.Image.Dispose()
                 oButton.Image = Nothing
@@ -302,8 +302,8 @@ Public Class clsButtonPropertyMulti
         End Get
         Set(ByVal bEnabled As Boolean)
 
-            ' Same disposal as in clsButtonProperty; runs on each selected key that has an image.
-            If Not oButton.Image Is Nothing Then
+            ' Same disposal as in clsButtonProperty; when disabling, runs on each selected key that has an image.
+            If Not bEnabled AndAlso Not oButton.Image Is Nothing Then
 
                 oButton.Image.Dispose()
                 oButton.Image = Nothing
