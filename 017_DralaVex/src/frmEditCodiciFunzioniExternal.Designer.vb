@@ -236,7 +236,7 @@ Partial Class frmEditCodiciFunzioniExternal
         '
         'OpenFileDialog
         '
-        Me.OpenFileDialog.Filter = "Libreria;.dll|"
+        Me.OpenFileDialog.Filter = "Libreria (*.dll)|*.dll"
         Me.OpenFileDialog.RestoreDirectory = True
         Me.OpenFileDialog.Title = "Selezionare la Dll relativa alla funzione da installare"
         '
