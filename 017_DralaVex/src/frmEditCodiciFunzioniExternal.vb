@@ -301,8 +301,15 @@ Public Class frmEditCodiciFunzioniExternal
                 If ClassiInterfaccia.BoxMsgBox.Message("Eliminare la funzione ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
                     ' File rows are deleted before the function row. If the second delete fails,
                     ' the file rows are already gone.
-                    Connection.ExecuteNonQuery("DELETE FROM FUNZIONI_EXTERNAL_DLL_FILES WHERE CODICE = :pCODICE", New Priradex.Data.clsParameters(":pCODICE", dgvDll.SelectedRows(0).Cells("CODICE").Value.ToString), True)
-                    Connection.ExecuteNonQuery("DELETE FROM FUNZIONI_EXTERNAL_DLL WHERE CODICE = :pCODICE", New Priradex.Data.clsParameters(":pCODICE", dgvDll.SelectedRows(0).Cells("CODICE").Value.ToString), True)
+                    Dim cCodice As String = ""
+                    For Each oRow As DataGridViewRow In dgvDll.SelectedRows
+                        If CType(oRow.Cells("IDFUNZIONE").Value, Long) = IdFunzione Then
+                            cCodice = oRow.Cells("CODICE").Value.ToString
+                            Exit For
+                        End If
+                    Next
+                    Connection.ExecuteNonQuery("DELETE FROM FUNZIONI_EXTERNAL_DLL_FILES WHERE CODICE = :pCODICE", New Priradex.Data.clsParameters(":pCODICE", cCodice), True)
+                    Connection.ExecuteNonQuery("DELETE FROM FUNZIONI_EXTERNAL_DLL WHERE CODICE = :pCODICE", New Priradex.Data.clsParameters(":pCODICE", cCodice), True)
                 End If
             End If
         Catch ex As Exception
