@@ -203,7 +203,7 @@ Partial Class frmEditCodiciFunzioniGeneriche
         '
         'OpenFileDialog
         '
-        Me.OpenFileDialog.Filter = "Libreria;.dll|"
+        Me.OpenFileDialog.Filter = "Libreria (*.dll)|*.dll"
         Me.OpenFileDialog.RestoreDirectory = True
         Me.OpenFileDialog.Title = "Selezionare la Dll relativa alla funzione da installare"
         '
