@@ -122,7 +122,7 @@ Public Class frmEditCodiciFunzioniGeneriche
             oRs.Close()
 
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
 
     End Sub
@@ -151,8 +151,12 @@ Public Class frmEditCodiciFunzioniGeneriche
                 Dim cFileList As String() = CType(e.Data.GetData(DataFormats.FileDrop), String())
                 For Each cFile As String In cFileList
                     ' Paths that no longer exist are skipped inside AddDll; an exception from one
-                    ' file stops the files after it.
-                    AddDll(cFile)
+                    ' file is reported and the files after it are still installed.
+                    Try
+                        AddDll(cFile)
+                    Catch ex As Exception
+                        ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+                    End Try
                 Next
             End If
 
@@ -238,7 +242,7 @@ Public Class frmEditCodiciFunzioniGeneriche
             End If
 
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
 
     End Sub
