@@ -39,7 +39,7 @@ Public Class frmEvExportMDB
                 rsTemp.MoveNext()
             End While
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
