@@ -137,6 +137,7 @@ Public Class frmISSStringIdRequest
             Loop
 
         Catch ex As Exception
+            e.Result = ex
         End Try
 
         ' Cleared here as well as on completion, because StopSearch waits on the UI thread for
@@ -147,15 +148,19 @@ Public Class frmISSStringIdRequest
 
     Private Sub BackgroundWorkerloadNames_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorkerloadNames.RunWorkerCompleted
         lSearching = False
+        If TypeOf e.Result Is Exception Then
+            BoxMsgBox.Message(CType(e.Result, Exception).Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+        End If
     End Sub
 
     Private Sub StopSearch()
 
         If lSearching Then
             BackgroundWorkerloadNames.CancelAsync()
-            ' RunWorkerCompleted cannot run while the UI thread sleeps here, so this wait ends
-            ' only when DoWork clears the flag itself.
+            ' Pending messages are processed while waiting, so rows the worker is appending
+            ' through Invoke can still be added and the worker can reach its end.
             While lSearching = True
+                Application.DoEvents()
                 Thread.Sleep(100)
             End While
             lSearching = False
