@@ -87,7 +87,7 @@ Partial Public Class frmImpostazioni
             '----------------------------------------------------------
 
         Catch ex As Exception
-
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Exclamation, System.Drawing.ContentAlignment.MiddleCenter)
         End Try
 
 
@@ -305,10 +305,10 @@ Partial Public Class frmImpostazioni
                 ' already committed stay in place if a later step fails.
                 Me.Connection.ExecuteNonQuery("commit", False)
                 If Me.pctModPag.Image Is Nothing Then
-                    sSQL = "update immagine_mod_pag set immagine = null where idmod_pag = " & oModPag.IdModPag.ToString()
+                    sSQL = "update immagine_mod_pag set immagine = null where idmod_pag = " & If(Me.lAppendModPag, lId, oModPag.IdModPag).ToString()
                     Me.Connection.ExecuteNonQuery(sSQL, False)
                     Me.Connection.ExecuteNonQuery("commit", False)
-                    sSQL = "delete from immagine_mod_pag where idmod_pag = " & oModPag.IdModPag.ToString
+                    sSQL = "delete from immagine_mod_pag where idmod_pag = " & If(Me.lAppendModPag, lId, oModPag.IdModPag).ToString
                     Me.Connection.ExecuteNonQuery(sSQL, False)
                     Me.Connection.ExecuteNonQuery("commit", False)
                 Else
@@ -338,7 +338,7 @@ Partial Public Class frmImpostazioni
                 End If
             End If
         Catch ex As Exception
-
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Exclamation, System.Drawing.ContentAlignment.MiddleCenter)
         End Try
         ' Always reloads, whether the save worked or not. This also ends append mode and clears
         ' the editor.
@@ -444,8 +444,10 @@ Partial Public Class frmImpostazioni
         Me.OpenFileDialog.Title = "Immagine modalità di Pagamento"
         If Me.OpenFileDialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             If System.IO.File.Exists(Me.OpenFileDialog.FileName) Then
-                ' Image.FromFile keeps the file open for as long as the image is in use.
-                Me.pctModPag.Image = System.Drawing.Image.FromFile(Me.OpenFileDialog.FileName)
+                ' A copy of the picture is kept, so the file is closed once it has been read.
+                Using oImg As System.Drawing.Image = System.Drawing.Image.FromFile(Me.OpenFileDialog.FileName)
+                    Me.pctModPag.Image = New System.Drawing.Bitmap(oImg)
+                End Using
             End If
         Else
             If Not Me.pctModPag.Image Is Nothing AndAlso
@@ -649,7 +651,7 @@ Partial Public Class frmImpostazioni
 
 
             Catch ex As Exception
-
+                BoxMsgBox.Message(ex.Message, MsgBoxStyle.Exclamation, System.Drawing.ContentAlignment.MiddleCenter)
             End Try
             ' Reloading happens only after validation passed. A rejected save keeps the user's
             ' edits on screen.
