@@ -90,6 +90,7 @@ Partial Public Class frmImpostazioni
 
             End If
         Catch ex As Exception
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 #End Region
@@ -311,6 +312,7 @@ Partial Public Class frmImpostazioni
             End If
 
         Catch ex As Exception
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
 
 
@@ -417,7 +419,7 @@ Partial Public Class frmImpostazioni
             cmbContoIdPrint.Enabled = False
         Else
             chkContoIdPrint.Enabled = True
-            cmbContoIdPrint.Enabled = True
+            cmbContoIdPrint.Enabled = chkContoIdPrint.Checked
         End If
     End Sub
 
