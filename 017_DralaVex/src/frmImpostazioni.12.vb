@@ -19,7 +19,7 @@ Partial Public Class frmImpostazioni
             Dim ErrPrStr As String = ""
             Try
                 Dim oConf As clsTipDocSendMail = lstTipDocSendMail.SelectedItem
-                Dim ms As New Net.Mail.MailMessage
+                Using ms As New Net.Mail.MailMessage
                 ms.From = New Net.Mail.MailAddress(oConf.Mittente)
                 ' Without ";" the whole string is used as one address, untrimmed. With ";" blank
                 ' entries are skipped. A malformed address throws and is reported as a send error.
@@ -39,6 +39,7 @@ Partial Public Class frmImpostazioni
                 Else
                     smtpMail = New Net.Mail.SmtpClient(oConf.Smtp, oConf.Porta)
                 End If
+                Using smtpMail
                 ' Credentials are set only when both user and password are filled. Otherwise the
                 ' client's default credential setting stays as it is.
                 If oConf.User <> "" AndAlso oConf.Password <> "" Then
@@ -46,7 +47,9 @@ Partial Public Class frmImpostazioni
                     smtpMail.Credentials = New Net.NetworkCredential(oConf.User, oConf.Password)
                 End If
                 smtpMail.Send(ms)
+                End Using
                 Result = True
+                End Using
             Catch ex As Exception
                 Result = False
                 ' The full exception text, including inner exceptions, is shown so the SMTP
@@ -242,6 +245,7 @@ Partial Public Class frmImpostazioni
             NCode = oConnection.ExecuteNonQuery(vSQL, New clsParameters(":pTIPO_CODICE", cmbTipoCodArt.SelectedItem.ToString), True)
             BoxMsgBox.Message("Aggiornati " & NCode.ToString & " Articoli", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
         Catch ex As Exception
+            BoxMsgBox.Message("Errore aggiornamento codici articoli" & Chr(13) & Chr(10) & ex.ToString, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
 
         End Try
         UseWaitCursor = False
@@ -371,7 +375,9 @@ Partial Public Class frmImpostazioni
             Try
                 Dim MmS As New System.IO.MemoryStream
                 ' Whatever the source format, the logo is stored as PNG bytes.
-                System.Drawing.Bitmap.FromFile(OpenFileDialog.FileName).Save(MmS, System.Drawing.Imaging.ImageFormat.Png)
+                Using img As System.Drawing.Image = System.Drawing.Bitmap.FromFile(OpenFileDialog.FileName)
+                    img.Save(MmS, System.Drawing.Imaging.ImageFormat.Png)
+                End Using
                 Dim vSQL As Object
                 vSQL = "delete IMMAGINI_TIPO_DOCUMENTO where IDTIP_DOC = 0"
                 Connection.ExecuteNonQuery(vSQL, False)
@@ -383,6 +389,7 @@ Partial Public Class frmImpostazioni
                 ' If the write fails, the row stays with a null image.
                 Connection.SaveStream("IMMAGINI_TIPO_DOCUMENTO", "IMMAGINE", "IDTIP_DOC = 0", MmS)
             Catch ex As Exception
+                BoxMsgBox.Message("Errore salvataggio logo" & Chr(13) & Chr(10) & ex.ToString, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
 
             End Try
         End If
