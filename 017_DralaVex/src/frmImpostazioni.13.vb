@@ -141,6 +141,7 @@ Partial Public Class frmImpostazioni
                 End If
 
                 If lInsert Then
+                    lInsert = False
                     If FormGetValue("Descrizione", cDescr, -1) = DialogResult.OK Then
                         lInsert = True
                     End If
@@ -271,7 +272,7 @@ Partial Public Class frmImpostazioni
 
             Loop
         Catch ex As Exception
-
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
         End Try
 
     End Sub
@@ -384,6 +385,7 @@ Partial Public Class frmImpostazioni
             End Select
         End If
 
+        fForm.Dispose()
         Return nReturn
 
     End Function
