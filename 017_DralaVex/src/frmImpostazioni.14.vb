@@ -220,7 +220,7 @@ Partial Public Class frmImpostazioni
                     End If
                 End If
             Catch ex As Exception
-
+                BoxMsgBox.Message("Errore durante l'installazione." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
             End Try
         Else
             Dim cDescr As String = ""
@@ -297,7 +297,7 @@ Partial Public Class frmImpostazioni
                             End While
                         End If
                     Catch ex As Exception
-
+                        BoxMsgBox.MessageExclamation("Errore durante la configurazione." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
                     End Try
                 ElseIf cTipoConf = "CHECK" Then
                     Try
@@ -316,7 +316,7 @@ Partial Public Class frmImpostazioni
                             End While
                         End If
                     Catch ex As Exception
-
+                        BoxMsgBox.MessageExclamation("Errore durante la configurazione." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
                     End Try
                 End If
 
