@@ -455,8 +455,8 @@ Partial Public Class frmImpostazioni
 
     ''' <summary>
     ''' Fills three combos from the same valuta rows, ordered by idvaluta. Each combo gets its own
-    ''' clsValuta instance for each row. Any error is swallowed, which can leave the combos empty or
-    ''' only partly filled.
+    ''' clsValuta instance for each row. Any error is reported in a message, and can leave the combos
+    ''' empty or only partly filled.
     ''' </summary>
     Private Sub InitComboValute()
         cmbValuta.Items.Clear()
@@ -476,7 +476,8 @@ Partial Public Class frmImpostazioni
             rsValute.Close()
 
         Catch ex As Exception
-
+            BoxMsgBox.Message("Errore caricamento valute" & ControlChars.NewLine & _
+                              ex.ToString, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
@@ -533,7 +534,7 @@ Partial Public Class frmImpostazioni
 #Region "TURNI OCCUPAZIONE"
     ''' <summary>
     ''' Rebuilds the time-slot list from turni_occupazione, ordered by day and start time. Errors
-    ''' are swallowed, leaving whatever rows were added before the failure.
+    ''' are reported in a message, leaving whatever rows were added before the failure.
     ''' </summary>
     Private Sub InitTurniOccupazione()
         Dim cQuery As String = ""
@@ -566,7 +567,8 @@ Partial Public Class frmImpostazioni
             Loop
             rsTurni.Close()
         Catch ex As Exception
-
+            BoxMsgBox.Message("Errore caricamento turni occupazione" & ControlChars.NewLine & _
+                              ex.ToString, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
