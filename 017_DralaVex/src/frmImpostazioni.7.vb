@@ -121,7 +121,7 @@ Partial Public Class frmImpostazioni
         ' open with the message from CheckTurni.
         If CheckTurni() Then
             If lAppendTurno Then
-                Dim oIt As New ListViewItem("")
+                Dim oIt As New ListViewItem(ItemTurno.SubItems(0).Text)
                 oIt.SubItems.Add(ItemTurno.SubItems(1))
                 oIt.SubItems.Add(ItemTurno.SubItems(2))
                 oIt.SubItems.Add(ItemTurno.SubItems(3))
@@ -247,13 +247,16 @@ Partial Public Class frmImpostazioni
         ' Integer.Parse throw.
         Dim dTIMinItem1 As Date = New Date(2000, 1, CInt(nGIt1), Integer.Parse(oItem1.SubItems(2).Text.Split(".")(0)), Integer.Parse(oItem1.SubItems(2).Text.Split(".")(1)), 0)
         Dim dTFMaxItem1 As Date = New Date(2000, 1, CInt(nGIt1), Integer.Parse(oItem1.SubItems(3).Text.Split(".")(0)), Integer.Parse(oItem1.SubItems(3).Text.Split(".")(1)), 0)
+        If dTFMaxItem1 < dTIMinItem1 Then dTFMaxItem1 = dTFMaxItem1.AddDays(1)
 
         Dim nGIt2 As Long = GetItalianDayOfWeekToOracle(oItem2.SubItems(1).Text)
         Dim dTIMinItem2 As Date = New Date(2000, 1, CInt(nGIt2), Integer.Parse(oItem2.SubItems(2).Text.Split(".")(0)), Integer.Parse(oItem2.SubItems(2).Text.Split(".")(1)), 0)
         Dim dTFMaxItem2 As Date = New Date(2000, 1, CInt(nGIt2), Integer.Parse(oItem2.SubItems(3).Text.Split(".")(0)), Integer.Parse(oItem2.SubItems(3).Text.Split(".")(1)), 0)
+        If dTFMaxItem2 < dTIMinItem2 Then dTFMaxItem2 = dTFMaxItem2.AddDays(1)
 
         ' Slots are compared as intervals on a shared calendar: the day number becomes the day of
-        ' January 2000 and the "HH.mm" text becomes the time on that day. The four tests together
+        ' January 2000 and the "HH.mm" text becomes the time on that day (an end earlier than the
+        ' start falls on the next day). The four tests together
         ' are true whenever the two intervals share any instant. Both ends are inclusive, so
         ' 08.00-12.00 and 12.00-14.00 on the same day count as overlapping.
         If (dTIMinItem1 >= dTIMinItem2 And dTIMinItem1 <= dTFMaxItem2) Or _
@@ -268,6 +271,7 @@ Partial Public Class frmImpostazioni
                 nGIt1 = 8
                 dTIMinItem1 = New Date(2000, 1, CInt(nGIt1), Integer.Parse(oItem1.SubItems(2).Text.Split(".")(0)), Integer.Parse(oItem1.SubItems(2).Text.Split(".")(1)), 0)
                 dTFMaxItem1 = New Date(2000, 1, CInt(nGIt1), Integer.Parse(oItem1.SubItems(3).Text.Split(".")(0)), Integer.Parse(oItem1.SubItems(3).Text.Split(".")(1)), 0)
+                If dTFMaxItem1 < dTIMinItem1 Then dTFMaxItem1 = dTFMaxItem1.AddDays(1)
                 If (dTIMinItem1 >= dTIMinItem2 And dTIMinItem1 <= dTFMaxItem2) Or _
                         (dTFMaxItem1 >= dTIMinItem2 And dTFMaxItem1 <= dTFMaxItem2) Or _
                         (dTIMinItem2 >= dTIMinItem1 And dTIMinItem2 <= dTFMaxItem1) Or _
@@ -278,6 +282,7 @@ Partial Public Class frmImpostazioni
                 nGIt2 = 8
                 dTIMinItem2 = New Date(2000, 1, CInt(nGIt2), Integer.Parse(oItem2.SubItems(2).Text.Split(".")(0)), Integer.Parse(oItem2.SubItems(2).Text.Split(".")(1)), 0)
                 dTFMaxItem2 = New Date(2000, 1, CInt(nGIt2), Integer.Parse(oItem2.SubItems(3).Text.Split(".")(0)), Integer.Parse(oItem2.SubItems(3).Text.Split(".")(1)), 0)
+                If dTFMaxItem2 < dTIMinItem2 Then dTFMaxItem2 = dTFMaxItem2.AddDays(1)
                 If (dTIMinItem1 >= dTIMinItem2 And dTIMinItem1 <= dTFMaxItem2) Or _
                         (dTFMaxItem1 >= dTIMinItem2 And dTFMaxItem1 <= dTFMaxItem2) Or _
                         (dTIMinItem2 >= dTIMinItem1 And dTIMinItem2 <= dTFMaxItem1) Or _
