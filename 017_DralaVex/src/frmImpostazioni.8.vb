@@ -54,8 +54,10 @@ Partial Public Class frmImpostazioni
                     lstTipoListinoOrd.Items.Add(NewFascia)
                 End If
             Else
-                idCoperto = CType(cmbCoperto.SelectedItem, clsSingleStandardItem).ID
-                ArticoloCoperto = New clsArticolo(idCoperto, Connection)
+                If Not lEditFasceBox Then
+                    idCoperto = CType(cmbCoperto.SelectedItem, clsSingleStandardItem).ID
+                    ArticoloCoperto = New clsArticolo(idCoperto, Connection)
+                End If
                 oEditFasciaTipoListino.SubItems.Clear()
                 ' Text is assigned again after the clear so the start column is still filled.
                 oEditFasciaTipoListino.Text = Format(oEditFasciaTipoListino.Fascia.Inizio, "HH.mm")
