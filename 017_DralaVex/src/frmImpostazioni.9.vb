@@ -353,6 +353,8 @@ Partial Public Class frmImpostazioni
 			Else
 				If chkVARIANTI_GRATIS.Checked Then
 					sQuery &= " 'GRATIS'"
+				Else
+					sQuery &= " NULL"
 				End If
 			End If
 			sQuery &= " )"
