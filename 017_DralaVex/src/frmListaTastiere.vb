@@ -181,20 +181,22 @@ Public Class frmListaTastiere
                 ' each node as it loads. It is removed before disposal so the tracker keeps no
                 ' reference to this form.
                 AddHandler LoaderTrack.NodeAdded, AddressOf CaptureLoaderNodeAdded
-                clsFlagLoadImageTastiera.LoadListiniArticoliEditingTastiera = Me.UsrListaTastiere.LoadListini
-                Me.oTastiera = New clsTastiera(UsrListaTastiere.IdTastiera, _
-                                                Me.Connection, LoaderTrack, True)
-                RemoveHandler LoaderTrack.NodeAdded, AddressOf CaptureLoaderNodeAdded
-                LoaderTrack.Dispose()
+                Try
+                    clsFlagLoadImageTastiera.LoadListiniArticoliEditingTastiera = Me.UsrListaTastiere.LoadListini
+                    Me.oTastiera = New clsTastiera(UsrListaTastiere.IdTastiera, _
+                                                    Me.Connection, LoaderTrack, True)
+                Finally
+                    RemoveHandler LoaderTrack.NodeAdded, AddressOf CaptureLoaderNodeAdded
+                    LoaderTrack.Dispose()
+                End Try
 
                 Call ShowTypeView(TypeOfView.EditTastiera)
                 Call CloseWaitMessage()
             Catch ex As Exception
-
+                Call CloseWaitMessage()
             End Try
         End If
-        ' The wait cursor is cleared here too, because CloseWaitMessage is skipped when loading
-        ' throws.
+        ' The wait cursor is cleared here too, as a safeguard on every path.
         Me.UseWaitCursor = False
     End Sub
 
