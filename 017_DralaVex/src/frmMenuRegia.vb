@@ -19,6 +19,7 @@ Public Class frmMenuRegia
         Me.Hide()
         Dim oReg As New frmPostazioni(oConnection)
         oReg.ShowDialog()
+        oReg.Dispose()
         Me.Show()
     End Sub
 
