@@ -44,16 +44,20 @@ Partial Public Class frmPostazioni
     Private Sub InitTastiere()
     Try
       Dim sSql As String
-      sSql = "select * from tastiere order by descr"
-      Dim oRec As Priradex.Data.IRecordSet = Me.oConnection.ExecuteQuery(sSql)
+      Dim oRec As Priradex.Data.IRecordSet = Nothing
       Me.cmbTastiere.Enabled = False
       Me.cmbTastiere.Items.Clear()
-      While Not oRec.EOF
-        Me.cmbTastiere.Items.Add(New ClassiArticolo.ClassiArticoli.clsSingleStandardItem(CType(oRec.Fields("idtastiera").Value, Long), _
-                  oRec.Fields("descr").Value.ToString, Nothing))
-        oRec.MoveNext()
-      End While
-      oRec.Close()
+      Try
+        sSql = "select * from tastiere order by descr"
+        oRec = Me.oConnection.ExecuteQuery(sSql)
+        While Not oRec.EOF
+          Me.cmbTastiere.Items.Add(New ClassiArticolo.ClassiArticoli.clsSingleStandardItem(CType(oRec.Fields("idtastiera").Value, Long), _
+                    oRec.Fields("descr").Value.ToString, Nothing))
+          oRec.MoveNext()
+        End While
+        oRec.Close()
+      Catch ex As Exception
+      End Try
       ' This only says whether any keyboards exist. InitPostazioni disables the combo again until
       ' a station is being edited.
       Me.cmbTastiere.Enabled = (Me.cmbTastiere.Items.Count > 0)
