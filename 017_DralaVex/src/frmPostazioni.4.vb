@@ -644,7 +644,8 @@ Partial Public Class frmPostazioni
                 ' jumps past this line to the Catch.
                 oConnection.ExecuteNonQuery("COMMIT", False)
             Catch ex As Exception
-
+                bExit = False
+                BoxMsgBox.Message("Errore durante il salvataggio della cassa: " & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             End Try
             ' The progress form is closed whether or not the save above completed.
             oFrmProgrBar.Close()
@@ -658,7 +659,7 @@ Partial Public Class frmPostazioni
         '----------------------------------------------
         If bExit Then
             ' The till list is reloaded so it shows the saved description, zone and any new id.
-            ' This also runs when the Try block ended early.
+            ' It is skipped when the Try block ended early.
             InitPostazioni()
         End If
 
