@@ -261,6 +261,9 @@ Partial Public Class frmPostazioni
 
         Catch ex As Exception
 
+            ' The save in btnSaveCassa_Click shows the error once and stops there.
+            Throw
+
         End Try
 
     End Sub
