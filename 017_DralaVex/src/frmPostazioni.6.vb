@@ -55,9 +55,8 @@ Partial Public Class frmPostazioni
                     Next
 
                     For Each itemZON As clsItemComboStandard In Me.cmbZona.Items
-                        ' Zona is read without a check. A workstation without a zone raises here,
-                        ' and the outer catch abandons the rest of the load.
-                        If itemZON.Id = oPostazione.Zona.IdZona Then
+                        ' A workstation without a zone leaves the zone combo empty.
+                        If oPostazione.Zona IsNot Nothing AndAlso itemZON.Id = oPostazione.Zona.IdZona Then
                             Me.cmbZona.SelectedItem = itemZON
                             Exit For
                         End If
@@ -317,8 +316,7 @@ Partial Public Class frmPostazioni
                                     ' decides between Ids that share a prefix. For example, with
                                     ' an item Id "ABC", the value "ABC:9600" selects that item and
                                     ' puts "9600" in txtCashDrawer. A value equal to the Id, with
-                                    ' nothing after it, makes Substring raise, and the outer catch
-                                    ' then stops the whole load.
+                                    ' nothing after it, leaves txtCashDrawer empty.
                                     If rstData.Fields("valore").IsNull OrElse rstData.Fields("valore").Value.ToString.StartsWith("DISABILITATO") Then
                                         For Each itemCMB As clsItemComboStandard In Me.cmbCashDrawer.Items
                                             If itemCMB.Id.ToString = "DISABILITATO" Then
@@ -330,7 +328,7 @@ Partial Public Class frmPostazioni
                                         For Each itemCMB As clsItemComboStandard In Me.cmbCashDrawer.Items
                                             If rstData.Fields("valore").Value.ToString.StartsWith(itemCMB.Id.ToString) Then
                                                 Me.cmbCashDrawer.SelectedItem = itemCMB
-                                                Me.txtCashDrawer.Text = rstData.Fields("valore").Value.ToString.Substring(itemCMB.Id.ToString.Length + 1)
+                                                Me.txtCashDrawer.Text = If(rstData.Fields("valore").Value.ToString.Length > itemCMB.Id.ToString.Length, rstData.Fields("valore").Value.ToString.Substring(itemCMB.Id.ToString.Length + 1), "")
                                                 Exit For
                                             End If
                                         Next
@@ -434,7 +432,7 @@ Partial Public Class frmPostazioni
                                         Do While Not rst.EOF
                                             modpag = New clsModPag(rst.Fields("idmod_pag").Value, rst.Fields("descr").Value.ToString, rst.Fields("tipo").Value)
                                             Dim itemcbo As New clsItemChecklist(modpag)
-                                            Me.CheckedListBoxModPag.Items.Add(itemcbo, strModPag.Contains(modpag.IdModPag.ToString))
+                                            Me.CheckedListBoxModPag.Items.Add(itemcbo, Array.IndexOf(strModPag.Replace(" ", "").Split(","c), modpag.IdModPag.ToString) >= 0)
                                             rst.MoveNext()
                                         Loop
                                         rst.Close()
