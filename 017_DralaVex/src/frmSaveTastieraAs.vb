@@ -107,7 +107,7 @@ Public Class frmSaveTastieraAs
             ListViewT.Enabled = (ListViewT.Items.Count > 0)
 
         Catch ex As Exception
-
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
@@ -144,6 +144,7 @@ Public Class frmSaveTastieraAs
                 Exit Sub
             Else
                 nIdTastieraSave = DirectCast(ListViewT.SelectedItems(0), clsListViewItemTastiera).IdTastiera
+                btnSAVE.Enabled = (ModeSave = 2)
                 ' When overwriting, Descrizione stays empty and only IdOverwriteTastiera
                 ' identifies the target.
                 cDescrTastieraSave = ""
@@ -178,7 +179,7 @@ Public Class frmSaveTastieraAs
     ''' </summary>
     Private Sub btnSAVE_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSAVE.Click
         If ModeSave = 1 Then
-            If CheckNomeTastiera() Then
+            If txtSaveAs.Text.Trim().Length > 0 AndAlso CheckNomeTastiera() Then
                 nIdTastieraSave = 0
                 cDescrTastieraSave = txtSaveAs.Text
                 Me.DialogResult = DialogResult.OK
