@@ -187,7 +187,7 @@ Public Partial Class frmStampanti
             End While
             oRs.Close()
         Catch ex As Exception
-
+            BoxMsgBox.Message("Errore durante il caricamento delle stampanti.", MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
@@ -745,7 +745,7 @@ Public Partial Class frmStampanti
         End If
         ' This is the same object as SelectedPrinterCopy, so changes made here are what btnSAVE
         ' writes. Until then they live only in memory.
-        Dim oCopy As ClassiArticolo.ClassiArticoli.clsStampanteCopy = CType(lstPrint.SelectedItems(0), clsListViewItemPrinter).PrinterCopy
+        Dim oCopy As ClassiArticolo.ClassiArticoli.clsStampanteCopy = SelectedPrinterCopy
         Dim obj As New ClassiInterfaccia.frmMenuChecks()
         For Each oliP As ListViewItem In lstPrint.Items
             Dim oP As Printers.mdlPrintDef.clsPrinter = CType(oliP, clsListViewItemPrinter).Printer
