@@ -82,6 +82,10 @@ Public Class frmTastiereFilialiZone
             bRet = True
         Catch ex As Exception
             bRet = False
+            ' Rolled back before the message, so no row stays locked while it is shown.
+            Me.oConnection.RollBack()
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+            Return bRet
         End Try
 
         If bRet Then
