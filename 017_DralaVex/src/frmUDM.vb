@@ -152,16 +152,22 @@ Public Class frmUDM
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
         If oUdm IsNot Nothing Then
             Dim sSql As String = "delete from decode_udm where idudm = " + oUdm.IdUdm.ToString + " and scala_udm = " + oUdm.ScalaUdm.ToString
-            oConnection.ExecuteNonQuery(sSql, False)
-            oConnection.ExecuteNonQuery("commit", False)
-            ' A blank code only deletes the row, which is how staff clear a code. A non-blank code
-            ' is stored untrimmed.
-            If txtCodExtern.Text.Trim <> "" Then
-                ' Single quotes are doubled for the SQL literal, so O'K is stored from 'O''K'.
-                sSql = "insert into decode_udm (idudm, scala_udm, cod_extern) values (" + oUdm.IdUdm.ToString + ", " + oUdm.ScalaUdm.ToString + ",'" + txtCodExtern.Text.Replace("'", "''") + "')"
+            ' The delete and the insert are one transaction, so a failed insert keeps the old code.
+            oConnection.BeginTransaction()
+            Try
                 oConnection.ExecuteNonQuery(sSql, False)
-                oConnection.ExecuteNonQuery("commit", False)
-            End If
+                ' A blank code only deletes the row, which is how staff clear a code. A non-blank code
+                ' is stored untrimmed.
+                If txtCodExtern.Text.Trim <> "" Then
+                    ' Single quotes are doubled for the SQL literal, so O'K is stored from 'O''K'.
+                    sSql = "insert into decode_udm (idudm, scala_udm, cod_extern) values (" + oUdm.IdUdm.ToString + ", " + oUdm.ScalaUdm.ToString + ",'" + txtCodExtern.Text.Replace("'", "''") + "')"
+                    oConnection.ExecuteNonQuery(sSql, False)
+                End If
+                oConnection.EndTransaction()
+            Catch
+                oConnection.RollBack()
+                Throw
+            End Try
             ' Reloading clears the rows and therefore the selection, so the fields and OK are
             ' reset until a new row is picked.
             LoadGrid()
