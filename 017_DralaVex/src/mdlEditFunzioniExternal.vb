@@ -18,15 +18,17 @@ Public Module mdlEditFunzioniExternal
 
         ' ABORT or any other result returns without opening a form.
         If ResultMenu = "TASTIERA" Then
+            Dim oFrm As frmEditCodiciFunzioniExternal = Nothing
             Try
-                ' Errors from the edit form are swallowed. Close and Dispose run only if
-                ' ShowDialog returns normally, since a modal form is not disposed when it closes.
-                Dim oFrm As New frmEditCodiciFunzioniExternal(Connection)
+                ' Errors from the edit form are shown to the user. Dispose runs in Finally,
+                ' since a modal form is not disposed when it closes.
+                oFrm = New frmEditCodiciFunzioniExternal(Connection)
                 oFrm.ShowDialog()
                 oFrm.Close()
-                oFrm.Dispose()
             Catch ex As Exception
-
+                BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+            Finally
+                If oFrm IsNot Nothing Then oFrm.Dispose()
             End Try
             Exit Sub
         ElseIf ResultMenu = "GENERICHE" Then
