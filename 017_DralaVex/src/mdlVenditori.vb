@@ -113,7 +113,7 @@ Public Module mdlVenditori
             rs.Close()
 
         Catch ex As Exception
-
+            BoxMsgBox.Message("Errore nel caricamento dei venditori.", MsgBoxStyle.OkOnly, Drawing.ContentAlignment.MiddleCenter)
         End Try
 
         FormEditVenditori.dgvEdit.Refresh()
@@ -245,6 +245,7 @@ Public Module mdlVenditori
             End If
         Next
 
+        Dim TempFile As String = ""
         Try
             Dim PrintDgv As New clsPrintDataGridView(dgvPrint, "Venditori")
 
@@ -253,14 +254,18 @@ Public Module mdlVenditori
                 PrintDgv.ListBarCodeField.Add("CODICE_ESTESO", "EAN13")
             End If
 
-            Dim TempFile As String = clsPdfDocument.GetTemptPdfFileName("VENDITORI")
+            TempFile = clsPdfDocument.GetTemptPdfFileName("VENDITORI")
             PrintDgv.PrintToFile(TempFile, clsPrintPdfA4orLandscape.MenuA4orLandScape)
             clsPdfDocument.PrintPreviewPdf(TempFile)
             ' The temporary file is deleted only after the preview call returns.
             File.Delete(TempFile)
 
         Catch ex As Exception
-
+            BoxMsgBox.Message("Errore nella stampa.", MsgBoxStyle.OkOnly, Drawing.ContentAlignment.MiddleCenter)
+            Try
+                If TempFile <> "" AndAlso File.Exists(TempFile) Then File.Delete(TempFile)
+            Catch
+            End Try
         End Try
 
     End Sub
@@ -272,7 +277,7 @@ Public Module mdlVenditori
             ' The editing TextBox sits in a panel inside the grid, so Parent.Parent is the grid
             ' itself. A checkbox cell fails the DataGridViewTextBoxCell cast, and the empty Catch
             ' absorbs that failure.
-            If DirectCast(DirectCast(e.Control.Parent.Parent, System.Windows.Forms.DataGridView).SelectedCells(0), DataGridViewTextBoxCell).OwningColumn.Name = "CODICE_ESTESO" Then
+            If DirectCast(DirectCast(e.Control.Parent.Parent, System.Windows.Forms.DataGridView).CurrentCell, DataGridViewTextBoxCell).OwningColumn.Name = "CODICE_ESTESO" Then
 
                 ' The double-click handler is attached only once. CurrentControlEdit keeps the
                 ' first TextBox that was shown for CODICE_ESTESO.
@@ -290,6 +295,9 @@ Public Module mdlVenditori
     Private Sub CaptureEditDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
         Try
+            If DirectCast(CurrentControlEdit.Parent.Parent, System.Windows.Forms.DataGridView).CurrentCell.OwningColumn.Name <> "CODICE_ESTESO" Then
+                Exit Sub
+            End If
             If BoxMsgBox.Message("Generare un Codice BarCode Ean13 ?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, Drawing.ContentAlignment.MiddleCenter) = vbYes Then
                 ' This changes only the editing control's text. The cell takes the value when
                 ' editing ends, and it reaches the database only when OK is pressed.
