@@ -125,6 +125,7 @@ Public Class usrListaTastiere
                     oRec.MoveNext()
                 End While
                 oRec.Close()
+                bRet = True
             End If
         Catch ex As Exception
 
@@ -283,7 +284,8 @@ Public Class usrListaTastiere
 
             End If
         Catch ex As Exception
-
+            bOk = False
+            BoxMsgBox.Message("Errore durante il salvataggio della tastiera.", MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
         End Try
         If Not bOk Then RaiseEvent EditTextTastieraAbort(Me.IdTastiera)
         ' This runs after every save attempt and ends in DeselectItem, so IdTastiera is 0
