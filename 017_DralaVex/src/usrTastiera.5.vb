@@ -24,7 +24,7 @@ Partial Public Class usrTastiera
         ' padding edge.
         If oButton.Left < oPanelContainer.Padding.Left Then oButton.Left = oPanelContainer.Padding.Left
         If oButton.Top < oPanelContainer.Padding.Top Then oButton.Top = oPanelContainer.Padding.Top
-        Tastiera.NeedToSave = ((p.X <> oButton.Location.X) Or (p.Y <> oButton.Location.Y))
+        Tastiera.NeedToSave = Tastiera.NeedToSave Or ((p.X <> oButton.Location.X) Or (p.Y <> oButton.Location.Y))
         ' Raises the aligned button above overlapping siblings in the z-order.
         oButton.BringToFront()
     End Sub
@@ -57,7 +57,7 @@ Partial Public Class usrTastiera
             End If
         End If
         oButton.Size = New Size((oPointBR.X - oButton.Left), (oPointBR.Y - oButton.Top))
-        Tastiera.NeedToSave = ((p.X <> oButton.Location.X) Or (p.Y <> oButton.Location.Y) Or (s.Width <> oButton.Size.Width) Or (s.Height <> oButton.Size.Height))
+        Tastiera.NeedToSave = Tastiera.NeedToSave Or ((p.X <> oButton.Location.X) Or (p.Y <> oButton.Location.Y) Or (s.Width <> oButton.Size.Width) Or (s.Height <> oButton.Size.Height))
     End Sub
 
     Private Sub TrackBarFix_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBarFix.ValueChanged
@@ -122,6 +122,7 @@ Partial Public Class usrTastiera
                 pnlFixTastiera.DrawToBitmap(b, New Rectangle(0, 0, b.Width(), b.Height()))
 
 
+                If Not pnlTastieraResizeGridFix.BackgroundImage Is Nothing Then pnlTastieraResizeGridFix.BackgroundImage.Dispose()
                 pnlTastieraResizeGridFix.BackgroundImage = b
                 pnlTastieraResizeGridFix.GridSize = pnlFixTastiera.GridSize
                 pnlTastieraResizeGridFix.Visible = True
@@ -177,7 +178,7 @@ Partial Public Class usrTastiera
                                           (c.Cell.Height * pnlTastiera.GridSize))
 
 
-                Tastiera.NeedToSave = ((c.Button.Location.X <> oPt.X) Or
+                Tastiera.NeedToSave = Tastiera.NeedToSave Or ((c.Button.Location.X <> oPt.X) Or
                                                 (c.Button.Location.Y <> oPt.Y) Or
                                                 (c.Button.Size.Width <> oSi.Width) Or
                                                 (c.Button.Size.Height <> oSi.Height))
@@ -205,6 +206,7 @@ Partial Public Class usrTastiera
                 Dim b As Bitmap = New Bitmap(pnlTastieraResizeGrid.Width(), pnlTastieraResizeGrid.Height())
                 pnlTastiera.DrawToBitmap(b, New Rectangle(0, 0, b.Width(), b.Height()))
 
+                If Not pnlTastieraResizeGrid.BackgroundImage Is Nothing Then pnlTastieraResizeGrid.BackgroundImage.Dispose()
                 pnlTastieraResizeGrid.BackgroundImage = b
                 pnlTastieraResizeGrid.GridSize = pnlTastiera.GridSize
                 pnlTastieraResizeGrid.Visible = True
@@ -520,7 +522,9 @@ Partial Public Class usrTastiera
                 End If
 
             Catch ex As Exception
-
+                RemoveHandler Tastiera.EventSaveNode, AddressOf CaptureSaveSingleNode
+                If Not oFrmWaitMessages Is Nothing Then oFrmWaitMessages.Dispose()
+                ClassiInterfaccia.BoxMsgBox.Message("Errore durante il salvataggio di " & Tastiera.Descr & ": " & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
             Finally
                 Me.Enabled = True
             End Try
