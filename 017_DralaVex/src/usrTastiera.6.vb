@@ -267,7 +267,7 @@ Partial Public Class usrTastiera
                                         ' Clears earlier multi-selection so the palette applies
                                         ' only to the buttons of this drop.
                                         Me.ResetListButtonsMultiSelected()
-                                        Dim lAddFocus As Boolean = False
+                                        Dim lAddFocus As Boolean = True
                                         For Each oOb As Object In oOldBtn
                                             Dim ob As DictionaryEntry = CType(oOb, DictionaryEntry)
                                             If lAddFocus = True Then
@@ -617,7 +617,7 @@ Partial Public Class usrTastiera
                 End If
             Next
         Else
-            For Each oBtn As ClassiArticolo.clsButtonNode In pnlTastiera.Controls
+            For Each oBtn As ClassiArticolo.clsButtonNode In New ArrayList(pnlTastiera.Controls)
                 If oBtn.Node.NodoPadre.IdNodo = oButton.Node.IdNodo Then
                     Me.RemoveHandlerEventToNodeButton(oBtn)
                     pnlTastiera.Controls.Remove(oBtn)
