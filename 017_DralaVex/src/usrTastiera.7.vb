@@ -83,6 +83,7 @@ Partial Public Class usrTastiera
                 Ris.Close()
             Catch ex As Exception
                 ' errore
+                System.Diagnostics.Trace.WriteLine(ex.ToString())
             End Try
 
         End If
@@ -140,7 +141,7 @@ Partial Public Class usrTastiera
                         objImage = New Bitmap(OpenFileDialog.FileName)
                         If Not IsNothing(objImage) Then
                             Tastiera.BackGroundImage = objImage
-                            pnlContainerTastiera.BackgroundImage = objImage
+                            pnlTastiera.BackgroundImage = objImage
                         End If
 
                     Catch ex As Exception
@@ -369,7 +370,7 @@ Partial Public Class usrTastiera
 #Region " Capture Panel Color "
     Private Sub CapturePnl(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlPalettePERS.MouseMove
         Dim oPnl As Panel
-        Dim bmp As Bitmap
+        Dim bmp As Bitmap = Nothing
 
         If e.Button = Windows.Forms.MouseButtons.Left Then
             Try
@@ -427,6 +428,10 @@ Partial Public Class usrTastiera
 
             Catch ex As Exception
                 'ERRORE
+            Finally
+                If Not IsNothing(bmp) Then
+                    bmp.Dispose()
+                End If
             End Try
         End If
 
