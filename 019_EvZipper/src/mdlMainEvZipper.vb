@@ -32,9 +32,10 @@ Public Module mdlMainEvZipper
                 ElseIf cItem = "-w" Then
                     WindowsMode = True
                 ElseIf cItem.StartsWith("WAIT:") Then
-                    ' A non-numeric WAIT: value is ignored and the previous value stays.
-                    If IsNumeric(cItem.Replace("WAIT:", "")) Then
-                        WaitSeconds = Long.Parse(cItem.Replace("WAIT:", ""))
+                    ' A WAIT: value that is not a whole number is ignored and the previous value stays.
+                    Dim nWait As Long
+                    If Long.TryParse(cItem.Replace("WAIT:", ""), nWait) Then
+                        WaitSeconds = nWait
                     End If
                 ElseIf cItem.StartsWith("FILE:") Then
                     FileItem = cItem.Replace("FILE:", "")
@@ -44,7 +45,7 @@ Public Module mdlMainEvZipper
                 ElseIf cItem.StartsWith("DEST:") Then
                     DestinationPath = cItem.Replace("DEST:", "")
                 ElseIf cItem.ToUpper.Trim.StartsWith("ZIP:") Then
-                    mdlTalteZo.ZipFile = cItem.Replace("ZIP:", "")
+                    mdlTalteZo.ZipFile = Strings.Replace(cItem, "ZIP:", "", 1, -1, CompareMethod.Text)
                 ElseIf cItem.ToUpper.Trim.StartsWith("INSERT_UPDATE:") Then
                     ' Expected form is IDPOSTAZIONE=n;APP_NAME=name. With fewer than two parts, or
                     ' a non-numeric ID, parsing throws and the outer handler logs the error and
@@ -74,8 +75,9 @@ Public Module mdlMainEvZipper
                     ElseIf cItem = "-w" Then
                         WindowsMode = True
                     ElseIf cItem.StartsWith("WAIT:") Then
-                        If IsNumeric(cItem.Replace("WAIT:", "")) Then
-                            WaitSeconds = Long.Parse(cItem.Replace("WAIT:", ""))
+                        Dim nWait As Long
+                        If Long.TryParse(cItem.Replace("WAIT:", ""), nWait) Then
+                            WaitSeconds = nWait
                         End If
                     ElseIf cItem.StartsWith("FILE:") Then
                         FileItem = cItem.Replace("FILE:", "")
@@ -83,7 +85,7 @@ Public Module mdlMainEvZipper
                     ElseIf cItem.StartsWith("DEST:") Then
                         DestinationPath = cItem.Replace("DEST:", "")
                     ElseIf cItem.ToUpper.Trim.StartsWith("ZIP:") Then
-                        mdlTalteZo.ZipFile = cItem.Replace("ZIP:", "")
+                        mdlTalteZo.ZipFile = Strings.Replace(cItem, "ZIP:", "", 1, -1, CompareMethod.Text)
                     ElseIf cItem.ToUpper.Trim.StartsWith("INSERT_UPDATE:") Then
                         Dim aParts As String() = cItem.Replace("INSERT_UPDATE:", "").Split(";")
                         nIdPostazioneUpdates = Long.Parse(aParts(0).Replace("IDPOSTAZIONE=", ""))
@@ -160,12 +162,12 @@ Public Module mdlMainEvZipper
                         Dim cMacchina = My.Application.Info.DirectoryPath
                         Dim oDirectory As DirectoryInfo = New DirectoryInfo(cMacchina)
                         ' Before extraction, files in the tool's own folder ending in EX2 are
-                        ' turned into .exe files. Replace matches only lower-case ".ex2". The
+                        ' turned into .exe files, whatever the case of the extension. The
                         ' target .exe must not already exist, or Copy throws and the rest of this
                         ' Try, including extraction, is skipped.
                         For Each oFileInfo As FileInfo In oDirectory.GetFiles()
                             If oFileInfo.Extension.Trim.ToUpper.EndsWith("EX2") Then
-                                System.IO.File.Copy(oFileInfo.FullName, oFileInfo.FullName.Replace(".ex2", ".exe"))
+                                System.IO.File.Copy(oFileInfo.FullName, Path.ChangeExtension(oFileInfo.FullName, ".exe"))
                                 System.IO.File.Delete(oFileInfo.FullName)
                             End If
                         Next
@@ -195,7 +197,7 @@ Public Module mdlMainEvZipper
                     End If
 
                 Catch ex As Exception
-
+                    System.IO.File.AppendAllText("c:\evzipper.txt", ex.ToString & vbCrLf)
                 End Try
 
                 ' The form is hidden first because ShowDialog cannot be called on a form that is
@@ -427,8 +429,13 @@ Public Module mdlMainEvZipper
 
         lExecutingThread = True
         ' FileItem is the last FILE: value; when it is empty, every entry is extracted.
-        UnzipFile(mdlTalteZo.ZipFile, FileItem, DestinationPath)
-        lExecutingThread = False
+        Try
+            UnzipFile(mdlTalteZo.ZipFile, FileItem, DestinationPath)
+        Catch ex As Exception
+            System.IO.File.AppendAllText("c:\evzipper.txt", ex.ToString & vbCrLf)
+        Finally
+            lExecutingThread = False
+        End Try
 
     End Sub
 
@@ -477,6 +484,8 @@ Public Module mdlMainEvZipper
         Dim aExtract As SortedList = New SortedList
         Dim aFolder As SortedList = New SortedList
 
+        Try
+
         theEntry = z.GetNextEntry()
 
         While Not theEntry Is Nothing
@@ -500,9 +509,6 @@ Public Module mdlMainEvZipper
 
                 RaiseProgress(" Estrazione di " & fileName, 3, 10)
 
-                ' aExtract lists every file entry in the archive, including those the FILE: filter
-                ' below does not write. Its integer keys keep archive order.
-                aExtract.Add(aExtract.Count, theEntry.Name)
                 If Not aFolder.ContainsKey(directoryName) Then
                     aFolder.Add(directoryName, directoryName)
                 End If
@@ -511,6 +517,10 @@ Public Module mdlMainEvZipper
                 ' matches exactly (case-sensitive) are written, into the current directory and not
                 ' the destination.
                 If cFileItem.Trim = "" OrElse fileName = cFileItem Then
+
+                    ' aExtract lists only the file entries written here. Its integer keys keep
+                    ' archive order.
+                    aExtract.Add(aExtract.Count, theEntry.Name)
 
                     If File.Exists(theEntry.Name) Then
                         File.Delete(theEntry.Name)
@@ -521,6 +531,7 @@ Public Module mdlMainEvZipper
                     ' The VB bound is an upper index, so this buffer holds 2049 bytes.
                     Dim aData(iSize) As Byte
 
+                    Try
                     Do While True
 
                         ' Read returns 0 at the end of the current entry, which ends this file.
@@ -534,7 +545,9 @@ Public Module mdlMainEvZipper
                     Loop
 
                     oFile.Flush()
+                    Finally
                     oFile.Close()
+                    End Try
 
                 End If
 
@@ -545,15 +558,17 @@ Public Module mdlMainEvZipper
 
         End While
 
-        z.Close()
-        z.Dispose()
-        ' True when the archive held at least one file entry, even if the filter wrote none.
+        Finally
+            z.Close()
+            z.Dispose()
+        End Try
+        ' True when at least one file entry was written.
         Result = (aExtract.Count > 0)
 
         RaiseProgress("Estratti " & aExtract.Count.ToString, 4, 10)
 
         ' The kill-and-copy phase runs only when DEST: was given and at least one file entry was
-        ' found.
+        ' written.
         If cDestinationPath.Trim <> "" AndAlso aExtract.Count > 0 Then
 
             If WaitSeconds > 0 Then
@@ -632,12 +647,12 @@ Public Module mdlMainEvZipper
                 Try
 
                     ' Version and hash are read only from the file whose name equals APP_NAME
-                    ' exactly. A file that is not a .NET assembly makes LoadFile throw, which
+                    ' exactly. A file that is not a .NET assembly makes GetAssemblyName throw, which
                     ' leaves both values blank.
                     If oFile.Name = cAppNameUpdates Then
 
                         Try
-                            Dim assemblyName As String = System.Reflection.Assembly.LoadFile(oFile.FullName).GetName().Version.ToString
+                            Dim assemblyName As String = System.Reflection.AssemblyName.GetAssemblyName(oFile.FullName).Version.ToString
                             cVersionDetect = assemblyName
                             ' Lower-case hex SHA-1 of the file with dashes removed, always 40
                             ' characters.
@@ -1046,9 +1061,11 @@ Public Module mdlMainEvZipper
 
                 RaiseProgress("Compressione del file " & nIndex.ToString & " di " & FileItems.Count.ToString & " " & cNomeFile, 0, 0)
 
-                Dim fs As FileStream = File.OpenRead(cFile)
+                Dim fs As FileStream = Nothing
 
                 Try
+
+                    fs = File.OpenRead(cFile)
 
                     ' The entry name is the path exactly as given in FILE:, so extraction
                     ' recreates it under the current directory. Absolute or ".." paths are skipped
@@ -1065,7 +1082,7 @@ Public Module mdlMainEvZipper
                     ' next one.
                     RaiseProgress("Error " & ex.ToString, 0, 0)
                 Finally
-                    fs.Close()
+                    If fs IsNot Nothing Then fs.Close()
                 End Try
             Next
 
