@@ -106,8 +106,8 @@ Public Class clsDummyPrinter
         '   -------------------------------------------
         Dim c As String = ""
         ' Turns n into eight 0/1 digits. The binary digits are built most significant first and
-        ' then padded with zeros on the right. For example, n = 5 gives "101", padded to
-        ' "10100000", so the result is {1,0,1,0,0,0,0,0}. n = 0 gives all zeros.
+        ' then padded with zeros on the left. For example, n = 5 gives "101", padded to
+        ' "00000101", so the result is {0,0,0,0,0,1,0,1}. n = 0 gives all zeros.
         Dim Valori(7) As Integer
         Dim i As Integer
 
@@ -125,8 +125,8 @@ Public Class clsDummyPrinter
             End If
             n = n \ 2
         End While
-        ' riempe le ultime cifre col bit 0
-        c = c.PadRight(8, "0"c)
+        ' riempe le prime cifre col bit 0
+        c = c.PadLeft(8, "0"c)
 
         i = 0
 
@@ -995,10 +995,9 @@ Public Class clsDummyPrinterFiscale
         Public Shared Function GetData(ByVal Connection As IConnection) As System.Collections.SortedList
 
             If Initialized = False Then
-                ' The flag is set before the query runs, so the query runs at most once per
-                ' process even if it fails. Any later call returns the same Data, and its
-                ' Connection argument is not used again.
-                Initialized = True
+                ' The flag is set only after the query and every field read succeed, so a failed
+                ' attempt runs again on the next call. Once set, later calls return the same
+                ' Data, and their Connection argument is not used again.
                 Try
                     ' NVL replaces a missing field with a single space, so ToString never sees a
                     ' null column value.
@@ -1017,8 +1016,7 @@ Public Class clsDummyPrinterFiscale
                     Dim oRs As IRecordSet = Connection.ExecuteQuery(cSqlCmd)
 
                     ' Data exists before the fields are read. If a field read fails, the list
-                    ' keeps only the lines added before the failure, and that partial list is what
-                    ' every later call returns.
+                    ' is replaced by an empty one for this call.
                     Data = New SortedList
 
                     ' Each key is the Count before adding, 0 to 4, so enumerating the SortedList
@@ -1039,8 +1037,9 @@ Public Class clsDummyPrinterFiscale
                     Data.Add(Data.Count, "Fax. " & oRs.Fields("fax").Value.ToString.Trim)
 
                     oRs.Close()
+                    Initialized = True
                 Catch ex As Exception
-
+                    Data = New SortedList
                 End Try
             End If
 
