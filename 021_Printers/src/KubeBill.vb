@@ -50,9 +50,11 @@ Public Class KubeBill
         Dim ret As Long = 1
         ' At least one body line is required, because print_commands_bill is only created inside
         ' buildBillBody's loop. The page count is the row count divided by 10, rounded up, with a
-        ' minimum of 1: 25 rows give 3 pages and 10 rows give 1.
+        ' minimum of 1: 25 rows give 3 pages and 10 rows give 1. With the customer copy, where
+        ' every page is printed, each VAT rate after the first counts as one more row.
         Dim totalRows As Long = print_commands_bill.Length
         Dim totalnotContructableRows As Long = bodySumImponibile.Count
+        If NoDoubleField AndAlso totalnotContructableRows > 1 Then totalRows += totalnotContructableRows - 1
         While (totalRows - billrows) > 0
             ret += 1
             totalRows -= billrows
@@ -134,10 +136,10 @@ Public Class KubeBill
             buildEmittente()
             buildCliente()
             buildHeader()
-            ' The footer messages sit 5 and 6 rows past the body and VAT rows, and the cut goes 11
+            ' The footer messages sit 7 and 8 rows past the body and VAT rows, and the cut goes 11
             ' rows past, on the last entry.
-            print_commands(print_commands_bill.Length + s_position.Item("start_body") + bodySumImponibile.Count + 5) = " " & footer.It_msg.PadLeft(footer.It_msg.Length + Int((kubeCols - footer.It_msg.Length) / 2), " ")
-            print_commands(print_commands_bill.Length + s_position.Item("start_body") + bodySumImponibile.Count + 6) = " " & footer.Eng_msg.PadLeft(footer.Eng_msg.Length + Int((kubeCols - footer.Eng_msg.Length) / 2), " ")
+            print_commands(print_commands_bill.Length + s_position.Item("start_body") + bodySumImponibile.Count + 7) = " " & footer.It_msg.PadLeft(footer.It_msg.Length + Int((kubeCols - footer.It_msg.Length) / 2), " ")
+            print_commands(print_commands_bill.Length + s_position.Item("start_body") + bodySumImponibile.Count + 8) = " " & footer.Eng_msg.PadLeft(footer.Eng_msg.Length + Int((kubeCols - footer.Eng_msg.Length) / 2), " ")
             print_commands(print_commands_bill.Length + s_position.Item("start_body") + bodySumImponibile.Count + 11) = "TAGLIA_PARZIALE"
         End If
 
@@ -189,7 +191,7 @@ Public Class KubeBill
                 Array.Copy(print_commands_bill, 0, print_commands, s_position.Item("start_body") + 1, print_commands_bill.Length)
 
                 ' The VAT rows follow the items after one blank row, and Totale and Pagato follow
-                ' the VAT rows directly. Non riscosso and resto stay on the fixed end_body rows.
+                ' the VAT rows directly, then Non riscosso and resto.
                 indexBody = s_position.Item("start_body") + print_commands_bill.Length + 2
                 For Each item As DictionaryEntry In bodySumImponibile
                     print_commands(indexBody) = " Aliq:" & item.Key.ToString.PadLeft(2, " ") & "% Impon." & Format(bodySumImponibile.Item(item.Key), "#0.00").ToString.PadLeft(8, " ") & " Imposta " & Format(bodySumImposta.Item(item.Key), "#0.00").ToString.PadLeft(7, " ")
@@ -198,12 +200,12 @@ Public Class KubeBill
                 print_commands(indexBody) = billFormat(" Pag " & J & "/" & NumPages, "Totale" & Format(bodySum, "#0.00").ToString.PadLeft(10, " "), kubeCols, " ")
                 print_commands(indexBody + 1) = billFormat(" MP: " & pagamento.Descrizione.PadRight(30, " ").Substring(0, 20), "Pagato" & Format(pagamento.Importo, "#0.00").ToString.PadLeft(10, " "), kubeCols, " ")
                 If pagamento.ImportoNonRiscosso > 0 Then
-                    print_commands((J - 1) * kubeBillFullRows + s_position.Item("end_body") + 4 + (J - 1)) = billFormat("     " & " ".PadRight(30, " ").Substring(0, 20), "Non riscosso" & Format(pagamento.ImportoNonRiscosso, "#0.00").ToString.PadLeft(10, " "), kubeCols, " ")
+                    print_commands(indexBody + 2) = billFormat("     " & " ".PadRight(30, " ").Substring(0, 20), "Non riscosso" & Format(pagamento.ImportoNonRiscosso, "#0.00").ToString.PadLeft(10, " "), kubeCols, " ")
                 End If
-                If (J - 1) * kubeBillFullRows + s_position.Item("end_body") + 5 + (J - 1) > print_commands.Length - 1 Then
+                If indexBody + 3 > print_commands.Length - 1 Then
                     print_commands(print_commands.Length - 1) = billFormat("     " & " ".PadRight(30, " ").Substring(0, 20), "resto" & Format(pagamento.Resto, "#0.00").ToString.PadLeft(10, " "), kubeCols, " ")
                 Else
-                    print_commands((J - 1) * kubeBillFullRows + s_position.Item("end_body") + 5 + (J - 1)) = billFormat("     " & " ".PadRight(30, " ").Substring(0, 20), "resto" & Format(pagamento.Resto, "#0.00").ToString.PadLeft(10, " "), kubeCols, " ")
+                    print_commands(indexBody + 3) = billFormat("     " & " ".PadRight(30, " ").Substring(0, 20), "resto" & Format(pagamento.Resto, "#0.00").ToString.PadLeft(10, " "), kubeCols, " ")
                 End If
             End If
             If J = NumPages AndAlso Not suppressPage Then
@@ -496,8 +498,8 @@ Public Class KubeBill
         s_position.Item("end_header") = 14
         s_position.Item("start_body") = 16
         s_position.Item("end_body") = 26
-        s_position.Item("start_footer") = 31
-        s_position.Item("end_footer") = 32
+        s_position.Item("start_footer") = 33
+        s_position.Item("end_footer") = 34
         s_position.Item("restart") = 38
 
 
@@ -514,7 +516,7 @@ Public Class KubeBill
         s_position.Item("start_header") = 13
         s_position.Item("end_header") = 14
         s_position.Item("start_body") = 16
-        ' When bodyLength is 10 this gives the same map as the fixed overload: end_body 26,
+        ' When bodyLength is 10 this gives end_body 26,
         ' start_footer 31, end_footer 32, restart 38.
         s_position.Item("end_body") = 16 + bodyLength
         s_position.Item("start_footer") = 16 + bodyLength + 5
