@@ -89,7 +89,11 @@ End Sub
 
     Public Function Close() As Boolean
 
-        Me.Socket.Disconnect(True)
+        If Me.Socket Is Nothing Then Return True
+        Try
+            Me.Socket.Disconnect(True)
+        Catch ex As Exception
+        End Try
         Me.Socket.Close()
 
         Dim bClosed As Boolean = Not Me.Socket.Connected
