@@ -806,10 +806,10 @@ Public Class clsCustomKubeFWin7greater
         Dim vCommand As String = funzVENDITE_CLOSE_DOCUMENTO_FISCALE
 
         If IsOpen() Then
-            VbCEFWrite(vCommand, ErrorNumber)
+            Return (VbCEFWrite(vCommand, ErrorNumber) = 0)
         End If
 
-        Return True
+        Return False
 
     End Function
 
@@ -882,9 +882,9 @@ Public Class clsCustomKubeFWin7greater
             If dCheck = Nothing Then
                 vlRetFunzione = False
             Else
-                ' The read-back value always has zero seconds. A dDataOra with nonzero seconds or
-                ' milliseconds therefore never compares equal.
-                vlRetFunzione = (dCheck = dDataOra)
+                ' The read-back value always has zero seconds, so dDataOra is compared only down
+                ' to the minute.
+                vlRetFunzione = (dCheck = New Date(dDataOra.Year, dDataOra.Month, dDataOra.Day, dDataOra.Hour, dDataOra.Minute, 0))
             End If
 
         Else
