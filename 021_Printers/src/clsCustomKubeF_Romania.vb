@@ -346,7 +346,8 @@ Public Class clsCustomKubeF_Romania
                     ElseIf buffer(5) = KubeF_ErrorStatusBit Then
                     End If
                 Else
-                    ' A failed read returns False but leaves ExternalErrorCode at NessunErrore.
+                    ' A failed read returns False and reports a communication error.
+                    ExternalErrorCode = KubeFExternalErrorCodeDef.ComunicazioneConStampante
                     bResult = False
                 End If
             Else
@@ -723,7 +724,7 @@ Public Class clsCustomKubeF_Romania
             nResult = mdlCustomKube_Romania.VbCEFWrite(sBuffer, Me.ErrorNumber)
             DebugComandiStampante("RESULT", nResult.ToString())
         End If
-        Return True
+        Return nResult = 0
     End Function
 
     Public Function TaglioParziale(ByVal IdDoc As Long) As Boolean Implements IPrinterFiscale.TaglioParziale
@@ -774,7 +775,7 @@ Public Class clsCustomKubeF_Romania
             If t = Nothing Then
                 Return False
             Else
-                Return (t = dDataOra)
+                Return (t = New Date(dDataOra.Year, dDataOra.Month, dDataOra.Day, dDataOra.Hour, dDataOra.Minute, 0))
             End If
         Else
             Return False
@@ -814,7 +815,7 @@ Public Class clsCustomKubeF_Romania
                 ' This sits outside the Try, so a short or non-numeric reply throws
                 ' FormatException to the caller. Out-of-range parts throw
                 ' ArgumentOutOfRangeException instead of returning Date.MinValue.
-                t = New Date(Integer.Parse(vYear), Integer.Parse(vMonth), Integer.Parse(vDay), Integer.Parse(vHour), Integer.Parse(vMinute), 0)
+                t = New Date(2000 + Integer.Parse(vYear), Integer.Parse(vMonth), Integer.Parse(vDay), Integer.Parse(vHour), Integer.Parse(vMinute), 0)
             End If
         End If
         Return t
