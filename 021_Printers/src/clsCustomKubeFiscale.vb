@@ -352,6 +352,7 @@ Public Class clsCustomKubeFiscale
                         lReturn = False
                     End If
                 Else
+                    ExternalErrorCode = KubeFExternalErrorCodeDef.ComunicazioneConStampante
                     lReturn = False
                 End If
             Else
@@ -699,14 +700,15 @@ Public Class clsCustomKubeFiscale
         Return True
     End Function
     ''' <summary>
-    ''' The write result is not checked; this always returns True.
+    ''' Returns False when the close command write fails.
     ''' </summary>
     Public Function ChiudiScontrino(ByVal IdDoc As Long) As Boolean Implements IPrinterFiscale.ChiudiScontrino
         Dim cCommand As String = funzVENDITE_CLOSE_DOCUMENTO_FISCALE
+        Dim nRes As Integer = 0
         If IsOpen() Then
-            VbCEFWrite(cCommand, ErrorNumber)
+            nRes = VbCEFWrite(cCommand, ErrorNumber)
         End If
-        Return True
+        Return nRes = 0
     End Function
     Public Function TaglioParziale(ByVal IdDoc As Long) As Boolean Implements IPrinterFiscale.TaglioParziale
         Dim cCommand As String = funzTAGLIO_PARZIALE
@@ -787,11 +789,11 @@ Public Class clsCustomKubeFiscale
                     cAnno = Chr(arReadBuff(5)) & Chr(arReadBuff(6))
                     cOra = Chr(arReadBuff(7)) & Chr(arReadBuff(8))
                     cMinuti = Chr(arReadBuff(9)) & Chr(arReadBuff(10))
+
+                    dData = New Date(2000 + Integer.Parse(cAnno), Integer.Parse(cMese), Integer.Parse(cGiorno), Integer.Parse(cOra), Integer.Parse(cMinuti), 0)
                 Catch ex As Exception
 
                 End Try
-
-                dData = New Date(2000 + Integer.Parse(cAnno), Integer.Parse(cMese), Integer.Parse(cGiorno), Integer.Parse(cOra), Integer.Parse(cMinuti), 0)
             End If
         Else
             Return Nothing
@@ -1057,6 +1059,7 @@ Public Class clsCustomKubeFiscale
 
     End Function
     Public Sub Dispose() Implements IPrinterFiscale.Dispose
+        If lPortOpen Then CloseComPort()
 
     End Sub
 
