@@ -9,7 +9,7 @@ Public Class clsEpsonImpattoCOM
 
     Const TIMEOUT_PORTA_COM As Integer = 2
 
-    Public Sub New(ByVal ComPortNumber As Integer, Optional BaudRate As Integer = 19200, Optional Parity As Parity = Parity.None, Optional DataBits As Integer = 1, Optional StopBits As StopBits = StopBits.None)
+    Public Sub New(ByVal ComPortNumber As Integer, Optional BaudRate As Integer = 19200, Optional Parity As Parity = Parity.None, Optional DataBits As Integer = 8, Optional StopBits As StopBits = StopBits.One)
         ComPort = New clsEpsonComPort("COM" & ComPortNumber.ToString, BaudRate, Parity, DataBits, StopBits)
         ComPort.DtrEnable = True
         ComPort.ReadBufferSize = 2096
@@ -26,8 +26,7 @@ Public Class clsEpsonImpattoCOM
     End Sub
     Private Sub CaptureErrorReceived(ByVal sender As Object, ByVal e As SerialErrorReceivedEventArgs)
         Dim sp As clsEpsonComPort = CType(sender, clsEpsonComPort)
-        ReadBuffer = CType(sp.ReadByte, Byte)
-        DataReceived = True
+        'Errore di linea: nessun dato valido come risposta di stato
     End Sub
 
     Public Property ComPort() As clsEpsonComPort
@@ -74,7 +73,7 @@ Public Class clsEpsonImpattoCOM
         Dim lResult As String = ""
         Select Case UCase([Command])
             Case "INIZIALIZZA_STAMPANTE"
-                lResult = Chr(27) & Chr(40)
+                lResult = Chr(27) & Chr(64)
             Case "AVANZA_LINEA"
                 lResult = Chr(10)
                 If Number <> 0 Then
@@ -82,6 +81,8 @@ Public Class clsEpsonImpattoCOM
                 End If
             Case "TAGLIA_TOTALE"
                 lResult = Chr(29) & Chr(86) & Chr(0)
+            Case "TAGLIA_PARZIALE"
+                lResult = Chr(29) & Chr(86) & Chr(1)
             Case "TABULAZIONE"
                 lResult = Chr(9)
             Case "SETTA_FONT"    'Chr(27)+Chr(77)+Chr(n) 0<=n<=3
@@ -89,8 +90,8 @@ Public Class clsEpsonImpattoCOM
                 Select Case Number
                     Case 0
                         lResult = lResult & Chr(0)
-                    Case 1
-                        lResult = lResult & Chr(1)
+                    Case 1 To 3
+                        lResult = lResult & Chr(Number)
                 End Select
             Case "FONT_SIZE" 'Chr(29)+Chr(33)+Chr(n) 
                 lResult = Chr(29) & Chr(33) & Chr(Number)
@@ -135,10 +136,10 @@ Public Class clsEpsonImpattoCOM
             End If
             n = n \ 2
         Loop
-        Result = Result.PadRight(8, "0"c)
+        Result = Result.PadLeft(8, "0"c)
         Dim oIndex = 0
         For Each c As Char In Result
-            lResult(oIndex) = [Val](c)
+            lResult(7 - oIndex) = [Val](c)
             oIndex = oIndex + 1
         Next
         Return lResult
@@ -152,6 +153,7 @@ Public Class clsEpsonImpattoCOM
         Try
             cErrorMessage = ""
             If lAnswer.Trim = "" Then
+                DataReceived = False
                 ComPort.Write(CreateCommand("STATO_STAMPANTE", 2)) 'Aspetto informazione su stato coperchio 
                 While Not DataReceived
                     If Now > lTimeout.AddSeconds(TIMEOUT_PORTA_COM) Then
@@ -186,6 +188,7 @@ Public Class clsEpsonImpattoCOM
             End If
 
             If lAnswer.Trim = "" Then
+                DataReceived = False
                 ComPort.Write(CreateCommand("STATO_STAMPANTE", 4)) 'Aspetto informazione su fine carta local 
                 While Not DataReceived
                     If Now > lTimeout.AddSeconds(TIMEOUT_PORTA_COM) Then
@@ -213,8 +216,8 @@ Public Class clsEpsonImpattoCOM
             lAnswer = lAnswer.Trim
             cErrorMessage = lAnswer
         Catch ex As Exception
-            lAnswer = ""
-            cErrorMessage = ""
+            lAnswer = "Impossibile comunicare con la stampante."
+            cErrorMessage = lAnswer
         End Try
 
         Return lAnswer.Trim = ""
@@ -224,6 +227,7 @@ Public Class clsEpsonImpattoCOM
         Dim lResult As Boolean = False
         Dim lTimeoutStatus As Boolean = False
         Dim lTimeout As Date = Now
+        DataReceived = False
         ComPort.Write(CreateCommand("STATO_STAMPANTE", 4)) 'Aspetto informazione su fine carta local 
         While Not DataReceived
             If Now > lTimeout.AddSeconds(TIMEOUT_PORTA_COM) Then
