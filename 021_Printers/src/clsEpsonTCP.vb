@@ -556,6 +556,7 @@ Public Class clsEpsonTCP
 
     Public Function CloseComPort() As Boolean Implements IPrinterFiscale.CloseComPort
         lOpened = False
+        Return True
     End Function
 
     Public ReadOnly Property NumeroMatricolaFiscale As String Implements IPrinterFiscale.NumeroMatricolaFiscale
@@ -575,7 +576,7 @@ Public Class clsEpsonTCP
 
                 Dim Text As String = Me.ValidCharsDescr(value)
 
-                Dim cResponse As String = Me.SendReceive("<displayText operator='1' data='" & Text & "'/>")
+                Dim cResponse As String = Me.SendReceive("<displayText operator='1' data='" & System.Security.SecurityElement.Escape(Text) & "'/>")
 
                 WriteLogEpsonTcp("DisplayText", dDateTime, Date.Now)
 
@@ -1193,7 +1194,7 @@ Public Class clsEpsonTCP
                 cDesc = cDesc.PadRight(29) & Format(Importo, "#,##0.00").PadLeft(10)
             End If
 
-            Me.RigaVenditaAggiuntiva(IdDoc, IdVend, cDesc)
+            Return Me.RigaVenditaAggiuntiva(IdDoc, IdVend, cDesc)
         Catch ex As Exception
             ErrorDescription = "Errore durante l'aggiunta della riga descrittiva allo scontrino."
         End Try
@@ -1834,12 +1835,11 @@ Public Class clsEpsonTCP
         Dim nCpuMajor As Integer = 0
         Dim nCpuMinor As Integer = 0
 
-        ' Images are printed only when cCpuRel has the form major.minor with major at least 4
-        ' and minor above 12. For example, "4.13" qualifies, but "4.9" and "5.0" do not,
-        ' because only the minor number is compared with 12. cCpuRel is set only by
+        ' Images are printed only when cCpuRel has the form major.minor and is later than
+        ' 4.12. For example, "4.13" and "5.0" qualify, but "4.9" does not. cCpuRel is set only by
         ' CheckStatus, so until CheckStatus has read it, this method adds nothing and returns
         ' False.
-        If Not Me.cCpuRel Is Nothing AndAlso Me.cCpuRel.Trim <> "" AndAlso Me.cCpuRel.Contains(".") AndAlso Integer.TryParse(Me.cCpuRel.Split("."c)(0), nCpuMajor) AndAlso nCpuMajor >= 4 AndAlso Integer.TryParse(Me.cCpuRel.Split("."c)(1), nCpuMinor) AndAlso nCpuMinor > 12 Then
+        If Not Me.cCpuRel Is Nothing AndAlso Me.cCpuRel.Trim <> "" AndAlso Me.cCpuRel.Contains(".") AndAlso Integer.TryParse(Me.cCpuRel.Split("."c)(0), nCpuMajor) AndAlso Integer.TryParse(Me.cCpuRel.Split("."c)(1), nCpuMinor) AndAlso (nCpuMajor > 4 OrElse (nCpuMajor = 4 AndAlso nCpuMinor > 12)) Then
             lPrintImage = True
         End If
 
