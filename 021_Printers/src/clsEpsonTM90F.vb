@@ -595,6 +595,7 @@ Partial Public Class clsEpsonTM90F
     Private Function printerStatusCheck(ByVal IdDoc As Long, ByVal automaticPrnReset As Boolean) As Boolean
         Dim vRet As Boolean = False
         Dim skipChManagement As Boolean
+        Dim cErroriCartaDGFE As String = ""
         Try
             Dim codOpr As Integer = 1
 
@@ -636,6 +637,7 @@ Partial Public Class clsEpsonTM90F
                         ErrorDescription += "DGFE esaurito" + vbCrLf
                         vRet = False
                 End Select
+                If Not vRet Then cErroriCartaDGFE = ErrorDescription
                 'Analisi singoli switch ottenuti (byte3)
                 'byte 3 non gestito 
                 Dim nByte3 As String = Mid(vStato, 3, 1)
@@ -713,14 +715,15 @@ Partial Public Class clsEpsonTM90F
             If skipChManagement And automaticPrnReset Then
                 ' The automatic reset runs only when an open document, payment or X/Z/S state
                 ' was seen and the caller asked for it. The OkOnly message box blocks until it
-                ' is acknowledged. The reset result replaces vRet, so a successful reset makes
-                ' the whole check return True even if the DGFE or paper bytes had failed. The
-                ' texts collected above are also cleared, because printerReset empties
-                ' ErrorDescription.
+                ' is acknowledged. A reset does not mend paper or DGFE, so after a successful
+                ' reset a failure seen in those bytes still fails the check, with its texts.
                 BoxMsgBox.Message("EPSON reqPrnReset" + vRet.ToString, MsgBoxStyle.OkOnly, System.Drawing.ContentAlignment.MiddleCenter)
                 vRet = printerReset(codOpr)
                 If Not vRet Then
                     ErrorDescription += "Fallito Tentativo di Reset Automatico" & vbCrLf
+                ElseIf cErroriCartaDGFE <> "" Then
+                    ErrorDescription = cErroriCartaDGFE
+                    vRet = False
                 End If
             End If
 
@@ -1371,7 +1374,9 @@ Partial Public Class clsEpsonTM90F
                     dimXX = 2
                 End If
                 If Tipo = 73 Then
-                    BarCode = "{A" & BarCode
+                    If Retry = MAX_NUM_RETRY Then
+                        BarCode = "{A" & BarCode
+                    End If
                     dimY = 120
                 End If
                 If vRetOcx = MelreRa.enumEPS_OP_RETVALUE.EPS_OK Then
@@ -1440,7 +1445,10 @@ Partial Public Class clsEpsonTM90F
         Catch ex As Exception
             vRet = False
         End Try
-        Return vRet
+        If vRet Then
+            Return CLng(EpsonPrinter.LastNumSF)
+        End If
+        Return 0
     End Function
 
     ''' <summary>
@@ -1500,10 +1508,9 @@ Partial Public Class clsEpsonTM90F
     End Function
 
     Public Function ImpostaDataOra(ByVal dDataOra As System.DateTime) As Boolean Implements IPrinterFiscale.ImpostaDataOra
-        ' After setting, the clock is read back and compared with the full DateTime.
-        ' GetDataOra always returns zero seconds, so a value such as 10:15:30 reads back as
-        ' 10:15:00 and the call returns False. The call reports success only for values on a
-        ' whole minute.
+        ' After setting, the clock is read back and compared with the requested DateTime
+        ' truncated to the minute, because GetDataOra always returns zero seconds, so a value
+        ' such as 10:15:30 is compared as 10:15:00.
         Dim vRet As Boolean = False
         Dim vRetOcx As MelreRa.enumEPS_OP_RETVALUE
         Dim Retry As Integer = MAX_NUM_RETRY
@@ -1539,7 +1546,7 @@ Partial Public Class clsEpsonTM90F
                 If dNewDate = Nothing Then
                     vRet = False
                 Else
-                    vRet = (dNewDate = dDataOra)
+                    vRet = (dNewDate = New DateTime(dDataOra.Year, dDataOra.Month, dDataOra.Day, dDataOra.Hour, dDataOra.Minute, 0))
                 End If
             End If
         Catch ex As Exception
