@@ -202,6 +202,7 @@ Public Class clsNcrPrinter
 
         ' Write(String) goes through clsNcrComPort, which encodes with Encoding.Default, so this
         ' is sent as exactly one byte.
+        DataReceived = False
         oCom.Write(Chr(&HB)) 'Type of response is needed
 
 
@@ -236,6 +237,7 @@ Public Class clsNcrPrinter
             oCom.Close()
         End If
 
+        Return True
 
     End Function
 
@@ -417,10 +419,10 @@ Public Class clsNcrPrinter
 
 
             ' Parity is passed as the stored byte. The codes 0 to 4 are the same as the numeric
-            ' values of System.IO.Ports.Parity, so the conversion keeps the meaning. The stop bits
-            ' are not passed here, so the port keeps the SerialPort default of one stop bit,
-            ' whatever StopBit holds.
-            oCom = New clsNcrComPort("COM" & bPort.ToString, bRate, bParity, bData)
+            ' values of System.IO.Ports.Parity, so the conversion keeps the meaning. The stop-bit
+            ' codes match System.IO.Ports.StopBits in the same way; None, which a serial port
+            ' refuses, keeps the default of one stop bit.
+            oCom = New clsNcrComPort("COM" & bPort.ToString, bRate, bParity, bData, If(bStop = 0, System.IO.Ports.StopBits.One, CType(bStop, System.IO.Ports.StopBits)))
             With oCom
                 .DtrEnable = True
                 ' The buffer sizes must be set before Open, because SerialPort throws if
@@ -459,7 +461,9 @@ Public Class clsNcrPrinter
     ''' </summary>
     Private Sub CaptureErrorReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialErrorReceivedEventArgs)
         Dim sp As clsNcrComPort = CType(sender, clsNcrComPort)
-        ReadBuffer = CByte(sp.ReadByte)
+        If sp.BytesToRead > 0 Then
+            ReadBuffer = CByte(sp.ReadByte)
+        End If
         DataReceived = True
 
     End Sub
@@ -513,6 +517,7 @@ Public Class clsNcrPrinter
     End Function
 
     Public Sub Dispose() Implements IPrinterFiscale.Dispose
+        CloseComPort()
 
     End Sub
 
