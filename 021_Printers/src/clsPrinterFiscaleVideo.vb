@@ -556,8 +556,8 @@ Public Class clsPrinterFiscaleVideo
            End Sub
            Public Shared Function GetData(ByVal Connection As Priradex.Data.IConnection) As SortedList
                If Not Initialized Then
-                   ' Set before the query runs, so a failed query is never retried and Data stays
-                   ' Nothing for the rest of the process.
+                   ' Set before the query runs. A failed query clears it again, so the next call
+                   ' retries, and this call gets an empty header.
                    Initialized = True
                    Try
                        ' NVL turns null columns into a single space, so the ToString calls below
@@ -575,7 +575,8 @@ Public Class clsPrinterFiscaleVideo
                        Data.Add(Data.Count, "Fax. " & rs.Fields("fax").Value.ToString.Trim)
                        rs.Close()
                    Catch ex As Exception
-
+                       Initialized = False
+                       Data = New SortedList
                    End Try
                End If
                Return Data
