@@ -92,8 +92,8 @@ Public Class clsPrinterNonFiscaleVideo
     End Function
 
     ''' <summary>
-    ''' Returns eight digits, most significant first, padded with zeros on the right. For
-    ''' example, 5 gives "101", then "10100000", then {1,0,1,0,0,0,0,0}. 0 gives all zeros.
+    ''' Returns eight digits, most significant first, padded with zeros on the left. For
+    ''' example, 5 gives "101", then "00000101", then {0,0,0,0,0,1,0,1}. 0 gives all zeros.
     ''' Values above 255 give more than eight digits and overflow the array.
     ''' </summary>
     Function Dec2BinByte(ByVal n As Integer) As Integer()
@@ -107,7 +107,7 @@ Public Class clsPrinterNonFiscaleVideo
             End If
             n = n \ 2
         Loop
-        binary = binary.PadRight(8, "0")
+        binary = binary.PadLeft(8, "0")
         Dim i As Integer = 0
         For Each c As Char In binary
             numbers(i) = Val(c)
@@ -246,11 +246,11 @@ Public Class clsPrinterNonFiscaleVideo
     End Function
 
     ''' <summary>
-    ''' Clears double height and bold. Underline stays on until FontUnderlineDisable.
+    ''' Clears both underline and double height.
     ''' </summary>
     Function FontDoubleUnderlineDisable() As Boolean Implements IPrinterNonFiscale.FontDoubleUnderlineDisable
         FormToView.FontDoubleHeight = False
-        FormToView.FontBold = False
+        FormToView.FontUnderLine = False
         Return True
     End Function
 
