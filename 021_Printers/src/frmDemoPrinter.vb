@@ -59,7 +59,6 @@ Public Class frmDemoPrinter
         ' ShowDialog cannot be called on a form that is already visible, so it is hidden first.
         If MyBase.Visible Then
             MyBase.Hide()
-            MyBase.Close()
         End If
         ' Started before ShowDialog so the animation runs inside the modal loop.
         StartCutter()
