@@ -42,7 +42,7 @@ Public Class usrDemoPrinter
         lblLine2.Height = lblLine1.Height
 
         ' Aggiusta le dimensioni del pannello testo
-        pnlMainItems.Location = New Point(CInt(Me.btnSfondoStampante.LastPressed) + 6, btnSfondoStampante.Top + 6)
+        pnlMainItems.Location = New Point(btnSfondoStampante.Left + 6, btnSfondoStampante.Top + 6)
         pnlMainItems.Size = New Size(btnSfondoStampante.Width - pnlMainItems.Left * 2, btnSfondoStampante.Height - pnlMainItems.Left * 2)
 
     End Sub
@@ -298,8 +298,8 @@ Public Class usrDemoPrinter
                     oLastPanel = New clsPanelPage
                 Else
                     oLastPanel = New clsPanelPage(Me.oImage)
-                    oLastPanel.Tag = Me.pnlMainItems.Controls.Count + 1
                 End If
+                oLastPanel.Tag = Me.pnlMainItems.Controls.Count + 1
                 Me.pnlMainItems.Controls.Add(oLastPanel)
                 oLastPanel.Dock = DockStyle.Top
                 oLastPanel.Visible = True
@@ -459,7 +459,7 @@ Public Class clsPanelPage
         If Me.Controls.Count = 0 Then
             Me.Addtext(Text, Me.oLastFont, Me.oLastForeColor, Me.oLastBackColor)
         Else
-            Dim oLabel As Label = Me.Controls(Me.Controls.Count - 1)
+            Dim oLabel As Label = Me.Controls(0)
             With oLabel
                 .Text &= Text
             End With
