@@ -1004,7 +1004,7 @@ Public Class clsPianificaGiorni
   Public Function CheckTablesPianificazione(ByVal Connection As IConnection) As Boolean
     ' Each missing object is created. Creation errors are ignored and existence is checked again,
     ' so the result depends on what exists afterwards. The sequence is checked only when
-    ' PIANIFICAZIONE exists.
+    ' PIANIFICAZIONE exists, and PIANIFICAZIONE_ORARI only when both exist.
     Dim Retval As Boolean = True
     Dim cSQL As String = ""
     Retval = CheckTablesPianificazioneOBJ(Connection, 1)
@@ -1046,18 +1046,20 @@ Public Class clsPianificaGiorni
         Retval = CheckTablesPianificazioneOBJ(Connection, 2)
       End If
     End If
-    Retval = CheckTablesPianificazioneOBJ(Connection, 3)
-    If Not Retval Then
-      cSQL = "create table PIANIFICAZIONE_ORARI"
-      cSQL &= " (IDPIANIFICA number not null,"
-      cSQL &= "  START_TIME date,"
-      cSQL &= "  END_TIME date,"
-      cSQL &= "  FREQUENCY date)"
-      Try
-        Connection.ExecuteNonQuery(cSQL, False)
-      Catch ex As Exception
-      End Try
+    If Retval Then
       Retval = CheckTablesPianificazioneOBJ(Connection, 3)
+      If Not Retval Then
+        cSQL = "create table PIANIFICAZIONE_ORARI"
+        cSQL &= " (IDPIANIFICA number not null,"
+        cSQL &= "  START_TIME date,"
+        cSQL &= "  END_TIME date,"
+        cSQL &= "  FREQUENCY date)"
+        Try
+          Connection.ExecuteNonQuery(cSQL, False)
+        Catch ex As Exception
+        End Try
+        Retval = CheckTablesPianificazioneOBJ(Connection, 3)
+      End If
     End If
 
     CheckTablesPianificazione = Retval
