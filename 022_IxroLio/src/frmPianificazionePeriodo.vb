@@ -534,6 +534,11 @@ Public Class frmPianificazionePeriodo
             Set(ByVal Value As clsFasciaOraria)
                 Me.oFascia = Value
                 Me.Text = Me.oFascia.Text
+                If Me.oFascia.AllertsFrequency > 0 Then
+                    Me.ImageIndex = 1
+                Else
+                    Me.ImageIndex = 0
+                End If
             End Set
         End Property
     End Class
