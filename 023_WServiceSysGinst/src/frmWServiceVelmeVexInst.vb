@@ -120,6 +120,7 @@ Public Class frmWServiceVelmeVexInst
                                                 Case ServiceProcess.ServiceControllerStatus.StopPending
                                                     DisplayMessage("Servizio in arresto...")
                                             End Select
+                                            srvProcessMonitor.Dispose()
                                         End If
                                     Catch ex As Exception
                                         ' This is reached for example when the service is not
@@ -208,8 +209,8 @@ Public Class frmWServiceVelmeVexInst
         'Reimposta le variabili necessarie
         Dim Rit As Boolean = False
         DisplayMessage("Verifica impostazioni...")
-        ' Errors from creating or opening the connection end in the empty outer catch: no message
-        ' is shown and False is returned.
+        ' Errors from creating or opening the connection end in the outer catch: a message is
+        ' shown and False is returned.
         Try
             'deve effettuare la connessione con il cinema
             DisplayMessage("Connessione cinema...")
@@ -408,7 +409,7 @@ Public Class frmWServiceVelmeVexInst
                 MsgBox("Errore durante la connessione al cinema. Terminare manualmente la configurazione.")
             End If
         Catch ex As Exception
-
+            MsgBox("Errore durante la connessione al cinema:" & vbNewLine & ex.ToString)
         End Try
         Return Rit
     End Function
