@@ -33,7 +33,7 @@ Public Module MdlConnMain
             End SyncLock
 
         Catch ex As Exception
-
+            Throw
         End Try
 
         ' Every caller gets the same instance, so closing or disposing it affects all of them.
