@@ -50,7 +50,7 @@ Public Class clsCassaConcession
             cQuery = "select * from sync_servers@dblink_concession where idserver = (select idserver from sync_casse@dblink_concession where idcassa = " & nId.ToString & " group by idserver)"
             oRs = Connection.ExecuteQuery(cQuery)
             If oRs.EOF = False Then
-                ServerConcession = New clsServerCassaConcession(oRs.Fields("nome").Value.ToString, oRs.Fields("path_mdb").Value.ToString, CStr(oRs.Fields("path_config").Value))
+                ServerConcession = New clsServerCassaConcession(oRs.Fields("nome").Value.ToString, oRs.Fields("path_mdb").Value.ToString, oRs.Fields("path_config").Value.ToString)
                 ServerConcession.IdServer = oRs.Fields("idserver").Value
             End If
             oRs.Close()
