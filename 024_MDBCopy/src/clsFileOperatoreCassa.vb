@@ -94,19 +94,19 @@ Public Class clsFileOperatoreCassa
             If System.IO.File.Exists(FileName) = True Then
                 IO.File.Delete(FileName)
             End If
-            Dim file As StreamWriter = IO.File.CreateText(FileName)
-            file.WriteLine("[OPERATORI]")
-            file.WriteLine(GetStringToSave)
-            file.Close()
+            Using file As StreamWriter = IO.File.CreateText(FileName)
+                file.WriteLine("[OPERATORI]")
+                file.WriteLine(GetStringToSave)
+            End Using
             ' This is set before the backup is written. A backup failure still goes to the Catch
             ' and returns False, even though the main file was already written.
             bRis = True
             'Creo sempre il backup anche con il nome 
             If BackupFile.Trim = "" = False Then
-                Dim fileBK As StreamWriter = IO.File.CreateText(BackupFile)
-                fileBK.WriteLine("[OPERATORI]")
-                fileBK.WriteLine(GetStringToSave)
-                fileBK.Close()
+                Using fileBK As StreamWriter = IO.File.CreateText(BackupFile)
+                    fileBK.WriteLine("[OPERATORI]")
+                    fileBK.WriteLine(GetStringToSave)
+                End Using
             End If
         Catch ex As Exception
             bRis = False
