@@ -148,6 +148,7 @@ Public Class clsMDBtoORACLE
             oAdpMDB = New OleDb.OleDbDataAdapter(New OleDb.OleDbCommand(cQuery, ConMDB))
             oAdpMDB.Fill(oDatTmp)
             LoadTabFromMDB = oDatTmp.Rows.Count
+            If oDatMDB.Tables.Contains(cTab) Then oDatMDB.Tables.Remove(cTab)
             oDatMDB.Tables.Add(oDatTmp)
         Catch ex
             Errors.Add(ex)
@@ -166,8 +167,13 @@ Public Class clsMDBtoORACLE
             If DeleteBeforeCopy = True Then
                 TransactionMDB = ConMDB.BeginTransaction()
                 Dim CommandDelete As OleDb.OleDbCommand = New OleDb.OleDbCommand("delete from " + cTab, ConMDB, TransactionMDB)
-                CommandDelete.ExecuteNonQuery()
-                TransactionMDB.Commit()
+                Try
+                    CommandDelete.ExecuteNonQuery()
+                    TransactionMDB.Commit()
+                Catch
+                    TransactionMDB.Rollback()
+                    Throw
+                End Try
             End If
 
             n_rows = LoadTabFromORA(cTab, cQuery)
@@ -219,6 +225,7 @@ Public Class clsMDBtoORACLE
             oDatTmp = ConORA.ExecuteQuery(cQuery)
             oDatTmp.TableName = cTab
             LoadTabFromORA = oDatTmp.Rows.Count
+            If oDatORA.Tables.Contains(cTab) Then oDatORA.Tables.Remove(cTab)
             oDatORA.Tables.Add(oDatTmp)
         Catch ex
             Errors.Add(ex)
