@@ -150,6 +150,7 @@ Public Class clsRowFromOLEtoORA_NewAndUpdates
                 End If
             End If
         Catch ex As Exception
+            lRet = False
             MsgBox(ex.ToString)
         End Try
 
