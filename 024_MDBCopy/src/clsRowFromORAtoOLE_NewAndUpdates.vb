@@ -160,8 +160,9 @@ Public Class clsRowFromORAtoOLE_NewAndUpdates
                     oDa.Update(oSchema)
                     oTranCLOUD.Commit()
                 Catch ex As Exception
-                    ' A failed insert is rolled back and not reported to the caller.
+                    ' A failed insert is rolled back and passed to the caller.
                     oTranCLOUD.Rollback()
+                    Throw
                 End Try
             ElseIf lDoUpdate Then
                 ' oDa is still the adapter from the key query. All changed fields commit together
@@ -188,8 +189,10 @@ Public Class clsRowFromORAtoOLE_NewAndUpdates
                     oTranCLOUD.Commit()
                 Catch ex As Exception
                     oTranCLOUD.Rollback()
+                    Throw
                 End Try
             End If
+            bRis = lDoInsert OrElse lDoUpdate
 
         Catch ex As Exception
             Throw ex
