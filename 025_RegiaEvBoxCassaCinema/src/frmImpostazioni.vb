@@ -102,7 +102,6 @@ Public Class frmImpostazioni
             If flagNoGruppo0 = False Then
                 tmpIdGruppo = 0
                 grp = New usrGruppo(tmpIdGruppo)
-                item.ShowTitle()
                 '
                 grp.Dock = DockStyle.Top
                 grp.AutoSize = True
@@ -113,7 +112,6 @@ Public Class frmImpostazioni
             If flagNoGruppo1 = False Then
                 tmpIdGruppo = 0
                 grp = New usrGruppo(tmpIdGruppo)
-                item.ShowTitle()
                 '
                 grp.Dock = DockStyle.Top
                 grp.AutoSize = True
