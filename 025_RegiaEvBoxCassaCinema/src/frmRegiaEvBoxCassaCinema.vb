@@ -90,7 +90,7 @@ Public Class frmRegiaEvBoxCassaCinema
     Private Function GetCodiceDescrizione(ByRef cCode As String, ByRef cDesc As String) As Boolean
         Dim bRet As Boolean = False
         cCode = InputBox("Inserire un codice del tipo scontrino:", "Nuova tipologia di scontrino")
-        bRet = (cCode.Trim() <> "" AndAlso IsNumeric(cCode))
+        bRet = (cCode.Trim() <> "" AndAlso System.Text.RegularExpressions.Regex.IsMatch(cCode.Trim(), "^[0-9]+$"))
         If bRet Then
             cDesc = InputBox("Inserire una descrizione del tipo scontrino:", "Nuova tipologia di scontrino")
             bRet = (cDesc.Trim() <> "")
@@ -234,6 +234,8 @@ Public Class frmRegiaEvBoxCassaCinema
                     oRs.Close()
                 End If
 
+                Me.pnlItemNormal.Controls.Clear()
+                Me.pnlItem3D.Controls.Clear()
                 ' nvl turns nulls into 0 or an empty string, so CLng and the flag3d test below
                 ' never see DBNull. A null flag3d lands in the normal panel.
                 cSql = "select nvl(idarticolo,0) as idarticolo, nvl(descr,'') as descr, nvl(flag3d,0) as flag3d, nvl(idtipobigl,0) as idtipobigl, nvl(codice_gruppo, 0) as codice_gruppo from EVO_CODE order by FLAG3D, ORDINE"
@@ -407,7 +409,7 @@ Public Class frmRegiaEvBoxCassaCinema
                                 End If
                             End While
                         End If
-                        If chk3D.Checked Then
+                        If chk3D.Checked AndAlso (bRet OrElse Not chkNormal.Checked) Then
                             bRet = True
                             nCounter = 0
                             While pnlItem3D.Controls.Count > 0
@@ -443,10 +445,10 @@ Public Class frmRegiaEvBoxCassaCinema
                         End If
                     End If
                 Catch ex As Exception
-
+                    bRet = False
                 End Try
-                ' An exception inside the inner Try leaves bRet at whatever the last statement
-                ' set.
+                ' An exception inside the inner Try clears bRet, so both transactions are rolled
+                ' back.
                 If bRet Then
                     oConnCinema.EndTransaction()
                     oConnEvolution.EndTransaction()
@@ -507,12 +509,13 @@ Public Class frmRegiaEvBoxCassaCinema
         If cProp.Trim() <> "" Then
             Try
                 If cVar.Trim() = "" Then
-                    cSql = "delete from " & cProp
-                    oConnCinema.ExecuteNonQuery(cSql, False)
                     ' CDbl parses with the current culture, while InvariantCulture formats with a
                     ' dot decimal. For example, "1" is written as 1. Text CDbl cannot convert
-                    ' throws after the delete has run, and the catch below swallows it.
-                    cSql = "insert into " & cProp & " select CASSE.IDCASSA, " & CDbl(cVal).ToString(System.Globalization.CultureInfo.InvariantCulture) & " from CASSE"
+                    ' throws before the delete has run, and the catch below swallows it.
+                    Dim cNum As String = CDbl(cVal).ToString(System.Globalization.CultureInfo.InvariantCulture)
+                    cSql = "delete from " & cProp
+                    oConnCinema.ExecuteNonQuery(cSql, False)
+                    cSql = "insert into " & cProp & " select CASSE.IDCASSA, " & cNum & " from CASSE"
                     oConnCinema.ExecuteNonQuery(cSql, False)
                 Else
                     ' For "PROPERTY=EVO_NEW_FILE_NAME" this deletes rows where PROPERTY =
