@@ -190,14 +190,15 @@ Public Class usrArticoliChecker
                 While Not oRs.EOF
                     ' When an id repeats, its first row is kept.
                     If Not ListaArticoli.ContainsKey(oRs.Fields("idarticolo").Value) Then
-                        ListaArticoli.Add(oRs.Fields("idarticolo").Value, New clsArticoloEvolution(oRs.Fields("idarticolo").Value, oRs.Fields("descr").Value))
+                        ListaArticoli.Add(oRs.Fields("idarticolo").Value, New clsArticoloEvolution(oRs.Fields("idarticolo").Value, oRs.Fields("descr").Value.ToString))
                     End If
                     oRs.MoveNext()
                 End While
                 oRs.Close()
 
             Catch ex As Exception
-
+                ListaArticoli.Clear()
+                MsgBox(ex.Message)
             End Try
         End If
         Return ListaArticoli
@@ -211,9 +212,8 @@ Public Class usrArticoliChecker
         If ListaTipoBiglietto.Count = 0 Then
 
             Try
-                ' This entry is added before the query, so the list is never empty after the first
-                ' call. A failed query is therefore not retried until ResetListaTipoBiglietto is
-                ' called.
+                ' This entry is added before the query, so the list is never empty after a successful
+                ' call. A failed query empties the list again, so the next call retries it.
                 ListaTipoBiglietto.Add(CLng("0"), New clsTipoBigliettoCinema("0", "Per TUTTI i tipi biglietto"))
 
                 Dim oCon As IConnection = GetConnessione("CINEMA")
@@ -225,14 +225,15 @@ Public Class usrArticoliChecker
                     ' since SortedList throws when it compares keys of different types. A table
                     ' row with id 0 is skipped, and the all-types entry keeps that key.
                     If Not ListaTipoBiglietto.ContainsKey(CLng(DirectCast(oRs.Fields("idtipobigl").Value, Object).ToString)) Then
-                        ListaTipoBiglietto.Add(CLng(DirectCast(oRs.Fields("idtipobigl").Value, Object).ToString), New clsTipoBigliettoCinema(oRs.Fields("idtipobigl").Value, oRs.Fields("descr").Value))
+                        ListaTipoBiglietto.Add(CLng(DirectCast(oRs.Fields("idtipobigl").Value, Object).ToString), New clsTipoBigliettoCinema(oRs.Fields("idtipobigl").Value, oRs.Fields("descr").Value.ToString))
                     End If
                     oRs.MoveNext()
                 End While
                 oRs.Close()
 
             Catch ex As Exception
-
+                ListaTipoBiglietto.Clear()
+                MsgBox(ex.Message)
             End Try
         End If
         Return ListaTipoBiglietto
