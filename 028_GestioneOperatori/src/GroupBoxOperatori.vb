@@ -77,5 +77,8 @@ Public Class GroupBoxOperatori
                                     r.X + RoundRect + 4, _
                                     CSng(r.Y - FontHeight / 2))
         End If
+        bcb.Dispose()
+        fcb.Dispose()
+        bp.Dispose()
     End Sub
 End Class
