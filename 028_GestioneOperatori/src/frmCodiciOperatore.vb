@@ -55,6 +55,9 @@ Public Class frmCodiciOperatore
             End If
         Next
 
+        ' Start on BarCode so typed text always has a buffer to go into.
+        Me.cmbTipoCodice.SelectedIndex = 0
+
         Me.Label1.Text = ml_string(Me.Label1.Text)
         Me.Label2.Text = ml_string(Me.Label2.Text)
 
