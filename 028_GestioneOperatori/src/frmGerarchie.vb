@@ -27,6 +27,7 @@ Public Class frmGerarchie
 
     Private Sub btnSAVE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSAVE.Click
         Dim bRes As Boolean = True
+        Dim sErr As String = ""
 
         ' Every row is rewritten inside one transaction, unchanged links included.
         Me.oCon.BeginTransaction()
@@ -48,9 +49,10 @@ Public Class frmGerarchie
             Next
 
         Catch ex As Exception
-            ' Any failed row rolls back all rows. The form stays open with no message, so the user
+            ' Any failed row rolls back all rows. The form stays open after the error is shown, so the user
             ' can retry or cancel.
             bRes = False
+            sErr = ex.Message
         End Try
 
         If bRes Then
@@ -58,6 +60,7 @@ Public Class frmGerarchie
             Me.DialogResult = Windows.Forms.DialogResult.OK
         Else
             Me.oCon.RollBack()
+            MessageBox.Show(Me, sErr, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
     End Sub
 
