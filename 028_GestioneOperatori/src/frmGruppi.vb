@@ -57,6 +57,7 @@ Public Class frmGruppi
       End While
       oRs.Close()
     Catch ex As Exception
+      MsgBox(ex.Message)
 
     End Try
   End Sub
@@ -72,6 +73,8 @@ Public Class frmGruppi
         Me.txtNome.Text = Me.oGruppo.Nome
         Me.txtNome.Enabled = True
         Me.lstOperatori.Items.Clear()
+        Me.oOperatoreSelected = Nothing
+        Me.btnRemoveOperatore.Enabled = False
         Me.oGruppo.LoadOperatori(Me.IdOperatoreAdminUser)
         For Each oOperatore As clsOperatore In Me.oGruppo.Operatori
           Me.lstOperatori.Items.Add(oOperatore)
@@ -91,6 +94,8 @@ Public Class frmGruppi
           Me.ListViewOperazioni.Items.Add(oItem)
         Next
       Catch ex As Exception
+        MsgBox(ex.Message)
+        InitGruppi()
 
       End Try
       oFrmWait.Close()
@@ -136,6 +141,7 @@ Public Class frmGruppi
     End If
     If isOK Then
       ' The list is reloaded only when Save reports success; otherwise the edits stay on screen.
+      Me.oGruppo.Nome = strNome
       If Me.oGruppo.Save(Me.IdOperatoreAdminUser) Then
         InitGruppi()
       End If
@@ -229,6 +235,7 @@ Public Class frmGruppi
   ''' Keeps oGruppo.Operazioni in step with the tick boxes, keyed by operation id.
   ''' </summary>
   Private Sub CaptureListViewOperazioniItemChecked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles ListViewOperazioni.ItemChecked
+    If Me.oGruppo Is Nothing Then Exit Sub
     If e.Item.Checked Then
       If Not Me.oGruppo.Operazioni.Contains(CType(e.Item, ListViewItemOperazione).Operazione.IdOperazione) Then
         Dim oOperazione As New clsOperazione(Me.Connection, CType(e.Item, ListViewItemOperazione).Operazione.IdOperazione, True)
