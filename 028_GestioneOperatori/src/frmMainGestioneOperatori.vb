@@ -186,6 +186,8 @@ Public Class frmMainGestioneOperatori
             End If
 
         Catch ex As Exception
+            Me.UseWaitCursor = False
+            MessageBox.Show(ex.Message, clsMultiLanguageOperatori.ml_string("Salvataggio Esportazione Operatori"), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         ' Runs after success, cancel or an exception, so the wait cursor never stays on.
         Me.UseWaitCursor = False
