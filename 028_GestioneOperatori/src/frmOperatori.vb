@@ -54,6 +54,7 @@ Public Class frmOperatori
         Me.Refresh()
         Application.DoEvents()
 
+        Try
         If Connection.State <> System.Data.ConnectionState.Open Then
             Connection.Open()
         End If
@@ -93,14 +94,16 @@ Public Class frmOperatori
                 Loop
                 rs.Close()
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message)
             End Try
 
         End If
+        Finally
         Me.UseWaitCursor = False
 
         wait.Close()
         wait.Dispose()
+        End Try
         Application.DoEvents()
 
     End Sub
