@@ -78,11 +78,13 @@ Public Class frmPasswordPrelievo
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+            grpNewUser.Enabled = False
+            btnNewUser.Enabled = False
         End Try
     End Sub
 
-    Private Sub txtNewPswNORMALE_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtNewPswNORMALE.TextChanged
+    Private Sub txtNewPswNORMALE_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtNewPswNORMALE.TextChanged, txtOldPswNORMALE.TextChanged, txtOldPswSECONDARIA.TextChanged
 
         If nOldIdOperatore > 0 Then
             btnNewUser.Enabled = (txtNewPswNORMALE.Text.Trim <> "" And txtNewPswSECONDARIA.Text.Trim <> "" And txtOldPswNORMALE.Text.Trim <> "" And txtOldPswSECONDARIA.Text.Trim <> "")
@@ -189,7 +191,7 @@ Public Class frmPasswordPrelievo
                     End If
 
                 Catch ex As Exception
-
+                    MsgBox(ex.Message, MsgBoxStyle.Critical)
                 End Try
 
 
@@ -219,6 +221,7 @@ Public Class frmPasswordPrelievo
                     cSQLCommand = "insert into parametri_cassa (property_name, property_value) " & _
                                     "values('PRELIEVO_CASH_MANAGER','" & nNewIdOperatore.ToString & "#->#" & cNewPasswordACT.Trim.Replace("'", "''") & "')"
                     Connection.ExecuteNonQuery(cSQLCommand, False)
+                    Connection.ExecuteNonQuery("commit", False)
                 Else
                     cSQLCommand = "delete from parametri_cassa where property_name = 'PRELIEVO_CASH_MANAGER'"
                     Connection.ExecuteNonQuery(cSQLCommand, False)
@@ -234,7 +237,7 @@ Public Class frmPasswordPrelievo
             End If
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
@@ -322,7 +325,12 @@ Public Class frmPasswordPrelievo
                 bRet = (MsgBox("Eliminare il diritto di prelievo ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes)
 
                 If bRet = True Then
-                    SetOperatorePrelievo(0, "")
+                    Try
+                        SetOperatorePrelievo(0, "")
+                    Catch ex As Exception
+                        MsgBox(ex.Message, MsgBoxStyle.Critical)
+                        Exit Sub
+                    End Try
                     Me.DialogResult = Windows.Forms.DialogResult.OK
                     Me.Close()
                     Me.Dispose()
