@@ -74,7 +74,7 @@ Public Class frmScegliGruppo
             IR.Close()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 End Class
