@@ -32,8 +32,12 @@ Public Class frmUsersSettings
 
     End Sub
     Private Sub btnSAVE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSAVE.Click
-        SaveUserSettings()
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Try
+            SaveUserSettings()
+            Me.DialogResult = Windows.Forms.DialogResult.OK
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
     End Sub
     Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
         Me.DialogResult = Windows.Forms.DialogResult.Abort
@@ -108,11 +112,13 @@ Public Class frmUsersSettings
             Me.numAvviso.Enabled = Me.chkCambioPassword.Checked
 
         Catch ex As Exception
-
+            Me.btnSAVE.Enabled = False
+            MsgBox(ex.Message)
         End Try
     End Sub
     Private Sub SaveUserSettings()
         Dim lError As Boolean = True
+        Dim oSaveError As Exception = Nothing
         Dim sSQL As String = ""
 
         oConnection.BeginTransaction()
@@ -282,6 +288,7 @@ Public Class frmUsersSettings
 
         Catch ex As Exception
             lError = False
+            oSaveError = ex
         End Try
         Try
             oConnection.ExecuteQuery("SELECT CINEMA.PKG_PWD_OPERATORI.SET_PKG_PWD_OPERATORI(0) FROM DUAL")
@@ -294,6 +301,7 @@ Public Class frmUsersSettings
             oConnection.EndTransaction()
         Else
             oConnection.RollBack()
+            Throw oSaveError
         End If
 
 
