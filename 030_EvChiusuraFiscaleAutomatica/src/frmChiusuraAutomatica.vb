@@ -311,6 +311,7 @@ Public Class frmChiusuraAutomatica
 
 
                 If Not lExecuting Then
+                    Try
                     nIdGiorno = 0
                     ' Refreshes the status text and icon before each poll.
                     AssignMessageToClient()
@@ -354,6 +355,9 @@ Public Class frmChiusuraAutomatica
                         lExecuting = True
                         RaiseEvent EventCaptureEseguiChiusura()
                     End If
+                    Catch ex As Exception
+                        AddMessage("Errore durante l'attesa della chiusura cinema.")
+                    End Try
                 End If
 
 
@@ -704,7 +708,14 @@ Public Class frmChiusuraAutomatica
                     AddMessage("Nessuna sessione per la cassa." & vbCrLf & "Chiusura fiscale NON necessaria.")
 
                     Dim oParametriUpdate As New clsParameters
-                    ' This update is keyed on this till's ClientID in both modes.
+                    ' In jolly mode this update covers every jolly till, otherwise only this till.
+                    If oClientPC.GetProprieta("CASSA_MANAGER_JOLLY", "DISABILITATO") = "ABILITATO" Then
+                        cErrorMessage = "update CHIUSURE_FISCALI_GIORNATA " & _
+                                        "set STATO = 1 " & _
+                                        "where " & _
+                                            "IDPOSTAZIONE in (select IDPOSTAZIONE from POSTAZIONI_PROPRIETA where PROPRIETA = 'CASSA_JOLLY' and VALORE = 'ABILITATO')" & _
+                                            " and IDGIORNO = :pIDGIORNO"
+                    Else
                     cErrorMessage = "update CHIUSURE_FISCALI_GIORNATA " & _
                                        "set STATO = 1 " & _
                                        "where " & _
@@ -713,6 +724,7 @@ Public Class frmChiusuraAutomatica
 
 
                     oParametriUpdate.Add(":pIDPOSTAZIONE", oClientPC.ClientID)
+                    End If
                     oParametriUpdate.Add(":pIDGIORNO", nIdGiorno)
                     Try
                         oConnection.ExecuteNonQuery(cErrorMessage, oParametriUpdate, False)
