@@ -74,7 +74,11 @@ Public Class CRecordSet
     ''' ricordarsi di passare un valore >= 0 e al piu uguale al numero dei campi disponibili</param>
     ''' <returns>Un IFieldParameter che conterra o rappresentera il valore richiesto del </returns>
     Function Fields(ByVal FieldNumber As Integer) As IFieldParameter Implements IRecordSet.Fields
-        Return (CType(Tables(0).Rows(CInt(RecordPointer))(FieldNumber), IFieldParameter))
+        Dim oCell As Object = Tables(0).Rows(CInt(RecordPointer))(FieldNumber)
+        If TypeOf oCell Is IFieldParameter Then Return CType(oCell, IFieldParameter)
+        Dim resultPar As New CFieldParameter()
+        resultPar.Value = oCell
+        Return resultPar
     End Function
 
 
@@ -140,6 +144,7 @@ Public Class CRecordSet
         ' The rows are emptied before disposing, so a held reference finds no rows.
         Clear()
         Dispose()
+        Return True
     End Function
 End Class
 
@@ -152,11 +157,11 @@ Public Class CFieldParameter
 
     Overridable Property Value() As Object Implements IFieldParameter.Value
         Get
-            Return (oParameter.Value)
+            Return (oParameter)
 
         End Get
         Set(ByVal Value As Object)
-            oParameter.Value = Value
+            oParameter = Value
         End Set
     End Property
 
@@ -165,7 +170,7 @@ Public Class CFieldParameter
     ''' </summary>
     Overridable Property IsNull() As Boolean Implements IFieldParameter.IsNull
         Get
-            Return (oParameter.Value Is DBNull.Value)
+            Return (oParameter Is DBNull.Value)
         End Get
         Set(ByVal Value As Boolean)
 
