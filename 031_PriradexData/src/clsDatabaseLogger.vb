@@ -9,7 +9,7 @@ Public Class clsDatabaseLoggerWriter
 
     Dim cFileName As String = "c:\DatabaseLogger.txt"
 
-    Public Queue As New Queue
+    Public Queue As Queue = System.Collections.Queue.Synchronized(New System.Collections.Queue)
 
     Private WithEvents TimerWriter As Timers.Timer = Nothing
 
