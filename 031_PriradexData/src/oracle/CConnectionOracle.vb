@@ -11,7 +11,8 @@ Namespace oracle
         Implements IConnection
         Private oConnection As OracleConnection
         ''' <summary>
-        ''' Set by BeginTransaction and cleared by EndTransaction and RollBack. Every command
+        ''' Set by BeginTransaction and cleared by EndTransaction, RollBack and any execute that
+        ''' commits it. Every command
         ''' created here passes it along, including a Nothing value.
         ''' </summary>
         Private oTransaction As OracleTransaction
@@ -177,6 +178,8 @@ Namespace oracle
                     recordsAffected = oCommand.ExecuteNonQuery
                     If Not Me.oTransaction Is Nothing Then
                         oTransaction.Commit()
+                        oTransaction.Dispose()
+                        oTransaction = Nothing
                     End If
                     oCommand.Dispose()
                 End If
@@ -220,6 +223,8 @@ Namespace oracle
                     recordsAffected = oCommand.ExecuteNonQuery
                     If Not Me.oTransaction Is Nothing Then
                         oTransaction.Commit()
+                        oTransaction.Dispose()
+                        oTransaction = Nothing
                     End If
                     oCommand.Dispose()
                 End If
@@ -265,9 +270,11 @@ Namespace oracle
                     If Me.oTransaction Is Nothing Then
                         bResult = Me.Commit
                     Else
-                        ' The transaction is committed but oTransaction is not cleared here, so
-                        ' the field still refers to it afterwards.
+                        ' The transaction is committed and oTransaction is cleared here, so a
+                        ' new transaction can be started afterwards.
                         oTransaction.Commit()
+                        oTransaction.Dispose()
+                        oTransaction = Nothing
                         bResult = True
                     End If
                     oCommand.Dispose()
@@ -314,6 +321,8 @@ Namespace oracle
                         bResult = Me.Commit
                     Else
                         oTransaction.Commit()
+                        oTransaction.Dispose()
+                        oTransaction = Nothing
                         bResult = True
                     End If
                     oCommand.Dispose()
@@ -363,6 +372,8 @@ Namespace oracle
                         bResult = Me.Commit
                     Else
                         oTransaction.Commit()
+                        oTransaction.Dispose()
+                        oTransaction = Nothing
                         bResult = True
                     End If
                     oCommand.Dispose()
@@ -412,6 +423,8 @@ Namespace oracle
                         bResult = Me.Commit
                     Else
                         oTransaction.Commit()
+                        oTransaction.Dispose()
+                        oTransaction = Nothing
                         bResult = True
                     End If
                     oCommand.Dispose()
@@ -449,6 +462,8 @@ Namespace oracle
                     recordsAffected = oCommand.ExecuteNonQuery
                     If Not Me.oTransaction Is Nothing Then
                         oTransaction.Commit()
+                        oTransaction.Dispose()
+                        oTransaction = Nothing
                     End If
                     oCommand.Dispose()
                 End If
@@ -491,6 +506,8 @@ Namespace oracle
                     Me.GetParameters(oCommand, Parameters)
                     If Not Me.oTransaction Is Nothing Then
                         oTransaction.Commit()
+                        oTransaction.Dispose()
+                        oTransaction = Nothing
                     End If
                     oCommand.Dispose()
                 End If
@@ -641,9 +658,9 @@ Namespace oracle
                     If LogAllRequests Then
                         clsDatabaseLogger.WriteRequest(Me, "BeginTransaction()")
                     End If
-                    ' The Boolean result is never assigned, so callers get False even on success.
-                    ' Failure is signalled only by an exception.
+                    ' Returns True on success. Failure is signalled only by an exception.
                     Me.oTransaction = Me.oConnection.BeginTransaction()
+                    BeginTransaction = True
                 Catch ex As Exception
                     Throw New Exception(ex.Message, ex)
                 End Try
@@ -665,6 +682,7 @@ Namespace oracle
                     Me.oTransaction.Commit()
                     Me.oTransaction.Dispose()
                     Me.oTransaction = Nothing
+                    EndTransaction = True
                 Catch ex As Exception
                     Throw New Exception(ex.Message, ex)
                 End Try
@@ -710,6 +728,7 @@ Namespace oracle
                     Me.oTransaction.Rollback()
                     Me.oTransaction.Dispose()
                     Me.oTransaction = Nothing
+                    RollBack = True
                 Catch ex As Exception
                     Throw New Exception(ex.Message, ex)
                 End Try
@@ -764,8 +783,8 @@ Namespace oracle
 
         ''' <summary>
         ''' Writes the whole MemoryStream into one BLOB column of the row matched by cWhere. Every
-        ''' failure is swallowed by the outer handler, and the Boolean result is never assigned, so
-        ''' it is False on success and on failure alike.
+        ''' failure is swallowed by the outer handler and the result is then False; it is True
+        ''' only when the write has been committed.
         ''' </summary>
         <System.Diagnostics.DebuggerStepThrough()>
         Public Function SaveStream(ByVal cTable As String, ByVal cFieldBlob As String, ByVal cWhere As String, ByVal oStream As MemoryStream) As Boolean Implements IConnection.SaveStream
@@ -773,7 +792,7 @@ Namespace oracle
             Dim cQuery As String
             Dim oCommand As OracleCommand
             Dim oLob As OracleLob
-            Dim oDataReader As OracleDataReader
+            Dim oDataReader As OracleDataReader = Nothing
 
 
             Try
@@ -832,10 +851,16 @@ Namespace oracle
                     oLob.Write(oStream.ToArray, 0, CInt(oStream.Length))
                     ' Commit the transaction
                     oCommand.Transaction.Commit()
+                    SaveStream = True
                 Catch ex As Exception
                     ' A failing rollback is caught by the outer handler, so SaveStream still
                     ' returns without an exception.
                     oCommand.Transaction.Rollback()
+                Finally
+                    If oDataReader IsNot Nothing Then
+                        oDataReader.Dispose()
+                    End If
+                    oCommand.Dispose()
                 End Try
 
             Catch ex As Exception
@@ -847,6 +872,11 @@ Namespace oracle
 
 
         Public Sub Dispose() Implements IConnection.Dispose
+            If Me.oTransaction IsNot Nothing Then
+                Me.oTransaction.Dispose()
+                Me.oTransaction = Nothing
+            End If
+            Me.oConnection.Dispose()
         End Sub
 
         ''' <summary>
