@@ -26,7 +26,7 @@ Public Class IconExtractor
 
 #Region "Imports"
 
-    Public Declare Function ExtractIconEx Lib "shell32.dll" Alias "ExtractIconExA" (ByVal lpszFile As String, ByVal nIconIndex As Integer, ByRef phiconLarge As Integer, ByRef phiconSmall As Integer, ByVal nIcons As Long) As Integer
+    Public Declare Function ExtractIconEx Lib "shell32.dll" Alias "ExtractIconExA" (ByVal lpszFile As String, ByVal nIconIndex As Integer, ByRef phiconLarge As Integer, ByRef phiconSmall As Integer, ByVal nIcons As Integer) As Integer
 
     Public Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As Integer) As Integer
 
@@ -174,10 +174,13 @@ Public Class IconExtractor
 
 
         If frmTemp.ShowDialog = Windows.Forms.DialogResult.OK Then
-            ret = frmTemp.Icon
+            ret = CType(frmTemp.Icon.Clone, Icon)
             frmTemp.Close()
-            frmTemp.Dispose()
         End If
+        frmTemp.Dispose()
+        For Each ico In srrIcons
+            DestroyIcon(ico.Handle.ToInt32)
+        Next
 
         Return ret
 
@@ -219,6 +222,7 @@ Public Class IconExtractor
                 Application.DoEvents()
 
                 frmParent.Icon.Save(ms)
+                frmParent.Icon = appIcon
                 ' ReDim takes an upper bound, so b is one byte longer than the stream and ends in
                 ' a zero. Files on disk carry the same extra byte, so keys loaded by
                 ' LoadCurrentIcons compare equal to fresh ones.
@@ -244,6 +248,9 @@ Public Class IconExtractor
                         ' here, so it is never written, even with duplicate checking off.
                         ' CreateNew also throws if the file exists.
                         ar.Add(Convert.ToBase64String(b), intIconNumber)
+                        Do While File.Exists(destinationFolder & intIconNumber & ".ico")
+                            intIconNumber += 1
+                        Loop
 
                         Dim fs As New IO.FileStream(destinationFolder & intIconNumber & ".ico", FileMode.CreateNew)
                         fs.Write(b, 0, b.Length)
