@@ -14,6 +14,7 @@ Public Class clsRunner
     Private lRestartWhenProcessDown As Boolean = False
 
     Private oProcess As System.Diagnostics.Process
+    Private ReadOnly oProcessLock As New Object
     Private oTimer As Timers.Timer
 
     Private oIcon As System.Drawing.Icon
@@ -145,6 +146,7 @@ Public Class clsRunner
                         ' of starting a new one.
                         If oProc.ProcessName.ToUpper.Trim = cName.ToUpper.Trim Or oProc.ProcessName.ToUpper.Trim = cCmd.ToUpper.Trim Then
                             oProcess = oProc
+                            oProcess.EnableRaisingEvents = True
                             Exit For
                         End If
                     Next
@@ -183,8 +185,15 @@ Public Class clsRunner
 
             Catch ex As Exception
 
-                ' Failures inside the start are swallowed here and only return False. Only errors
-                ' escaping this block show a message box.
+                ' Failures inside the start are reported through ProcessMessage and return False,
+                ' and the check timer keeps running. Only errors escaping this block show a message box.
+                RaiseEvent ProcessMessage(cName, ex.Message)
+                If Not oProcess Is Nothing Then oProcess.Dispose()
+                oProcess = Nothing
+                oTimer = New Timers.Timer(1000)
+                AddHandler oTimer.Elapsed, AddressOf CaptureProcessTimer
+                oTimer.Start()
+
                 lRet = False
 
             End Try
@@ -273,6 +282,7 @@ Public Class clsRunner
 
     Private Sub BackgroundWorkerEvoTask_RunWorkCompleted(ByVal sender As Object, ByVal e As ComponentModel.RunWorkerCompletedEventArgs)
         Dim oBackground As ComponentModel.BackgroundWorker = CType(sender, ComponentModel.BackgroundWorker)
+        If Not e.Error Is Nothing Then RaiseEvent ProcessMessage(cName, e.Error.Message)
         oBackground.Dispose()
     End Sub
 
@@ -286,6 +296,7 @@ Public Class clsRunner
                 Exit Function
             End If
 
+            SyncLock oProcessLock
             If oProcess Is Nothing Then
                 Run()
             ElseIf Not oProcess Is Nothing AndAlso oProcess.HasExited AndAlso RestartWhenProcessDown Then
@@ -304,8 +315,11 @@ Public Class clsRunner
             Else
                 ' Se il processo non è stato killato fa niente, lascia in esecuzione
             End If
+            End SyncLock
 
         Catch ex As Exception
+
+            RaiseEvent ProcessMessage(cName, ex.Message)
 
         End Try
 
@@ -342,6 +356,10 @@ Public Class clsRunner
         ' The event is raised before Close, so handlers still get the process object.
         RaiseEvent ProcessExited(Me.Process)
 
+        SyncLock oProcessLock
+
+        If oProcess Is Nothing OrElse oProcess IsNot sender Then Exit Sub
+
         oProcess.Close()
 
         ' The object is dropped only when restart is on, so the next tick's CheckRunning calls
@@ -355,6 +373,8 @@ Public Class clsRunner
             oProcess = Nothing
 
         End If
+
+        End SyncLock
 
     End Sub
 
