@@ -198,6 +198,8 @@ Public Class frmPriradexRunning
         Dim oRunner As clsRunner
         Me.TimerWaitToStart.Stop()
         Me.TimerWaitToStart.Enabled = False
+        Me.TimerPianifica.Stop()
+        Me.TimerPianifica.Enabled = False
 
         'Richiede di mettere in pausa tutti i processi attivi
         For Each oRunner In Me.Runners
@@ -265,7 +267,7 @@ Public Class frmPriradexRunning
             Dim MyRunnerItems() As String
             Dim oRunner As clsRunner
             For Each MyRunnerLine As String In MyRunnerLines
-                If MyRunnerLine.Trim <> "" And MyRunnerLine.Contains("|") Then
+                If MyRunnerLine.Trim <> "" And MyRunnerLine.Contains("|") And Not MyRunnerLine.StartsWith("TNS:") Then
                     MyRunnerItems = MyRunnerLine.Split("|")
                     ' Only the exact text ABILITATO turns on restart when the process goes down. A
                     ' line with fewer than three fields fails here.
@@ -302,7 +304,9 @@ Public Class frmPriradexRunning
                             End If
                         Next
                         If Not lFound Then
-                            Me.ListViewTNS.Items.Add(New clsItemTns(MyUser))
+                            ' SaveRunners writes "TNS:name|user|password", so the three fields read
+                            ' above are, in order, the name, the user and the password.
+                            Me.ListViewTNS.Items.Add(New clsItemTns(MyUser, MyPassWord, MyTnsName))
                             For Each oItemTns As clsItemTns In Me.ListViewTNS.Items
                                 If oItemTns.Text.ToUpper.Trim = MyUser Then
                                     oItemTns.Checked = True
