@@ -73,7 +73,7 @@ Public Class frmRunnerMain
                             Dim osc As New Priradex.Data.oracle.CConnectionOracle
                             Dim cTmp As String = r.Trim.ToUpper.Substring(r.Trim.ToUpper.LastIndexOf(":") + 1)
 
-                            If (cTmp.Contains("|")) Then
+                            If (cTmp.Split("|"c).Length >= 3 AndAlso Not oOtherConnections.ContainsKey(cTmp.Split("|"c)(0))) Then
 
                                 Dim oSource As String = cTmp.Split("|"c)(0)
                                 Dim oUser As String = cTmp.Split("|"c)(1)
@@ -128,7 +128,6 @@ Public Class frmRunnerMain
                 If (Not ConnessioneTEX Is Nothing) Then
                     ConnessioniAperte = True
                     If (ConnessioneTEX.State = ConnectionState.Open) Then
-                        result = True
                     Else
                         result = result And ConnessioneTEX.Open()
                         result = result And (ConnessioneTEX.State = ConnectionState.Open)
@@ -145,7 +144,6 @@ Public Class frmRunnerMain
                 If (Not ConnessioneWTIC Is Nothing) Then
                     ConnessioniAperte = True
                     If (ConnessioneWTIC.State = ConnectionState.Open) Then
-                        result = True
                     Else
                         result = result And ConnessioneWTIC.Open()
                         result = result And (ConnessioneWTIC.State = ConnectionState.Open)
@@ -163,7 +161,6 @@ Public Class frmRunnerMain
                 If (Not ConnessioneCONCESSION Is Nothing) Then
                     ConnessioniAperte = True
                     If (ConnessioneCONCESSION.State = ConnectionState.Open) Then
-                        result = True
                     Else
                         result = result And ConnessioneCONCESSION.Open()
                         result = result And (ConnessioneCONCESSION.State = ConnectionState.Open)
@@ -201,11 +198,10 @@ Public Class frmRunnerMain
                             ConnessioniAperte = True
                             conn = Entry.Value
                             If (conn.State = ConnectionState.Open) Then
-                                result = True
 
                             Else
                                 conn.Open()
-                                result = (conn.State = ConnectionState.Open)
+                                result = result And (conn.State = ConnectionState.Open)
                             End If
                         Catch ex As Exception
                             result = False
