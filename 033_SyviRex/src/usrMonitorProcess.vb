@@ -99,11 +99,9 @@ Public Class usrMonitorProcess
             'Crea il singolo riga messaggi
             Dim oSingleRowMessages As New clsSingleRowMessages(Name, "custom_message", Text)
 
-            ' The key joins the current count with the current date and time, so it repeats only
-            ' if the count and the second are both unchanged. If Add throws on a repeated key, the
-            ' empty Catch drops that message without any sign.
-            Dim iKey As String = "custom_message" & Me.oMessages.Count.ToString & Now.ToLongDateString & Now.ToLongTimeString
-            Me.oMessages.Add(oSingleRowMessages, "custom_message" & Me.oMessages.Count.ToString & Now.ToLongDateString & Now.ToLongTimeString)
+            ' The key joins the category with a new Guid, so each message gets its own key.
+            Dim iKey As String = "custom_message" & Guid.NewGuid().ToString
+            Me.oMessages.Add(oSingleRowMessages, iKey)
             '-----------------------------------------        
             'Aggiorna messaggio
             Me.RefreshValues()
@@ -194,8 +192,8 @@ Public Class usrMonitorProcess
                         oRowMessage.StartTime = Me.oRunner.EvoTaskBase.StartTime
                         Me.oMessages.Add(oRowMessage, "start")
                     Else
-                        Dim oRowMessage As New clsSingleRowMessages(Me.oRunner.Name, "stop", Me.oRunner.EvoTaskBase.StartTime)
-                        oRowMessage.StartTime = Me.oRunner.EvoTaskBase.StartTime
+                        Dim oRowMessage As New clsSingleRowMessages(Me.oRunner.Name, "stop", Me.oRunner.EvoTaskBase.StopTime)
+                        oRowMessage.StartTime = Me.oRunner.EvoTaskBase.StopTime
                         Me.oMessages.Add(oRowMessage, "stop")
                     End If
 
@@ -274,15 +272,14 @@ Public Class usrMonitorProcess
                 iMinutes = 0
                 iHours = 0
                 Me.lblStartTime.Text = "Avviato " & iStartTime.ToLongDateString & " " & iStartTime.ToLongTimeString
-                ' Only elapsed times strictly above 3600 seconds become hours, and only those
-                ' strictly above 60 become minutes. For example, 3725 s gives 1 hour and 125 s,
-                ' which gives 2 minutes and 5 s. Exactly 3600 s shows as 60 minutes, and exactly
-                ' 60 s shows as 60 seconds.
-                Do While iSeconds > 3600
+                ' Elapsed times of 3600 seconds or more become hours, and those of 60 or more
+                ' become minutes. For example, 3725 s gives 1 hour and 125 s, which gives 2
+                ' minutes and 5 s.
+                Do While iSeconds >= 3600
                     iHours = Int(iSeconds / 3600)
                     iSeconds = iSeconds - (iHours * 3600)
                 Loop
-                Do While iSeconds > 60
+                Do While iSeconds >= 60
                     iMinutes = Int(iSeconds / 60)
                     iSeconds = iSeconds - (iMinutes * 60)
                 Loop
