@@ -49,7 +49,7 @@ Public Class frmLayoutTagliValuta
             End While
             oRecordSet.Close()
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
         lAssign = False
     End Sub
@@ -67,7 +67,13 @@ Public Class frmLayoutTagliValuta
                 RemoveHandler obj.MouseUp, AddressOf CaptureMouseUpTaglio
                 RemoveHandler obj.MouseLeave, AddressOf CaptureMouseLeaveTaglio
             Next
+            Dim aTagli(pnlLayout.Controls.Count - 1) As PictureBox
+            pnlLayout.Controls.CopyTo(aTagli, 0)
             pnlLayout.Controls.Clear()
+            For Each obj As PictureBox In aTagli
+                If obj.Image IsNot Nothing Then obj.Image.Dispose()
+                obj.Dispose()
+            Next
         End If
     End Sub
 
@@ -256,7 +262,7 @@ Public Class frmLayoutTagliValuta
                                 End If
                             End If
                             If Not DeltaHeight = 0 Then
-                                If Math.Abs(pct.Height - (Math.Ceiling(NH / TrackBarGrid.Value) * TrackBarGrid.Value)) < Math.Abs(pct.Height - (Math.Floor(NH / TrackBarGrid.Value) * TrackBarGrid.Value)) Then
+                                If Math.Abs(NH - (Math.Ceiling(NH / TrackBarGrid.Value) * TrackBarGrid.Value)) < Math.Abs(NH - (Math.Floor(NH / TrackBarGrid.Value) * TrackBarGrid.Value)) Then
                                     NH = Math.Ceiling(NH / TrackBarGrid.Value) * TrackBarGrid.Value
                                 Else
                                     NH = Math.Floor(NH / TrackBarGrid.Value) * TrackBarGrid.Value
@@ -399,7 +405,8 @@ Public Class frmLayoutTagliValuta
             Next
 
         Catch ex As Exception
-
+            lRet = False
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
         Return lRet
     End Function
