@@ -203,10 +203,9 @@ Public Class frmEditCodiciFunzioniExternal
                 dgvDll.Rows.Add(oRow)
                 rsFunzioni.MoveNext()
             Loop
-            ' An error partway through leaves only the rows loaded so far, with no message.
             rsFunzioni.Close()
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
 
     End Sub
@@ -226,7 +225,11 @@ Public Class frmEditCodiciFunzioniExternal
                 ' non-empty path.
                 Dim arrTmp() As String = CType(e.Data.GetData(DataFormats.FileDrop), String())
                 For Each cTemp As String In arrTmp
-                    AddDll(cTemp)
+                    Try
+                        AddDll(cTemp)
+                    Catch ex As Exception
+                        ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+                    End Try
                 Next
             End If
         Catch ex As Exception
@@ -313,7 +316,7 @@ Public Class frmEditCodiciFunzioniExternal
                 End If
             End If
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
     ''' <summary>
