@@ -42,9 +42,11 @@ Public Class frmMenuRegia
         ' Settings and printers open over the menu, which stays visible but blocked.
         Dim ofrmImpostazioni As New frmImpostazioni(oConnection)
         ofrmImpostazioni.ShowDialog()
+        ofrmImpostazioni.Dispose()
     End Sub
     Private Sub btnStampanti_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStampanti.Click
         Dim ofrmstampanti As New frmStampanti(oConnection)
         ofrmstampanti.ShowDialog()
+        ofrmstampanti.Dispose()
     End Sub
 End Class
