@@ -128,4 +128,23 @@ Public Class FunctionsTests
             End Sub)
         Assert.Equal({"Eliminare la funzione ?"}, msgs.ToArray)
     End Sub
+
+    <Fact> Public Sub SeveralSelectedKeyboardFunctionsAreAllDeleted()
+        Dim oSeed = Db009.OpenChecked()
+        oSeed.ExecuteNonQuery("delete from FUNZIONI_EXTERNAL_DLL where CODICE in ('F017A', 'F017B')")
+        oSeed.ExecuteNonQuery("insert into FUNZIONI_EXTERNAL_DLL (CODICE, DESCRIZIONE, NOME_DLL, IDFUNZIONE) values ('F017A', 'FUNZIONE 017 A', 'a.dll', 9176)")
+        oSeed.ExecuteNonQuery("insert into FUNZIONI_EXTERNAL_DLL (CODICE, DESCRIZIONE, NOME_DLL, IDFUNZIONE) values ('F017B', 'FUNZIONE 017 B', 'b.dll', 9177)")
+        oSeed.Close()
+        Dim msgs = Screen(DialogResult.Yes, Function(c) New DralaVex.frmEditCodiciFunzioniExternal(c),
+            Sub(f, c)
+                Grid(f).ClearSelection()
+                For Each r In Grid(f).Rows.Cast(Of DataGridViewRow).Where(Function(x) {"F017A", "F017B"}.Contains(x.Cells("CODICE").Value.ToString))
+                    r.Selected = True
+                Next
+                Assert.Equal(2, Grid(f).SelectedRows.Count)
+                Ui017.Click(f, "btnDEL")
+                Assert.Equal(0, CInt(Db009.Scalar(c, "select count(*) from FUNZIONI_EXTERNAL_DLL where CODICE in ('F017A', 'F017B')")))
+            End Sub)
+        Assert.Equal({"Eliminare la funzione ?", "Eliminare la funzione ?"}, msgs.ToArray)
+    End Sub
 End Class
