@@ -75,4 +75,30 @@ Public Class CashLayoutTests
             End Sub)
         Assert.Empty(msgs)
     End Sub
+
+    <Fact> Public Sub APieceResizedOnTheGridSnapsToTheNearestStep()
+        Dim oSeed = Db009.OpenChecked()
+        For Each cSql In {"delete from LAYOUT_TAGLI_VALUTA where IDVALUTA = 'XTS'", "delete from IMMAGINI_VALUTA where IDVALUTA = 'XTS'",
+                          "delete from VALUTA where IDVALUTA = 'XTS'",
+                          "insert into VALUTA (IDVALUTA, DESCR, SIMBOLO, ARROTONDAMENTO, CAMBIO_FISSO) values ('XTS', 'PROVA', 'X', 2, 1)",
+                          "insert into IMMAGINI_VALUTA (IDVALUTA, VALORE, TIPO) values ('XTS', 5, 'B')"}
+            oSeed.ExecuteNonQuery(cSql)
+        Next
+        oSeed.Close()
+        Dim msgs = SettingsTests.Drive(Function(c) New DralaVex.frmLayoutTagliValuta(c),
+            Sub(f, c)
+                PickXts(f)
+                SettingsTests.Ctl(Of CheckBox)(f, "chkGrid").Checked = True
+                SettingsTests.Ctl(Of TrackBar)(f, "TrackBarGrid").Value = 10
+                Dim pct = Taglio(f, "5")
+                ' the 200x100 note grabbed on its bottom edge and pulled 17 down: 117 is nearest to 120 on a step of 10
+                Ui012.Invoke(f, "CaptureMouseMoveTaglio", pct, New MouseEventArgs(MouseButtons.Left, 0, 50, 95, 0))
+                Ui012.Invoke(f, "CaptureMouseMoveTaglio", pct, New MouseEventArgs(MouseButtons.Left, 0, 50, 112, 0))
+                Ui012.Invoke(f, "CaptureMouseUpTaglio", pct, New MouseEventArgs(MouseButtons.Left, 0, 50, 112, 0))
+                Assert.Equal(New Drawing.Size(200, 120), pct.Size)
+                c.ExecuteNonQuery("delete from IMMAGINI_VALUTA where IDVALUTA = 'XTS'")
+                c.ExecuteNonQuery("delete from VALUTA where IDVALUTA = 'XTS'")
+            End Sub)
+        Assert.Empty(msgs)
+    End Sub
 End Class
