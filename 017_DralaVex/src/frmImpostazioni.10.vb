@@ -423,7 +423,7 @@ Partial Public Class frmImpostazioni
             End If
 
         Catch ex As Exception
-
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Exclamation, System.Drawing.ContentAlignment.MiddleCenter)
         End Try
     End Sub
 
