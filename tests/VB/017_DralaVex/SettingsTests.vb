@@ -73,4 +73,19 @@ Public Class SettingsTests
             End Sub)
         Assert.Contains(msgs, Function(m) m.Contains("Inserire la Ragione sociale"))
     End Sub
+
+    <Fact> Public Sub OvernightSlotRefusesALaterSlotOfTheSameNight()
+        Drive(Function(c) New DralaVex.frmImpostazioni(c),
+            Sub(f, c)
+                Dim lst = Ctl(Of ListView)(f, "lstFasceOrarieOrdini")
+                lst.Items.Clear()
+                For Each cOra In {"22:00-02:00", "23:00-23:30"}
+                    Ctl(Of Button)(f, "btnTurnoAdd").PerformClick()
+                    Ctl(Of DateTimePicker)(f, "dtInizioTurno").Value = Date.Parse("2000-01-01 " & cOra.Split("-"c)(0))
+                    Ctl(Of DateTimePicker)(f, "dtFineTurno").Value = Date.Parse("2000-01-01 " & cOra.Split("-"c)(1))
+                    Ctl(Of Button)(f, "btnTurnoOK").PerformClick()
+                Next
+                Assert.Equal({"22.00 02.00"}, lst.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text & " " & i.SubItems(3).Text).ToArray)
+            End Sub)
+    End Sub
 End Class
