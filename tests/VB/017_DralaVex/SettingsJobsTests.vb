@@ -226,4 +226,24 @@ Public Class SettingsJobsTests
             End Sub, h)
         Assert.Empty(msgs)
     End Sub
+
+    <Fact> Public Sub TillBandEditedWithoutCoverChargeChoice()
+        Dim msgs = Settings(DialogResult.OK,
+            Sub(f, c)
+                Dim lstBox = Ctl(Of ListView)(f, "lstTipoListinoBox")
+                lstBox.Items.Clear()
+                Ctl(Of Button)(f, "btnNewTipListinoBox").PerformClick()
+                Ctl(Of DateTimePicker)(f, "dInizio").Value = #1/1/2000 8:00:00 AM#
+                Ctl(Of DateTimePicker)(f, "dFine").Value = #1/1/2000 12:00:00 PM#
+                Ctl(Of Button)(f, "btnOKEditTipoListino").PerformClick()
+                lstBox.Items(0).Selected = True
+                Ui012.Invoke(lstBox, "OnClick", EventArgs.Empty)
+                Ctl(Of Button)(f, "btnUpdTipListinoBox").PerformClick()
+                Ctl(Of ComboBox)(f, "cmbCoperto").SelectedItem = Nothing
+                Ctl(Of DateTimePicker)(f, "dFine").Value = #1/1/2000 1:00:00 PM#
+                Ctl(Of Button)(f, "btnOKEditTipoListino").PerformClick()
+                Assert.Equal("08.00 13.00", lstBox.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text).Single)
+            End Sub)
+        Assert.Empty(msgs)
+    End Sub
 End Class
