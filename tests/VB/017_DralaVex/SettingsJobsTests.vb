@@ -246,4 +246,21 @@ Public Class SettingsJobsTests
             End Sub)
         Assert.Empty(msgs)
     End Sub
+
+    <Fact> Public Sub SettingsSavedWithBothVariantBoxesUnchecked()
+        Try
+            Dim msgs = Settings(DialogResult.OK,
+                Sub(f, c)
+                    Ctl(Of CheckBox)(f, "chkVariantiPAGA").Checked = False
+                    Ctl(Of CheckBox)(f, "chkVARIANTI_GRATIS").Checked = False
+                    SaveWithCompany(f)
+                    Assert.Equal("GRATIS", Db009.Scalar(c, "select NVL(VALORE, 'GRATIS') from PROPRIETA_GENERALI where PROPRIETA = 'VARIANTI_A_PAGAMENTO'"))
+                End Sub)
+            Assert.Empty(msgs)
+        Finally
+            Dim oConn = Db009.OpenChecked()
+            oConn.ExecuteNonQuery("delete from PROPRIETA_GENERALI where PROPRIETA = 'VARIANTI_A_PAGAMENTO'")
+            oConn.Close()
+        End Try
+    End Sub
 End Class
