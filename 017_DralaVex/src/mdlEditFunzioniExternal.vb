@@ -32,13 +32,15 @@ Public Module mdlEditFunzioniExternal
             End Try
             Exit Sub
         ElseIf ResultMenu = "GENERICHE" Then
+            Dim oFrm As frmEditCodiciFunzioniGeneriche = Nothing
             Try
-                Dim oFrm As New frmEditCodiciFunzioniGeneriche(Connection)
+                oFrm = New frmEditCodiciFunzioniGeneriche(Connection)
                 oFrm.ShowDialog()
                 oFrm.Close()
-                oFrm.Dispose()
             Catch ex As Exception
-
+                BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+            Finally
+                If oFrm IsNot Nothing Then oFrm.Dispose()
             End Try
             Exit Sub
         End If
