@@ -58,4 +58,34 @@ Public Class WorkstationsTests
             End Sub)
         Assert.Equal({"Inserire la descrizione della cassa", "Selezionare una stampante per gli Scontrini fiscali."}, msgs.ToArray)
     End Sub
+
+    ''' <summary>A till with no zone whose stored payment list is '97311': picking it loads its settings, and of the methods
+    ''' 9731 and 97311 only 97311 is ticked (Mend frmPostazioni.6.vb).</summary>
+    <Fact> Public Sub TillWithoutZoneLoadsOnlyItsPaymentMethods()
+        Dim oSeed = Db009.OpenChecked()
+        Dim aClean = {"delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = 9732", "delete from POSTAZIONI where IDPOSTAZIONE = 9732",
+                      "delete from MOD_PAG where IDMOD_PAG in (9731, 97311)"}
+        For Each cSql In aClean.Concat({"insert into POSTAZIONI (IDPOSTAZIONE, DESCR, STRINGID, TIPO, IDZONA) values (9732, 'CASSA 017 SENZA ZONA', 'PC017Z', 1, NULL)",
+                          "insert into POSTAZIONI_PROPRIETA (IDPOSTAZIONE, PROPRIETA, VALORE) values (9732, 'LOGIN_OPERATORE', 'ABILITATO')",
+                          "insert into POSTAZIONI_PROPRIETA (IDPOSTAZIONE, PROPRIETA, VALORE) values (9732, 'MODALITA_PAGAMENTO_PREVISTE', '97311')",
+                          "insert into MOD_PAG (IDMOD_PAG, DESCR, TIPO, PERCENTUALE, IDSTATO) values (9731, 'PAGAMENTO 017 A', 'C', 0, 0)",
+                          "insert into MOD_PAG (IDMOD_PAG, DESCR, TIPO, PERCENTUALE, IDSTATO) values (97311, 'PAGAMENTO 017 B', 'V', 0, 0)"})
+            oSeed.ExecuteNonQuery(cSql)
+        Next
+        oSeed.Close()
+        Dim msgs = SettingsTests.Drive(Function(c) New DralaVex.frmPostazioni(c),
+            Sub(f, c)
+                Dim cmbCasse = SettingsTests.Ctl(Of ComboBox)(f, "cmbCASSE")
+                cmbCasse.SelectedItem = cmbCasse.Items.Cast(Of ClassiInterfaccia.ClientPC).First(Function(p) p.ClientID = 9732)
+                Assert.True(SettingsTests.Ctl(Of CheckBox)(f, "chkLOGIN").Checked)
+                Assert.True(SettingsTests.Ctl(Of TextBox)(f, "txtDESCR").Enabled)
+                Dim lst = SettingsTests.Ctl(Of CheckedListBox)(f, "CheckedListBoxModPag")
+                Dim aTicked = lst.CheckedItems.Cast(Of Object).Select(Function(i) i.ToString).Where(Function(d) d.StartsWith("PAGAMENTO 017")).ToArray
+                Assert.Equal({"PAGAMENTO 017 B"}, aTicked)
+                For Each cSql In aClean
+                    c.ExecuteNonQuery(cSql)
+                Next
+            End Sub)
+        Assert.Empty(msgs)
+    End Sub
 End Class
