@@ -64,4 +64,43 @@ Public Class PrintersAndBranchesTests
             End Sub)
         Assert.Empty(msgs)
     End Sub
+
+    ''' <summary>A printer picked, the pick cleared by a click on empty list space, then Copy: the copy targets chosen there are
+    ''' saved with the printer (Mend frmStampanti.vb).</summary>
+    <Fact> Public Sub CopyTargetsChosenAfterListSelectionCleared()
+        Dim oConn = Db009.OpenChecked()
+        Dim aClean = {"delete from STAMPANTI_COPY where IDPRINT in (9733, 9734)", "delete from STAMPANTI where IDPRINT in (9733, 9734)"}
+        For Each cSql In aClean.Concat({"insert into STAMPANTI (IDPRINT, NOME, TIPO, MODELLO, PARAMETRI) values (9733, 'COPIA 017 A', 'NR', 'CUSTOM KUBE RETE', 'IP=127.0.0.1:9100')",
+                          "insert into STAMPANTI (IDPRINT, NOME, TIPO, MODELLO, PARAMETRI) values (9734, 'COPIA 017 B', 'NR', 'CUSTOM KUBE RETE', 'IP=127.0.0.1:9101')"})
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Dim h As New Dictionary(Of String, Action(Of Form)) From {
+            {"frmMenuChecks", Sub(f)
+                                  Ui012.Find(Of ClassiInterfaccia.clsBoxCheckBox)(f, Function(x) "9734".Equals(x.Tag.ToString)).Checked = True
+                                  Ui017.Click(f, "btnOK_c")
+                              End Sub}}
+        Try
+            Dim msgs = Ui017.Dialogs(DialogResult.OK, h,
+                Sub()
+                    Using f As New DralaVex.frmStampanti(oConn)
+                        f.Show()
+                        Application.DoEvents()
+                        Dim lst = SettingsTests.Ctl(Of ListView)(f, "lstPrint")
+                        Dim it = lst.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "COPIA 017 A")
+                        it.Selected = True
+                        it.Selected = False
+                        Ui017.Click(f, "btnCOPY")
+                        Ui017.Click(f, "btnSAVE")
+                        Assert.Equal(9734D, Db009.Scalar(oConn, "select IDPRINT_COPY from STAMPANTI_COPY where IDPRINT = 9733"))
+                        f.Close()
+                    End Using
+                End Sub)
+            Assert.Empty(msgs)
+            For Each cSql In aClean
+                oConn.ExecuteNonQuery(cSql)
+            Next
+        Finally
+            oConn.Close()
+        End Try
+    End Sub
 End Class
