@@ -158,8 +158,8 @@ Public Module mdlMainEvolution
                         clsCulturMessages.SetCulturCode(sCulturCode, oConnectionOracle)
 
                     Catch ex As Exception
-                        ' If the "it-IT" fallback also throws, the outer handler catches it and
-                        ' startup ends without a message.
+                        ' If the "it-IT" fallback also throws, the outer handler catches it,
+                        ' shows the error and startup ends.
                         sCulturCode = "it-IT"
                         clsCulturMessages.SetCulturCode(sCulturCode, oConnectionOracle)
                     End Try
@@ -366,7 +366,7 @@ Public Module mdlMainEvolution
             End Try
 
         Catch ex As Exception
-
+            BoxMsgBox.Message("Errore durante l'avvio:" & vbCrLf & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
 
     End Sub
