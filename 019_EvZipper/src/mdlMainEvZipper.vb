@@ -50,12 +50,12 @@ Public Module mdlMainEvZipper
                     ' Expected form is IDPOSTAZIONE=n;APP_NAME=name. With fewer than two parts, or
                     ' a non-numeric ID, parsing throws and the outer handler logs the error and
                     ' ends the run.
-                    Dim aParts As String() = cItem.Replace("INSERT_UPDATE:", "").Split(";")
+                    Dim aParts As String() = Strings.Replace(cItem, "INSERT_UPDATE:", "", 1, -1, CompareMethod.Text).Split(";")
                     nIdPostazioneUpdates = Long.Parse(aParts(0).Replace("IDPOSTAZIONE=", ""))
                     cAppNameUpdates = aParts(1).Replace("APP_NAME=", "")
 
                 ElseIf cItem.ToUpper.Trim.StartsWith("MAKE:") Then
-                    MakeFile = cItem.Replace("MAKE:", "")
+                    MakeFile = Strings.Replace(cItem, "MAKE:", "", 1, -1, CompareMethod.Text)
                 End If
             Next
 
@@ -87,27 +87,27 @@ Public Module mdlMainEvZipper
                     ElseIf cItem.ToUpper.Trim.StartsWith("ZIP:") Then
                         mdlTalteZo.ZipFile = Strings.Replace(cItem, "ZIP:", "", 1, -1, CompareMethod.Text)
                     ElseIf cItem.ToUpper.Trim.StartsWith("INSERT_UPDATE:") Then
-                        Dim aParts As String() = cItem.Replace("INSERT_UPDATE:", "").Split(";")
+                        Dim aParts As String() = Strings.Replace(cItem, "INSERT_UPDATE:", "", 1, -1, CompareMethod.Text).Split(";")
                         nIdPostazioneUpdates = Long.Parse(aParts(0).Replace("IDPOSTAZIONE=", ""))
                         cAppNameUpdates = aParts(1).Replace("APP_NAME=", "")
                     ElseIf cItem.ToUpper.Trim.StartsWith("USER_INSERT_UPDATE:") Then
                         Dim aParts As String = cItem.Replace("USER_INSERT_UPDATE:", "")
-                        cUserInsertUpdate = cItem.Replace("USER_INSERT_UPDATE:", "")
+                        cUserInsertUpdate = Strings.Replace(cItem, "USER_INSERT_UPDATE:", "", 1, -1, CompareMethod.Text)
                     ElseIf cItem.ToUpper.Trim.StartsWith("PASSWORD_INSERT_UPDATE:") Then
                         Dim aParts As String = cItem.Replace("PASSWORD_INSERT_UPDATE:", "")
-                        cPasswordInsertUpdate = cItem.Replace("PASSWORD_INSERT_UPDATE:", "")
+                        cPasswordInsertUpdate = Strings.Replace(cItem, "PASSWORD_INSERT_UPDATE:", "", 1, -1, CompareMethod.Text)
                     ElseIf cItem.ToUpper.Trim.StartsWith("DATASOURCE_INSERT_UPDATE:") Then
                         Dim aParts As String = cItem.Replace("DATASOURCE_INSERT_UPDATE:", "")
-                        cDataSourceInsertUpdate = cItem.Replace("DATASOURCE_INSERT_UPDATE:", "")
+                        cDataSourceInsertUpdate = Strings.Replace(cItem, "DATASOURCE_INSERT_UPDATE:", "", 1, -1, CompareMethod.Text)
                     ElseIf cItem.ToUpper.Trim.StartsWith("RUN:") Then
                         Dim aParts As String = cItem.Replace("RUN:", "")
-                        cRunAfterCopy = cItem.Replace("RUN:", "")
+                        cRunAfterCopy = Strings.Replace(cItem, "RUN:", "", 1, -1, CompareMethod.Text)
                     ElseIf cItem.ToUpper.Trim.StartsWith("RESTART:") Then
                         Dim aParts As String = cItem.Replace("RESTART:", "")
-                        cResturtAfterCopy = cItem.Replace("RESTART:", "")
+                        cResturtAfterCopy = Strings.Replace(cItem, "RESTART:", "", 1, -1, CompareMethod.Text)
                     ElseIf cItem.ToUpper.Trim.StartsWith("BEFORE_RESTART:") Then
                         Dim aParts As String = cItem.Replace("BEFORE_RESTART:", "")
-                        oRunBeforeRestart.Add(cItem.Replace("BEFORE_RESTART:", ""), Nothing, Nothing, Nothing)
+                        oRunBeforeRestart.Add(Strings.Replace(cItem, "BEFORE_RESTART:", "", 1, -1, CompareMethod.Text), Nothing, Nothing, Nothing)
                     End If
                 Next
 
