@@ -391,7 +391,7 @@ Public Module mdlMainEvZipper
                     End If
 
                 Catch ex As Exception
-
+                    System.IO.File.AppendAllText("c:\evzipper.txt", ex.ToString & vbCrLf)
                 End Try
 
                 If oFrmEvZipper IsNot Nothing Then
