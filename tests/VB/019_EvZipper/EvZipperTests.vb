@@ -80,4 +80,20 @@ Public Class EvZipperTests
         Assert.False(File.Exists(Path.Combine(cDir, "evil.txt")))
         Assert.False(File.Exists(Path.Combine(cDir, "dest", "evil.txt")))
     End Sub
+
+    <Fact>
+    Public Sub AFileFilterInstallsItsFileAndLeavesTheOtherDestinationFiles()
+        Using z As New ZipOutputStream(File.Create(Path.Combine(cDir, "p.zip")))
+            For Each cName In {"a.txt", "b.txt"}
+                z.PutNextEntry(New ZipEntry(cName))
+                z.Write({65}, 0, 1)
+            Next
+        End Using
+        Directory.CreateDirectory(Path.Combine(cDir, "dest"))
+        File.WriteAllText(Path.Combine(cDir, "dest", "a.txt"), "old")
+        File.WriteAllText(Path.Combine(cDir, "dest", "b.txt"), "keep")
+        Run(Path.Combine(cDir, "stage"), "-e", "FILE:a.txt", "ZIP:" & cDir & "/p.zip", "DEST:" & cDir & "/dest")
+        Assert.Equal("A", File.ReadAllText(Path.Combine(cDir, "dest", "a.txt")))
+        Assert.Equal("keep", File.ReadAllText(Path.Combine(cDir, "dest", "b.txt")))
+    End Sub
 End Class
