@@ -618,4 +618,37 @@ Public Class EvolutionMainTests
         Assert.Equal(System.Data.ConnectionState.Open, oConn.State)
         Assert.True(CType(oConn.ExecuteQuery("select * from EV_WORKING_DETAIL where IDWORK = :pW and FINE is null", New clsParameters(":pW", clsEvWorking.IdWork)), IRecordSet).EOF)
     End Sub
+
+    ''' <summary>A message whose Italian text has more lines than its translation gets a row as tall as its longest text.</summary>
+    <Fact>
+    Public Sub TheTranslationGridRowFitsItsLongestText()
+        Dim cKey = "T015 " & Guid.NewGuid.ToString("N").Substring(0, 8) & vbCrLf & "riga 2" & vbCrLf & "riga 3"
+        Dim oPars As New clsParameters(":pK", cKey)
+        oPars.Add(":pE", "line 1" & vbCrLf & "line 2")
+        oConn.ExecuteNonQuery("insert into APP_MESSAGES (DESC_IT_IT, DESC_EN_US) values (:pK, :pE)", oPars)
+        Dim nRowHeight As Integer = 0
+        Dim nLineHeight As Integer = 0
+        Dim tmrRun As New Timer With {.Interval = 200}
+        AddHandler tmrRun.Tick, Sub()
+                                    Dim f = Application.OpenForms.OfType(Of frmTranslate).FirstOrDefault(Function(x) x.Visible)
+                                    If f Is Nothing Then Return
+                                    Ui012.Invoke(f, "OnActivated", EventArgs.Empty)
+                                    Dim dgv = Ui012.Find(Of DataGridView)(f, Function(x) x.Name = "dgvLingue")
+                                    Dim oRow = dgv.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) cKey.Equals(r.Cells(0).Value))
+                                    If Not dgv.Enabled OrElse oRow Is Nothing OrElse nRowHeight > 0 Then Return
+                                    nRowHeight = oRow.Height
+                                    nLineHeight = dgv.ColumnHeadersHeight
+                                    Ui012.Invoke(f, "btnChiudi_Click", f, EventArgs.Empty)
+                                End Sub
+        OpenMain()
+        Try
+            Choose("08_LINGUE")
+            tmrRun.Start()
+            Choose("99_TRANSLATE")
+            Assert.Equal(3 * nLineHeight, nRowHeight)
+        Finally
+            tmrRun.Stop()
+            oConn.ExecuteNonQuery("delete from APP_MESSAGES where DESC_IT_IT = :pK", New clsParameters(":pK", cKey))
+        End Try
+    End Sub
 End Class
