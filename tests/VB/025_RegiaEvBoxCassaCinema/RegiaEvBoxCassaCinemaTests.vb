@@ -80,4 +80,27 @@ Public Class RegiaEvBoxCassaCinemaTests
         Assert.Equal({"ABILITATO"}, Rows(oCin, "select PROPERTY_VALUE from PARAMETRI_CASSA where PROPERTY_NAME = 'EVOLUTION_GLASS_3D'"))
         Assert.Contains("UNO_SCONTRINO_PER_BIGLIETTO|DISABILITATO", Rows(oEvo, "select PROPERTY, VALUE from ARTICOLI_CINEMA_PARAMS"))
     End Sub
+
+    ''' <summary>The article editor opened from the screen and closed: the screen reloads what is stored, and each stored
+    ''' receipt code is listed and saved once.</summary>
+    <Fact>
+    Public Sub AfterTheArticleEditorEachStoredCodeIsListedAndSavedOnce()
+        Dim oCin = TestDb.Open("cinema")
+        For Each cSql In {"delete from EVO_CODE", "delete from PARAMETRI_CASSA where PROPERTY_NAME = 'EVOLUTION_GLASS_3D'",
+                          "insert into PARAMETRI_CASSA (PROPERTY_NAME, PROPERTY_VALUE) values ('EVOLUTION_GLASS_3D', 'ABILITATO')",
+                          "insert into EVO_CODE (IDARTICOLO, DESCR, ORDINE, FLAG3D, IDTIPOBIGL, CODICE_GRUPPO) values (927, 'T025 MENU', 1, 0, 0, 0)"}
+            oCin.ExecuteNonQuery(cSql)
+        Next
+        usrArticoliChecker.ResetListaArticoli()
+        usrArticoliChecker.ResetListaTipoBiglietto()
+
+        Dim oFrm As New frmRegiaEvBoxCassaCinema("cinema", "evolution")
+        oFrm.Show()
+        Db008.WhenShown(Of MelnoTia.frmMainArticoli)(Sub(f) f.Close())
+        Ui012.Invoke(oFrm, "btnEditArticoli_Click", Nothing, EventArgs.Empty)
+        Dim pnl = Db008.Ctl(Of Panel)(oFrm, "pnlItemNormal")
+        Assert.Equal({"927"}, pnl.Controls.Cast(Of usrArticoliChecker).Select(Function(c) c.Codice).ToArray)
+        Ui012.Invoke(oFrm, "btnOK_Click", Nothing, EventArgs.Empty)
+        Assert.Equal({"927|T025 MENU|1"}, Rows(oCin, "select IDARTICOLO, DESCR, ORDINE from EVO_CODE"))
+    End Sub
 End Class
