@@ -103,4 +103,25 @@ Public Class RegiaEvBoxCassaCinemaTests
         Ui012.Invoke(oFrm, "btnOK_Click", Nothing, EventArgs.Empty)
         Assert.Equal({"927|T025 MENU|1"}, Rows(oCin, "select IDARTICOLO, DESCR, ORDINE from EVO_CODE"))
     End Sub
+
+    ''' <summary>Till settings saved with the EvBox command box left empty: the commands stored for the tills stay.</summary>
+    <Fact>
+    Public Sub AnEmptyTillCommandBoxKeepsTheStoredCommands()
+        Dim oCin = TestDb.Open("cinema")
+        For Each cSql In {"delete from EVO_CODE", "delete from EVO_COMMAND", "delete from PARAMETRI_CASSA where PROPERTY_NAME = 'EVOLUTION_GLASS_3D'",
+                          "insert into PARAMETRI_CASSA (PROPERTY_NAME, PROPERTY_VALUE) values ('EVOLUTION_GLASS_3D', 'ABILITATO')",
+                          "insert into CASSE (IDCASSA) select 925 from DUAL where not exists (select 1 from CASSE where IDCASSA = 925)",
+                          "insert into EVO_COMMAND (IDCASSA, COMMAND) values (925, 7)"}
+            oCin.ExecuteNonQuery(cSql)
+        Next
+        usrArticoliChecker.ResetListaArticoli()
+        usrArticoliChecker.ResetListaTipoBiglietto()
+
+        Dim oFrm As New frmRegiaEvBoxCassaCinema("cinema", "evolution")
+        oFrm.Show()
+        Db008.Ctl(Of CheckBox)(oFrm, "chkSaveCasse").Checked = True
+        Db008.Ctl(Of TextBox)(oFrm, "TextBox5").Text = ""
+        Ui012.Invoke(oFrm, "btnOK_Click", Nothing, EventArgs.Empty)
+        Assert.Equal({"925|7"}, Rows(oCin, "select IDCASSA, COMMAND from EVO_COMMAND"))
+    End Sub
 End Class
