@@ -397,4 +397,19 @@ Public Class GestioneOperatoriTests
         End Try
     End Sub
 
+    ''' <summary>Gestione gruppi: a group picked in the list, renamed and saved keeps the new name.</summary>
+    <Fact>
+    Public Sub AGroupRenamedInGestioneGruppiIsSavedWithTheNewName()
+        Dim oGruppo = NewGruppo("T028 vecchio")
+        Dim cNome As String = "T028 nuovo " & cTag
+        Using g As New frmGruppi(oConn, 0)
+            g.Show()
+            Dim lst = Ctl(Of ListBox)(g, "lstGruppi")
+            lst.SelectedItem = lst.Items.Cast(Of clsGruppoOperatori).Single(Function(x) x.IdGruppo = oGruppo.IdGruppo)
+            Ctl(Of TextBox)(g, "txtNome").Text = cNome
+            Ctl(Of Button)(g, "btnSave").PerformClick()
+        End Using
+        Assert.Equal(cNome, oConn.ExecuteQuery("select nome from gruppi_operatori where idgruppo = " & oGruppo.IdGruppo).Rows(0)(0).ToString)
+    End Sub
+
 End Class
