@@ -412,4 +412,20 @@ Public Class GestioneOperatoriTests
         Assert.Equal(cNome, oConn.ExecuteQuery("select nome from gruppi_operatori where idgruppo = " & oGruppo.IdGruppo).Rows(0)(0).ToString)
     End Sub
 
+    ''' <summary>Operator codes: a code typed as soon as the codes dialog opens is saved with the operator.</summary>
+    <Fact>
+    Public Sub AnOperatorCodeTypedAtOnceIsSaved()
+        Dim nId As Long = NewOperatore()
+        Using f As New frmOperatore(oConn, nId, 1)
+            f.Show()
+            Db008.WhenShown(Of frmCodiciOperatore)(Sub(c)
+                                                 Ctl(Of TextBox)(c, "txtCodice").Text = "BC" & cTag
+                                                 Ctl(Of Button)(c, "btnSave").PerformClick()
+                                             End Sub)
+            Ctl(Of Button)(f, "btnCodici").PerformClick()
+            Ctl(Of Button)(f, "btnSave").PerformClick()
+        End Using
+        Assert.Equal({"BC" & cTag}, oConn.ExecuteQuery("select bar_code from codici_operatori where idoperatore = " & nId).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString).ToArray)
+    End Sub
+
 End Class
