@@ -84,14 +84,14 @@ Public Class clsUbicazioneRenderer
                 If UbicazioneInVendita.IdStato <> 0 Then
                     ' The seat text is taken over capacity, e.g. Qta 3 and Capacita 6 give "3/6".
                     sTextSeat = UbicazioneInVendita.Qta.ToString().Trim() & "/" & UbicazioneInVendita.Ubicazione.Capacita.ToString().Trim()
-                    ' Elapsed time since Inizio. Hours is the 0-23 component, so whole days are
-                    ' dropped: 26h 5m shows as "2h 5'", and under an hour shows minutes only, e.g.
+                    ' Elapsed time since Inizio. Whole hours include days: 26h 5m shows as
+                    ' "26h 5'", and under an hour shows minutes only, e.g.
                     ' "0'".
                     Dim oStart As TimeSpan = New TimeSpan(UbicazioneInVendita.Inizio.Ticks)
                     Dim oEnd As TimeSpan = New TimeSpan(Now.Ticks)
                     Dim oDiff As TimeSpan = oEnd.Subtract(oStart)
-                    If oDiff.Hours > 0 Then
-                        sTextTime = oDiff.Hours.ToString() & "h "
+                    If oDiff.TotalHours >= 1 Then
+                        sTextTime = Math.Floor(oDiff.TotalHours).ToString() & "h "
                     End If
                     sTextTime = sTextTime & oDiff.Minutes.ToString() & "'"
                 End If
@@ -211,11 +211,17 @@ Public Class clsUbicazioneRenderer
         'Write border
         Select Case ButtonState
             Case VisualStyles.PushButtonState.Normal, VisualStyles.PushButtonState.Default
-                Graphic.FillRectangle(New SolidBrush(oColorBorder), ClientRectangleInternal)
+                Using oBrushBorder As New SolidBrush(oColorBorder)
+                    Graphic.FillRectangle(oBrushBorder, ClientRectangleInternal)
+                End Using
             Case VisualStyles.PushButtonState.Hot, VisualStyles.PushButtonState.Pressed
-                Graphic.FillRectangle(New SolidBrush(oColorBorderSelected), ClientRectangleInternal)
+                Using oBrushBorder As New SolidBrush(oColorBorderSelected)
+                    Graphic.FillRectangle(oBrushBorder, ClientRectangleInternal)
+                End Using
             Case VisualStyles.PushButtonState.Disabled
-                Graphic.FillRectangle(New SolidBrush(Color.DarkGray), ClientRectangleInternal)
+                Using oBrushBorder As New SolidBrush(Color.DarkGray)
+                    Graphic.FillRectangle(oBrushBorder, ClientRectangleInternal)
+                End Using
         End Select
         ' Example: a 100x80 tile with border 3 leaves a 94x74 inner area at offset 3,3. CInt
         ' rounds a fractional border to the nearest integer.
@@ -274,6 +280,9 @@ Public Class clsUbicazioneRenderer
             Dim nPosY As Single = (ClientRectangleInternal.Y + (ClientRectangleInternal.Height - oImageStato.Height) / 2)
 
             Graphic.DrawImage(oImageStato, nPosX, nPosY)
+            If oTipoUbicazioneLayoutItemStato.Image Is Nothing Then
+                oImageStato.Dispose()
+            End If
         End If
 
         'Write Stato
@@ -308,18 +317,19 @@ Public Class clsUbicazioneRenderer
 
     End Sub
     ''' <summary>
-    ''' Returns the size RenderTipoUbicazione would draw a picture at inside SizeTipoUbicazione, one
-    ''' pixel less per side. Example: 200x100 in 100x80 gives 100x50, returned as 99x49.
+    ''' Returns the size RenderTipoUbicazione would draw a picture at inside SizeTipoUbicazione less
+    ''' the border, one pixel less per side. Example: 200x100 in 100x80 with border 0 gives 100x50,
+    ''' returned as 99x49.
     ''' </summary>
     Public Shared Function CalcSmallImageSizeTipoUbicazione(oImageTipoUbicazione As Image, SizeTipoUbicazione As Size, nBorderSize As Single) As Size
         Dim ClientRectangleInternal As Rectangle = New Rectangle(New Point(0, 0), SizeTipoUbicazione)
+        ClientRectangleInternal.Inflate(CInt(-nBorderSize), CInt(-nBorderSize))
         Dim nOWidth As Integer = oImageTipoUbicazione.Width
         Dim nOHeight As Integer = oImageTipoUbicazione.Height
         Dim nWidth As Integer = ClientRectangleInternal.Width
         Dim nHeight As Integer = ClientRectangleInternal.Height
         Dim nNewWidth As Integer = 0
         Dim nNewHeight As Integer = 0
-        ClientRectangleInternal.Inflate(CInt(-nBorderSize), CInt(-nBorderSize))
         'Write Image
         Dim nhratio1 As Decimal = nOWidth / nOHeight
         Dim nhratio2 As Decimal = nWidth / nHeight
@@ -359,17 +369,18 @@ Public Class clsUbicazioneRenderer
 
     ''' <summary>
     ''' An unknown Tipo returns Nothing, which callers treat as "do not draw". Each call builds a
-    ''' new item and Font.
+    ''' new item; the Font is shared.
     ''' </summary>
+    Private Shared ReadOnly oDefaultFont As Font = New Font("Tahoma", 12, FontStyle.Bold)
     Private Shared Function GetDefaultLayout(Tipo As String) As clsTipoUbicazioneLayoutItem
         Dim oTipoUbicazioneLayoutItem As clsTipoUbicazioneLayoutItem = Nothing
         Select Case Tipo
             Case "NOME"
-                oTipoUbicazioneLayoutItem = New clsTipoUbicazioneLayoutItem() With {.Alignment = ContentAlignment.BottomCenter, .ForeColor = Color.Yellow, .BackColor = Color.DarkGray, .Font = New Font("Tahoma", 12, FontStyle.Bold), .Extended = True, .Opacity = 100, .Visible = True, .FlatStyle = FlatStyle.Standard}
+                oTipoUbicazioneLayoutItem = New clsTipoUbicazioneLayoutItem() With {.Alignment = ContentAlignment.BottomCenter, .ForeColor = Color.Yellow, .BackColor = Color.DarkGray, .Font = oDefaultFont, .Extended = True, .Opacity = 100, .Visible = True, .FlatStyle = FlatStyle.Standard}
             Case "SEAT"
-                oTipoUbicazioneLayoutItem = New clsTipoUbicazioneLayoutItem() With {.Alignment = ContentAlignment.TopLeft, .ForeColor = Color.WhiteSmoke, .BackColor = Color.Red, .Font = New Font("Tahoma", 12, FontStyle.Bold), .Extended = False, .Opacity = 100, .Visible = True}
+                oTipoUbicazioneLayoutItem = New clsTipoUbicazioneLayoutItem() With {.Alignment = ContentAlignment.TopLeft, .ForeColor = Color.WhiteSmoke, .BackColor = Color.Red, .Font = oDefaultFont, .Extended = False, .Opacity = 100, .Visible = True}
             Case "TIME"
-                oTipoUbicazioneLayoutItem = New clsTipoUbicazioneLayoutItem() With {.Alignment = ContentAlignment.TopRight, .ForeColor = Color.WhiteSmoke, .BackColor = Color.Red, .Font = New Font("Tahoma", 12, FontStyle.Bold), .Extended = False, .Opacity = 100, .Visible = True}
+                oTipoUbicazioneLayoutItem = New clsTipoUbicazioneLayoutItem() With {.Alignment = ContentAlignment.TopRight, .ForeColor = Color.WhiteSmoke, .BackColor = Color.Red, .Font = oDefaultFont, .Extended = False, .Opacity = 100, .Visible = True}
         End Select
         Return oTipoUbicazioneLayoutItem
     End Function
@@ -381,7 +392,7 @@ Public Class clsUbicazioneRenderer
         If LayoutStato IsNot Nothing Then
             oTipoUbicazioneLayoutItem = LayoutStato
         Else
-            oTipoUbicazioneLayoutItem = New clsTipoUbicazioneLayoutItem() With {.Visible = False, .Alignment = ContentAlignment.MiddleLeft, .ForeColor = Color.WhiteSmoke, .BackColor = Color.Red, .Font = New Font("Tahoma", 12, FontStyle.Bold), .Extended = False, .Opacity = 100, .ImageVisible = True}
+            oTipoUbicazioneLayoutItem = New clsTipoUbicazioneLayoutItem() With {.Visible = False, .Alignment = ContentAlignment.MiddleLeft, .ForeColor = Color.WhiteSmoke, .BackColor = Color.Red, .Font = oDefaultFont, .Extended = False, .Opacity = 100, .ImageVisible = True}
         End If
         Return oTipoUbicazioneLayoutItem
     End Function
@@ -461,21 +472,27 @@ Public Class clsUbicazioneRenderer
                             ' The gradient runs vertically from the back colour to its RGB
                             ' complement, e.g. red (255,0,0) to cyan (0,255,255).
                             Dim oBackColor2 As Color = Color.FromArgb(Alpha, 255 - oBackColor.R, 255 - oBackColor.G, 255 - oBackColor.B)
-                            Dim oBrush As Drawing2D.LinearGradientBrush = New System.Drawing.Drawing2D.LinearGradientBrush(New System.Drawing.Rectangle(ClientRectangle.X, CInt(PosY), ClientRectangle.Width, oTextSize.Height), oBackColor1, oBackColor2, Drawing2D.LinearGradientMode.Vertical)
-                            Graphic.FillRectangle(oBrush, New System.Drawing.Rectangle(ClientRectangle.X, CInt(PosY), ClientRectangle.Width, oTextSize.Height))
+                            Using oBrush As Drawing2D.LinearGradientBrush = New System.Drawing.Drawing2D.LinearGradientBrush(New System.Drawing.Rectangle(ClientRectangle.X, CInt(PosY), ClientRectangle.Width, oTextSize.Height), oBackColor1, oBackColor2, Drawing2D.LinearGradientMode.Vertical)
+                                Graphic.FillRectangle(oBrush, New System.Drawing.Rectangle(ClientRectangle.X, CInt(PosY), ClientRectangle.Width, oTextSize.Height))
+                            End Using
                         Else
                             'fill tutto il restante rettangolo
-                            Graphic.FillRectangle(New SolidBrush(oBackColor), New System.Drawing.Rectangle(ClientRectangle.X, CInt(PosY), ClientRectangle.Width, oTextSize.Height))
+                            Using oSolidBrush As New SolidBrush(oBackColor)
+                                Graphic.FillRectangle(oSolidBrush, New System.Drawing.Rectangle(ClientRectangle.X, CInt(PosY), ClientRectangle.Width, oTextSize.Height))
+                            End Using
                         End If
                     Else
                         If FlatStyle = Windows.Forms.FlatStyle.Standard Then
                             Dim oBackColor1 As Color = Color.FromArgb(Alpha, oBackColor.R, oBackColor.G, oBackColor.B)
                             Dim oBackColor2 As Color = Color.FromArgb(Alpha, 255 - oBackColor.R, 255 - oBackColor.G, 255 - oBackColor.B)
-                            Dim oBrush As Drawing2D.LinearGradientBrush = New System.Drawing.Drawing2D.LinearGradientBrush(BrushRect, oBackColor1, oBackColor2, Drawing2D.LinearGradientMode.Vertical)
-                            Graphic.FillRectangle(oBrush, BrushRect)
+                            Using oBrush As Drawing2D.LinearGradientBrush = New System.Drawing.Drawing2D.LinearGradientBrush(BrushRect, oBackColor1, oBackColor2, Drawing2D.LinearGradientMode.Vertical)
+                                Graphic.FillRectangle(oBrush, BrushRect)
+                            End Using
                         Else
                             'fill solo del testo
-                            Graphic.FillRectangle(New SolidBrush(oBackColor), BrushRect)
+                            Using oSolidBrush As New SolidBrush(oBackColor)
+                                Graphic.FillRectangle(oSolidBrush, BrushRect)
+                            End Using
                         End If
 
                     End If
@@ -489,7 +506,9 @@ Public Class clsUbicazioneRenderer
                     Else
                         oForeColor = Color.FromArgb(CInt(Opacity * 255 / 100), ForeColor.R, ForeColor.G, ForeColor.B)
                     End If
-                    Graphic.DrawString(oTextRendered, Font, New SolidBrush(oForeColor), CSng(BrushRect.X), CSng(BrushRect.Y))
+                    Using oForeBrush As New SolidBrush(oForeColor)
+                        Graphic.DrawString(oTextRendered, Font, oForeBrush, CSng(BrushRect.X), CSng(BrushRect.Y))
+                    End Using
                 End If
             End If
         Catch ex As Exception
