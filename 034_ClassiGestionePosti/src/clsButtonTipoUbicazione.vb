@@ -182,19 +182,22 @@ Public Class clsButtonTipoUbicazione
             Terminechiara = Color.FromArgb(Alpha, 150, 150, 150)
             FlBrush = New LinearGradientBrush(oRettangoloToStr, TermineScura, Terminechiara, LinearGradientMode.Vertical)
             pevent.Graphics.FillRectangle(FlBrush, oRettangoloToStr)
+            FlBrush.Dispose()
             ' A lighter gradient over the upper half gives the strip a raised look.
             TermineScura = Color.FromArgb(Alpha, 236, 236, 236)
             Terminechiara = Color.FromArgb(Alpha, 200, 200, 200)
             FlBrush = New LinearGradientBrush(New Rectangle(oRettangoloToStr.X, oRettangoloToStr.Y, oRettangoloToStr.Width, CInt(oRettangoloToStr.Height / 2)), TermineScura, Terminechiara, LinearGradientMode.Vertical)
             pevent.Graphics.FillRectangle(FlBrush, New Rectangle(oRettangoloToStr.X, oRettangoloToStr.Y, oRettangoloToStr.Width, CInt(oRettangoloToStr.Height / 2)))
+            FlBrush.Dispose()
         End If
 
 
+        Dim oForeBrush As New SolidBrush(ForeColor)
         ' Text narrower than the strip is centred horizontally at the strip top.
         If nLargStr < oRettangoloToStr.Width Then
-            pevent.Graphics.DrawString(Text, Font, New SolidBrush(ForeColor), CSng(oRettangoloToStr.Left + (oRettangoloToStr.Width - nLargStr) / 2), oRettangoloToStr.Top)
+            pevent.Graphics.DrawString(Text, Font, oForeBrush, CSng(oRettangoloToStr.Left + (oRettangoloToStr.Width - nLargStr) / 2), oRettangoloToStr.Top)
         ElseIf nLargStr = oRettangoloToStr.Width Then
-            pevent.Graphics.DrawString(Text, Font, New SolidBrush(ForeColor), oRettangoloToStr)
+            pevent.Graphics.DrawString(Text, Font, oForeBrush, oRettangoloToStr)
         Else
             Dim ToStr As String = Text
             Dim i As Integer = 0
@@ -206,14 +209,17 @@ Public Class clsButtonTipoUbicazione
                 nLargStr = CInt(pevent.Graphics.MeasureString(ToStr, Font).Width)
                 i += 1
             End While
-            pevent.Graphics.DrawString(ToStr, Font, New SolidBrush(ForeColor), oRettangoloToStr)
+            pevent.Graphics.DrawString(ToStr, Font, oForeBrush, oRettangoloToStr)
             If Enabled Then
-                pevent.Graphics.DrawString(ToStr, Font, New SolidBrush(ForeColor), oRettangoloToStr)
+                pevent.Graphics.DrawString(ToStr, Font, oForeBrush, oRettangoloToStr)
             Else
                 ' Disabled text keeps its colour at half opacity.
-                pevent.Graphics.DrawString(ToStr, Font, New SolidBrush(Color.FromArgb(128, ForeColor.R, ForeColor.G, ForeColor.B)), oRettangoloToStr)
+                Using oHalfBrush As New SolidBrush(Color.FromArgb(128, ForeColor.R, ForeColor.G, ForeColor.B))
+                    pevent.Graphics.DrawString(ToStr, Font, oHalfBrush, oRettangoloToStr)
+                End Using
             End If
         End If
+        oForeBrush.Dispose()
     End Sub
 
     Public Property VisualInternalStyle As DefVisualInternalStyle
