@@ -132,4 +132,28 @@ Public Class RunnerTests
             Threading.Thread.CurrentThread.CurrentCulture = oCulture
         End Try
     End Sub
+
+    ''' <summary>
+    ''' The start gate on a syvirex.ini with two extra connections, one whose schema does not exist and one that opens:
+    ''' SyviRex must not start while the first is down.
+    ''' </summary>
+    <Fact>
+    Public Sub StartGateWaitsForEveryConnection()
+        Dim cIni As String
+        Using oProbe As New frmRunnerMain()
+            cIni = oProbe.ConfigFile
+        End Using
+        Dim cOld As String() = If(IO.File.Exists(cIni), IO.File.ReadAllLines(cIni), Nothing)
+        Try
+            IO.File.WriteAllLines(cIni, {"TNS:AAA|NOSUCHSCHEMA|X", "TNS:ZZZ|CINEMA|CINEMA"})
+            Using oGate As New frmRunnerMain()
+                Assert.False(CBool(Ui012.Invoke(oGate, "CanStart", False)))
+                Dim oLive As Priradex.Data.IConnection = oGate.ConnectionsObjects("ZZZ")
+                Assert.Equal(ConnectionState.Open, oLive.State)
+                oLive.Close()
+            End Using
+        Finally
+            If cOld Is Nothing Then IO.File.Delete(cIni) Else IO.File.WriteAllLines(cIni, cOld)
+        End Try
+    End Sub
 End Class
