@@ -156,4 +156,27 @@ Public Class RunnerTests
             If cOld Is Nothing Then IO.File.Delete(cIni) Else IO.File.WriteAllLines(cIni, cOld)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A connection added with its own user and password, as SaveRunners writes it to syvirex.ini, is read back by
+    ''' LoadRunners as a checked connection and not as a program to run, and the next save keeps it whole.
+    ''' </summary>
+    <Fact>
+    Public Sub SavedConnectionStaysAConnection()
+        Using oRunning As New frmPriradexRunning(True)
+            Dim cIni As String = oRunning.ConfigFile
+            Dim cOld As String() = If(IO.File.Exists(cIni), IO.File.ReadAllLines(cIni), Nothing)
+            Try
+                IO.File.WriteAllLines(cIni, {"TNS:SRC|USR|PWD"})
+                Ui012.Invoke(oRunning, "LoadRunners")
+                Dim oRunners As Collection = Ui012.Field(oRunning, "Runners")
+                Assert.DoesNotContain(oRunners.Cast(Of clsRunner)(), Function(r) r.Command.StartsWith("TNS:"))
+                Assert.True(Ui012.Find(Of ListView)(oRunning, Function(l) l.Name = "ListViewTNS").Items.Cast(Of clsItemTns)().Single(Function(i) i.Text = "SRC").Checked)
+                Ui012.Invoke(oRunning, "SaveRunners")
+                Assert.Contains("TNS:SRC|USR|PWD", IO.File.ReadAllLines(cIni))
+            Finally
+                If cOld Is Nothing Then IO.File.Delete(cIni) Else IO.File.WriteAllLines(cIni, cOld)
+            End Try
+        End Using
+    End Sub
 End Class
