@@ -15,10 +15,11 @@ Public Class clsTipoUbicazioneLayoutItem
     ''' </summary>
     Private nOpacity As Integer = 100
     ''' <summary>
-    ''' Each item creates its own Font. The layout loaders replace it only when a font name is
-    ''' stored.
+    ''' Items share one default Font, which nobody disposes. The layout loaders replace it only
+    ''' when a font name is stored.
     ''' </summary>
-    Private oFont As Font = New Font("Tahoma", 10, FontStyle.Bold)
+    Private Shared ReadOnly oDefaultFont As Font = New Font("Tahoma", 10, FontStyle.Bold)
+    Private oFont As Font = oDefaultFont
     Private oAlignment As ContentAlignment = ContentAlignment.MiddleCenter
     Private lExtended As Boolean = False
     ''' <summary>
