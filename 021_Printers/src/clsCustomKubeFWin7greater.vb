@@ -407,6 +407,7 @@ Public Class clsCustomKubeFWin7greater
                         End If
 
                     Case Else
+                        ExternalErrorCode = KubeFExternalErrorCodeDef.ComunicazioneConStampante
                         vlRetFunzione = False
                 End Select
             Else
