@@ -918,25 +918,24 @@ Public Class clsCustomKubeFWin7greater
             If VbCEFRead(sReadBuffer, nQtaRead, nQtaWrite) = 0 Then
                 Try
                     ' Reply bytes 1 to 10 hold digit characters in pairs: day, month, two-digit
-                    ' year, hour, minute. Parsing happens after the Try, so non-digit bytes or an
-                    ' invalid date throw out of this method.
+                    ' year, hour, minute. A short reply, non-digit bytes or an invalid date leave
+                    ' the result Nothing.
                     sDay = Chr(sReadBuffer(1)) & Chr(sReadBuffer(2))
                     sMonth = Chr(sReadBuffer(3)) & Chr(sReadBuffer(4))
                     sYear = Chr(sReadBuffer(5)) & Chr(sReadBuffer(6))
                     sHour = Chr(sReadBuffer(7)) & Chr(sReadBuffer(8))
                     sMinute = Chr(sReadBuffer(9)) & Chr(sReadBuffer(10))
 
+                    'l'anno viene restituito con due cifre
+                    dRet = New Date(Integer.Parse(sYear) + 2000, _
+                                    Integer.Parse(sMonth), _
+                                    Integer.Parse(sDay), _
+                                    Integer.Parse(sHour), _
+                                    Integer.Parse(sMinute), _
+                                    0)
                 Catch ex As Exception
 
                 End Try
-
-                'l'anno viene restituito con due cifre
-                dRet = New Date(Integer.Parse(sYear) + 2000, _
-                                Integer.Parse(sMonth), _
-                                Integer.Parse(sDay), _
-                                Integer.Parse(sHour), _
-                                Integer.Parse(sMinute), _
-                                0)
 
             End If
         End If

@@ -769,8 +769,8 @@ Public Class clsCustomKubeF_Romania
             DebugComandiStampante("ImpostaDataOra", sBuffer)
             nResult = mdlCustomKube_Romania.VbCEFWrite(sBuffer, Me.ErrorNumber)
             DebugComandiStampante("RESULT", nResult.ToString())
-            ' Nothing for a Date is Date.MinValue, which GetDataOra returns when its write or read
-            ' reports an error. A parse exception from GetDataOra is not caught here.
+            ' Nothing for a Date is Date.MinValue, which GetDataOra returns when its write, read
+            ' or parse fails.
             Dim t As System.DateTime = Me.GetDataOra()
             If t = Nothing Then
                 Return False
@@ -809,13 +809,11 @@ Public Class clsCustomKubeF_Romania
                     vYear = Chr(buffer(5)) & Chr(buffer(6))
                     vHour = Chr(buffer(7)) & Chr(buffer(8))
                     vMinute = Chr(buffer(9)) & Chr(buffer(10))
+                    ' A short or non-numeric reply, or out-of-range parts, leave Date.MinValue.
+                    t = New Date(2000 + Integer.Parse(vYear), Integer.Parse(vMonth), Integer.Parse(vDay), Integer.Parse(vHour), Integer.Parse(vMinute), 0)
                 Catch ex As Exception
 
                 End Try
-                ' This sits outside the Try, so a short or non-numeric reply throws
-                ' FormatException to the caller. Out-of-range parts throw
-                ' ArgumentOutOfRangeException instead of returning Date.MinValue.
-                t = New Date(2000 + Integer.Parse(vYear), Integer.Parse(vMonth), Integer.Parse(vDay), Integer.Parse(vHour), Integer.Parse(vMinute), 0)
             End If
         End If
         Return t
