@@ -1286,6 +1286,7 @@ Public Class clsCustomKubeFWin7greater
     End Function
 
     Public Sub Dispose() Implements IPrinterFiscale.Dispose
+        If lPortOpen Then CloseComPort()
 
     End Sub
 

@@ -1089,6 +1089,7 @@ Public Class clsCustomKubeF_Romania
     End Function
 
     Public Sub Dispose() Implements IPrinterFiscale.Dispose
+        If lPortOpen Then CloseComPort()
 
     End Sub
 
