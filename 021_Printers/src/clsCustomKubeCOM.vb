@@ -167,8 +167,9 @@ Public Class clsCustomKubeCOM
     End Function
 
     ''' <summary>
-    ''' Returns eight 0/1 values for n. Zero gives eight zeros. Callers pass a Byte, so there are at
-    ''' most eight digits, and a value above 255 would not fit the eight-slot array.
+    ''' Returns eight 0/1 values for n, bit k of n at index k. Zero gives eight zeros. Callers pass
+    ''' a Byte, so there are at most eight digits, and a value above 255 would not fit the
+    ''' eight-slot array.
     ''' </summary>
     Function Dec2BinByte(ByVal n As Integer) As Integer()
         'Decimale to Binary Convertor
@@ -185,10 +186,10 @@ Public Class clsCustomKubeCOM
             End If
             n = n \ 2
         End While
-        bin = bin.PadRight(8, "0"c)
+        bin = bin.PadLeft(8, "0"c)
         converted = 0
         For Each c As Char In bin
-            bin2(converted) = Val(c)
+            bin2(7 - converted) = Val(c)
             converted = converted + 1
         Next
         Return bin2
@@ -219,10 +220,7 @@ Public Class clsCustomKubeCOM
                 If cTimeOutError Then
                     cError = ClassiInterfaccia.clsCulturMessages.Translate("Impossibile comunicare con la stampante.")
                 Else
-                    ' Dec2BinByte puts the most significant digit first, then pads on the right to
-                    ' eight places. For example, 5 gives "101", then "10100000", then
-                    ' {1,0,1,0,0,0,0,0}, so these indexes count from the left of that padded
-                    ' string.
+                    ' Dec2BinByte puts bit k of the status byte at index k.
                     Dim Buffer() As Integer = Dec2BinByte(ReadBuffer)
                     If Buffer.Length > 0 Then
                         If Buffer(2) <> 0 Then

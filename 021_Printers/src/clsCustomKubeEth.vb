@@ -154,10 +154,9 @@ Public Class clsCustomKubeEth
     End Function
 
     ''' <summary>
-    ''' Builds the binary digits most significant first, then pads on the right to 8 entries, so
-    ''' b(0) holds the highest set bit rather than a fixed bit position. Example: 6 gives "110",
-    ''' padded to "11000000", so b = {1,1,0,0,0,0,0,0}; 0 gives all zeros. Values above 255 produce
-    ''' more than 8 digits and throw IndexOutOfRangeException at b(8).
+    ''' Builds the binary digits most significant first, pads them on the left to 8, and stores
+    ''' bit k of n in b(k). Example: 6 gives "110", padded to "00000110", so b = {0,1,1,0,0,0,0,0};
+    ''' 0 gives all zeros. Values above 255 produce more than 8 digits and throw.
     ''' </summary>
     Public Function Dec2BinByte(ByVal n As Integer) As Integer()
         Dim Bin As String = ""
@@ -170,10 +169,10 @@ Public Class clsCustomKubeEth
             End If
             n = n \ 2
         End While
-        Bin = Bin.PadRight(8, "0"c)
+        Bin = Bin.PadLeft(8, "0"c)
         Dim i As Integer = 0
         For Each sChar As Char In Bin
-            b(i) = Val(sChar)
+            b(7 - i) = Val(sChar)
             i = i + 1
         Next
         Return b
