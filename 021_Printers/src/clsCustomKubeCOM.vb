@@ -46,11 +46,8 @@ Public Class clsCustomKubeCOM
     End Sub
 
     Private Sub CaptureErrorReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialErrorReceivedEventArgs)
-        Dim MysenderPort As clsCustomKubeComPort = CType(sender, clsCustomKubeComPort)
-        ' The error event is treated like a data reply: a byte is read and the waiting status
-        ' check is released.
-        ReadBuffer = MysenderPort.ReadByte
-        DataReceived = True
+        ' A line error carries no status byte: the waiting status check keeps waiting for a reply
+        ' or its timeout.
     End Sub
     Public Property ComPort() As clsCustomKubeComPort
         Get
@@ -208,6 +205,7 @@ Public Class clsCustomKubeCOM
             cErrorMessage = ""
             ' cError is always empty here, so the first query always runs.
             If cError.Trim = "" Then
+                DataReceived = False
                 ComPort.Write(Me.CreateCommand("STATO_STAMPANTE", 2))
                 ' This loop only ends when CaptureDataReceived sets DataReceived or when the time
                 ' runs out. It spins the calling thread for up to TIMEOUT_PORTA_COM seconds.
@@ -239,6 +237,7 @@ Public Class clsCustomKubeCOM
             ' The second query runs only if the first one found nothing. Both queries measure
             ' against the same StartTime, so together they share one two-second limit.
             If cError.Trim = "" Then
+                DataReceived = False
                 ComPort.Write(Me.CreateCommand("STATO_STAMPANTE", 4))
                 While DataReceived = False
                     If Now > StartTime.AddSeconds(TIMEOUT_PORTA_COM) Then
@@ -263,8 +262,8 @@ Public Class clsCustomKubeCOM
             cError = cError.Trim
             cErrorMessage = cError
         Catch ex As Exception
-            cError = ""
-            cErrorMessage = ""
+            cError = ClassiInterfaccia.clsCulturMessages.Translate("Impossibile comunicare con la stampante.")
+            cErrorMessage = cError
         End Try
 
         Return (cError.Trim = "")
@@ -278,6 +277,7 @@ Public Class clsCustomKubeCOM
         Dim Ret As Boolean = False
         Dim StartTime As Date = Now()
         Dim cTimeOutError As Boolean = False
+        DataReceived = False
         ComPort.Write(Me.CreateCommand("STATO_STAMPANTE", 4))
         While DataReceived = False
             If Now > StartTime.AddSeconds(TIMEOUT_PORTA_COM) Then
