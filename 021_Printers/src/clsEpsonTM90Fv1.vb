@@ -591,6 +591,7 @@ Partial Public Class clsEpsonTM90Fv1
         Dim vRisp As Integer = 1, LeadingState As String, ClassState As String
         Dim OffLineState As String, OnLineState As String, AdditionalState As String
         Dim AutoResetNecessary As Boolean
+        Dim cErroriCartaDGFE As String = ""
 
         ' vRisp is 1, and it is passed as the operator code to both the status read and the reset
         ' below.
@@ -633,6 +634,7 @@ Partial Public Class clsEpsonTM90Fv1
                     "DGFE esaurito" & vbCrLf
                     vRet = False
             End Select
+            If Not vRet Then cErroriCartaDGFE = ErrorDescription
 
             OnLineState = Mid(prnState, 3, 1)
             Select Case OnLineState
@@ -709,14 +711,17 @@ Partial Public Class clsEpsonTM90Fv1
             End Select
         End If
 
-        ' When a reset runs, its result alone becomes the return value and replaces any False set
-        ' by the fields above. printerReset clears ErrorDescription before it starts, so the
-        ' status messages collected so far are not kept.
+        ' When a reset runs, its result replaces a False set by the document or X/Z/S fields. A
+        ' reset does not mend paper or DGFE, so a failure there still fails the check, with its
+        ' texts; printerReset clears ErrorDescription, so the other messages are not kept.
         If AutoResetNecessary And automaticPrnReset Then
             vRet = printerReset(vRisp)
             If vRet = False Then
                 ErrorDescription = ErrorDescription & _
                 "Fallito Tentativo di Reset Automatico" & vbCrLf
+            ElseIf cErroriCartaDGFE <> "" Then
+                ErrorDescription = cErroriCartaDGFE
+                vRet = False
             End If
         End If
 
@@ -1313,7 +1318,7 @@ Partial Public Class clsEpsonTM90Fv1
             retCodeFromFunction = WaitForOcx()
             ' Symbology and height are chosen from Tipo on every attempt. Type 4 with at least 16
             ' characters uses symbology 1, and everything else uses 2. Tipo 73 adds the "{A"
-            ' prefix and raises the height from 50 to 120.
+            ' prefix, on the first attempt only, and raises the height from 50 to 120.
             Dim BarCodeType, Height As Short
             BarCodeType = 2          '39
             Height = 50       '50
@@ -1327,7 +1332,7 @@ Partial Public Class clsEpsonTM90Fv1
                 BarCodeType = 2                  '39
             End If
             If Tipo = 73 Then
-                BarCode = "{A" & BarCode
+                If retryToDo = MAX_NUM_RETRY Then BarCode = "{A" & BarCode
                 Height = 120
             End If
             If retCodeFromFunction = enumEPS_OP_RETVALUE.EpsOP_SUCCESS Then
@@ -1361,8 +1366,7 @@ Partial Public Class clsEpsonTM90Fv1
     End Function
 
     ''' <summary>
-    ''' Returns CInt of the success flag: -1 when the read succeeds and 0 when it fails. The receipt
-    ''' number itself is left in the control's LastNumSF.
+    ''' Returns the receipt number read into the control's LastNumSF, or 0 when the read fails.
     ''' </summary>
     Public Function GetNumeroScontrino() As Long
         Dim vRisp As Boolean = False, retCodeFromFunction As enumEPS_OP_RETVALUE
@@ -1393,7 +1397,7 @@ Partial Public Class clsEpsonTM90Fv1
                     Exit Do
             End Select
         Loop Until retryToDo = 0
-        GetNumeroScontrino = CInt(vRisp)
+        If vRisp Then GetNumeroScontrino = EpsonPrinter.LastNumSF
     End Function
 
     ''' <summary>
@@ -1448,9 +1452,8 @@ Partial Public Class clsEpsonTM90Fv1
     End Function
 
     ''' <summary>
-    ''' Sets the printer clock, then reads it back and compares it with dDataOra. GetDataOra always
-    ''' returns 0 seconds, so the check passes only when dDataOra has no seconds or milliseconds.
-    ''' For example, 10:15:30 reads back as 10:15:00 and the method returns False.
+    ''' Sets the printer clock, then reads it back and compares it with dDataOra to the minute,
+    ''' because GetDataOra always returns 0 seconds: 10:15:30 is compared as 10:15:00.
     ''' </summary>
     Public Function ImpostaDataOra(ByVal dDataOra As DateTime) As Boolean Implements IPrinterFiscale.ImpostaDataOra
         Dim vRisp As Boolean = False, retCodeFromFunction As enumEPS_OP_RETVALUE
@@ -1487,7 +1490,7 @@ Partial Public Class clsEpsonTM90Fv1
             If PrnDT = Nothing Then
                 vRisp = False
             Else
-                vRisp = (PrnDT = dDataOra)
+                vRisp = (PrnDT = New DateTime(dDataOra.Year, dDataOra.Month, dDataOra.Day, dDataOra.Hour, dDataOra.Minute, 0))
             End If
         End If
 
