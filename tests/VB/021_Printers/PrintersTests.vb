@@ -116,4 +116,24 @@ Public Class PrintersTests
         Assert.True(oPrinter.ApriCassetto(1))
     End Sub
 
+    ''' <summary>A Kube receipt without page numbers (one item, one VAT rate, part not collected) is built with its
+    ''' not-collected and change rows, the footer after them and the partial cut as its last command.</summary>
+    <Fact>
+    Public Sub KubeReceiptWithoutPageNumbersKeepsItsRowsAndCut()
+        Dim oBill As New KubeBill(False)
+        oBill.header.Data = "17/12/2026"
+        oBill.addBody(1D, "CAFFE", 2.4D, 1.97D, 22D, 0.43D, 2.4D)
+        oBill.pagamento.Descrizione = "CONTANTI"
+        oBill.pagamento.Importo = 1.4D
+        oBill.pagamento.ImportoNonRiscosso = 1D
+        oBill.pagamento.Resto = 0.5D
+        oBill.makeReceipt(True, False)
+        Dim cLines As List(Of String) = oBill.print_commands.ToList()
+        Dim nResto As Integer = cLines.FindIndex(Function(l) l.Contains("resto"))
+        Dim nFooter As Integer = cLines.FindIndex(Function(l) l.Contains("Grazie e Arrivederci"))
+        Assert.True(cLines.FindIndex(Function(l) l.Contains("Non riscosso")) > 0)
+        Assert.True(nResto > 0 AndAlso nFooter > nResto)
+        Assert.Equal(Chr(27) & "m", cLines.Last())
+    End Sub
+
 End Class
