@@ -136,4 +136,22 @@ Public Class PrintersTests
         Assert.Equal(Chr(27) & "m", cLines.Last())
     End Sub
 
+    ''' <summary>A Kube receipt with the customer copy, ten items at two VAT rates: every item line and the footer
+    ''' message are printed, the VAT rows going to a second page.</summary>
+    <Fact>
+    Public Sub KubeReceiptWithTwoVatRatesKeepsEveryItemAndTheFooter()
+        Dim oBill As New KubeBill(True)
+        oBill.header.Data = "17/12/2026"
+        For i As Integer = 1 To 10
+            oBill.addBody(1D, "ARTICOLO " & i.ToString("00"), 1.22D, 1D, If(i Mod 2 = 0, 22D, 10D), 0.22D, 1.22D)
+        Next
+        oBill.pagamento.Descrizione = "CONTANTI"
+        oBill.pagamento.Importo = 12.2D
+        oBill.makeReceipt(False, False)
+        For i As Integer = 1 To 10
+            Assert.Contains(oBill.print_commands, Function(l) l.Contains("ARTICOLO " & i.ToString("00")))
+        Next
+        Assert.Contains(oBill.print_commands, Function(l) l.Contains("Grazie e Arrivederci"))
+    End Sub
+
 End Class
