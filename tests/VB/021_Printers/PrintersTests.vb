@@ -154,4 +154,15 @@ Public Class PrintersTests
         Assert.Contains(oBill.print_commands, Function(l) l.Contains("Grazie e Arrivederci"))
     End Sub
 
+    ''' <summary>Setting the Epson control's clock to a time with seconds, as the till does with the current time,
+    ''' succeeds: the printer keeps minutes, and the time reads back on that minute.</summary>
+    <Fact>
+    Public Sub EpsonClockSetWithSecondsSucceeds()
+        Dim oPrinter As New clsEpsonTM90F(oConn, 0) With {.ComPort = 9}
+        Assert.True(oPrinter.Open())
+        Assert.True(oPrinter.ImpostaDataOra(New Date(2030, 1, 2, 3, 4, 35)))
+        Assert.Equal(New Date(2030, 1, 2, 3, 4, 0), oPrinter.GetDataOra())
+        Assert.True(oPrinter.CloseComPort())
+    End Sub
+
 End Class
