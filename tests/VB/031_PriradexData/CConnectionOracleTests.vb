@@ -88,4 +88,16 @@ Public Class CConnectionOracleTests
         oConn.ExecuteNonQuery("P031_DOPPIO", oParams, IConnectionCommand.StoredProcedure, False)
         Assert.Equal(42D, oOut.Value)
     End Sub
+
+    <Fact>
+    Public Sub AnExecuteThatCommitsTheOpenTransactionLetsTheNextOneStart()
+        oConn.BeginTransaction()
+        oConn.ExecuteNonQuery("insert into T031_PROVA (ID) values (30)", True)
+        oConn.BeginTransaction()
+        oConn.ExecuteNonQuery("insert into T031_PROVA (ID) values (31)")
+        oConn.EndTransaction()
+        Dim oOther = TestDb.Open()
+        Assert.Equal(2D, oOther.ExecuteQuery("select count(*) N from T031_PROVA where ID in (30, 31)").Rows(0)("N"))
+        oOther.Close()
+    End Sub
 End Class
