@@ -74,4 +74,24 @@ Public Class MDBtoORACLETests
         Assert.Equal(1, oCopy.Errors.Count)
     End Sub
 
+    <Fact>
+    Public Sub ASecondCopyOfATableOnTheSameObjectCopiesTheNewRows()
+        Dim oCopy As New clsMDBtoORACLE(cMdb, OraConcession)
+        Assert.True(oCopy.OpenMDB() AndAlso oCopy.OpenORA())
+        Dim oToOra As New clsRowFromOLEtoORA_NewAndUpdates
+        oToOra.AddFieldKey("codice")
+        oCopy.CopyMDBtableToOracle("UTENTI", "select CODICE, LOGIN from UTENTI where CODICE = 901", oToOra, False)
+        MdbSql("update UTENTI set LOGIN = 'nuovo' where CODICE = 901")
+        oCopy.CopyMDBtableToOracle("UTENTI", "select CODICE, LOGIN from UTENTI where CODICE = 901", oToOra, False)
+        Assert.Equal("nuovo", oConn.ExecuteQuery("select LOGIN from utenti where codice = 901").Rows(0)("LOGIN"))
+        Dim oToMdb As New clsRowFromORAtoOLE_NewAndUpdates
+        oToMdb.AddFieldKey("codice")
+        oToMdb.AddFieldUpd("login")
+        oCopy.CopyOracleTableToMDB("utenti", "select codice, login from utenti where codice = 902", oToMdb, False)
+        oConn.ExecuteNonQuery("update utenti set login = 'luigi' where codice = 902")
+        oCopy.CopyOracleTableToMDB("utenti", "select codice, login from utenti where codice = 902", oToMdb, False)
+        Assert.Equal({"902|luigi"}, MdbSql("select CODICE, LOGIN from UTENTI where CODICE = 902"))
+        oCopy.Dispose(True, True)
+    End Sub
+
 End Class
