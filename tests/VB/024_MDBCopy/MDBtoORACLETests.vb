@@ -94,4 +94,19 @@ Public Class MDBtoORACLETests
         oCopy.Dispose(True, True)
     End Sub
 
+    <Fact>
+    Public Sub AUserTheMdbRefusesIsReportedAsAnError()
+        MdbSql("drop table UTENTI")
+        MdbSql("create table UTENTI (CODICE INTEGER, LOGIN TEXT(50) UNIQUE, PASSWORD TEXT(50), LIVELLO INTEGER, ULTIMOACCESSO DATETIME, NOME TEXT(5))")
+        oConn.ExecuteNonQuery("update utenti set login = 'mario' where codice = 902")
+        Dim oCopy As New clsMDBtoORACLE(cMdb, OraConcession)
+        Dim oRow As New clsRowFromORAtoOLE_NewAndUpdates
+        oRow.AddFieldKey("codice")
+        Assert.True(oCopy.OpenMDB() AndAlso oCopy.OpenORA())
+        oCopy.CopyOracleTableToMDB("utenti", "select codice, login from utenti where codice in (901, 902) order by codice", oRow, False)
+        Assert.Equal(1, oCopy.Errors.Count)
+        Assert.Equal({"901|mario"}, MdbSql("select CODICE, LOGIN from UTENTI order by CODICE"))
+        oCopy.Dispose(True, True)
+    End Sub
+
 End Class
