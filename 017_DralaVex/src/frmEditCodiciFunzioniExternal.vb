@@ -203,10 +203,9 @@ Public Class frmEditCodiciFunzioniExternal
                 dgvDll.Rows.Add(oRow)
                 rsFunzioni.MoveNext()
             Loop
-            ' An error partway through leaves only the rows loaded so far, with no message.
             rsFunzioni.Close()
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
 
     End Sub
@@ -226,7 +225,11 @@ Public Class frmEditCodiciFunzioniExternal
                 ' non-empty path.
                 Dim arrTmp() As String = CType(e.Data.GetData(DataFormats.FileDrop), String())
                 For Each cTemp As String In arrTmp
-                    AddDll(cTemp)
+                    Try
+                        AddDll(cTemp)
+                    Catch ex As Exception
+                        ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+                    End Try
                 Next
             End If
         Catch ex As Exception
@@ -301,12 +304,19 @@ Public Class frmEditCodiciFunzioniExternal
                 If ClassiInterfaccia.BoxMsgBox.Message("Eliminare la funzione ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
                     ' File rows are deleted before the function row. If the second delete fails,
                     ' the file rows are already gone.
-                    Connection.ExecuteNonQuery("DELETE FROM FUNZIONI_EXTERNAL_DLL_FILES WHERE CODICE = :pCODICE", New Priradex.Data.clsParameters(":pCODICE", dgvDll.SelectedRows(0).Cells("CODICE").Value.ToString), True)
-                    Connection.ExecuteNonQuery("DELETE FROM FUNZIONI_EXTERNAL_DLL WHERE CODICE = :pCODICE", New Priradex.Data.clsParameters(":pCODICE", dgvDll.SelectedRows(0).Cells("CODICE").Value.ToString), True)
+                    Dim cCodice As String = ""
+                    For Each oRow As DataGridViewRow In dgvDll.SelectedRows
+                        If CType(oRow.Cells("IDFUNZIONE").Value, Long) = IdFunzione Then
+                            cCodice = oRow.Cells("CODICE").Value.ToString
+                            Exit For
+                        End If
+                    Next
+                    Connection.ExecuteNonQuery("DELETE FROM FUNZIONI_EXTERNAL_DLL_FILES WHERE CODICE = :pCODICE", New Priradex.Data.clsParameters(":pCODICE", cCodice), True)
+                    Connection.ExecuteNonQuery("DELETE FROM FUNZIONI_EXTERNAL_DLL WHERE CODICE = :pCODICE", New Priradex.Data.clsParameters(":pCODICE", cCodice), True)
                 End If
             End If
         Catch ex As Exception
-
+            ClassiInterfaccia.BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End Try
     End Sub
     ''' <summary>

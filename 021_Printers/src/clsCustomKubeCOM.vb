@@ -46,11 +46,8 @@ Public Class clsCustomKubeCOM
     End Sub
 
     Private Sub CaptureErrorReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialErrorReceivedEventArgs)
-        Dim MysenderPort As clsCustomKubeComPort = CType(sender, clsCustomKubeComPort)
-        ' The error event is treated like a data reply: a byte is read and the waiting status
-        ' check is released.
-        ReadBuffer = MysenderPort.ReadByte
-        DataReceived = True
+        ' A line error carries no status byte: the waiting status check keeps waiting for a reply
+        ' or its timeout.
     End Sub
     Public Property ComPort() As clsCustomKubeComPort
         Get
@@ -167,8 +164,9 @@ Public Class clsCustomKubeCOM
     End Function
 
     ''' <summary>
-    ''' Returns eight 0/1 values for n. Zero gives eight zeros. Callers pass a Byte, so there are at
-    ''' most eight digits, and a value above 255 would not fit the eight-slot array.
+    ''' Returns eight 0/1 values for n, bit k of n at index k. Zero gives eight zeros. Callers pass
+    ''' a Byte, so there are at most eight digits, and a value above 255 would not fit the
+    ''' eight-slot array.
     ''' </summary>
     Function Dec2BinByte(ByVal n As Integer) As Integer()
         'Decimale to Binary Convertor
@@ -185,10 +183,10 @@ Public Class clsCustomKubeCOM
             End If
             n = n \ 2
         End While
-        bin = bin.PadRight(8, "0"c)
+        bin = bin.PadLeft(8, "0"c)
         converted = 0
         For Each c As Char In bin
-            bin2(converted) = Val(c)
+            bin2(7 - converted) = Val(c)
             converted = converted + 1
         Next
         Return bin2
@@ -207,6 +205,7 @@ Public Class clsCustomKubeCOM
             cErrorMessage = ""
             ' cError is always empty here, so the first query always runs.
             If cError.Trim = "" Then
+                DataReceived = False
                 ComPort.Write(Me.CreateCommand("STATO_STAMPANTE", 2))
                 ' This loop only ends when CaptureDataReceived sets DataReceived or when the time
                 ' runs out. It spins the calling thread for up to TIMEOUT_PORTA_COM seconds.
@@ -219,10 +218,7 @@ Public Class clsCustomKubeCOM
                 If cTimeOutError Then
                     cError = ClassiInterfaccia.clsCulturMessages.Translate("Impossibile comunicare con la stampante.")
                 Else
-                    ' Dec2BinByte puts the most significant digit first, then pads on the right to
-                    ' eight places. For example, 5 gives "101", then "10100000", then
-                    ' {1,0,1,0,0,0,0,0}, so these indexes count from the left of that padded
-                    ' string.
+                    ' Dec2BinByte puts bit k of the status byte at index k.
                     Dim Buffer() As Integer = Dec2BinByte(ReadBuffer)
                     If Buffer.Length > 0 Then
                         If Buffer(2) <> 0 Then
@@ -241,6 +237,7 @@ Public Class clsCustomKubeCOM
             ' The second query runs only if the first one found nothing. Both queries measure
             ' against the same StartTime, so together they share one two-second limit.
             If cError.Trim = "" Then
+                DataReceived = False
                 ComPort.Write(Me.CreateCommand("STATO_STAMPANTE", 4))
                 While DataReceived = False
                     If Now > StartTime.AddSeconds(TIMEOUT_PORTA_COM) Then
@@ -265,8 +262,8 @@ Public Class clsCustomKubeCOM
             cError = cError.Trim
             cErrorMessage = cError
         Catch ex As Exception
-            cError = ""
-            cErrorMessage = ""
+            cError = ClassiInterfaccia.clsCulturMessages.Translate("Impossibile comunicare con la stampante.")
+            cErrorMessage = cError
         End Try
 
         Return (cError.Trim = "")
@@ -280,6 +277,7 @@ Public Class clsCustomKubeCOM
         Dim Ret As Boolean = False
         Dim StartTime As Date = Now()
         Dim cTimeOutError As Boolean = False
+        DataReceived = False
         ComPort.Write(Me.CreateCommand("STATO_STAMPANTE", 4))
         While DataReceived = False
             If Now > StartTime.AddSeconds(TIMEOUT_PORTA_COM) Then

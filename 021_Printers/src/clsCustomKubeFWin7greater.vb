@@ -407,6 +407,7 @@ Public Class clsCustomKubeFWin7greater
                         End If
 
                     Case Else
+                        ExternalErrorCode = KubeFExternalErrorCodeDef.ComunicazioneConStampante
                         vlRetFunzione = False
                 End Select
             Else
@@ -806,10 +807,10 @@ Public Class clsCustomKubeFWin7greater
         Dim vCommand As String = funzVENDITE_CLOSE_DOCUMENTO_FISCALE
 
         If IsOpen() Then
-            VbCEFWrite(vCommand, ErrorNumber)
+            Return (VbCEFWrite(vCommand, ErrorNumber) = 0)
         End If
 
-        Return True
+        Return False
 
     End Function
 
@@ -882,9 +883,9 @@ Public Class clsCustomKubeFWin7greater
             If dCheck = Nothing Then
                 vlRetFunzione = False
             Else
-                ' The read-back value always has zero seconds. A dDataOra with nonzero seconds or
-                ' milliseconds therefore never compares equal.
-                vlRetFunzione = (dCheck = dDataOra)
+                ' The read-back value always has zero seconds, so dDataOra is compared only down
+                ' to the minute.
+                vlRetFunzione = (dCheck = New Date(dDataOra.Year, dDataOra.Month, dDataOra.Day, dDataOra.Hour, dDataOra.Minute, 0))
             End If
 
         Else
@@ -917,25 +918,24 @@ Public Class clsCustomKubeFWin7greater
             If VbCEFRead(sReadBuffer, nQtaRead, nQtaWrite) = 0 Then
                 Try
                     ' Reply bytes 1 to 10 hold digit characters in pairs: day, month, two-digit
-                    ' year, hour, minute. Parsing happens after the Try, so non-digit bytes or an
-                    ' invalid date throw out of this method.
+                    ' year, hour, minute. A short reply, non-digit bytes or an invalid date leave
+                    ' the result Nothing.
                     sDay = Chr(sReadBuffer(1)) & Chr(sReadBuffer(2))
                     sMonth = Chr(sReadBuffer(3)) & Chr(sReadBuffer(4))
                     sYear = Chr(sReadBuffer(5)) & Chr(sReadBuffer(6))
                     sHour = Chr(sReadBuffer(7)) & Chr(sReadBuffer(8))
                     sMinute = Chr(sReadBuffer(9)) & Chr(sReadBuffer(10))
 
+                    'l'anno viene restituito con due cifre
+                    dRet = New Date(Integer.Parse(sYear) + 2000, _
+                                    Integer.Parse(sMonth), _
+                                    Integer.Parse(sDay), _
+                                    Integer.Parse(sHour), _
+                                    Integer.Parse(sMinute), _
+                                    0)
                 Catch ex As Exception
 
                 End Try
-
-                'l'anno viene restituito con due cifre
-                dRet = New Date(Integer.Parse(sYear) + 2000, _
-                                Integer.Parse(sMonth), _
-                                Integer.Parse(sDay), _
-                                Integer.Parse(sHour), _
-                                Integer.Parse(sMinute), _
-                                0)
 
             End If
         End If
@@ -1286,6 +1286,7 @@ Public Class clsCustomKubeFWin7greater
     End Function
 
     Public Sub Dispose() Implements IPrinterFiscale.Dispose
+        If lPortOpen Then CloseComPort()
 
     End Sub
 

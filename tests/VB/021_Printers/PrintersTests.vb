@@ -116,4 +116,53 @@ Public Class PrintersTests
         Assert.True(oPrinter.ApriCassetto(1))
     End Sub
 
+    ''' <summary>A Kube receipt without page numbers (one item, one VAT rate, part not collected) is built with its
+    ''' not-collected and change rows, the footer after them and the partial cut as its last command.</summary>
+    <Fact>
+    Public Sub KubeReceiptWithoutPageNumbersKeepsItsRowsAndCut()
+        Dim oBill As New KubeBill(False)
+        oBill.header.Data = "17/12/2026"
+        oBill.addBody(1D, "CAFFE", 2.4D, 1.97D, 22D, 0.43D, 2.4D)
+        oBill.pagamento.Descrizione = "CONTANTI"
+        oBill.pagamento.Importo = 1.4D
+        oBill.pagamento.ImportoNonRiscosso = 1D
+        oBill.pagamento.Resto = 0.5D
+        oBill.makeReceipt(True, False)
+        Dim cLines As List(Of String) = oBill.print_commands.ToList()
+        Dim nResto As Integer = cLines.FindIndex(Function(l) l.Contains("resto"))
+        Dim nFooter As Integer = cLines.FindIndex(Function(l) l.Contains("Grazie e Arrivederci"))
+        Assert.True(cLines.FindIndex(Function(l) l.Contains("Non riscosso")) > 0)
+        Assert.True(nResto > 0 AndAlso nFooter > nResto)
+        Assert.Equal(Chr(27) & "m", cLines.Last())
+    End Sub
+
+    ''' <summary>A Kube receipt with the customer copy, ten items at two VAT rates: every item line and the footer
+    ''' message are printed, the VAT rows going to a second page.</summary>
+    <Fact>
+    Public Sub KubeReceiptWithTwoVatRatesKeepsEveryItemAndTheFooter()
+        Dim oBill As New KubeBill(True)
+        oBill.header.Data = "17/12/2026"
+        For i As Integer = 1 To 10
+            oBill.addBody(1D, "ARTICOLO " & i.ToString("00"), 1.22D, 1D, If(i Mod 2 = 0, 22D, 10D), 0.22D, 1.22D)
+        Next
+        oBill.pagamento.Descrizione = "CONTANTI"
+        oBill.pagamento.Importo = 12.2D
+        oBill.makeReceipt(False, False)
+        For i As Integer = 1 To 10
+            Assert.Contains(oBill.print_commands, Function(l) l.Contains("ARTICOLO " & i.ToString("00")))
+        Next
+        Assert.Contains(oBill.print_commands, Function(l) l.Contains("Grazie e Arrivederci"))
+    End Sub
+
+    ''' <summary>Setting the Epson control's clock to a time with seconds, as the till does with the current time,
+    ''' succeeds: the printer keeps minutes, and the time reads back on that minute.</summary>
+    <Fact>
+    Public Sub EpsonClockSetWithSecondsSucceeds()
+        Dim oPrinter As New clsEpsonTM90F(oConn, 0) With {.ComPort = 9}
+        Assert.True(oPrinter.Open())
+        Assert.True(oPrinter.ImpostaDataOra(New Date(2030, 1, 2, 3, 4, 35)))
+        Assert.Equal(New Date(2030, 1, 2, 3, 4, 0), oPrinter.GetDataOra())
+        Assert.True(oPrinter.CloseComPort())
+    End Sub
+
 End Class

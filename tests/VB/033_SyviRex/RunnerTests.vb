@@ -132,4 +132,51 @@ Public Class RunnerTests
             Threading.Thread.CurrentThread.CurrentCulture = oCulture
         End Try
     End Sub
+
+    ''' <summary>
+    ''' The start gate on a syvirex.ini with two extra connections, one whose schema does not exist and one that opens:
+    ''' SyviRex must not start while the first is down.
+    ''' </summary>
+    <Fact>
+    Public Sub StartGateWaitsForEveryConnection()
+        Dim cIni As String
+        Using oProbe As New frmRunnerMain()
+            cIni = oProbe.ConfigFile
+        End Using
+        Dim cOld As String() = If(IO.File.Exists(cIni), IO.File.ReadAllLines(cIni), Nothing)
+        Try
+            IO.File.WriteAllLines(cIni, {"TNS:AAA|NOSUCHSCHEMA|X", "TNS:ZZZ|CINEMA|CINEMA"})
+            Using oGate As New frmRunnerMain()
+                Assert.False(CBool(Ui012.Invoke(oGate, "CanStart", False)))
+                Dim oLive As Priradex.Data.IConnection = oGate.ConnectionsObjects("ZZZ")
+                Assert.Equal(ConnectionState.Open, oLive.State)
+                oLive.Close()
+            End Using
+        Finally
+            If cOld Is Nothing Then IO.File.Delete(cIni) Else IO.File.WriteAllLines(cIni, cOld)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A connection added with its own user and password, as SaveRunners writes it to syvirex.ini, is read back by
+    ''' LoadRunners as a checked connection and not as a program to run, and the next save keeps it whole.
+    ''' </summary>
+    <Fact>
+    Public Sub SavedConnectionStaysAConnection()
+        Using oRunning As New frmPriradexRunning(True)
+            Dim cIni As String = oRunning.ConfigFile
+            Dim cOld As String() = If(IO.File.Exists(cIni), IO.File.ReadAllLines(cIni), Nothing)
+            Try
+                IO.File.WriteAllLines(cIni, {"TNS:SRC|USR|PWD"})
+                Ui012.Invoke(oRunning, "LoadRunners")
+                Dim oRunners As Collection = Ui012.Field(oRunning, "Runners")
+                Assert.DoesNotContain(oRunners.Cast(Of clsRunner)(), Function(r) r.Command.StartsWith("TNS:"))
+                Assert.True(Ui012.Find(Of ListView)(oRunning, Function(l) l.Name = "ListViewTNS").Items.Cast(Of clsItemTns)().Single(Function(i) i.Text = "SRC").Checked)
+                Ui012.Invoke(oRunning, "SaveRunners")
+                Assert.Contains("TNS:SRC|USR|PWD", IO.File.ReadAllLines(cIni))
+            Finally
+                If cOld Is Nothing Then IO.File.Delete(cIni) Else IO.File.WriteAllLines(cIni, cOld)
+            End Try
+        End Using
+    End Sub
 End Class
