@@ -48,7 +48,6 @@ Public Class frmTastiereFilialiZone
     ''' exception rolls everything back and returns False, so the form stays open.
     ''' </summary>
     Private Function Save() As Boolean
-        Dim bRet As Boolean = False
         Me.oConnection.BeginTransaction()
         Dim sbDelete As StringBuilder
         Dim sbInsert As StringBuilder
@@ -78,23 +77,15 @@ Public Class frmTastiereFilialiZone
                     Me.oConnection.ExecuteNonQuery(sbInsert.ToString(), oParInsert, False)
                 End If
             Next
-
-            bRet = True
         Catch ex As Exception
-            bRet = False
             ' Rolled back before the message, so no row stays locked while it is shown.
             Me.oConnection.RollBack()
             BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
-            Return bRet
+            Return False
         End Try
 
-        If bRet Then
-            Me.oConnection.EndTransaction()
-        Else
-            Me.oConnection.RollBack()
-        End If
-
-        Return bRet
+        Me.oConnection.EndTransaction()
+        Return True
     End Function
 
     Private Sub InitCombotastiere()
