@@ -170,20 +170,64 @@ Partial Public Class frmPostazioni
 
         Dim Insert As Boolean = False
 
-        Try
+        ' Errors are not caught here: the save in btnSaveCassa_Click shows them once and stops there.
 
-            'Insert or update?
-            sSql = "select * from postazioni_proprieta where"
+        'Insert or update?
+        sSql = "select * from postazioni_proprieta where"
+        sSql &= " idpostazione = " & IdPostazione.ToString
+        sSql &= " and "
+        ' Doubling apostrophes keeps the name inside the literal, so "l'ora" is sent as
+        ' 'l''ora'.
+        sSql &= " proprieta = '" & Proprieta.Replace("'", "''") & "'"
+
+        Dim rs As Priradex.Data.IRecordSet = oConnection.ExecuteQuery(sSql)
+
+        ' Existence is read before the recordset is closed, and it is closed before the insert
+        ' or update runs.
+        Insert = rs.EOF
+
+        rs.Close()
+
+        If Insert Then
+
+            'Insert
+
+            sSql = "insert into postazioni_proprieta (idpostazione, proprieta, valore)"
+            sSql &= " values ("
+            sSql &= " " & IdPostazione.ToString & ","
+            sSql &= " '" & Proprieta.Replace("'", "''") & "',"
+            sSql &= " '" & Valore.Replace("'", "''") & "'"
+            sSql &= " )"
+
+        Else
+
+            'Update
+
+            sSql = "update postazioni_proprieta set "
+            sSql &= " valore = '" & Valore.Replace("'", "''") & "'"
+            sSql &= " where"
             sSql &= " idpostazione = " & IdPostazione.ToString
             sSql &= " and "
-            ' Doubling apostrophes keeps the name inside the literal, so "l'ora" is sent as
-            ' 'l''ora'.
             sSql &= " proprieta = '" & Proprieta.Replace("'", "''") & "'"
 
-            Dim rs As Priradex.Data.IRecordSet = oConnection.ExecuteQuery(sSql)
+        End If
 
-            ' Existence is read before the recordset is closed, and it is closed before the insert
-            ' or update runs.
+        oConnection.ExecuteNonQuery(sSql, False)
+
+        ' The workstation value is committed before the default is handled, so a failure on
+        ' the default still leaves it saved.
+        oConnection.ExecuteNonQuery("commit", False)
+
+        ' Defaults are keyed by property name only, so one value is shared by every
+        ' workstation.
+        If chkSalvaDefault.Checked Then
+
+            'Insert or update?
+            sSql = "select * from postazioni_proprieta_default where"
+            sSql &= " proprieta = '" & Proprieta.Replace("'", "''") & "'"
+
+            rs = oConnection.ExecuteQuery(sSql)
+
             Insert = rs.EOF
 
             rs.Close()
@@ -192,9 +236,8 @@ Partial Public Class frmPostazioni
 
                 'Insert
 
-                sSql = "insert into postazioni_proprieta (idpostazione, proprieta, valore)"
+                sSql = "insert into postazioni_proprieta_default (proprieta, valore)"
                 sSql &= " values ("
-                sSql &= " " & IdPostazione.ToString & ","
                 sSql &= " '" & Proprieta.Replace("'", "''") & "',"
                 sSql &= " '" & Valore.Replace("'", "''") & "'"
                 sSql &= " )"
@@ -203,68 +246,18 @@ Partial Public Class frmPostazioni
 
                 'Update
 
-                sSql = "update postazioni_proprieta set "
+                sSql = "update postazioni_proprieta_default set "
                 sSql &= " valore = '" & Valore.Replace("'", "''") & "'"
                 sSql &= " where"
-                sSql &= " idpostazione = " & IdPostazione.ToString
-                sSql &= " and "
                 sSql &= " proprieta = '" & Proprieta.Replace("'", "''") & "'"
 
             End If
 
             oConnection.ExecuteNonQuery(sSql, False)
 
-            ' The workstation value is committed before the default is handled, so a failure on
-            ' the default still leaves it saved.
             oConnection.ExecuteNonQuery("commit", False)
 
-            ' Defaults are keyed by property name only, so one value is shared by every
-            ' workstation.
-            If chkSalvaDefault.Checked Then
-
-                'Insert or update?
-                sSql = "select * from postazioni_proprieta_default where"
-                sSql &= " proprieta = '" & Proprieta.Replace("'", "''") & "'"
-
-                rs = oConnection.ExecuteQuery(sSql)
-
-                Insert = rs.EOF
-
-                rs.Close()
-
-                If Insert Then
-
-                    'Insert
-
-                    sSql = "insert into postazioni_proprieta_default (proprieta, valore)"
-                    sSql &= " values ("
-                    sSql &= " '" & Proprieta.Replace("'", "''") & "',"
-                    sSql &= " '" & Valore.Replace("'", "''") & "'"
-                    sSql &= " )"
-
-                Else
-
-                    'Update
-
-                    sSql = "update postazioni_proprieta_default set "
-                    sSql &= " valore = '" & Valore.Replace("'", "''") & "'"
-                    sSql &= " where"
-                    sSql &= " proprieta = '" & Proprieta.Replace("'", "''") & "'"
-
-                End If
-
-                oConnection.ExecuteNonQuery(sSql, False)
-
-                oConnection.ExecuteNonQuery("commit", False)
-
-            End If
-
-        Catch ex As Exception
-
-            ' The save in btnSaveCassa_Click shows the error once and stops there.
-            Throw
-
-        End Try
+        End If
 
     End Sub
 
