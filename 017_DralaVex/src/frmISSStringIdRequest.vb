@@ -136,20 +136,18 @@ Public Class frmISSStringIdRequest
 
             Loop
 
-        Catch ex As Exception
-            e.Result = ex
+        Finally
+            ' Cleared here as well as on completion, because StopSearch waits on the UI thread for
+            ' this flag. An error goes on to RunWorkerCompleted through e.Error.
+            lSearching = False
         End Try
-
-        ' Cleared here as well as on completion, because StopSearch waits on the UI thread for
-        ' this flag.
-        lSearching = False
 
     End Sub
 
     Private Sub BackgroundWorkerloadNames_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorkerloadNames.RunWorkerCompleted
         lSearching = False
-        If TypeOf e.Result Is Exception Then
-            BoxMsgBox.Message(CType(e.Result, Exception).Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+        If e.Error IsNot Nothing Then
+            BoxMsgBox.Message(e.Error.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
         End If
     End Sub
 
