@@ -257,6 +257,8 @@ Partial Public Class frmImpostazioni
                     lId = System.Convert.ToInt64(Me.Connection.ExecuteNonQuery(sSQL, "IDMOD_PAG", False))
                 Else
                     oModPag = DirectCast(Me.cmbModPag.SelectedItem, ClassiArticolo.ClassiArticoli.clsModPag)
+                    ' From here on lId holds the id of the method being saved, in both branches.
+                    lId = oModPag.IdModPag
                     sSQL = "update mod_pag set "
                     sSQL = sSQL & " descr = '" & Me.txtDescrModPag.Text.Replace("'", "''").Trim & "',"
                     sSQL = sSQL & " percentuale = " & Me.numScontoModPag.Value.ToString.Replace(",", ".") & ","
@@ -305,10 +307,10 @@ Partial Public Class frmImpostazioni
                 ' already committed stay in place if a later step fails.
                 Me.Connection.ExecuteNonQuery("commit", False)
                 If Me.pctModPag.Image Is Nothing Then
-                    sSQL = "update immagine_mod_pag set immagine = null where idmod_pag = " & If(Me.lAppendModPag, lId, oModPag.IdModPag).ToString()
+                    sSQL = "update immagine_mod_pag set immagine = null where idmod_pag = " & lId.ToString()
                     Me.Connection.ExecuteNonQuery(sSQL, False)
                     Me.Connection.ExecuteNonQuery("commit", False)
-                    sSQL = "delete from immagine_mod_pag where idmod_pag = " & If(Me.lAppendModPag, lId, oModPag.IdModPag).ToString
+                    sSQL = "delete from immagine_mod_pag where idmod_pag = " & lId.ToString
                     Me.Connection.ExecuteNonQuery(sSQL, False)
                     Me.Connection.ExecuteNonQuery("commit", False)
                 Else
@@ -317,24 +319,15 @@ Partial Public Class frmImpostazioni
                     Me.pctModPag.Image.Save(oStream, System.Drawing.Imaging.ImageFormat.Png)
                     ' On append the new id is used; otherwise the selected method's id. The image
                     ' row is removed and inserted again with a null image.
-                    sSQL = "delete immagine_mod_pag where idmod_pag = " & If(Me.lAppendModPag, lId, oModPag.IdModPag).ToString
+                    sSQL = "delete immagine_mod_pag where idmod_pag = " & lId.ToString
                     Me.Connection.ExecuteNonQuery(sSQL, False)
-                    If Me.lAppendModPag Then
-                        sSQL = "insert into immagine_mod_pag (idmod_pag,immagine) values(" & lId.ToString & ",null)"
-                    Else
-                        sSQL = "insert into immagine_mod_pag (idmod_pag,immagine) values(" & oModPag.IdModPag.ToString & ",null)"
-                    End If
+                    sSQL = "insert into immagine_mod_pag (idmod_pag,immagine) values(" & lId.ToString & ",null)"
                     Me.Connection.ExecuteNonQuery(sSQL, False)
                     Me.Connection.ExecuteNonQuery("commit", False)
-                    If Me.lAppendModPag = False Then
-                        ' SaveStream locates the row through the where clause passed here. That is
-                        ' why the row with a null image is inserted and committed first.
-                        Me.Connection.SaveStream("immagine_mod_pag", "immagine",
-                            "idmod_pag = " & oModPag.IdModPag.ToString, oStream)
-                    Else
-                        Me.Connection.SaveStream("immagine_mod_pag", "immagine",
-                            "idmod_pag = " & lId.ToString, oStream)
-                    End If
+                    ' SaveStream locates the row through the where clause passed here. That is
+                    ' why the row with a null image is inserted and committed first.
+                    Me.Connection.SaveStream("immagine_mod_pag", "immagine",
+                        "idmod_pag = " & lId.ToString, oStream)
                 End If
             End If
         Catch ex As Exception
