@@ -217,21 +217,16 @@ Public Class frmPasswordPrelievo
                 cSQLCommand = "select * from parametri_cassa where property_name = 'PRELIEVO_CASH_MANAGER'"
                 Dim rs As IRecordSet = Connection.ExecuteQuery(cSQLCommand)
 
-                If rs.EOF Then
-                    cSQLCommand = "insert into parametri_cassa (property_name, property_value) " & _
-                                    "values('PRELIEVO_CASH_MANAGER','" & nNewIdOperatore.ToString & "#->#" & cNewPasswordACT.Trim.Replace("'", "''") & "')"
-                    Connection.ExecuteNonQuery(cSQLCommand, False)
-                    Connection.ExecuteNonQuery("commit", False)
-                Else
+                If Not rs.EOF Then
                     cSQLCommand = "delete from parametri_cassa where property_name = 'PRELIEVO_CASH_MANAGER'"
                     Connection.ExecuteNonQuery(cSQLCommand, False)
-
-                    cSQLCommand = "insert into parametri_cassa (property_name, property_value) " & _
-                                    "values('PRELIEVO_CASH_MANAGER','" & nNewIdOperatore.ToString & "#->#" & cNewPasswordACT.Trim.Replace("'", "''") & "')"
-                    Connection.ExecuteNonQuery(cSQLCommand, False)
-                    Connection.ExecuteNonQuery("commit", False)
-
                 End If
+
+                cSQLCommand = "insert into parametri_cassa (property_name, property_value) " & _
+                                "values('PRELIEVO_CASH_MANAGER','" & nNewIdOperatore.ToString & "#->#" & cNewPasswordACT.Trim.Replace("'", "''") & "')"
+                Connection.ExecuteNonQuery(cSQLCommand, False)
+                Connection.ExecuteNonQuery("commit", False)
+
                 rs.Close()
 
             End If
