@@ -18,23 +18,18 @@ Public Module MdlConnMain
     ''' <returns>Connessione al database interno</returns>
     ''' <remarks>Impostato lock sula creazione della singola connessione al database</remarks>
     Public Function GetLocalConnectionORACLE() As IConnection
-        Try
-            'Sincronizzazione per motivi di concorrenza sulla connessione
-            SyncLock oSyncLockObject
-                If Connection Is Nothing Then
-                    Connection = New Priradex.Data.oracle.CConnectionOracle
-                    Connection.ConnectionString = LOCAL_ORACLE_CONNECTION_STRING
-                End If
+        'Sincronizzazione per motivi di concorrenza sulla connessione
+        SyncLock oSyncLockObject
+            If Connection Is Nothing Then
+                Connection = New Priradex.Data.oracle.CConnectionOracle
+                Connection.ConnectionString = LOCAL_ORACLE_CONNECTION_STRING
+            End If
 
 
-                If Connection.State <> ConnectionState.Open Then
-                    Connection.Open()
-                End If
-            End SyncLock
-
-        Catch ex As Exception
-            Throw
-        End Try
+            If Connection.State <> ConnectionState.Open Then
+                Connection.Open()
+            End If
+        End SyncLock
 
         ' Every caller gets the same instance, so closing or disposing it affects all of them.
         Return Connection

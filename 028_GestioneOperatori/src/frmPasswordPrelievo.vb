@@ -204,36 +204,30 @@ Public Class frmPasswordPrelievo
 
         Dim cSQLCommand As String = ""
 
-        Try
+        If IdOperatore = 0 Then
+            'Eliminare il record
+            cSQLCommand = "delete from parametri_cassa where property_name = 'PRELIEVO_CASH_MANAGER'"
+            Connection.ExecuteNonQuery(cSQLCommand, False)
+            Connection.ExecuteNonQuery("commit", False)
 
-            If IdOperatore = 0 Then
-                'Eliminare il record
+        Else
+
+            cSQLCommand = "select * from parametri_cassa where property_name = 'PRELIEVO_CASH_MANAGER'"
+            Dim rs As IRecordSet = Connection.ExecuteQuery(cSQLCommand)
+
+            If Not rs.EOF Then
                 cSQLCommand = "delete from parametri_cassa where property_name = 'PRELIEVO_CASH_MANAGER'"
                 Connection.ExecuteNonQuery(cSQLCommand, False)
-                Connection.ExecuteNonQuery("commit", False)
-
-            Else
-
-                cSQLCommand = "select * from parametri_cassa where property_name = 'PRELIEVO_CASH_MANAGER'"
-                Dim rs As IRecordSet = Connection.ExecuteQuery(cSQLCommand)
-
-                If Not rs.EOF Then
-                    cSQLCommand = "delete from parametri_cassa where property_name = 'PRELIEVO_CASH_MANAGER'"
-                    Connection.ExecuteNonQuery(cSQLCommand, False)
-                End If
-
-                cSQLCommand = "insert into parametri_cassa (property_name, property_value) " & _
-                                "values('PRELIEVO_CASH_MANAGER','" & nNewIdOperatore.ToString & "#->#" & cNewPasswordACT.Trim.Replace("'", "''") & "')"
-                Connection.ExecuteNonQuery(cSQLCommand, False)
-                Connection.ExecuteNonQuery("commit", False)
-
-                rs.Close()
-
             End If
 
-        Catch ex As Exception
-            Throw
-        End Try
+            cSQLCommand = "insert into parametri_cassa (property_name, property_value) " & _
+                            "values('PRELIEVO_CASH_MANAGER','" & nNewIdOperatore.ToString & "#->#" & cNewPasswordACT.Trim.Replace("'", "''") & "')"
+            Connection.ExecuteNonQuery(cSQLCommand, False)
+            Connection.ExecuteNonQuery("commit", False)
+
+            rs.Close()
+
+        End If
 
     End Sub
 
