@@ -117,7 +117,6 @@ Public Class frmUsersSettings
         End Try
     End Sub
     Private Sub SaveUserSettings()
-        Dim lError As Boolean = True
         Dim oSaveError As Exception = Nothing
         Dim sSQL As String = ""
 
@@ -287,7 +286,6 @@ Public Class frmUsersSettings
             End If
 
         Catch ex As Exception
-            lError = False
             oSaveError = ex
         End Try
         Try
@@ -297,7 +295,7 @@ Public Class frmUsersSettings
 
         End Try
 
-        If lError Then
+        If oSaveError Is Nothing Then
             oConnection.EndTransaction()
         Else
             oConnection.RollBack()
