@@ -26,8 +26,7 @@ Public Class frmGerarchie
     End Sub
 
     Private Sub btnSAVE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSAVE.Click
-        Dim bRes As Boolean = True
-        Dim sErr As String = ""
+        Dim oErr As Exception = Nothing
 
         ' Every row is rewritten inside one transaction, unchanged links included.
         Me.oCon.BeginTransaction()
@@ -51,16 +50,15 @@ Public Class frmGerarchie
         Catch ex As Exception
             ' Any failed row rolls back all rows. The form stays open after the error is shown, so the user
             ' can retry or cancel.
-            bRes = False
-            sErr = ex.Message
+            oErr = ex
         End Try
 
-        If bRes Then
+        If oErr Is Nothing Then
             Me.oCon.EndTransaction()
             Me.DialogResult = Windows.Forms.DialogResult.OK
         Else
             Me.oCon.RollBack()
-            MessageBox.Show(Me, sErr, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(Me, oErr.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
     End Sub
 
