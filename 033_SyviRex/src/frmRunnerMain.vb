@@ -73,11 +73,13 @@ Public Class frmRunnerMain
                             Dim osc As New Priradex.Data.oracle.CConnectionOracle
                             Dim cTmp As String = r.Trim.ToUpper.Substring(r.Trim.ToUpper.LastIndexOf(":") + 1)
 
-                            If (cTmp.Split("|"c).Length >= 3 AndAlso Not oOtherConnections.ContainsKey(cTmp.Split("|"c)(0))) Then
+                            Dim aTmp() As String = cTmp.Split("|"c)
 
-                                Dim oSource As String = cTmp.Split("|"c)(0)
-                                Dim oUser As String = cTmp.Split("|"c)(1)
-                                Dim oPassword As String = cTmp.Split("|"c)(2)
+                            If (aTmp.Length >= 3 AndAlso Not oOtherConnections.ContainsKey(aTmp(0))) Then
+
+                                Dim oSource As String = aTmp(0)
+                                Dim oUser As String = aTmp(1)
+                                Dim oPassword As String = aTmp(2)
                                 osc.ConnectionString = "user=" & oUser & ";password=" & oPassword & ";data source=" & oSource & ";"
                                 oOtherConnections.Add(oSource, osc)
 
@@ -127,8 +129,7 @@ Public Class frmRunnerMain
             Try
                 If (Not ConnessioneTEX Is Nothing) Then
                     ConnessioniAperte = True
-                    If (ConnessioneTEX.State = ConnectionState.Open) Then
-                    Else
+                    If (ConnessioneTEX.State <> ConnectionState.Open) Then
                         result = result And ConnessioneTEX.Open()
                         result = result And (ConnessioneTEX.State = ConnectionState.Open)
                     End If
@@ -143,8 +144,7 @@ Public Class frmRunnerMain
 
                 If (Not ConnessioneWTIC Is Nothing) Then
                     ConnessioniAperte = True
-                    If (ConnessioneWTIC.State = ConnectionState.Open) Then
-                    Else
+                    If (ConnessioneWTIC.State <> ConnectionState.Open) Then
                         result = result And ConnessioneWTIC.Open()
                         result = result And (ConnessioneWTIC.State = ConnectionState.Open)
                     End If
@@ -160,8 +160,7 @@ Public Class frmRunnerMain
 
                 If (Not ConnessioneCONCESSION Is Nothing) Then
                     ConnessioniAperte = True
-                    If (ConnessioneCONCESSION.State = ConnectionState.Open) Then
-                    Else
+                    If (ConnessioneCONCESSION.State <> ConnectionState.Open) Then
                         result = result And ConnessioneCONCESSION.Open()
                         result = result And (ConnessioneCONCESSION.State = ConnectionState.Open)
                     End If
@@ -197,9 +196,7 @@ Public Class frmRunnerMain
                         Try
                             ConnessioniAperte = True
                             conn = Entry.Value
-                            If (conn.State = ConnectionState.Open) Then
-
-                            Else
+                            If (conn.State <> ConnectionState.Open) Then
                                 conn.Open()
                                 result = result And (conn.State = ConnectionState.Open)
                             End If
