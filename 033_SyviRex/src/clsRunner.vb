@@ -153,9 +153,6 @@ Public Class clsRunner
 
                 End If
 
-                ' The check runs every 1000 ms.
-                oTimer = New Timers.Timer(1000)
-
                 If oProcess Is Nothing Then
 
                     oProcess = New Diagnostics.Process
@@ -177,9 +174,7 @@ Public Class clsRunner
 
                 End If
 
-                AddHandler oTimer.Elapsed, AddressOf CaptureProcessTimer
                 AddHandler oProcess.Exited, AddressOf CaptureProcessExited
-                oTimer.Start()
 
                 lRet = True
 
@@ -190,13 +185,15 @@ Public Class clsRunner
                 RaiseEvent ProcessMessage(cName, ex.Message)
                 If Not oProcess Is Nothing Then oProcess.Dispose()
                 oProcess = Nothing
-                oTimer = New Timers.Timer(1000)
-                AddHandler oTimer.Elapsed, AddressOf CaptureProcessTimer
-                oTimer.Start()
 
                 lRet = False
 
             End Try
+
+            ' The check runs every 1000 ms.
+            oTimer = New Timers.Timer(1000)
+            AddHandler oTimer.Elapsed, AddressOf CaptureProcessTimer
+            oTimer.Start()
 
         Catch ex As Exception
 
@@ -358,7 +355,7 @@ Public Class clsRunner
 
         SyncLock oProcessLock
 
-        If oProcess Is Nothing OrElse oProcess IsNot sender Then Exit Sub
+        If oProcess IsNot sender Then Exit Sub
 
         oProcess.Close()
 
