@@ -177,9 +177,7 @@ Namespace oracle
                     oCommand = New OracleCommand(SqlQuery, Me.oConnection, Me.oTransaction)
                     recordsAffected = oCommand.ExecuteNonQuery
                     If Not Me.oTransaction Is Nothing Then
-                        oTransaction.Commit()
-                        oTransaction.Dispose()
-                        oTransaction = Nothing
+                        CommitTransaction()
                     End If
                     oCommand.Dispose()
                 End If
@@ -222,9 +220,7 @@ Namespace oracle
                     oCommand.CommandType = CommandType
                     recordsAffected = oCommand.ExecuteNonQuery
                     If Not Me.oTransaction Is Nothing Then
-                        oTransaction.Commit()
-                        oTransaction.Dispose()
-                        oTransaction = Nothing
+                        CommitTransaction()
                     End If
                     oCommand.Dispose()
                 End If
@@ -272,9 +268,7 @@ Namespace oracle
                     Else
                         ' The transaction is committed and oTransaction is cleared here, so a
                         ' new transaction can be started afterwards.
-                        oTransaction.Commit()
-                        oTransaction.Dispose()
-                        oTransaction = Nothing
+                        CommitTransaction()
                         bResult = True
                     End If
                     oCommand.Dispose()
@@ -320,9 +314,7 @@ Namespace oracle
                     If Me.oTransaction Is Nothing Then
                         bResult = Me.Commit
                     Else
-                        oTransaction.Commit()
-                        oTransaction.Dispose()
-                        oTransaction = Nothing
+                        CommitTransaction()
                         bResult = True
                     End If
                     oCommand.Dispose()
@@ -371,9 +363,7 @@ Namespace oracle
                     If Me.oTransaction Is Nothing Then
                         bResult = Me.Commit
                     Else
-                        oTransaction.Commit()
-                        oTransaction.Dispose()
-                        oTransaction = Nothing
+                        CommitTransaction()
                         bResult = True
                     End If
                     oCommand.Dispose()
@@ -422,9 +412,7 @@ Namespace oracle
                     If Me.oTransaction Is Nothing Then
                         bResult = Me.Commit
                     Else
-                        oTransaction.Commit()
-                        oTransaction.Dispose()
-                        oTransaction = Nothing
+                        CommitTransaction()
                         bResult = True
                     End If
                     oCommand.Dispose()
@@ -461,9 +449,7 @@ Namespace oracle
                     Me.AssignParameters(oCommand, Parameters)
                     recordsAffected = oCommand.ExecuteNonQuery
                     If Not Me.oTransaction Is Nothing Then
-                        oTransaction.Commit()
-                        oTransaction.Dispose()
-                        oTransaction = Nothing
+                        CommitTransaction()
                     End If
                     oCommand.Dispose()
                 End If
@@ -505,9 +491,7 @@ Namespace oracle
                     recordsAffected = oCommand.ExecuteNonQuery
                     Me.GetParameters(oCommand, Parameters)
                     If Not Me.oTransaction Is Nothing Then
-                        oTransaction.Commit()
-                        oTransaction.Dispose()
-                        oTransaction = Nothing
+                        CommitTransaction()
                     End If
                     oCommand.Dispose()
                 End If
@@ -670,6 +654,15 @@ Namespace oracle
 
         End Function
 
+        ''' <summary>
+        ''' Commits oTransaction, disposes it and clears the field.
+        ''' </summary>
+        Private Sub CommitTransaction()
+            Me.oTransaction.Commit()
+            Me.oTransaction.Dispose()
+            Me.oTransaction = Nothing
+        End Sub
+
         <System.Diagnostics.DebuggerStepThrough()>
         Public Overridable Function EndTransaction() As Boolean Implements IConnection.EndTransaction
             If Not Me.oTransaction Is Nothing Then
@@ -679,9 +672,7 @@ Namespace oracle
                     End If
                     ' Commit, dispose and clear must happen in this order; clearing the field is
                     ' what allows BeginTransaction to start a new transaction.
-                    Me.oTransaction.Commit()
-                    Me.oTransaction.Dispose()
-                    Me.oTransaction = Nothing
+                    Me.CommitTransaction()
                     EndTransaction = True
                 Catch ex As Exception
                     Throw New Exception(ex.Message, ex)
