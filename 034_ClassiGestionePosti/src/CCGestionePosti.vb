@@ -147,22 +147,7 @@ Public Class clsUbicazioneRenderer
                     If oTipoUbicazioneLayoutItemStato.Image IsNot Nothing Then
                         oImageStato = oTipoUbicazioneLayoutItemStato.Image
                     Else
-                        ' Same mapping as GetStandardImageStato; keep both in step when states are
-                        ' added. Unlisted states get no icon.
-                        Select Case UbicazioneInVendita.IdStato
-                            Case clsUbicazioneInVendita.StatoRigaUbicazione.Bloccato
-                                oImageStato = My.Resources.Resources.lock
-                            Case clsUbicazioneInVendita.StatoRigaUbicazione.Occupato
-                                oImageStato = My.Resources.Resources.Occupato
-                            Case clsUbicazioneInVendita.StatoRigaUbicazione.Prenotato
-                                oImageStato = My.Resources.Resources.reservation.ToBitmap()
-                            Case clsUbicazioneInVendita.StatoRigaUbicazione.RichiestaConto
-                                oImageStato = My.Resources.Resources.AttesaConto
-                            Case clsUbicazioneInVendita.StatoRigaUbicazione.Conto
-                                oImageStato = My.Resources.Resources.DaFatturare
-                            Case clsUbicazioneInVendita.StatoRigaUbicazione.Pagamento
-                                oImageStato = My.Resources.Resources.Pagamento
-                        End Select
+                        oImageStato = GetStandardImageStato(UbicazioneInVendita.IdStato)
                     End If
                 End If
             End If
