@@ -519,13 +519,7 @@ Public Class frmPianificazionePeriodo
         Private oFascia As clsFasciaOraria
         Public Sub New(ByVal Fascia As clsFasciaOraria)
             MyBase.New()
-            Me.oFascia = Fascia
-            Me.Text = Me.oFascia.Text
-            If Me.oFascia.AllertsFrequency > 0 Then
-                Me.ImageIndex = 1
-            Else
-                Me.ImageIndex = 0
-            End If
+            Me.Fascia = Fascia
         End Sub
         Public Property Fascia() As clsFasciaOraria
             Get
