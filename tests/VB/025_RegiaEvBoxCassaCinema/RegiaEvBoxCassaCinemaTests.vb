@@ -34,6 +34,20 @@ Public Class RegiaEvBoxCassaCinemaTests
         Return dt.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToList
     End Function
 
+    ''' <summary>Empties EVO_CODE, sets EVOLUTION_GLASS_3D to ABILITATO, runs aSql on oCin, clears the article caches and shows the screen.</summary>
+    Private Shared Function OpenScreen(oCin As IConnection, ParamArray aSql As String()) As frmRegiaEvBoxCassaCinema
+        For Each cSql In {"delete from EVO_CODE", "delete from PARAMETRI_CASSA where PROPERTY_NAME = 'EVOLUTION_GLASS_3D'",
+                          "insert into PARAMETRI_CASSA (PROPERTY_NAME, PROPERTY_VALUE) values ('EVOLUTION_GLASS_3D', 'ABILITATO')"}.Concat(aSql)
+            oCin.ExecuteNonQuery(cSql)
+        Next
+        usrArticoliChecker.ResetListaArticoli()
+        usrArticoliChecker.ResetListaTipoBiglietto()
+
+        Dim oFrm As New frmRegiaEvBoxCassaCinema("cinema", "evolution")
+        oFrm.Show()
+        Return oFrm
+    End Function
+
     <Fact>
     Public Sub TheTillsReceiptCodesAreListedAddedRemovedAndSavedWithTheirArticles()
         Dim oEvo = TestDb.Open("evolution"), oCin = TestDb.Open("cinema")
@@ -43,16 +57,7 @@ Public Class RegiaEvBoxCassaCinemaTests
                           "insert into ARTICOLI_CINEMA (IDARTICOLO, CODICE_CINEMA) values (925001, '925')"}
             oEvo.ExecuteNonQuery(cSql)
         Next
-        For Each cSql In {"delete from EVO_CODE", "delete from PARAMETRI_CASSA where PROPERTY_NAME = 'EVOLUTION_GLASS_3D'",
-                          "insert into PARAMETRI_CASSA (PROPERTY_NAME, PROPERTY_VALUE) values ('EVOLUTION_GLASS_3D', 'ABILITATO')",
-                          "insert into EVO_CODE (IDARTICOLO, DESCR, ORDINE, FLAG3D, IDTIPOBIGL, CODICE_GRUPPO) values (925, 'T025 MENU', 1, 0, 0, 0)"}
-            oCin.ExecuteNonQuery(cSql)
-        Next
-        usrArticoliChecker.ResetListaArticoli()
-        usrArticoliChecker.ResetListaTipoBiglietto()
-
-        Dim oFrm As New frmRegiaEvBoxCassaCinema("cinema", "evolution")
-        oFrm.Show()
+        Dim oFrm = OpenScreen(oCin, "insert into EVO_CODE (IDARTICOLO, DESCR, ORDINE, FLAG3D, IDTIPOBIGL, CODICE_GRUPPO) values (925, 'T025 MENU', 1, 0, 0, 0)")
         Dim pnl = Db008.Ctl(Of Panel)(oFrm, "pnlItemNormal")
         ' list: the stored code with its article ticked
         Dim oMenu = pnl.Controls.Cast(Of usrArticoliChecker).Single
@@ -86,16 +91,7 @@ Public Class RegiaEvBoxCassaCinemaTests
     <Fact>
     Public Sub AfterTheArticleEditorEachStoredCodeIsListedAndSavedOnce()
         Dim oCin = TestDb.Open("cinema")
-        For Each cSql In {"delete from EVO_CODE", "delete from PARAMETRI_CASSA where PROPERTY_NAME = 'EVOLUTION_GLASS_3D'",
-                          "insert into PARAMETRI_CASSA (PROPERTY_NAME, PROPERTY_VALUE) values ('EVOLUTION_GLASS_3D', 'ABILITATO')",
-                          "insert into EVO_CODE (IDARTICOLO, DESCR, ORDINE, FLAG3D, IDTIPOBIGL, CODICE_GRUPPO) values (927, 'T025 MENU', 1, 0, 0, 0)"}
-            oCin.ExecuteNonQuery(cSql)
-        Next
-        usrArticoliChecker.ResetListaArticoli()
-        usrArticoliChecker.ResetListaTipoBiglietto()
-
-        Dim oFrm As New frmRegiaEvBoxCassaCinema("cinema", "evolution")
-        oFrm.Show()
+        Dim oFrm = OpenScreen(oCin, "insert into EVO_CODE (IDARTICOLO, DESCR, ORDINE, FLAG3D, IDTIPOBIGL, CODICE_GRUPPO) values (927, 'T025 MENU', 1, 0, 0, 0)")
         Db008.WhenShown(Of MelnoTia.frmMainArticoli)(Sub(f) f.Close())
         Ui012.Invoke(oFrm, "btnEditArticoli_Click", Nothing, EventArgs.Empty)
         Dim pnl = Db008.Ctl(Of Panel)(oFrm, "pnlItemNormal")
@@ -108,17 +104,9 @@ Public Class RegiaEvBoxCassaCinemaTests
     <Fact>
     Public Sub AnEmptyTillCommandBoxKeepsTheStoredCommands()
         Dim oCin = TestDb.Open("cinema")
-        For Each cSql In {"delete from EVO_CODE", "delete from EVO_COMMAND", "delete from PARAMETRI_CASSA where PROPERTY_NAME = 'EVOLUTION_GLASS_3D'",
-                          "insert into PARAMETRI_CASSA (PROPERTY_NAME, PROPERTY_VALUE) values ('EVOLUTION_GLASS_3D', 'ABILITATO')",
-                          "insert into CASSE (IDCASSA) select 925 from DUAL where not exists (select 1 from CASSE where IDCASSA = 925)",
-                          "insert into EVO_COMMAND (IDCASSA, COMMAND) values (925, 7)"}
-            oCin.ExecuteNonQuery(cSql)
-        Next
-        usrArticoliChecker.ResetListaArticoli()
-        usrArticoliChecker.ResetListaTipoBiglietto()
-
-        Dim oFrm As New frmRegiaEvBoxCassaCinema("cinema", "evolution")
-        oFrm.Show()
+        Dim oFrm = OpenScreen(oCin, "delete from EVO_COMMAND",
+                              "insert into CASSE (IDCASSA) select 925 from DUAL where not exists (select 1 from CASSE where IDCASSA = 925)",
+                              "insert into EVO_COMMAND (IDCASSA, COMMAND) values (925, 7)")
         Db008.Ctl(Of CheckBox)(oFrm, "chkSaveCasse").Checked = True
         Db008.Ctl(Of TextBox)(oFrm, "TextBox5").Text = ""
         Ui012.Invoke(oFrm, "btnOK_Click", Nothing, EventArgs.Empty)
