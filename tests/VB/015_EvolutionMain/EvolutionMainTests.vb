@@ -314,12 +314,10 @@ Public Class EvolutionMainTests
         Assert.Equal(DialogResult.OK, oMain.DialogResult)
     End Sub
 
-    ''' <summary>The translation grid: a message's English text typed in its cell is saved to APP_MESSAGES.</summary>
-    <Fact>
-    Public Sub TheTranslationGridSavesATranslation()
-        Dim cKey = "T015 " & Guid.NewGuid.ToString("N").Substring(0, 8)
-        oConn.ExecuteNonQuery("insert into APP_MESSAGES (DESC_IT_IT) values (:pK)", New clsParameters(":pK", cKey))
-        Dim lSaved As Boolean = False
+    ''' <summary>Opens the launcher's translation grid (08_LINGUE, then 99_TRANSLATE) and, once the grid is enabled and
+    ''' shows the row whose first cell is cKey, runs onRow on it once; returns when the grid has closed.</summary>
+    Private Sub OnTranslationRow(cKey As String, onRow As Action(Of frmTranslate, DataGridView, DataGridViewRow))
+        Dim lDone As Boolean = False
         Dim tmrRun As New Timer With {.Interval = 200}
         AddHandler tmrRun.Tick, Sub()
                                     Dim f = Application.OpenForms.OfType(Of frmTranslate).FirstOrDefault(Function(x) x.Visible)
@@ -328,23 +326,38 @@ Public Class EvolutionMainTests
                                     Ui012.Invoke(f, "OnActivated", EventArgs.Empty)
                                     Dim dgv = Ui012.Find(Of DataGridView)(f, Function(x) x.Name = "dgvLingue")
                                     Dim oRow = dgv.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) cKey.Equals(r.Cells(0).Value))
-                                    If Not dgv.Enabled OrElse oRow Is Nothing OrElse lSaved Then Return
-                                    lSaved = True
-                                    Dim nCol = dgv.Columns.Cast(Of DataGridViewColumn).Single(Function(c) c.DataPropertyName = "DESC_EN_US").Index
-                                    Ui012.Invoke(f, "dgvLingue_CellClick", dgv, New DataGridViewCellEventArgs(nCol, oRow.Index))
-                                    Ui012.Find(Of TextBox)(f, Function(x) x.Name = "txtEdit").Text = cKey & " EN"
-                                    Ui012.Invoke(f, "btnSave_Click", f, EventArgs.Empty)
+                                    If Not dgv.Enabled OrElse oRow Is Nothing OrElse lDone Then Return
+                                    lDone = True
+                                    onRow(f, dgv, oRow)
                                 End Sub
         OpenMain()
         Try
             Choose("08_LINGUE")
             tmrRun.Start()
             Choose("99_TRANSLATE")
+        Finally
+            tmrRun.Stop()
+        End Try
+    End Sub
+
+    ''' <summary>The translation grid: a message's English text typed in its cell is saved to APP_MESSAGES.</summary>
+    <Fact>
+    Public Sub TheTranslationGridSavesATranslation()
+        Dim cKey = "T015 " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        oConn.ExecuteNonQuery("insert into APP_MESSAGES (DESC_IT_IT) values (:pK)", New clsParameters(":pK", cKey))
+        Dim lSaved As Boolean = False
+        Try
+            OnTranslationRow(cKey, Sub(f, dgv, oRow)
+                                       lSaved = True
+                                       Dim nCol = dgv.Columns.Cast(Of DataGridViewColumn).Single(Function(c) c.DataPropertyName = "DESC_EN_US").Index
+                                       Ui012.Invoke(f, "dgvLingue_CellClick", dgv, New DataGridViewCellEventArgs(nCol, oRow.Index))
+                                       Ui012.Find(Of TextBox)(f, Function(x) x.Name = "txtEdit").Text = cKey & " EN"
+                                       Ui012.Invoke(f, "btnSave_Click", f, EventArgs.Empty)
+                                   End Sub)
             Assert.True(lSaved)
             Assert.Equal(cKey & " EN", CType(oConn.ExecuteQuery("select DESC_EN_US from APP_MESSAGES where DESC_IT_IT = :pK", New clsParameters(":pK", cKey)), IRecordSet).Fields("DESC_EN_US").Value)
             Assert.Equal("08_LINGUE", Menu().CurrentMenuOption)
         Finally
-            tmrRun.Stop()
             oConn.ExecuteNonQuery("delete from APP_MESSAGES where DESC_IT_IT = :pK", New clsParameters(":pK", cKey))
         End Try
     End Sub
@@ -628,26 +641,14 @@ Public Class EvolutionMainTests
         oConn.ExecuteNonQuery("insert into APP_MESSAGES (DESC_IT_IT, DESC_EN_US) values (:pK, :pE)", oPars)
         Dim nRowHeight As Integer = 0
         Dim nLineHeight As Integer = 0
-        Dim tmrRun As New Timer With {.Interval = 200}
-        AddHandler tmrRun.Tick, Sub()
-                                    Dim f = Application.OpenForms.OfType(Of frmTranslate).FirstOrDefault(Function(x) x.Visible)
-                                    If f Is Nothing Then Return
-                                    Ui012.Invoke(f, "OnActivated", EventArgs.Empty)
-                                    Dim dgv = Ui012.Find(Of DataGridView)(f, Function(x) x.Name = "dgvLingue")
-                                    Dim oRow = dgv.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) cKey.Equals(r.Cells(0).Value))
-                                    If Not dgv.Enabled OrElse oRow Is Nothing OrElse nRowHeight > 0 Then Return
-                                    nRowHeight = oRow.Height
-                                    nLineHeight = dgv.ColumnHeadersHeight
-                                    Ui012.Invoke(f, "btnChiudi_Click", f, EventArgs.Empty)
-                                End Sub
-        OpenMain()
         Try
-            Choose("08_LINGUE")
-            tmrRun.Start()
-            Choose("99_TRANSLATE")
+            OnTranslationRow(cKey, Sub(f, dgv, oRow)
+                                       nRowHeight = oRow.Height
+                                       nLineHeight = dgv.ColumnHeadersHeight
+                                       Ui012.Invoke(f, "btnChiudi_Click", f, EventArgs.Empty)
+                                   End Sub)
             Assert.Equal(3 * nLineHeight, nRowHeight)
         Finally
-            tmrRun.Stop()
             oConn.ExecuteNonQuery("delete from APP_MESSAGES where DESC_IT_IT = :pK", New clsParameters(":pK", cKey))
         End Try
     End Sub
