@@ -202,11 +202,9 @@ Public Class KubeBill
                 If pagamento.ImportoNonRiscosso > 0 Then
                     print_commands(indexBody + 2) = billFormat("     " & " ".PadRight(30, " ").Substring(0, 20), "Non riscosso" & Format(pagamento.ImportoNonRiscosso, "#0.00").ToString.PadLeft(10, " "), kubeCols, " ")
                 End If
-                If indexBody + 3 > print_commands.Length - 1 Then
-                    print_commands(print_commands.Length - 1) = billFormat("     " & " ".PadRight(30, " ").Substring(0, 20), "resto" & Format(pagamento.Resto, "#0.00").ToString.PadLeft(10, " "), kubeCols, " ")
-                Else
-                    print_commands(indexBody + 3) = billFormat("     " & " ".PadRight(30, " ").Substring(0, 20), "resto" & Format(pagamento.Resto, "#0.00").ToString.PadLeft(10, " "), kubeCols, " ")
-                End If
+                ' indexBody + 3 is items + start_body + rates + 5, always within the array sized
+                ' above to items + start_body + 11 + rates.
+                print_commands(indexBody + 3) = billFormat("     " & " ".PadRight(30, " ").Substring(0, 20), "resto" & Format(pagamento.Resto, "#0.00").ToString.PadLeft(10, " "), kubeCols, " ")
             End If
             If J = NumPages AndAlso Not suppressPage Then
 
