@@ -1354,14 +1354,15 @@ Partial Public Class clsEpsonTM90F
         Dim vRetOcx As MelreRa.enumEPS_OP_RETVALUE
         Dim Retry As Integer = MAX_NUM_RETRY
         Try
+            ' Type 73 gets "{A" in front of the data, once, before the first attempt.
+            If Tipo = 73 Then BarCode = "{A" & BarCode
             Do
                 vRetOcx = WaitForOcx()
                 Dim errCode As Integer
                 Dim dimXX As Short = 2
                 Dim dimY As Short = 50
                 ' Module width dimXX is 1 for type 3 and for type 4 codes of 16 or more
-                ' characters, and 2 otherwise. Height dimY is 50, or 120 for type 73, which
-                ' also gets "{A" in front of the data.
+                ' characters, and 2 otherwise. Height dimY is 50, or 120 for type 73.
                 If Tipo = 4 Then
                     If BarCode.Length >= 16 Then
                         dimXX = 1
@@ -1374,9 +1375,6 @@ Partial Public Class clsEpsonTM90F
                     dimXX = 2
                 End If
                 If Tipo = 73 Then
-                    If Retry = MAX_NUM_RETRY Then
-                        BarCode = "{A" & BarCode
-                    End If
                     dimY = 120
                 End If
                 If vRetOcx = MelreRa.enumEPS_OP_RETVALUE.EPS_OK Then

@@ -1314,11 +1314,13 @@ Partial Public Class clsEpsonTM90Fv1
 
         retryToDo = MAX_NUM_RETRY
         ErrorDescription = ""
+        ' Tipo 73 gets the "{A" prefix once, before the first attempt.
+        If Tipo = 73 Then BarCode = "{A" & BarCode
         Do
             retCodeFromFunction = WaitForOcx()
             ' Symbology and height are chosen from Tipo on every attempt. Type 4 with at least 16
-            ' characters uses symbology 1, and everything else uses 2. Tipo 73 adds the "{A"
-            ' prefix, on the first attempt only, and raises the height from 50 to 120.
+            ' characters uses symbology 1, and everything else uses 2. Tipo 73 raises the height
+            ' from 50 to 120.
             Dim BarCodeType, Height As Short
             BarCodeType = 2          '39
             Height = 50       '50
@@ -1332,7 +1334,6 @@ Partial Public Class clsEpsonTM90Fv1
                 BarCodeType = 2                  '39
             End If
             If Tipo = 73 Then
-                If retryToDo = MAX_NUM_RETRY Then BarCode = "{A" & BarCode
                 Height = 120
             End If
             If retCodeFromFunction = enumEPS_OP_RETVALUE.EpsOP_SUCCESS Then
