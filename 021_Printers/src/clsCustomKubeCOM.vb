@@ -13,12 +13,11 @@ Public Class clsCustomKubeCOM
     Const TIMEOUT_PORTA_COM As Integer = 2
     Private lShowError As Boolean = False
     ''' <summary>
-    ''' The last byte received from the printer. The status methods reset it to 0 after each read.
+    ''' The last byte received from the printer.
     ''' </summary>
     Private ReadBuffer As Byte = 0
     ''' <summary>
-    ''' Set by the port event handlers and cleared by the status methods once they have used the
-    ''' byte.
+    ''' Set by CaptureDataReceived and cleared by each status wait before it sends its query.
     ''' </summary>
     Private DataReceived As Boolean = False
     Private cErrorMessage As String = ""
@@ -31,10 +30,10 @@ Public Class clsCustomKubeCOM
         ' A threshold of 1 raises the event as soon as one byte arrives, because each status reply
         ' is read as a single byte.
         ComPort.ReceivedBytesThreshold = 1
-        ' These handlers use oComPort, so they must be added after the ComPort assignment above
-        ' has set it.
+        ' This handler uses oComPort, so it must be added after the ComPort assignment above
+        ' has set it. Line errors are not handled: they carry no status byte, so a waiting status
+        ' check keeps waiting for a reply or its timeout.
         AddHandler oComPort.DataReceived, New System.IO.Ports.SerialDataReceivedEventHandler(AddressOf CaptureDataReceived)
-        AddHandler oComPort.ErrorReceived, New System.IO.Ports.SerialErrorReceivedEventHandler(AddressOf CaptureErrorReceived)
     End Sub
 
     Private Sub CaptureDataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs)
@@ -45,10 +44,6 @@ Public Class clsCustomKubeCOM
         DataReceived = True
     End Sub
 
-    Private Sub CaptureErrorReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialErrorReceivedEventArgs)
-        ' A line error carries no status byte: the waiting status check keeps waiting for a reply
-        ' or its timeout.
-    End Sub
     Public Property ComPort() As clsCustomKubeComPort
         Get
             Return Me.oComPort
@@ -229,10 +224,6 @@ Public Class clsCustomKubeCOM
                         End If
                     End If
                 End If
-                ' Clearing these before the next query makes the next wait need a fresh byte
-                ' instead of reusing this reply.
-                ReadBuffer = 0
-                DataReceived = False
             End If
             ' The second query runs only if the first one found nothing. Both queries measure
             ' against the same StartTime, so together they share one two-second limit.
@@ -256,8 +247,6 @@ Public Class clsCustomKubeCOM
                         End If
                     End If
                 End If
-                ReadBuffer = 0
-                DataReceived = False
             End If
             cError = cError.Trim
             cErrorMessage = cError
@@ -270,8 +259,7 @@ Public Class clsCustomKubeCOM
     End Function
 
     ''' <summary>
-    ''' This method has no Try, so a write failure reaches the caller. It still clears ReadBuffer
-    ''' and DataReceived afterwards, like the other status reads.
+    ''' This method has no Try, so a write failure reaches the caller.
     ''' </summary>
     Public Function ControlloQuasiFineCarta() As Boolean Implements IPrinterNonFiscale.ControlloQuasiFineCarta
         Dim Ret As Boolean = False
@@ -297,8 +285,6 @@ Public Class clsCustomKubeCOM
                 End If
             End If
         End If
-        ReadBuffer = 0
-        DataReceived = False
         Return Ret
     End Function
 

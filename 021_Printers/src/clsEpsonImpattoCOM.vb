@@ -16,17 +16,13 @@ Public Class clsEpsonImpattoCOM
         ComPort.WriteBufferSize = 2096
         ComPort.ReceivedBytesThreshold = 1
         AddHandler oComPort.DataReceived, AddressOf CaptureDataReceived
-        AddHandler oComPort.ErrorReceived, AddressOf CaptureErrorReceived
+        'Errori di linea non gestiti: nessun dato valido come risposta di stato
     End Sub
 
     Private Sub CaptureDataReceived(ByVal sender As Object, ByVal e As SerialDataReceivedEventArgs)
         Dim sp As clsEpsonComPort = CType(sender, clsEpsonComPort)
         ReadBuffer = CType(sp.ReadByte, Byte)
         DataReceived = True
-    End Sub
-    Private Sub CaptureErrorReceived(ByVal sender As Object, ByVal e As SerialErrorReceivedEventArgs)
-        Dim sp As clsEpsonComPort = CType(sender, clsEpsonComPort)
-        'Errore di linea: nessun dato valido come risposta di stato
     End Sub
 
     Public Property ComPort() As clsEpsonComPort
@@ -183,8 +179,6 @@ Public Class clsEpsonImpattoCOM
 
                     End If
                 End If
-                ReadBuffer = 0
-                DataReceived = False
             End If
 
             If lAnswer.Trim = "" Then
@@ -208,8 +202,6 @@ Public Class clsEpsonImpattoCOM
                         End If
                     End If
                 End If
-                ReadBuffer = 0
-                DataReceived = False
             End If
 
 
@@ -248,8 +240,6 @@ Public Class clsEpsonImpattoCOM
                 End If
             End If
         End If
-        ReadBuffer = 0
-        DataReceived = False
 
         Return lResult
     End Function
