@@ -556,9 +556,8 @@ Public Class clsPrinterFiscaleVideo
            End Sub
            Public Shared Function GetData(ByVal Connection As Priradex.Data.IConnection) As SortedList
                If Not Initialized Then
-                   ' Set before the query runs. A failed query clears it again, so the next call
-                   ' retries, and this call gets an empty header.
-                   Initialized = True
+                   ' Set only once the query and every field read succeed. A failed attempt leaves
+                   ' it clear, so the next call retries, and this call gets an empty header.
                    Try
                        ' NVL turns null columns into a single space, so the ToString calls below
                        ' never see a database null. Only the record with IDANAGRAFICA = 1 is
@@ -574,8 +573,8 @@ Public Class clsPrinterFiscaleVideo
                        Data.Add(Data.Count, "Tel. " & rs.Fields("telefono").Value.ToString.Trim)
                        Data.Add(Data.Count, "Fax. " & rs.Fields("fax").Value.ToString.Trim)
                        rs.Close()
+                       Initialized = True
                    Catch ex As Exception
-                       Initialized = False
                        Data = New SortedList
                    End Try
                End If
