@@ -84,9 +84,7 @@ Public Class clsEpsonImpattoCOM
             Case "SETTA_FONT"    'Chr(27)+Chr(77)+Chr(n) 0<=n<=3
                 lResult = Chr(27) & Chr(77)
                 Select Case Number
-                    Case 0
-                        lResult = lResult & Chr(0)
-                    Case 1 To 3
+                    Case 0 To 3
                         lResult = lResult & Chr(Number)
                 End Select
             Case "FONT_SIZE" 'Chr(29)+Chr(33)+Chr(n) 
