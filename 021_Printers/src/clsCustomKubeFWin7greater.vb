@@ -806,11 +806,15 @@ Public Class clsCustomKubeFWin7greater
 
         Dim vCommand As String = funzVENDITE_CLOSE_DOCUMENTO_FISCALE
 
+        Dim vlRetFromKubeF As Integer = 0
+
         If IsOpen() Then
-            Return (VbCEFWrite(vCommand, ErrorNumber) = 0)
+
+            vlRetFromKubeF = VbCEFWrite(vCommand, ErrorNumber)
+
         End If
 
-        Return False
+        Return (vlRetFromKubeF = 0)
 
     End Function
 
