@@ -275,6 +275,7 @@ End Class
 
     Private oSelectedControls As New Collection
     Private oSelectedArea As Rectangle = New Rectangle
+    Private oDragStart As Point
 
     Private lBlocked As Boolean = False
 
@@ -411,16 +412,17 @@ End Class
             If oSelectedArea = New Rectangle Then
                 oSelectedControls.Clear()
                 oSelectedArea = New Rectangle(e.Location, New Size(0, 0))
+                oDragStart = e.Location
                 Me.Invalidate(oSelectedArea)
             Else
                 ' The old area is invalidated as well, so the previous overlay is erased.
                 Me.Invalidate(oSelectedArea)
-                ' The area is kept with non-negative width and height. Example: area at
+                ' The area is kept with non-negative width and height. Example: start point at
                 ' (50,40) with the pointer at (20,70) gives (20,40) with size 30x30.
-                Dim lDeltaX As Single = IIf((oSelectedArea.X < e.X), e.X - oSelectedArea.X, oSelectedArea.X - e.X)
-                Dim lDeltaY As Single = IIf((oSelectedArea.Y < e.Y), e.Y - oSelectedArea.Y, oSelectedArea.Y - e.Y)
-                Dim lX As Single = Math.Min(oSelectedArea.X, e.X)
-                Dim lY As Single = Math.Min(oSelectedArea.Y, e.Y)
+                Dim lDeltaX As Single = IIf((oDragStart.X < e.X), e.X - oDragStart.X, oDragStart.X - e.X)
+                Dim lDeltaY As Single = IIf((oDragStart.Y < e.Y), e.Y - oDragStart.Y, oDragStart.Y - e.Y)
+                Dim lX As Single = Math.Min(oDragStart.X, e.X)
+                Dim lY As Single = Math.Min(oDragStart.Y, e.Y)
                 oSelectedArea = New Rectangle(lX, lY, lDeltaX, lDeltaY)
                 Me.Invalidate(oSelectedArea)
             End If
@@ -438,7 +440,7 @@ End Class
                 ' Every child must be a clsButtonUbicazione, because the loop casts each one.
                 ' The event is raised once for each selected button, not once per drag.
                 For Each oControl As clsButtonUbicazione In Me.Controls
-                    oArea = oControl.RectangleToScreen(oControl.ClientRectangle)
+                    oArea = oControl.Bounds
                     If oArea.IntersectsWith(oSelectedArea) Then
                         oSelectedControls.Add(oControl)
                         oControl.LastPressed = True
@@ -505,19 +507,22 @@ End Class
             lGridSize = nGridSize
             ' The grid is drawn with semi-transparent yellow lines every GridSize pixels over
             ' the whole panel.
-            For lY_Coord As Single = 0 To Me.Height Step lGridSize
-                e.Graphics.DrawLine(New Drawing.Pen(oGridColor), 0, lY_Coord, Me.ClientRectangle.Width, lY_Coord)
-            Next
-            For lX_Coord As Single = 0 To Me.Width Step lGridSize
-                e.Graphics.DrawLine(New Drawing.Pen(oGridColor), lX_Coord, 0, lX_Coord, Me.ClientRectangle.Height)
-            Next
+            Using oGridPen As New Drawing.Pen(oGridColor)
+                For lY_Coord As Single = 0 To Me.Height Step lGridSize
+                    e.Graphics.DrawLine(oGridPen, 0, lY_Coord, Me.ClientRectangle.Width, lY_Coord)
+                Next
+                For lX_Coord As Single = 0 To Me.Width Step lGridSize
+                    e.Graphics.DrawLine(oGridPen, lX_Coord, 0, lX_Coord, Me.ClientRectangle.Height)
+                Next
+            End Using
             Me.ResumeLayout(False)
         End If
 
         ' The selection shows as a translucent black overlay.
         If oSelectedArea <> New Rectangle Then
-            e.Graphics.FillRectangle _
-                (New Drawing.SolidBrush(Drawing.Color.FromArgb(100, Drawing.Color.Black.R, Drawing.Color.Black.G, Drawing.Color.Black.B)), oSelectedArea)
+            Using oBrush As New Drawing.SolidBrush(Drawing.Color.FromArgb(100, Drawing.Color.Black.R, Drawing.Color.Black.G, Drawing.Color.Black.B))
+                e.Graphics.FillRectangle(oBrush, oSelectedArea)
+            End Using
         End If
     End Sub
 
