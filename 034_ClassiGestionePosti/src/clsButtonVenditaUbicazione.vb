@@ -16,7 +16,7 @@ Public Class clsButtonVenditaUbicazione
    Dim nLastColorBlink As Color = Color.Red
    Dim oLastTimeBlick As Date = Date.MinValue
    ''' <summary>
-   ''' System.Timers.Timer raises Elapsed on a pool thread every 700 ms. The handler only
+   ''' System.Timers.Timer raises Elapsed on the control's thread every 700 ms. The handler only
    ''' invalidates, so the next repaint shows the blink state.
    ''' </summary>
    Dim WithEvents oTimerBlick As New Timers.Timer(700)
@@ -127,6 +127,7 @@ Public Class clsButtonVenditaUbicazione
       Set(ByVal value As Boolean)
          lActiveBlink = value
          If lActiveBlink Then
+            oTimerBlick.SynchronizingObject = Me
             oTimerBlick.Start()
          Else
             oTimerBlick.Stop()
@@ -137,6 +138,14 @@ Public Class clsButtonVenditaUbicazione
 
    Private Sub CaptureTimerBlickElapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles oTimerBlick.Elapsed
       Me.Invalidate()
+   End Sub
+
+   Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+      If disposing Then
+         oTimerBlick.Stop()
+         oTimerBlick.Dispose()
+      End If
+      MyBase.Dispose(disposing)
    End Sub
 #End Region
    ''' <summary>
