@@ -133,10 +133,11 @@ Public Class clsLayoutEngineUbicazioni
                                 If myPrevControlBounds = New Rectangle Then
                                     myPrevControlBounds = New Rectangle(myStartingPoint.X, myStartingPoint.Y, myControl.Size.Width, myControl.Size.Height)
                                 Else
-                                    ' The height is kept when it is larger, so the carried height
-                                    ' is the tallest seen so far. A wrap then starts the next line
-                                    ' below that height, not below the last control.
-                                    If myPrevControlBounds.Height > myControl.Height Then
+                                    ' The height is kept when it is larger and the control is on the
+                                    ' same line, so the carried height is the tallest on that line. A
+                                    ' wrap then starts the next line below that height, not below the
+                                    ' last control.
+                                    If myStartingPoint.Y = myPrevControlBounds.Y AndAlso myPrevControlBounds.Height > myControl.Height Then
                                         myPrevControlBounds = New Rectangle(myStartingPoint.X, myStartingPoint.Y, myControl.Size.Width, myPrevControlBounds.Height)
                                     Else
                                         myPrevControlBounds = New Rectangle(myStartingPoint.X, myStartingPoint.Y, myControl.Size.Width, myControl.Size.Height)
