@@ -230,15 +230,15 @@ Public Class clsTipoUbicazioneLayout
                         ElseIf Not oFontBold And oFontItalic And Not oFontunderline Then
                             oRigaStato.Font = New Font(oFontName, oFontSize, FontStyle.Italic)
                         ElseIf Not oFontBold And oFontItalic And oFontunderline Then
-                            oRigaStato.Font = New Font(oFontName, oFontSize, FontStyle.Regular)
+                            oRigaStato.Font = New Font(oFontName, oFontSize, FontStyle.Italic Or FontStyle.Underline)
                         ElseIf oFontBold And Not oFontItalic And Not oFontunderline Then
                             oRigaStato.Font = New Font(oFontName, oFontSize, FontStyle.Bold)
                         ElseIf oFontBold And Not oFontItalic And oFontunderline Then
-                            oRigaStato.Font = New Font(oFontName, oFontSize, FontStyle.Regular)
+                            oRigaStato.Font = New Font(oFontName, oFontSize, FontStyle.Bold Or FontStyle.Underline)
                         ElseIf oFontBold And oFontItalic And Not oFontunderline Then
-                            oRigaStato.Font = New Font(oFontName, oFontSize, FontStyle.Regular)
+                            oRigaStato.Font = New Font(oFontName, oFontSize, FontStyle.Bold Or FontStyle.Italic)
                         ElseIf oFontBold And oFontItalic And oFontunderline Then
-                            oRigaStato.Font = New Font(oFontName, oFontSize, FontStyle.Regular)
+                            oRigaStato.Font = New Font(oFontName, oFontSize, FontStyle.Bold Or FontStyle.Italic Or FontStyle.Underline)
                         End If
                     End If
                     ' SetByIndex swaps the value in the key's existing slot, so the sorted order
@@ -325,15 +325,15 @@ Public Class clsTipoUbicazioneLayout
             ElseIf Not oFontBold And oFontItalic And Not oFontunderline Then
                 oreturn.Font = New Font(oFontName, oFontSize, FontStyle.Italic)
             ElseIf Not oFontBold And oFontItalic And oFontunderline Then
-                oreturn.Font = New Font(oFontName, oFontSize, FontStyle.Regular)
+                oreturn.Font = New Font(oFontName, oFontSize, FontStyle.Italic Or FontStyle.Underline)
             ElseIf oFontBold And Not oFontItalic And Not oFontunderline Then
                 oreturn.Font = New Font(oFontName, oFontSize, FontStyle.Bold)
             ElseIf oFontBold And Not oFontItalic And oFontunderline Then
-                oreturn.Font = New Font(oFontName, oFontSize, FontStyle.Regular)
+                oreturn.Font = New Font(oFontName, oFontSize, FontStyle.Bold Or FontStyle.Underline)
             ElseIf oFontBold And oFontItalic And Not oFontunderline Then
-                oreturn.Font = New Font(oFontName, oFontSize, FontStyle.Regular)
+                oreturn.Font = New Font(oFontName, oFontSize, FontStyle.Bold Or FontStyle.Italic)
             ElseIf oFontBold And oFontItalic And oFontunderline Then
-                oreturn.Font = New Font(oFontName, oFontSize, FontStyle.Regular)
+                oreturn.Font = New Font(oFontName, oFontSize, FontStyle.Bold Or FontStyle.Italic Or FontStyle.Underline)
             End If
 
         End If
