@@ -148,6 +148,7 @@ Public Class clsUbicazione
                 Left = CSng(oRs.Fields("left").Value)
                 Height = CSng(oRs.Fields("height").Value)
                 Width = CSng(oRs.Fields("width").Value)
+                If Not oRs.Fields("idanagrafica").IsNull Then IdAnagrafica = CLng(oRs.Fields("idanagrafica").Value)
                 ' Capacity comes from the location type, not from the capacita column that Save
                 ' writes.
                 Capacita = TipoUbicazione.Capacita
@@ -202,7 +203,7 @@ Public Class clsUbicazione
             Loading = False
 
         Catch ex As Exception
-
+            Throw
         End Try
 
 
@@ -442,9 +443,9 @@ Public Class clsUbicazione
 
                     sql = sql + " )"
 
-                    ' Assigning the id marks the node changed through the property. The flag is
-                    ' cleared again after the picture is written.
-                    Me.IdUbicazione = Convert.ToInt64(Connection.ExecuteNonQuery(sql, "idubicazione"))
+                    ' The id is stored in the field, so the insert does not mark the node
+                    ' changed.
+                    nIdUbicazione = Convert.ToInt64(Connection.ExecuteNonQuery(sql, "idubicazione"))
 
                     Connection.ExecuteNonQuery("commit")
 
@@ -680,7 +681,7 @@ Public Class clsUbicazione
             Return cNome
         End Get
         Set(ByVal value As String)
-            Changed = (Not cNome = value)
+            If Not cNome = value Then Changed = True
             cNome = value
         End Set
     End Property
@@ -753,7 +754,7 @@ Public Class clsUbicazione
             Return nCapacita
         End Get
         Set(ByVal value As Int64)
-            Changed = (Not nCapacita = value)
+            If Not nCapacita = value Then Changed = True
             nCapacita = value
         End Set
     End Property
@@ -767,7 +768,7 @@ Public Class clsUbicazione
             Return nOrdine
         End Get
         Set(ByVal value As Int64)
-            Changed = (Not nOrdine = value)
+            If Not nOrdine = value Then Changed = True
             nOrdine = value
         End Set
     End Property
@@ -781,7 +782,7 @@ Public Class clsUbicazione
             ' A position change counts as an edit only under a parent with free layout. With no
             ' parent, or under a flow parent, the value is stored without marking Changed.
             If Not Parent Is Nothing AndAlso Not Parent.IsLayoutFlow Then
-                Changed = (Not nTop = value)
+                If Not nTop = value Then Changed = True
             End If
             nTop = value
         End Set
@@ -793,7 +794,7 @@ Public Class clsUbicazione
         End Get
         Set(ByVal value As Single)
             If Not Parent Is Nothing AndAlso Not Parent.IsLayoutFlow Then
-                Changed = (Not nLeft = value)
+                If Not nLeft = value Then Changed = True
             End If
             nLeft = value
         End Set
@@ -805,7 +806,7 @@ Public Class clsUbicazione
             Return nHeight
         End Get
         Set(ByVal value As Single)
-            Changed = (Not nHeight = value)
+            If Not nHeight = value Then Changed = True
             nHeight = value
         End Set
     End Property
@@ -816,7 +817,7 @@ Public Class clsUbicazione
             Return nWidth
         End Get
         Set(ByVal value As Single)
-            Changed = (Not nWidth = value)
+            If Not nWidth = value Then Changed = True
             nWidth = value
         End Set
     End Property
@@ -827,8 +828,8 @@ Public Class clsUbicazione
             ' width of 40 gives 40. CInt rounds halves to even, so 12.5 becomes 12.
             Return New Rectangle(CInt(Me.Left),
                                  CInt(Me.Top),
-                                 CInt(IIf(Me.Width = 0 AndAlso Not TipoUbicazione Is Nothing, TipoUbicazione.Size.Width, Me.Width)),
-                                 CInt(IIf(Me.Height = 0 AndAlso Not TipoUbicazione Is Nothing, TipoUbicazione.Size.Height, Me.Height)))
+                                 CInt(If(Me.Width = 0 AndAlso Not TipoUbicazione Is Nothing, TipoUbicazione.Size.Width, Me.Width)),
+                                 CInt(If(Me.Height = 0 AndAlso Not TipoUbicazione Is Nothing, TipoUbicazione.Size.Height, Me.Height)))
         End Get
     End Property
 
@@ -838,7 +839,7 @@ Public Class clsUbicazione
             Return nLayout
         End Get
         Set(ByVal value As FlowDirection)
-            Changed = (Not nLayout = value)
+            If Not nLayout = value Then Changed = True
             nLayout = value
         End Set
     End Property
@@ -849,7 +850,7 @@ Public Class clsUbicazione
             Return lLayoutFlow
         End Get
         Set(ByVal value As Boolean)
-            Changed = (Not lLayoutFlow = value)
+            If Not lLayoutFlow = value Then Changed = True
             lLayoutFlow = value
         End Set
     End Property
@@ -859,7 +860,7 @@ Public Class clsUbicazione
             Return nIdAnagrafica
         End Get
         Set(ByVal value As Int64)
-            Changed = (Not nIdAnagrafica = value)
+            If Not nIdAnagrafica = value Then Changed = True
             nIdAnagrafica = value
         End Set
     End Property
@@ -1062,7 +1063,7 @@ Public Class clsUbicazione
             LoadingChilds = False
 
         Catch ex As Exception
-
+            LoadingChilds = False
         End Try
 
     End Sub
