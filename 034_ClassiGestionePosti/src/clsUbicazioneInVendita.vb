@@ -641,7 +641,7 @@ Public Class clsUbicazioneInVendita
     End Function
 
     ''' <summary>
-    ''' Only qta is written. Rows are matched by idprenota and idubicazione, so every row for
+    ''' Only idstato and qta are written. Rows are matched by idprenota and idubicazione, so every row for
     ''' that pair is changed.
     ''' </summary>
     Private Function Update(ByVal IdPrenota As Long, _
@@ -654,12 +654,13 @@ Public Class clsUbicazioneInVendita
 
             sSQL = "update occupazione"
             sSQL = sSQL & " set "
+            sSQL = sSQL & " idstato = :pIdStato,"
             sSQL = sSQL & " qta = " & Qta.ToString.Replace(",", ".")
             sSQL = sSQL & " where"
             sSQL = sSQL & " idprenota = " & IdPrenota.ToString
             sSQL = sSQL & " and"
             sSQL = sSQL & " idubicazione = " & IdUbicazione.ToString
-            Connection.ExecuteNonQuery(sSQL, False)
+            Connection.ExecuteNonQuery(sSQL, New clsParameters(":pIdStato", CLng(IdStato)), False)
             Connection.ExecuteNonQuery("COMMIT", False)
             Update = True
         Catch ex As Exception
@@ -985,7 +986,9 @@ Public Class clsUbicazioneInVendita
                 If oRs.Fields("idstato").Value = clsUbicazioneInVendita.StatoRigaUbicazione.Bloccato Then
                     ' Lo sblocco se e veramente bloccata
                     Sblocca = Elimina()
-                    nIdStato = clsUbicazioneInVendita.StatoRigaUbicazione.Libero
+                    If Sblocca Then
+                        nIdStato = clsUbicazioneInVendita.StatoRigaUbicazione.Libero
+                    End If
                 Else
                     Sblocca = False
                 End If
@@ -1039,7 +1042,7 @@ Public Class clsUbicazioneInVendita
                 ' The constructor is chosen by which dates are null, so a missing date stays
                 ' Nothing instead of failing the conversion.
                 If oRs.Fields("inizio").IsNull Then
-                    oItem = New clsUbicazioneInVendita(oUbicazione, oRs.Fields("idriga").Value, oRs.Fields("idstato").Value, Connection)
+                    oItem = New clsUbicazioneInVendita(oUbicazione, oRs.Fields("idriga").Value, oRs.Fields("idstato").Value, Nothing, oRs.Fields("idprenota").Value, oRs.Fields("qta").Value, Connection)
                 ElseIf oRs.Fields("fine").IsNull Then
                     oItem = New clsUbicazioneInVendita(oUbicazione, oRs.Fields("idriga").Value, oRs.Fields("idstato").Value, oRs.Fields("inizio").Value, oRs.Fields("idprenota").Value, oRs.Fields("qta").Value, Connection)
                 Else
