@@ -114,6 +114,7 @@ Public Class clsWServiceVelmevex
                 lPaused = False
                 If lRestoreRequested Then
                     RaiseEvent InfoMessage(Me, "Restarted")
+                    lRestoreRequested = False
                 End If
             End If
         End If
@@ -287,7 +288,7 @@ Public Class clsWServiceVelmevex
         Dim nIdVend As Double = 0
         Dim nIdSessione As Long = 0, oSocketsMod As MdlWinsock = Nothing
         Dim cQuery As String = ""
-        Dim oConn As Priradex.Data.IConnection
+        Dim oConn As Priradex.Data.IConnection = Nothing
         Dim oRs As Priradex.Data.IRecordSet = Nothing, lCloseOk As Boolean = True
 
         'PARTE 1 -> CONNESSIONE CON IL DATABASE
@@ -680,6 +681,10 @@ Public Class clsWServiceVelmevex
             nError = 100
             cError = ex.ToString
             RaiseEvent ErrorMessage(Me, "Errore di esecuzione.", ex)
+            Try
+                If oConn IsNot Nothing Then oConn.Close()
+            Catch
+            End Try
         End Try
         ' Reached after normal completion and after an exception, so IsRunning is always False
         ' when StartTask returns.
@@ -1018,17 +1023,17 @@ Public Class clsWServiceVelmevex
                         If oCon.ExecuteNonQuery(cQuery, False) > 0 Then
                             oCon.EndTransaction()
                         Else
-                            nIdTransaction = 0
                             oCon.RollBack()
                             nError = 15
                             cError = "Impossibile Inserire la transazione con IdTrans " & nIdTransaction.ToString & " IDVEND " & nIdVend.ToString & " IDSESSIONE " & nIdSessione.ToString
+                            nIdTransaction = 0
                             RaiseEvent ErrorMessage(Me, cError, Nothing)
                         End If
                     Catch ex As Exception
-                        nIdTransaction = 0
                         oCon.RollBack()
                         nError = 16
                         cError = "Impossibile Inserire la transazione con IdTrans " & nIdTransaction.ToString & " IDVEND " & nIdVend.ToString & " IDSESSIONE " & nIdSessione.ToString & " Dettaglio eccezzione: " & ex.ToString
+                        nIdTransaction = 0
                         RaiseEvent ErrorMessage(Me, cError, Nothing)
                     End Try
                 End If
@@ -1043,6 +1048,9 @@ Public Class clsWServiceVelmevex
         Catch ex As Exception
             nIdTransaction = 0
             oCon.RollBack()
+            nError = 14
+            cError = "Impossibile ottenere un nuovo IdTransaction. " & ex.ToString
+            RaiseEvent ErrorMessage(Me, cError, ex)
         End Try
         Return nIdTransaction > 0
     End Function
