@@ -164,6 +164,7 @@ Partial Class frmConfig
         'numCalendINI_GG
         '
         Me.numCalendINI_GG.Location = New System.Drawing.Point(6, 6)
+        Me.numCalendINI_GG.Maximum = New Decimal(New Integer() {9999, 0, 0, 0})
         Me.numCalendINI_GG.Name = "numCalendINI_GG"
         Me.numCalendINI_GG.Size = New System.Drawing.Size(55, 23)
         Me.numCalendINI_GG.TabIndex = 1
@@ -190,6 +191,7 @@ Partial Class frmConfig
         'numCalendINI_HH
         '
         Me.numCalendINI_HH.Location = New System.Drawing.Point(117, 6)
+        Me.numCalendINI_HH.Maximum = New Decimal(New Integer() {9999, 0, 0, 0})
         Me.numCalendINI_HH.Name = "numCalendINI_HH"
         Me.numCalendINI_HH.Size = New System.Drawing.Size(55, 23)
         Me.numCalendINI_HH.TabIndex = 3
@@ -207,6 +209,7 @@ Partial Class frmConfig
         'numCalendINI_MI
         '
         Me.numCalendINI_MI.Location = New System.Drawing.Point(215, 6)
+        Me.numCalendINI_MI.Maximum = New Decimal(New Integer() {9999, 0, 0, 0})
         Me.numCalendINI_MI.Name = "numCalendINI_MI"
         Me.numCalendINI_MI.Size = New System.Drawing.Size(55, 23)
         Me.numCalendINI_MI.TabIndex = 5
@@ -240,6 +243,7 @@ Partial Class frmConfig
         'numCalendFIN_MI
         '
         Me.numCalendFIN_MI.Location = New System.Drawing.Point(215, 6)
+        Me.numCalendFIN_MI.Maximum = New Decimal(New Integer() {9999, 0, 0, 0})
         Me.numCalendFIN_MI.Name = "numCalendFIN_MI"
         Me.numCalendFIN_MI.Size = New System.Drawing.Size(55, 23)
         Me.numCalendFIN_MI.TabIndex = 5
@@ -257,6 +261,7 @@ Partial Class frmConfig
         'numCalendFIN_HH
         '
         Me.numCalendFIN_HH.Location = New System.Drawing.Point(117, 6)
+        Me.numCalendFIN_HH.Maximum = New Decimal(New Integer() {9999, 0, 0, 0})
         Me.numCalendFIN_HH.Name = "numCalendFIN_HH"
         Me.numCalendFIN_HH.Size = New System.Drawing.Size(55, 23)
         Me.numCalendFIN_HH.TabIndex = 3
@@ -274,6 +279,7 @@ Partial Class frmConfig
         'numCalendFIN_GG
         '
         Me.numCalendFIN_GG.Location = New System.Drawing.Point(6, 6)
+        Me.numCalendFIN_GG.Maximum = New Decimal(New Integer() {9999, 0, 0, 0})
         Me.numCalendFIN_GG.Name = "numCalendFIN_GG"
         Me.numCalendFIN_GG.Size = New System.Drawing.Size(55, 23)
         Me.numCalendFIN_GG.TabIndex = 1

@@ -94,9 +94,9 @@ Public Class frmConfig
                             ' leaves custom mode off.
                             If (InfoDateTimeIni.Length = 3) Then
                                 'sintassi corretta: 01.16.08
-                                If (IsNumeric(InfoDateTimeIni(0)) = True) Then numCalendINI_GG.Value = Decimal.Parse(InfoDateTimeIni(0))
-                                If (IsNumeric(InfoDateTimeIni(1)) = True) Then numCalendINI_HH.Value = Decimal.Parse(InfoDateTimeIni(1))
-                                If (IsNumeric(InfoDateTimeIni(2)) = True) Then numCalendINI_MI.Value = Decimal.Parse(InfoDateTimeIni(2))
+                                If (IsNumeric(InfoDateTimeIni(0)) = True AndAlso Decimal.Parse(InfoDateTimeIni(0)) >= numCalendINI_GG.Minimum AndAlso Decimal.Parse(InfoDateTimeIni(0)) <= numCalendINI_GG.Maximum) Then numCalendINI_GG.Value = Decimal.Parse(InfoDateTimeIni(0))
+                                If (IsNumeric(InfoDateTimeIni(1)) = True AndAlso Decimal.Parse(InfoDateTimeIni(1)) >= numCalendINI_HH.Minimum AndAlso Decimal.Parse(InfoDateTimeIni(1)) <= numCalendINI_HH.Maximum) Then numCalendINI_HH.Value = Decimal.Parse(InfoDateTimeIni(1))
+                                If (IsNumeric(InfoDateTimeIni(2)) = True AndAlso Decimal.Parse(InfoDateTimeIni(2)) >= numCalendINI_MI.Minimum AndAlso Decimal.Parse(InfoDateTimeIni(2)) <= numCalendINI_MI.Maximum) Then numCalendINI_MI.Value = Decimal.Parse(InfoDateTimeIni(2))
 
                                 'attiva calendario custom
                                 chkCalendarioCustomINI.Checked = True
@@ -123,9 +123,9 @@ Public Class frmConfig
 
                             If (InfoDateTimeFin.Length = 3) Then
                                 'sintassi corretta: 01.16.08
-                                If (IsNumeric(InfoDateTimeFin(0)) = True) Then numCalendFIN_GG.Value = Decimal.Parse(InfoDateTimeFin(0))
-                                If (IsNumeric(InfoDateTimeFin(1)) = True) Then numCalendFIN_HH.Value = Decimal.Parse(InfoDateTimeFin(1))
-                                If (IsNumeric(InfoDateTimeFin(2)) = True) Then numCalendFIN_MI.Value = Decimal.Parse(InfoDateTimeFin(2))
+                                If (IsNumeric(InfoDateTimeFin(0)) = True AndAlso Decimal.Parse(InfoDateTimeFin(0)) >= numCalendFIN_GG.Minimum AndAlso Decimal.Parse(InfoDateTimeFin(0)) <= numCalendFIN_GG.Maximum) Then numCalendFIN_GG.Value = Decimal.Parse(InfoDateTimeFin(0))
+                                If (IsNumeric(InfoDateTimeFin(1)) = True AndAlso Decimal.Parse(InfoDateTimeFin(1)) >= numCalendFIN_HH.Minimum AndAlso Decimal.Parse(InfoDateTimeFin(1)) <= numCalendFIN_HH.Maximum) Then numCalendFIN_HH.Value = Decimal.Parse(InfoDateTimeFin(1))
+                                If (IsNumeric(InfoDateTimeFin(2)) = True AndAlso Decimal.Parse(InfoDateTimeFin(2)) >= numCalendFIN_MI.Minimum AndAlso Decimal.Parse(InfoDateTimeFin(2)) <= numCalendFIN_MI.Maximum) Then numCalendFIN_MI.Value = Decimal.Parse(InfoDateTimeFin(2))
 
                                 'attiva calendario custom
                                 chkCalendarioCustomFIN.Checked = True
