@@ -116,7 +116,11 @@ Public Class frmWServiceVelmeVexConsole
     Private Sub btnStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStart.Click
         If ServiceExist Then
             If (Status = System.ServiceProcess.ServiceControllerStatus.Stopped) Then
-                Service.Start()
+                Try
+                    Service.Start()
+                Catch oEx As Exception
+                    Call SetTextLog(oEx.Message)
+                End Try
 
                 Call InitMenu()
             End If
@@ -231,7 +235,7 @@ Public Class frmWServiceVelmeVexConsole
 
     Private Function Login()
         Dim bLogin As Boolean = False
-        Dim connecion As CConnectionOracle
+        Dim connecion As CConnectionOracle = Nothing
         Dim cAdmin As String
         Dim cPassword As String
         Dim cQuery As String
@@ -278,6 +282,13 @@ Public Class frmWServiceVelmeVexConsole
 
         Catch oEx As Exception
             Call SetTextLog("Impossibile stabilire la connessione al database.")
+        Finally
+            Try
+                If Not (connecion Is Nothing) AndAlso connecion.State = ConnectionState.Open Then
+                    connecion.Close()
+                End If
+            Catch oEx As Exception
+            End Try
         End Try
 
         Login = bLogin
