@@ -574,7 +574,7 @@ Public Class MdlWinsock
         nIdvend = RecuperaIdVend(CidPosto, CidCalend)
         Res = (nIdvend > 0)
 
-        If Trim(CidPosto) = "X" Then
+        If Res = True Then
 
             Try
 
@@ -647,6 +647,10 @@ Public Class MdlWinsock
 
         Try
 
+            If WinSockObj IsNot Nothing Then
+                RemoveHandler Me.WinSockObj.HandleError, AddressOf Me.WinsockErrComunication
+                WinSockObj.Close()
+            End If
             WinSockObj = New Winsock()
             AddHandler Me.WinSockObj.HandleError, AddressOf Me.WinsockErrComunication
             If WinSockObj.GetState <> LibVelmevex.WinsockStates.Closed Then
@@ -1160,7 +1164,8 @@ Public Class MdlWinsock
 
         If Res = True Then
             StrNum = Format(nIdvend, "00000000")
-            StrNum2 = Format(CidTex, "000000")
+            StrNum2 = Trim(CidTex).PadLeft(6, "0"c)
+            cDotazionef = cDotazionef.PadRight(8)
         End If
 
         If Res = True Then
@@ -1173,7 +1178,7 @@ Public Class MdlWinsock
 
         If Res = True Then
 
-            Dim Msg As String = _Login & _Password & (WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX) & StrNum & CidTex & cDotazionef
+            Dim Msg As String = _Login & _Password & (WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX) & StrNum & StrNum2 & cDotazionef
 
             Res = WinsockSendReceive(Msg)
 
@@ -1226,7 +1231,8 @@ Public Class MdlWinsock
 
         If Res = True Then
             StrNum = Format(nIdvend, "00000000")
-            StrNum2 = Format(CidTex, "000000")
+            StrNum2 = Trim(CidTex).PadLeft(6, "0"c)
+            cDotazionef = cDotazionef.PadRight(8)
         End If
 
         If Res = True Then
@@ -1239,7 +1245,7 @@ Public Class MdlWinsock
 
         If Res = True Then
 
-            Dim Msg As String = _Login & _Password & (WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX) & StrNum & CidTex & cDotazionef
+            Dim Msg As String = _Login & _Password & (WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX) & StrNum & StrNum2 & cDotazionef
 
             Res = WinsockSendReceive(Msg)
 
@@ -1365,7 +1371,7 @@ Public Class MdlWinsock
             WinSockObj.GetData(WKnewbuffer)
             winBuffer = Replace(WKnewbuffer, vbCr, "")
         Catch ex As Exception
-            MsgBox(ex)
+            RaiseEvent ErrorServerComunication(ex.Message, ex.ToString)
             winBuffer = ""
         End Try
     End Sub
