@@ -95,6 +95,8 @@ Public Class clsButtonTipoUbicazione
         MyBase.OnEnabledChanged(e)
         If Not Enabled Then
             MyPushButtonState = PushButtonState.Disabled
+        Else
+            MyPushButtonState = PushButtonState.Normal
         End If
     End Sub
 
@@ -209,7 +211,6 @@ Public Class clsButtonTipoUbicazione
                 nLargStr = CInt(pevent.Graphics.MeasureString(ToStr, Font).Width)
                 i += 1
             End While
-            pevent.Graphics.DrawString(ToStr, Font, oForeBrush, oRettangoloToStr)
             If Enabled Then
                 pevent.Graphics.DrawString(ToStr, Font, oForeBrush, oRettangoloToStr)
             Else
