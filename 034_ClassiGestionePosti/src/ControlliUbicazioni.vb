@@ -102,6 +102,8 @@ Public Class clsButtonUbicazione : Inherits System.Windows.Forms.Button
         MyBase.OnEnabledChanged(e)
         If Not Me.Enabled Then
             Me.MyPushButtonState = VisualStyles.PushButtonState.Disabled
+        Else
+            Me.MyPushButtonState = VisualStyles.PushButtonState.Normal
         End If
     End Sub
 

@@ -150,7 +150,7 @@ Public Class clsButtonVenditaUbicazione
 #End Region
    ''' <summary>
    ''' While the tile is disabled, any requested state is stored as Disabled. Enabling the tile
-   ''' again does not restore the state until it is set again.
+   ''' again restores the state of its selection.
    ''' </summary>
    Public Property MyPushButtonState() As PushButtonState
       Get
@@ -188,7 +188,7 @@ Public Class clsButtonVenditaUbicazione
       MyBase.OnEnabledChanged(e)
       ' The base call comes first so that Enabled already holds the new value when the state is
       ' forced.
-      If Not Me.Enabled Then Me.MyPushButtonState = PushButtonState.Disabled
+      If Not Me.Enabled Then Me.MyPushButtonState = PushButtonState.Disabled Else Me.MyPushButtonState = If(lSelected, PushButtonState.Pressed, PushButtonState.Default)
    End Sub
    Dim oScaleFactor As New SizeF
    Protected Overrides Sub ScaleControl(ByVal factor As System.Drawing.SizeF, ByVal specified As System.Windows.Forms.BoundsSpecified)
