@@ -147,9 +147,10 @@ Public Class clsLayoutEngineUbicazioni
                                 If myPrevControlBounds = New Rectangle Then
                                     myPrevControlBounds = New Rectangle(myStartingPoint.X, myStartingPoint.Y, myControl.Size.Width, myControl.Size.Height)
                                 Else
-                                    ' The width is kept when it is larger, so a new column starts
-                                    ' to the right of the widest control seen so far.
-                                    If myPrevControlBounds.Width > myControl.Width Then
+                                    ' The width is kept when it is larger and the control is in the
+                                    ' same column, so a new column starts to the right of the widest
+                                    ' control of that column.
+                                    If myStartingPoint.X = myPrevControlBounds.X AndAlso myPrevControlBounds.Width > myControl.Width Then
                                         myPrevControlBounds = New Rectangle(myStartingPoint.X, myStartingPoint.Y, myPrevControlBounds.Width, myControl.Size.Height)
                                     Else
                                         myPrevControlBounds = New Rectangle(myStartingPoint.X, myStartingPoint.Y, myControl.Size.Width, myControl.Size.Height)
