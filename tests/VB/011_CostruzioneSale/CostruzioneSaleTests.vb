@@ -294,4 +294,30 @@ Public Class CostruzioneSaleTests
         oConn.Close()
     End Sub
 
+    <Fact>
+    Public Sub PlacesDragSelectedInThePanelAreDeletedTogether()
+        Dim oConn = Seed()
+        Dim oPar As New clsParameters(":pRoot", RootWithChild(oConn, "P011 SEL1", 1))
+        oPar.Add(":pTipo", IdTipo(oConn, "T011 SALA"))
+        oConn.ExecuteNonQuery("insert into UBICAZIONE (IDPARENT, IDTIPO_UBICAZIONE, POSTI, CAPACITA, NOME, ENABLED, IDANAGRAFICA, ORDINE, top, left, WIDTH, HEIGHT, LAYOUT) values (:pRoot, :pTipo, 1, 0, 'P011 SEL2', 1, 0, 9998, 0, 0, 100, 100, -1)", oPar)
+        Dim oFrm As New frmUbicazione(oConn)
+        oFrm.Show() ' on the screen, where the panel is not at the origin
+        Ui012.Invoke(oFrm, "btnAlignFREE_Click", Nothing, EventArgs.Empty)
+        Dim pnl = Db008.Ctl(Of Control)(oFrm, "pnlFlowChild")
+        Dim oSel1 = ChildButton(oFrm, "P011 SEL1"), oSel2 = ChildButton(oFrm, "P011 SEL2")
+        oSel1.Bounds = New Drawing.Rectangle(100, 50, 100, 100)
+        oSel2.Bounds = New Drawing.Rectangle(300, 50, 100, 100)
+
+        ' pressed at (205,40) between the two, the pointer goes left first, then right and down over the second only
+        For Each oAt In {New Drawing.Point(205, 40), New Drawing.Point(150, 40), New Drawing.Point(310, 160)}
+            Ui012.Invoke(pnl, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, oAt.X, oAt.Y, 0))
+        Next
+        Ui012.Invoke(pnl, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 0, 310, 160, 0))
+        Ui012.Invoke(oFrm, "btnDEL_Click", Nothing, EventArgs.Empty)
+        Assert.True(oSel1.Ubicazione.Enabled)
+        Assert.False(oSel2.Ubicazione.Enabled)
+        oFrm.Dispose()
+        oConn.Close()
+    End Sub
+
 End Class
