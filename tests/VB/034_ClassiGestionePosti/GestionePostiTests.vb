@@ -104,4 +104,19 @@ Public Class GestionePostiTests
         oConn.Close()
     End Sub
 
+    <Fact>
+    Public Sub AFlowPanelStartsEachRowBelowTheTallestPlaceOfTheRowAbove()
+        Using oForm As New Windows.Forms.Form With {.ClientSize = New System.Drawing.Size(250, 400)}
+            Dim pnl As New clsPanelContainerUbicazioni
+            oForm.Controls.Add(pnl)
+            ' a tall place, then short ones: two a row in 250 pixels, with margins of 3
+            For Each nHeight In {100, 20, 20, 20, 20}
+                pnl.Controls.Add(New Windows.Forms.Button With {.Size = New System.Drawing.Size(100, nHeight)})
+            Next
+            oForm.Show()
+            pnl.IsFlow = True
+            Assert.Equal({3, 3, 106, 106, 129}, pnl.Controls.Cast(Of Windows.Forms.Control).Select(Function(c) c.Top))
+        End Using
+    End Sub
+
 End Class
