@@ -119,4 +119,14 @@ Public Class GestionePostiTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ALayoutKeepsEveryStoredFontStyle()
+        Dim oConn = Seed()
+        oConn.ExecuteNonQuery("delete from TIPO_UBICAZIONE_LAYOUT where IDTIPO_UBICAZIONE = 3401")
+        oConn.ExecuteNonQuery("insert into TIPO_UBICAZIONE_LAYOUT (IDTIPO_UBICAZIONE, NAME_VISIBLE, NAME_FONT_NAME, NAME_FONT_SIZE, NAME_FONT_BOLD, NAME_FONT_ITALIC, NAME_FONT_UNDERLINE) values (3401, 1, 'Tahoma', 12, 1, 0, 1)")
+        Assert.Equal(System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline, New clsTipoUbicazioneLayout(3401, oConn).Name.Font.Style)
+        oConn.ExecuteNonQuery("delete from TIPO_UBICAZIONE_LAYOUT where IDTIPO_UBICAZIONE = 3401")
+        oConn.Close()
+    End Sub
+
 End Class
