@@ -129,4 +129,17 @@ Public Class GestionePostiTests
         oConn.Close()
     End Sub
 
+    <Fact>
+    Public Sub SavingARoomWithANewTableKeepsTheCustomerOfItsTablesAndClearsItsChanges()
+        Dim oConn = Seed()
+        oConn.ExecuteNonQuery("update UBICAZIONE set IDANAGRAFICA = 77 where IDUBICAZIONE = 3411")
+        Dim oSala As New clsUbicazione(3410, oConn)
+        oSala.LoadChild(True)
+        oSala.AddUbicazioneChild(New clsUbicazione(3401, "T3", oSala.GetNewChildOrder(), oSala, oConn))
+        Assert.True(oSala.SaveTree())
+        Assert.False(oSala.Changed)
+        Assert.Equal(77D, Scalar(oConn, "select IDANAGRAFICA from UBICAZIONE where IDUBICAZIONE = 3411"))
+        oConn.Close()
+    End Sub
+
 End Class
