@@ -142,4 +142,17 @@ Public Class GestionePostiTests
         oConn.Close()
     End Sub
 
+    <Fact>
+    Public Sub ChoosingTheLayoutARoomHasKeepsItsPendingEdits()
+        Dim oConn = Seed()
+        Dim oSala As New clsUbicazione(3410, oConn)
+        oSala.LoadChild(True)
+        oSala.GetFirstChild().Nome = "T1 BIS"
+        ' what the editor's free-layout button sets, on a room already in free layout
+        oSala.Layout = System.Windows.Forms.FlowDirection.LeftToRight
+        oSala.IsLayoutFlow = False
+        Assert.True(oSala.Changed)
+        oConn.Close()
+    End Sub
+
 End Class
