@@ -155,4 +155,15 @@ Public Class GestionePostiTests
         oConn.Close()
     End Sub
 
+    <Fact>
+    Public Sub OccupyingAReservedTableStoresItOccupied()
+        Dim oConn = Seed()
+        Dim oSala As New clsUbicazioneInVendita(New clsUbicazione(3410, oConn), oConn)
+        Dim oT1 As clsUbicazioneInVendita = oSala.LoadChildsGiornoFasciaOraria(Now.AddHours(-1), Now.AddHours(1), clsUbicazioneInVendita.DefTypeLoadChild.Ordini)("3411_0")
+        Assert.True(oT1.Prenota(3477, 3411, Now, Nothing, 2))
+        Assert.True(oT1.Occupa(3477, 3411, 4))
+        Assert.Equal(CDec(Stato.Occupato), Scalar(oConn, "select IDSTATO from OCCUPAZIONE where IDPRENOTA = 3477 and IDUBICAZIONE = 3411"))
+        oConn.Close()
+    End Sub
+
 End Class
