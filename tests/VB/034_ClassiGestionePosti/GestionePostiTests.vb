@@ -166,4 +166,16 @@ Public Class GestionePostiTests
         oConn.Close()
     End Sub
 
+    <Fact>
+    Public Sub ATableClosedWithNoStartIsBilledWithItsOrderAndCovers()
+        Dim oConn = Seed()
+        oConn.ExecuteNonQuery("insert into OCCUPAZIONE (IDPRENOTA, IDUBICAZIONE, IDSTATO, INIZIO, QTA) values (3477, 3411, 400, null, 3)")
+        Dim nIdRiga = Scalar(oConn, "select IDRIGA from OCCUPAZIONE where IDUBICAZIONE = 3411")
+        Dim oSala As New clsUbicazioneInVendita(New clsUbicazione(3410, oConn), oConn)
+        Dim oT1 As clsUbicazioneInVendita = oSala.LoadChildsGiornoFasciaOraria(Now, Now, clsUbicazioneInVendita.DefTypeLoadChild.Fatturazione)("3411_" & nIdRiga.ToString)
+        Assert.Equal(3477L, oT1.IdPrenota)
+        Assert.Equal(3L, oT1.Qta)
+        oConn.Close()
+    End Sub
+
 End Class
