@@ -144,4 +144,35 @@ Public Class SealServiceTests
             IO.File.Delete(cFile)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A pause, a restore, then a second pause in the same pass: the second pause holds until a stop.
+    ''' </summary>
+    <Fact>
+    Public Sub SecondPauseOfARunHolds()
+        Dim oService As New clsWServiceVelmevex
+        Dim aInfo As New Concurrent.ConcurrentQueue(Of String)
+        Dim oSecondPause As New Threading.ManualResetEventSlim(False)
+        AddHandler oService.DebugMessage, Sub(s, cText) If cText = "Connessione Aperta." Then oService.PauseRequested = True
+        AddHandler oService.InfoMessage,
+            Sub(s, cText)
+                aInfo.Enqueue(cText)
+                Dim nPaused As Integer = aInfo.Where(Function(c) c = "Paused").Count
+                If cText = "Paused" AndAlso nPaused = 1 Then oService.RestoreRequested = True
+                If cText = "Restarted" Then oService.PauseRequested = True
+                If cText = "Paused" AndAlso nPaused = 2 Then oSecondPause.Set()
+            End Sub
+        Dim oRun As New Threading.Thread(Sub() oService.StartTask("cinema", "")) With {.IsBackground = True}
+        oRun.Start()
+        Try
+            Assert.True(oSecondPause.Wait(20000))
+            Threading.Thread.Sleep(2500)
+            Assert.Equal(1, aInfo.Where(Function(c) c = "Restarted").Count)
+            Assert.False(oService.IsRunning)
+        Finally
+            oService.StopRequested = True
+            oRun.Join(10000)
+        End Try
+        Assert.Contains("Stopped", aInfo)
+    End Sub
 End Class
