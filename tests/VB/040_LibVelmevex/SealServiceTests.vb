@@ -175,4 +175,23 @@ Public Class SealServiceTests
         End Try
         Assert.Contains("Stopped", aInfo)
     End Sub
+
+    ''' <summary>
+    ''' The cancel of a subscription ticket sends its fields at the widths the seal server reads: tex id
+    ''' 6 digits, allotment code 8 characters.
+    ''' </summary>
+    <Fact>
+    Public Sub SubscriptionCancelKeepsFieldWidths()
+        Dim oConn = TestDb.Open("cinema")
+            Clean(oConn, 90005)
+            oConn.ExecuteNonQuery("delete from annullati where idvend = 90005", True)
+            Dim oServer As New SealServer("000")
+            Dim oSeals As New MdlWinsock("127.0.0.1", oServer.Port, LOGIN, PWD, "", oConn)
+            Assert.True(oSeals.GetSysGilloAnnullaRateo(90005, "001", "123", "AB12"))
+            oServer.Wait()
+            Assert.StartsWith(LOGIN & PWD & "004" & "00090005" & "000123" & "AB12    " & "|", oServer.Received)
+            oConn.ExecuteNonQuery("delete from annullati where idvend = 90005", True)
+            Clean(oConn, 90005)
+        oConn.Close()
+    End Sub
 End Class
