@@ -806,7 +806,7 @@ Public Class MdlWinsock
 
         If rslWK.RecordCount = 1 Then
             res = rslWK.Fields("idvend").Value
-            res = Format(res, "00000000")
+            res = Format(CDbl(res), "00000000")
         End If
 
         rslWK.Close()
