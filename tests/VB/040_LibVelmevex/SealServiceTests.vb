@@ -194,4 +194,22 @@ Public Class SealServiceTests
             Clean(oConn, 90005)
         oConn.Close()
     End Sub
+
+    ''' <summary>
+    ''' The overload with the disabled-seat flag requests and loads the seal of an ordinary seat's ticket.
+    ''' </summary>
+    <Fact>
+    Public Sub SealOfASeatWithTheDisabledFlag()
+        Dim oConn = TestDb.Open("cinema")
+            Clean(oConn, 90004)
+            oConn.ExecuteNonQuery("insert into vendite (idvend, idcalend, idposto, tipo) values (90004, 90004, 'F12', 'V')", True)
+            Dim oServer As New SealServer("000")
+            Dim oSeals As New MdlWinsock("127.0.0.1", oServer.Port, LOGIN, PWD, "", oConn)
+            Assert.True(oSeals.GetSigilloBiglietto("F12", 90004, False))
+            oServer.Wait()
+            Assert.Equal("ABCDEF0123456789", oSeals._SMART_SIGILLO_PRINT)
+            Assert.StartsWith(LOGIN & PWD & "001" & "00090004" & "|", oServer.Received)
+            Clean(oConn, 90004)
+        oConn.Close()
+    End Sub
 End Class
