@@ -226,7 +226,7 @@ Public Class MdlWinsock
         If Res = True Then
 
             StrNum = Format(nIdvend, "00000000")
-            CIdTex = Format(CIdTex, "00000000")
+            CIdTex = Trim(CIdTex).PadLeft(6, "0"c)
             If Len(cDotazionef) < 8 Then
                 Do While Not (Len(cDotazionef) = 8)
                     cDotazionef = cDotazionef + " "
