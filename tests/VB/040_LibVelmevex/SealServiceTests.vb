@@ -212,4 +212,29 @@ Public Class SealServiceTests
             Clean(oConn, 90004)
         oConn.Close()
     End Sub
+
+    ''' <summary>
+    ''' A pass that fails on a value it reads (a seal server port beyond a Long) still closes its connection,
+    ''' so the next passes use that connection again instead of opening more.
+    ''' </summary>
+    <Fact>
+    Public Sub FailedPassClosesItsConnection()
+        Dim cSessions As String = "select count(*) from information_schema.processlist where db = 'cinema'"
+        Dim oConn = TestDb.Open("cinema")
+            Dim oSocket = oConn.ExecuteQuery("select ip, port from smart_socket")
+            oConn.ExecuteNonQuery("update smart_socket set port = 99999999999999999999", True)
+            Try
+                Dim oService As New clsWServiceVelmevex
+                oService.StartTask("cinema", "")
+                Assert.Equal(100L, oService.ErrorCode)
+                Dim nBefore As Integer = CInt(oConn.ExecuteQuery(cSessions).Rows(0)(0))
+                For i As Integer = 1 To 3
+                    oService.StartTask("cinema", "")
+                Next
+                Assert.True(CInt(oConn.ExecuteQuery(cSessions).Rows(0)(0)) <= nBefore)
+            Finally
+                oConn.ExecuteNonQuery("update smart_socket set port = " & oSocket.Rows(0)("port").ToString, True)
+            End Try
+        oConn.Close()
+    End Sub
 End Class
