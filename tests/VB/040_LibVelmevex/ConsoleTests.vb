@@ -54,4 +54,32 @@ Public Class ConsoleTests
             IO.Directory.Delete(cServices, True)
         End Try
     End Sub
+
+    ''' <summary>Avvia on a service that cannot start (its host, mono-service, not found) leaves the console working, its error in the log.</summary>
+    <Fact>
+    Public Sub AvviaOnAServiceThatFailsToStartKeepsTheConsole()
+        Dim cServices As String = IO.Path.Combine(IO.Path.GetTempPath(), "ev-services-" & Guid.NewGuid.ToString("N"))
+        ' a PATH with mono alone: the service controller cannot run the service host
+        Dim cPath As String = IO.Path.Combine(cServices, "path")
+        Dim p As Process = Nothing
+        Try
+            InstallerTests.RunInstaller("-I", cServices)
+            IO.Directory.CreateDirectory(cPath)
+            Process.Start("ln", "-s /usr/bin/mono """ & IO.Path.Combine(cPath, "mono") & """").WaitForExit()
+            p = XDisplay.StartProgram(IO.Path.Combine(InstallerTests.Root(), "stubs/WServiceVelmeVex/bin/Release/net48/WServiceVelmeVexConsole.exe"),
+                                      New Dictionary(Of String, String) From {{"EV_SERVICES_DIR", cServices}, {"PATH", cPath}})
+            Dim wAvvia = XDisplay.WaitWindow(p, Function(n) n = "Avvia", 60)
+            Assert.NotEqual(IntPtr.Zero, wAvvia)
+            XDisplay.Activate(XDisplay.TopLevel(wAvvia))
+            Threading.Thread.Sleep(1000)
+            XDisplay.Click(wAvvia)
+            Threading.Thread.Sleep(5000)
+            Assert.NotEqual(IntPtr.Zero, XDisplay.WaitWindow(p, Function(n) n.EndsWith(" Stopped"), 5))
+            Assert.NotEqual(IntPtr.Zero, XDisplay.WaitWindow(p, Function(n) n = "Avvia", 5))
+        Finally
+            If p IsNot Nothing AndAlso Not p.HasExited Then p.Kill()
+            InstallerTests.RunInstaller("-U", cServices)
+            IO.Directory.Delete(cServices, True)
+        End Try
+    End Sub
 End Class
