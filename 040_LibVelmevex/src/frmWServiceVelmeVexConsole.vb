@@ -131,7 +131,11 @@ Public Class frmWServiceVelmeVexConsole
         If ServiceExist Then
             If (Status = System.ServiceProcess.ServiceControllerStatus.Running) Then
                 If Login() Then
-                    Service.Stop()
+                    Try
+                        Service.Stop()
+                    Catch oEx As Exception
+                        Call SetTextLog(oEx.Message)
+                    End Try
 
                     Call InitMenu()
                 End If
