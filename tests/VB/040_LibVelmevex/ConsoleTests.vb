@@ -4,9 +4,9 @@
 ''' cinema schema (AMMINISTRATORI), refuses a wrong password and stops the service for the right one.
 ''' </summary>
 Public Class ConsoleTests
-    ''' <summary>Ferma, then the login and the password typed into the two administrator boxes in turn.</summary>
-    Private Shared Sub Ferma(p As Process, cLogin As String, cPassword As String)
-        XDisplay.Click(XDisplay.WaitWindow(p, Function(n) n = "Ferma", 10))
+    ''' <summary>Ferma (or cButton, as Configura), then the login and the password typed into the two administrator boxes in turn.</summary>
+    Private Shared Sub Ferma(p As Process, cLogin As String, cPassword As String, Optional cButton As String = "Ferma")
+        XDisplay.Click(XDisplay.WaitWindow(p, Function(n) n = cButton, 10))
         Dim wBox As IntPtr = IntPtr.Zero
         For Each cText In {cLogin, cPassword}
             Dim wPrevious = wBox
@@ -78,6 +78,32 @@ Public Class ConsoleTests
             Assert.NotEqual(IntPtr.Zero, XDisplay.WaitWindow(p, Function(n) n = "Avvia", 5))
         Finally
             If p IsNot Nothing AndAlso Not p.HasExited Then p.Kill()
+            InstallerTests.RunInstaller("-U", cServices)
+            IO.Directory.Delete(cServices, True)
+        End Try
+    End Sub
+
+    ''' <summary>Configura opens the settings on a hand-edited file, a negative part (refused) beside a stored window wider than the spinners' first range (120 minutes ahead), shown as stored.</summary>
+    <Fact>
+    Public Sub ConfiguraOpensOnAHandEditedCalendarKeepingA120MinuteWindow()
+        Dim cServices As String = IO.Path.Combine(IO.Path.GetTempPath(), "ev-services-" & Guid.NewGuid.ToString("N"))
+        Dim cFolder As String = IO.Path.Combine(InstallerTests.Root(), "stubs/WServiceVelmeVex/bin/Release/net48")
+        Dim cConfig As String = IO.Path.Combine(cFolder, "LisVelmevex.ini")
+        Dim p As Process = Nothing
+        Try
+            InstallerTests.RunInstaller("-I", cServices)
+            IO.File.WriteAllText(cConfig, "<FREQUENZA>:15" & vbCrLf & "<CALENDARI_PASSATI>:-1.02.00" & vbCrLf & "<CALENDARI_FUTURI>:00.00.120" & vbCrLf)
+            p = XDisplay.StartProgram(IO.Path.Combine(cFolder, "WServiceVelmeVexConsole.exe"), New Dictionary(Of String, String) From {{"EV_SERVICES_DIR", cServices}})
+            Dim wConfigura = XDisplay.WaitWindow(p, Function(n) n = "Configura", 60)
+            Assert.NotEqual(IntPtr.Zero, wConfigura)
+            XDisplay.Activate(XDisplay.TopLevel(wConfigura))
+            Threading.Thread.Sleep(1000)
+            Ferma(p, "admin", "admin", "Configura")
+            Assert.NotEqual(IntPtr.Zero, XDisplay.WaitWindow(p, Function(n) n = "Configurazione", 30))
+            Assert.NotEqual(IntPtr.Zero, XDisplay.WaitWindow(p, Function(n) n = "120", 10))
+        Finally
+            If p IsNot Nothing AndAlso Not p.HasExited Then p.Kill()
+            IO.File.Delete(cConfig)
             InstallerTests.RunInstaller("-U", cServices)
             IO.Directory.Delete(cServices, True)
         End Try
