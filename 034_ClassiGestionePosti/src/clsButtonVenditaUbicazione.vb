@@ -16,7 +16,7 @@ Public Class clsButtonVenditaUbicazione
    Dim nLastColorBlink As Color = Color.Red
    Dim oLastTimeBlick As Date = Date.MinValue
    ''' <summary>
-   ''' System.Timers.Timer raises Elapsed on a pool thread every 700 ms. The handler only
+   ''' System.Timers.Timer raises Elapsed on the control's thread every 700 ms. The handler only
    ''' invalidates, so the next repaint shows the blink state.
    ''' </summary>
    Dim WithEvents oTimerBlick As New Timers.Timer(700)
@@ -127,6 +127,7 @@ Public Class clsButtonVenditaUbicazione
       Set(ByVal value As Boolean)
          lActiveBlink = value
          If lActiveBlink Then
+            oTimerBlick.SynchronizingObject = Me
             oTimerBlick.Start()
          Else
             oTimerBlick.Stop()
@@ -138,10 +139,18 @@ Public Class clsButtonVenditaUbicazione
    Private Sub CaptureTimerBlickElapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles oTimerBlick.Elapsed
       Me.Invalidate()
    End Sub
+
+   Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+      If disposing Then
+         oTimerBlick.Stop()
+         oTimerBlick.Dispose()
+      End If
+      MyBase.Dispose(disposing)
+   End Sub
 #End Region
    ''' <summary>
    ''' While the tile is disabled, any requested state is stored as Disabled. Enabling the tile
-   ''' again does not restore the state until it is set again.
+   ''' again restores the state of its selection.
    ''' </summary>
    Public Property MyPushButtonState() As PushButtonState
       Get
@@ -179,7 +188,7 @@ Public Class clsButtonVenditaUbicazione
       MyBase.OnEnabledChanged(e)
       ' The base call comes first so that Enabled already holds the new value when the state is
       ' forced.
-      If Not Me.Enabled Then Me.MyPushButtonState = PushButtonState.Disabled
+      If Not Me.Enabled Then Me.MyPushButtonState = PushButtonState.Disabled Else Me.MyPushButtonState = If(lSelected, PushButtonState.Pressed, PushButtonState.Default)
    End Sub
    Dim oScaleFactor As New SizeF
    Protected Overrides Sub ScaleControl(ByVal factor As System.Drawing.SizeF, ByVal specified As System.Windows.Forms.BoundsSpecified)

@@ -133,10 +133,11 @@ Public Class clsLayoutEngineUbicazioni
                                 If myPrevControlBounds = New Rectangle Then
                                     myPrevControlBounds = New Rectangle(myStartingPoint.X, myStartingPoint.Y, myControl.Size.Width, myControl.Size.Height)
                                 Else
-                                    ' The height is kept when it is larger, so the carried height
-                                    ' is the tallest seen so far. A wrap then starts the next line
-                                    ' below that height, not below the last control.
-                                    If myPrevControlBounds.Height > myControl.Height Then
+                                    ' The height is kept when it is larger and the control is on the
+                                    ' same line, so the carried height is the tallest on that line. A
+                                    ' wrap then starts the next line below that height, not below the
+                                    ' last control.
+                                    If myStartingPoint.Y = myPrevControlBounds.Y AndAlso myPrevControlBounds.Height > myControl.Height Then
                                         myPrevControlBounds = New Rectangle(myStartingPoint.X, myStartingPoint.Y, myControl.Size.Width, myPrevControlBounds.Height)
                                     Else
                                         myPrevControlBounds = New Rectangle(myStartingPoint.X, myStartingPoint.Y, myControl.Size.Width, myControl.Size.Height)
@@ -146,9 +147,10 @@ Public Class clsLayoutEngineUbicazioni
                                 If myPrevControlBounds = New Rectangle Then
                                     myPrevControlBounds = New Rectangle(myStartingPoint.X, myStartingPoint.Y, myControl.Size.Width, myControl.Size.Height)
                                 Else
-                                    ' The width is kept when it is larger, so a new column starts
-                                    ' to the right of the widest control seen so far.
-                                    If myPrevControlBounds.Width > myControl.Width Then
+                                    ' The width is kept when it is larger and the control is in the
+                                    ' same column, so a new column starts to the right of the widest
+                                    ' control of that column.
+                                    If myStartingPoint.X = myPrevControlBounds.X AndAlso myPrevControlBounds.Width > myControl.Width Then
                                         myPrevControlBounds = New Rectangle(myStartingPoint.X, myStartingPoint.Y, myPrevControlBounds.Width, myControl.Size.Height)
                                     Else
                                         myPrevControlBounds = New Rectangle(myStartingPoint.X, myStartingPoint.Y, myControl.Size.Width, myControl.Size.Height)

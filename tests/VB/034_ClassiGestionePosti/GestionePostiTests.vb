@@ -104,4 +104,78 @@ Public Class GestionePostiTests
         oConn.Close()
     End Sub
 
+    <Fact>
+    Public Sub AFlowPanelStartsEachRowBelowTheTallestPlaceOfTheRowAbove()
+        Using oForm As New Windows.Forms.Form With {.ClientSize = New System.Drawing.Size(250, 400)}
+            Dim pnl As New clsPanelContainerUbicazioni
+            oForm.Controls.Add(pnl)
+            ' a tall place, then short ones: two a row in 250 pixels, with margins of 3
+            For Each nHeight In {100, 20, 20, 20, 20}
+                pnl.Controls.Add(New Windows.Forms.Button With {.Size = New System.Drawing.Size(100, nHeight)})
+            Next
+            oForm.Show()
+            pnl.IsFlow = True
+            Assert.Equal({3, 3, 106, 106, 129}, pnl.Controls.Cast(Of Windows.Forms.Control).Select(Function(c) c.Top))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ALayoutKeepsEveryStoredFontStyle()
+        Dim oConn = Seed()
+        oConn.ExecuteNonQuery("delete from TIPO_UBICAZIONE_LAYOUT where IDTIPO_UBICAZIONE = 3401")
+        oConn.ExecuteNonQuery("insert into TIPO_UBICAZIONE_LAYOUT (IDTIPO_UBICAZIONE, NAME_VISIBLE, NAME_FONT_NAME, NAME_FONT_SIZE, NAME_FONT_BOLD, NAME_FONT_ITALIC, NAME_FONT_UNDERLINE) values (3401, 1, 'Tahoma', 12, 1, 0, 1)")
+        Assert.Equal(System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline, New clsTipoUbicazioneLayout(3401, oConn).Name.Font.Style)
+        oConn.ExecuteNonQuery("delete from TIPO_UBICAZIONE_LAYOUT where IDTIPO_UBICAZIONE = 3401")
+        oConn.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SavingARoomWithANewTableKeepsTheCustomerOfItsTablesAndClearsItsChanges()
+        Dim oConn = Seed()
+        oConn.ExecuteNonQuery("update UBICAZIONE set IDANAGRAFICA = 77 where IDUBICAZIONE = 3411")
+        Dim oSala As New clsUbicazione(3410, oConn)
+        oSala.LoadChild(True)
+        oSala.AddUbicazioneChild(New clsUbicazione(3401, "T3", oSala.GetNewChildOrder(), oSala, oConn))
+        Assert.True(oSala.SaveTree())
+        Assert.False(oSala.Changed)
+        Assert.Equal(77D, Scalar(oConn, "select IDANAGRAFICA from UBICAZIONE where IDUBICAZIONE = 3411"))
+        oConn.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ChoosingTheLayoutARoomHasKeepsItsPendingEdits()
+        Dim oConn = Seed()
+        Dim oSala As New clsUbicazione(3410, oConn)
+        oSala.LoadChild(True)
+        oSala.GetFirstChild().Nome = "T1 BIS"
+        ' what the editor's free-layout button sets, on a room already in free layout
+        oSala.Layout = System.Windows.Forms.FlowDirection.LeftToRight
+        oSala.IsLayoutFlow = False
+        Assert.True(oSala.Changed)
+        oConn.Close()
+    End Sub
+
+    <Fact>
+    Public Sub OccupyingAReservedTableStoresItOccupied()
+        Dim oConn = Seed()
+        Dim oSala As New clsUbicazioneInVendita(New clsUbicazione(3410, oConn), oConn)
+        Dim oT1 As clsUbicazioneInVendita = oSala.LoadChildsGiornoFasciaOraria(Now.AddHours(-1), Now.AddHours(1), clsUbicazioneInVendita.DefTypeLoadChild.Ordini)("3411_0")
+        Assert.True(oT1.Prenota(3477, 3411, Now, Nothing, 2))
+        Assert.True(oT1.Occupa(3477, 3411, 4))
+        Assert.Equal(CDec(Stato.Occupato), Scalar(oConn, "select IDSTATO from OCCUPAZIONE where IDPRENOTA = 3477 and IDUBICAZIONE = 3411"))
+        oConn.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ATableClosedWithNoStartIsBilledWithItsOrderAndCovers()
+        Dim oConn = Seed()
+        oConn.ExecuteNonQuery("insert into OCCUPAZIONE (IDPRENOTA, IDUBICAZIONE, IDSTATO, INIZIO, QTA) values (3477, 3411, 400, null, 3)")
+        Dim nIdRiga = Scalar(oConn, "select IDRIGA from OCCUPAZIONE where IDUBICAZIONE = 3411")
+        Dim oSala As New clsUbicazioneInVendita(New clsUbicazione(3410, oConn), oConn)
+        Dim oT1 As clsUbicazioneInVendita = oSala.LoadChildsGiornoFasciaOraria(Now, Now, clsUbicazioneInVendita.DefTypeLoadChild.Fatturazione)("3411_" & nIdRiga.ToString)
+        Assert.Equal(3477L, oT1.IdPrenota)
+        Assert.Equal(3L, oT1.Qta)
+        oConn.Close()
+    End Sub
+
 End Class

@@ -144,4 +144,97 @@ Public Class SealServiceTests
             IO.File.Delete(cFile)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A pause, a restore, then a second pause in the same pass: the second pause holds until a stop.
+    ''' </summary>
+    <Fact>
+    Public Sub SecondPauseOfARunHolds()
+        Dim oService As New clsWServiceVelmevex
+        Dim aInfo As New Concurrent.ConcurrentQueue(Of String)
+        Dim oSecondPause As New Threading.ManualResetEventSlim(False)
+        AddHandler oService.DebugMessage, Sub(s, cText) If cText = "Connessione Aperta." Then oService.PauseRequested = True
+        AddHandler oService.InfoMessage,
+            Sub(s, cText)
+                aInfo.Enqueue(cText)
+                Dim nPaused As Integer = aInfo.Where(Function(c) c = "Paused").Count
+                If cText = "Paused" AndAlso nPaused = 1 Then oService.RestoreRequested = True
+                If cText = "Restarted" Then oService.PauseRequested = True
+                If cText = "Paused" AndAlso nPaused = 2 Then oSecondPause.Set()
+            End Sub
+        Dim oRun As New Threading.Thread(Sub() oService.StartTask("cinema", "")) With {.IsBackground = True}
+        oRun.Start()
+        Try
+            Assert.True(oSecondPause.Wait(20000))
+            Threading.Thread.Sleep(2500)
+            Assert.Equal(1, aInfo.Where(Function(c) c = "Restarted").Count)
+            Assert.False(oService.IsRunning)
+        Finally
+            oService.StopRequested = True
+            oRun.Join(10000)
+        End Try
+        Assert.Contains("Stopped", aInfo)
+    End Sub
+
+    ''' <summary>
+    ''' The cancel of a subscription ticket sends its fields at the widths the seal server reads: tex id
+    ''' 6 digits, allotment code 8 characters.
+    ''' </summary>
+    <Fact>
+    Public Sub SubscriptionCancelKeepsFieldWidths()
+        Dim oConn = TestDb.Open("cinema")
+            Clean(oConn, 90005)
+            oConn.ExecuteNonQuery("delete from annullati where idvend = 90005", True)
+            Dim oServer As New SealServer("000")
+            Dim oSeals As New MdlWinsock("127.0.0.1", oServer.Port, LOGIN, PWD, "", oConn)
+            Assert.True(oSeals.GetSysGilloAnnullaRateo(90005, "001", "123", "AB12"))
+            oServer.Wait()
+            Assert.StartsWith(LOGIN & PWD & "004" & "00090005" & "000123" & "AB12    " & "|", oServer.Received)
+            oConn.ExecuteNonQuery("delete from annullati where idvend = 90005", True)
+            Clean(oConn, 90005)
+        oConn.Close()
+    End Sub
+
+    ''' <summary>
+    ''' The overload with the disabled-seat flag requests and loads the seal of an ordinary seat's ticket.
+    ''' </summary>
+    <Fact>
+    Public Sub SealOfASeatWithTheDisabledFlag()
+        Dim oConn = TestDb.Open("cinema")
+            Clean(oConn, 90004)
+            oConn.ExecuteNonQuery("insert into vendite (idvend, idcalend, idposto, tipo) values (90004, 90004, 'F12', 'V')", True)
+            Dim oServer As New SealServer("000")
+            Dim oSeals As New MdlWinsock("127.0.0.1", oServer.Port, LOGIN, PWD, "", oConn)
+            Assert.True(oSeals.GetSigilloBiglietto("F12", 90004, False))
+            oServer.Wait()
+            Assert.Equal("ABCDEF0123456789", oSeals._SMART_SIGILLO_PRINT)
+            Assert.StartsWith(LOGIN & PWD & "001" & "00090004" & "|", oServer.Received)
+            Clean(oConn, 90004)
+        oConn.Close()
+    End Sub
+
+    ''' <summary>
+    ''' A pass that fails on a value it reads (a seal server port beyond a Long) still closes its connection,
+    ''' so the next passes use that connection again instead of opening more.
+    ''' </summary>
+    <Fact>
+    Public Sub FailedPassClosesItsConnection()
+        Dim cSessions As String = "select count(*) from information_schema.processlist where db = 'cinema'"
+        Dim oConn = TestDb.Open("cinema")
+            Dim oSocket = oConn.ExecuteQuery("select ip, port from smart_socket")
+            oConn.ExecuteNonQuery("update smart_socket set port = 99999999999999999999", True)
+            Try
+                Dim oService As New clsWServiceVelmevex
+                oService.StartTask("cinema", "")
+                Assert.Equal(100L, oService.ErrorCode)
+                Dim nBefore As Integer = CInt(oConn.ExecuteQuery(cSessions).Rows(0)(0))
+                For i As Integer = 1 To 3
+                    oService.StartTask("cinema", "")
+                Next
+                Assert.True(CInt(oConn.ExecuteQuery(cSessions).Rows(0)(0)) <= nBefore)
+            Finally
+                oConn.ExecuteNonQuery("update smart_socket set port = " & oSocket.Rows(0)("port").ToString, True)
+            End Try
+        oConn.Close()
+    End Sub
 End Class
