@@ -563,84 +563,8 @@ Public Class MdlWinsock
     End Function
 
     Function GetSigilloBiglietto(ByVal CidPosto As String, ByVal CidCalend As Double, ByVal PostoDisabile As Boolean) As Boolean
-
-        WinSockResetVarSigillo()
-
-        Dim Res As Boolean = False
-
-        Dim nIdvend As Double = 0
-        Dim StrNum As String = ""
-
-        nIdvend = RecuperaIdVend(CidPosto, CidCalend)
-        Res = (nIdvend > 0)
-
-        If Res = True Then
-
-            Try
-
-                If Res = True Then
-                    StrNum = Format(nIdvend, "00000000")
-                End If
-
-
-                If Res = True Then
-                    Res = WinsockConnect()
-                End If
-
-                If Res = True Then
-
-                    Dim Msg As String = _Login & _Password & WINSOCKSENDMSG_GETSIGILLO & StrNum
-
-                    Res = WinsockSendReceive(Msg)
-
-                End If
-
-                If Res = True Then
-
-                    Res = WinsockVerifyReplayMess()
-
-                End If
-
-                If Res = True Then
-                    Res = WinsockExpType(winBuffer) = WINSOCKSENDMSG_GETSIGILLO
-                End If
-
-
-                If Res = True Then
-
-                    Res = Mid(WinSockExpData(winBuffer), 1, 3) = WINSOCKREPLYMSG_OK
-
-                End If
-
-                If Res = True Then
-                    Res = Trim(Right(WinSockExpData(winBuffer), 8)) = Trim(StrNum)
-                End If
-
-                If Res = True Then
-                    Res = WinsockGetSigillato(StrNum)
-                End If
-
-                If Res = True Then
-
-                    Call WinsockSendReceive(_Login & _Password & "001" & WINSOCKREPLYMSG_OK & StrNum, True)
-
-                Else
-
-                    Call WinsockSendReceive(_Login & _Password & "001" & WINSOCKREPLYMSG_ERR & StrNum, True)
-
-                End If
-
-
-            Catch Ex As Exception
-
-                Res = False
-
-            End Try
-
-        End If
-
-        Return Res
-
+        ' A disabled-access seat gets its seal as any other seat.
+        Return GetSigilloBiglietto(CidPosto, CidCalend)
     End Function
 
     Private Function WinsockConnect() As Boolean
