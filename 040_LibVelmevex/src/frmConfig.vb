@@ -89,14 +89,14 @@ Public Class frmConfig
                             InfoDateTimeIni = ValoreParametro.Split(".")
 
                             ' Exactly three dot-separated parts are required. For example
-                            ' "01.16.08" gives 1 day, 16 hours and 8 minutes. A non-numeric part
-                            ' keeps the default already set, so hours stay 1. Any other shape
-                            ' leaves custom mode off.
+                            ' "01.16.08" gives 1 day, 16 hours and 8 minutes. A non-numeric or
+                            ' out-of-range part keeps the default already set, so hours stay 1. Any other
+                            ' shape leaves custom mode off.
                             If (InfoDateTimeIni.Length = 3) Then
                                 'sintassi corretta: 01.16.08
-                                If (IsNumeric(InfoDateTimeIni(0)) = True AndAlso Decimal.Parse(InfoDateTimeIni(0)) >= numCalendINI_GG.Minimum AndAlso Decimal.Parse(InfoDateTimeIni(0)) <= numCalendINI_GG.Maximum) Then numCalendINI_GG.Value = Decimal.Parse(InfoDateTimeIni(0))
-                                If (IsNumeric(InfoDateTimeIni(1)) = True AndAlso Decimal.Parse(InfoDateTimeIni(1)) >= numCalendINI_HH.Minimum AndAlso Decimal.Parse(InfoDateTimeIni(1)) <= numCalendINI_HH.Maximum) Then numCalendINI_HH.Value = Decimal.Parse(InfoDateTimeIni(1))
-                                If (IsNumeric(InfoDateTimeIni(2)) = True AndAlso Decimal.Parse(InfoDateTimeIni(2)) >= numCalendINI_MI.Minimum AndAlso Decimal.Parse(InfoDateTimeIni(2)) <= numCalendINI_MI.Maximum) Then numCalendINI_MI.Value = Decimal.Parse(InfoDateTimeIni(2))
+                                ImpostaParteCalendario(numCalendINI_GG, InfoDateTimeIni(0))
+                                ImpostaParteCalendario(numCalendINI_HH, InfoDateTimeIni(1))
+                                ImpostaParteCalendario(numCalendINI_MI, InfoDateTimeIni(2))
 
                                 'attiva calendario custom
                                 chkCalendarioCustomINI.Checked = True
@@ -123,9 +123,9 @@ Public Class frmConfig
 
                             If (InfoDateTimeFin.Length = 3) Then
                                 'sintassi corretta: 01.16.08
-                                If (IsNumeric(InfoDateTimeFin(0)) = True AndAlso Decimal.Parse(InfoDateTimeFin(0)) >= numCalendFIN_GG.Minimum AndAlso Decimal.Parse(InfoDateTimeFin(0)) <= numCalendFIN_GG.Maximum) Then numCalendFIN_GG.Value = Decimal.Parse(InfoDateTimeFin(0))
-                                If (IsNumeric(InfoDateTimeFin(1)) = True AndAlso Decimal.Parse(InfoDateTimeFin(1)) >= numCalendFIN_HH.Minimum AndAlso Decimal.Parse(InfoDateTimeFin(1)) <= numCalendFIN_HH.Maximum) Then numCalendFIN_HH.Value = Decimal.Parse(InfoDateTimeFin(1))
-                                If (IsNumeric(InfoDateTimeFin(2)) = True AndAlso Decimal.Parse(InfoDateTimeFin(2)) >= numCalendFIN_MI.Minimum AndAlso Decimal.Parse(InfoDateTimeFin(2)) <= numCalendFIN_MI.Maximum) Then numCalendFIN_MI.Value = Decimal.Parse(InfoDateTimeFin(2))
+                                ImpostaParteCalendario(numCalendFIN_GG, InfoDateTimeFin(0))
+                                ImpostaParteCalendario(numCalendFIN_HH, InfoDateTimeFin(1))
+                                ImpostaParteCalendario(numCalendFIN_MI, InfoDateTimeFin(2))
 
                                 'attiva calendario custom
                                 chkCalendarioCustomFIN.Checked = True
@@ -142,6 +142,17 @@ Public Class frmConfig
         'adegua esempi
         RefreshEsempi()
 
+    End Sub
+
+    ''' <summary>
+    ''' Sets a calendar spinner to a stored part. A part that is not a number, or lies outside the
+    ''' spinner's range, keeps the value already set.
+    ''' </summary>
+    Private Shared Sub ImpostaParteCalendario(ByVal oNum As NumericUpDown, ByVal cParte As String)
+        If IsNumeric(cParte) Then
+            Dim nParte As Decimal = Decimal.Parse(cParte)
+            If nParte >= oNum.Minimum AndAlso nParte <= oNum.Maximum Then oNum.Value = nParte
+        End If
     End Sub
 
     Private Sub ImpostaModalitaCalendarioDefaultINI()
