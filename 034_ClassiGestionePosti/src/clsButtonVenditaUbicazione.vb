@@ -188,7 +188,7 @@ Public Class clsButtonVenditaUbicazione
       MyBase.OnEnabledChanged(e)
       ' The base call comes first so that Enabled already holds the new value when the state is
       ' forced.
-      If Not Me.Enabled Then Me.MyPushButtonState = PushButtonState.Disabled Else Me.MyPushButtonState = If(lSelected, PushButtonState.Pressed, PushButtonState.Default)
+      If Not Me.Enabled Then Me.MyPushButtonState = PushButtonState.Disabled Else SetSelectedWithoutEvent(lSelected)
    End Sub
    Dim oScaleFactor As New SizeF
    Protected Overrides Sub ScaleControl(ByVal factor As System.Drawing.SizeF, ByVal specified As System.Windows.Forms.BoundsSpecified)
