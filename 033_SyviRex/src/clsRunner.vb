@@ -190,9 +190,12 @@ Public Class clsRunner
 
             End Try
 
-            ' The check runs every 1000 ms.
-            oTimer = New Timers.Timer(1000)
-            AddHandler oTimer.Elapsed, AddressOf CaptureProcessTimer
+            ' The check runs every 1000 ms, on one timer made at the first run; a restart from
+            ' the check starts it again instead of making another.
+            If oTimer Is Nothing Then
+                oTimer = New Timers.Timer(1000)
+                AddHandler oTimer.Elapsed, AddressOf CaptureProcessTimer
+            End If
             oTimer.Start()
 
         Catch ex As Exception
