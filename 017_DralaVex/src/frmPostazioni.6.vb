@@ -423,6 +423,7 @@ Partial Public Class frmPostazioni
                                     Me.CheckedListBoxModPag.Items.Clear()
                                     Try
                                         Dim strModPag As String = rstData.Fields("valore").Value.ToString
+                                        Dim aModPag() As String = strModPag.Replace(" ", "").Split(","c)
                                         Dim modpag As clsModPag = Nothing
                                         ' decode(tipo,'C','0','1')||descr puts methods of tipo 'C'
                                         ' first and the others after them, each group sorted by
@@ -432,7 +433,7 @@ Partial Public Class frmPostazioni
                                         Do While Not rst.EOF
                                             modpag = New clsModPag(rst.Fields("idmod_pag").Value, rst.Fields("descr").Value.ToString, rst.Fields("tipo").Value)
                                             Dim itemcbo As New clsItemChecklist(modpag)
-                                            Me.CheckedListBoxModPag.Items.Add(itemcbo, Array.IndexOf(strModPag.Replace(" ", "").Split(","c), modpag.IdModPag.ToString) >= 0)
+                                            Me.CheckedListBoxModPag.Items.Add(itemcbo, Array.IndexOf(aModPag, modpag.IdModPag.ToString) >= 0)
                                             rst.MoveNext()
                                         Loop
                                         rst.Close()
