@@ -17,33 +17,23 @@ Public Module mdlEditFunzioniExternal
         ResultMenu = BoxMsgBox.MessageMenuFreeResult("Menu", "Tipo di funzioni", OptionToSelect)
 
         ' ABORT or any other result returns without opening a form.
-        If ResultMenu = "TASTIERA" Then
-            Dim oFrm As frmEditCodiciFunzioniExternal = Nothing
-            Try
-                ' Errors from the edit form are shown to the user. Dispose runs in Finally,
-                ' since a modal form is not disposed when it closes.
+        If ResultMenu <> "TASTIERA" AndAlso ResultMenu <> "GENERICHE" Then Exit Sub
+        Dim oFrm As Form = Nothing
+        Try
+            ' Errors from the edit form are shown to the user. Dispose runs in Finally,
+            ' since a modal form is not disposed when it closes.
+            If ResultMenu = "TASTIERA" Then
                 oFrm = New frmEditCodiciFunzioniExternal(Connection)
-                oFrm.ShowDialog()
-                oFrm.Close()
-            Catch ex As Exception
-                BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
-            Finally
-                If oFrm IsNot Nothing Then oFrm.Dispose()
-            End Try
-            Exit Sub
-        ElseIf ResultMenu = "GENERICHE" Then
-            Dim oFrm As frmEditCodiciFunzioniGeneriche = Nothing
-            Try
+            Else
                 oFrm = New frmEditCodiciFunzioniGeneriche(Connection)
-                oFrm.ShowDialog()
-                oFrm.Close()
-            Catch ex As Exception
-                BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
-            Finally
-                If oFrm IsNot Nothing Then oFrm.Dispose()
-            End Try
-            Exit Sub
-        End If
+            End If
+            oFrm.ShowDialog()
+            oFrm.Close()
+        Catch ex As Exception
+            BoxMsgBox.Message(ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+        Finally
+            If oFrm IsNot Nothing Then oFrm.Dispose()
+        End Try
     End Sub
 
 End Module
