@@ -1,38 +1,43 @@
-using System;
-using System.Windows.Forms;
 using System.Drawing;
+using System.Windows.Forms;
 
 namespace libMultiCalendLISTINO
 {
-    public partial class frmWait : Form
+    /// <summary>
+    /// Borderless-looking top-most popup that shows a message while work runs on the UI thread.
+    /// </summary>
+    internal class frmWait : Form
     {
-        /// <summary>
-        /// The form shows and paints itself at once and starts the timer, so the caller must Close
-        /// and Dispose it.
-        /// </summary>
-        public frmWait(string cWaitingMsg)
+        Label oLabelMsg = new Label();
+
+        public frmWait()
         {
-            InitializeComponent();
+            this.FormBorderStyle = FormBorderStyle.FixedSingle;
+            this.ControlBox = false;
+            this.Text = "";
+            this.WindowState = FormWindowState.Normal;
+            this.StartPosition = FormStartPosition.CenterScreen;
+            this.AutoScaleMode = AutoScaleMode.None;
+            this.Font = new System.Drawing.Font("Calibri", 12, FontStyle.Bold);
 
-            this.Text = cWaitingMsg;
+            oLabelMsg.Dock = DockStyle.Fill;
+            oLabelMsg.TextAlign = ContentAlignment.MiddleCenter;
+            this.Controls.Add(oLabelMsg);
+            oLabelMsg.BringToFront();
 
-            this.ShowInTaskbar = false;
-            this.StartPosition = FormStartPosition.Manual;
-
-            // Centred on the screen that contains point (0,0), not on the owning window.
-            this.Location = new Point((Screen.GetBounds(Point.Empty).Width / 2) - (this.Width / 2),(Screen.GetBounds(Point.Empty).Height / 2) - (this.Height / 2));
-
-            this.Show();
-            this.Refresh();
-            this.timer1.Start();
+            this.TopMost = true;
         }
 
-        private void timer1_Tick(object sender, EventArgs e)
+        public frmWait(string cMessage)
+            : this()
         {
-            // The progress bar wraps back to Minimum when it passes Maximum, so it keeps cycling
-            // while work is running.
-            this.progressBar1.Value = (this.progressBar1.Value + 1 <= this.progressBar1.Maximum) ? this.progressBar1.Value + 1 : this.progressBar1.Minimum;
-            this.progressBar1.Refresh();
+            oLabelMsg.Text = cMessage;
+            Graphics g = this.CreateGraphics();
+            // The window is sized to the measured text, so longer messages give a wider popup.
+            this.ClientSize = g.MeasureString(oLabelMsg.Text, this.Font).ToSize();
+            this.Show();
+            // DoEvents lets the popup paint before the caller goes on with blocking work.
+            Application.DoEvents();
         }
     }
 }
