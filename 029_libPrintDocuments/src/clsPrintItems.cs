@@ -84,7 +84,7 @@ namespace libPrintDocuments
             {
                 // The four border flags are distinct bits, so adding them equals combining them
                 // with OR.
-                oCell.Border = (int)iTextSharp.text.Rectangle.BOTTOM_BORDER + (int)iTextSharp.text.Rectangle.TOP_BORDER + (int)iTextSharp.text.Rectangle.LEFT_BORDER + (int)iTextSharp.text.Rectangle.RIGHT_BORDER;
+                oCell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER + iTextSharp.text.Rectangle.TOP_BORDER + iTextSharp.text.Rectangle.LEFT_BORDER + iTextSharp.text.Rectangle.RIGHT_BORDER;
             }
             else
             {
