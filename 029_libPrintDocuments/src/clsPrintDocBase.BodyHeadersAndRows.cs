@@ -444,8 +444,7 @@ namespace libPrintDocuments
 
         private PdfPTable GetTabBody_Scontrino()
         {
-            PdfPTable oTab = GetDefaultTableScontrino();
-            return oTab;
+            return GetDefaultTableScontrino();
         }
 
 
