@@ -218,7 +218,7 @@ namespace ImportazioneGenerica
         
         cColA1 += cMaxCols.Substring((Table.Columns.Count - 1) % nMaxCols, 1);
 
-        Worksheet NewSheet = (Worksheet)OriginalBook.Sheets.Add((object)OriginalBook.Sheets[1], Type.Missing, 1, XlSheetType.xlWorksheet);      //create the new sheet
+        Worksheet NewSheet = (Worksheet)OriginalBook.Sheets.Add(OriginalBook.Sheets[1], Type.Missing, 1, XlSheetType.xlWorksheet);      //create the new sheet
         string Range = string.Format("A1:{0}{1}", cColA1, Table.Rows.Count + 1);
 
         this.RaiseInProgress("Insert", Table.Rows.Count + 1, Table.Rows.Count + 1);

@@ -360,18 +360,18 @@ namespace ImportazioneGenerica
                 {
                     // A right-click on the column already filtered closes the filter drop-down and
                     // shows the whole table.
-                    if (((DataGridViewImportazione)this.dataGridViewDATA).ColumnFilterIndex == e.ColumnIndex)
+                    if (this.dataGridViewDATA.ColumnFilterIndex == e.ColumnIndex)
                     {
                         this.comboBoxFILTER.Enabled = false;
                         this.comboBoxFILTER.Visible = false;
                         this.comboBoxFILTER.Text = "";
                         this.comboBoxFILTER.Items.Clear();
-                        ((DataGridViewImportazione)this.dataGridViewDATA).ColumnFilterIndex = -1;
-                        this.dataGridViewDATA.DataSource = (DataTable)this.XlsTable;
+                        this.dataGridViewDATA.ColumnFilterIndex = -1;
+                        this.dataGridViewDATA.DataSource = this.XlsTable;
                     }
                     else
                     {
-                        ((DataGridViewImportazione)this.dataGridViewDATA).ColumnFilterIndex = e.ColumnIndex;
+                        this.dataGridViewDATA.ColumnFilterIndex = e.ColumnIndex;
                         // The combo is disabled while it is being filled so that
                         // SelectedValueChanged ignores changes made in code.
                         this.comboBoxFILTER.Enabled = false;
@@ -405,7 +405,7 @@ namespace ImportazioneGenerica
         {
             // Enabled is false while the combo is filled or cleared in code, so only a user pick
             // gets through.
-            if (this.comboBoxFILTER.Enabled && ((DataGridViewImportazione)this.dataGridViewDATA).ColumnFilterIndex >= 0)
+            if (this.comboBoxFILTER.Enabled && this.dataGridViewDATA.ColumnFilterIndex >= 0)
             {
                 this.comboBoxFILTER.Enabled = false;
 
@@ -438,11 +438,11 @@ namespace ImportazioneGenerica
         {
             if (this.comboBoxFILTER.Visible)
             {
-                if (((DataGridViewImportazione)this.dataGridViewDATA).ColumnFilterIndex >= 0)
+                if (this.dataGridViewDATA.ColumnFilterIndex >= 0)
                 {
-                    if (((DataGridViewImportazione)this.dataGridViewDATA).ColumnFilterIndex == e.Column.Index)
+                    if (this.dataGridViewDATA.ColumnFilterIndex == e.Column.Index)
                     {
-                        System.Drawing.Rectangle oRect = this.dataGridViewDATA.GetCellDisplayRectangle(((DataGridViewImportazione)this.dataGridViewDATA).ColumnFilterIndex, -1, false);
+                        System.Drawing.Rectangle oRect = this.dataGridViewDATA.GetCellDisplayRectangle(this.dataGridViewDATA.ColumnFilterIndex, -1, false);
                         this.comboBoxFILTER.Location = new System.Drawing.Point(oRect.Left, (oRect.Bottom - this.comboBoxFILTER.Height + this.dataGridViewDATA.Top));
                         this.comboBoxFILTER.Width = oRect.Width;
                     }
@@ -462,9 +462,9 @@ namespace ImportazioneGenerica
         /// </summary>
         private void DataGridViewDATA_DataBindingComplete(object sender, DataGridViewBindingCompleteEventArgs e)
         {
-            if (((DataGridViewImportazione)this.dataGridViewDATA).ColumnFilterIndex >= 0)
+            if (this.dataGridViewDATA.ColumnFilterIndex >= 0)
             {
-                System.Drawing.Rectangle oRect = this.dataGridViewDATA.GetCellDisplayRectangle(((DataGridViewImportazione)this.dataGridViewDATA).ColumnFilterIndex, -1, false);
+                System.Drawing.Rectangle oRect = this.dataGridViewDATA.GetCellDisplayRectangle(this.dataGridViewDATA.ColumnFilterIndex, -1, false);
                 this.comboBoxFILTER.Location = new System.Drawing.Point(oRect.Left, (oRect.Bottom - this.comboBoxFILTER.Height + this.dataGridViewDATA.Top));
                 this.comboBoxFILTER.Width = oRect.Width;
             }
@@ -935,7 +935,7 @@ namespace ImportazioneGenerica
 
                         // A required field is checked only while the row has no earlier message,
                         // so a row with a missing key gets only the key message.
-                        if (((DataGridViewImportazione)this.dataGridViewDATA).Rows[RowsCounter - 1].Cells["_STATUS_CHECK_"].Value.ToString().Trim() == "")
+                        if (this.dataGridViewDATA.Rows[RowsCounter - 1].Cells["_STATUS_CHECK_"].Value.ToString().Trim() == "")
                         {
                             foreach (clsItemModello oItemKey in Modello.Items)
                             {
@@ -1148,9 +1148,9 @@ namespace ImportazioneGenerica
                                 {
                                     Rowexist = true;
 
-                                    if (((DataGridViewImportazione)this.dataGridViewDATA).ExistCellColor(((DataGridViewImportazione)this.dataGridViewDATA).Rows[RowsCounter - 1].Cells[oItemKey.CodiceInformazione]))
+                                    if (this.dataGridViewDATA.ExistCellColor(this.dataGridViewDATA.Rows[RowsCounter - 1].Cells[oItemKey.CodiceInformazione]))
                                     {
-                                        AddMessageCell(this.dataGridViewDATA.Rows[RowsCounter - 1].Cells[oItemKey.CodiceInformazione], string.Format("Modifica prodotto esistente", oItemKey.NomeInformazione), ((DataGridViewImportazione)this.dataGridViewDATA).GetCellColor(((DataGridViewImportazione)this.dataGridViewDATA).Rows[RowsCounter - 1].Cells[oItemKey.CodiceInformazione]));
+                                        AddMessageCell(this.dataGridViewDATA.Rows[RowsCounter - 1].Cells[oItemKey.CodiceInformazione], string.Format("Modifica prodotto esistente", oItemKey.NomeInformazione), this.dataGridViewDATA.GetCellColor(this.dataGridViewDATA.Rows[RowsCounter - 1].Cells[oItemKey.CodiceInformazione]));
                                     }
                                     else
                                     {
@@ -1166,11 +1166,11 @@ namespace ImportazioneGenerica
                         {
                             // RowsCounter here is the last row of the inner loop, not the row
                             // being checked.
-                            if (((DataGridViewImportazione)this.dataGridViewDATA).Rows[RowsCounter - 1].Cells["_STATUS_CHECK_"].Value.ToString().Trim() == "")
+                            if (this.dataGridViewDATA.Rows[RowsCounter - 1].Cells["_STATUS_CHECK_"].Value.ToString().Trim() == "")
                             {
                                 foreach (clsItemModello oItemKey in Keys)
                                 {
-                                    if (!((DataGridViewImportazione)this.dataGridViewDATA).ExistCellColor(((DataGridViewImportazione)this.dataGridViewDATA).Rows[RowsCounter - 1].Cells[oItemKey.CodiceInformazione]))
+                                    if (!this.dataGridViewDATA.ExistCellColor(this.dataGridViewDATA.Rows[RowsCounter - 1].Cells[oItemKey.CodiceInformazione]))
                                     {
                                         AddMessageCell(this.dataGridViewDATA.Rows[RowsCounter - 1].Cells[oItemKey.CodiceInformazione], string.Format("Modifica prodotto esistente", oItemKey.NomeInformazione), this.lblNEW.BackColor);
                                         AssignStatusUpdate(RowsCounter - 1, "1");
@@ -1193,13 +1193,13 @@ namespace ImportazioneGenerica
                 conditionOK = AnalisiSingoliValori();
             }
 
-            ((DataGridViewImportazione)this.dataGridViewDATA).Columns["_STATUS_CHECK_"].DefaultCellStyle.WrapMode = DataGridViewTriState.True;
-            ((DataGridViewImportazione)this.dataGridViewDATA).AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells;
+            this.dataGridViewDATA.Columns["_STATUS_CHECK_"].DefaultCellStyle.WrapMode = DataGridViewTriState.True;
+            this.dataGridViewDATA.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells;
             // Max and Counter of 1 fill the bar while autosizing runs.
             this.OReader_InProgress("Refresh...", 1, 1);
             Application.DoEvents();
-            ((DataGridViewImportazione)this.dataGridViewDATA).AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells;
-            ((DataGridViewImportazione)this.dataGridViewDATA).Refresh();
+            this.dataGridViewDATA.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells;
+            this.dataGridViewDATA.Refresh();
             Application.DoEvents();
 
             this.btnSave.Enabled = conditionOK;
