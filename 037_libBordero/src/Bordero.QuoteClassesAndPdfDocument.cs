@@ -507,7 +507,7 @@ namespace libBordero
         {
             // Only the written content is saved; unused buffer capacity is not written.
             var Dati = oStream.ToArray();
-            var Stream = File.Create(FileName, (int)oStream.GetBuffer().Length);
+            var Stream = File.Create(FileName, oStream.GetBuffer().Length);
             Stream.Write(Dati, 0, Dati.Length);
             Stream.Flush();
             Stream.Close();
