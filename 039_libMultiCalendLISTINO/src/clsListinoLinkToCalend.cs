@@ -276,8 +276,7 @@ namespace libMultiCalendLISTINO
 
         public bool CheckItemIsOld(object objBase)
         {
-            bool lOld = true;
-            return lOld;
+            return true;
         }
 
         /// <summary>
@@ -1060,8 +1059,7 @@ namespace libMultiCalendLISTINO
         {
             int nRound = (int)Math.Truncate(nArrotondamento);
             decimal nIva = this.ScorporoIva(nImporto, nPercIva, nArrotondamento);
-            decimal nImponibile = Math.Round(nImporto - nIva, nRound, MidpointRounding.AwayFromZero);
-            return nImponibile;
+            return Math.Round(nImporto - nIva, nRound, MidpointRounding.AwayFromZero);
         }
 
         /// <summary>

@@ -210,8 +210,7 @@ namespace libMultiCalendLISTINO
             clsItemStagione oValueBase = (clsItemStagione)objBase;
             // The new piece shares the same clsStagione instance as the base item, so a later edit
             // to the season object shows in both.
-            clsItemStagione oNewValur = new clsItemStagione(dStart, dStop, oValueBase.STATO, oValueBase.STAGIONE);
-            return oNewValur;
+            return new clsItemStagione(dStart, dStop, oValueBase.STATO, oValueBase.STAGIONE);
         }
 
         /// <summary>
