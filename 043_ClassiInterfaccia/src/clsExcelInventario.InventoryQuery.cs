@@ -23,7 +23,7 @@ public partial class clsExcelInventario : IClassInventarioPrint
         // Macro-category names are the dictionary keys, so rows with the same name merge into one
         // entry. The query maps a missing category code to a single space, so those rows group
         // under " ".
-        string cMacroCategoria = ((object)oRS.Fields("macro_categoria").Value).ToString();
+        string cMacroCategoria = oRS.Fields("macro_categoria").Value.ToString();
         if (!oMacroCategorie.ContainsKey(cMacroCategoria))
         {
             // Keys use the lower-case column names, so the costo_netto_* and costo_lordo_* fields
@@ -71,7 +71,7 @@ public partial class clsExcelInventario : IClassInventarioPrint
                 // The value goes through its string form, so it must parse as a decimal under the
                 // current culture. Otherwise decimal.Parse throws and the whole record is left out
                 // of the totals.
-                decimal nValue = decimal.Parse(((object)oRS.Fields(oKeyValue.Key).Value).ToString());
+                decimal nValue = decimal.Parse(oRS.Fields(oKeyValue.Key).Value.ToString());
                 oDatiMacroCategoria[oKeyValue.Key] += nValue;
             }
         }
@@ -293,7 +293,7 @@ public partial class clsExcelInventario : IClassInventarioPrint
         if (!oRS.EOF)
         {
             if (!oRS.Fields("idtip_doc").IsNull)
-                nIdTipoInventario = long.Parse(((object)oRS.Fields("idtip_doc").Value).ToString());
+                nIdTipoInventario = long.Parse(oRS.Fields("idtip_doc").Value.ToString());
 
             if (!oRS.Fields("data_ins").IsNull)
                 dDataInventario = (DateTime)oRS.Fields("data_ins").Value;
@@ -323,7 +323,7 @@ public partial class clsExcelInventario : IClassInventarioPrint
         oRS = (IRecordSet)oConnection.ExecuteQuery(oSb.ToString());
 
         if (!oRS.EOF)
-            cDescCinema = ((object)oRS.Fields("descr").Value).ToString();
+            cDescCinema = oRS.Fields("descr").Value.ToString();
         oRS.Close();
     }
     

@@ -1484,7 +1484,7 @@ public partial class clsExcelInventario : IClassInventarioPrint
                 misValue, misValue, misValue, Excel.XlSaveAsAccessMode.xlExclusive,
                 misValue, misValue, misValue, misValue, misValue);
 
-            ((Excel.Worksheet)((Excel.Sheets)exApp.Workbooks[1].Sheets)[1]).Select(misValue);
+            ((Excel.Worksheet)exApp.Workbooks[1].Sheets[1]).Select(misValue);
             // The wait form is hidden so it does not cover the print dialog.
             oWaitMessage.Hide();
             System.Windows.Forms.Application.DoEvents();
