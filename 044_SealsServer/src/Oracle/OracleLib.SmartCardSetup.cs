@@ -123,7 +123,7 @@ namespace SealsServer.Oracle
                 CRecordSetOracle rs = (CRecordSetOracle) connWtic.ExecuteQuery(SqlStr);
 
                 // The table is copied so the rows survive rs.Close() on the next line.
-                dt = ((DataTable)rs  ).Copy();
+                dt = rs.Copy();
                 rs.Close();
 
                 return dt;
@@ -173,7 +173,7 @@ namespace SealsServer.Oracle
 
                 // Rows are mapped to objects by column name. That is why codice_sistema is aliased
                 // as CodiceSistema in the select.
-                var all = ((IEnumerable)DatabaseHelper.ConvertDataRowToListObject(cSmartCS, rs)).Cast<cSmartCS>().ToList();
+                var all = DatabaseHelper.ConvertDataRowToListObject(cSmartCS, rs).Cast<cSmartCS>().ToList();
                 foreach (var listSmartCS in all)
                 {
                     dataSource.Add(listSmartCS);
@@ -221,7 +221,7 @@ namespace SealsServer.Oracle
 
                 var cSmartSocket = new cSmartSocket();
 
-                var all = ((IEnumerable)DatabaseHelper.ConvertDataRowToListObject(cSmartSocket, rs)).Cast<cSmartSocket>().ToList();
+                var all = DatabaseHelper.ConvertDataRowToListObject(cSmartSocket, rs).Cast<cSmartSocket>().ToList();
                 foreach (var listSmartCS in all)
                 {
                     dataSource.Add(listSmartCS);
@@ -271,7 +271,7 @@ namespace SealsServer.Oracle
 
                 var cSmartClient = new cSmartClient();
 
-                var all = ((IEnumerable)DatabaseHelper.ConvertDataRowToListObject(cSmartClient, rs)).Cast<cSmartClient>().ToList();
+                var all = DatabaseHelper.ConvertDataRowToListObject(cSmartClient, rs).Cast<cSmartClient>().ToList();
                 foreach (var listSmartClient in all)
                 {
                     dataSource.Add(listSmartClient);
@@ -319,7 +319,7 @@ namespace SealsServer.Oracle
 
                 var cSmartClientCasse = new cSmartClientCasse();
 
-                var all = ((IEnumerable)DatabaseHelper.ConvertDataRowToListObject(cSmartClientCasse, rs)).Cast<cSmartClientCasse>().ToList();
+                var all = DatabaseHelper.ConvertDataRowToListObject(cSmartClientCasse, rs).Cast<cSmartClientCasse>().ToList();
                 foreach (var listSmartClientCasse in all)
                 {
                     dataSource.Add(listSmartClientCasse);
