@@ -130,7 +130,7 @@ namespace SealsServer.Listener
                                         //scorri il codice della richiesta
                                         switch (code)
                                         {
-                                            case 0:
+                                            case FConst.NO_CODE:
                                                 RaiseMsg(Color.Red, "NO CODE", 0);
 
                                                 ContinueProcess = false;
@@ -149,7 +149,7 @@ namespace SealsServer.Listener
                                                 }
                                                 break;
 
-                                            case 1: //BIGLIETTO VENDITA
+                                            case FConst.TICKET_SALE: //BIGLIETTO VENDITA
                                             case 101:
 
                                                 if (codiceRichiesta == "000")
@@ -177,7 +177,7 @@ namespace SealsServer.Listener
 
                                                 break;
 
-                                            case 2: //BIGLIETTO ANNULLAMENTO
+                                            case FConst.TICKET_REFOUND: //BIGLIETTO ANNULLAMENTO
 
                                                 if (codiceRichiesta == "000")
                                                 {
@@ -214,7 +214,7 @@ namespace SealsServer.Listener
                                                 }
                                                 break;
 
-                                            case 3: //TESSERA VENDITA
+                                            case FConst.TEX_SALE: //TESSERA VENDITA
 
                                                 if (codiceRichiesta == "000")
                                                 {
@@ -241,7 +241,7 @@ namespace SealsServer.Listener
 
                                                 break;
 
-                                            case 4: //TESSERA ANNULLAMENTO
+                                            case FConst.TEX_REFOUND: //TESSERA ANNULLAMENTO
                                                 if (codiceRichiesta == "000")
                                                 {
 
@@ -277,7 +277,7 @@ namespace SealsServer.Listener
                                                 }
                                                 break;
 
-                                            case 5: //ABBONAMENTO VENDITA
+                                            case FConst.CARNET_SALE: //ABBONAMENTO VENDITA
 
                                                 if (codiceRichiesta == "000")
                                                 {
@@ -304,7 +304,7 @@ namespace SealsServer.Listener
 
                                                 break;
 
-                                            case 6: // ABBONAMENTO ANNULLAMENTO
+                                            case FConst.CARNET_REFOUND: // ABBONAMENTO ANNULLAMENTO
 
                                                 if (codiceRichiesta == "000")
                                                 {
@@ -341,7 +341,7 @@ namespace SealsServer.Listener
 
                                                 break;
 
-                                            case 7: // VOUCHER VENDITA
+                                            case FConst.VOUCHER_SALE: // VOUCHER VENDITA
 
                                                 if (codiceRichiesta == "000")
                                                 {
@@ -368,7 +368,7 @@ namespace SealsServer.Listener
 
                                                 break;
 
-                                            case 8: //VOUCHER ANNULLAMENTO
+                                            case FConst.VOUCHER_REFOUND: //VOUCHER ANNULLAMENTO
 
                                                 if (codiceRichiesta == "000")
                                                 {
@@ -404,7 +404,7 @@ namespace SealsServer.Listener
 
                                                 break;
 
-                                            case 9: // BIGLIETTO FATTURA VENDITA
+                                            case FConst.INVOICE_SALE: // BIGLIETTO FATTURA VENDITA
 
                                                 if (codiceRichiesta == "000")
                                                 {
@@ -431,7 +431,7 @@ namespace SealsServer.Listener
 
                                                 break;
 
-                                            case 10: //BIGLIETTO FATTURA ANNULLAMENTO
+                                            case FConst.INVOICE_REFOUND: //BIGLIETTO FATTURA ANNULLAMENTO
 
                                                 if (codiceRichiesta == "000")
                                                 {
@@ -467,7 +467,7 @@ namespace SealsServer.Listener
 
                                                 break;
 
-                                            case 11: //TESSERA TURNO FISSO VENDITA
+                                            case FConst.TEX_TF_SALE: //TESSERA TURNO FISSO VENDITA
 
                                                 if (codiceRichiesta == "000")
                                                 {
@@ -503,7 +503,7 @@ namespace SealsServer.Listener
                                             case 14:
                                                 break;
 
-                                            case 666:
+                                            case FConst.SERVER_CHECK:
                                                 if (ServerBehaviors.ServerCheckLikeSmartCardCheck)
                                                 {
                                                     if (ExistCardInReader(code, ref errorMessage, ref errorCode))
@@ -537,7 +537,7 @@ namespace SealsServer.Listener
                                                 }
                                                 break;
 
-                                            case 606:
+                                            case FConst.SERVER_CHECK_WITH_SMART_CARD:
 
                                                 if (ExistCardInReader(code, ref errorMessage, ref errorCode))
                                                     RaiseMsg(Color.Black, "EXIST CARD IN READER: Almeno un lettore ha una Smart Card inserita e attiva", 0);
@@ -557,7 +557,7 @@ namespace SealsServer.Listener
 
                                                 ContinueProcess = false;
                                                 break;
-                                            case 555: // connessione DB
+                                            case FConst.CONNECTION_CHECK: // connessione DB
                                                 if (CheckAndRestoreDBConnection(code, ref errorMessage, ref errorCode))
                                                 {
                                                     RaiseMsg(Color.Black, "CONNECTION CHECK: Connessione ai DB attiva o ripristinata", 0);
@@ -580,7 +580,7 @@ namespace SealsServer.Listener
                                                 sendClientMessage(res_message, ref errorMessage, ref errorCode);
                                                 break;
 
-                                            case 998: //RILASCO LETTORE
+                                            case FConst.RELEASE_CARD_MESSAGE: //RILASCO LETTORE
 
                                                 if (codiceRichiesta == "000")
                                                 {
@@ -616,7 +616,7 @@ namespace SealsServer.Listener
 
                                                 break;
 
-                                            case 999: //RILASCIO LETTORE
+                                            case FConst.REQUEST_CARD_MESSAGE: //RILASCIO LETTORE
 
                                                 if (codiceRichiesta == "000")
                                                 {
@@ -652,7 +652,7 @@ namespace SealsServer.Listener
 
                                                 break;
 
-                                            case 333: // TEST SMART CARD RESET
+                                            case FConst.SERVER_TEST_SMART_CARD_RESET: // TEST SMART CARD RESET
                                                 if (TestSmartCardReset(code, ref errorMessage, ref errorCode))
                                                     RaiseMsg(Color.Black, "SERVER_TEST_SMART_CARD_RESET: xxxx", 0);
                                                 else
@@ -671,7 +671,7 @@ namespace SealsServer.Listener
                                                 ContinueProcess = false;
                                                 break;
 
-                                            case 777:
+                                            case FConst.REQUEST_X_TICKETS:
                                                 break;
                                         }
 

@@ -210,7 +210,7 @@ namespace SealsServer.Listener
                                         // request. Only the exact text "666" gets a reply,
                                         // fourteen zeros, and any other text gets none. Any
                                         // exception while sending that reply is dropped.
-                                        case 0:
+                                        case FConst.NO_CODE:
                                             {
                                                 RaiseMsg(Color.Red, "NO CODE", 0);
                                                 ContinueProcess = false;
@@ -227,7 +227,7 @@ namespace SealsServer.Listener
                                                 catch (Exception) { }
                                             }
                                             break;
-                                        case 1:
+                                        case FConst.TICKET_SALE:
                                         case 101:
                                             {
                                                 // Only respCode "000" goes on to sealing. SellTicket
@@ -258,7 +258,7 @@ namespace SealsServer.Listener
                                                 }
                                             }
                                             break;
-                                        case 2:
+                                        case FConst.TICKET_REFOUND:
                                             {
                                                 if (respCode == "000")
                                                 {
@@ -296,7 +296,7 @@ namespace SealsServer.Listener
                                                 }
                                             }
                                             break;
-                                        case 3:
+                                        case FConst.TEX_SALE:
                                             {
                                                 if (respCode == "000")
                                                 {
@@ -321,7 +321,7 @@ namespace SealsServer.Listener
                                                 }
                                             }
                                             break;
-                                        case 4:
+                                        case FConst.TEX_REFOUND:
                                             {
                                                 if (respCode == "000")
                                                 {
@@ -353,7 +353,7 @@ namespace SealsServer.Listener
                                                 }
                                             }
                                             break;
-                                        case 5:
+                                        case FConst.CARNET_SALE:
                                             {
                                                 if (respCode == "000")
                                                 {
@@ -378,7 +378,7 @@ namespace SealsServer.Listener
                                                 }
                                             }
                                             break;
-                                        case 6:
+                                        case FConst.CARNET_REFOUND:
                                             {
                                                 if (respCode == "000")
                                                 {
@@ -410,7 +410,7 @@ namespace SealsServer.Listener
                                                 }
                                             }
                                             break;
-                                        case 7:
+                                        case FConst.VOUCHER_SALE:
                                             {
                                                 if (respCode == "000")
                                                 {
@@ -435,7 +435,7 @@ namespace SealsServer.Listener
                                                 }
                                             }
                                             break;
-                                        case 8:
+                                        case FConst.VOUCHER_REFOUND:
                                             {
                                                 if (respCode == "000")
                                                 {
@@ -468,7 +468,7 @@ namespace SealsServer.Listener
                                                 }
                                             }
                                             break;
-                                        case 9:
+                                        case FConst.INVOICE_SALE:
                                             {
                                                 if (respCode == "000")
                                                 {
@@ -493,7 +493,7 @@ namespace SealsServer.Listener
                                                 }
                                             }
                                             break;
-                                        case 10:
+                                        case FConst.INVOICE_REFOUND:
                                             {
                                                 if (respCode == "000")
                                                 {
@@ -526,7 +526,7 @@ namespace SealsServer.Listener
                                                 }
                                             }
                                             break;
-                                        case 11:
+                                        case FConst.TEX_TF_SALE:
                                             {
                                                 if (respCode == "000")
                                                 {
@@ -558,7 +558,7 @@ namespace SealsServer.Listener
                                             break;
                                         case 14:
                                             break;
-                                        case 666:
+                                        case FConst.SERVER_CHECK:
                                             {
                                                 // When ServerCheckLikeSmartCardCheck is set, a
                                                 // server check also verifies that a reader has a
@@ -595,7 +595,7 @@ namespace SealsServer.Listener
                                                 }
                                             }
                                             break;
-                                        case 606:
+                                        case FConst.SERVER_CHECK_WITH_SMART_CARD:
                                             {
                                                 // Code 606 always runs the card check, whatever
                                                 // ServerCheckLikeSmartCardCheck says.
@@ -614,7 +614,7 @@ namespace SealsServer.Listener
                                                 ContinueProcess = false;
                                             }
                                             break;
-                                        case 555:
+                                        case FConst.CONNECTION_CHECK:
                                             {
                                                 // Exactly one reply is sent in both outcomes, after
                                                 // this block. On failure it carries status "001".
@@ -636,7 +636,7 @@ namespace SealsServer.Listener
                                                 sendClientMessage(response, ref errorMessage, ref errorCode);
                                             }
                                             break;
-                                        case 998:
+                                        case FConst.RELEASE_CARD_MESSAGE:
                                             {
                                                 if (respCode == "000")
                                                 {
@@ -668,7 +668,7 @@ namespace SealsServer.Listener
                                                 }
                                             }
                                             break;
-                                        case 999:
+                                        case FConst.REQUEST_CARD_MESSAGE:
                                             {
                                                 if (respCode == "000")
                                                 {
@@ -700,7 +700,7 @@ namespace SealsServer.Listener
                                                 }
                                             }
                                             break;
-                                        case 333:
+                                        case FConst.SERVER_TEST_SMART_CARD_RESET:
                                             {
                                                 if (TestSmartCardReset(requestCode, ref errorMessage, ref errorCode))
                                                 {
@@ -719,7 +719,7 @@ namespace SealsServer.Listener
                                                 ContinueProcess = false;
                                             }
                                             break;
-                                        case 777:
+                                        case FConst.REQUEST_X_TICKETS:
                                             break;
 
                                     }

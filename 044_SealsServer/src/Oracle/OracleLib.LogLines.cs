@@ -58,14 +58,14 @@ namespace SealsServer.Oracle
                     // switch: 1, 2, 101 and 777 for real amounts, and 3, 4, 9 and 10 for
                     // figurative ones. A new code has to be added to both switches, or its line
                     // comes out shorter.
-                    case 1:
-                    case 2:
-                    case 3:
-                    case 4:
-                    case 9:
-                    case 10:
+                    case FConst.TICKET_SALE:
+                    case FConst.TICKET_REFOUND:
+                    case FConst.TEX_SALE:
+                    case FConst.TEX_REFOUND:
+                    case FConst.INVOICE_SALE:
+                    case FConst.INVOICE_REFOUND:
                     case 101:
-                    case 777:
+                    case FConst.REQUEST_X_TICKETS:
                         sb.Append(Parser.filler(ticket.CodiceLocale, 13));
                         sb.Append(Parser.filler(ticket.DataEvento, 8));
                         sb.Append(Parser.filler(ticket.TipoEvento, 2));
@@ -73,8 +73,8 @@ namespace SealsServer.Oracle
                         sb.Append(Parser.filler(ticket.OraEvento, 4));
                         sb.Append(Parser.filler(ticket.CausaleOmaggioRiduzioneTitolo, 30));
                         break;
-                    case 5:
-                    case 6:
+                    case FConst.CARNET_SALE:
+                    case FConst.CARNET_REFOUND:
                         sb.Append(Parser.filler(ticket.TipoTurno, 1));
                         sb.Append(Parser.filler(ticket.NumeroEventiAbilitati, 4));
                         sb.Append(Parser.filler(ticket.DataLimiteValidita, 8));
@@ -88,8 +88,8 @@ namespace SealsServer.Oracle
                         break;
                     // This repeats the 5/6 branch field for field, so codes 5 through 8 all give
                     // the same subscription block. Only the second switch tells them apart.
-                    case 7:
-                    case 8:
+                    case FConst.VOUCHER_SALE:
+                    case FConst.VOUCHER_REFOUND:
                         sb.Append(Parser.filler(ticket.TipoTurno, 1));
                         sb.Append(Parser.filler(ticket.NumeroEventiAbilitati, 4));
                         sb.Append(Parser.filler(ticket.DataLimiteValidita, 8));
@@ -111,10 +111,10 @@ namespace SealsServer.Oracle
                 {
                     // In this switch, codes 1, 2, 101, 777, 5 and 6 write the real consideration
                     // and VAT fields.
-                    case 1:
-                    case 2:
+                    case FConst.TICKET_SALE:
+                    case FConst.TICKET_REFOUND:
                     case 101:
-                    case 777:
+                    case FConst.REQUEST_X_TICKETS:
                         sb.Append(Parser.filler(ticket.CorrispettivoPerTitoloAbbonamento, 9));
                         sb.Append(Parser.filler(ticket.CorrispettivoPrevendita, 8));
                         sb.Append(Parser.filler(ticket.IVARelativaImportoTitolo, 9));
@@ -123,26 +123,26 @@ namespace SealsServer.Oracle
                         break;
                     // In this switch, codes 3, 4, 9, 10, 7 and 8 write the figurative
                     // consideration and VAT fields instead of the real ones.
-                    case 3:
-                    case 4:
-                    case 9:
-                    case 10:
+                    case FConst.TEX_SALE:
+                    case FConst.TEX_REFOUND:
+                    case FConst.INVOICE_SALE:
+                    case FConst.INVOICE_REFOUND:
                         sb.Append(Parser.filler(ticket.CorrispettivoFigurativoTitoloAbbonamento, 9));
                         sb.Append(Parser.filler(ticket.IVAFigurativa, 9));
                         sb.Append(Parser.filler(ticket.CodiceFiscaleOrganizzatore, 16));
                         sb.Append(Parser.filler(ticket.CodiceAbbonamentoFigurativo, 8));
                         sb.Append(Parser.filler(ticket.NumeroProgressivoAbbonamentoFigurativo, 8));
                         break;
-                    case 5:
-                    case 6:
+                    case FConst.CARNET_SALE:
+                    case FConst.CARNET_REFOUND:
                         sb.Append(Parser.filler(ticket.CorrispettivoPerTitoloAbbonamento, 9));
                         sb.Append(Parser.filler(ticket.CorrispettivoPrevendita, 8));
                         sb.Append(Parser.filler(ticket.IVARelativaImportoTitolo, 9));
                         sb.Append(Parser.filler(ticket.IVARelativaPrevendita, 8));
                         sb.Append(Parser.filler(ticket.FillerCorrispettivo, 16));
                         break;
-                    case 7:
-                    case 8:
+                    case FConst.VOUCHER_SALE:
+                    case FConst.VOUCHER_REFOUND:
                         sb.Append(Parser.filler(ticket.CorrispettivoFigurativoTitoloAbbonamento, 9));
                         sb.Append(Parser.filler(ticket.IVAFigurativa, 9));
                         sb.Append(Parser.filler(ticket.CodiceFiscaleOrganizzatore, 16));

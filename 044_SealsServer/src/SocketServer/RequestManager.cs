@@ -46,7 +46,7 @@ namespace SealsServer.SocketServer
                 if (clientRequest.Length < 14)
                 {
                     err_message = "SERVER_WRONG_STRING".Replace("_", ".");
-                    err_code = -3;
+                    err_code = FConst.SERVER_WRONG_STRING;
                     return false;
                 }
 
@@ -57,12 +57,12 @@ namespace SealsServer.SocketServer
                 operation_code = int.Parse(Parser.GetOperationCode(clientRequest));
 
                 // A zero operation code is rejected with -4 before the client is checked.
-                if (operation_code == 0)
+                if (operation_code == FConst.NO_CODE)
                 {
                     client.StatusCode = "";
                     status_code = "";
                     err_message = "SERVER_WRONG_OPERATION_CODE".Replace("_", ".");
-                    err_code = -4;
+                    err_code = FConst.SERVER_WRONG_OPERATION_CODE;
                     return false;
                 }
 
@@ -88,7 +88,7 @@ namespace SealsServer.SocketServer
                     client.StatusCode = "";
                     status_code = "";
                     err_message = ("SERVER_WRONG_DATE".Replace("_", "."));
-                    err_code = -10;
+                    err_code = FConst.SERVER_WRONG_DATE;
                     return false;
                 }
 
@@ -97,7 +97,7 @@ namespace SealsServer.SocketServer
                 // -7 and the lookup's message is appended after the prefix.
                 switch (operation_code)
                 {
-                    case 1: // READER - EMISSIONE BIGLIETTO
+                    case FConst.TICKET_SALE: // READER - EMISSIONE BIGLIETTO
                     case 101: // EMISSIONE BIGLIETTO
                         client.IdVend = Int32.Parse(Parser.GetIdvend(clientRequest));
 
@@ -106,7 +106,7 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "";
                             status_code = "";
                             err_message = ("SERVER_WRONG_IDVEND".Replace("_", "."));
-                            err_code = -6;
+                            err_code = FConst.SERVER_WRONG_IDVEND;
                             return false;
                         }
 
@@ -121,13 +121,13 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "001";
                             status_code = "001";
                             err_message = "SERVER_ERROR_GETTING_TICKET".Replace("_", ".") + "  --->  " + err_message;
-                            err_code = -7;
+                            err_code = FConst.SERVER_ERROR_GETTING_TICKET;
                             return false;
                         }
 
                         break;
 
-                    case 2: // READER - ANNULLAMENTO BIGLIETTO
+                    case FConst.TICKET_REFOUND: // READER - ANNULLAMENTO BIGLIETTO
                         client.IdVend = Int32.Parse(Parser.GetIdvend(clientRequest));
 
                         if (client.IdVend == 0)
@@ -135,7 +135,7 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "";
                             status_code = "";
                             err_message = ("SERVER_WRONG_IDVEND".Replace("_", "."));
-                            err_code = -6;
+                            err_code = FConst.SERVER_WRONG_IDVEND;
                             return false;
                         }
 
@@ -150,13 +150,13 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "001";
                             status_code = "001";
                             err_message = "SERVER_ERROR_GETTING_TICKET".Replace("_", ".") + "  --->  " + err_message;
-                            err_code = -7;
+                            err_code = FConst.SERVER_ERROR_GETTING_TICKET;
                             return false;
                         }
 
                         break;
 
-                    case 3: // READER - EMISSIONE TEX
+                    case FConst.TEX_SALE: // READER - EMISSIONE TEX
                         client.IdVend = Int32.Parse(Parser.GetIdvend(clientRequest));
 
                         if (client.IdVend == 0)
@@ -164,7 +164,7 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "";
                             status_code = "";
                             err_message = ("SERVER_WRONG_IDVEND".Replace("_", "."));
-                            err_code = -6;
+                            err_code = FConst.SERVER_WRONG_IDVEND;
                             return false;
                         }
 
@@ -176,7 +176,7 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "";
                             status_code = "";
                             err_message = ("SERVER_WRONG_COD_ABB".Replace("_", "."));
-                            err_code = -8;
+                            err_code = FConst.SERVER_WRONG_COD_ABB;
                             return false;
                         }
 
@@ -188,7 +188,7 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "";
                             status_code = "";
                             err_message = ("SERVER_WRONG_IDTEX".Replace("_", "."));
-                            err_code = -11;
+                            err_code = FConst.SERVER_WRONG_IDTEX;
                             return false;
                         }
 
@@ -212,12 +212,12 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "001";
                             status_code = "001";
                             err_message = "SERVER_ERROR_GETTING_TICKET".Replace("_", ".") + "  --->  " + err_message;
-                            err_code = -7;
+                            err_code = FConst.SERVER_ERROR_GETTING_TICKET;
                             return false;
                         }
                         break;
 
-                    case 4: // READER - ANNULLAMENTO TEX - PARSE
+                    case FConst.TEX_REFOUND: // READER - ANNULLAMENTO TEX - PARSE
                         client.IdVend = Int32.Parse(Parser.GetIdvend(clientRequest));
 
                         if (client.IdVend == 0)
@@ -225,7 +225,7 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "";
                             status_code = "";
                             err_message = ("SERVER_WRONG_IDVEND".Replace("_", "."));
-                            err_code = -6;
+                            err_code = FConst.SERVER_WRONG_IDVEND;
                             return false;
                         }
 
@@ -236,7 +236,7 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "";
                             status_code = "";
                             err_message = ("SERVER_WRONG_COD_ABB".Replace("_", "."));
-                            err_code = -8;
+                            err_code = FConst.SERVER_WRONG_COD_ABB;
                             return false;
                         }
 
@@ -247,7 +247,7 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "";
                             status_code = "";
                             err_message = ("SERVER_WRONG_IDTEX".Replace("_", "."));
-                            err_code = -11;
+                            err_code = FConst.SERVER_WRONG_IDTEX;
                             return false;
                         }
 
@@ -262,12 +262,12 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "001";
                             status_code = "001";
                             err_message = "SERVER_ERROR_GETTING_TICKET".Replace("_", ".") + "  --->  " + err_message;
-                            err_code = -7;
+                            err_code = FConst.SERVER_ERROR_GETTING_TICKET;
                             return false;
                         }
                         break;
 
-                    case 5: // READER - EMISSIONE CARNET - PARSE
+                    case FConst.CARNET_SALE: // READER - EMISSIONE CARNET - PARSE
                         client.IdVend = Int32.Parse(Parser.GetIdvend(clientRequest));
 
                         if (client.IdVend == 0)
@@ -275,7 +275,7 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "";
                             status_code = "";
                             err_message = ("SERVER_WRONG_IDVEND".Replace("_", "."));
-                            err_code = -6;
+                            err_code = FConst.SERVER_WRONG_IDVEND;
                             return false;
                         }
 
@@ -290,12 +290,12 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "001";
                             status_code = "001";
                             err_message = "SERVER_ERROR_GETTING_TICKET".Replace("_", ".") + "  --->  " + err_message;
-                            err_code = -7;
+                            err_code = FConst.SERVER_ERROR_GETTING_TICKET;
                             return false;
                         }
                         break;
 
-                    case 6: // READER - ANNULLAMENTO CARNET - PARSE
+                    case FConst.CARNET_REFOUND: // READER - ANNULLAMENTO CARNET - PARSE
                         client.IdVend = Int32.Parse(Parser.GetIdvend(clientRequest));
 
                         if (client.IdVend == 0)
@@ -303,7 +303,7 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "";
                             status_code = "";
                             err_message = ("SERVER_WRONG_IDVEND".Replace("_", "."));
-                            err_code = -6;
+                            err_code = FConst.SERVER_WRONG_IDVEND;
                             return false;
                         }
 
@@ -318,12 +318,12 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "001";
                             status_code = "001";
                             err_message = "SERVER_ERROR_GETTING_TICKET".Replace("_", ".") + "  --->  " + err_message;
-                            err_code = -7;
+                            err_code = FConst.SERVER_ERROR_GETTING_TICKET;
                             return false;
                         }
                         break;
 
-                    case 7: // READER - EMISSIONE VOUCHER - PARSE
+                    case FConst.VOUCHER_SALE: // READER - EMISSIONE VOUCHER - PARSE
                         client.IdVend = Int32.Parse(Parser.GetIdvend(clientRequest));
 
                         if (client.IdVend == 0)
@@ -331,7 +331,7 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "";
                             status_code = "";
                             err_message = ("SERVER_WRONG_IDVEND".Replace("_", "."));
-                            err_code = -6;
+                            err_code = FConst.SERVER_WRONG_IDVEND;
                             return false;
                         }
 
@@ -346,12 +346,12 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "001";
                             status_code = "001";
                             err_message = "SERVER_ERROR_GETTING_TICKET".Replace("_", ".") + "  --->  " + err_message;
-                            err_code = -7;
+                            err_code = FConst.SERVER_ERROR_GETTING_TICKET;
                             return false;
                         }
                         break;
 
-                    case 8: // READER - ANNULLAMENTO VOUCHER - PARSE
+                    case FConst.VOUCHER_REFOUND: // READER - ANNULLAMENTO VOUCHER - PARSE
                         client.IdVend = Int32.Parse(Parser.GetIdvend(clientRequest));
 
                         if (client.IdVend == 0)
@@ -359,7 +359,7 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "";
                             status_code = "";
                             err_message = ("SERVER_WRONG_IDVEND".Replace("_", "."));
-                            err_code = -6;
+                            err_code = FConst.SERVER_WRONG_IDVEND;
                             return false;
                         }
 
@@ -374,12 +374,12 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "001";
                             status_code = "001";
                             err_message = "SERVER_ERROR_GETTING_TICKET".Replace("_", ".") + "  --->  " + err_message;
-                            err_code = -7;
+                            err_code = FConst.SERVER_ERROR_GETTING_TICKET;
                             return false;
                         }
                         break;
 
-                    case 9: // READER - EMISSIONE Corrisp
+                    case FConst.INVOICE_SALE: // READER - EMISSIONE Corrisp
                         client.IdVend = Int32.Parse(Parser.GetIdvend(clientRequest));
 
                         if (client.IdVend == 0)
@@ -387,7 +387,7 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "";
                             status_code = "";
                             err_message = ("SERVER_WRONG_IDVEND".Replace("_", "."));
-                            err_code = -6;
+                            err_code = FConst.SERVER_WRONG_IDVEND;
                             return false;
                         }
 
@@ -402,12 +402,12 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "001";
                             status_code = "001";
                             err_message = "SERVER_ERROR_GETTING_TICKET".Replace("_", ".") + "  --->  " + err_message;
-                            err_code = -7;
+                            err_code = FConst.SERVER_ERROR_GETTING_TICKET;
                             return false;
                         }
                         break;
 
-                    case 10: // READER - ANNULLAMENTO Corrisp
+                    case FConst.INVOICE_REFOUND: // READER - ANNULLAMENTO Corrisp
                         client.IdVend = Int32.Parse(Parser.GetIdvend(clientRequest));
 
                         if (client.IdVend == 0)
@@ -415,7 +415,7 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "";
                             status_code = "";
                             err_message = ("SERVER_WRONG_IDVEND".Replace("_", "."));
-                            err_code = -6;
+                            err_code = FConst.SERVER_WRONG_IDVEND;
                             return false;
                         }
 
@@ -430,12 +430,12 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "001";
                             status_code = "001";
                             err_message = "SERVER_ERROR_GETTING_TICKET".Replace("_", ".") + "  --->  " + err_message;
-                            err_code = -7;
+                            err_code = FConst.SERVER_ERROR_GETTING_TICKET;
                             return false;
                         }
                         break;
 
-                    case 11: // READER - EMISSIONE TEX TF
+                    case FConst.TEX_TF_SALE: // READER - EMISSIONE TEX TF
                         client.IdVend = Int32.Parse(Parser.GetIdvend(clientRequest));
 
                         if (client.IdVend == 0)
@@ -443,7 +443,7 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "";
                             status_code = "";
                             err_message = ("SERVER_WRONG_IDVEND".Replace("_", "."));
-                            err_code = -6;
+                            err_code = FConst.SERVER_WRONG_IDVEND;
                             return false;
                         }
 
@@ -454,7 +454,7 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "";
                             status_code = "";
                             err_message = ("SERVER_WRONG_COD_ABB".Replace("_", "."));
-                            err_code = -8;
+                            err_code = FConst.SERVER_WRONG_COD_ABB;
                             return false;
                         }
 
@@ -465,7 +465,7 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "";
                             status_code = "";
                             err_message = ("SERVER_WRONG_IDTEX".Replace("_", "."));
-                            err_code = -11;
+                            err_code = FConst.SERVER_WRONG_IDTEX;
                             return false;
                         }
 
@@ -480,7 +480,7 @@ namespace SealsServer.SocketServer
                             client.StatusCode = "001";
                             status_code = "001";
                             err_message = "SERVER_ERROR_GETTING_TICKET".Replace("_", ".") + "  --->  " + err_message;
-                            err_code = -7;
+                            err_code = FConst.SERVER_ERROR_GETTING_TICKET;
                             return false;
                         }
                         break;
@@ -494,45 +494,45 @@ namespace SealsServer.SocketServer
                         break;
 
                     // These codes are answered "000" without loading any ticket data.
-                    case 555:
+                    case FConst.CONNECTION_CHECK:
                         client.StatusCode = "000";
                         status_code = "000";
                         return true;
                         break;
 
-                    case 666:
-                        client.StatusCode = "000";
-                        status_code = "000";
-                        return true;
-                        break;
-
-
-                    case 606:
-                        client.StatusCode = "000";
-                        status_code = "000";
-                        return true;
-                        break;
-
-                    case 998:
-                        client.StatusCode = "000";
-                        status_code = "000";
-                        return true;
-                        break;
-
-                    case 999:
+                    case FConst.SERVER_CHECK:
                         client.StatusCode = "000";
                         status_code = "000";
                         return true;
                         break;
 
 
-                    case 333:
+                    case FConst.SERVER_CHECK_WITH_SMART_CARD:
                         client.StatusCode = "000";
                         status_code = "000";
                         return true;
                         break;
 
-                    case 777:
+                    case FConst.RELEASE_CARD_MESSAGE:
+                        client.StatusCode = "000";
+                        status_code = "000";
+                        return true;
+                        break;
+
+                    case FConst.REQUEST_CARD_MESSAGE:
+                        client.StatusCode = "000";
+                        status_code = "000";
+                        return true;
+                        break;
+
+
+                    case FConst.SERVER_TEST_SMART_CARD_RESET:
+                        client.StatusCode = "000";
+                        status_code = "000";
+                        return true;
+                        break;
+
+                    case FConst.REQUEST_X_TICKETS:
                         break;
                 }
             }
@@ -784,7 +784,7 @@ namespace SealsServer.SocketServer
             {
                 switch (action)
                 {
-                    case 1:     // READER - Emissione biglietto
+                    case FConst.TICKET_SALE:     // READER - Emissione biglietto
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
@@ -795,52 +795,52 @@ namespace SealsServer.SocketServer
                         break;
 
 
-                    case 2:     // READER - annullamento biglietto
+                    case FConst.TICKET_REFOUND:     // READER - annullamento biglietto
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
 
-                    case 3:     //READER - emissione TEX
+                    case FConst.TEX_SALE:     //READER - emissione TEX
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
 
-                    case 4:     //READER - annullamento Tex
+                    case FConst.TEX_REFOUND:     //READER - annullamento Tex
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
 
-                    case 5: // READER - EMISSIONE CARNET
+                    case FConst.CARNET_SALE: // READER - EMISSIONE CARNET
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
 
-                    case 6: // READER - ANNULLAMENTO CARNET
+                    case FConst.CARNET_REFOUND: // READER - ANNULLAMENTO CARNET
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
 
-                    case 7: // READER - EMISSIONE VOUCHER
+                    case FConst.VOUCHER_SALE: // READER - EMISSIONE VOUCHER
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
 
-                    case 8: // READER - ANNULLAMENTO VOUCHER
+                    case FConst.VOUCHER_REFOUND: // READER - ANNULLAMENTO VOUCHER
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
 
-                    case 9: // READER - EMISSIONE Corrisp
+                    case FConst.INVOICE_SALE: // READER - EMISSIONE Corrisp
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
 
-                    case 10: // READER - ANNULLAMENTO Corrisp
+                    case FConst.INVOICE_REFOUND: // READER - ANNULLAMENTO Corrisp
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
 
-                    case 11: // READER - EMISSIONE TEX TF
+                    case FConst.TEX_TF_SALE: // READER - EMISSIONE TEX TF
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
@@ -854,27 +854,27 @@ namespace SealsServer.SocketServer
                         return true;
                         break;
 
-                    case 666:
+                    case FConst.SERVER_CHECK:
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode;
                         return true;
                         break;
 
-                    case 606:
+                    case FConst.SERVER_CHECK_WITH_SMART_CARD:
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode;
                         return true;
                         break;
 
-                    case 555:
+                    case FConst.CONNECTION_CHECK:
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode;
                         return true;
                         break;
 
-                    case 998:
+                    case FConst.RELEASE_CARD_MESSAGE:
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode;
                         return true;
                         break;
 
-                    case 999:
+                    case FConst.REQUEST_CARD_MESSAGE:
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode;
                         return true;
                         break;
@@ -901,7 +901,7 @@ namespace SealsServer.SocketServer
             {
                 switch (action)
                 {
-                    case 1: //Emissione
+                    case FConst.TICKET_SALE: //Emissione
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
@@ -912,47 +912,47 @@ namespace SealsServer.SocketServer
                         break;
 
 
-                    case 2://Annullamento
+                    case FConst.TICKET_REFOUND://Annullamento
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
 
-                    case 3://Emissione
+                    case FConst.TEX_SALE://Emissione
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
 
-                    case 4://Annullamento
+                    case FConst.TEX_REFOUND://Annullamento
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
 
-                    case 5: //Emissione
+                    case FConst.CARNET_SALE: //Emissione
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
 
-                    case 6://Annullamento
+                    case FConst.CARNET_REFOUND://Annullamento
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
 
-                    case 7: //Emissione
+                    case FConst.VOUCHER_SALE: //Emissione
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
 
-                    case 8://Annullamento
+                    case FConst.VOUCHER_REFOUND://Annullamento
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
 
-                    case 9: //Emissione
+                    case FConst.INVOICE_SALE: //Emissione
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
 
-                    case 10://Annullamento
+                    case FConst.INVOICE_REFOUND://Annullamento
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + client.sIdVend;
                         return true;
                         break;
@@ -967,27 +967,27 @@ namespace SealsServer.SocketServer
                         return true;
                         break;
 
-                    case 666:
+                    case FConst.SERVER_CHECK:
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode;
                         return true;
                         break;
 
-                    case 606:
+                    case FConst.SERVER_CHECK_WITH_SMART_CARD:
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode;
                         return true;
                         break;
 
-                    case 555:
+                    case FConst.CONNECTION_CHECK:
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode;
                         return true;
                         break;
 
-                    case 998:
+                    case FConst.RELEASE_CARD_MESSAGE:
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + ReaderSlotNbr.ToString();
                         return true;
                         break;
 
-                    case 999:
+                    case FConst.REQUEST_CARD_MESSAGE:
                         response = client.ClientId + client.Pwd + client.OperationCode + client.StatusCode + ReaderSlotNbr.ToString();
                         return true;
                         break;
