@@ -201,35 +201,35 @@ internal partial class Module1
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int sbluMemChangePin(uint p0, byte* p1, byte* p2, uint* p3);
+	public static extern unsafe int sbluMemChangePin(uint hCard, byte* pin, byte* newPin, uint* retry);
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern int sbluMemCardReset(uint p0);
+	public static extern int sbluMemCardReset(uint hCard);
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int sbluMemWrite(uint p0, int p1, byte* p2, int p3);
+	public static extern unsafe int sbluMemWrite(uint hCard, int offset, byte* buffer, int length);
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int sbluMemVerifyPin(uint p0, byte* p1, uint* p2);
+	public static extern unsafe int sbluMemVerifyPin(uint hCard, byte* pin, uint* retry);
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int sbluMemRead(uint p0, int p1, int p2, byte* p3, int* p4);
+	public static extern unsafe int sbluMemRead(uint hCard, int offset, int length, byte* buffer, int* readLength);
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int sbluMemFinalize(uint* p0);
+	public static extern unsafe int sbluMemFinalize(uint* hCard);
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int sbluMemInizialize(uint p0, uint* p1, sbyte* p2, byte* p3, int* p4);
+	public static extern unsafe int sbluMemInizialize(uint hContext, uint* hCard, sbyte* readerName, byte* atr, int* atrLength);
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int sbluMemGetActiveReaders(sbyte* p0, int* p1);
+	public static extern unsafe int sbluMemGetActiveReaders(sbyte* readers, int* length);
 
 	[DllImport("", CallingConvention = CallingConvention.StdCall, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
