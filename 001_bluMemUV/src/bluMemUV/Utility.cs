@@ -45,7 +45,7 @@ namespace bluMemUV
                 ByteTohex[(i * 2) + 1] = hexValues[bytes[i] & 0x0f];
             }
             // bSpaces is compared to true, so this branch runs exactly when spacing is requested.
-            if (bSpaces == (bool)b_spaces)
+            if (bSpaces == b_spaces)
             {
                 for (i = 0; i < ByteTohex.Length; i += 2)
                 {
@@ -100,7 +100,7 @@ namespace bluMemUV
             }
             // Counts the bytes written on the current line, starting at 1 for the first pair.
             int Packetpointer = 1;
-            if (bSpaces == (bool)b_spaces)
+            if (bSpaces == b_spaces)
             {
                 for (i = 0; i < ByteTohex.Length; i += 2)
                 {
