@@ -79,8 +79,7 @@ namespace bluMemUV
         {
             byte[] bPin = null;
             bPin = HexToBytes(Pin);
-            int iRes = Command.WriteCard(bPin, OffSet, InBuffer);
-            return iRes;
+            return Command.WriteCard(bPin, OffSet, InBuffer);
         }
         /// <summary>
         /// Verify the given Pin in integer bytes against PIN written to card
@@ -127,8 +126,7 @@ namespace bluMemUV
         {
             byte[] bPin = null;
             bPin = HexToBytes(Pin);
-            int iRes = Command.VerifyPin(bPin, lRetry);
-            return iRes;
+            return Command.VerifyPin(bPin, lRetry);
         }
         /// <summary>
         /// Change the PIN against a given Pin also in integer bytes
@@ -180,8 +178,7 @@ namespace bluMemUV
             byte[] bNewPin = null;
             bPin = HexToBytes(Pin);
             bNewPin = HexToBytes(NewPin);
-            int iRes = Command.ChangePin(bPin, bNewPin, lRetry);
-            return iRes;
+            return Command.ChangePin(bPin, bNewPin, lRetry);
         }
         /// <summary>
         /// Reset contents of memory card to 0x00
@@ -191,8 +188,7 @@ namespace bluMemUV
         {
             byte[] bPin = null;
             bPin = HexToBytes(Pin);
-            int iRes = Command.ResetCard(bPin);
-            return iRes;
+            return Command.ResetCard(bPin);
         }
     }
 }
