@@ -85,8 +85,8 @@ namespace BorsellinoCOM
             // The three server objects wrap one another. The listener is handed back to the
             // innermost one only after it exists.
             this.oServerImplemented = new ClasseServerBorsellinoImplemented(this);
-            this.oServerGeneric = new ClasseServerGenericBorsellino((IServerHandleDataBorsellino)this.oServerImplemented);
-            this.oServerListener = new ClasseListenerBorsellino((IServerFactoryBorsellino)this.oServerGeneric);
+            this.oServerGeneric = new ClasseServerGenericBorsellino(this.oServerImplemented);
+            this.oServerListener = new ClasseListenerBorsellino(this.oServerGeneric);
 
             this.oServerImplemented.SetServerAndListenObjects(this.oServerListener);
             this.oServerListener.MessageToInterfaceFromServer += new ClasseListenerBorsellino.EventHandlerMessageToInterfaceFromServer(oServerListener_MessageToInterfaceFromServer);
@@ -484,11 +484,11 @@ namespace BorsellinoCOM
                 {
                     if (oTessera != null)
                     {
-                        return ((clsTessera)oTessera).IdTessera;
+                        return oTessera.IdTessera;
                     }
                     else if (oTesseraEmissione != null)
                     {
-                        return ((clsTessera)oTesseraEmissione).IdTessera;
+                        return oTesseraEmissione.IdTessera;
                     }
                     else
                     {
@@ -499,7 +499,7 @@ namespace BorsellinoCOM
                 {
                     if (oTesseraEmissione != null)
                     {
-                        return ((clsTessera)oTesseraEmissione).IdTessera;
+                        return oTesseraEmissione.IdTessera;
                     }
                     else
                     {
@@ -525,11 +525,11 @@ namespace BorsellinoCOM
                 {
                     if (oTessera != null)
                     {
-                        return ((clsTessera)oTessera).IdTipo.ToString();
+                        return oTessera.IdTipo.ToString();
                     }
                     else if (oTesseraEmissione != null)
                     {
-                        return ((clsTessera)oTesseraEmissione).IdTipo.ToString();
+                        return oTesseraEmissione.IdTipo.ToString();
                     }
                     else
                     {
@@ -540,7 +540,7 @@ namespace BorsellinoCOM
                 {
                     if (oTesseraEmissione != null)
                     {
-                        return ((clsTessera)oTesseraEmissione).IdTipo.ToString();
+                        return oTesseraEmissione.IdTipo.ToString();
                     }
                     else
                     {
@@ -565,12 +565,12 @@ namespace BorsellinoCOM
             {
                 if (oTesseraEmissione != null)
                 {
-                    return ((clsTessera)oTesseraEmissione).Saldo.ToString();
+                    return oTesseraEmissione.Saldo.ToString();
                 }
                 else
                     if (oTessera != null)
                     {
-                        return ((clsTessera)oTessera).Saldo.ToString();
+                        return oTessera.Saldo.ToString();
                     }
                     else
                     {
@@ -592,11 +592,11 @@ namespace BorsellinoCOM
             {
                 if (oTessera != null)
                 {
-                    return ((clsTessera)oTessera).TipoIVA;
+                    return oTessera.TipoIVA;
                 }
                 else if (oTesseraEmissione != null)
                 {
-                    return ((clsTessera)oTesseraEmissione).TipoIVA;
+                    return oTesseraEmissione.TipoIVA;
                 }
                 else
                 {
@@ -646,11 +646,11 @@ namespace BorsellinoCOM
             clsProgressMessenger.SetOpacity(0.9);
             if (this.oTessera != null)
             {
-                this.oTesseraEmissione = new clsTessera((clsTessera)this.oTessera);
+                this.oTesseraEmissione = new clsTessera(this.oTessera);
             }
             if (this.oTesseraEmissione != null)
             {
-                clsProgressMessenger.SetMessage("Tessera " + ((clsTessera)this.oTesseraEmissione).IdTessera + " Utilizzo...");
+                clsProgressMessenger.SetMessage("Tessera " + this.oTesseraEmissione.IdTessera + " Utilizzo...");
             }
             else
             {
@@ -660,9 +660,9 @@ namespace BorsellinoCOM
             Application.DoEvents();
             if (this.oTesseraEmissione != null)
             {
-                if (((clsTessera)this.oTesseraEmissione).CheckConnessioneBorsellino())
+                if (this.oTesseraEmissione.CheckConnessioneBorsellino())
                 {
-                    ((clsTessera)this.oTesseraEmissione).InizioEmissione(clsDriverTessera.IdNegozio);
+                    this.oTesseraEmissione.InizioEmissione(clsDriverTessera.IdNegozio);
                     log.Debug("AxBorsellinoCOM IniziaEmissione TRUE");
                     return "TRUE";
                 }
@@ -695,15 +695,15 @@ namespace BorsellinoCOM
             {
                 if (this.oTesseraEmissione != null)
                 {
-                    if (((clsTessera)this.oTesseraEmissione).CheckConnessioneBorsellino())
+                    if (this.oTesseraEmissione.CheckConnessioneBorsellino())
                     {
-                        ((clsTessera)this.oTesseraEmissione).FineEmissione();
+                        this.oTesseraEmissione.FineEmissione();
                         log.Debug("AxBorsellinoCOM FineEmissione TRUE");
                         sResult = "TRUE";
                     }
                     else
                     {
-                        ((clsTessera)this.oTesseraEmissione).FineEmissione();
+                        this.oTesseraEmissione.FineEmissione();
                         log.Debug("AxBorsellinoCOM FineEmissione FALSE");
                         sResult = "FALSE";
                     }
@@ -741,11 +741,11 @@ namespace BorsellinoCOM
                 {
                     if (oTessera != null)
                     {
-                        bInEmissione = ((clsTessera)oTessera).InEmissione;
+                        bInEmissione = oTessera.InEmissione;
                     }
                     else if (oTesseraEmissione != null)
                     {
-                        bInEmissione = ((clsTessera)oTesseraEmissione).InEmissione;
+                        bInEmissione = oTesseraEmissione.InEmissione;
                     }
                 }
                 catch { }
@@ -787,12 +787,12 @@ namespace BorsellinoCOM
                 }
                 if (Result)
                 {
-                    Result = ((clsTessera)oTesseraToUse).CheckConnessioneBorsellino();
+                    Result = oTesseraToUse.CheckConnessioneBorsellino();
                     if (Result)
                     {
                         // Equal is enough: a balance of 12.50 allows "1250", but 12.00 refuses it.
-                        Result = ((clsTessera)oTesseraToUse).Saldo >= dImporto;
-                        log.Debug("AxBorsellinoCOM VerificaAddebito Saldo Tessera " + ((clsTessera)oTesseraToUse).Saldo.ToString());
+                        Result = oTesseraToUse.Saldo >= dImporto;
+                        log.Debug("AxBorsellinoCOM VerificaAddebito Saldo Tessera " + oTesseraToUse.Saldo.ToString());
                         log.Debug("AxBorsellinoCOM VerificaAddebito " + Result.ToString().ToUpper());
                     }
                     else
@@ -820,7 +820,7 @@ namespace BorsellinoCOM
             Boolean Result = false;
             if (this.oTesseraEmissione != null)
             {
-                clsProgressMessenger.SetMessage("Tessera " + ((clsTessera)this.oTesseraEmissione).IdTessera + " Addebito...");
+                clsProgressMessenger.SetMessage("Tessera " + this.oTesseraEmissione.IdTessera + " Addebito...");
             }
             else
             {
@@ -845,12 +845,12 @@ namespace BorsellinoCOM
                 log.Debug("AxBorsellinoCOM AddebitaBiglietto Connessione " + Result.ToString().ToUpper());
                 if (Result)
                 {
-                    Result = ((clsTessera)this.oTesseraEmissione).CheckConnessioneBorsellino();
+                    Result = this.oTesseraEmissione.CheckConnessioneBorsellino();
                     if (Result)
                     {
                         // IdVend is parsed only once both connections are open. A non-numeric
                         // value then throws to the caller.
-                        Result = ((clsTessera)this.oTesseraEmissione).VenditaBiglietto(XConn, int.Parse(IdVend), clsDriverTessera.IdNegozio);
+                        Result = this.oTesseraEmissione.VenditaBiglietto(XConn, int.Parse(IdVend), clsDriverTessera.IdNegozio);
                         log.Debug("AxBorsellinoCOM AddebitaBiglietto VenditaBiglietto " + Result.ToString().ToUpper());
                     }
                     else
@@ -879,11 +879,11 @@ namespace BorsellinoCOM
             clsProgressMessenger.SetOpacity(0.9);
             if (this.oTessera != null)
             {
-                this.oTesseraEmissione = new clsTessera((clsTessera)this.oTessera);
+                this.oTesseraEmissione = new clsTessera(this.oTessera);
             }
             if (this.oTesseraEmissione != null)
             {
-                clsProgressMessenger.SetMessage("Tessera " + ((clsTessera)this.oTesseraEmissione).IdTessera + " Utilizzo...");
+                clsProgressMessenger.SetMessage("Tessera " + this.oTesseraEmissione.IdTessera + " Utilizzo...");
             }
             else
             {
@@ -893,9 +893,9 @@ namespace BorsellinoCOM
             Application.DoEvents();
             if (this.oTesseraEmissione != null)
             {
-                if (((clsTessera)this.oTesseraEmissione).CheckConnessioneBorsellino())
+                if (this.oTesseraEmissione.CheckConnessioneBorsellino())
                 {
-                    ((clsTessera)this.oTesseraEmissione).InizioEmissioneEvolution(clsDriverTessera.IdNegozio);
+                    this.oTesseraEmissione.InizioEmissioneEvolution(clsDriverTessera.IdNegozio);
                     log.Debug("AxBorsellinoCOM IniziaEmissioneEvolution TRUE");
                     return "TRUE";
                 }
@@ -925,15 +925,15 @@ namespace BorsellinoCOM
             {
                 if (this.oTesseraEmissione != null)
                 {
-                    if (((clsTessera)this.oTesseraEmissione).CheckConnessioneBorsellino())
+                    if (this.oTesseraEmissione.CheckConnessioneBorsellino())
                     {
-                        ((clsTessera)this.oTesseraEmissione).FineEmissioneEvolution();
+                        this.oTesseraEmissione.FineEmissioneEvolution();
                         log.Debug("AxBorsellinoCOM FineEmissione TRUE");
                         sResult = "TRUE";
                     }
                     else
                     {
-                        ((clsTessera)this.oTesseraEmissione).FineEmissioneEvolution();
+                        this.oTesseraEmissione.FineEmissioneEvolution();
                         log.Debug("AxBorsellinoCOM FineEmissione FALSE (MANCATA CONNESSIONE)");
                         sResult = "FALSE";
                     }
@@ -982,7 +982,7 @@ namespace BorsellinoCOM
             // parsed only when both are available.
             if (this.oTesseraEmissione != null)
             {
-                Result = ((clsTessera)this.oTesseraEmissione).CheckConnessioneBorsellino();
+                Result = this.oTesseraEmissione.CheckConnessioneBorsellino();
                 if (Result)
                 {
                     IConnection Conn = clsConnector.GetConnectionExternal("evolution", "evolution", TnsName);
@@ -990,7 +990,7 @@ namespace BorsellinoCOM
                     log.Debug("AxBorsellinoCOM AddebitaPagamento Connessione " + Result.ToString().ToUpper());
                     if (Result)
                     {
-                        Result = ((clsTessera)this.oTesseraEmissione).PagaScontrino(Conn, int.Parse(IdPag));
+                        Result = this.oTesseraEmissione.PagaScontrino(Conn, int.Parse(IdPag));
                         log.Debug("AxBorsellinoCOM AddebitaPagamento VenditaEvolution " + Result.ToString().ToUpper());
                     }
                 }
