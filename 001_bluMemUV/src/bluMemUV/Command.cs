@@ -115,7 +115,7 @@ namespace bluMemUV
             ErrorCode = iRes;
             // Free only after the native call has returned, because the card library reads pPin
             // while it runs.
-            Module1.vbFree((void*)pPin);
+            Module1.vbFree(pPin);
             return iRes;
         }
         /// <summary>
@@ -164,8 +164,8 @@ namespace bluMemUV
             ErrorCode = iRes;
             // Both native buffers are released on every path that reaches the native call,
             // whatever its result.
-            Module1.vbFree((void*)pPin);
-            Module1.vbFree((void*)pNewPin);
+            Module1.vbFree(pPin);
+            Module1.vbFree(pNewPin);
             return iRes;
         }
         /// <summary>
