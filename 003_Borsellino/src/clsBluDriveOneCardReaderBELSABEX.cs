@@ -1174,13 +1174,13 @@ namespace Borsellino
                     PinVerificaByte[0] = byte.Parse(Pin.Substring(0, 2), System.Globalization.NumberStyles.HexNumber);
                     PinVerificaByte[1] = byte.Parse(Pin.Substring(2, 2), System.Globalization.NumberStyles.HexNumber);
                     PinVerificaByte[2] = byte.Parse(Pin.Substring(4, 2), System.Globalization.NumberStyles.HexNumber);
-                    VerifyPin = BluDriveReaderOne.clsBluMemCardOne.BluMemCardVerifyPIN(hsCard, (byte)1, ref PinVerificaByte[0], 3) == 0;
+                    VerifyPin = BluDriveReaderOne.clsBluMemCardOne.BluMemCardVerifyPIN(hsCard, 1, ref PinVerificaByte[0], 3) == 0;
                     break;
                 case 2:
                     byte[] PinVerificaByte2 = new byte[2];
                     PinVerificaByte2[0] = byte.Parse(Pin.Substring(0, 2), System.Globalization.NumberStyles.HexNumber);
                     PinVerificaByte2[1] = byte.Parse(Pin.Substring(2, 2), System.Globalization.NumberStyles.HexNumber);
-                    VerifyPin = BluDriveReaderOne.clsBluMemCardOne.BluMemCardVerifyPIN(hsCard, (byte)0, ref PinVerificaByte2[0], 2) == 0;
+                    VerifyPin = BluDriveReaderOne.clsBluMemCardOne.BluMemCardVerifyPIN(hsCard, 0, ref PinVerificaByte2[0], 2) == 0;
                     break;
             }
 
@@ -1205,13 +1205,13 @@ namespace Borsellino
                     PinVerificaByte[0] = byte.Parse(PinNumber.Substring(0, 2), System.Globalization.NumberStyles.HexNumber);
                     PinVerificaByte[1] = byte.Parse(PinNumber.Substring(2, 2), System.Globalization.NumberStyles.HexNumber);
                     PinVerificaByte[2] = byte.Parse(PinNumber.Substring(4, 2), System.Globalization.NumberStyles.HexNumber);
-                    ChangePin = BluDriveReaderOne.clsBluMemCardOne.BluMemCardChangePIN(hsCard, (byte)1, ref PinVerificaByte[0], 3) == 0;
+                    ChangePin = BluDriveReaderOne.clsBluMemCardOne.BluMemCardChangePIN(hsCard, 1, ref PinVerificaByte[0], 3) == 0;
                     break;
                 case 2:
                     byte[] PinVerificaByte2 = new byte[2];
                     PinVerificaByte2[0] = byte.Parse(PinNumber.Substring(0, 2), System.Globalization.NumberStyles.HexNumber);
                     PinVerificaByte2[1] = byte.Parse(PinNumber.Substring(2, 2), System.Globalization.NumberStyles.HexNumber);
-                    ChangePin = BluDriveReaderOne.clsBluMemCardOne.BluMemCardChangePIN(hsCard, (byte)0, ref PinVerificaByte2[0], 2) == 0;
+                    ChangePin = BluDriveReaderOne.clsBluMemCardOne.BluMemCardChangePIN(hsCard, 0, ref PinVerificaByte2[0], 2) == 0;
                     break;
             }
 

@@ -303,7 +303,7 @@ namespace Borsellino {
             string cSQL = "select * from B_MODPAG where IDMOD_PAG > 0 ORDER BY IDMOD_PAG";
             IRecordSet oRecord = (IRecordSet)this.Connection.ExecuteQuery(cSQL);
             while (!oRecord.EOF) {
-                this.cmbModPag.Items.Add(new clsModPag(int.Parse(oRecord.Fields("idmod_pag").Value.ToString()), (string)oRecord.Fields("descr").Value.ToString()));
+                this.cmbModPag.Items.Add(new clsModPag(int.Parse(oRecord.Fields("idmod_pag").Value.ToString()), oRecord.Fields("descr").Value.ToString()));
                 oRecord.MoveNext();
             }
             oRecord.Close();
