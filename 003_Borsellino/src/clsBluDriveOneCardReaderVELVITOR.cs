@@ -382,9 +382,7 @@ namespace Borsellino
             // The write is authorised with cWritePin, which the Initialize, Vend, Reset and Storno
             // flows set just before writing. Start is cast to byte, so it must not exceed 255.
             BluDriveCardTwo.WriteCard(cWritePin, (byte) Start, Buffer);
-            bool lResult = (bluMemUV.Command.ErrorCode == 0);
-
-            return lResult;
+            return bluMemUV.Command.ErrorCode == 0;
         }
 
 
@@ -446,8 +444,7 @@ namespace Borsellino
             // discarded.
             bluMemUV.Command.VerifyPin(PinNumber, &nUnlockTimeSecond_);
 
-            bool lResult = (bluMemUV.Command.ErrorCode == 0);
-            return lResult;
+            return bluMemUV.Command.ErrorCode == 0;
         }
 
         public unsafe bool ChangePin(string PinNumber)
@@ -458,8 +455,7 @@ namespace Borsellino
             bluMemUV.Command.ChangePin("", PinNumber, &nUnlockTimeSecond_);
 
 
-            bool lResult = (bluMemUV.Command.ErrorCode == 0);
-            return lResult;
+            return bluMemUV.Command.ErrorCode == 0;
         }
 
         public unsafe bool ChangePin(string OldPinNumber, string NewPinNumber)
@@ -469,8 +465,7 @@ namespace Borsellino
             bluMemUV.Command.ChangePin(OldPinNumber, NewPinNumber, &nUnlockTimeSecond_);
 
 
-            bool lResult = (bluMemUV.Command.ErrorCode == 0);
-            return lResult;
+            return bluMemUV.Command.ErrorCode == 0;
         }
 
 
