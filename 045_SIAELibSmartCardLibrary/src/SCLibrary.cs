@@ -2162,8 +2162,7 @@ namespace SIAELib.SmartCardLibrary
         {
             // BitConverter gives "0A-1B-..."; the dashes are replaced with format, e.g. "." gives
             // "0A.1B".
-            var hex2 = BitConverter.ToString(ba);
-            return hex2.Replace("-", format);
+            return BitConverter.ToString(ba).Replace("-", format);
 
         }
 
