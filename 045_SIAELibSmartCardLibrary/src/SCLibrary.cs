@@ -487,13 +487,13 @@ namespace SIAELib.SmartCardLibrary
                                 if (index >= 0 && smartCards[index].Enabled > 0)
                                 {
                                     rdr.SerialNumber = smartCards[index].SnCard;
-                                    rdr.Status = 1;
+                                    rdr.Status = (int)SmartCardStatus.Initialized;
                                     // The reader starts with the PIN stored for this card in
                                     // smartCards. InitializeReadersQueue verifies this PIN when
                                     // not run manually.
                                     var scr = new SmartCardReader(i, smartCards[index].SnCard, smartCards[index].CodiceSistema, smartCards[index].smartCode.Pin);
                                     scr.isCardIn = true;
-                                    scr.Status = 1;
+                                    scr.Status = (int)SmartCardStatus.Initialized;
                                     scr.Enabled = smartCards[index].Enabled > 0;
                                     scr.smartCard = smartCards[index];
                                     smartCardReaders.Add(scr);
@@ -502,19 +502,19 @@ namespace SIAELib.SmartCardLibrary
                                 else
                                 {
 
-                                    rdr.Status = 0;
+                                    rdr.Status = (int)SmartCardStatus.NotInitialized;
                                 }
                             }
                             else
                             {
                                 // Status 5 marks an initialized slot whose serial number could not
                                 // be read or came back empty.
-                                rdr.Status = 5;
+                                rdr.Status = (int)SmartCardStatus.Critical;
                             }
                         }
                         else
                         {
-                            rdr.Status = 0;
+                            rdr.Status = (int)SmartCardStatus.NotInitialized;
                         }
 
                     }
@@ -552,7 +552,7 @@ namespace SIAELib.SmartCardLibrary
                 foreach (var item in smartCardReaders)
                 {
                     // Verifica il Pin SOLO se la smartcard è abilitata e se la carta è stata trovata
-                    if (item.Enabled && item.isCardIn && item.Status == 1)
+                    if (item.Enabled && item.isCardIn && item.Status == (int)SmartCardStatus.Initialized)
                     {
                         if (PinVerificationManually)
                         {
@@ -610,7 +610,7 @@ namespace SIAELib.SmartCardLibrary
                                         err_message = " Smart Card: " + item.SerialNumber + ": " + err_message;
                                         return false;
                                     }
-                                    item.Status = 2;
+                                    item.Status = (int)SmartCardStatus.PinVerified;
                                     // Once the card accepts a typed PIN, it replaces the stored
                                     // one in memory so later re-initializations use it.
                                     if (item.Pin != pinNumber) item.Pin = pinNumber;
@@ -627,7 +627,7 @@ namespace SIAELib.SmartCardLibrary
                                 err_message = " Smart Card: " + item.SerialNumber + ": " + err_message;
                                 return false;
                             }
-                            item.Status = 2;
+                            item.Status = (int)SmartCardStatus.PinVerified;
                         }
                     }
                 }
@@ -660,18 +660,18 @@ namespace SIAELib.SmartCardLibrary
                 {
                     if (GetSNML(ref SN, ref err_message, ref err_code, smartCardReader.nSlot) && !String.IsNullOrEmpty(SN))
                     {
-                        smartCardReader.Status = 1;
+                        smartCardReader.Status = (int)SmartCardStatus.Initialized;
                         // Status was just set to 1, so this condition really tests Enabled,
                         // isCardIn and that the card in the slot has the same serial as before. A
                         // swapped card is refused.
-                        if (smartCardReader.Enabled && smartCardReader.isCardIn && smartCardReader.Status == 1 && smartCardReader.SerialNumber == SN)
+                        if (smartCardReader.Enabled && smartCardReader.isCardIn && smartCardReader.Status == (int)SmartCardStatus.Initialized && smartCardReader.SerialNumber == SN)
                         {
                             if (!VerifyPINML(smartCardReader.Pin, ref err_message, ref err_code, smartCardReader.nSlot))
                             {
                                 readerMessage = String.Format("Non e' stato possibile reinizializzare la Carta {0}: errore: {1}", SN, err_message);
                                 return false;
                             }
-                            smartCardReader.Status = 2;
+                            smartCardReader.Status = (int)SmartCardStatus.PinVerified;
                             readerMessage = String.Format("Carta {0} reinizializzata correttamente", SN);
                         }
                         else
@@ -706,7 +706,7 @@ namespace SIAELib.SmartCardLibrary
                     try
                     {
                         FinalizeML(ref err_message, ref err_code, item.nSlot);
-                        item.Status = 0;
+                        item.Status = (int)SmartCardStatus.NotInitialized;
                     }
                     catch (Exception ex)
                     {
@@ -734,9 +734,9 @@ namespace SIAELib.SmartCardLibrary
             {
                 foreach (var item in smartCardReaders)
                 {
-                    if (item.Status == 2)
+                    if (item.Status == (int)SmartCardStatus.PinVerified)
                     {
-                        item.Status = 3;
+                        item.Status = (int)SmartCardStatus.Locked;
                         scr = item;
                         return true;
                     }
@@ -764,9 +764,9 @@ namespace SIAELib.SmartCardLibrary
                 {
                     // Readers are matched by serial number, and only one that is currently handed
                     // out (Status 3) is returned to Status 2. Otherwise false is returned.
-                    if ((item.SerialNumber == scr.SerialNumber) && (item.Status == 3))
+                    if ((item.SerialNumber == scr.SerialNumber) && (item.Status == (int)SmartCardStatus.Locked))
                     {
-                        item.Status = 2;
+                        item.Status = (int)SmartCardStatus.PinVerified;
                         return true;
                     }
                 }
@@ -791,11 +791,11 @@ namespace SIAELib.SmartCardLibrary
             {
                 foreach (var item in smartCardReaders)
                 {
-                    if (item.Status == 2)
+                    if (item.Status == (int)SmartCardStatus.PinVerified)
                     {
                         if (FinalizeML(ref err_message, ref err_code, item.nSlot))
                         {
-                            item.Status = 4;
+                            item.Status = (int)SmartCardStatus.Released;
                             scr = item;
                             // Ritorno la smartcard che ho sganciato
                             return true;
@@ -823,11 +823,11 @@ namespace SIAELib.SmartCardLibrary
             {
                 foreach (var item in smartCardReaders)
                 {
-                    if (item.Status == 4)
+                    if (item.Status == (int)SmartCardStatus.Released)
                     {
                         if (InitializeReader(item, ref readerMessage, ref err_message, ref err_code))
                         {
-                            item.Status = 2;
+                            item.Status = (int)SmartCardStatus.PinVerified;
                             scr = item;
                             return true;
                         }
@@ -852,11 +852,11 @@ namespace SIAELib.SmartCardLibrary
             {
                 // Only readers previously marked removed (Status 6) are re-initialized. Any other
                 // status returns false without touching the card.
-                if (scr.Status == 6)
+                if (scr.Status == (int)SmartCardStatus.CardNotInserted)
                 {
                     if (InitializeReader(scr, ref readerMessage, ref err_message, ref err_code))
                     {
-                        scr.Status = 2;
+                        scr.Status = (int)SmartCardStatus.PinVerified;
                         return true;
                     }
                 }
@@ -886,7 +886,7 @@ namespace SIAELib.SmartCardLibrary
                     // Resets the old smartcard readers that weren't been freed "on exit"
                     foreach (var item in smartCardReaders)
                     {
-                        if (item.Status == 6) // if a smartcard appears removed, then we try to reset it
+                        if (item.Status == (int)SmartCardStatus.CardNotInserted) // if a smartcard appears removed, then we try to reset it
                         {
                             // A removed reader is reset only when a card is detected in its slot
                             // again. InitializeReader also requires the same serial number.
@@ -900,7 +900,7 @@ namespace SIAELib.SmartCardLibrary
                         }
                         // This check runs after the Status 6 block, so a reader just reset to 2 is
                         // checked again for presence in the same pass.
-                        if (item.Status == 2) // only if it has been fully initialized ...
+                        if (item.Status == (int)SmartCardStatus.PinVerified) // only if it has been fully initialized ...
                         {
                             if ((isCardIn(item.nSlot, ref isIn, ref err_message, ref err_code) && isIn))
                                 continue;
@@ -908,7 +908,7 @@ namespace SIAELib.SmartCardLibrary
                             // The second presence check catches a card that reappeared right after
                             // being seen missing. Such a reader is reset at once rather than
                             // waiting for the next call.
-                            item.Status = 6;
+                            item.Status = (int)SmartCardStatus.CardNotInserted;
                             if ((isCardIn(item.nSlot, ref isIn, ref err_message, ref err_code) && isIn))
                             {
                                 if (ResetSmartCard(item, ref readerMessage, ref err_message, ref err_code))
@@ -924,7 +924,7 @@ namespace SIAELib.SmartCardLibrary
 
                 foreach (var item in smartCardReaders)
                 {
-                    if (item.Status == 2)
+                    if (item.Status == (int)SmartCardStatus.PinVerified)
                     {
                         if ((isCardIn(item.nSlot, ref isIn, ref err_message, ref err_code) && isIn))
                         {
@@ -934,7 +934,7 @@ namespace SIAELib.SmartCardLibrary
 
                         // A free reader without a card is marked removed so later lookups skip it
                         // until a reset.
-                        item.Status = 6;
+                        item.Status = (int)SmartCardStatus.CardNotInserted;
                     }
 
 
@@ -970,7 +970,7 @@ namespace SIAELib.SmartCardLibrary
                 }
                 // A missing card marks the reader removed. The nSlot parameter is not used; the
                 // reader's own slot is checked.
-                scr.Status = 6;
+                scr.Status = (int)SmartCardStatus.CardNotInserted;
 
             }
             catch (Exception ex)
