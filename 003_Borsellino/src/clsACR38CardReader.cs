@@ -131,7 +131,7 @@ namespace Borsellino
         /*--------------------CICLO FINO A TROVARE IL LETTORE ACR38--------------------*/
         public bool InitChipCardReaderName()
         {
-            bool flag = false;
+            bool lResult = false;
             int readersLen = 0;
             int p = 0;
             string buf = "";
@@ -160,7 +160,7 @@ namespace Borsellino
                         if (buf.Contains("ACS CCID USB"))
                         {
                             cReaderName = buf;
-                            flag = true;
+                            lResult = true;
                             break;
                         }
                         else
@@ -174,22 +174,22 @@ namespace Borsellino
                 // This context is only for listing readers. Connect opens a new one.
                 ModWinsCard.SCardReleaseContext(G_hContext);
             }
-            return flag;
+            return lResult;
         }
         /*--------------------ESEGUE LA RICERCA DEL LETTORE--------------------*/
         public bool Connect()
         {
-            bool flag = false;
+            bool lResult = false;
             //ricerca il lettore
-            flag = InitContext();
-            if (flag)
+            lResult = InitContext();
+            if (lResult)
             {
                 // Connect to a card.
                 retcode = ModWinsCard.SCardConnect(G_hContext, cReaderName, ModWinsCard.SCARD_SHARE_SHARED, ModWinsCard.SCARD_PROTOCOL_T0, ref hCard, ref ActiveProtocol);
-                flag = (retcode == 0);
+                lResult = (retcode == 0);
             }
             //
-            if (flag)
+            if (lResult)
             {
                 ClearBuffers();
                 //Send the appropriate APDU to ACR38 smart card reader to listen the connected cards.
@@ -208,9 +208,9 @@ namespace Borsellino
                 // Connect reports success only if the card connection and this reader command both
                 // transfer without error.
                 retcode = SendAPDUandDisplay(2, tmp);
-                flag = (retcode == 0);
+                lResult = (retcode == 0);
             }
-            return flag;
+            return lResult;
         }
         /*--------------------------------------------------------------------------*/
         public bool Disconnect()
@@ -229,7 +229,7 @@ namespace Borsellino
         public bool Read(int Start, int Length)
         {
             int i;
-            bool flag = false;
+            bool lResult = false;
 
             ClearBuffers();
             SendBuff[0] = 0xFF;
@@ -249,8 +249,8 @@ namespace Borsellino
                 tmpStr += string.Format("{0:x2}", SendBuff[i]).ToUpper() + " ";
             }
             retcode = SendAPDUandDisplay(2, tmpStr);
-            flag = (retcode == 0) && RecvBuffLen >= 2 && RecvBuff[RecvBuffLen - 2] == 0x90 && RecvBuff[RecvBuffLen - 1] == 0x00;
-            if (flag)
+            lResult = (retcode == 0) && RecvBuffLen >= 2 && RecvBuff[RecvBuffLen - 2] == 0x90 && RecvBuff[RecvBuffLen - 1] == 0x00;
+            if (lResult)
             {
                 tmpStr = "";
                 for (i = 0; i < SendBuff[4]; i++)
@@ -258,14 +258,14 @@ namespace Borsellino
                     tmpStr += System.Convert.ToChar(RecvBuff[i]);
                 }
             }
-            return flag;
+            return lResult;
         }
         /*-----------------------------------------------------------------------*/
         public bool ReadCardInfo()
         {
-            Boolean flag;
-            flag = Read();
-            if (flag)
+            Boolean lResult;
+            lResult = Read();
+            if (lResult)
             {
                 int i;
                 Char[] idPos;
@@ -316,12 +316,12 @@ namespace Borsellino
                         nState = CardState.Usable;   // scheda iniziata e prelevata
                 }
             }
-            return flag;
+            return lResult;
         }
         /*-----------------------------------------------------------------------*/
         public bool Write(byte[] Buffer, int Start)
         {
-            bool flag = false;
+            bool lResult = false;
             ClearBuffers();
             SendBuff[0] = 0xFF;
             SendBuff[1] = 0xD0;
@@ -347,9 +347,9 @@ namespace Borsellino
                 tmpStr += string.Format("{0:x2}", SendBuff[i]).ToUpper() + " ";
 
             retcode = SendAPDUandDisplay(0, tmpStr);
-            flag = (retcode == 0) && RecvBuffLen >= 2 && RecvBuff[RecvBuffLen - 2] == 0x90 && RecvBuff[RecvBuffLen - 1] == 0x00;
+            lResult = (retcode == 0) && RecvBuffLen >= 2 && RecvBuff[RecvBuffLen - 2] == 0x90 && RecvBuff[RecvBuffLen - 1] == 0x00;
 
-            return flag;
+            return lResult;
         }
         #endregion
 
