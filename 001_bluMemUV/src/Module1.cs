@@ -1064,66 +1064,66 @@ internal partial class Module1
 	}
 
 	/// <summary>
-	/// Formats fLen bytes as uppercase hex, two characters per byte, into *GetFileVersionQFE.
+	/// Formats fLen bytes as uppercase hex, two characters per byte, into *fHexText.
 	/// Always returns 0. Example: {0x0A, 0xFF} gives "0AFF". When fLen is zero or negative the
 	/// result is the empty string.
 	/// </summary>
-	internal unsafe static int QFE(sbyte* ersionQFE, int fLen, string* GetFileVersionQFE)
+	internal unsafe static int intBytesToHex(sbyte* fData, int fLen, string* fHexText)
 	{
-		string text = null;
-		int num = 0;
-		string text2 = null;
+		string hexPair = null;
+		int i = 0;
+		string hexText = null;
 		byte b = 0;
-		text = "";
-		text2 = "";
-		num = 0;
-		while (num < fLen)
+		hexPair = "";
+		hexText = "";
+		i = 0;
+		while (i < fLen)
 		{
-			b = *(byte*)((nint)ersionQFE + num);
-			text = Convert.ToString(unchecked((int)b), 16);
+			b = *(byte*)((nint)fData + i);
+			hexPair = Convert.ToString(unchecked((int)b), 16);
 			// Convert.ToString with base 16 drops the leading zero, so 0x0A would come out as "a"
 			// without this padding.
-			if (text.Length < 2)
+			if (hexPair.Length < 2)
 			{
-				text = string.Concat("0", text);
+				hexPair = string.Concat("0", hexPair);
 			}
-			text2 = string.Concat(text2, text);
-			num++;
+			hexText = string.Concat(hexText, hexPair);
+			i++;
 		}
-		*GetFileVersionQFE = text2.ToUpper(CultureInfo.CurrentCulture);
+		*fHexText = hexText.ToUpper(CultureInfo.CurrentCulture);
 		int result = 0;
 		return result;
 	}
 
 	/// <summary>
-	/// Converts hex text to bytes. GetFileVersionQFE is ASCII-encoded into a NUL-terminated native
+	/// Converts hex text to bytes. fHexText is ASCII-encoded into a NUL-terminated native
 	/// buffer, intTextToBinary decodes it into a buffer of byteCount / 2 + 1 bytes, and the result
-	/// is copied into a fresh malloc block stored in *ersionQFE, which the caller then owns.
+	/// is copied into a fresh malloc block stored in *fOutput, which the caller then owns.
 	/// Example: "0A1B" gives 4 ASCII bytes, 2 decoded bytes and a 3-byte output block.
 	/// </summary>
-	internal unsafe static int intAsciiToHex(string GetFileVersionQFE, sbyte** ersionQFE)
+	internal unsafe static int intAsciiToHex(string fHexText, sbyte** fOutput)
 	{
-		ASCIIEncoding aSCIIEncoding = null;
-		byte[] array = null;
-		aSCIIEncoding = new ASCIIEncoding();
-		int byteCount = aSCIIEncoding.GetByteCount(GetFileVersionQFE.ToCharArray(), 0, GetFileVersionQFE.Length);
-		array = new byte[byteCount + 1];
-		aSCIIEncoding.GetBytes(GetFileVersionQFE, 0, GetFileVersionQFE.Length, array, 0);
-		sbyte* ptr = (sbyte*)AllocateMemory((uint)(byteCount + 1));
+		ASCIIEncoding asciiEncoding = null;
+		byte[] asciiBytes = null;
+		asciiEncoding = new ASCIIEncoding();
+		int byteCount = asciiEncoding.GetByteCount(fHexText.ToCharArray(), 0, fHexText.Length);
+		asciiBytes = new byte[byteCount + 1];
+		asciiEncoding.GetBytes(fHexText, 0, fHexText.Length, asciiBytes, 0);
+		sbyte* asciiText = (sbyte*)AllocateMemory((uint)(byteCount + 1));
 		for (int i = 0; i < byteCount; i++)
 		{
-			ptr[i] = (sbyte)array[i];
+			asciiText[i] = (sbyte)asciiBytes[i];
 		}
-		ptr[byteCount] = 0;
-		sbyte* ptr2 = (sbyte*)AllocateMemory((uint)(byteCount / 2 + 1));
-		intTextToBinary((byte*)ptr, (byte*)ptr2);
+		asciiText[byteCount] = 0;
+		sbyte* binary = (sbyte*)AllocateMemory((uint)(byteCount / 2 + 1));
+		intTextToBinary((byte*)asciiText, (byte*)binary);
 		// The output holds half as many bytes as there are hex characters, plus one for the
 		// terminator. With an odd length the last lone character gets no full byte of its own.
-		int num = byteCount / 2 + 1;
-		*ersionQFE = (sbyte*)malloc((uint)num);
+		int outputSize = byteCount / 2 + 1;
+		*fOutput = (sbyte*)malloc((uint)outputSize);
 		// StringCbCopy stops at the first zero byte, so decoded data holding a 0x00 is cut short
 		// at that point in the copy.
-		StringCbCopy(*ersionQFE, (uint)num, ptr2);
+		StringCbCopy(*fOutput, (uint)outputSize, binary);
 		int result = 0;
 		return result;
 	}
@@ -1135,59 +1135,59 @@ internal partial class Module1
 	/// </summary>
 	internal static string intFillString(string fBuffer, string fFillChar, int fFillSize)
 	{
-		string text = null;
-		text = fBuffer;
-		int num = text.Length;
-		int num2 = 0;
-		while (num2 < fFillSize - num)
+		string filled = null;
+		filled = fBuffer;
+		int length = filled.Length;
+		int i = 0;
+		while (i < fFillSize - length)
 		{
-			text = string.Concat(text, fFillChar);
-			num2++;
+			filled = string.Concat(filled, fFillChar);
+			i++;
 		}
-		string result = text;
+		string result = filled;
 		return result;
 	}
 
 	/// <summary>
-	/// Writes two uppercase hex characters per input byte, high nibble first, then a terminating
+	/// Writes two uppercase hex characters per input byte, high hexDigit first, then a terminating
 	/// zero. outstr must hold len * 2 + 1 bytes, and that count is returned. Example: {0x3F, 0xA0}
 	/// becomes "3FA0" and the call returns 5.
 	/// </summary>
 	internal unsafe static int convBinaryToText(byte* str, int len, byte* outstr)
 	{
-		byte b = 0;
-		int num = 0;
-		byte b2 = 0;
-		while (num < len)
+		byte hexDigit = 0;
+		int i = 0;
+		byte value = 0;
+		while (i < len)
 		{
-			b2 = *(byte*)((nint)str + num);
-			b = b2;
-			b = (byte)((uint)b >> 4);
-			if (b > 9)
+			value = *(byte*)((nint)str + i);
+			hexDigit = value;
+			hexDigit = (byte)((uint)hexDigit >> 4);
+			if (hexDigit > 9)
 			{
 				// Adding 55 maps 10..15 onto 'A'..'F', since 'A' is 65.
-				b += 55;
+				hexDigit += 55;
 			}
 			else
 			{
 				// Adding 48 maps 0..9 onto '0'..'9'.
-				b += 48;
+				hexDigit += 48;
 			}
-			*(byte*)((nint)outstr + num * 2) = b;
-			b = b2;
-			b = (byte)(b & 0xF);
-			if (b > 9)
+			*(byte*)((nint)outstr + i * 2) = hexDigit;
+			hexDigit = value;
+			hexDigit = (byte)(hexDigit & 0xF);
+			if (hexDigit > 9)
 			{
-				b += 55;
+				hexDigit += 55;
 			}
 			else
 			{
-				b += 48;
+				hexDigit += 48;
 			}
-			*(byte*)((nint)outstr + (num * 2 + 1)) = b;
-			num++;
+			*(byte*)((nint)outstr + (i * 2 + 1)) = hexDigit;
+			i++;
 		}
-		*(sbyte*)((nint)outstr + num * 2) = 0;
+		*(sbyte*)((nint)outstr + i * 2) = 0;
 		int result = len * 2 + 1;
 		return result;
 	}
