@@ -933,14 +933,14 @@ internal partial class Module1
 	/// </summary>
 	internal unsafe static int StringCbCopy(sbyte* pszDest, uint cbDest, sbyte* pszSrc)
 	{
-		int num = 0;
-		uint num2 = cbDest;
-		num = StringValidateDest(pszDest, num2, null, 2147483647u);
-		if (num >= 0)
+		int hr = 0;
+		uint cchDest = cbDest;
+		hr = StringValidateDest(pszDest, cchDest, null, 2147483647u);
+		if (hr >= 0)
 		{
-			num = StringCopyWorker(pszDest, num2, null, pszSrc, 2147483646u);
+			hr = StringCopyWorker(pszDest, cchDest, null, pszSrc, 2147483646u);
 		}
-		int result = num;
+		int result = hr;
 		return result;
 	}
 
@@ -950,8 +950,8 @@ internal partial class Module1
 	/// </summary>
 	internal unsafe static int StringLengthWorker(sbyte* psz, uint cchMax, uint* pcchLength)
 	{
-		int num = 0;
-		uint num2 = cchMax;
+		int hr = 0;
+		uint cchOriginalMax = cchMax;
 		while (cchMax != 0 && *psz != 0)
 		{
 			psz = (sbyte*)((nint)psz + 1);
@@ -959,21 +959,21 @@ internal partial class Module1
 		}
 		if (cchMax == 0)
 		{
-			num = -2147024809;
+			hr = -2147024809;
 		}
 		int result;
 		if (pcchLength != null)
 		{
-			if (num >= 0)
+			if (hr >= 0)
 			{
-				*(int*)pcchLength = (int)(num2 - cchMax);
+				*(int*)pcchLength = (int)(cchOriginalMax - cchMax);
 			}
 			else
 			{
 				*(int*)pcchLength = 0;
 			}
 		}
-		result = num;
+		result = hr;
 		return result;
 	}
 
@@ -983,23 +983,23 @@ internal partial class Module1
 	/// </summary>
 	internal unsafe static int StringValidateDest(sbyte* pszDest, uint cchDest, uint* pcchDestLength, uint cchMax)
 	{
-		int num = 0;
+		int hr = 0;
 		if (cchDest == 0 || cchDest > cchMax)
 		{
-			num = -2147024809;
+			hr = -2147024809;
 		}
 		if (pcchDestLength != null)
 		{
-			if (num >= 0)
+			if (hr >= 0)
 			{
-				num = StringLengthWorker(pszDest, cchDest, pcchDestLength);
+				hr = StringLengthWorker(pszDest, cchDest, pcchDestLength);
 			}
 			else
 			{
 				*(int*)pcchDestLength = 0;
 			}
 		}
-		int result = num;
+		int result = hr;
 		return result;
 	}
 
@@ -1011,8 +1011,8 @@ internal partial class Module1
 	/// </summary>
 	internal unsafe static int StringCopyWorker(sbyte* pszDest, uint cchDest, uint* pcchNewDestLength, sbyte* pszSrc, uint cchToCopy)
 	{
-		int num = 0;
-		uint num2 = 0u;
+		int hr = 0;
+		uint cchNewDestLength = 0u;
 		while (cchDest != 0 && cchToCopy != 0 && *pszSrc != 0)
 		{
 			*pszDest = *pszSrc;
@@ -1020,20 +1020,20 @@ internal partial class Module1
 			pszSrc = (sbyte*)((nint)pszSrc + 1);
 			cchDest--;
 			cchToCopy--;
-			num2++;
+			cchNewDestLength++;
 		}
 		if (cchDest == 0)
 		{
 			pszDest = (sbyte*)((nint)pszDest - 1);
-			num2--;
-			num = -2147024774;
+			cchNewDestLength--;
+			hr = -2147024774;
 		}
 		*pszDest = 0;
 		if (pcchNewDestLength != null)
 		{
-			*(int*)pcchNewDestLength = (int)num2;
+			*(int*)pcchNewDestLength = (int)cchNewDestLength;
 		}
-		int result = num;
+		int result = hr;
 		return result;
 	}
 
