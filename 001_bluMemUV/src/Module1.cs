@@ -846,8 +846,7 @@ internal partial class Module1
 
 	internal unsafe static int VariantCopyInto(Variant* h, NativeVariant* pSrc)
 	{
-		int result = VariantCopy((NativeVariant*)(void*)h, pSrc);
-		return result;
+		return VariantCopy((NativeVariant*)(void*)h, pSrc);
 	}
 
 	internal unsafe static void CopyVariantOrThrow(Variant* h, NativeVariant* pSrc)
@@ -940,8 +939,7 @@ internal partial class Module1
 		{
 			hr = StringCopyWorker(pszDest, cchDest, null, pszSrc, 2147483646u);
 		}
-		int result = hr;
-		return result;
+		return hr;
 	}
 
 	/// <summary>
@@ -999,8 +997,7 @@ internal partial class Module1
 				*(int*)pcchDestLength = 0;
 			}
 		}
-		int result = hr;
-		return result;
+		return hr;
 	}
 
 	/// <summary>
@@ -1033,34 +1030,29 @@ internal partial class Module1
 		{
 			*(int*)pcchNewDestLength = (int)cchNewDestLength;
 		}
-		int result = hr;
-		return result;
+		return hr;
 	}
 
 	internal unsafe static ushort GetFileVersionMajor(FileVersion* h)
 	{
 		// The major version is the high 16 bits of the most-significant word, and the minor
 		// version is the low 16 bits. Example: 0x00020005 gives 2.5.
-		ushort result = (ushort)((uint)(ushort)(*((int*)h + 3) >> 16) & 0xFFFFu);
-		return result;
+		return (ushort)((uint)(ushort)(*((int*)h + 3) >> 16) & 0xFFFFu);
 	}
 
 	internal unsafe static ushort GetFileVersionMinor(FileVersion* h)
 	{
-		ushort result = (ushort)((uint)(ushort)((uint)(ushort)(*((int*)h + 3))) & 0xFFFFu);
-		return result;
+		return (ushort)((uint)(ushort)((uint)(ushort)(*((int*)h + 3))) & 0xFFFFu);
 	}
 
 	internal unsafe static ushort GetFileVersionBuild(FileVersion* h)
 	{
-		ushort result = (ushort)((uint)(ushort)(*((int*)h + 4) >> 16) & 0xFFFFu);
-		return result;
+		return (ushort)((uint)(ushort)(*((int*)h + 4) >> 16) & 0xFFFFu);
 	}
 
 	internal unsafe static ushort GetFileVersionRevision(FileVersion* h)
 	{
-		ushort result = (ushort)((uint)(ushort)((uint)(ushort)(*((int*)h + 4))) & 0xFFFFu);
-		return result;
+		return (ushort)((uint)(ushort)((uint)(ushort)(*((int*)h + 4))) & 0xFFFFu);
 	}
 
 	/// <summary>
@@ -1091,8 +1083,7 @@ internal partial class Module1
 			i++;
 		}
 		*fHexText = hexText.ToUpper(CultureInfo.CurrentCulture);
-		int result = 0;
-		return result;
+		return 0;
 	}
 
 	/// <summary>
@@ -1124,8 +1115,7 @@ internal partial class Module1
 		// StringCbCopy stops at the first zero byte, so decoded data holding a 0x00 is cut short
 		// at that point in the copy.
 		StringCbCopy(*fOutput, (uint)outputSize, binary);
-		int result = 0;
-		return result;
+		return 0;
 	}
 
 	/// <summary>
@@ -1144,8 +1134,7 @@ internal partial class Module1
 			filled = string.Concat(filled, fFillChar);
 			i++;
 		}
-		string result = filled;
-		return result;
+		return filled;
 	}
 
 	/// <summary>
@@ -1188,8 +1177,7 @@ internal partial class Module1
 			i++;
 		}
 		*(sbyte*)((nint)outstr + i * 2) = 0;
-		int result = len * 2 + 1;
-		return result;
+		return len * 2 + 1;
 	}
 
 	internal unsafe static ComPointerCore* AssignInterface(ComPointerCore* h, ComInterface* lp)
@@ -1200,8 +1188,7 @@ internal partial class Module1
 
 	internal unsafe static uint FormatMessage(uint dwFlags, void* lpSource, uint dwMessageId, uint dwLanguageId, sbyte* lpBuffer, uint nSize, sbyte** Arguments)
 	{
-		uint result = FormatMessageA(dwFlags, lpSource, dwMessageId, dwLanguageId, lpBuffer, nSize, Arguments);
-		return result;
+		return FormatMessageA(dwFlags, lpSource, dwMessageId, dwLanguageId, lpBuffer, nSize, Arguments);
 	}
 
 	internal unsafe static void* GetStringBuffer(StringData* h)
@@ -1250,32 +1237,27 @@ internal partial class Module1
 
 	internal unsafe static uint GetTranslationIndex(FileVersion* h)
 	{
-		uint result = *((uint*)h + 16);
-		return result;
+		return *((uint*)h + 16);
 	}
 
 	internal unsafe static ushort GetLanguageId(FileVersion* h, uint s)
 	{
-		ushort result = (ushort)((uint)(ushort)GetTranslation(h, s) & 0xFFFFu);
-		return result;
+		return (ushort)((uint)(ushort)GetTranslation(h, s) & 0xFFFFu);
 	}
 
 	internal unsafe static ushort GetCodePage(FileVersion* h, uint s)
 	{
-		ushort result = (ushort)((uint)(ushort)(GetTranslation(h, s) >> 16) & 0xFFFFu);
-		return result;
+		return (ushort)((uint)(ushort)(GetTranslation(h, s) >> 16) & 0xFFFFu);
 	}
 
 	internal unsafe static ushort GetCurrentLanguageId(FileVersion* h)
 	{
-		ushort result = GetLanguageId(h, GetTranslationIndex(h));
-		return result;
+		return GetLanguageId(h, GetTranslationIndex(h));
 	}
 
 	internal unsafe static ushort GetCurrentCodePage(FileVersion* h)
 	{
-		ushort result = GetCodePage(h, GetTranslationIndex(h));
-		return result;
+		return GetCodePage(h, GetTranslationIndex(h));
 	}
 
 	/// <summary>
