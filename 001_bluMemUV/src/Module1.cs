@@ -711,7 +711,7 @@ internal partial class Module1
 			// The 128 bytes hold 32 four-byte entries, which matches the list size of 32. The
 			// begin and end pointers start out equal, meaning the list is empty.
 			IntPtr intPtr = Marshal.AllocHGlobal(128);
-			__onexitbegin_m = (delegate*<void>*)_encode_pointer((void*)(void*)intPtr);
+			__onexitbegin_m = (delegate*<void>*)_encode_pointer((void*)intPtr);
 			__onexitend_m = __onexitbegin_m;
 			__exit_list_size_m = 32u;
 			result = 1;
@@ -726,7 +726,7 @@ internal partial class Module1
 		if (InitializeLock() == flag)
 		{
 			IntPtr intPtr = Marshal.AllocHGlobal(128);
-			__onexitbegin_app_domain = (delegate*<void>*)_encode_pointer((void*)(void*)intPtr);
+			__onexitbegin_app_domain = (delegate*<void>*)_encode_pointer((void*)intPtr);
 			__onexitend_app_domain = __onexitbegin_app_domain;
 			__exit_list_size_app_domain = 32u;
 		}
