@@ -467,9 +467,9 @@ internal partial class Module1
 		{
 			// The decrement is read before the app-domain exit callbacks run, so that exactly one
 			// domain sees the count hit zero.
-			bool flag = Interlocked.Decrement(ref domainCount) == 0;
+			bool lastDomain = Interlocked.Decrement(ref domainCount) == 0;
 			_app_exit_callback();
-			if (flag)
+			if (lastDomain)
 			{
 				UninitializeDefaultDomain();
 			}
@@ -482,9 +482,9 @@ internal partial class Module1
 	{
 		try
 		{
-			bool flag = Interlocked.Decrement(ref domainCount) == 0;
+			bool lastDomain = Interlocked.Decrement(ref domainCount) == 0;
 			UninitializeAppDomain();
-			if (flag)
+			if (lastDomain)
 			{
 				UninitializeDefaultDomain();
 			}
@@ -505,7 +505,7 @@ internal partial class Module1
 	{
 		// The flag records whether domainCount was incremented, so Cleanup only undoes an
 		// increment that actually happened.
-		bool flag = false;
+		bool domainCounted = false;
 		RuntimeHelpers.PrepareConstrainedRegions();
 		try
 		{
@@ -519,13 +519,13 @@ internal partial class Module1
 			finally
 			{
 				Interlocked.Increment(ref domainCount);
-				flag = true;
+				domainCounted = true;
 			}
 			InitializeCore(h);
 		}
 		catch (System.Exception ex)
 		{
-			if (flag)
+			if (domainCounted)
 			{
 				Cleanup(h, ex);
 			}
@@ -535,7 +535,7 @@ internal partial class Module1
 		}
 		catch
 		{
-			if (flag)
+			if (domainCounted)
 			{
 				Cleanup(h, null);
 			}
@@ -819,16 +819,16 @@ internal partial class Module1
 	[return: MarshalAs(UnmanagedType.U1)]
 	internal unsafe static bool IsNullBstr(BstrData* h)
 	{
-		int num;
+		int isNull;
 		if (*(int*)h == 0)
 		{
-			num = 1;
+			isNull = 1;
 		}
 		else
 		{
-			num = 0;
+			isNull = 0;
 		}
-		int num2 = num;
+		int num2 = isNull;
 		return num2 != 0;
 	}
 
