@@ -828,8 +828,7 @@ internal partial class Module1
 		{
 			isNull = 0;
 		}
-		int num2 = isNull;
-		return num2 != 0;
+		return isNull != 0;
 	}
 
 	/// <summary>
