@@ -710,8 +710,8 @@ internal partial class Module1
 		{
 			// The 128 bytes hold 32 four-byte entries, which matches the list size of 32. The
 			// begin and end pointers start out equal, meaning the list is empty.
-			IntPtr intPtr = Marshal.AllocHGlobal(128);
-			__onexitbegin_m = (delegate*<void>*)_encode_pointer((void*)intPtr);
+			IntPtr exitList = Marshal.AllocHGlobal(128);
+			__onexitbegin_m = (delegate*<void>*)_encode_pointer((void*)exitList);
 			__onexitend_m = __onexitbegin_m;
 			__exit_list_size_m = 32u;
 			result = 1;
@@ -725,8 +725,8 @@ internal partial class Module1
 		bool flag = true;
 		if (InitializeLock() == flag)
 		{
-			IntPtr intPtr = Marshal.AllocHGlobal(128);
-			__onexitbegin_app_domain = (delegate*<void>*)_encode_pointer((void*)intPtr);
+			IntPtr exitList = Marshal.AllocHGlobal(128);
+			__onexitbegin_app_domain = (delegate*<void>*)_encode_pointer((void*)exitList);
 			__onexitend_app_domain = __onexitbegin_app_domain;
 			__exit_list_size_app_domain = 32u;
 		}
@@ -850,14 +850,14 @@ internal partial class Module1
 
 	internal unsafe static void CopyVariantOrThrow(Variant* h, NativeVariant* pSrc)
 	{
-		int num = VariantCopyInto(h, pSrc);
+		int hr = VariantCopyInto(h, pSrc);
 		// On failure the target is left marked as an error variant (type 10) holding the HRESULT,
 		// and then the error is thrown.
-		if (num < 0)
+		if (hr < 0)
 		{
 			*(short*)h = 10;
-			*((int*)h + 2) = num;
-			ThrowComError(num);
+			*((int*)h + 2) = hr;
+			ThrowComError(hr);
 		}
 	}
 
@@ -881,9 +881,9 @@ internal partial class Module1
 	internal unsafe static void* DetachPointer(OwnedPointer* h)
 	{
 		void* result;
-		void* ptr = (void*)*(int*)h;
+		void* pointer = (void*)*(int*)h;
 		*(int*)h = 0;
-		result = ptr;
+		result = pointer;
 		return result;
 	}
 
@@ -900,19 +900,19 @@ internal partial class Module1
 	internal unsafe static ArrayHolder* MoveArrayHolder(ArrayHolder* h, ArrayHolder* s)
 	{
 		*(int*)h = 0;
-		int num = *((int*)s + 1);
+		int secondField = *((int*)s + 1);
 		AttachArray(h, DetachArray(s));
-		*((int*)h + 1) = num;
+		*((int*)h + 1) = secondField;
 		return h;
 	}
 
 	internal unsafe static ArrayItem* DetachArray(ArrayHolder* h)
 	{
 		ArrayItem* result;
-		ArrayItem* ptr = (ArrayItem*)*(int*)h;
+		ArrayItem* array = (ArrayItem*)*(int*)h;
 		*(int*)h = 0;
 		*((int*)h + 1) = 0;
-		result = ptr;
+		result = array;
 		return result;
 	}
 
@@ -1313,21 +1313,21 @@ internal partial class Module1
 		{
 			// If the pair is not found, the index stays as it was. The result is then 1 only when
 			// the old index happens to equal -1, which it cannot.
-			int num = FindTranslation(h, s, t);
-			if (num != -1)
+			int index = FindTranslation(h, s, t);
+			if (index != -1)
 			{
-				*((int*)h + 16) = num;
+				*((int*)h + 16) = index;
 			}
-			int num2;
-			if (*((int*)h + 16) == num)
+			int selected;
+			if (*((int*)h + 16) == index)
 			{
-				num2 = 1;
+				selected = 1;
 			}
 			else
 			{
-				num2 = 0;
+				selected = 0;
 			}
-			result = num2;
+			result = selected;
 		}
 		return result;
 	}
@@ -1350,16 +1350,16 @@ internal partial class Module1
 			{
 				*((int*)h + 16) = (int)s;
 			}
-			int num;
+			int selected;
 			if (*((uint*)h + 16) == s)
 			{
-				num = 1;
+				selected = 1;
 			}
 			else
 			{
-				num = 0;
+				selected = 0;
 			}
-			result = num;
+			result = selected;
 		}
 		return result;
 	}
