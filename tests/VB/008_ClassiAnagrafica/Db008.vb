@@ -17,7 +17,7 @@ Public Module Db008
         Cliente(oConn, 9801, "T008 ROSSI SRL", "01234567890")
         Cliente(oConn, 9802, "T008 BIANCHI SPA", "09876543210")
         ' The registry caches are shared: they are loaded again with these rows, the list here as the
-        ' till's start loads it (the stand-in connection takes one command at a time, see the report).
+        ' till's start loads it (the stand-in connection takes one command at a time).
         ClassiAnagrafica.clsAnagraficaList.CollectionAnagrafica = Nothing
         ClassiAnagrafica.clsAnagraficaList.InitList(oConn)
         ClassiAnagrafica.clsAnagraficaRecordSet.Reset()
