@@ -44,32 +44,32 @@ Public Class clsRoundeRect
             g.DrawArc(p, x, h - r * 2, r * 2, r * 2, 90, 90)
             g.DrawArc(p, w - r * 2, h - r * 2, r * 2, r * 2, 0, 90)
         Else
-            Dim b1 As Brush
+            Dim oFillBrush As Brush
             If b Is Nothing Then
-                b1 = New SolidBrush(c)
+                oFillBrush = New SolidBrush(c)
             Else
-                b1 = b
+                oFillBrush = b
             End If
             ' Two overlapping rectangles, one narrowed by the radius and one shortened by it,
             ' cover everything except the corners, which FillPie completes. With x 3, w 20 and r
             ' 2, the first starts at 4 and is 15 wide.
-            g.FillRectangle(b1, x + r - 1, y, w - x - r * 2 + 2, h - y)
-            g.FillRectangle(b1, x, y + r - 1, w - x, h - y - r * 2 + 2)
+            g.FillRectangle(oFillBrush, x + r - 1, y, w - x - r * 2 + 2, h - y)
+            g.FillRectangle(oFillBrush, x, y + r - 1, w - x, h - y - r * 2 + 2)
             g.DrawLine(p, x + r, y, w - r, y)
             g.DrawLine(p, x + r, h, w - r, h)
             g.DrawLine(p, x, y + r, x, h - r)
             g.DrawLine(p, w, y + r, w, h - r)
 
-            g.FillPie(b1, x, y, r * 2, r * 2, 180, 90)
+            g.FillPie(oFillBrush, x, y, r * 2, r * 2, 180, 90)
             g.DrawArc(p, x, y, r * 2, r * 2, 180, 90)
-            g.FillPie(b1, w - r * 2, y, r * 2, r * 2, 0, -90)
+            g.FillPie(oFillBrush, w - r * 2, y, r * 2, r * 2, 0, -90)
             g.DrawArc(p, w - r * 2, y, r * 2, r * 2, 0, -90)
-            g.FillPie(b1, x, h - r * 2, r * 2, r * 2, 90, 90)
+            g.FillPie(oFillBrush, x, h - r * 2, r * 2, r * 2, 90, 90)
             g.DrawArc(p, x, h - r * 2, r * 2, r * 2, 90, 90)
-            g.FillPie(b1, w - r * 2, h - r * 2, r * 2, r * 2, 0, 90)
+            g.FillPie(oFillBrush, w - r * 2, h - r * 2, r * 2, r * 2, 0, 90)
             g.DrawArc(p, w - r * 2, h - r * 2, r * 2, r * 2, 0, 90)
             If b Is Nothing Then
-                b1.Dispose()
+                oFillBrush.Dispose()
             End If
         End If
         p.Dispose()
