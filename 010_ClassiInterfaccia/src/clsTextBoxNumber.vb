@@ -121,8 +121,8 @@ Public Class clsTextBoxNumber
         If lSelectionFull Then
             lSelectionFull = False
             e.Handled = False
-            Dim b As Boolean = Me.Text.Contains(",")
-            Dim b1 As Boolean = True
+            Dim lHasComma As Boolean = Me.Text.Contains(",")
+            Dim lNumPadDigit As Boolean = True
 
 
             Select Case e.KeyValue
@@ -147,12 +147,12 @@ Public Class clsTextBoxNumber
                 Case System.Windows.Forms.Keys.NumPad9
                     Me.Number = 9
                 Case Else
-                    b1 = False
+                    lNumPadDigit = False
 
             End Select
-            If b1 Then
+            If lNumPadDigit Then
                 e.SuppressKeyPress = True
-                If b Then
+                If lHasComma Then
                     Me.SelectionStart = Me.Text.LastIndexOf(",")
                 Else
                     Me.SelectionStart = Me.Text.Length
