@@ -618,10 +618,10 @@ Public Class frmGridEditDataTable
         Try
             Dim c As Integer = e.ColumnIndex
             Dim r As Integer = e.RowIndex
-            Dim int2 As Rectangle = Me.dgvHeaders.GetCellDisplayRectangle(c, r, False)
-            Dim myPoint2 As Point = Me.dgvHeaders.PointToScreen(int2.Location)
-            oLastPointContextMenuColonne = myPoint2
-            ContextMenuColonne.Show(myPoint2)
+            Dim rCell As Rectangle = Me.dgvHeaders.GetCellDisplayRectangle(c, r, False)
+            Dim oMenuPoint As Point = Me.dgvHeaders.PointToScreen(rCell.Location)
+            oLastPointContextMenuColonne = oMenuPoint
+            ContextMenuColonne.Show(oMenuPoint)
             ContextMenuColonne.BringToFront()
         Catch ex As Exception
         End Try
