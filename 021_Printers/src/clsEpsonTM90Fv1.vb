@@ -2124,9 +2124,9 @@ Partial Public Class clsEpsonTM90Fv1
                     ' The kept line starts with a date laid out as DD?MM?YY, with any separator at
                     ' indexes 2 and 5. The two-digit year is offset by 2000. The receipt number is
                     ' the text after the last "SF.", so "...SF.17" gives 17.
-                    Dim dStart2 As Short = Short.Parse(DGFE.Substring(0, 2))
-                    Dim dStop2 As Short = Short.Parse(DGFE.Substring(3, 2))
-                    Dim dStartY2 As Short = 2000 + Short.Parse(DGFE.Substring(6, 2))
+                    Dim gg As Short = Short.Parse(DGFE.Substring(0, 2))
+                    Dim mm As Short = Short.Parse(DGFE.Substring(3, 2))
+                    Dim aa As Short = 2000 + Short.Parse(DGFE.Substring(6, 2))
                     Dim SF As Short = Short.Parse(DGFE.Substring(DGFE.LastIndexOf("SF.")).Replace("SF.", ""))
 
                     Dim retryToDo As Integer = MAX_NUM_RETRY
@@ -2135,7 +2135,7 @@ Partial Public Class clsEpsonTM90Fv1
                     Do
                         retCodeFromFunction = WaitForOcx()
                         If retCodeFromFunction = enumEPS_OP_RETVALUE.EpsOP_SUCCESS Then
-                            retCodeFromFunction = EpsonPrinter.opZDGFENumPro(1, dStart2, dStop2, dStartY2, SF, SF)
+                            retCodeFromFunction = EpsonPrinter.opZDGFENumPro(1, gg, mm, aa, SF, SF)
                         End If
                         retManagetment = retCodeManagement(retCodeFromFunction, retryToDo)
                         Select Case retManagetment
