@@ -2213,14 +2213,14 @@ Partial Public Class clsEpsonTM90F
                     Dim gg As Short = Short.Parse(fDGFE.Substring(0, 2))
                     Dim mm As Short = Short.Parse(fDGFE.Substring(3, 2))
                     Dim aa As Short = 2000 + Short.Parse(fDGFE.Substring(6, 2))
-                    Dim nSF_Countdown As Short = Short.Parse(fDGFE.Substring(fDGFE.LastIndexOf("SF.")).Replace("SF.", ""))
+                    Dim nSF As Short = Short.Parse(fDGFE.Substring(fDGFE.LastIndexOf("SF.")).Replace("SF.", ""))
                     Dim Retry As Integer = MAX_NUM_RETRY
                     Dim vRetOcx As MelreRa.enumEPS_OP_RETVALUE
                     Dim errCode As Integer
                     Do
                         vRetOcx = WaitForOcx()
                         If vRetOcx = MelreRa.enumEPS_OP_RETVALUE.EPS_OK Then
-                            vRetOcx = EpsonPrinter.opZDGFENumPro(1, gg, mm, aa, nSF_Countdown, nSF_Countdown)  'operazione da fare
+                            vRetOcx = EpsonPrinter.opZDGFENumPro(1, gg, mm, aa, nSF, nSF)  'operazione da fare
                         End If
                         errCode = retCodeManagement(vRetOcx, Retry)
                         Select Case errCode
