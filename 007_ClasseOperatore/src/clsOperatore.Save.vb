@@ -650,7 +650,7 @@ Partial Public Class clsOperatore
   End Function
 
   Private Function SqlStringValue(ByVal cValue As String) As String
-    Dim cRet As String = CStr(ReturnNULLifEmpty(cValue))
+    Dim cRet As String = ReturnNULLifEmpty(cValue)
     If cRet Is Nothing Then
       Return cRet
     End If
