@@ -611,8 +611,8 @@ Public Class frmAnagrafica
             Dim FiltroStato As String = ""
             If TagButton.Contains("#") Then
                 ' Only the first two '#' parts are used: the group name, then the value.
-                TipoValoreFiltro = CType(TagButton.Split("#"c)(0), String)
-                FiltroStato = CType(TagButton.Split("#"c)(1), String)
+                TipoValoreFiltro = TagButton.Split("#"c)(0)
+                FiltroStato = TagButton.Split("#"c)(1)
                 Select Case TipoValoreFiltro
                     Case "TIPO_ANAGRAFICA"
                         ' Not flips every bit of ModifierKeys, so the And with Keys.Control is
