@@ -1162,7 +1162,7 @@ Partial Public Class clsEpsonTM90Fv1
     ''' </summary>
     Private Function ValidCharsDescr(ByVal Text As String) As String
         Dim cRis As String = "", nAsc As Integer
-        For Each vChar As Char In CStr(Text).ToCharArray
+        For Each vChar As Char In Text.ToCharArray
             nAsc = Asc(vChar)
             Select Case True
                 Case nAsc <= 125 OrElse nAsc = 127
@@ -2342,7 +2342,7 @@ Partial Public Class clsEpsonTM90Fv1
     ''' </summary>
     Private Function GetValidDescription(ByVal Text As String) As String
         Dim cRis As String = ""
-        For Each vChar As Char In CStr(Text).ToCharArray
+        For Each vChar As Char In Text.ToCharArray
             If Asc(vChar) <= 125 OrElse Asc(vChar) = 127 Then
                 cRis = cRis & vChar
             End If
