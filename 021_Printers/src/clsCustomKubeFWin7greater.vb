@@ -504,8 +504,7 @@ Public Class clsCustomKubeFWin7greater
     End Property
 
     Public Function ApriScontrino(ByVal IdDoc As Long) As Boolean Implements IPrinterFiscale.ApriScontrino
-        Dim vlRetFunzione As Boolean = True
-        Return vlRetFunzione
+        Return True
     End Function
 
     ''' <summary>
@@ -797,8 +796,7 @@ Public Class clsCustomKubeFWin7greater
     End Function
 
     Public Function AnnullaScontrino(IdDoc As Long) As Boolean Implements IPrinterFiscale.AnnullaScontrino
-        Dim vlRetFunzione As Boolean = True
-        Return vlRetFunzione
+        Return True
 
     End Function
 

@@ -1460,14 +1460,12 @@ Partial Public Class clsEpsonTM90F
 
 
     Public Function TaglioParziale(ByVal IdDoc As Long) As Boolean Implements IPrinterFiscale.TaglioParziale
-        Dim vRet As Boolean = True
-        Return vRet
+        Return True
     End Function
 
 
     Public Function TaglioTotale(ByVal IdDoc As Long) As Boolean Implements IPrinterFiscale.TaglioTotale
-        Dim vRet As Boolean = True
-        Return vRet
+        Return True
     End Function
 
     Public Function ApriCassetto(ByVal IdDoc As Long) As Boolean Implements IPrinterFiscale.ApriCassetto
@@ -1683,8 +1681,7 @@ Partial Public Class clsEpsonTM90F
     End Function
 
     Public Function AzzeraReparti() As Boolean Implements IPrinterFiscale.AzzeraReparti
-        Dim vRet As Boolean = True
-        Return vRet
+        Return True
     End Function
 
     'OPEN
@@ -1760,8 +1757,7 @@ Partial Public Class clsEpsonTM90F
     End Function
 
     Public Function DocNonFiscaleINTESTAZIONE(ByVal IdDoc As Long) As Boolean Implements IPrinterFiscale.DocNonFiscaleINTESTAZIONE
-        Dim vRet As Boolean = True
-        Return vRet
+        Return True
     End Function
 
     ''' <summary>
@@ -2607,7 +2603,6 @@ Partial Public Class clsEpsonTM90F
     End Function
 
     Public Function RigaImage(ByVal IdDoc As Long, ByVal Image As System.Drawing.Image) As Boolean Implements IPrinterFiscale.RigaImage
-        Dim vRet As Boolean = True
-        Return vRet
+        Return True
     End Function
 End Class
