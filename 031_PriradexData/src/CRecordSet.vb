@@ -15,8 +15,7 @@ Public Class CRecordSet
         Get
             ' Tables(0) throws when the set holds no table, so RecordCount, EOF, BOF and
             ' HasRows all depend on a loaded first table.
-            Dim nCount As Decimal = Math.Round(CDec(Tables(0).Rows.Count), 0)
-            Return nCount
+            Return Math.Round(CDec(Tables(0).Rows.Count), 0)
         End Get
 
     End Property

@@ -24,8 +24,7 @@ Namespace oracle
             Get
                 ' Rows.Count is a whole number, so rounding leaves it unchanged. The Decimal type
                 ' matches the IRecordSet contract.
-                Dim nCount As Decimal = Math.Round(CDec(Rows.Count), 0)
-                Return nCount
+                Return Math.Round(CDec(Rows.Count), 0)
             End Get
 
         End Property
