@@ -510,8 +510,7 @@ Public Class clsEmettitoreScontrinoFiscale
     ''' </summary>
     Public Function PrintOnDisplay() As Boolean Implements IEmettitoreScontrinoFiscale.PrintOnDisplay
 
-        Dim bRet As Boolean = True
-        Return bRet
+        Return True
 
     End Function
     ''' <summary>
