@@ -754,15 +754,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR 
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -790,15 +790,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -827,15 +827,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -863,11 +863,11 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         Exit Do
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         Exit Do
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
@@ -917,15 +917,15 @@ Partial Public Class clsEpsonTM90F
                     End If
                     errCode = retCodeManagement(vRetOcx, Retry)
                     Select Case errCode
-                        Case 1 'OP_RETRY
+                        Case OP_RETRY
                             vEsito = False
                             If Retry > 0 Then
                                 Retry = Retry - 1
                             End If
-                        Case 2 'OP_NO_RETRY
+                        Case OP_NO_RETRY
                             vEsito = False
                             Exit Do
-                        Case 0 'NO_ERROR
+                        Case NO_ERROR
                             vEsito = True
                             Exit Do
                         Case Else
@@ -975,15 +975,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1045,15 +1045,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1083,15 +1083,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1123,15 +1123,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1163,15 +1163,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1267,15 +1267,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1383,15 +1383,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1424,15 +1424,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1481,15 +1481,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1519,15 +1519,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1569,15 +1569,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRetOK = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRetOK = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRetOK = True
                         Exit Do
                     Case Else
@@ -1620,15 +1620,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1658,15 +1658,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1700,15 +1700,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1737,15 +1737,15 @@ Partial Public Class clsEpsonTM90F
             End If
             errCode = retCodeManagement(vRetOcx, Retry)
             Select Case errCode
-                Case 1 'OP_RETRY
+                Case OP_RETRY
                     vRet = False
                     If Retry > 0 Then
                         Retry = Retry - 1
                     End If
-                Case 2 'OP_NO_RETRY
+                Case OP_NO_RETRY
                     vRet = False
                     Exit Do
-                Case 0 'NO_ERROR
+                Case NO_ERROR
                     vRet = True
                     Exit Do
                 Case Else
@@ -1779,15 +1779,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1830,15 +1830,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1870,15 +1870,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1922,15 +1922,15 @@ Partial Public Class clsEpsonTM90F
                         ' line is requested with False.
                         PrimoGiro = False
                         Select Case retCodeManagement(vRetOcx, nNumeroScontrino)
-                            Case 1 'OP_RETRY
+                            Case OP_RETRY
                                 vRetOk = False
                                 If nNumeroScontrino > 0 Then
                                     nNumeroScontrino -= 1
                                 End If
-                            Case 2 'OP_NO_RETRY
+                            Case OP_NO_RETRY
                                 vRetOk = False
                                 Exit Do
-                            Case 0 'NO_ERROR
+                            Case NO_ERROR
                                 vRetOk = True
                                 Exit Do
                             Case Else
@@ -1975,15 +1975,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -2035,15 +2035,15 @@ Partial Public Class clsEpsonTM90F
                     PrimoGiro = False
                     errCode = retCodeManagement(vRetOcx, Retry)
                     Select Case errCode
-                        Case 1 'OP_RETRY
+                        Case OP_RETRY
                             vRet = False
                             If Retry > 0 Then
                                 Retry = Retry - 1
                             End If
-                        Case 2 'OP_NO_RETRY
+                        Case OP_NO_RETRY
                             vRet = False
                             Exit Do
-                        Case 0 'NO_ERROR
+                        Case NO_ERROR
                             vRet = True
                             Exit Do
                         Case Else
@@ -2106,15 +2106,15 @@ Partial Public Class clsEpsonTM90F
                     bFlag = False
                     errCode = retCodeManagement(vRetOcx, Retry)
                     Select Case errCode
-                        Case 1 'OP_RETRY
+                        Case OP_RETRY
                             vRetOk = False
                             If Retry > 0 Then
                                 Retry = Retry - 1
                             End If
-                        Case 2 'OP_NO_RETRY
+                        Case OP_NO_RETRY
                             vRetOk = False
                             Exit Do
-                        Case 0 'NO_ERROR
+                        Case NO_ERROR
                             vRetOk = True
                             Exit Do
                         Case Else
@@ -2220,15 +2220,15 @@ Partial Public Class clsEpsonTM90F
                         End If
                         errCode = retCodeManagement(vRetOcx, Retry)
                         Select Case errCode
-                            Case 1 'OP_RETRY
+                            Case OP_RETRY
                                 vRet = False
                                 If Retry > 0 Then
                                     Retry = Retry - 1
                                 End If
-                            Case 2 'OP_NO_RETRY
+                            Case OP_NO_RETRY
                                 vRet = False
                                 Exit Do
-                            Case 0 'NO_ERROR
+                            Case NO_ERROR
                                 vRet = True
                                 Exit Do
                             Case Else
@@ -2266,15 +2266,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -2304,15 +2304,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -2357,15 +2357,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -2400,15 +2400,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -2501,15 +2501,15 @@ Partial Public Class clsEpsonTM90F
                     vRetOcx = EpsonPrinter.opReadReparto(Short.Parse(cReparto))
                 End If
                 Select Case retCodeManagement(vRetOcx, nReparti)
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vretOK = False
                         If nReparti > 0 Then
                             nReparti -= 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vretOK = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vretOK = True
                         DescrizioneReparto = EpsonPrinter.LastDescReparto
                         NTassaRep = EpsonPrinter.LastNTassaRep
@@ -2536,15 +2536,15 @@ Partial Public Class clsEpsonTM90F
                         vRetOcx = EpsonPrinter.opReadTassa(NTassaRep)
                     End If
                     Select Case retCodeManagement(vRetOcx, nReparti)
-                        Case 1 'OP_RETRY
+                        Case OP_RETRY
                             vretOK = False
                             If nReparti > 0 Then
                                 nReparti -= 1
                             End If
-                        Case 2 'OP_NO_RETRY
+                        Case OP_NO_RETRY
                             vretOK = False
                             Exit Do
-                        Case 0 'NO_ERROR
+                        Case NO_ERROR
                             vretOK = True
                             Aliquota = EpsonPrinter.LastAliquota
                             Exit Do
@@ -2580,15 +2580,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
