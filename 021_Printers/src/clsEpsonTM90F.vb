@@ -1187,10 +1187,8 @@ Partial Public Class clsEpsonTM90F
 
     'OK. Il check in stato prestampa è accettato.
     Private Function finalCheck(ByVal IdDoc As Long) As Boolean
-        Dim vRet As Boolean
         ' Runs the status check without automatic reset.
-        vRet = printerStatusCheck(IdDoc, False)
-        Return vRet
+        Return printerStatusCheck(IdDoc, False)
     End Function
 
     ''' <summary>
