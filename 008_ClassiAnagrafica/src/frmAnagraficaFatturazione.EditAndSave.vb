@@ -585,20 +585,20 @@ Partial Public Class frmAnagraficaFatturazione
     End Sub
 
     Private Sub txtRagSoc_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtRagSoc.KeyDown
-        ' KeyValue 13 is Enter. It moves to the next tab stop and wraps after the last control.
-        If e.KeyValue = 13 Then
+        ' Enter moves to the next tab stop and wraps after the last control.
+        If e.KeyValue = Keys.Enter Then
             Me.SelectNextControl(txtRagSoc, True, True, True, True)
         End If
     End Sub
 
     Private Sub txtPIazienda_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtPIazienda.KeyDown
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Me.SelectNextControl(txtPIazienda, True, True, True, True)
         End If
     End Sub
 
     Private Sub txtCFazienda_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtCFazienda.KeyDown
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Me.SelectNextControl(txtCFazienda, True, True, True, True)
         End If
     End Sub
@@ -613,7 +613,7 @@ Partial Public Class frmAnagraficaFatturazione
     End Sub
 
     Private Sub txtCognome_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtCognome.KeyDown
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Me.SelectNextControl(txtCognome, True, True, True, True)
         End If
     End Sub
@@ -623,7 +623,7 @@ Partial Public Class frmAnagraficaFatturazione
     End Sub
 
     Private Sub txtNome_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtNome.KeyDown
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Me.SelectNextControl(txtNome, True, True, True, True)
         End If
     End Sub

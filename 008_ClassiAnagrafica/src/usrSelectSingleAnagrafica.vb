@@ -386,7 +386,7 @@ Public Class usrSelectSingleAnagrafica
 
     Private Sub txtRagSoc_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtRagSoc.KeyDown
         ' Navighiamo all'interno della griglia
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             ' ENTER
             Me.SelectNextControl(txtRagSoc, True, True, True, True)
         Else
@@ -1479,7 +1479,7 @@ Public Class usrSelectSingleAnagrafica
     End Sub
 
     Private Sub txtPIazienda_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtPIazienda.KeyDown
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Me.SelectNextControl(txtPIazienda, True, True, True, True)
         End If
     End Sub
