@@ -90,11 +90,11 @@ Public Class clsTaxFreeGlobalBlue
 				' Only keys "01".."99" exist, so a code such as "1" or "100" is ignored without
 				' error and its amount is lost from the totals.
 				If Reparti.ContainsKey(Reparto) Then
-					Dim oXX As IDictionaryEnumerator = oReparti.GetEnumerator
-					While oXX.MoveNext
-						Dim oKvpXX As DictionaryEntry = oXX.Current
-						If oKvpXX.Key = Reparto Then
-							Dim nOldValue As Decimal = Decimal.Parse(oKvpXX.Value.ToString)
+					Dim oEnumReparti As IDictionaryEnumerator = oReparti.GetEnumerator
+					While oEnumReparti.MoveNext
+						Dim oKvpReparto As DictionaryEntry = oEnumReparti.Current
+						If oKvpReparto.Key = Reparto Then
+							Dim nOldValue As Decimal = Decimal.Parse(oKvpReparto.Value.ToString)
 							nOldValue = Decimal.Add(nOldValue, Value)
 							' Entry is removed and re-added, and Exit While follows at once. The
 							' enumerator is never advanced after the list has changed, so MoveNext
@@ -114,12 +114,12 @@ Public Class clsTaxFreeGlobalBlue
 			Dim oRes As New SortedList
 			Try
 
-				Dim oXX As IDictionaryEnumerator = Reparti.GetEnumerator
-				While oXX.MoveNext
-					Dim oKvpXX As DictionaryEntry = oXX.Current
+				Dim oEnumReparti As IDictionaryEnumerator = Reparti.GetEnumerator
+				While oEnumReparti.MoveNext
+					Dim oKvpReparto As DictionaryEntry = oEnumReparti.Current
 					' Each line is 24 + 1 + 15 = 40 characters, e.g. "REPARTO 05" padded to 24,
 					' then the amount right-aligned in 15. Separators follow the current culture.
-					oRes.Add(oRes.Count, ("REPARTO " & oKvpXX.Key).ToString.PadRight(24) & " " & Format(oKvpXX.Value, "#,##0.00").PadLeft(15))
+					oRes.Add(oRes.Count, ("REPARTO " & oKvpReparto.Key).ToString.PadRight(24) & " " & Format(oKvpReparto.Value, "#,##0.00").PadLeft(15))
 				End While
 
 			Catch ex As Exception
@@ -141,10 +141,10 @@ Public Class clsTaxFreeGlobalBlue
 			oRes.Add(oRes.Count, "----------------------------------------")
 
 			'COME PIACE A ME:
-			Dim oKK As IDictionaryEnumerator = clsInfoMiaAzienda.GetData(Connection).GetEnumerator
-			While oKK.MoveNext
-				Dim oKvpKK As DictionaryEntry = oKK.Current
-				oRes.Add(oRes.Count, oKvpKK.Value.ToString)
+			Dim oEnumAzienda As IDictionaryEnumerator = clsInfoMiaAzienda.GetData(Connection).GetEnumerator
+			While oEnumAzienda.MoveNext
+				Dim oKvpAzienda As DictionaryEntry = oEnumAzienda.Current
+				oRes.Add(oRes.Count, oKvpAzienda.Value.ToString)
 			End While
 
 
