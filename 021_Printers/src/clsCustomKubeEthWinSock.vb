@@ -28,12 +28,12 @@ Public Class clsCustomKubeEthWinSock
 
         If isipaddress = False Then
             Try
-                Dim he As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry(Me.IPAddress)
-                Dim ADrr() As System.Net.IPAddress = he.AddressList
+                Dim oHostEntry As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry(Me.IPAddress)
+                Dim aAddresses() As System.Net.IPAddress = oHostEntry.AddressList
 
                 ' Only the first resolved address is used, and only to pick the address family;
                 ' Connect resolves the name again.
-                For Each HostA As System.Net.IPAddress In ADrr
+                For Each HostA As System.Net.IPAddress In aAddresses
                     Dim ipe = New System.Net.IPEndPoint(HostA, Me.Port)
                     Me.Socket = New System.Net.Sockets.Socket(ipe.AddressFamily, SocketType.Stream, ProtocolType.Tcp)
                     Exit For
