@@ -219,7 +219,7 @@ Public Class clsAnimatedGifBoxButton
         MyPushButtonState = Windows.Forms.VisualStyles.PushButtonState.Hot
     End Sub
 
-    Private Sub MyMouseLeave(ByVal sneder As Object, ByVal e As System.EventArgs) Handles MyBase.MouseLeave
+    Private Sub MyMouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.MouseLeave
         MyPushButtonState = Windows.Forms.VisualStyles.PushButtonState.Normal
     End Sub
 

@@ -366,7 +366,7 @@ Imports System.Drawing.Drawing2D
         MyPushButtonState = VisualStyles.PushButtonState.Hot
     End Sub
 
-    Private Sub MyMouseLeave(ByVal sneder As Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
+    Private Sub MyMouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
         MyPushButtonState = VisualStyles.PushButtonState.Normal
     End Sub
     Private Sub MyMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Me.MouseDown
