@@ -178,9 +178,9 @@ Partial Public Class frmAnagraficaFatturazione
             Me.SelectNextControl(Me.txtNazione, True, False, True, True)
         End If
     End Sub
-    Private Sub ImpostaGrigliaNazione(ByVal Visibkle As Boolean)
+    Private Sub ImpostaGrigliaNazione(ByVal Visible As Boolean)
         If Not lAssign AndAlso clsSingletonLocalita.IsInitialized Then
-            If Visibkle Then
+            If Visible Then
                 Me.dgvNazione.Size = Me.dgvLocalita.MaximumSize
                 Me.dgvNazione.Location = New System.Drawing.Point(Me.txtNazione.Right, Me.txtNazione.Top)
                 Me.dgvNazione.Visible = True
