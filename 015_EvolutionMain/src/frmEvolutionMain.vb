@@ -776,7 +776,7 @@ Public Class frmEvolutionMain
                             Dim cSql As String = ""
                             Dim lOk As Boolean = False
                             Dim oFrmDataInventario As New TorviRen.frmDataInventario(oConnection, True)
-                            Dim dNUOVA_DataInventario As Date = CDate(Date.MinValue)
+                            Dim dNUOVA_DataInventario As Date = Date.MinValue
                             If oFrmDataInventario.ShowDialog = Windows.Forms.DialogResult.OK Then
                                 dNUOVA_DataInventario = oFrmDataInventario.DataInventario
                                 ' One INVENTARIO_DATA_LOCK row is kept: the old row is deleted
@@ -874,7 +874,7 @@ Public Class frmEvolutionMain
                         Dim nIdAnagraficaFiliale As Long = 0
                         oConnectionFiliale = SelectAndConnectToFiliale(oConnection, nIdAnagraficaFiliale)
                         If Not oConnectionFiliale Is Nothing Then
-                            TorviRen.MdlDocEntrataUscita.BollaDiEntrataMerce(oConnectionFiliale, ClientPC, Nothing, CDate(Date.MinValue), True)
+                            TorviRen.MdlDocEntrataUscita.BollaDiEntrataMerce(oConnectionFiliale, ClientPC, Nothing, Date.MinValue, True)
                             oConnectionFiliale.Close()
                             oConnectionFiliale.Dispose()
                             oConnectionFiliale = Nothing
