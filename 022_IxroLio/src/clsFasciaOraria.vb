@@ -86,10 +86,10 @@ Public Class clsFasciaOraria
         Get
             Dim dNow																																								As Date = getTime()
             Dim nStato																																							As EnumStatoFasciaOraria = EnumStatoFasciaOraria.Indefinito
-            If CDate(GetOnlyTimeFromDate(dNow)) < GetOnlyTimeFromDate(StartTime) Then
+            If GetOnlyTimeFromDate(dNow) < GetOnlyTimeFromDate(StartTime) Then
                 nStato																																							= EnumStatoFasciaOraria.Prima
 
-            ElseIf CDate(GetOnlyTimeFromDate(dNow)) >= GetOnlyTimeFromDate(StartTime) And CDate(GetOnlyTimeFromDate(dNow)) <= GetOnlyTimeFromDate(EndTime) Then
+            ElseIf GetOnlyTimeFromDate(dNow) >= GetOnlyTimeFromDate(StartTime) And GetOnlyTimeFromDate(dNow) <= GetOnlyTimeFromDate(EndTime) Then
                 ' Without a frequency, Mentre is reported on the first read in the window each
                 ' calendar day. Later reads that day stay Indefinito.
                 If FrequenzaEsecuzione = Nothing Then
@@ -135,7 +135,7 @@ Public Class clsFasciaOraria
 
                 End If
 
-            ElseIf CDate(GetOnlyTimeFromDate(dNow)) > GetOnlyTimeFromDate(EndTime) Then
+            ElseIf GetOnlyTimeFromDate(dNow) > GetOnlyTimeFromDate(EndTime) Then
                 nStato																																							= EnumStatoFasciaOraria.Dopo
             End If
 

@@ -839,7 +839,7 @@ Public Class clsPianificaGiorni
       ' Eight slots are built and slot 0 is dropped by Substring(1). Monday to Saturday keep their
       ' DayOfWeek values 1 to 6, and Sunday (0) is moved to 7. The result is a 7-character string
       ' that load reads back as 1=Monday … 7=Sunday. Example: Monday and Sunday give "X     X".
-      Dim cTemp() As Char = CStr(Space(7 + 1)).ToCharArray
+      Dim cTemp() As Char = Space(7 + 1).ToCharArray
       Dim oTempGiornoSettimana As clsGiornoSettimana
       For Each oTempGiornoSettimana In GiorniSettimana
         iPos = oTempGiornoSettimana.Giorno
@@ -868,7 +868,7 @@ Public Class clsPianificaGiorni
       Dim iPos As Integer
       ' Month n goes to index n and slot 0 is dropped, so position n of the 12-character string is
       ' month n. Example: March and December give "  X        X".
-      Dim cTemp() As Char = CStr(Space(12 + 1)).ToCharArray
+      Dim cTemp() As Char = Space(12 + 1).ToCharArray
       For Each iPos In Mesi
         cTemp(iPos) = "X"
       Next
@@ -893,7 +893,7 @@ Public Class clsPianificaGiorni
     Else
       Dim iPos As Integer
       ' Same layout as the months: position n of the 31-character string is day n.
-      Dim cTemp() As Char = CStr(Space(31 + 1)).ToCharArray
+      Dim cTemp() As Char = Space(31 + 1).ToCharArray
       For Each iPos In GiorniMese
         cTemp(iPos) = "X"
       Next
