@@ -73,14 +73,14 @@ Public Class clsRowFromOLEtoORA_NewAndUpdates
                         For Each oColumn In oRow.Table.Columns
                             cField = oColumn.ColumnName
 
-                            If CStr(oRow(cField).ToString) <> CStr(orsORA.Fields(cField).Value.ToString) Then
+                            If oRow(cField).ToString <> orsORA.Fields(cField).Value.ToString Then
                                 lUpdReg = True
                                 FieldsUpdNow.Add(cField, cField)
                             End If
                         Next
                     Else
                         For Each cField In FieldsUpd
-                            If CStr(oRow(cField).ToString) <> CStr(orsORA.Fields(cField).Value.ToString) Then
+                            If oRow(cField).ToString <> orsORA.Fields(cField).Value.ToString Then
                                 lUpdReg = True
                                 FieldsUpdNow.Add(cField, cField)
                             End If
