@@ -115,7 +115,7 @@ Public Class frmGruppi
   End Sub
 
   Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-    Dim strNome As String = CStr(Me.txtNome.Text)
+    Dim strNome As String = Me.txtNome.Text
     Dim isOK As Boolean = (strNome.Trim() <> "")
     Dim strcmd As String = ""
 
