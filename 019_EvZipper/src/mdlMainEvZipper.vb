@@ -652,8 +652,7 @@ Public Module mdlMainEvZipper
                     If oFile.Name = cAppNameUpdates Then
 
                         Try
-                            Dim assemblyName As String = System.Reflection.AssemblyName.GetAssemblyName(oFile.FullName).Version.ToString
-                            cVersionDetect = assemblyName
+                            cVersionDetect = System.Reflection.AssemblyName.GetAssemblyName(oFile.FullName).Version.ToString
                             ' Lower-case hex SHA-1 of the file with dashes removed, always 40
                             ' characters.
                             cMD5Detect = BitConverter.ToString(New System.Security.Cryptography.SHA1Managed().ComputeHash(File.ReadAllBytes(oFile.FullName))).Replace("-", String.Empty).ToLower()
