@@ -157,8 +157,7 @@ Public Class frmWServiceVelmeVexInst
     Private Function CreaLink(ByVal cCreationPath As String) As Boolean
         Dim cDestPath As String = My.Settings.CartellaServizio
         Dim cFilePath As String = cDestPath & "\WServiceVelmeVexConsole.exe"
-        Dim Res As Boolean = CreateShortCut("WServiceVelmeVexConsole", cCreationPath, cFilePath, cDestPath, "", cDestPath & "\movie.ico", 0)
-        Return Res
+        Return CreateShortCut("WServiceVelmeVexConsole", cCreationPath, cFilePath, cDestPath, "", cDestPath & "\movie.ico", 0)
     End Function
 
     ''' <summary>
