@@ -80,8 +80,7 @@ Public Class clsFileOperatoreCassa
     ''' the till id are written as they stand.
     ''' </summary>
     Public Function GetStringToSave() As String
-        Dim cRis As String = "Operatore2=2" & ":" & Format(Codice, "00") & ":" & Password.Trim & ":" & Nome & ":7:1:54:0:0:0" & ":" & oCassa.Id.ToString & ":" & oCassa.Comm.Trim
-        Return cRis
+        Return "Operatore2=2" & ":" & Format(Codice, "00") & ":" & Password.Trim & ":" & Nome & ":7:1:54:0:0:0" & ":" & oCassa.Id.ToString & ":" & oCassa.Comm.Trim
     End Function
 
     ''' <summary>
