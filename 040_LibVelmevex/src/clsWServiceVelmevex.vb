@@ -121,8 +121,7 @@ Public Class clsWServiceVelmevex
     End Sub
     Public Function GetPathFileConfigName() As String
         Dim fileInfo As System.IO.FileInfo = New System.IO.FileInfo(System.Reflection.Assembly.GetExecutingAssembly.Location)
-        Dim FileDir As String = fileInfo.Directory.FullName
-        Return FileDir
+        Return fileInfo.Directory.FullName
     End Function
     ''' <summary>
     ''' Returns an empty string if the assembly location cannot be resolved.
@@ -131,8 +130,7 @@ Public Class clsWServiceVelmevex
         Try
             Dim fileInfo As System.IO.FileInfo = New System.IO.FileInfo(System.Reflection.Assembly.GetExecutingAssembly.Location)
             Dim FileDir As String = fileInfo.Directory.FullName & "\"
-            Dim FileName As String = FileDir & "LisVelmevex.ini"
-            Return FileName
+            Return FileDir & "LisVelmevex.ini"
         Catch ex As Exception
             Return ""
         End Try

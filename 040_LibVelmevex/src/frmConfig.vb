@@ -17,14 +17,12 @@ Public Class frmConfig
 
     Private Function GetFileConfig() As String
 
-        Dim FileRoot As String
         Dim ConfigIni As FileInfo
 
         ConfigIni = New FileInfo(System.Reflection.Assembly.GetExecutingAssembly.Location)
         ' The settings file sits in the folder of the executing assembly, whatever the working
         ' directory is.
-        FileRoot = (ConfigIni.Directory.FullName) & ("\" & ("LisVelmevex.ini"))
-        Return FileRoot
+        Return (ConfigIni.Directory.FullName) & ("\" & ("LisVelmevex.ini"))
 
     End Function
 

@@ -641,8 +641,7 @@ Public Class MdlWinsock
         Dim StartTimeOut As Integer = GetTickCount
         Do While Not WinSockObj.GetState = LibVelmevex.WinsockStates.Connected And Not WinsockTimeOut(StartTimeOut)
         Loop
-        Dim res = WinSockObj.GetState = LibVelmevex.WinsockStates.Connected
-        Return res
+        Return WinSockObj.GetState = LibVelmevex.WinsockStates.Connected
     End Function
 
     Private Function WinsockTimeOut(ByVal StartTime As Integer) As Boolean
