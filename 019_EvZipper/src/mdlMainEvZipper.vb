@@ -622,7 +622,7 @@ Public Module mdlMainEvZipper
             RaiseProgress("Copia...", 7, 10)
 
             Dim cVersionDetect As String = ""
-            Dim cMD5Detect As String = ""
+            Dim cSha1Detect As String = ""
             Dim cDirectoryToCopy As String = ""
 
             ' The shortest directory among the extracted files is taken as the package root. For
@@ -655,7 +655,7 @@ Public Module mdlMainEvZipper
                             cVersionDetect = System.Reflection.AssemblyName.GetAssemblyName(oFile.FullName).Version.ToString
                             ' Lower-case hex SHA-1 of the file with dashes removed, always 40
                             ' characters.
-                            cMD5Detect = BitConverter.ToString(New System.Security.Cryptography.SHA1Managed().ComputeHash(File.ReadAllBytes(oFile.FullName))).Replace("-", String.Empty).ToLower()
+                            cSha1Detect = BitConverter.ToString(New System.Security.Cryptography.SHA1Managed().ComputeHash(File.ReadAllBytes(oFile.FullName))).Replace("-", String.Empty).ToLower()
                         Catch ex As Exception
 
                         End Try
@@ -766,7 +766,7 @@ Public Module mdlMainEvZipper
                                                                IIf(cUserInsertUpdate.Trim = "", "EVOLUTION", cUserInsertUpdate), _
                                                                IIf(cPasswordInsertUpdate.Trim = "", "DB_PASSWORD_PLACEHOLDER", cPasswordInsertUpdate), _
                                                                IIf(cDataSourceInsertUpdate.Trim = "", "EVOLUTION", cDataSourceInsertUpdate), _
-                                                               nIdPostazioneUpdates.ToString, cAppNameUpdates, cVersionDetect, cMD5Detect)
+                                                               nIdPostazioneUpdates.ToString, cAppNameUpdates, cVersionDetect, cSha1Detect)
 
                     Try
                         If File.Exists(cFileDetect) Then File.Delete(cFileDetect)
