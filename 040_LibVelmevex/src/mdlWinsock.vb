@@ -192,10 +192,10 @@ Public Class MdlWinsock
 
             If Res = True Then
 
-                Res = WinsockSendReceive(_Login & _Password & "003" & WINSOCKREPLYMSG_OK & StrNum, True)
+                Res = WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSYSGBIGLTEX & WINSOCKREPLYMSG_OK & StrNum, True)
             Else
 
-                Call WinsockSendReceive(_Login & _Password & "003" & WINSOCKREPLYMSG_ERR & StrNum, True)
+                Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSYSGBIGLTEX & WINSOCKREPLYMSG_ERR & StrNum, True)
 
             End If
 
@@ -273,10 +273,10 @@ Public Class MdlWinsock
 
             If Res = True Then
 
-                Res = WinsockSendReceive(_Login & _Password & "003" & WINSOCKREPLYMSG_OK & StrNum, True)
+                Res = WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSYSGBIGLTEX & WINSOCKREPLYMSG_OK & StrNum, True)
             Else
 
-                Call WinsockSendReceive(_Login & _Password & "003" & WINSOCKREPLYMSG_ERR & StrNum, True)
+                Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSYSGBIGLTEX & WINSOCKREPLYMSG_ERR & StrNum, True)
 
             End If
 
@@ -343,11 +343,11 @@ Public Class MdlWinsock
 
         If Res = True Then
 
-            Res = WinsockSendReceive(_Login & _Password & "005" & WINSOCKREPLYMSG_OK & StrNum, True)
+            Res = WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOTEX & WINSOCKREPLYMSG_OK & StrNum, True)
 
         Else
 
-            Call WinsockSendReceive(_Login & _Password & "005" & WINSOCKREPLYMSG_ERR & StrNum, True)
+            Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOTEX & WINSOCKREPLYMSG_ERR & StrNum, True)
 
         End If
 
@@ -403,11 +403,11 @@ Public Class MdlWinsock
 
         If Res = True Then
 
-            Call WinsockSendReceive(_Login & _Password & "007" & WINSOCKREPLYMSG_OK & StrNum, True)
+            Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOTEXFATTURA & WINSOCKREPLYMSG_OK & StrNum, True)
 
         Else
 
-            Call WinsockSendReceive(_Login & _Password & "007" & WINSOCKREPLYMSG_ERR & StrNum, True)
+            Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOTEXFATTURA & WINSOCKREPLYMSG_ERR & StrNum, True)
 
         End If
         Return Res
@@ -473,10 +473,10 @@ Public Class MdlWinsock
 
             If Res = True Then
 
-                Call WinsockSendReceive(_Login & _Password & "001" & WINSOCKREPLYMSG_OK & StrNum, True)
+                Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLO & WINSOCKREPLYMSG_OK & StrNum, True)
             Else
 
-                Call WinsockSendReceive(_Login & _Password & "001" & WINSOCKREPLYMSG_ERR & StrNum, True)
+                Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLO & WINSOCKREPLYMSG_ERR & StrNum, True)
 
 
             End If
@@ -548,9 +548,9 @@ Public Class MdlWinsock
             End If
 
             If Res = True Then
-                Call WinsockSendReceive(_Login & _Password & "001" & WINSOCKREPLYMSG_OK & StrNum, True)
+                Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLO & WINSOCKREPLYMSG_OK & StrNum, True)
             Else
-                Call WinsockSendReceive(_Login & _Password & "001" & WINSOCKREPLYMSG_ERR & StrNum, True)
+                Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLO & WINSOCKREPLYMSG_ERR & StrNum, True)
             End If
 
 
@@ -1000,11 +1000,11 @@ Public Class MdlWinsock
 
         If Res = True Then
 
-            Res = WinsockSendReceive(_Login & _Password & "002" & WINSOCKREPLYMSG_OK & StrNum, True)
+            Res = WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOANNULLA & WINSOCKREPLYMSG_OK & StrNum, True)
 
         Else
 
-            Call WinsockSendReceive(_Login & _Password & "002" & WINSOCKREPLYMSG_ERR & StrNum, True)
+            Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOANNULLA & WINSOCKREPLYMSG_ERR & StrNum, True)
 
             Call DeleteAnnullati(nIdvend, codiceAnnullo)
 
@@ -1061,11 +1061,11 @@ Public Class MdlWinsock
 
         If Res = True Then
 
-            Res = WinsockSendReceive(_Login & _Password & "002" & WINSOCKREPLYMSG_OK & StrNum, True)
+            Res = WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOANNULLA & WINSOCKREPLYMSG_OK & StrNum, True)
 
         Else
 
-            Call WinsockSendReceive(_Login & _Password & "002" & WINSOCKREPLYMSG_ERR & StrNum, True)
+            Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOANNULLA & WINSOCKREPLYMSG_ERR & StrNum, True)
 
             Call DeleteAnnullati(nIdVend, codiceAnnullo)
 
@@ -1126,11 +1126,11 @@ Public Class MdlWinsock
 
         If Res = True Then
 
-            Res = WinsockSendReceive(_Login & _Password & "004" & WINSOCKREPLYMSG_OK & StrNum, True)
+            Res = WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX & WINSOCKREPLYMSG_OK & StrNum, True)
 
         Else
 
-            Call WinsockSendReceive(_Login & _Password & "004" & WINSOCKREPLYMSG_ERR & StrNum, True)
+            Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX & WINSOCKREPLYMSG_ERR & StrNum, True)
 
             Call DeleteAnnullati(nIdvend, codiceAnnullo)
 
@@ -1193,11 +1193,11 @@ Public Class MdlWinsock
 
         If Res = True Then
 
-            Res = WinsockSendReceive(_Login & _Password & "004" & WINSOCKREPLYMSG_OK & StrNum, True)
+            Res = WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX & WINSOCKREPLYMSG_OK & StrNum, True)
 
         Else
 
-            Call WinsockSendReceive(_Login & _Password & "004" & WINSOCKREPLYMSG_ERR & StrNum, True)
+            Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX & WINSOCKREPLYMSG_ERR & StrNum, True)
 
             Call DeleteAnnullati(nIdvend, codiceAnnullo)
 
