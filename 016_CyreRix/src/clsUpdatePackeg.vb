@@ -226,7 +226,7 @@ Public Class clsUpdatePackeg
                 If ok Then
                     ' nvl(max(STATO),0) gives 0 when no row has a package, a package name and a
                     ' DATA_MIN_UPDATE already passed, so 0 means there is nothing to install.
-                    ok = Not (stato = 0)
+                    ok = Not (stato = clsUpdateRow.DefStatoRigaUpdate.Disabilitato)
                 End If
                 If ok Then
                     OldUpdate.Load()
