@@ -29,19 +29,19 @@ Public Class frmWServiceVelmeVexInst
 
     Private Sub ExecuteCommand()
         'Esegue i parametri passati come argomenti
-        Dim x As String() = System.Environment.GetCommandLineArgs
+        Dim aArgs As String() = System.Environment.GetCommandLineArgs
         ' The program path is always present, so the length is at least 1. With no action argument
         ' the loop does nothing and the form just closes.
-        If x.Length > 0 Then
-            Dim A As Integer = 0
+        If aArgs.Length > 0 Then
+            Dim nArg As Integer = 0
             Dim B As Integer = 0
             Dim File As String = ""
             Dim Parametr As String = ""
-            For Each ParamToExec As String In x
+            For Each ParamToExec As String In aArgs
                 ' Index 0 of GetCommandLineArgs is the program path, so it is skipped. Only the
                 ' argument at index 1 is acted on, and any later ones are ignored.
-                If A <> 0 Then
-                    Select Case A
+                If nArg <> 0 Then
+                    Select Case nArg
                         Case 1
                             'Primo argomento è un comando da eseguire
                             Select Case ParamToExec
@@ -149,7 +149,7 @@ Public Class frmWServiceVelmeVexInst
                             End Select
                     End Select
                 End If
-                A += 1
+                nArg += 1
             Next
         End If
     End Sub
