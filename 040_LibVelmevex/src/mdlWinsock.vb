@@ -1081,13 +1081,13 @@ Public Class MdlWinsock
         WinSockResetVarSigillo()
 
         Dim StrNum As String = ""
-        Dim StrNum2 As String = ""
+        Dim StrTex As String = ""
 
         Dim Res As Boolean = (nIdvend > 0)
 
         If Res = True Then
             StrNum = Format(nIdvend, "00000000")
-            StrNum2 = Trim(CidTex).PadLeft(6, "0"c)
+            StrTex = Trim(CidTex).PadLeft(6, "0"c)
             cDotazionef = cDotazionef.PadRight(8)
         End If
 
@@ -1101,7 +1101,7 @@ Public Class MdlWinsock
 
         If Res = True Then
 
-            Dim Msg As String = _Login & _Password & (WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX) & StrNum & StrNum2 & cDotazionef
+            Dim Msg As String = _Login & _Password & (WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX) & StrNum & StrTex & cDotazionef
 
             Res = WinsockSendReceive(Msg)
 
@@ -1144,7 +1144,7 @@ Public Class MdlWinsock
 
         WinSockResetVarSigillo()
         Dim StrNum As String = ""
-        Dim StrNum2 As String = ""
+        Dim StrTex As String = ""
         Dim nIdvend As Double
 
         nIdvend = RecuperaIdVend(cIdPosto, cIdCalend)
@@ -1154,7 +1154,7 @@ Public Class MdlWinsock
 
         If Res = True Then
             StrNum = Format(nIdvend, "00000000")
-            StrNum2 = Trim(CidTex).PadLeft(6, "0"c)
+            StrTex = Trim(CidTex).PadLeft(6, "0"c)
             cDotazionef = cDotazionef.PadRight(8)
         End If
 
@@ -1168,7 +1168,7 @@ Public Class MdlWinsock
 
         If Res = True Then
 
-            Dim Msg As String = _Login & _Password & (WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX) & StrNum & StrNum2 & cDotazionef
+            Dim Msg As String = _Login & _Password & (WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX) & StrNum & StrTex & cDotazionef
 
             Res = WinsockSendReceive(Msg)
 
