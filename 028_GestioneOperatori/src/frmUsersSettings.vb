@@ -534,10 +534,10 @@ Public Class frmUsersSettings
 
     Private Sub btnGerarchia_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGerarchia.Click
         If Me.chkGerarchia.Checked Then
-            Dim obj As New frmGerarchie(Me.oConnection)
-            obj.ShowDialog()
-            obj.Close()
-            obj.Dispose()
+            Dim oFrmGerarchie As New frmGerarchie(Me.oConnection)
+            oFrmGerarchie.ShowDialog()
+            oFrmGerarchie.Close()
+            oFrmGerarchie.Dispose()
         End If
     End Sub
 
