@@ -844,27 +844,27 @@ Public Class clsUpdatePackeg
             result = _Connection.State = ConnectionState.Open
             If result Then
                 CheckTableUpdates(_Connection)
-                Dim Sql2 As String = ""
-                Sql2 = "select * from VERSIONE_POSTAZIONI " & _
+                Dim cSql As String = ""
+                cSql = "select * from VERSIONE_POSTAZIONI " & _
                     "where" & _
                     " IDPOSTAZIONE = " & nIdPostazione.ToString & " and " & _
                     "NOME_APPLICAZIONE = '" & cNomeApplicazione.Replace("'", "''") & "'"
-                Dim RecordSet As IRecordSet = _Connection.ExecuteQuery(Sql2)
+                Dim RecordSet As IRecordSet = _Connection.ExecuteQuery(cSql)
                 ' The insert happens only if no row exists, so each workstation and application
                 ' has at most one row.
                 If RecordSet.EOF Then
-                    Sql2 = "insert into VERSIONE_POSTAZIONI " & _
+                    cSql = "insert into VERSIONE_POSTAZIONI " & _
                         "(IDPOSTAZIONE, NOME_APPLICAZIONE, DATA_UPDATE_POSTAZIONE) " & _
                         "values " & _
                         "(" & nIdPostazione.ToString & ",'" & cNomeApplicazione.Replace("'", "''") & "',sysdate)"
-                    _Connection.ExecuteNonQuery(Sql2, False)
+                    _Connection.ExecuteNonQuery(cSql, False)
                     _Connection.ExecuteNonQuery("COMMIT", False)
                 End If
                 RecordSet.Close()
                 ' The row is deleted and then re-inserted, so this code keeps at most one version
                 ' row per application. If reading the file below fails, the row stays deleted.
-                Sql2 = "DELETE from VERSIONE_APPLICAZIONI_ID where NOME_APPLICAZIONE = '" & cNomeApplicazione.Replace("'", "''") & "'"
-                _Connection.ExecuteNonQuery(Sql2, True)
+                cSql = "DELETE from VERSIONE_APPLICAZIONI_ID where NOME_APPLICAZIONE = '" & cNomeApplicazione.Replace("'", "''") & "'"
+                _Connection.ExecuteNonQuery(cSql, True)
                 Try
                     ' cDestinationPath must end with "\", because the file name is appended
                     ' directly.
@@ -872,8 +872,8 @@ Public Class clsUpdatePackeg
                     ' The SHA-1 hash is 20 bytes, which becomes 40 lowercase hex characters once
                     ' the dashes are removed. That fits in CHECKSUM VARCHAR2(50).
                     Dim CheckSum As String = BitConverter.ToString(New System.Security.Cryptography.SHA1Managed().ComputeHash(IO.File.ReadAllBytes(cDestinationPath & cNomeApplicazione))).Replace("-", String.Empty).ToLower
-                    Sql2 = "INSERT INTO VERSIONE_APPLICAZIONI_ID (NOME_APPLICAZIONE, VERSIONE, CHECKSUM) VALUES ('" & cNomeApplicazione.Replace("'", "''") & "', '" & Versione & "', '" & CheckSum & "')"
-                    _Connection.ExecuteNonQuery(Sql2, True)
+                    cSql = "INSERT INTO VERSIONE_APPLICAZIONI_ID (NOME_APPLICAZIONE, VERSIONE, CHECKSUM) VALUES ('" & cNomeApplicazione.Replace("'", "''") & "', '" & Versione & "', '" & CheckSum & "')"
+                    _Connection.ExecuteNonQuery(cSql, True)
                 Catch ex As Exception
 
                 End Try
