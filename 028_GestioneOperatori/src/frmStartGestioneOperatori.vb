@@ -59,16 +59,16 @@ Public Class frmStartGestioneOperatori
                     If strLine.StartsWith("[") AndAlso strLine.Contains("]:") Then
 
                         Dim strDescrizione As String = strLine.Split("]"c)(0)
-                        Dim strTns1 As String = strLine.Split("]"c)(1)
+                        Dim strTns As String = strLine.Split("]"c)(1)
 
                         strDescrizione = strDescrizione.Substring(1)
-                        strTns1 = strTns1.Substring(1)
+                        strTns = strTns.Substring(1)
 
                         ' The first line wins for a duplicate alias. strTnsDefault is used only
                         ' when exactly one alias was found.
-                        If Not oTnsList.ContainsKey(strTns1) Then
-                            oTnsList.Add(strTns1, strDescrizione)
-                            strTnsDefault = strTns1
+                        If Not oTnsList.ContainsKey(strTns) Then
+                            oTnsList.Add(strTns, strDescrizione)
+                            strTnsDefault = strTns
                         End If
                     End If
                 Next
