@@ -375,16 +375,16 @@ Public Class frmOperatore
                             If CheckFileConcessionNetworkExist(cPathcorrenteLettoDaDB, TimeoutConcession, 5) Then
                                 Dim MDBOperatoriConcession As MDBCopy.clsMDBtoORACLE = New MDBCopy.clsMDBtoORACLE(cPathcorrenteLettoDaDB, "user id=concession;password=<password>;data source=concession;")
 
-                                Dim OLEtoEsito2Row As New MDBCopy.clsRowFromORAtoOLE_NewAndUpdates
-                                OLEtoEsito2Row.AddFieldKey("codice")
-                                OLEtoEsito2Row.AddFieldUpd("login")
-                                OLEtoEsito2Row.AddFieldUpd("codice")
-                                OLEtoEsito2Row.AddFieldUpd("password")
-                                OLEtoEsito2Row.AddFieldUpd("livello")
-                                OLEtoEsito2Row.AddFieldUpd("ultimoaccesso")
-                                OLEtoEsito2Row.AddFieldUpd("nome")
+                                Dim oORAtoOLERow As New MDBCopy.clsRowFromORAtoOLE_NewAndUpdates
+                                oORAtoOLERow.AddFieldKey("codice")
+                                oORAtoOLERow.AddFieldUpd("login")
+                                oORAtoOLERow.AddFieldUpd("codice")
+                                oORAtoOLERow.AddFieldUpd("password")
+                                oORAtoOLERow.AddFieldUpd("livello")
+                                oORAtoOLERow.AddFieldUpd("ultimoaccesso")
+                                oORAtoOLERow.AddFieldUpd("nome")
                                 If MDBOperatoriConcession.OpenMDB AndAlso MDBOperatoriConcession.OpenORA Then
-                                    MDBOperatoriConcession.CopyOracleTableToMDB("utenti", "select * from utenti", OLEtoEsito2Row, True)
+                                    MDBOperatoriConcession.CopyOracleTableToMDB("utenti", "select * from utenti", oORAtoOLERow, True)
                                     With txtSaving
                                         .Text &= vbCrLf & "Aggiornamento eseguito."
                                         .SelectionStart = .Text.Length
