@@ -1,4 +1,4 @@
--- 017 DralaVex, second file: a mend of the first file and the tables that its jobs use and no start code creates.
+-- 017 DralaVex, second file: changes to the first file and the tables that its jobs use and no start code creates.
 -- A denomination's kind is a letter (B banknote, C coin: frmLayoutTagliValuta, 013 usrTagliValuta).
 ALTER TABLE IMMAGINI_VALUTA MODIFY TIPO VARCHAR2(1);
 
