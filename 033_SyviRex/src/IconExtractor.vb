@@ -332,12 +332,12 @@ Public Class IconExtractor
     Public Sub ExtractIcons()
 
         Dim intCurrentFolder As Integer = 0
-        ' t is a queue for a breadth-first walk. Subfolders are appended as each folder is
+        ' aFolders is a queue for a breadth-first walk. Subfolders are appended as each folder is
         ' visited, and the loop ends once every queued folder is processed.
-        Dim t As New ArrayList
+        Dim aFolders As New ArrayList
         Dim lstPics As New ArrayList
         Dim di As DirectoryInfo
-        t.Add(strCurrentFolder)
+        aFolders.Add(strCurrentFolder)
 
         'Only load them if we are actually going to check for duplicates
         If blnCheckForDupes Then
@@ -345,21 +345,21 @@ Public Class IconExtractor
             ' destination would be written again.
             LoadCurrentIcons()
         End If
-        Do While intCurrentFolder <> t.Count
+        Do While intCurrentFolder <> aFolders.Count
 
             intFolderX = intCurrentFolder
             ' folderY is the count of folders known so far, so it grows during the scan.
-            intFolderY = t.Count
+            intFolderY = aFolders.Count
             RaiseEvent On_Progress(strCurrentFolder, strCurrentFile, Not True, intFolderX, intFolderY, intIconCount)
 
             Try
                 'first, we add the dirs to the arraylist.
-                Dim s() As String = System.IO.Directory.GetDirectories(t(intCurrentFolder))
+                Dim aSubFolders() As String = System.IO.Directory.GetDirectories(aFolders(intCurrentFolder))
                 ' Subfolders are queued before the skip checks, so subfolders of the destination
                 ' folder are still walked.
-                t.AddRange(s)
+                aFolders.AddRange(aSubFolders)
 
-                di = New IO.DirectoryInfo(t(intCurrentFolder))
+                di = New IO.DirectoryInfo(aFolders(intCurrentFolder))
                 strCurrentFolder = di.FullName
                 'IMPORTANT: we must ignore the destination folder, or it will start reading all
                 'the icons as "new images", and the whole thing falls apart.
