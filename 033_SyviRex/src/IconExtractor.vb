@@ -302,16 +302,16 @@ Public Class IconExtractor
         Dim intCounter As Integer = 1
         Dim b As Byte()
         Dim br As BinaryReader
-        Dim ms As FileStream
+        Dim fs As FileStream
 
         For Each fiSingle In fi
             RaiseEvent LoadingCurrentIcons(intCounter, fi.Length)
 
             Try
-                ms = New FileStream(fiSingle.FullName, FileMode.Open)
-                br = New BinaryReader(ms)
-                b = br.ReadBytes(ms.Length)
-                ms.Close()
+                fs = New FileStream(fiSingle.FullName, FileMode.Open)
+                br = New BinaryReader(fs)
+                b = br.ReadBytes(fs.Length)
+                fs.Close()
 
                 Try
                     ar.Add(Convert.ToBase64String(b), intCounter)
