@@ -277,19 +277,19 @@ Public Class frmTranslate
         txtEdit.Text = dgvCell.Value
 
 
-        Dim n As Integer = 0
+        Dim nColItaliano As Integer = 0
         ' If the translation is empty and the row above has the same Italian text (ignoring case
         ' and outer spaces), its translation is offered.
         If txtEdit.Text.Trim = "" AndAlso nRow > 0 Then
-            If dgvLingue.Rows(nRow - 1).Cells(n).Value.ToString.ToUpper.Trim = dgvLingue.Rows(nRow).Cells(n).Value.ToString.ToUpper.Trim Then
+            If dgvLingue.Rows(nRow - 1).Cells(nColItaliano).Value.ToString.ToUpper.Trim = dgvLingue.Rows(nRow).Cells(nColItaliano).Value.ToString.ToUpper.Trim Then
                 txtEdit.Text = dgvLingue.Rows(nRow - 1).Cells(nCol).Value.ToString
             End If
         End If
 
         ' Multiline only when the Italian text has a line break.
-        txtEdit.Multiline = dgvLingue.Rows(nRow).Cells(n).Value.ToString.ToUpper.Trim.Contains(vbCrLf) OrElse _
-                            dgvLingue.Rows(nRow).Cells(n).Value.ToString.ToUpper.Trim.Contains(vbCr) OrElse _
-                            dgvLingue.Rows(nRow).Cells(n).Value.ToString.ToUpper.Trim.Contains(vbLf)
+        txtEdit.Multiline = dgvLingue.Rows(nRow).Cells(nColItaliano).Value.ToString.ToUpper.Trim.Contains(vbCrLf) OrElse _
+                            dgvLingue.Rows(nRow).Cells(nColItaliano).Value.ToString.ToUpper.Trim.Contains(vbCr) OrElse _
+                            dgvLingue.Rows(nRow).Cells(nColItaliano).Value.ToString.ToUpper.Trim.Contains(vbLf)
 
         txtEdit.Enabled = True
 
