@@ -174,7 +174,7 @@ Module Module1
     Dim FileExists, DirExists As Boolean
     Dim local_path, remote_path, new_dir, parent_dir, file_name As String
     Dim x, y As Integer
-    Dim f1 As String
+    Dim elem_xml As String
 
     Private Sub InitProgress(ByVal lMax As Long)
         myForm.ProgressBar1.Value = 0
@@ -269,9 +269,9 @@ Module Module1
                     Application.DoEvents()
                 End If
                 For Each elem In elemList
-                    f1 = elem.OuterXml
-                    y = InStr(f1, "=")
-                    remote_path = Mid(f1, y + 1)
+                    elem_xml = elem.OuterXml
+                    y = InStr(elem_xml, "=")
+                    remote_path = Mid(elem_xml, y + 1)
                     x = InStr(remote_path, " />")
                     file_name = Mid(remote_path, 2, x - 3)
                     remote_path = LCase(Version + "/" + file_name)
@@ -296,9 +296,9 @@ Module Module1
                 End If
 
                 For Each elem In elemList
-                    f1 = elem.OuterXml
-                    y = InStr(f1, "=")
-                    remote_path = Mid(f1, y + 1)
+                    elem_xml = elem.OuterXml
+                    y = InStr(elem_xml, "=")
+                    remote_path = Mid(elem_xml, y + 1)
                     x = InStr(remote_path, " />")
                     file_name = Mid(remote_path, 2, x - 3)
                     remote_path = LCase(Version + "/" + file_name)
