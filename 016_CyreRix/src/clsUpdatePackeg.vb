@@ -587,8 +587,8 @@ Public Class clsUpdatePackeg
                             If oDict.Count > 0 Then
                                 Dim iEnumSetup As IDictionaryEnumerator = oDict.GetEnumerator
                                 Do While iEnumSetup.MoveNext
-                                    Dim cItemKey As DictionaryEntry = iEnumSetup.Current
-                                    Dim cItem As String = cItemKey.Value.ToString
+                                    Dim curItem As DictionaryEntry = iEnumSetup.Current
+                                    Dim cItem As String = curItem.Value.ToString
                                     If cItem.Contains(",") Then
                                         ' Splits the "[MODE],NAME" entry and prefixes the name
                                         ' with ApplicationPath. For example, this gives
@@ -612,11 +612,11 @@ Public Class clsUpdatePackeg
                             End If
                             Dim iEnum As IDictionaryEnumerator = Me.Rows.GetEnumerator
                             Do While iEnum.MoveNext
-                                Dim cItemKey As DictionaryEntry = iEnum.Current
-                                Dim cRow As clsUpdateRow = CType(cItemKey.Value, clsUpdateRow)
+                                Dim curItem As DictionaryEntry = iEnum.Current
+                                Dim currentRow As clsUpdateRow = CType(curItem.Value, clsUpdateRow)
                                 ' There is one ZIP line per application package, in ORDINE order.
                                 ' The paths match the Data folder the packages were downloaded to.
-                                File.AppendAllText(cFileNameMake, "ZIP:" & currentLetter & "\evolution\EvInstaller\Data\" & cRow.PackegName & vbNewLine)
+                                File.AppendAllText(cFileNameMake, "ZIP:" & currentLetter & "\evolution\EvInstaller\Data\" & currentRow.PackegName & vbNewLine)
                             Loop
                             If File.Exists(currentLetter & "\evolution\EvZipperCleaner.bat") Then
                                 File.Delete(currentLetter & "\evolution\EvZipperCleaner.bat")
