@@ -989,9 +989,9 @@ Public Class frmChiusuraAutomatica
     ''' shows as 09.05.07.
     ''' </summary>
     Private Sub TimerTime_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerTime.Tick
-        Dim cNow As DateTime = DateTime.Now
+        Dim dNow As DateTime = DateTime.Now
 
-        lblTitle.Text = "Chiusura fiscale automatica " & cNow.Hour.ToString("00") & "." & cNow.Minute.ToString("00") & "." & cNow.Second.ToString("00")
+        lblTitle.Text = "Chiusura fiscale automatica " & dNow.Hour.ToString("00") & "." & dNow.Minute.ToString("00") & "." & dNow.Second.ToString("00")
 
     End Sub
 
