@@ -77,11 +77,11 @@ Public Class frmRunnerMain
 
                             If (aTmp.Length >= 3 AndAlso Not oOtherConnections.ContainsKey(aTmp(0))) Then
 
-                                Dim oSource As String = aTmp(0)
-                                Dim oUser As String = aTmp(1)
-                                Dim oPassword As String = aTmp(2)
-                                osc.ConnectionString = "user=" & oUser & ";password=" & oPassword & ";data source=" & oSource & ";"
-                                oOtherConnections.Add(oSource, osc)
+                                Dim cSource As String = aTmp(0)
+                                Dim cUser As String = aTmp(1)
+                                Dim cPassword As String = aTmp(2)
+                                osc.ConnectionString = "user=" & cUser & ";password=" & cPassword & ";data source=" & cSource & ";"
+                                oOtherConnections.Add(cSource, osc)
 
                             End If
                     End Select
