@@ -71,8 +71,7 @@ Public Class frmEditListinoArticolo
         Return lNow
     End Function
     Private Function GetNowFixedFine() As DateTime
-        Dim lNow As DateTime = dNow
-        Return lNow
+        Return dNow
     End Function
     ''' <summary>
     ''' Bounds are taken from a fresh DateTimePicker, so the limits match the range the row date

@@ -364,9 +364,7 @@ Partial Public Class frmGridLiistini
 
     Private Function GetNowFixedFine() As DateTime
 
-        Dim dDate As DateTime
-        dDate = dNowFixed
-        Return dDate
+        Return dNowFixed
 
     End Function
 

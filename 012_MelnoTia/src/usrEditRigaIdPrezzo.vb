@@ -924,9 +924,7 @@ Public Class usrEditRigaIdPrezzo
     ''' and the "now" display do not drift while the row stays open.
     ''' </summary>
     Private Function GetNowFixedFine() As Date
-        Dim dDate As Date = dNowFixed
-
-        Return dDate
+        Return dNowFixed
     End Function
 
     Private Sub dtINIZIO_TipoValoreChanged(ByVal Tipo As ClassiArticolo.ClassiArticoli.TipoValoreData, ByVal Value As Date)
