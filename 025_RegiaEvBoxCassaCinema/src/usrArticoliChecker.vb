@@ -224,8 +224,8 @@ Public Class usrArticoliChecker
                     ' Keys go through ToString and CLng so they have the same Long type as key 0,
                     ' since SortedList throws when it compares keys of different types. A table
                     ' row with id 0 is skipped, and the all-types entry keeps that key.
-                    If Not ListaTipoBiglietto.ContainsKey(CLng(DirectCast(oRs.Fields("idtipobigl").Value, Object).ToString)) Then
-                        ListaTipoBiglietto.Add(CLng(DirectCast(oRs.Fields("idtipobigl").Value, Object).ToString), New clsTipoBigliettoCinema(oRs.Fields("idtipobigl").Value, oRs.Fields("descr").Value.ToString))
+                    If Not ListaTipoBiglietto.ContainsKey(CLng(oRs.Fields("idtipobigl").Value.ToString)) Then
+                        ListaTipoBiglietto.Add(CLng(oRs.Fields("idtipobigl").Value.ToString), New clsTipoBigliettoCinema(oRs.Fields("idtipobigl").Value, oRs.Fields("descr").Value.ToString))
                     End If
                     oRs.MoveNext()
                 End While
