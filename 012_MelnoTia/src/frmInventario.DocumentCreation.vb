@@ -111,7 +111,7 @@ Partial Public Class frmInventario
                     ' its rows, so saving rewrites that document. Any other type starts a new
                     ' document with id 0. The object built just above is used only to pass its
                     ' Connection along.
-                    If CType(nIdTipDocInventario, clsDocumento.DefTipiDocumento) = clsDocumento.DefTipiDocumento.INVENTARIO_PROVVISORIO Then
+                    If nIdTipDocInventario = clsDocumento.DefTipiDocumento.INVENTARIO_PROVVISORIO Then
                         oDoc = New ClassiArticolo.ClassiArticoli.clsDocumento(nIdDocInventarioProvvisorio, oDoc.Connection)
                         oDoc.ClearRighe()
                         oDoc.TipoDocumento = New ClassiArticolo.ClassiArticoli.clsTipoDocumento(clsDocumento.DefTipiDocumento.INVENTARIO_PROVVISORIO, oDoc.Connection)
@@ -651,7 +651,7 @@ Partial Public Class frmInventario
                             ' Existing snapshot rows for this document id are deleted before
                             ' PrepareInventario and the insert. Confirming the same document again
                             ' therefore replaces its snapshot rather than adding to it.
-                            If CType(nIdTipDocInventario, clsDocumento.DefTipiDocumento) = clsDocumento.DefTipiDocumento.INVENTARIO Then
+                            If nIdTipDocInventario = clsDocumento.DefTipiDocumento.INVENTARIO Then
                                 sSqlInv = "DELETE FROM INVENTARIO WHERE IDINVENTARIO = :pIDINVENTARIO"
                                 Connection.ExecuteNonQuery(sSqlInv, New clsParameters(":pIDINVENTARIO", oDoc.IdDoc), False)
                                 PrepareInventario(Connection, clsDocumento.DefTipiDocumento.INVENTARIO, oDoc.IdDoc, FlagScaricoImmediato(), True)
@@ -669,7 +669,7 @@ Partial Public Class frmInventario
                             ' INVENTARIO_DATA_LOCK is removed only when confirming a definitive
                             ' inventory. An error in this delete is ignored, so the snapshot is
                             ' still committed.
-                            If CType(nIdTipDocInventario, clsDocumento.DefTipiDocumento) = clsDocumento.DefTipiDocumento.INVENTARIO Then
+                            If nIdTipDocInventario = clsDocumento.DefTipiDocumento.INVENTARIO Then
                                 'siamo alla conferma inventario vecchio stile, quindi sblocco l'edit della data di inventario
                                 Try
                                     Connection.ExecuteNonQuery("DELETE FROM PROPRIETA_GENERALI WHERE PROPRIETA = 'INVENTARIO_DATA_LOCK'", False)

@@ -1342,7 +1342,7 @@ Public Class frmMainArticoli
                             For Each oColumn As DataColumn In oTable.Columns
                                 If oColumn.ColumnName.StartsWith("CORTESIA_") Then
                                     Dim IdCortesia As Long = Long.Parse(oColumn.ColumnName.Replace("CORTESIA_", "").Trim)
-                                    Dim Value As Object = CType(oRow(oColumn.ColumnName), Object)
+                                    Dim Value As Object = oRow(oColumn.ColumnName)
 
                                     cSql = New System.Text.StringBuilder
                                     ' Each link is deleted before the optional insert, so enabling
@@ -1502,7 +1502,7 @@ Public Class frmMainArticoli
                                     If oListNomiPro.ContainsKey(oColumn.ColumnName) Then
                                         Dim IdProprieta As Object = 0
                                         IdProprieta = oListNomiPro(oColumn.ColumnName).IdProprieta
-                                        Dim Value As Object = CType(oRow(oColumn.ColumnName), Object)
+                                        Dim Value As Object = oRow(oColumn.ColumnName)
                                         ' An empty or blank cell removes the property row. Any
                                         ' other value is stored as its string form.
                                         If Value Is Nothing OrElse Value.ToString.Trim = "" Then
@@ -1659,7 +1659,7 @@ Public Class frmMainArticoli
                                     If oListNomiPro.ContainsKey(oColumn.ColumnName) Then
                                         Dim IdProprieta As Object = 0
                                         IdProprieta = oListNomiPro(oColumn.ColumnName).IdProprieta
-                                        Dim Value As Object = CType(oRow(oColumn.ColumnName), Object)
+                                        Dim Value As Object = oRow(oColumn.ColumnName)
                                         ' An empty or blank cell removes the property row for that
                                         ' article.
                                         If Value Is Nothing OrElse Value.ToString.Trim = "" Then
