@@ -122,11 +122,11 @@ Partial Public Class frmInventario
                     ' Sender, recipient and goods recipient are all the company, each with
                     ' category 2.
                     oDoc.Mittente = New ClassiArticolo.ClassiArticoli.clsAnagrafica((New clsAzienda()).IdAzienda, oDoc.Connection)
-                    oDoc.IdCategoriaMittente = 2
+                    oDoc.IdCategoriaMittente = clsGiacenza.DefCodCategorieGiacenza.STOCK
                     oDoc.Destinatario = New ClassiArticolo.ClassiArticoli.clsAnagrafica((New clsAzienda()).IdAzienda, oDoc.Connection)
-                    oDoc.IdCategoriaDestinatario = 2
+                    oDoc.IdCategoriaDestinatario = clsGiacenza.DefCodCategorieGiacenza.STOCK
                     oDoc.DestinatarioMerce = New ClassiArticolo.ClassiArticoli.clsAnagrafica((New clsAzienda()).IdAzienda, oDoc.Connection)
-                    oDoc.IdCategoriaDestinatarioMerce = 2
+                    oDoc.IdCategoriaDestinatarioMerce = clsGiacenza.DefCodCategorieGiacenza.STOCK
                     oDoc.Valuta = New ClassiArticolo.ClassiArticoli.clsValuta(oDoc.Mittente.Valuta.IdValuta, oDoc.Connection)
                     oDoc.IdOperatore = ClassiArticolo.ClassiArticoli.clsEvWorking.IdOperatore
                     oDoc.IdPostazione = ClassiArticolo.ClassiArticoli.clsEvWorking.IdPostazione
@@ -334,7 +334,7 @@ Partial Public Class frmInventario
                             ' Only for document type 20, and only when a provisional document id
                             ' is set, the saved document's IDDOC_PREC is pointed at that
                             ' provisional document.
-                            If bRit AndAlso oDoc.TipoDocumento.IdTipoDocumento = 20 AndAlso nIdDocInventarioProvvisorio > 0 Then
+                            If bRit AndAlso oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.INVENTARIO AndAlso nIdDocInventarioProvvisorio > 0 Then
                                 Dim sSQL0 As String = "update DOCUMENTI set IDDOC_PREC = :pIDDOC_PREC where IDDOC = :pIDDOC"
                                 Dim oPars As New clsParameters
                                 oPars.Add(":pIDDOC_PREC", nIdDocInventarioProvvisorio)

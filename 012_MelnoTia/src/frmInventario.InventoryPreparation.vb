@@ -297,7 +297,7 @@ Partial Public Class frmInventario
         Stringa = Stringa.Replace("#IDTIP_DOC#", IdTipDoc.ToString)
 
         ' Type 20 reads MOVIMENTI. Every other type, including 34, reads MOVIMENTI_PROV.
-        If IdTipDoc = 20 Then
+        If IdTipDoc = ClassiArticoli.clsDocumento.DefTipiDocumento.INVENTARIO Then
             Stringa = Stringa.Replace("#V_MOVIMENTI#", "MOVIMENTI")
         Else
             Stringa = Stringa.Replace("#V_MOVIMENTI#", "MOVIMENTI_PROV")

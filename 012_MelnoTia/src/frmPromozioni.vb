@@ -1040,7 +1040,7 @@ Public Class frmPromozioni
                     oGruppo.IdSconto = 0
                     cboModSconto.Items.Clear()
                     cboModSconto.Enabled = False
-                    oGruppo.ModalitaApplicazioneSconto = CType(0, clsGruppoPromo.DefApplicazioneSconto)
+                    oGruppo.ModalitaApplicazioneSconto = clsGruppoPromo.DefApplicazioneSconto.None
                 End If
             Else
                 oGruppo.IdSconto = 0
