@@ -81,7 +81,7 @@ Public Class clsUbicazioneRenderer
             ' apply only when it is False.
             If UbicazioneInVendita.Ubicazione IsNot Nothing AndAlso UbicazioneInVendita.Ubicazione.GestionePosti = False Then
                 'non eseguo calcoli per ubicazione libere --> per stati con numeri......e rendering
-                If UbicazioneInVendita.IdStato <> 0 Then
+                If UbicazioneInVendita.IdStato <> clsUbicazioneInVendita.StatoRigaUbicazione.Libero Then
                     ' The seat text is taken over capacity, e.g. Qta 3 and Capacita 6 give "3/6".
                     sTextSeat = UbicazioneInVendita.Qta.ToString().Trim() & "/" & UbicazioneInVendita.Ubicazione.Capacita.ToString().Trim()
                     ' Elapsed time since Inizio. Whole hours include days: 26h 5m shows as
