@@ -615,12 +615,12 @@ Public Class frmTipoUbicazione
         If Not Me.TipoUbicazione Is Nothing Then
             ' The dialog receives the current object. Whatever object it returns on OK is what
             ' gets saved.
-            Dim frmTipoUbicazione1 As frmLayoutTipoUbicazione = New frmLayoutTipoUbicazione(Me.Connection, Me.TipoUbicazione)
-            If frmTipoUbicazione1.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Me.SaveTipoUbicazione(frmTipoUbicazione1.TipoUbicazione)
+            Dim frmLayout As frmLayoutTipoUbicazione = New frmLayoutTipoUbicazione(Me.Connection, Me.TipoUbicazione)
+            If frmLayout.ShowDialog = Windows.Forms.DialogResult.OK Then
+                Me.SaveTipoUbicazione(frmLayout.TipoUbicazione)
             End If
-            frmTipoUbicazione1.Close()
-            frmTipoUbicazione1.Dispose()
+            frmLayout.Close()
+            frmLayout.Dispose()
             ' The list is reloaded even after a cancel, which also resets the current type.
             Me.InitTipoUbicazioneBase()
             Me.LoadTipiUbicazione()
@@ -634,22 +634,22 @@ Public Class frmTipoUbicazione
             Dim TipoUbicazioneListaArticoli As clsTipoUbicazioneListaArticoli =
                     clsTipoUbicazioneListaArticoli.GetTipoUbicazioneListaArticoli(Me.Connection, Me.TipoUbicazione.IdTipoUbicazione)
             Dim Ok As Boolean
-            Dim Loop1 As Boolean
+            Dim Annullato As Boolean
             ' The loop ends when the dialog is cancelled, when the save succeeds, or when the user
             ' declines to retry after a failed save.
             Do
                 Ok = False
-                Loop1 = False
+                Annullato = False
                 Dim frm As frmTipoUbicazioneArticoli =
                     New frmTipoUbicazioneArticoli(Me.Connection, TipoUbicazioneListaArticoli)
                 If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
                     Ok = clsTipoUbicazioneListaArticoli.Save(Me.Connection, frm.TipoUbicazioneListaArticoli)
                 Else
-                    Loop1 = True
+                    Annullato = True
                 End If
                 frm.Close()
                 frm.Dispose()
-            Loop While Not Loop1 AndAlso Not Ok AndAlso BoxMsgBox.MessageQuestion("Salvataggio non effettuato. Riprovare ?",
+            Loop While Not Annullato AndAlso Not Ok AndAlso BoxMsgBox.MessageQuestion("Salvataggio non effettuato. Riprovare ?",
                                                                         MsgBoxStyle.YesNo Or MsgBoxStyle.Question, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes
         End If
     End Sub
