@@ -562,8 +562,7 @@ Public Class frmValiditaOggetto
         ' Also reached from the worker thread when the run ends by itself. The call is marshalled
         ' so the controls are only touched on the UI thread.
         If InvokeRequired Then
-            Dim KK As New MethodInvoker(AddressOf SetTagSimulazione)
-            Invoke(KK)
+            Invoke(New MethodInvoker(AddressOf SetTagSimulazione))
             Return
         End If
         ' The Tag cycles 0 → 1 → 2 → 0: not started, running, stopped with results shown. Every
@@ -599,8 +598,7 @@ Public Class frmValiditaOggetto
         ' Invoke blocks the worker until the item is added. dGiornoValido is therefore read before
         ' the loop can overwrite it with the next valid day.
         If InvokeRequired Then
-            Dim KK As New MethodInvoker(AddressOf AddGiornoValido)
-            Invoke(KK)
+            Invoke(New MethodInvoker(AddressOf AddGiornoValido))
             Return
         End If
         ' Only the date part is listed, in the current culture's long date format.
