@@ -444,8 +444,7 @@ Public Class frmDettaglioCogsArticolo
     ''' </summary>
     Private Sub AddRow(ByVal oRow As DataGridViewRow)
         If Me.InvokeRequired Then
-            Dim dlg As New DelegateAddRow(AddressOf AddRow)
-            Me.Invoke(dlg, oRow)
+            Me.Invoke(New DelegateAddRow(AddressOf AddRow), oRow)
         Else
             Me.dgvRows.Rows.Add(oRow)
         End If
@@ -457,8 +456,7 @@ Public Class frmDettaglioCogsArticolo
     ''' </summary>
     Private Sub CalcMedie()
         If Me.InvokeRequired Then
-            Dim dlg As New MethodInvoker(AddressOf CalcMedie)
-            Me.Invoke(dlg)
+            Me.Invoke(New MethodInvoker(AddressOf CalcMedie))
         Else
             ' The summary row must exist first, because the code below writes into
             ' dgvMedi.Rows(0).
