@@ -298,8 +298,7 @@ Partial Public Class frmInventario
 
     Private Sub SetTotaliInventarioTITOLO(ByVal cTitolo As String)
         If Me.InvokeRequired Then
-            Dim oDelegate As New DelegateSetTotaliInventarioTITOLO(AddressOf SetTotaliInventarioTITOLO)
-            Me.Invoke(oDelegate, cTitolo)
+            Me.Invoke(New DelegateSetTotaliInventarioTITOLO(AddressOf SetTotaliInventarioTITOLO), cTitolo)
         Else
             lblTitleTotali.Text = cTitolo
         End If
@@ -315,8 +314,7 @@ Partial Public Class frmInventario
     Private Sub SetTotaliInventario(ByVal cTipo As String, ByVal cCol As String, ByVal nValue As Decimal)
         Try
             If Me.InvokeRequired Then
-                Dim oDelegate As New DelegateSetTotaliInventario(AddressOf SetTotaliInventario)
-                Me.Invoke(oDelegate, cTipo, cCol, nValue)
+                Me.Invoke(New DelegateSetTotaliInventario(AddressOf SetTotaliInventario), cTipo, cCol, nValue)
             Else
                 Try
                     For Each r As DataGridViewRow In dgvTotali.Rows
@@ -418,8 +416,7 @@ Partial Public Class frmInventario
     Private Sub FineTotaliInventario()
         Try
             If Me.InvokeRequired Then
-                Dim oDelegate As New MethodInvoker(AddressOf FineTotaliInventario)
-                Me.Invoke(oDelegate)
+                Me.Invoke(New MethodInvoker(AddressOf FineTotaliInventario))
             Else
                 pctLoadingTotali.Visible = False
             End If
