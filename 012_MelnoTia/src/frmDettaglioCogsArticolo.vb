@@ -348,7 +348,7 @@ Public Class frmDettaglioCogsArticolo
                     For Each oListinItem As clsListinoArticolo In Me.oArticolo.ListiniArticolo
 
                         If Not oListinItem.TipoListino Is Nothing AndAlso _
-                            oListinItem.TipoListino.IdTipoListino = 1 Then
+                            oListinItem.TipoListino.IdTipoListino = clsTipoListino.DefTipiListino.Listino_Acquisto Then
 
                             If Not oListinItem.Listini Is Nothing Then
                                 Dim oListino As clsListino
@@ -386,7 +386,7 @@ Public Class frmDettaglioCogsArticolo
                 ' Only the first such item and its first valid list are used.
                 For Each oListinItem As clsListinoArticolo In Me.oArticolo.ListiniArticolo
                     If oListinItem.IdAnagrafica = 0 AndAlso _
-                        Not oListinItem.TipoListino Is Nothing AndAlso oListinItem.TipoListino.IdTipoListino = 0 Then
+                        Not oListinItem.TipoListino Is Nothing AndAlso oListinItem.TipoListino.IdTipoListino = clsTipoListino.DefTipiListino.Vendita Then
                         If oListinItem.Listini Is Nothing Then
                             Exit For
                         End If
@@ -407,7 +407,7 @@ Public Class frmDettaglioCogsArticolo
                 ' One row is added per customer item, using that item's first valid list.
                 For Each oListinItem As clsListinoArticolo In Me.oArticolo.ListiniArticolo
                     If oListinItem.IdAnagrafica <> 0 AndAlso _
-                        Not oListinItem.TipoListino Is Nothing AndAlso oListinItem.TipoListino.IdTipoListino = 0 Then
+                        Not oListinItem.TipoListino Is Nothing AndAlso oListinItem.TipoListino.IdTipoListino = clsTipoListino.DefTipiListino.Vendita Then
 
                         If Not oListinItem.Listini Is Nothing Then
                             For Each oListino As clsListino In oListinItem.Listini

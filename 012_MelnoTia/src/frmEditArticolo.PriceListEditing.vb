@@ -402,7 +402,7 @@ Partial Public Class frmEditArticolo
         Dim bRet As Boolean = False
         Try
             For Each oFiliale As clsListinoArticolo In Me.Articolo.ListiniArticolo
-                If Not oFiliale.TipoListino Is Nothing AndAlso oFiliale.TipoListino.IdTipoListino = 0 AndAlso oFiliale.IdAnagrafica > 0 Then
+                If Not oFiliale.TipoListino Is Nothing AndAlso oFiliale.TipoListino.IdTipoListino = clsTipoListino.DefTipiListino.Vendita AndAlso oFiliale.IdAnagrafica > 0 Then
                     Dim oListinoArticoloFiliale As clsListinoArticolo = GetListinoArticoloFromAnagrafica(oFiliale.IdAnagrafica, 0, oValuta.IdValuta)
                     If Not oListinoArticoloFiliale Is Nothing Then
                         Dim oListinoDestinazioneFiliale As clsListino = GetListinoCorrenteFromListinoArticolo(oListinoArticoloFiliale)

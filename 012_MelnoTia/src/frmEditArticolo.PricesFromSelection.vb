@@ -368,21 +368,21 @@ Partial Public Class frmEditArticolo
 
                     If oArticolo.ListiniArticolo IsNot Nothing Then
                         For Each oListinoA As clsListinoArticolo In oArticolo.ListiniArticolo
-                            If oListinoA.TipoListino.IdTipoListino = 1 AndAlso oListinoA.IdAnagrafica > 3 AndAlso GetListinoCorrenteFromListinoArticolo(oListinoA) IsNot Nothing Then
+                            If oListinoA.TipoListino.IdTipoListino = clsTipoListino.DefTipiListino.Listino_Acquisto AndAlso oListinoA.IdAnagrafica > 3 AndAlso GetListinoCorrenteFromListinoArticolo(oListinoA) IsNot Nothing Then
                                 oListinoArticolo = oListinoA
                             End If
                         Next
                     End If
                     If oListinoArticolo Is Nothing AndAlso oArticolo.ListiniArticolo IsNot Nothing Then
                         For Each oListinoA As clsListinoArticolo In oArticolo.ListiniArticolo
-                            If oListinoA.TipoListino.IdTipoListino = 1 AndAlso oListinoA.IdAnagrafica = 3 AndAlso GetListinoCorrenteFromListinoArticolo(oListinoA) IsNot Nothing Then
+                            If oListinoA.TipoListino.IdTipoListino = clsTipoListino.DefTipiListino.Listino_Acquisto AndAlso oListinoA.IdAnagrafica = 3 AndAlso GetListinoCorrenteFromListinoArticolo(oListinoA) IsNot Nothing Then
                                 oListinoArticolo = oListinoA
                             End If
                         Next
                     End If
                     If oListinoArticolo Is Nothing AndAlso oArticolo.ListiniArticolo IsNot Nothing Then
                         For Each oListinoA As clsListinoArticolo In oArticolo.ListiniArticolo
-                            If oListinoA.TipoListino.IdTipoListino = 1 AndAlso GetListinoCorrenteFromListinoArticolo(oListinoA) IsNot Nothing Then
+                            If oListinoA.TipoListino.IdTipoListino = clsTipoListino.DefTipiListino.Listino_Acquisto AndAlso GetListinoCorrenteFromListinoArticolo(oListinoA) IsNot Nothing Then
                                 oListinoArticolo = oListinoA
                             End If
                         Next

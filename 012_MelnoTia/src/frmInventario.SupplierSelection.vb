@@ -35,7 +35,7 @@ Partial Public Class frmInventario
             'Primo giro: cerchiamo i listini fornitore
             For Each oListinoArticolo As ClassiArticoli.clsListinoArticolo In oArticolo.ListiniArticolo
                 ' Only type 1 lists with a supplier ID above 0 are considered.
-                If oListinoArticolo.TipoListino IsNot Nothing AndAlso oListinoArticolo.TipoListino.IdTipoListino = 1 AndAlso oListinoArticolo.IdAnagrafica > 0 Then
+                If oListinoArticolo.TipoListino IsNot Nothing AndAlso oListinoArticolo.TipoListino.IdTipoListino = clsTipoListino.DefTipiListino.Listino_Acquisto AndAlso oListinoArticolo.IdAnagrafica > 0 Then
                     ' Fallback order is: active list at the inventory date, active list today, any
                     ' list at the inventory date, any list today. The first non-null result wins,
                     ' and it must still be Valido below for the supplier to count.
@@ -251,7 +251,7 @@ Partial Public Class frmInventario
 
             'Primo giro: cerchiamo le aliquote Iva dell'articolo
             For Each oListinoArticolo As ClassiArticoli.clsListinoArticolo In oArticolo.ListiniArticolo
-                If oListinoArticolo.TipoListino IsNot Nothing AndAlso oListinoArticolo.TipoListino.IdTipoListino = 1 AndAlso oListinoArticolo.IdAnagrafica = nIdFornitore AndAlso oListinoArticolo.Listini IsNot Nothing Then
+                If oListinoArticolo.TipoListino IsNot Nothing AndAlso oListinoArticolo.TipoListino.IdTipoListino = clsTipoListino.DefTipiListino.Listino_Acquisto AndAlso oListinoArticolo.IdAnagrafica = nIdFornitore AndAlso oListinoArticolo.Listini IsNot Nothing Then
                     For Each oListino As ClassiArticoli.clsListino In oListinoArticolo.Listini
                         ' A list counts when it is Valido, has a rate, starts on or before the
                         ' inventory date, and either has no end (Date.MinValue) or ends on or
@@ -281,7 +281,7 @@ Partial Public Class frmInventario
                     nIdPrezzo = CType(oItemList.Value, Long)
 
                     For Each oListinoArticolo As ClassiArticoli.clsListinoArticolo In oArticolo.ListiniArticolo
-                        If oListinoArticolo.TipoListino IsNot Nothing AndAlso oListinoArticolo.TipoListino.IdTipoListino = 1 AndAlso oListinoArticolo.IdAnagrafica = nIdFornitore AndAlso oListinoArticolo.Listini IsNot Nothing Then
+                        If oListinoArticolo.TipoListino IsNot Nothing AndAlso oListinoArticolo.TipoListino.IdTipoListino = clsTipoListino.DefTipiListino.Listino_Acquisto AndAlso oListinoArticolo.IdAnagrafica = nIdFornitore AndAlso oListinoArticolo.Listini IsNot Nothing Then
                             For Each oListino As ClassiArticoli.clsListino In oListinoArticolo.Listini
                                 If oListino.IdStato = clsBaseDataWithStato.StatoValidoEnum.Valido AndAlso oListino.Iva IsNot Nothing AndAlso oListino.InizioIdPrezzo <= dDataInventario AndAlso _
                                     (oListino.FineIdPrezzo = Date.MinValue OrElse oListino.FineIdPrezzo = Date.MinValue OrElse oListino.FineIdPrezzo >= dDataInventario) Then
@@ -339,7 +339,7 @@ Partial Public Class frmInventario
                             Dim sDescrAliquota As String = CStr(rsIva.Fields("descr").Value)
 
                             For Each oListinoArticolo As ClassiArticoli.clsListinoArticolo In oArticolo.ListiniArticolo
-                                If oListinoArticolo.TipoListino IsNot Nothing AndAlso oListinoArticolo.TipoListino.IdTipoListino = 1 AndAlso oListinoArticolo.IdAnagrafica = nIdFornitore AndAlso oListinoArticolo.Listini IsNot Nothing Then
+                                If oListinoArticolo.TipoListino IsNot Nothing AndAlso oListinoArticolo.TipoListino.IdTipoListino = clsTipoListino.DefTipiListino.Listino_Acquisto AndAlso oListinoArticolo.IdAnagrafica = nIdFornitore AndAlso oListinoArticolo.Listini IsNot Nothing Then
 
                                     For Each oListino As ClassiArticoli.clsListino In oListinoArticolo.Listini
                                         If oListino.IdStato = clsBaseDataWithStato.StatoValidoEnum.Valido AndAlso oListino.Iva IsNot Nothing AndAlso oListino.InizioIdPrezzo <= dDataInventario AndAlso _
@@ -371,7 +371,7 @@ Partial Public Class frmInventario
                         'aggiungo il prezzo del memento --> uso una specie di switch
                         'funziona anche così se c'è un solo listino
                         For Each oListinoArticolo As ClassiArticoli.clsListinoArticolo In oArticolo.ListiniArticolo
-                            If oListinoArticolo.TipoListino IsNot Nothing AndAlso oListinoArticolo.TipoListino.IdTipoListino = 1 AndAlso oListinoArticolo.IdAnagrafica = nIdFornitore AndAlso oListinoArticolo.Listini IsNot Nothing Then
+                            If oListinoArticolo.TipoListino IsNot Nothing AndAlso oListinoArticolo.TipoListino.IdTipoListino = clsTipoListino.DefTipiListino.Listino_Acquisto AndAlso oListinoArticolo.IdAnagrafica = nIdFornitore AndAlso oListinoArticolo.Listini IsNot Nothing Then
                                 For Each oListino As ClassiArticoli.clsListino In oListinoArticolo.Listini
                                     If oListino.IdStato = clsBaseDataWithStato.StatoValidoEnum.Valido AndAlso oListino.Iva IsNot Nothing AndAlso oListino.InizioIdPrezzo <= dDataInventario AndAlso _
                                         (oListino.FineIdPrezzo = Date.MinValue OrElse oListino.FineIdPrezzo = Date.MinValue OrElse oListino.FineIdPrezzo >= dDataInventario) Then
@@ -405,7 +405,7 @@ Partial Public Class frmInventario
                             If Long.TryParse(Scelta, nIdIva) Then
 
                                 For Each oListinoArticolo As ClassiArticoli.clsListinoArticolo In oArticolo.ListiniArticolo
-                                    If oListinoArticolo.TipoListino IsNot Nothing AndAlso oListinoArticolo.TipoListino.IdTipoListino = 1 AndAlso oListinoArticolo.IdAnagrafica = nIdFornitore AndAlso oListinoArticolo.Listini IsNot Nothing Then
+                                    If oListinoArticolo.TipoListino IsNot Nothing AndAlso oListinoArticolo.TipoListino.IdTipoListino = clsTipoListino.DefTipiListino.Listino_Acquisto AndAlso oListinoArticolo.IdAnagrafica = nIdFornitore AndAlso oListinoArticolo.Listini IsNot Nothing Then
                                         For Each oListino As ClassiArticoli.clsListino In oListinoArticolo.Listini
                                             If oListino.IdStato = clsBaseDataWithStato.StatoValidoEnum.Valido AndAlso oListino.Iva IsNot Nothing AndAlso oListino.InizioIdPrezzo <= dDataInventario AndAlso _
                                                                                    (oListino.FineIdPrezzo = Date.MinValue OrElse oListino.FineIdPrezzo = Date.MinValue OrElse oListino.FineIdPrezzo >= dDataInventario) Then
