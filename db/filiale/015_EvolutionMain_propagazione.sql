@@ -30,7 +30,7 @@ END;
 /
 DELIMITER ;
 
--- The branch's archive of the discount codes the propagation replaces (009 mdlPropagazione.4 archives the old row
+-- The branch's archive of the discount codes the propagation replaces (009 mdlPropagazione.Codes archives the old row
 -- first, in the order of its select); only a branch holds it.
 CREATE TABLE CODICI_SCONTO_ARCHIVE (
   IDSCONTO        NUMBER NOT NULL,
