@@ -479,7 +479,7 @@ Partial Public Module mdlPropagazione
             Dim locker As SortedList = New SortedList()
 
             For Each d1 In Values
-                If DirectCast(DirectCast(d1.Value, clsColumn_Prp), clsColumnRow_Prp).UseDecodeFiliale.Trim <> "" Then
+                If DirectCast(d1.Value, clsColumnRow_Prp).UseDecodeFiliale.Trim <> "" Then
                     locker.Add(d1.Key, d1.Value)
                 End If
             Next
