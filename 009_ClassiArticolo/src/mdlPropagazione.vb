@@ -476,15 +476,15 @@ Partial Public Module mdlPropagazione
         ''' </summary>
         Public Function GetDecodeFilialeValues() As SortedList
             Dim d1 As DictionaryEntry
-            Dim locker As SortedList = New SortedList()
+            Dim oRet As SortedList = New SortedList()
 
             For Each d1 In Values
                 If DirectCast(d1.Value, clsColumnRow_Prp).UseDecodeFiliale.Trim <> "" Then
-                    locker.Add(d1.Key, d1.Value)
+                    oRet.Add(d1.Key, d1.Value)
                 End If
             Next
 
-            Return locker
+            Return oRet
         End Function
 
         Public Overrides Function ToString() As String
