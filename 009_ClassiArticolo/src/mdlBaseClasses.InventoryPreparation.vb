@@ -219,7 +219,7 @@ Partial Public Module mdlBaseClasses
 
         ' Only document type 20 counts its own lines from V_MOVIMENTI. Every other type reads
         ' V_MOVIMENTI_PROV.
-        If IdTipDoc = 20 Then
+        If IdTipDoc = ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoINVENTARIO Then
             strQuery = strQuery.Replace("#V_MOVIMENTI#", "V_MOVIMENTI")
         Else
             strQuery = strQuery.Replace("#V_MOVIMENTI#", "V_MOVIMENTI_PROV")

@@ -347,7 +347,7 @@ Partial Public Module mdlBaseClasses
                 ' nIdPrint is reset before each property so an id found for one document type
                 ' never carries into the next.
                 nIdPrint = 0
-                nIdTipDoc = 10
+                nIdTipDoc = ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE
                 bInsertStampanteFallito = False
                 sSql = "select valore from postazioni_proprieta "
                 sSql = sSql & " where "
@@ -447,7 +447,7 @@ Partial Public Module mdlBaseClasses
                     oRs1.Close()
                 End If
                 nIdPrint = 0
-                nIdTipDoc = 16
+                nIdTipDoc = ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoORDINE_CLIENTE
                 sSql = "select valore from postazioni_proprieta "
                 sSql = sSql & " where "
                 sSql = sSql & " idpostazione = " & nPostazione.ToString
@@ -498,7 +498,7 @@ Partial Public Module mdlBaseClasses
                 oRs1.Close()
                 If nIdPrint > 0 Then
                     ' The same receipt printer is registered for both document types 18 and 2.
-                    nIdTipDoc = 18
+                    nIdTipDoc = ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoRICEVUTA_FISCALE
                     sSql = "select * from postazioni_tipdoc_stampanti"
                     sSql = sSql & " where"
                     sSql = sSql & " idpostazione = " & nPostazione.ToString
@@ -519,7 +519,7 @@ Partial Public Module mdlBaseClasses
                         oConnection.ExecuteNonQuery(sSql, False)
                     End If
                     oRs1.Close()
-                    nIdTipDoc = 2
+                    nIdTipDoc = ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA
                     sSql = "select * from postazioni_tipdoc_stampanti"
                     sSql = sSql & " where"
                     sSql = sSql & " idpostazione = " & nPostazione.ToString
@@ -544,7 +544,7 @@ Partial Public Module mdlBaseClasses
                 nIdPrint = 0
                 ' When STAMPANTE_SCONTRINI and STAMPANTE_RICEVUTE name the same printer, the type
                 ' 18 row already exists and the check below skips the insert.
-                nIdTipDoc = 18
+                nIdTipDoc = ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoRICEVUTA_FISCALE
                 sSql = "select valore from postazioni_proprieta "
                 sSql = sSql & " where "
                 sSql = sSql & " idpostazione = " & nPostazione.ToString

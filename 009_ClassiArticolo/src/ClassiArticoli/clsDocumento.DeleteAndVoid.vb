@@ -288,10 +288,10 @@ Partial Public Class clsDocumento
             ' idtipo_giacenza is 1 only for documents with manageable stock and of type 20, 22 or
             ' 36. Otherwise it is 0.
             If Me.TipoDocumento.GiacenzaGestibile Then
-                If Me.TipoDocumento.IdTipoDocumento = 20 Then
+                If Me.TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoINVENTARIO Then
                     Sql &= " 1,"
-                ElseIf Me.TipoDocumento.IdTipoDocumento = 22 OrElse
-                           Me.TipoDocumento.IdTipoDocumento = 36 Then
+                ElseIf Me.TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoBollaDiEntrata OrElse
+                           Me.TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoENTRATA_MERCE_AUTOMATICA Then
                     Sql &= " 1,"
                 Else
                     Sql &= " 0,"
@@ -390,14 +390,14 @@ Partial Public Class clsDocumento
                     Sql &= Me.Mittente.IdAnagrafica.ToString & ","
                     ' Document types 20, 22 and 36 fall back to the causale id when the row has no
                     ' category. Every other type writes category 6.
-                    If Me.TipoDocumento.IdTipoDocumento = 20 Then
+                    If Me.TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoINVENTARIO Then
                         If Riga.IdCategoriaMittente = 0 Then
                             Sql &= Me.TipoDocumento.IdCausale.ToString & ","
                         Else
                             Sql &= Riga.IdCategoriaMittente.ToString & ","
                         End If
-                    ElseIf Me.TipoDocumento.IdTipoDocumento = 22 OrElse
-                                Me.TipoDocumento.IdTipoDocumento = 36 Then
+                    ElseIf Me.TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoBollaDiEntrata OrElse
+                                Me.TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoENTRATA_MERCE_AUTOMATICA Then
                         If Riga.IdCategoriaMittente = 0 Then
                             Sql &= Me.TipoDocumento.IdCausale.ToString & ","
                         Else
@@ -408,14 +408,14 @@ Partial Public Class clsDocumento
                     End If
                 Else
                     Sql &= Riga.Mittente.IdAnagrafica.ToString & ","
-                    If Me.TipoDocumento.IdTipoDocumento = 20 Then
+                    If Me.TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoINVENTARIO Then
                         If Riga.IdCategoriaMittente = 0 Then
                             Sql &= Me.TipoDocumento.IdCausale.ToString & ","
                         Else
                             Sql &= Riga.IdCategoriaMittente.ToString & ","
                         End If
-                    ElseIf Me.TipoDocumento.IdTipoDocumento = 22 OrElse
-                                Me.TipoDocumento.IdTipoDocumento = 36 Then
+                    ElseIf Me.TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoBollaDiEntrata OrElse
+                                Me.TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoENTRATA_MERCE_AUTOMATICA Then
                         If Riga.IdCategoriaMittente = 0 Then
                             Sql &= Me.TipoDocumento.IdCausale.ToString & ","
                         Else
@@ -431,14 +431,14 @@ Partial Public Class clsDocumento
                     Sql &= " null,"
                 ElseIf Riga.DestinatarioMerce Is Nothing Then
                     Sql &= Me.DestinatarioMerce.IdAnagrafica.ToString & ","
-                    If Me.TipoDocumento.IdTipoDocumento = 20 Then
+                    If Me.TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoINVENTARIO Then
                         If Riga.Causale Is Nothing Then
                             Sql &= Me.TipoDocumento.IdCausale.ToString & ","
                         Else
                             Sql &= Riga.Causale.IdCausale.ToString & ","
                         End If
-                    ElseIf Me.TipoDocumento.IdTipoDocumento = 22 OrElse
-                                Me.TipoDocumento.IdTipoDocumento = 36 Then
+                    ElseIf Me.TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoBollaDiEntrata OrElse
+                                Me.TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoENTRATA_MERCE_AUTOMATICA Then
                         If Riga.Causale Is Nothing Then
                             Sql &= Me.TipoDocumento.IdCausale.ToString & ","
                         Else
@@ -449,14 +449,14 @@ Partial Public Class clsDocumento
                     End If
                 Else
                     Sql &= Riga.DestinatarioMerce.IdAnagrafica.ToString & ","
-                    If Me.TipoDocumento.IdTipoDocumento = 20 Then
+                    If Me.TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoINVENTARIO Then
                         If Riga.IdCategoriaDestinatarioMerce = 0 Then
                             Sql &= Me.TipoDocumento.IdCausale.ToString & ","
                         Else
                             Sql &= Riga.IdCategoriaDestinatarioMerce.ToString & ","
                         End If
-                    ElseIf Me.TipoDocumento.IdTipoDocumento = 22 OrElse
-                                Me.TipoDocumento.IdTipoDocumento = 36 Then
+                    ElseIf Me.TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoBollaDiEntrata OrElse
+                                Me.TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoENTRATA_MERCE_AUTOMATICA Then
                         If Riga.IdCategoriaDestinatarioMerce = 0 Then
                             Sql &= Me.TipoDocumento.IdCausale.ToString & ","
                         Else

@@ -85,7 +85,7 @@ Partial Public Class clsDocumento
                 If IdDoc > 0 Then
                     sSQL = sSQL & " " & IdDoc.ToString & ","
                 End If
-                If StatoDocumento = 0 Then
+                If StatoDocumento = DefStatoDocumento.StatoDocumentoAttivo Then
                     sSQL = sSQL & " 0,"
                 Else
                     sSQL = sSQL & " " & StatoDocumento & ","
@@ -148,9 +148,9 @@ Partial Public Class clsDocumento
                 ' Stock type 1 is written only for types 20, 22 and 36, and only when the type
                 ' manages stock. Every other case writes 0.
                 If TipoDocumento.GiacenzaGestibile = True Then
-                    If TipoDocumento.IdTipoDocumento = 20 Then
+                    If TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoINVENTARIO Then
                         sSQL = sSQL & " 1,"
-                    ElseIf TipoDocumento.IdTipoDocumento = 22 OrElse TipoDocumento.IdTipoDocumento = 36 Then
+                    ElseIf TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoBollaDiEntrata OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoENTRATA_MERCE_AUTOMATICA Then
                         sSQL = sSQL & " 1,"
                     Else
                         sSQL = sSQL & " 0,"
@@ -360,7 +360,7 @@ Partial Public Class clsDocumento
                         oRecordSet = Connection.ExecuteQuery(sSQL)
                         If oRigheToRemove.Contains(Riga.IdVend.ToString) Then
                             bToRemove = Not oRecordSet.EOF
-                        ElseIf TipoDocumento.IdTipoDocumento = 20 OrElse TipoDocumento.IdTipoDocumento = 34 Then
+                        ElseIf TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoINVENTARIO OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoINVENTARIO_PROVVISORIO Then
                             bToInsert = oRecordSet.EOF
                         Else
                             If Riga.Qta <> 0 Then
@@ -375,7 +375,7 @@ Partial Public Class clsDocumento
                         oRecordSet.Close()
                     Else
                         ' A new row with zero quantity is not written, except for types 20 and 34.
-                        If TipoDocumento.IdTipoDocumento = 20 OrElse TipoDocumento.IdTipoDocumento = 34 Then
+                        If TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoINVENTARIO OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoINVENTARIO_PROVVISORIO Then
                             bToInsert = True
                         Else
                             bToInsert = Riga.Qta <> 0
@@ -385,7 +385,7 @@ Partial Public Class clsDocumento
 
                     If bToRemove = False Then
                         If bToInsert = True Then
-                            If TipoDocumento.IdTipoDocumento = 20 OrElse TipoDocumento.IdTipoDocumento = 34 OrElse Riga.Qta <> 0 Then
+                            If TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoINVENTARIO OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoINVENTARIO_PROVVISORIO OrElse Riga.Qta <> 0 Then
                                 sErr = "inserimento VENDITE"
                                 sSQL = "insert into vendite"
                                 sSQL = sSQL & " ("
@@ -483,7 +483,7 @@ Partial Public Class clsDocumento
                                 ' For these document types, causale, categories and both movement
                                 ' dates are fixed. The same type list is repeated for data_ent
                                 ' below and the two must stay identical.
-                                If TipoDocumento.IdTipoDocumento = 2 OrElse TipoDocumento.IdTipoDocumento = 16 OrElse TipoDocumento.IdTipoDocumento = 28 OrElse TipoDocumento.IdTipoDocumento = 24 OrElse TipoDocumento.IdTipoDocumento = 18 OrElse TipoDocumento.IdTipoDocumento = 10 OrElse TipoDocumento.IdTipoDocumento = 42 OrElse TipoDocumento.IdTipoDocumento = 12 Then
+                                If TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoFATTURA_IMMEDIATA OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoORDINE_CLIENTE OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoPRE_CONTO OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoPRIMA_NOTA OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoRICEVUTA_FISCALE OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoScontrinoNORMALE OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoSospesoScontrino OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoScontrinoSTORNO Then
                                     ' A missing causale is filled from the document type and
                                     ' stored on the row itself, so it is already set for later
                                     ' updates.
@@ -515,14 +515,14 @@ Partial Public Class clsDocumento
                                         sSQL = sSQL & Mittente.IdAnagrafica.ToString & ","
                                         ' The row's own sender category is used only for these
                                         ' types. All others write 6.
-                                        If TipoDocumento.IdTipoDocumento = 20 Then
+                                        If TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoINVENTARIO Then
                                             sSQL = sSQL & Riga.IdCategoriaMittente.ToString & ","
-                                        ElseIf TipoDocumento.IdTipoDocumento = 22 OrElse
-                                                TipoDocumento.IdTipoDocumento = 36 OrElse
-                                                TipoDocumento.IdTipoDocumento = 14 OrElse
-                                                TipoDocumento.IdTipoDocumento = 32 OrElse
-                                                TipoDocumento.IdTipoDocumento = 30 OrElse
-                                                TipoDocumento.IdTipoDocumento = 26 Then
+                                        ElseIf TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoBollaDiEntrata OrElse
+                                                TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoENTRATA_MERCE_AUTOMATICA OrElse
+                                                TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoBollaDiReso OrElse
+                                                TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoBollaDiUscitaTrasferimento OrElse
+                                                TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoBollaDiUscitaPerDanni OrElse
+                                                TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoBollaDiUscita Then
 
                                             sSQL = sSQL & Riga.IdCategoriaMittente.ToString & ","
                                         Else
@@ -531,14 +531,14 @@ Partial Public Class clsDocumento
 
                                     Else
                                         sSQL = sSQL & Riga.Mittente.IdAnagrafica.ToString & ","
-                                        If TipoDocumento.IdTipoDocumento = 20 Then
+                                        If TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoINVENTARIO Then
                                             sSQL = sSQL & Riga.IdCategoriaMittente.ToString & ","
-                                        ElseIf TipoDocumento.IdTipoDocumento = 22 OrElse
-                                               TipoDocumento.IdTipoDocumento = 36 OrElse
-                                               TipoDocumento.IdTipoDocumento = 14 OrElse
-                                                TipoDocumento.IdTipoDocumento = 32 OrElse
-                                                TipoDocumento.IdTipoDocumento = 30 OrElse
-                                                TipoDocumento.IdTipoDocumento = 26 Then
+                                        ElseIf TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoBollaDiEntrata OrElse
+                                               TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoENTRATA_MERCE_AUTOMATICA OrElse
+                                               TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoBollaDiReso OrElse
+                                                TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoBollaDiUscitaTrasferimento OrElse
+                                                TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoBollaDiUscitaPerDanni OrElse
+                                                TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoBollaDiUscita Then
 
                                             sSQL = sSQL & Riga.IdCategoriaMittente.ToString & ","
                                         Else
@@ -565,7 +565,7 @@ Partial Public Class clsDocumento
                                         sSQL = sSQL & Riga.IdCategoriaDestinatarioMerce.ToString & ","
                                     End If
                                 End If
-                                If TipoDocumento.IdTipoDocumento = 2 OrElse TipoDocumento.IdTipoDocumento = 16 OrElse TipoDocumento.IdTipoDocumento = 28 OrElse TipoDocumento.IdTipoDocumento = 24 OrElse TipoDocumento.IdTipoDocumento = 18 OrElse TipoDocumento.IdTipoDocumento = 10 OrElse TipoDocumento.IdTipoDocumento = 42 OrElse TipoDocumento.IdTipoDocumento = 12 Then
+                                If TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoFATTURA_IMMEDIATA OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoORDINE_CLIENTE OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoPRE_CONTO OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoPRIMA_NOTA OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoRICEVUTA_FISCALE OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoScontrinoNORMALE OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoSospesoScontrino OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoScontrinoSTORNO Then
                                     sSQL = sSQL & " sysdate,"
                                 Else
                                     If Riga.DataEnt = Nothing OrElse Riga.DataEnt = Nothing Then
@@ -619,9 +619,9 @@ Partial Public Class clsDocumento
                                 ' Type 12 removes the registration of its predecessor row, and
                                 ' only when there is one.
                                 If Riga.Articolo.ProtezioneLogin Then
-                                    If TipoDocumento.IdTipoDocumento = 2 OrElse TipoDocumento.IdTipoDocumento = 18 OrElse TipoDocumento.IdTipoDocumento = 10 Then
+                                    If TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoFATTURA_IMMEDIATA OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoRICEVUTA_FISCALE OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoScontrinoNORMALE Then
                                         clsArticolo.InsertArticoloProtettoVendite(Riga.Articolo.IdArticolo, Me.IdOperatore, Riga.IdVend, oConnection)
-                                    ElseIf TipoDocumento.IdTipoDocumento = 12 AndAlso Riga.IdVendPrec > 0 Then
+                                    ElseIf TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoScontrinoSTORNO AndAlso Riga.IdVendPrec > 0 Then
                                         clsArticolo.DeleteArticoloProtettoVendite(Riga.Articolo.IdArticolo, Me.IdOperatore, Riga.IdVendPrec, oConnection)
                                     End If
                                 End If
@@ -647,7 +647,7 @@ Partial Public Class clsDocumento
                         Else
                             ' For type 34, an existing row with zero quantity is neither updated
                             ' nor deleted.
-                            If Riga.Qta <> 0 OrElse TipoDocumento.IdTipoDocumento = 20 Then
+                            If Riga.Qta <> 0 OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoINVENTARIO Then
                                 sErr = "aggiorno VENDITE"
                                 sSQL = "update vendite"
                                 sSQL = sSQL & " set "
@@ -705,9 +705,9 @@ Partial Public Class clsDocumento
                                 bRet = Connection.ExecuteNonQuery(sSQL, False) > 0
                                 If bRet = True Then
                                     If Riga.Articolo.ProtezioneLogin Then
-                                        If TipoDocumento.IdTipoDocumento = 2 OrElse TipoDocumento.IdTipoDocumento = 18 OrElse TipoDocumento.IdTipoDocumento = 10 Then
+                                        If TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoFATTURA_IMMEDIATA OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoRICEVUTA_FISCALE OrElse TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoScontrinoNORMALE Then
                                             clsArticolo.InsertArticoloProtettoVendite(Riga.Articolo.IdArticolo, Me.IdOperatore, Riga.IdVend, oConnection)
-                                        ElseIf TipoDocumento.IdTipoDocumento = 12 AndAlso Riga.IdVendPrec > 0 Then
+                                        ElseIf TipoDocumento.IdTipoDocumento = DefTipiDocumento.DocumentoScontrinoSTORNO AndAlso Riga.IdVendPrec > 0 Then
                                             clsArticolo.DeleteArticoloProtettoVendite(Riga.Articolo.IdArticolo, Me.IdOperatore, Riga.IdVendPrec, oConnection)
                                         End If
                                     End If

@@ -52,7 +52,7 @@ Public Class clsProgressivoDocumento
       ' For type 12 with an originating type, the originating type's counter is used only when
       ' PRINT_PROG_STORNO_STESSO_TIPDOC is ABILITATO. The same rule is repeated in the increment
       ' and set methods, so all three must stay in step.
-      If IdTipDoc = 12 AndAlso IdTipDocOrg > 0 Then
+      If IdTipDoc = clsDocumento.DefTipiDocumento.DocumentoScontrinoSTORNO AndAlso IdTipDocOrg > 0 Then
         If GetProprietaGenerale(Connection, "PRINT_PROG_STORNO_STESSO_TIPDOC", "DISABILITATO") = "ABILITATO" Then
           IdTipDoc = IdTipDocOrg
         End If
@@ -100,7 +100,7 @@ Public Class clsProgressivoDocumento
         Connection.BeginTransaction()
       End If
 
-      If IdTipDoc = 12 AndAlso IdTipDocOrg > 0 Then
+      If IdTipDoc = clsDocumento.DefTipiDocumento.DocumentoScontrinoSTORNO AndAlso IdTipDocOrg > 0 Then
         If GetProprietaGenerale(Connection, "PRINT_PROG_STORNO_STESSO_TIPDOC", "DISABILITATO") = "ABILITATO" Then
           IdTipDoc = IdTipDocOrg
         End If
@@ -177,7 +177,7 @@ Public Class clsProgressivoDocumento
         Connection.BeginTransaction()
       End If
 
-      If IdTipDoc = 12 AndAlso IdTipDocOrg > 0 Then
+      If IdTipDoc = clsDocumento.DefTipiDocumento.DocumentoScontrinoSTORNO AndAlso IdTipDocOrg > 0 Then
         If GetProprietaGenerale(Connection, "PRINT_PROG_STORNO_STESSO_TIPDOC", "DISABILITATO") = "ABILITATO" Then
           IdTipDoc = IdTipDocOrg
         End If
