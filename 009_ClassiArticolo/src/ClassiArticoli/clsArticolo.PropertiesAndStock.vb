@@ -619,7 +619,7 @@ Namespace ClassiArticoli
                         bCaricoAutomatico = True
                     End If
 
-                    oDoc.TipoDocumento = New clsTipoDocumento(20, Me.Connection)
+                    oDoc.TipoDocumento = New clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoINVENTARIO, Me.Connection)
                     oDoc.Mittente = New clsAnagrafica(1, Me.Connection)
                     oDoc.IdCategoriaMittente = 2
                     oDoc.Destinatario = New clsAnagrafica(1, Me.Connection)

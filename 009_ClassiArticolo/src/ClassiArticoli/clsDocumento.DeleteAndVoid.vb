@@ -510,7 +510,7 @@ Partial Public Class clsDocumento
             ' group. A description longer than 100 characters is not cut. The promo fields are not
             ' padded. StatoAvanzamento must not be Nothing.
             Key = Riga.IdGruppo.ToString("0000000000") &
-                IIf(Riga.StatoAvanzamento.IdStato = 21, "0", "1") &
+                IIf(Riga.StatoAvanzamento.IdStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Eliminato, "0", "1") &
                 Riga.StatoAvanzamento.IdStato.ToString("0000") &
                 Riga.Articolo.Descr.PadRight(100, " "c) &
                 Riga.Articolo.IdArticolo.ToString("0000000000") &

@@ -311,7 +311,7 @@ Namespace ClassiArticoli
             Dim bResult As Boolean = False
 
             Select Case TipoDocumento.IdTipoDocumento
-                Case 2, 10, 12, 18, 28
+                Case DefTipiDocumento.DocumentoFATTURA_IMMEDIATA, DefTipiDocumento.DocumentoScontrinoNORMALE, DefTipiDocumento.DocumentoScontrinoSTORNO, DefTipiDocumento.DocumentoRICEVUTA_FISCALE, DefTipiDocumento.DocumentoPRE_CONTO
                     bResult = clsProgressivoDocumento.InsertRifDocumento(Connection, TipoDocumento.IdTipoDocumento, IdDoc, nAnno, nContatore, cRifDocumento, TransactionInProgress, IdTipDocOrg)
             End Select
 
@@ -326,7 +326,7 @@ Namespace ClassiArticoli
             Dim bResult As Boolean = False
 
             Select Case TipoDocumento.IdTipoDocumento
-                Case 2, 10, 12, 18
+                Case DefTipiDocumento.DocumentoFATTURA_IMMEDIATA, DefTipiDocumento.DocumentoScontrinoNORMALE, DefTipiDocumento.DocumentoScontrinoSTORNO, DefTipiDocumento.DocumentoRICEVUTA_FISCALE
                     nContatore = Numero
                     bResult = clsProgressivoDocumento.InsertRifDocumentoManuale(Connection, TransactionInProgres, TipoDocumento.IdTipoDocumento, IdDoc, nAnno, nContatore, cRifDocumento, nIdTipDocOrg)
             End Select
