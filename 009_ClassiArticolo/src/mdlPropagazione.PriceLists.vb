@@ -34,7 +34,7 @@ Partial Public Module mdlPropagazione
 
                 'operazioni sulla testata
 
-                '#Start 20150507: Propagazione IDLISTINO della filiale verso la sede (REDMINE #1635)
+                '#Start 20150507: Propagazione IDLISTINO della filiale verso la sede
                 '################################
                 Dim oRs1 As IRecordSet = Nothing
                 Dim oRet As IRecordSet = Nothing
