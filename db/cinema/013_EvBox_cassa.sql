@@ -1,13 +1,15 @@
 -- 013 EvBox, CINEMA schema: what the till writes on the cinema side. Columns from 013's SQL.
 -- A sale's amounts per transaction (EVO_TRANSACTION, its IDOPERAZ returned on insert) and per
 -- department and VAT rate (EVO_TRANS_REPARTI), written at payment when EVO_TRANSACTION exists
--- (frmBoxBar.12 WriteEvoTransOnCinema*), lowered by a void (frmStorni.6), deleted with a cancelled
--- receipt together with their archive and report copies (frmBoxBar.20). The function menu's cash
+-- (frmBoxBar.CinemaTransactions WriteEvoTransOnCinema*), lowered by a void
+-- (frmStorni.6), deleted with a cancelled receipt together with their archive
+-- and report copies (frmBoxBar.ReceiptCancel). The function menu's cash
 -- drop (MM_DROP, named DROP_<SEQ_DROP>) and cash-machine withdrawal (MM_PRELIEVO_BANCOMAT, from the
 -- drawer that MM_STORAGE_LINK ties to the till's storage, whose EXTERNAL_ID is the session's IDCASSA).
 -- The cash office's top-ups of a session's float (MM_REINTEGRI, written by the cash office with
 -- STATO 0): the till's Integrazione button shows while one is pending, and the operator accepts (2) or
--- refuses (1) it (frmBoxBar.3 CheckIntegrazioni, frmBoxBar.30 btnIntegrazione_Click).
+-- refuses (1) it (frmBoxBar.PauseAndCards CheckIntegrazioni, frmBoxBar.MenuButtons
+-- btnIntegrazione_Click).
 
 CREATE SEQUENCE IF NOT EXISTS SEQ_EVO_TRANSACTION START WITH 1 INCREMENT BY 1;
 
