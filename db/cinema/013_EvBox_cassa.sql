@@ -2,7 +2,7 @@
 -- A sale's amounts per transaction (EVO_TRANSACTION, its IDOPERAZ returned on insert) and per
 -- department and VAT rate (EVO_TRANS_REPARTI), written at payment when EVO_TRANSACTION exists
 -- (frmBoxBar.CinemaTransactions WriteEvoTransOnCinema*), lowered by a void
--- (frmStorni.6), deleted with a cancelled receipt together with their archive
+-- (frmStorni.GenerazioneNotaDiCredito), deleted with a cancelled receipt together with their archive
 -- and report copies (frmBoxBar.ReceiptCancel). The function menu's cash
 -- drop (MM_DROP, named DROP_<SEQ_DROP>) and cash-machine withdrawal (MM_PRELIEVO_BANCOMAT, from the
 -- drawer that MM_STORAGE_LINK ties to the till's storage, whose EXTERNAL_ID is the session's IDCASSA).
