@@ -103,10 +103,10 @@ Partial Public Class frmBoxBar
                             If sParameter.Contains("=") Then
                                 ' Only the first two pieces are used: "A=b=c" keeps "b", and "A="
                                 ' gives an empty value.
-                                Dim str2() As String = sParameter.Split(New Char() {"="c})
+                                Dim sPropertyValue() As String = sParameter.Split(New Char() {"="c})
 
-                                sProperty = str2(0)
-                                sValue = str2(1)
+                                sProperty = sPropertyValue(0)
+                                sValue = sPropertyValue(1)
 
                                 Select Case sProperty
                                     ' The COM key is what creates Printer, so it must come before
@@ -331,9 +331,9 @@ Partial Public Class frmBoxBar
 
                 For Each sParameter In str
                     If sParameter.Contains("=") Then
-                        Dim str2() As String = sParameter.Split(New Char() {"="c})
-                        sProperty = str2(0)
-                        sValue = str2(1)
+                        Dim sPropertyValue() As String = sParameter.Split(New Char() {"="c})
+                        sProperty = sPropertyValue(0)
+                        sValue = sPropertyValue(1)
 
                         Select Case sProperty
                             Case "IP"
@@ -385,10 +385,10 @@ Partial Public Class frmBoxBar
                 For Each sParameter In str
 
                     If sParameter.Contains("=") Then
-                        Dim str2() As String = sParameter.Split(New Char() {"="c})
+                        Dim sPropertyValue() As String = sParameter.Split(New Char() {"="c})
 
-                        sProperty = str2(0)
-                        sValue = str2(1)
+                        sProperty = sPropertyValue(0)
+                        sValue = sPropertyValue(1)
 
                         Select Case sProperty
                             ' Val reads the leading digits after "COM" is removed: "COM3" gives 3.
