@@ -689,7 +689,7 @@ Public Class clsDocumentoOrdine
                 ' VARIANTI_A_PAGAMENTO, read with default GRATIS, decides: PAGAMENTO gives 0
                 ' percent, GRATIS gives 100, and any other value keeps 100.
                 Dim oProprietaPagamentoVarianti As New ClassiInterfaccia.clsProprietaClientPC("VARIANTI_A_PAGAMENTO", Me.oConnection, "GRATIS")
-                If CDec(Quantita) < 0 Then
+                If Quantita < 0 Then
                     nScontoPerc = 100
                 Else
                     If oProprietaPagamentoVarianti.Valore = "PAGAMENTO" Then

@@ -231,7 +231,7 @@ Partial Public Class frmRicevutaFattura
                 For Each val In clsScontoDocumentoPerAliquota.CalcProspettoSconti(oDoc)
 
                     'riga di sconto
-                    key = DirectCast(DirectCast(val, System.Collections.DictionaryEntry), System.Collections.DictionaryEntry)
+                    key = val
                     prospettoIva = DirectCast(key.Value, clsScontoDocumentoPerAliquota)
                     If prospettoIva.ScontoInValore Then
 

@@ -2114,15 +2114,15 @@ Public Class usrTastieraBox
             Dim Tra As Int32 = 0
             Try
 
-                If DirectCast(oBtns, Collection).Contains("TOPRGH") Then
+                If oBtns.Contains("TOPRGH") Then
 
-                    If DirectCast(oBtns, Collection).Contains("BOTRGH") Then
+                    If oBtns.Contains("BOTRGH") Then
                         ' The next offset is the right edge of the rightmost visible corner
                         ' button, so that button's column scrolls just out of view. It is clamped
                         ' to the maximum scroll, content width minus viewport width. With content
                         ' 600 and viewport 200, a right edge of 180 gives Left -180, and no step
                         ' can pass -400.
-                        Tra = Math.Max(DirectCast(DirectCast(oBtns, Collection).Item("TOPRGH"), clsButtonNode).Right, DirectCast(DirectCast(oBtns, Collection).Item("BOTRGH"), clsButtonNode).Right)
+                        Tra = Math.Max(DirectCast(oBtns.Item("TOPRGH"), clsButtonNode).Right, DirectCast(oBtns.Item("BOTRGH"), clsButtonNode).Right)
                         Tra = Math.Min(Tra, Me.pnlButtonsTastiera.Width - Me.pnlTastiera.Width)
 
                         If Not Me.EffettoMovimento Then
@@ -2144,7 +2144,7 @@ Public Class usrTastieraBox
                         End If
 
                     Else
-                        Tra = DirectCast(DirectCast(oBtns, Collection).Item("TOPRGH"), clsButtonNode).Right
+                        Tra = DirectCast(oBtns.Item("TOPRGH"), clsButtonNode).Right
                         Tra = Math.Min(Tra, Me.pnlButtonsTastiera.Width - Me.pnlTastiera.Width)
 
                         If Not Me.EffettoMovimento Then
@@ -2165,8 +2165,8 @@ Public Class usrTastieraBox
 
                     End If
 
-                ElseIf DirectCast(oBtns, Collection).Contains("BOTRGH") Then
-                    Tra = DirectCast(DirectCast(oBtns, Collection).Item("BOTRGH"), clsButtonNode).Right
+                ElseIf oBtns.Contains("BOTRGH") Then
+                    Tra = DirectCast(oBtns.Item("BOTRGH"), clsButtonNode).Right
                     Tra = Math.Min(Tra, Me.pnlButtonsTastiera.Width - Me.pnlTastiera.Width)
 
                     If Not Me.EffettoMovimento Then
@@ -2233,10 +2233,10 @@ Public Class usrTastieraBox
             Dim oBtns As Collection = Me.GetCornerVisibleButtons
             Dim Trb As Int32 = 0
             Try
-                If DirectCast(oBtns, Collection).Contains("BOTLFT") Then
+                If oBtns.Contains("BOTLFT") Then
 
-                    If DirectCast(oBtns, Collection).Contains("BOTRGH") Then
-                        Trb = Math.Max(DirectCast(DirectCast(oBtns, Collection).Item("BOTLFT"), clsButtonNode).Bottom, DirectCast(DirectCast(oBtns, Collection).Item("BOTRGH"), clsButtonNode).Bottom)
+                    If oBtns.Contains("BOTRGH") Then
+                        Trb = Math.Max(DirectCast(oBtns.Item("BOTLFT"), clsButtonNode).Bottom, DirectCast(oBtns.Item("BOTRGH"), clsButtonNode).Bottom)
                         Trb = Math.Min(Trb, Me.pnlButtonsTastiera.Height - Me.pnlTastiera.Height)
 
                         If Not Me.EffettoMovimento Then
@@ -2255,7 +2255,7 @@ Public Class usrTastieraBox
                         End If
 
                     Else
-                        Trb = DirectCast(DirectCast(oBtns, Collection).Item("BOTLFT"), clsButtonNode).Bottom
+                        Trb = DirectCast(oBtns.Item("BOTLFT"), clsButtonNode).Bottom
                         Trb = Math.Min(Trb, Me.pnlButtonsTastiera.Height - Me.pnlTastiera.Height)
                         If Not Me.EffettoMovimento Then
                             If Me.pnlButtonsTastiera.Top <> 0 - Trb Then
@@ -2274,8 +2274,8 @@ Public Class usrTastieraBox
 
                     End If
 
-                ElseIf DirectCast(oBtns, Collection).Contains("BOTRGH") Then
-                    Trb = DirectCast(DirectCast(oBtns, Collection).Item("BOTRGH"), clsButtonNode).Bottom
+                ElseIf oBtns.Contains("BOTRGH") Then
+                    Trb = DirectCast(oBtns.Item("BOTRGH"), clsButtonNode).Bottom
                     Trb = Math.Min(Trb, Me.pnlButtonsTastiera.Height - Me.pnlTastiera.Height)
                     If Not Me.EffettoMovimento Then
                         If Me.pnlButtonsTastiera.Top <> 0 - Trb Then
