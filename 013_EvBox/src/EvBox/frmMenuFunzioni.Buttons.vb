@@ -482,8 +482,7 @@ Partial Public Class frmMenuFunzioni
                 ' LoginDate stays Nothing, which is Date.MinValue, when there is no client PC or
                 ' no session.
                 If Not (oClientPC Is Nothing) AndAlso Not (oClientPC.Sessione Is Nothing) Then
-                    Dim mData As Date = GetLoginSessione(oClientPC.Sessione.IdSessione)
-                    LoginDate = mData
+                    LoginDate = GetLoginSessione(oClientPC.Sessione.IdSessione)
                 End If
 
                 Dim oFrm As New frmIncassoOperatore(LoginDate)

@@ -82,8 +82,7 @@ Public Class frmMenuFunzioniRicFat
         If aTipi.Count > 0 Then
             If aTipi.Count = 1 Then
                 For Each oCur0 As DictionaryEntry In aTipi
-                    Dim oPrinter As clsPrinter = New clsPrinter(oCur0.Value, Me.oConnection)
-                    oStampante = oPrinter
+                    oStampante = New clsPrinter(oCur0.Value, Me.oConnection)
                     Exit For
                 Next
             Else

@@ -341,8 +341,7 @@ Public Class usrGiorni
         Try
 
             ' The Tag must hold a Date; a sender without one is ignored.
-            Dim dDay As Date = CType(CType(sender, clsBoxButton).Tag, Date)
-            DaySelected = dDay
+            DaySelected = CType(CType(sender, clsBoxButton).Tag, Date)
 
         Catch ex As Exception
 
