@@ -249,10 +249,10 @@ Partial Public Class frmRicevutaFattura
                     Else
                         For Each RigaToUpdate As clsRigaPrincipaleDaFatturare In ItemRigaOrdine.RigaAccorpata.RigheDocumento
                             ' Sub-rows are updated only after their main row succeeds.
-                            bEsito = RigaToUpdate.Riga.UpdateStatoAvanzamento(24)
+                            bEsito = RigaToUpdate.Riga.UpdateStatoAvanzamento(clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Fatturato)
                             If bEsito Then
                                 For Each RigaSubToUpdate As clsRigaPrincipaleDaFatturare In RigaToUpdate.SubRighe
-                                    bEsito = RigaSubToUpdate.Riga.UpdateStatoAvanzamento(24)
+                                    bEsito = RigaSubToUpdate.Riga.UpdateStatoAvanzamento(clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Fatturato)
                                     If Not bEsito Then Exit For
                                 Next
                             End If

@@ -161,7 +161,7 @@ Partial Public Class frmRicevutaFattura
                     For Each oRigaDocumento As clsRigaDocumento In oDoc.Documento.Righe
                         ' Only rows in states 20, 22 or 26 are billable. Rows in any other state
                         ' are left out of the list and the totals.
-                        If oRigaDocumento.StatoAvanzamento.IdStato = 20 OrElse oRigaDocumento.StatoAvanzamento.IdStato = 22 OrElse oRigaDocumento.StatoAvanzamento.IdStato = 26 Then
+                        If oRigaDocumento.StatoAvanzamento.IdStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Consegnato OrElse oRigaDocumento.StatoAvanzamento.IdStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InFatturazione OrElse oRigaDocumento.StatoAvanzamento.IdStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.NonFatturato Then
 
                             ' NellANTEPRIMA DOCUMENTO, PER IL DETTAGLIO DELLE RIGHE DI COPERTO, MI SERVONO QUESTE RIGHE.
                             If Not oRigaDocumento.Articolo Is Nothing AndAlso oRigaDocumento.Articolo.IdArticolo = nIdArticoloCopertoBackup Then

@@ -549,7 +549,7 @@ Partial Public Class frmRicevutaFattura
                         ' listed even if the update fails.
                         If lTrovato = False Then RigheOrdiniTolte.Add(oItem.Riga, oItem.Riga.KeyRiga)
 
-                        lRet = oItem.Riga.UpdateStatoAvanzamento(26)
+                        lRet = oItem.Riga.UpdateStatoAvanzamento(clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.NonFatturato)
                         If lRet Then
 
                             nTotaleElaborato += oItem.Importo
@@ -557,7 +557,7 @@ Partial Public Class frmRicevutaFattura
                                 ' Sub-lines are added with their key unchecked, and a duplicate
                                 ' key throws into the catch below.
                                 RigheOrdiniTolte.Add(oItemSub.Riga, oItemSub.Riga.KeyRiga)
-                                lRet = oItemSub.Riga.UpdateStatoAvanzamento(26)
+                                lRet = oItemSub.Riga.UpdateStatoAvanzamento(clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.NonFatturato)
                                 If lRet = False Then Exit For
                                 nTotaleElaborato += oItemSub.Importo
                             Next

@@ -36,11 +36,11 @@ Partial Public Class frmVendita : Inherits frmBase
         Dim sStato As String = Me.ClientPC.ProprietaGenerali.GetProprieta("ORDINE_STATO_RIGAORDINATA", "IN_PRODUZIONE")
         Select Case sStato
             Case "IN_PRODUZIONE"
-                nStatoRigaSeOrdinato = 16
+                nStatoRigaSeOrdinato = ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InProduzione
             Case "CONSEGNATO"
-                nStatoRigaSeOrdinato = 20
+                nStatoRigaSeOrdinato = ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Consegnato
             Case Else
-                nStatoRigaSeOrdinato = 16
+                nStatoRigaSeOrdinato = ClassiArticoli.clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InProduzione
         End Select
 
     End Sub

@@ -227,8 +227,8 @@ Public Class usrRigaOrdine
 
                 If oRiga IsNot Nothing Then
                     ' These state ids block quantity changes and deletion from this control.
-                    lReadOnly = oRiga.StatoAvanzamento.IdStato = 20 Or oRiga.StatoAvanzamento.IdStato = 22 Or oRiga.StatoAvanzamento.IdStato = 24 Or _
-                                oRiga.StatoAvanzamento.IdStato = 16 Or oRiga.StatoAvanzamento.IdStato = 26 Or oRiga.StatoAvanzamento.IdStato = 18
+                    lReadOnly = oRiga.StatoAvanzamento.IdStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Consegnato Or oRiga.StatoAvanzamento.IdStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InFatturazione Or oRiga.StatoAvanzamento.IdStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Fatturato Or _
+                                oRiga.StatoAvanzamento.IdStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InProduzione Or oRiga.StatoAvanzamento.IdStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.NonFatturato Or oRiga.StatoAvanzamento.IdStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Pronto
                     lIsReadOnly = lReadOnly
                 End If
             Else
@@ -518,7 +518,7 @@ Public Class usrRigaOrdine
                 Else
                     btnRistampa.ImageIndex = 0
                     If oRigaArticolo.StatoAvanzamento IsNot Nothing Then
-                        If oRigaArticolo.StatoAvanzamento.IdStato <> 15 Then
+                        If oRigaArticolo.StatoAvanzamento.IdStato <> clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InOrdine Then
                             btnRistampa.Visible = True
                         End If
                     End If
@@ -910,42 +910,42 @@ Public Class usrRigaOrdine
 
         If oRiga IsNot Nothing AndAlso oRiga.StatoAvanzamento IsNot Nothing Then
             Dim nNextStato As clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine = 0
-            If nOriginalStatoAvanzamento = 14 Then
+            If nOriginalStatoAvanzamento = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InSospeso Then
                 ' Looked up on every call from the row's IdVend, even when the current state does
                 ' not use it.
                 Dim nStatoStamoaDaConsegnare As Long = clsStatoStampaRigaOrdine.GetStatoStampaRigaOrdine(oRiga.IdVend, oConnection)
                 Select Case oRiga.StatoAvanzamento.IdStato
-                    Case 14
-                        nNextStato = 15
-                    Case 15
+                    Case clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InSospeso
+                        nNextStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InOrdine
+                    Case clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InOrdine
                         If nStatoStamoaDaConsegnare > 0 Then
-                            nNextStato = 21
+                            nNextStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Eliminato
                         Else
-                            nNextStato = 20
+                            nNextStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Consegnato
                         End If
-                    Case 21
+                    Case clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Eliminato
                         If nStatoStamoaDaConsegnare > 0 Then
-                            nNextStato = 14
+                            nNextStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InSospeso
                         Else
-                            nNextStato = 15
+                            nNextStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InOrdine
                         End If
                 End Select
             Else
                 Select Case oRiga.StatoAvanzamento.IdStato
-                    Case 14
-                        nNextStato = 15
-                    Case 15
-                        nNextStato = 20
-                    Case 16
-                        nNextStato = 20
-                    Case 20
+                    Case clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InSospeso
+                        nNextStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InOrdine
+                    Case clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InOrdine
+                        nNextStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Consegnato
+                    Case clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InProduzione
+                        nNextStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Consegnato
+                    Case clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Consegnato
                         If oRiga.IdVend = 0 Then
-                            nNextStato = 14
+                            nNextStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.InSospeso
                         Else
-                            nNextStato = 21
+                            nNextStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Eliminato
                         End If
-                    Case 21
-                        nNextStato = 20
+                    Case clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Eliminato
+                        nNextStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Consegnato
                 End Select
             End If
 
@@ -970,7 +970,7 @@ Public Class usrRigaOrdine
                 Dim lChange As Boolean = True
 
                 'Se sono in preparazione e l'articolo va passato a consegnato, devo verificare se l'operatore può togliere un articolo consegnato
-                If Me.nIdStatoAvanzamento = 20 AndAlso nNextStato = 21 Then
+                If Me.nIdStatoAvanzamento = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Consegnato AndAlso nNextStato = clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.Eliminato Then
 
                     lChange = True
                     If Me.oClientPc IsNot Nothing Then

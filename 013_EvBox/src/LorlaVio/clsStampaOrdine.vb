@@ -249,7 +249,7 @@ Public Class clsStampaOrdine
                                     If Documento.ArticoloCoperto Is Nothing OrElse Documento.ArticoloCoperto.IdArticolo <> oRigaInviata.Articolo.IdArticolo Then 'Escludo il coperto per ora
                                         'mi metto in attesa se riordino (ordinato ora) un prodotto con 2 o 3 stati, perchè gli stati finora manipolati hanno riguardato il coperto
                                         'e se possibile converrebbe saltare lo stato in produzione.
-                                        If oRigaInviata.StatoAvanzamento.IdStato = 15 AndAlso lStatoRigaSospesoPerTurno Then
+                                        If oRigaInviata.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.InOrdine AndAlso lStatoRigaSospesoPerTurno Then
                                             ' The flag is not limited to the group examined here.
                                             ' Once it is set, every main line in state 14, in any
                                             ' group, is selected by both passes below, together
@@ -279,10 +279,10 @@ Public Class clsStampaOrdine
                                 ' 21, lines flagged DaStampare, and state 14 when the turn check
                                 ' allowed it. Only main lines are listed; the print routines fetch
                                 ' their sub-lines.
-                                If oRigaInviata.StatoAvanzamento.IdStato = 15 OrElse _
-                                   oRigaInviata.StatoAvanzamento.IdStato = 21 OrElse _
+                                If oRigaInviata.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.InOrdine OrElse _
+                                   oRigaInviata.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.Eliminato OrElse _
                                    oRigaInviata.DaStampare OrElse _
-                                   (lMettiInProduzioneRigheInStato14 AndAlso oRigaInviata.StatoAvanzamento.IdStato = 14) Then
+                                   (lMettiInProduzioneRigheInStato14 AndAlso oRigaInviata.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.InSospeso) Then
                                     'Priorità a stampante categoria
                                     '15 = Prodotto Ordinato
                                     '21 = È prevista l'eliminazione dell'ordine del prodotto, eliminare il prodotto dalla preparazione
@@ -315,10 +315,10 @@ Public Class clsStampaOrdine
                     End If
                     For Each oRigaInviata In Documento.Documento.Righe
                         If oRigaInviata.SubRiga = 0 Then
-                            If oRigaInviata.StatoAvanzamento.IdStato = 15 OrElse _
-                                   oRigaInviata.StatoAvanzamento.IdStato = 21 OrElse _
+                            If oRigaInviata.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.InOrdine OrElse _
+                                   oRigaInviata.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.Eliminato OrElse _
                                    oRigaInviata.DaStampare OrElse _
-                                   (lMettiInProduzioneRigheInStato14 AndAlso oRigaInviata.StatoAvanzamento.IdStato = 14) Then
+                                   (lMettiInProduzioneRigheInStato14 AndAlso oRigaInviata.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.InSospeso) Then
                                 'Priorità a stampante categoria
                                 '15 = Prodotto Ordinato
                                 '21 = È prevista l'eliminazione dell'ordine del prodotto, eliminare il prodotto dalla preparazione
@@ -419,11 +419,11 @@ Public Class clsStampaOrdine
                         For Each oRigaInviata In Documento.Documento.Righe ' oColRiga
                             If oColRigheInviate.ExistRiga(0, oRigaInviata.IdGruppo, oRigaInviata.NumRiga) Then
                                 If oRigaInviata.StatoAvanzamento IsNot Nothing Then
-                                    If oRigaInviata.StatoAvanzamento.IdStato = 15 Then
+                                    If oRigaInviata.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.InOrdine Then
                                         oRigaInviata.UpdateStatoAvanzamento(nStatoRigaSeOrdinato)
-                                    ElseIf oRigaInviata.StatoAvanzamento.IdStato = 21 Then
+                                    ElseIf oRigaInviata.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.Eliminato Then
                                         'libero la risorsa di attesa di eliminazione della preparazione
-                                        oRigaInviata.UpdateStatoAvanzamento(21)
+                                        oRigaInviata.UpdateStatoAvanzamento(DefStatiAvanzamentoRigaOrdine.Eliminato)
                                     End If
                                 End If
                             End If
@@ -433,8 +433,8 @@ Public Class clsStampaOrdine
                     End Try
 
                     'Aggiorno lo stato del coperto per metterlo ordinato
-                    If oRigaCoperto IsNot Nothing AndAlso (oRigaCoperto.StatoAvanzamento.IdStato <> 20 AndAlso oRigaCoperto.StatoAvanzamento.IdStato <> 24) Then
-                        oRigaCoperto.UpdateStatoAvanzamento(20)
+                    If oRigaCoperto IsNot Nothing AndAlso (oRigaCoperto.StatoAvanzamento.IdStato <> DefStatiAvanzamentoRigaOrdine.Consegnato AndAlso oRigaCoperto.StatoAvanzamento.IdStato <> DefStatiAvanzamentoRigaOrdine.Fatturato) Then
+                        oRigaCoperto.UpdateStatoAvanzamento(DefStatiAvanzamentoRigaOrdine.Consegnato)
                     End If
                 Catch ex As Exception
                 End Try
@@ -463,15 +463,15 @@ Public Class clsStampaOrdine
             Dim nNumRigheDaAggiornare As Long = 0
             Dim oColRigheDaUdapr As New Collection
             For Each oRiga As ClassiArticolo.ClassiArticoli.clsRigaDocumento In Documento.Documento.Righe
-                If oRiga.SubRiga = 0 AndAlso oRiga.IdGruppo = IdGruppo AndAlso oRiga.SubRiga = 0 AndAlso oRiga.StatoAvanzamento.IdStato = 14 Then
+                If oRiga.SubRiga = 0 AndAlso oRiga.IdGruppo = IdGruppo AndAlso oRiga.SubRiga = 0 AndAlso oRiga.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.InSospeso Then
                     nNumRigheDaAggiornare += 1
                     ' Exit For stops the scan at the first main line that cannot move to 15; lines
                     ' after it are not touched.
-                    If oRiga.UpdateStatoAvanzamento(15) = False Then Exit For
+                    If oRiga.UpdateStatoAvanzamento(DefStatiAvanzamentoRigaOrdine.InOrdine) = False Then Exit For
                     oColRigheDaUdapr.Add(oRiga)
                     For Each oSubRiga As ClassiArticolo.ClassiArticoli.clsRigaDocumento In Documento.Documento.Righe
                         If oSubRiga.IdGruppo = oRiga.IdGruppo AndAlso oSubRiga.NumRiga = oRiga.NumRiga AndAlso oSubRiga.SubRiga > 0 Then
-                            oSubRiga.UpdateStatoAvanzamento(15)
+                            oSubRiga.UpdateStatoAvanzamento(DefStatiAvanzamentoRigaOrdine.InOrdine)
                             nNumRigheDaAggiornare += 1
                             oColRigheDaUdapr.Add(oSubRiga)
                         End If
@@ -482,7 +482,7 @@ Public Class clsStampaOrdine
             If MandaInProduzioneGruppo = False Then
                 'Se non sono riuscito ad aggiornare tutto ripristino
                 For Each oRiga As ClassiArticolo.ClassiArticoli.clsRigaDocumento In oColRigheDaUdapr
-                    oRiga.UpdateStatoAvanzamento(14)
+                    oRiga.UpdateStatoAvanzamento(DefStatiAvanzamentoRigaOrdine.InSospeso)
                 Next
             End If
         Catch ex As Exception
@@ -656,10 +656,10 @@ Public Class clsStampaOrdine
 
                         ' States change one line at a time after each print. A failure part way
                         ' leaves earlier lines advanced and later lines untouched.
-                        If oRigaDocumento.StatoAvanzamento.IdStato = 15 Then
+                        If oRigaDocumento.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.InOrdine Then
                             StampaOrdine_CustomKubeSeriale = oRigaDocumento.UpdateStatoAvanzamento(nStatoRigaSeOrdinato)
-                        ElseIf oRigaDocumento.StatoAvanzamento.IdStato = 21 Then
-                            StampaOrdine_CustomKubeSeriale = oRigaDocumento.UpdateStatoAvanzamento(21)
+                        ElseIf oRigaDocumento.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.Eliminato Then
+                            StampaOrdine_CustomKubeSeriale = oRigaDocumento.UpdateStatoAvanzamento(DefStatiAvanzamentoRigaOrdine.Eliminato)
                         End If
                         If Not StampaOrdine_CustomKubeSeriale Then
                             ClassiInterfaccia.BoxMsgBox.Message("Impossibile aggiornare la riga per metterla in produzione." & vbCrLf & oRigaDocumento.Qta.ToString & " " & oRigaDocumento.Articolo.Descr, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
@@ -697,7 +697,7 @@ Public Class clsStampaOrdine
 
         For Each oRigaDocumento1 As ClassiArticolo.ClassiArticoli.clsRigaDocumento In oItem.RigheDaStampare
             For Each oRigaDocumento As ClassiArticolo.ClassiArticoli.clsRigaDocumento In Documento.GetRigheGruppoNumRiga(oRigaDocumento1.IdGruppo, oRigaDocumento1.NumRiga, False)
-                If oRigaDocumento.StatoAvanzamento IsNot Nothing AndAlso (oRigaDocumento.StatoAvanzamento.IdStato = 15 OrElse oRigaDocumento.StatoAvanzamento.IdStato = 21) Then
+                If oRigaDocumento.StatoAvanzamento IsNot Nothing AndAlso (oRigaDocumento.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.InOrdine OrElse oRigaDocumento.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.Eliminato) Then
                     ' This is True when at least one line to print is in 15 or 21, lCambiaStatoRighe
                     ' is True and nStatoRigaSeOrdinato is not 0. With the short constructor it stays False, so
                     ' this routine then never changes states, not even after the
@@ -831,7 +831,7 @@ Public Class clsStampaOrdine
 
                         End If
                         ' A line in 21 is framed by "Eliminare:" above and an underline below.
-                        If oRigaDocumento.StatoAvanzamento IsNot Nothing AndAlso oRigaDocumento.StatoAvanzamento.IdStato = 21 Then
+                        If oRigaDocumento.StatoAvanzamento IsNot Nothing AndAlso oRigaDocumento.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.Eliminato Then
                             StampaOrdine_EpsonSerialeImpatto = oPrinter.PrintLine("Eliminare:")
                         End If
                         StringaInLavorazione = ""
@@ -904,7 +904,7 @@ Public Class clsStampaOrdine
                             ' 21.
                             TotAddizioni = TotAddizioni + oRigaDocumento.ImportoScontato
                         End If
-                        If oRigaDocumento.StatoAvanzamento IsNot Nothing AndAlso oRigaDocumento.StatoAvanzamento.IdStato = 21 Then
+                        If oRigaDocumento.StatoAvanzamento IsNot Nothing AndAlso oRigaDocumento.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.Eliminato Then
                             StampaOrdine_EpsonSerialeImpatto = oPrinter.PrintLine("______________________________")
                         End If
 
@@ -913,10 +913,10 @@ Public Class clsStampaOrdine
                             Exit For
                         End If
                         If lConfermaOrdineSenzaStampare Then
-                            If oRigaDocumento.StatoAvanzamento.IdStato = 15 Then
+                            If oRigaDocumento.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.InOrdine Then
                                 StampaOrdine_EpsonSerialeImpatto = oRigaDocumento.UpdateStatoAvanzamento(nStatoRigaSeOrdinato)
-                            ElseIf oRigaDocumento.StatoAvanzamento.IdStato = 21 Then
-                                StampaOrdine_EpsonSerialeImpatto = oRigaDocumento.UpdateStatoAvanzamento(21)
+                            ElseIf oRigaDocumento.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.Eliminato Then
+                                StampaOrdine_EpsonSerialeImpatto = oRigaDocumento.UpdateStatoAvanzamento(DefStatiAvanzamentoRigaOrdine.Eliminato)
                             End If
                         End If
                         If Not StampaOrdine_EpsonSerialeImpatto Then
@@ -966,10 +966,10 @@ Public Class clsStampaOrdine
                         'necessario l'aggiornamento dello stato per togliere dalla coda delleriche da preparare
                         For Each oRigaDocumento1 As ClassiArticolo.ClassiArticoli.clsRigaDocumento In oItem.RigheDaStampare
                             For Each oRigaDocumento As ClassiArticolo.ClassiArticoli.clsRigaDocumento In Documento.GetRigheGruppoNumRiga(oRigaDocumento1.IdGruppo, oRigaDocumento1.NumRiga, False)
-                                If oRigaDocumento.StatoAvanzamento.IdStato = 15 Then
+                                If oRigaDocumento.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.InOrdine Then
                                     StampaOrdine_EpsonSerialeImpatto = oRigaDocumento.UpdateStatoAvanzamento(nStatoRigaSeOrdinato)
-                                ElseIf oRigaDocumento.StatoAvanzamento.IdStato = 21 Then
-                                    StampaOrdine_EpsonSerialeImpatto = oRigaDocumento.UpdateStatoAvanzamento(21)
+                                ElseIf oRigaDocumento.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.Eliminato Then
+                                    StampaOrdine_EpsonSerialeImpatto = oRigaDocumento.UpdateStatoAvanzamento(DefStatiAvanzamentoRigaOrdine.Eliminato)
                                 End If
                             Next
                         Next
@@ -1390,7 +1390,7 @@ Public Class clsStampaOrdine
                     For Each oRigaDocumento As ClassiArticolo.ClassiArticoli.clsRigaDocumento In Documento.GetRigheGruppoNumRiga(oRigaDocumento1.IdGruppo, oRigaDocumento1.NumRiga, False)
                         'STAMPA portate
                         If oRigaDocumento.SubRiga = 0 Then
-                            If oRigaDocumento.StatoAvanzamento IsNot Nothing AndAlso oRigaDocumento.StatoAvanzamento.IdStato = 21 Then
+                            If oRigaDocumento.StatoAvanzamento IsNot Nothing AndAlso oRigaDocumento.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.Eliminato Then
                                 If lSonoConnesso Then StampaOrdine_PrinterFiscale = oPrinter.DocNonFiscaleRIGA(Documento.Documento.IdDoc, 0, "Eliminare:", Printers.IPrinterFiscale.TypeFont.Piccola)
                                 lAddizioniDaEliminare = True
                             Else
@@ -1455,10 +1455,10 @@ Public Class clsStampaOrdine
 
                         ' States advance right after each print. When a print fails, the lines
                         ' before it have already been advanced.
-                        If oRigaDocumento.StatoAvanzamento.IdStato = 15 Then
+                        If oRigaDocumento.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.InOrdine Then
                             StampaOrdine_PrinterFiscale = oRigaDocumento.UpdateStatoAvanzamento(nStatoRigaSeOrdinato)
-                        ElseIf oRigaDocumento.StatoAvanzamento.IdStato = 21 Then
-                            StampaOrdine_PrinterFiscale = oRigaDocumento.UpdateStatoAvanzamento(21)
+                        ElseIf oRigaDocumento.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.Eliminato Then
+                            StampaOrdine_PrinterFiscale = oRigaDocumento.UpdateStatoAvanzamento(DefStatiAvanzamentoRigaOrdine.Eliminato)
                         End If
                         If Not StampaOrdine_PrinterFiscale Then
                             ClassiInterfaccia.BoxMsgBox.Message("Impossibile aggiornare la riga per metterla in produzione." & vbCrLf & oRigaDocumento.Qta.ToString & " " & oRigaDocumento.Articolo.Descr, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
@@ -1960,7 +1960,7 @@ Public Class clsStampaOrdine
                             If Not oRigaOdinata.IsVariante Then
                                 ' A row in 21 also sets lSbloccatoCassetto, which makes the end of
                                 ' the ticket open the drawer a second time.
-                                If oRigaOdinata.IdStatoAvanzamento = 21 Then
+                                If oRigaOdinata.IdStatoAvanzamento = DefStatiAvanzamentoRigaOrdine.Eliminato Then
                                     If StampaOrdine_PrinterNonFiscale And lSonoConnesso Then
 
                                         StampaOrdine_PrinterNonFiscale = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldEnable AndAlso oPrinter.FontSize(1)
@@ -2129,15 +2129,15 @@ Public Class clsStampaOrdine
                             ' row in 21 is set to 21 again. A row in 14 keeps its state and gets a
                             ' print status through SetStatoStampaRigaOrdine instead.
                             If lCambiaStatoRighe Then
-                                If oRigaOdinata.IdStatoAvanzamento = 15 Then
+                                If oRigaOdinata.IdStatoAvanzamento = DefStatiAvanzamentoRigaOrdine.InOrdine Then
                                     For Each oRiga As ClassiArticolo.ClassiArticoli.clsRigaDocumento In oRigaOdinata.RigheDocumento
                                         StampaOrdine_PrinterNonFiscale = oRiga.UpdateStatoAvanzamento(nStatoRigaSeOrdinato)
                                     Next
-                                ElseIf oRigaOdinata.IdStatoAvanzamento = 21 Then
+                                ElseIf oRigaOdinata.IdStatoAvanzamento = DefStatiAvanzamentoRigaOrdine.Eliminato Then
                                     For Each oRiga As ClassiArticolo.ClassiArticoli.clsRigaDocumento In oRigaOdinata.RigheDocumento
-                                        StampaOrdine_PrinterNonFiscale = oRiga.UpdateStatoAvanzamento(21)
+                                        StampaOrdine_PrinterNonFiscale = oRiga.UpdateStatoAvanzamento(DefStatiAvanzamentoRigaOrdine.Eliminato)
                                     Next
-                                ElseIf oRigaOdinata.IdStatoAvanzamento = 14 Then
+                                ElseIf oRigaOdinata.IdStatoAvanzamento = DefStatiAvanzamentoRigaOrdine.InSospeso Then
                                     For Each oRigaSpecifica As ClassiArticolo.ClassiArticoli.clsRigaDocumento In oRigaOdinata.RigheDocumento
                                         StampaOrdine_PrinterNonFiscale = ClassiArticolo.ClassiArticoli.clsStatoStampaRigaOrdine.SetStatoStampaRigaOrdine(oRigaSpecifica.IdVend, oRigaSpecifica.Connection, 1)
                                     Next
@@ -2332,14 +2332,14 @@ Public Class clsStampaOrdine
                 End If
 
                 If lNonVerificare Then
-                    If oRiga.StatoAvanzamento.IdStato = 15 OrElse oRiga.StatoAvanzamento.IdStato = 14 Then
+                    If oRiga.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.InOrdine OrElse oRiga.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.InSospeso Then
                         ' "Solo se prima non è stato inviato non lo segnalo..perchè lo invio quì 
                         lRet = True
-                    ElseIf oRiga.StatoAvanzamento.IdStato = 20 OrElse _
-                        oRiga.StatoAvanzamento.IdStato = 21 OrElse _
-                        oRiga.StatoAvanzamento.IdStato = 24 OrElse _
-                    oRiga.StatoAvanzamento.IdStato = 22 OrElse oRiga.StatoAvanzamento.IdStato = 16 OrElse _
-                    oRiga.StatoAvanzamento.IdStato = 18 OrElse oRiga.StatoAvanzamento.IdStato = 26 Then
+                    ElseIf oRiga.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.Consegnato OrElse _
+                        oRiga.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.Eliminato OrElse _
+                        oRiga.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.Fatturato OrElse _
+                    oRiga.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.InFatturazione OrElse oRiga.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.InProduzione OrElse _
+                    oRiga.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.Pronto OrElse oRiga.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.NonFatturato Then
                         lRetAggiuntaSuPortata = True
                     End If
                 End If
@@ -2604,7 +2604,7 @@ Public Class clsStampaOrdine
                             StampaOrdine_CustomKubeRete = oPrinter.FontNumber(0) AndAlso oPrinter.FontBoldDisable AndAlso oPrinter.FontSize(0)
                         End If
                         If oRigaDocumento.SubRiga = 0 Then
-                            If oRigaDocumento.StatoAvanzamento IsNot Nothing AndAlso oRigaDocumento.StatoAvanzamento.IdStato = 21 Then
+                            If oRigaDocumento.StatoAvanzamento IsNot Nothing AndAlso oRigaDocumento.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.Eliminato Then
                                 StampaOrdine_CustomKubeRete = oPrinter.PrintLine("Eliminare:")
                                 lAddizioniDaEliminare = True
                                 lSbloccatoCassetto = True
@@ -2695,11 +2695,11 @@ Public Class clsStampaOrdine
                         ' Line states change for every ticket printed here, since this routine has
                         ' no lCambiaStatoRighe switch. A line in 14 keeps its state and gets a
                         ' print status instead.
-                        If oRigaDocumento.StatoAvanzamento.IdStato = 15 Then
+                        If oRigaDocumento.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.InOrdine Then
                             StampaOrdine_CustomKubeRete = oRigaDocumento.UpdateStatoAvanzamento(nStatoRigaSeOrdinato)
-                        ElseIf oRigaDocumento.StatoAvanzamento.IdStato = 21 Then
-                            StampaOrdine_CustomKubeRete = oRigaDocumento.UpdateStatoAvanzamento(21)
-                        ElseIf oRigaDocumento.StatoAvanzamento.IdStato = 14 Then
+                        ElseIf oRigaDocumento.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.Eliminato Then
+                            StampaOrdine_CustomKubeRete = oRigaDocumento.UpdateStatoAvanzamento(DefStatiAvanzamentoRigaOrdine.Eliminato)
+                        ElseIf oRigaDocumento.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.InSospeso Then
                             StampaOrdine_CustomKubeRete = ClassiArticolo.ClassiArticoli.clsStatoStampaRigaOrdine.SetStatoStampaRigaOrdine(oRigaDocumento.IdVend, oRigaDocumento.Connection, 1)
                         End If
                         If Not StampaOrdine_CustomKubeRete Then
@@ -2896,10 +2896,10 @@ Public Class clsStampaOrdine
                             Exit For
                         End If
 
-                        If oRigaDocumento.StatoAvanzamento.IdStato = 15 Then
+                        If oRigaDocumento.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.InOrdine Then
                             StampaOrdine_DemoNonFiscale = oRigaDocumento.UpdateStatoAvanzamento(nStatoRigaSeOrdinato)
-                        ElseIf oRigaDocumento.StatoAvanzamento.IdStato = 21 Then
-                            StampaOrdine_DemoNonFiscale = oRigaDocumento.UpdateStatoAvanzamento(21)
+                        ElseIf oRigaDocumento.StatoAvanzamento.IdStato = DefStatiAvanzamentoRigaOrdine.Eliminato Then
+                            StampaOrdine_DemoNonFiscale = oRigaDocumento.UpdateStatoAvanzamento(DefStatiAvanzamentoRigaOrdine.Eliminato)
                         End If
                         If Not StampaOrdine_DemoNonFiscale Then
                             ClassiInterfaccia.BoxMsgBox.Message("Impossibile aggiornare la riga per metterla in produzione." & vbCrLf & oRigaDocumento.Qta.ToString & " " & oRigaDocumento.Articolo.Descr, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
