@@ -153,12 +153,12 @@ Partial Public Class frmBoxBar
             If ClientPC IsNot Nothing Then
 
                 'Carico l"id delle stampanti fiscale e non fiscale
-                IdPrintScontrino = ClientPC.GetStampante(10)
-                IdPrintScontrinoNonFiscale = ClientPC.GetStampante(16)
+                IdPrintScontrino = ClientPC.GetStampante(ClassiInterfaccia.enumTipiPrinterFatture.SCONTRINO)
+                IdPrintScontrinoNonFiscale = ClientPC.GetStampante(ClassiInterfaccia.enumTipiPrinterFatture.PRECONTO)
 
 
-                IdPrintRicevuta = ClientPC.GetStampante(18)
-                IdPrintFattura = ClientPC.GetStampante(2)
+                IdPrintRicevuta = ClientPC.GetStampante(ClassiInterfaccia.enumTipiPrinterFatture.DOCUMENTO_NON_FISCALE)
+                IdPrintFattura = ClientPC.GetStampante(ClassiInterfaccia.enumTipiPrinterFatture.FATTURE)
 
                 'Gestione Taxfree
                 If IdPrintFattura > 0 Then

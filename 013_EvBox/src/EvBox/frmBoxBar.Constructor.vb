@@ -386,7 +386,7 @@ Partial Public Class frmBoxBar
         Catch ex As Exception
         End Try
 
-        If Me.ClientPC.GetStampante(10) = 0 Then
+        If Me.ClientPC.GetStampante(ClassiInterfaccia.enumTipiPrinterFatture.SCONTRINO) = 0 Then
             lPrinterFiscale = False
         Else
             lPrinterFiscale = True

@@ -29,7 +29,7 @@ Partial Public Class frmRicevutaFattura
 
             ' Only whether this is above zero matters below. It gates the change voucher, which
             ' itself prints through oPrinter and nIdPtr.
-            Dim nIdPtrStampante As Long = oClientPc.GetStampante(16)
+            Dim nIdPtrStampante As Long = oClientPc.GetStampante(ClassiInterfaccia.enumTipiPrinterFatture.PRECONTO)
 
 
             Dim aRagSocOrdineFiscale As Dictionary(Of Long, Dictionary(Of String, Object)) = Nothing
@@ -414,15 +414,15 @@ Partial Public Class frmRicevutaFattura
                         ' Pre-bill (28) uses printer slot 16, the same slot read into
                         ' nIdPtrStampante.
                         If oNewDoc.TipoDocumento.IdTipoDocumento = 10 Then
-                            nIdPtr = oClientPc.GetStampante(10)
+                            nIdPtr = oClientPc.GetStampante(ClassiInterfaccia.enumTipiPrinterFatture.SCONTRINO)
                         ElseIf oNewDoc.TipoDocumento.IdTipoDocumento = 28 Then
-                            nIdPtr = oClientPc.GetStampante(16)
+                            nIdPtr = oClientPc.GetStampante(ClassiInterfaccia.enumTipiPrinterFatture.PRECONTO)
                         ElseIf oNewDoc.TipoDocumento.IdTipoDocumento = 18 Then
 
-                            nIdPtr = oClientPc.GetStampante(18)
+                            nIdPtr = oClientPc.GetStampante(ClassiInterfaccia.enumTipiPrinterFatture.DOCUMENTO_NON_FISCALE)
 
                         ElseIf oNewDoc.TipoDocumento.IdTipoDocumento = 2 Then
-                            nIdPtr = oClientPc.GetStampante(2)
+                            nIdPtr = oClientPc.GetStampante(ClassiInterfaccia.enumTipiPrinterFatture.FATTURE)
                         End If
 
                         If oNewDoc.TipoDocumento.IdTipoDocumento = 2 AndAlso Not FatturaElettronicaProvider Is Nothing Then
