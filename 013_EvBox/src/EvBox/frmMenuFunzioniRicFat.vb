@@ -416,10 +416,10 @@ Public Class frmMenuFunzioniRicFat
                 For Each sCur In sTmp
                     If sCur.Contains("=") Then
 
-                        Dim sTmp0() As String = sCur.Split("=")
+                        Dim sVarVal() As String = sCur.Split("=")
 
-                        sVar = sTmp0(0)
-                        sVal = sTmp0(1)
+                        sVar = sVarVal(0)
+                        sVal = sVarVal(1)
 
                         If sVar = "IP" Then
                             If sVal.Contains(":") Then
@@ -467,10 +467,10 @@ Public Class frmMenuFunzioniRicFat
                 For Each sCur In sTmp
                     If sCur.Contains("=") Then
 
-                        Dim sTmp0() As String = sCur.Split("=")
+                        Dim sVarVal() As String = sCur.Split("=")
 
-                        sVar = sTmp0(0)
-                        sVal = sTmp0(1)
+                        sVar = sVarVal(0)
+                        sVal = sVarVal(1)
 
                         Select Case sVar
                             Case "COM"
@@ -1426,10 +1426,10 @@ Public Class frmMenuFunzioniRicFat
                 For Each sCur In sTmp
                     If sCur.Contains("=") Then
 
-                        Dim sTmp0() As String = sCur.Split("=")
+                        Dim sVarVal() As String = sCur.Split("=")
 
-                        sVar = sTmp0(0)
-                        sVal = sTmp0(1)
+                        sVar = sVarVal(0)
+                        sVal = sVarVal(1)
 
                         Select Case sVar
                             Case "COM"
