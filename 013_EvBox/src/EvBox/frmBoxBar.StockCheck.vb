@@ -110,7 +110,7 @@ Partial Public Class frmBoxBar
         Try
             Dim oListaItemBloccante As New List(Of clsItemCheckGiacenza)
 
-            If oArticolo.TipoGiacenza IsNot Nothing AndAlso oArticolo.TipoGiacenza.IdTipoGiacenza = 1 Then
+            If oArticolo.TipoGiacenza IsNot Nothing AndAlso oArticolo.TipoGiacenza.IdTipoGiacenza = clsTipoGiacenza.DefTipiGiacenza.STOCK Then
                 If oArticolo.TipoCausaleUsc IsNot Nothing AndAlso oArticolo.TipoCausaleUsc.Scarico IsNot Nothing AndAlso oArticolo.TipoCausaleUsc.Scarico.Tipo <> "N" Then
                     bReturn = clsCheckGiacenza.CheckGiacenza(oConnection, SESSION_ID_GIACENZA, oArticolo.IdArticolo, 0, 1, nCatGiacenza_VENDITA, nQta, oArticolo.ScalaUdm.IdUdm, oArticolo.ScalaUdm.ScalaUdm)
                     If Not bReturn Then
@@ -126,7 +126,7 @@ Partial Public Class frmBoxBar
                     ' Rows sharing IdGruppo and NumRiga but with a different SubRiga belong to the
                     ' same line, so they are checked together with the ordered article.
                     If oRigaDocumento.IdGruppo = RigaDocumento.IdGruppo AndAlso oRigaDocumento.NumRiga = RigaDocumento.NumRiga AndAlso oRigaDocumento.SubRiga <> RigaDocumento.SubRiga Then
-                        If oRigaDocumento.Articolo.TipoGiacenza IsNot Nothing AndAlso oRigaDocumento.Articolo.TipoGiacenza.IdTipoGiacenza = 1 Then
+                        If oRigaDocumento.Articolo.TipoGiacenza IsNot Nothing AndAlso oRigaDocumento.Articolo.TipoGiacenza.IdTipoGiacenza = clsTipoGiacenza.DefTipiGiacenza.STOCK Then
                             If oRigaDocumento.Articolo.TipoCausaleUsc IsNot Nothing AndAlso oRigaDocumento.Articolo.TipoCausaleUsc.Scarico IsNot Nothing AndAlso oRigaDocumento.Articolo.TipoCausaleUsc.Scarico.Tipo <> "N" Then
                                 ' Linked rows are checked with the main article's nQta, not with
                                 ' their own row quantity.
@@ -182,7 +182,7 @@ Partial Public Class frmBoxBar
             Dim slGiacenze As New System.Collections.SortedList
 
 
-            If oArticoloPassed.TipoGiacenza IsNot Nothing AndAlso oArticoloPassed.TipoGiacenza.IdTipoGiacenza = 1 Then
+            If oArticoloPassed.TipoGiacenza IsNot Nothing AndAlso oArticoloPassed.TipoGiacenza.IdTipoGiacenza = clsTipoGiacenza.DefTipiGiacenza.STOCK Then
                 If oArticoloPassed.TipoCausaleUsc IsNot Nothing AndAlso oArticoloPassed.TipoCausaleUsc.Scarico IsNot Nothing AndAlso oArticoloPassed.TipoCausaleUsc.Scarico.Tipo <> "N" Then
                     oListaArticoliDaControllare.Add(oArticoloPassed)
                 End If
@@ -193,7 +193,7 @@ Partial Public Class frmBoxBar
                 For Each oRigaDocumento As clsRigaDocumento In Documento.Righe
                     If oRigaDocumento.IdGruppo = xIdGruppo AndAlso oRigaDocumento.NumRiga = xNumRiga AndAlso oRigaDocumento.SubRiga <> RigaDaAggiornare.SubRiga AndAlso oRigaDocumento.SubRiga > 0 Then
                         If oRigaDocumento.Articolo IsNot Nothing Then
-                            If oRigaDocumento.Articolo.TipoGiacenza IsNot Nothing AndAlso oRigaDocumento.Articolo.TipoGiacenza.IdTipoGiacenza = 1 Then
+                            If oRigaDocumento.Articolo.TipoGiacenza IsNot Nothing AndAlso oRigaDocumento.Articolo.TipoGiacenza.IdTipoGiacenza = clsTipoGiacenza.DefTipiGiacenza.STOCK Then
                                 If oRigaDocumento.Articolo.TipoCausaleUsc IsNot Nothing AndAlso oRigaDocumento.Articolo.TipoCausaleUsc.Scarico IsNot Nothing AndAlso oRigaDocumento.Articolo.TipoCausaleUsc.Scarico.Tipo <> "N" Then
                                     oListaArticoliDaControllare.Add(oRigaDocumento.Articolo)
                                     ' Rows taken in here count as requested quantity, so the
@@ -208,7 +208,7 @@ Partial Public Class frmBoxBar
             End If
 
             For Each oArticolo As clsArticolo In oListaArticoliDaControllare
-                If oArticolo.TipoGiacenza IsNot Nothing AndAlso oArticolo.TipoGiacenza.IdTipoGiacenza = 1 Then
+                If oArticolo.TipoGiacenza IsNot Nothing AndAlso oArticolo.TipoGiacenza.IdTipoGiacenza = clsTipoGiacenza.DefTipiGiacenza.STOCK Then
                     If oArticolo.TipoCausaleUsc IsNot Nothing AndAlso oArticolo.TipoCausaleUsc.Scarico IsNot Nothing AndAlso oArticolo.TipoCausaleUsc.Scarico.Tipo <> "N" Then
                         If oArticolo.TipoCausaleUsc.Scarico.Tipo = "A" Then 'scarto componenti
                             If Not slGiacenze.ContainsKey(oArticolo.IdArticolo) Then
@@ -238,7 +238,7 @@ Partial Public Class frmBoxBar
                                 ' nQtaUnitariaArticolo at the current system date. Only components
                                 ' with Scarico.Tipo "A" are tracked.
                                 For Each oRigaDistitaBase As clsRigaDistintaBase In oArticolo.DistintaBase.AllComponenti(nQtaUnitariaArticolo, GetSysDate())
-                                    If oRigaDistitaBase.Articolo IsNot Nothing AndAlso oRigaDistitaBase.Articolo.TipoGiacenza IsNot Nothing AndAlso oRigaDistitaBase.Articolo.TipoGiacenza.IdTipoGiacenza = 1 Then
+                                    If oRigaDistitaBase.Articolo IsNot Nothing AndAlso oRigaDistitaBase.Articolo.TipoGiacenza IsNot Nothing AndAlso oRigaDistitaBase.Articolo.TipoGiacenza.IdTipoGiacenza = clsTipoGiacenza.DefTipiGiacenza.STOCK Then
                                         If oRigaDistitaBase.Articolo.TipoCausaleUsc IsNot Nothing AndAlso oRigaDistitaBase.Articolo.TipoCausaleUsc.Scarico IsNot Nothing AndAlso oRigaDistitaBase.Articolo.TipoCausaleUsc.Scarico.Tipo = "A" Then 'scarto componenti
                                             If Not slGiacenze.ContainsKey(oRigaDistitaBase.Articolo.IdArticolo) Then
 
@@ -281,7 +281,7 @@ Partial Public Class frmBoxBar
                     Next
                 End If
 
-                If lCheck AndAlso RigaDocumentoArticolo.TipoGiacenza IsNot Nothing AndAlso RigaDocumentoArticolo.TipoGiacenza.IdTipoGiacenza = 1 Then
+                If lCheck AndAlso RigaDocumentoArticolo.TipoGiacenza IsNot Nothing AndAlso RigaDocumentoArticolo.TipoGiacenza.IdTipoGiacenza = clsTipoGiacenza.DefTipiGiacenza.STOCK Then
                     If RigaDocumentoArticolo.TipoCausaleUsc IsNot Nothing AndAlso RigaDocumentoArticolo.TipoCausaleUsc.Scarico IsNot Nothing AndAlso RigaDocumentoArticolo.TipoCausaleUsc.Scarico.Tipo <> "N" Then
                         If RigaDocumentoArticolo.TipoCausaleUsc.Scarico.Tipo = "A" Then 'scarto componenti
                             ' Only articles already collected as requested are updated. Ordered
@@ -300,7 +300,7 @@ Partial Public Class frmBoxBar
                             End If
                             If RigaDocumentoArticolo.DistintaBase IsNot Nothing Then
                                 For Each oRigaDistitaBase As clsRigaDistintaBase In RigaDocumentoArticolo.DistintaBase.AllComponenti(oRigaDocumento.Qta, GetSysDate())
-                                    If oRigaDistitaBase.Articolo IsNot Nothing AndAlso oRigaDistitaBase.Articolo.TipoGiacenza IsNot Nothing AndAlso oRigaDistitaBase.Articolo.TipoGiacenza.IdTipoGiacenza = 1 Then
+                                    If oRigaDistitaBase.Articolo IsNot Nothing AndAlso oRigaDistitaBase.Articolo.TipoGiacenza IsNot Nothing AndAlso oRigaDistitaBase.Articolo.TipoGiacenza.IdTipoGiacenza = clsTipoGiacenza.DefTipiGiacenza.STOCK Then
                                         If oRigaDistitaBase.Articolo.TipoCausaleUsc IsNot Nothing AndAlso oRigaDistitaBase.Articolo.TipoCausaleUsc.Scarico IsNot Nothing AndAlso oRigaDistitaBase.Articolo.TipoCausaleUsc.Scarico.Tipo = "A" Then 'scarto componenti
                                             If slGiacenze.ContainsKey(oRigaDistitaBase.Articolo.IdArticolo) Then
                                                 Dim oRigaGiacenzaComponenti As clsBoxGiacenzaComponente = CType(slGiacenze.Item(oRigaDistitaBase.Articolo.IdArticolo), clsBoxGiacenzaComponente)

@@ -385,7 +385,7 @@ Public Class frmVariantiRigaVendita
         Dim lOK As Boolean = True
         ' The check only runs for TipoGiacenza 1 with an outgoing causal whose Scarico type is not
         ' "N"; every other article returns True.
-        If oArticolo IsNot Nothing AndAlso oArticolo.TipoGiacenza IsNot Nothing AndAlso oArticolo.TipoGiacenza.IdTipoGiacenza = 1 _
+        If oArticolo IsNot Nothing AndAlso oArticolo.TipoGiacenza IsNot Nothing AndAlso oArticolo.TipoGiacenza.IdTipoGiacenza = ClassiArticolo.ClassiArticoli.clsTipoGiacenza.DefTipiGiacenza.STOCK _
             AndAlso oArticolo.TipoCausaleUsc IsNot Nothing AndAlso oArticolo.TipoCausaleUsc.Scarico IsNot Nothing _
             AndAlso oArticolo.TipoCausaleUsc.Scarico.Tipo <> "N" Then
             Dim oListaItemCheckGiacenzaVarianti As New List(Of ClassiArticolo.ClassiArticoli.clsItemCheckGiacenza)
