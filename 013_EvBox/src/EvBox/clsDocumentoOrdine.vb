@@ -37,7 +37,7 @@ Public Class clsDocumentoOrdine
     Sub New(ByVal Connection As IConnection)
         Me.Connection = Connection
         Me.Documento = New clsDocumento(0, Me.Connection)
-        Me.Documento.TipoDocumento = New clsTipoDocumento(16, Me.Connection)
+        Me.Documento.TipoDocumento = New clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoORDINE_CLIENTE, Me.Connection)
     End Sub
 
     Sub New(ByVal IdDoc As Long, ByVal Connection As IConnection)

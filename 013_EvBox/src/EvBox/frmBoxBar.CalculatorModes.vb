@@ -326,7 +326,7 @@ Partial Public Class frmBoxBar
                 lPrintDocumentByEmetti = True
 
                 ' se è uno scontrino non fiscale nn visualizzo la stampa  EmissioneSubtotale sottoparte
-                If Me.Documento.TipoDocumento.IdTipoDocumento = 10 AndAlso Me.IdPrintScontrinoNonFiscale > 0 Then
+                If Me.Documento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE AndAlso Me.IdPrintScontrinoNonFiscale > 0 Then
                     ' Applies only when the document type id is 10 and a non-fiscal print id is
                     ' set.
                     btnEmiSubTotale.Visible = False

@@ -44,7 +44,7 @@ Partial Public Class frmBoxBar
                     Dim oFS As New frmSaldoTavoloCliente(Connection, Documento, nIdCliente, 0L)
                     If oFS.ShowDialog() = DialogResult.OK Then
                         ' Qui il CLIENTE da saldare è stato memorizzato in docCLI
-                        Documento.TipoDocumento = New clsTipoDocumento(16L, Connection)
+                        Documento.TipoDocumento = New clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoORDINE_CLIENTE, Connection)
                         ' Cliente utenza
                         Documento.Destinatario = New clsAnagrafica(nIdCliente, Connection)
                         Documento.DestinatarioMerce = New clsAnagrafica(nIdCliente, Connection)
@@ -296,9 +296,9 @@ Partial Public Class frmBoxBar
         ' When no type is passed, the default depends on whether a fiscal printer is configured.
         If idTipoDocumento = 0 Then
             If lPrinterFiscale Then
-                idTipoDocumento = 10
+                idTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE
             Else
-                idTipoDocumento = 18
+                idTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoRICEVUTA_FISCALE
             End If
         End If
 

@@ -135,7 +135,7 @@ Partial Public Class frmBoxBar
                     If frmSelOperatore.ShowDialog() = DialogResult.OK Then
                         If frmSelOperatore.IdOperatoreSelected > 0 Then
                             nIdOperatore = frmSelOperatore.IdOperatoreSelected
-                            Me.Documento.TipoDocumento = New clsTipoDocumento(16, Me.Connection)
+                            Me.Documento.TipoDocumento = New clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoORDINE_CLIENTE, Me.Connection)
                             Me.Documento.IdOperatore = nIdOperatore
                             Me.Documento.StatoDocumento = clsDocumento.DefStatoDocumento.APERTO
                             For Each oRigaDocumento As clsRigaDocumento In Me.Documento.Righe

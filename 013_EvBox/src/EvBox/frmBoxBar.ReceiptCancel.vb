@@ -300,7 +300,7 @@ lblProsegui:
 
                     Me.Documento.BackupAnnulloTecnicoDocumento()
                     Try
-                        If Me.Documento.TipoDocumento IsNot Nothing AndAlso Me.Documento.TipoDocumento.IdTipoDocumento = 2 Then ' Fattura?
+                        If Me.Documento.TipoDocumento IsNot Nothing AndAlso Me.Documento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then ' Fattura?
                             'controllo che il numero corrente del progressivo sia quello passato e in caso negartivo lo metto a posto
                             Dim lngNumeroProgressivoCorrente As Long = Me.Documento.Contatore
                             Dim lngNumeroProgressivoAttuale As Long = ClassiArticolo.ClassiArticoli.clsProgressivoDocumento.GetProgressivoDocumentoReadOnly(Me.Connection, Me.Documento.TipoDocumento.IdTipoDocumento)

@@ -623,7 +623,7 @@ Partial Public Class frmBoxBar
 
                 ' Only document type 2 is printed as an invoice with the customer block. Every
                 ' other type clears that block to empty strings.
-                If Me.Documento.TipoDocumento.IdTipoDocumento = 2 Then
+                If Me.Documento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                     Me.oKubeBill.header.Isfattura = True
                     Me.oKubeBill.intestazione.Denominazione = Me.Documento.Destinatario.Descr
                     Me.oKubeBill.intestazione.Indirizzo = String.Concat(Me.Documento.Destinatario.Indirizzo.Trim, " ", Me.Documento.Destinatario.Civico)

@@ -178,7 +178,7 @@ Partial Public Class frmMenuFunzioni
 
                     Dim oRows As Collection = oFrmScegliSpettacolo.Rows
                     Dim oDocumentoDaPagare As New ClassiArticoli.clsDocumento(0, Me.oConnection)
-                    oDocumentoDaPagare.TipoDocumento = New ClassiArticoli.clsTipoDocumento(24, Me.oConnection)
+                    oDocumentoDaPagare.TipoDocumento = New ClassiArticoli.clsTipoDocumento(ClassiArticolo.ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoPRIMA_NOTA, Me.oConnection)
                     oDocumentoDaPagare.Mittente = New ClassiArticoli.clsAnagrafica(1, Me.oConnection)
                     oDocumentoDaPagare.Destinatario = New ClassiArticoli.clsAnagrafica(2, Me.oConnection)
                     oDocumentoDaPagare.DestinatarioMerce = New ClassiArticoli.clsAnagrafica(2, Me.oConnection)

@@ -111,7 +111,7 @@ Namespace EvBox
             Dim nInEvoluzione As Long = 0
             For Each oDocumento As clsDocumento In Me.DocumentiEmessi
                 If oDocumento.StatoDocumento <> clsDocumento.DefStatoDocumento.Sospeso Then
-                    If oDocumento.TipoDocumento.IdTipoDocumento = 2 Then
+                    If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                         If Me.FattureElettronicheEmesse.ContainsKey(oDocumento.IdDoc) Then
                             nInEvoluzione += 1
                         End If
@@ -162,7 +162,7 @@ Namespace EvBox
                     Dim nConta As Long = 0
                     For Each oDocumento As clsDocumento In Me.DocumentiEmessi
                         If oDocumento.StatoDocumento <> clsDocumento.DefStatoDocumento.Sospeso Then
-                            If oDocumento.TipoDocumento.IdTipoDocumento = 2 Then
+                            If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                                 If Not Me.FattureElettronicheEmesse.ContainsKey(oDocumento.IdDoc) Then
                                     nConta += 1
                                 End If
@@ -183,7 +183,7 @@ Namespace EvBox
                                     If oDocumento.StatoDocumento <> clsDocumento.DefStatoDocumento.Sospeso Then
                                         ' Electronic invoices already sent are left exactly as
                                         ' they are.
-                                        If oDocumento.TipoDocumento.IdTipoDocumento = 2 AndAlso Me.FattureElettronicheEmesse.ContainsKey(oDocumento.IdDoc) Then
+                                        If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA AndAlso Me.FattureElettronicheEmesse.ContainsKey(oDocumento.IdDoc) Then
 
                                         Else
                                             For Each oRiga As clsRigaDocumento In oDocumento.Righe

@@ -75,13 +75,13 @@ Partial Public Class frmRicevutaFattura
                 ' Button to document type: slip 10, pre-bill 28, receipt 18, otherwise 2, which is
                 ' the type treated below as an invoice.
                 If btnSCONTRINO.FocusedButton Then
-                    oNewDoc.TipoDocumento = New ClassiArticolo.ClassiArticoli.clsTipoDocumento(10, Connection)
+                    oNewDoc.TipoDocumento = New ClassiArticolo.ClassiArticoli.clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE, Connection)
                 ElseIf btnPRECONTO.FocusedButton Then
-                    oNewDoc.TipoDocumento = New ClassiArticolo.ClassiArticoli.clsTipoDocumento(28, Connection)
+                    oNewDoc.TipoDocumento = New ClassiArticolo.ClassiArticoli.clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoPRE_CONTO, Connection)
                 ElseIf btnRICEVUTA.FocusedButton Then
-                    oNewDoc.TipoDocumento = New ClassiArticolo.ClassiArticoli.clsTipoDocumento(18, Connection)
+                    oNewDoc.TipoDocumento = New ClassiArticolo.ClassiArticoli.clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoRICEVUTA_FISCALE, Connection)
                 Else
-                    oNewDoc.TipoDocumento = New ClassiArticolo.ClassiArticoli.clsTipoDocumento(2, Connection)
+                    oNewDoc.TipoDocumento = New ClassiArticolo.ClassiArticoli.clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA, Connection)
                 End If
 
                 If Not oClientPc Is Nothing Then
@@ -375,7 +375,7 @@ Partial Public Class frmRicevutaFattura
                         ' single use whatever the save returns. For other types it is kept for a
                         ' later invoice.
                         If NUM_FATTURA_MANUALE > 0 Then
-                            If oNewDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                            If oNewDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                                 Emissione = oNewDoc.SaveContatoreDocumentoManuale(NUM_FATTURA_MANUALE, False, 0)
                                 NUM_FATTURA_MANUALE = 0
                             Else
@@ -390,7 +390,7 @@ Partial Public Class frmRicevutaFattura
                     ' The running total includes this document only once it is saved and numbered.
                     If Emissione = True Then nTotaleElaborato += nTotImporto
 
-                    If Emissione = True AndAlso oNewDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                    If Emissione = True AndAlso oNewDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                         ' Set for every saved invoice, even when there is no electronic invoice
                         ' provider.
                         IdExpEF_Documento = clsCheckAnagrafica.ExpEFDocumento(oConnection, oNewDoc.IdDoc)
@@ -413,19 +413,19 @@ Partial Public Class frmRicevutaFattura
 
                         ' Pre-bill (28) uses printer slot 16, the same slot read into
                         ' nIdPtrStampante.
-                        If oNewDoc.TipoDocumento.IdTipoDocumento = 10 Then
+                        If oNewDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE Then
                             nIdPtr = oClientPc.GetStampante(ClassiInterfaccia.enumTipiPrinterFatture.SCONTRINO)
-                        ElseIf oNewDoc.TipoDocumento.IdTipoDocumento = 28 Then
+                        ElseIf oNewDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoPRE_CONTO Then
                             nIdPtr = oClientPc.GetStampante(ClassiInterfaccia.enumTipiPrinterFatture.PRECONTO)
-                        ElseIf oNewDoc.TipoDocumento.IdTipoDocumento = 18 Then
+                        ElseIf oNewDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoRICEVUTA_FISCALE Then
 
                             nIdPtr = oClientPc.GetStampante(ClassiInterfaccia.enumTipiPrinterFatture.DOCUMENTO_NON_FISCALE)
 
-                        ElseIf oNewDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                        ElseIf oNewDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                             nIdPtr = oClientPc.GetStampante(ClassiInterfaccia.enumTipiPrinterFatture.FATTURE)
                         End If
 
-                        If oNewDoc.TipoDocumento.IdTipoDocumento = 2 AndAlso Not FatturaElettronicaProvider Is Nothing Then
+                        If oNewDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA AndAlso Not FatturaElettronicaProvider Is Nothing Then
 
                             ' The electronic invoice is sent before printing. Only a successful
                             ' send is recorded in FattureElettronicheEmesse, which later marks the
@@ -456,7 +456,7 @@ Partial Public Class frmRicevutaFattura
                             ' The model string must match exactly. An unknown model leaves oPrFis
                             ' Nothing and Emissione unchanged, so nothing prints and the step
                             ' counts as success.
-                            If oNewDoc.TipoDocumento.IdTipoDocumento = 10 Then '/*STAMPA DOCUMENTO DEFINITIVO FISCALE*/
+                            If oNewDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE Then '/*STAMPA DOCUMENTO DEFINITIVO FISCALE*/
 
                                 Dim oPrFis As Printers.IPrinterFiscale = Nothing
 
@@ -494,7 +494,7 @@ Partial Public Class frmRicevutaFattura
                                 End If
 
 
-                            ElseIf oNewDoc.TipoDocumento.IdTipoDocumento = 28 Then '/*STAMPA DOCUMENTO PRECONTO COMANDE*/
+                            ElseIf oNewDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoPRE_CONTO Then '/*STAMPA DOCUMENTO PRECONTO COMANDE*/
 
                                 Dim oOrdine As New clsDocumentoOrdine(oNewDoc.IdDoc, Connection)
                                 oOrdine.LoadUbicazioniInvendita()
@@ -581,7 +581,7 @@ Partial Public Class frmRicevutaFattura
 
                                 Else
 
-                                    If oNewDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                                    If oNewDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
 
                                         If ClassiInterfaccia.BoxMsgBox.Message("Visualizzare la fattura in formato PDF ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
 
@@ -609,7 +609,7 @@ Partial Public Class frmRicevutaFattura
 
                             For Each oDoc As clsDocumento In DocumentiEmessi
 
-                                If Not oDoc.StatoDocumento = clsDocumento.DefStatoDocumento.Annullato AndAlso oDoc.TipoDocumento.IdTipoDocumento = 2 _
+                                If Not oDoc.StatoDocumento = clsDocumento.DefStatoDocumento.Annullato AndAlso oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA _
                                    AndAlso FattureElettronicheEmesse.ContainsKey(oDoc.IdDoc) Then
 
                                     nCountFatElettr += 1
@@ -688,7 +688,7 @@ Partial Public Class frmRicevutaFattura
 
                                 Dim oPrinterRstNonFisc As New Printers.mdlPrintDef.clsPrinter(nIdPtrStampante, oConnection)
 
-                                If oNewDoc.TipoDocumento.IdTipoDocumento = 10 Then '/*STAMPA DOCUMENTO DEFINITIVO FISCALE*/
+                                If oNewDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE Then '/*STAMPA DOCUMENTO DEFINITIVO FISCALE*/
 
                                     Dim oPrFis As Printers.IPrinterFiscale = Nothing
 
@@ -779,7 +779,7 @@ Partial Public Class frmRicevutaFattura
 
                             ' The credit slip prints only for a fiscal receipt paid at least
                             ' partly on credit.
-                            If bIsEmitteROinCredito = True AndAlso oNewDoc.TipoDocumento.IdTipoDocumento = 10 Then '/*STAMPA DOCUMENTO DEFINITIVO FISCALE*/
+                            If bIsEmitteROinCredito = True AndAlso oNewDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE Then '/*STAMPA DOCUMENTO DEFINITIVO FISCALE*/
 
                                 Dim oPrFis As Printers.IPrinterFiscale = Nothing
 

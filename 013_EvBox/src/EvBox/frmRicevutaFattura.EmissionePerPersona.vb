@@ -62,16 +62,16 @@ Partial Public Class frmRicevutaFattura
                     ' P, S and R documents go to the default customer; only F (type 2) goes to the
                     ' customer chosen for that person.
                     If oPanelRigaScalare.TipDoc = "P" Then
-                        oDocToEmit.TipoDocumento = New ClassiArticolo.ClassiArticoli.clsTipoDocumento(28, Me.Connection)
+                        oDocToEmit.TipoDocumento = New ClassiArticolo.ClassiArticoli.clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoPRE_CONTO, Me.Connection)
                         nIdAnagrafica = nIdAnagraficaDefault
                     ElseIf oPanelRigaScalare.TipDoc = "S" Then
-                        oDocToEmit.TipoDocumento = New ClassiArticolo.ClassiArticoli.clsTipoDocumento(10, Me.Connection)
+                        oDocToEmit.TipoDocumento = New ClassiArticolo.ClassiArticoli.clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE, Me.Connection)
                         nIdAnagrafica = nIdAnagraficaDefault
                     ElseIf oPanelRigaScalare.TipDoc = "R" Then
-                        oDocToEmit.TipoDocumento = New ClassiArticolo.ClassiArticoli.clsTipoDocumento(18, Me.Connection)
+                        oDocToEmit.TipoDocumento = New ClassiArticolo.ClassiArticoli.clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoRICEVUTA_FISCALE, Me.Connection)
                         nIdAnagrafica = nIdAnagraficaDefault
                     ElseIf oPanelRigaScalare.TipDoc = "F" Then
-                        oDocToEmit.TipoDocumento = New ClassiArticolo.ClassiArticoli.clsTipoDocumento(2, Me.Connection)
+                        oDocToEmit.TipoDocumento = New ClassiArticolo.ClassiArticoli.clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA, Me.Connection)
                         nIdAnagrafica = oPanelRigaScalare.IdAnagrafica
                     End If
 
@@ -118,7 +118,7 @@ Partial Public Class frmRicevutaFattura
                         ' Only type 2 documents go to the checking modules. The first module that
                         ' sends the document and returns non-empty reference data wins, and that
                         ' data is passed to the print routines.
-                        If oDocToEmit.TipoDocumento.IdTipoDocumento = 2 Then
+                        If oDocToEmit.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                             Try
                                 Dim slModuli As SortedList = clsFunzioniCheckAnagraficaCollector.GetModulesPerTipo(oConnection, defCheckAnagraficaActions.SendDocument)
                                 If slModuli.Count > 0 Then
@@ -147,20 +147,20 @@ Partial Public Class frmRicevutaFattura
                         Dim nPrinter As Long = 0
                         ' Document types map to printer slots with the same number, except type
                         ' 28, which uses slot 16.
-                        If oDocToEmit.TipoDocumento.IdTipoDocumento = 10 Then
+                        If oDocToEmit.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE Then
                             nPrinter = oClientPc.GetStampante(10)
-                        ElseIf oDocToEmit.TipoDocumento.IdTipoDocumento = 28 Then
+                        ElseIf oDocToEmit.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoPRE_CONTO Then
                             nPrinter = oClientPc.GetStampante(16)
-                        ElseIf oDocToEmit.TipoDocumento.IdTipoDocumento = 18 Then
+                        ElseIf oDocToEmit.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoRICEVUTA_FISCALE Then
                             nPrinter = oClientPc.GetStampante(18)
-                        ElseIf oDocToEmit.TipoDocumento.IdTipoDocumento = 2 Then
+                        ElseIf oDocToEmit.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                             nPrinter = oClientPc.GetStampante(2)
                         End If
                         ' With no printer configured the document stays saved and is simply not
                         ' printed.
                         If nPrinter > 0 Then
                             Dim oPrinter As New clsPrinter(nPrinter, Me.oConnection)
-                            If oDocToEmit.TipoDocumento.IdTipoDocumento = 10 Then
+                            If oDocToEmit.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE Then
                                 Dim oStampanteFiscale As IPrinterFiscale = Nothing
                                 ' A model not listed here leaves oStampanteFiscale as Nothing, so
                                 ' the fiscal receipt is not printed and bEsito is unchanged.
@@ -186,7 +186,7 @@ Partial Public Class frmRicevutaFattura
                                     StampaScontrino(oDocToEmit.IdDoc, oStampanteFiscale, Nothing)
                                 End If
 
-                            ElseIf oDocToEmit.TipoDocumento.IdTipoDocumento = 28 Then
+                            ElseIf oDocToEmit.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoPRE_CONTO Then
 
                                 Dim oDoctOrdineStampato As New clsDocumentoOrdine(oDocToEmit.IdDoc, Me.Connection)
                                 oDoctOrdineStampato.LoadUbicazioniinVendita()

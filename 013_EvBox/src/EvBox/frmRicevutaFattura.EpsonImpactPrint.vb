@@ -72,7 +72,7 @@ Partial Public Class frmRicevutaFattura
 
             Dim voDupl As Boolean = True
 
-            If oDocumento.TipoDocumento.IdTipoDocumento = 2 Then
+            If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                 ' The duplicate copy is on unless the property is set to something other than
                 ' "ABILITATO".
                 voDupl = (oClientPc.GetProprieta("FATTURA_DOPPIA_COPIA", "ABILITATO") = "ABILITATO")
@@ -95,7 +95,7 @@ Partial Public Class frmRicevutaFattura
             ofv.emittente.Tel = oDocumento.Mittente.Telefono
             ofv.emittente.Fax = oDocumento.Mittente.Fax
 
-            If oDocumento.TipoDocumento.IdTipoDocumento = 2 Then 'fattura..
+            If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then 'fattura..
 
                 ofv.header.Isfattura = True
 
@@ -227,7 +227,7 @@ Partial Public Class frmRicevutaFattura
                 ofv.footer.Eng_msg = oClientPc.GetProprieta("FOOTER_RICEVUTA_RIGA2", "")
             End If
 
-            If oDocumento.TipoDocumento.IdTipoDocumento = 2 Then
+            If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                 ' The first argument is True only when the property is exactly "DISABILITATO".
                 ' When the property is unset, the default "ABILITATO" makes it False. The
                 ' pre-printed form flag is True by default.

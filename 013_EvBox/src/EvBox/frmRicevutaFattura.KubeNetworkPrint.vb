@@ -78,7 +78,7 @@ Namespace EvBox
                 Dim bDoubleCopy As Boolean = True
                 ' Type 2 is printed as an invoice, since it sets Isfattura below. Every other type
                 ' is printed as a receipt.
-                If oDocumento.TipoDocumento.IdTipoDocumento = 2 Then
+                If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                     ' The default is "ABILITATO", so a double copy is printed unless the property
                     ' is set to another value.
                     bDoubleCopy = (Me.oClientPc.GetProprieta("FATTURA_DOPPIA_COPIA", "ABILITATO") = "ABILITATO")
@@ -108,7 +108,7 @@ Namespace EvBox
                 oKubeBill.emittente.Tel = oDocumento.Mittente.Telefono
                 oKubeBill.emittente.Fax = oDocumento.Mittente.Fax
 
-                If oDocumento.TipoDocumento.IdTipoDocumento = 2 Then
+                If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                     oKubeBill.header.Isfattura = True
                     oKubeBill.intestazione.Denominazione = oDocumento.Destinatario.Descr
                     oKubeBill.intestazione.Indirizzo = oDocumento.Destinatario.Indirizzo.Trim & " " & oDocumento.Destinatario.Civico
@@ -250,7 +250,7 @@ Namespace EvBox
                     oKubeBill.footer.Eng_msg = Me.oClientPc.GetProprieta("FOOTER_RICEVUTA_RIGA2", "")
                 End If
 
-                If oDocumento.TipoDocumento.IdTipoDocumento = 2 Then
+                If oDocumento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                     ' The first flag is True only when BLACKMARK is set exactly to "DISABILITATO".
                     ' The default makes it False.
                     oKubeBill.makeReceipt(Me.oClientPc.GetProprieta("FATTURA_BLACKMARK", "ABILITATO") = "DISABILITATO", Me.oClientPc.GetProprieta("FATTURA_PREFINCATA", "ABILITATO") = "ABILITATO")

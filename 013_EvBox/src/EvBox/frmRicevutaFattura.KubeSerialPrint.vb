@@ -128,7 +128,7 @@ Partial Public Class frmRicevutaFattura
             Dim bPrintDoubleCopy As Boolean = True
             ' A missing setting counts as "ABILITATO", so double copy is on unless it has been
             ' explicitly disabled.
-            If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+            If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                 bPrintDoubleCopy = (oClientPc.GetProprieta("FATTURA_DOPPIA_COPIA", "ABILITATO") = "ABILITATO")
             Else
                 bPrintDoubleCopy = (oClientPc.GetProprieta("RICEVUTA_FISCALE_DOPPIA_COPIA", "ABILITATO") = "ABILITATO")
@@ -152,7 +152,7 @@ Partial Public Class frmRicevutaFattura
             oBill.emittente.Tel = oDoc.Mittente.Telefono
             oBill.emittente.Fax = oDoc.Mittente.Fax
 
-            If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+            If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
 
                 'fattura cb
                 oBill.header.Isfattura = True
@@ -330,7 +330,7 @@ Partial Public Class frmRicevutaFattura
                     oBill.footer.Eng_msg = oClientPc.GetProprieta("FOOTER_RICEVUTA_RIGA2", "")
                 End If
 
-                If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                     ' The first argument is True only when black-mark is set to "DISABILITATO",
                     ' and that turns on the paper cut. Both settings default to "ABILITATO", which
                     ' means no cut and pre-printed paper.

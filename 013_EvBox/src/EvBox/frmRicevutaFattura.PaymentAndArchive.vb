@@ -58,13 +58,13 @@ Partial Public Class frmRicevutaFattura
         ' The focused document button picks which document type's payment conditions fill the
         ' chooser. With none of the three focused, type 2 is used.
         If Me.btnSCONTRINO.FocusedButton Then
-            Me.UsrModPag.SetCondPag(New clsTipoDocumento(10, Me.Connection).CondPag, Me.Connection, Me.oListModPagClientPc)
+            Me.UsrModPag.SetCondPag(New clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE, Me.Connection).CondPag, Me.Connection, Me.oListModPagClientPc)
         ElseIf Me.btnPRECONTO.FocusedButton Then
-            Me.UsrModPag.SetCondPag(New clsTipoDocumento(28, Me.Connection).CondPag, Me.Connection, Me.oListModPagClientPc)
+            Me.UsrModPag.SetCondPag(New clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoPRE_CONTO, Me.Connection).CondPag, Me.Connection, Me.oListModPagClientPc)
         ElseIf Me.btnRICEVUTA.FocusedButton Then
-            Me.UsrModPag.SetCondPag(New clsTipoDocumento(18, Me.Connection).CondPag, Me.Connection, Me.oListModPagClientPc)
+            Me.UsrModPag.SetCondPag(New clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoRICEVUTA_FISCALE, Me.Connection).CondPag, Me.Connection, Me.oListModPagClientPc)
         Else
-            Me.UsrModPag.SetCondPag(New clsTipoDocumento(2, Me.Connection).CondPag, Me.Connection, Me.oListModPagClientPc)
+            Me.UsrModPag.SetCondPag(New clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA, Me.Connection).CondPag, Me.Connection, Me.oListModPagClientPc)
         End If
 
         Me.pnlVendite.Enabled = False

@@ -71,7 +71,7 @@ Partial Public Class frmRicevutaFattura
         If bRet = True Then
             ' Type 2 is opened with ApriFattura and printed as a non-fiscal document. Every other
             ' type opens a fiscal receipt with ApriScontrino.
-            If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+            If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                 bRet = oPrinter.ApriFattura(oDoc.IdDoc, oDoc.ImportoScontato, oDoc.Contatore)
             Else
                 bRet = oPrinter.ApriScontrino(oDoc.IdDoc)
@@ -83,7 +83,7 @@ Partial Public Class frmRicevutaFattura
 
         ' The issuer, customer and number headers run only for type 2. Each line is sent only
         ' while every earlier line succeeded.
-        If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+        If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
             'intestazione documento emittente
             If bRet = True Then
                 bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "Intest. / Cod.Fisc. Emittente", IPrinterFiscale.TypeFont.Normal)
@@ -194,7 +194,7 @@ Partial Public Class frmRicevutaFattura
             If Not oClientPc Is Nothing Then
                 Dim bDatoAggiunto As Boolean = False
 
-                If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                     oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " ", IPrinterFiscale.TypeFont.Normal)
 
                     oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "Documento interno n." & oDoc.IdDoc.ToString.Trim, IPrinterFiscale.TypeFont.Normal)
@@ -208,7 +208,7 @@ Partial Public Class frmRicevutaFattura
                 ' is explicitly ABILITATO.
                 If oClientPc.GetProprieta("PRINT_CASSA_SCONTRINO", "DISABILITATO") = "ABILITATO" Then
                     bDatoAggiunto = True
-                    If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                    If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                         oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "Cassa " & oClientPc.Descr, IPrinterFiscale.TypeFont.Normal)
                     Else
                         oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, 0, "Cassa " & oClientPc.Descr)
@@ -238,7 +238,7 @@ Partial Public Class frmRicevutaFattura
                     End If
                     If strDesOperatore.Trim <> "" Then
                         bDatoAggiunto = True
-                        If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                        If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                             oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "Oper. " & strDesOperatore, IPrinterFiscale.TypeFont.Normal)
                         Else
                             oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, 0, "Oper. " & strDesOperatore)
@@ -249,7 +249,7 @@ Partial Public Class frmRicevutaFattura
                 ' The 35-underscore separator is printed only when a cashier or operator line was
                 ' added.
                 If bDatoAggiunto Then
-                    If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                    If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                         oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "_".PadRight(35, "_"), IPrinterFiscale.TypeFont.Normal)
 
                         oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " ", IPrinterFiscale.TypeFont.Normal)
@@ -276,21 +276,21 @@ Partial Public Class frmRicevutaFattura
                                 ' space, and when their net amount is 0 they show only the
                                 ' quantity.
                                 If oRiga.SubRiga = 0 Then
-                                    If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                                    If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                                         bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " X " & oRiga.Qta.ToString, IPrinterFiscale.TypeFont.Normal)
                                     Else
                                         oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " X " & oRiga.Qta.ToString)
                                     End If
                                 Else
                                     If oRiga.ImportoScontato = 0 Then
-                                        If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                                        If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                                             bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " " & oRiga.Qta.ToString & " X", IPrinterFiscale.TypeFont.Normal)
                                         Else
                                             oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, " " & oRiga.Qta.ToString & " X")
                                         End If
 
                                     Else
-                                        If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                                        If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                                             bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " " & Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " X " & oRiga.Qta.ToString, IPrinterFiscale.TypeFont.Normal)
                                         Else
                                             oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, " " & Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " X " & oRiga.Qta.ToString)
@@ -312,14 +312,14 @@ Partial Public Class frmRicevutaFattura
 
                                 If oClientPc.ProprietaGenerali.GetProprieta("STAMPASCONTRINO_QTA_PREZZO_UNITARIO", "ABILITATO") = "ABILITATO" Then
                                     If oRiga.SubRiga = 0 Then
-                                        If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                                        If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                                             bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, Format(nPrezzoTmp.ToString, "#,##0.00") & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla, IPrinterFiscale.TypeFont.Normal)
                                         Else
                                             oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, Format(nPrezzoTmp.ToString, "#,##0.00") & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla)
                                         End If
                                     Else
                                         If oRiga.ImportoScontato = 0 Then
-                                            If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                                            If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                                                 bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla & " X", IPrinterFiscale.TypeFont.Normal)
                                             Else
                                                 oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, " " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla & " X")
@@ -327,7 +327,7 @@ Partial Public Class frmRicevutaFattura
 
 
                                         Else
-                                            If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                                            If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                                                 bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " " & Format(nPrezzoTmp.ToString, "#,##0.00") & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla, IPrinterFiscale.TypeFont.Normal)
                                             Else
                                                 oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, " " & Format(nPrezzoTmp.ToString, "#,##0.00") & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla)
@@ -338,21 +338,21 @@ Partial Public Class frmRicevutaFattura
                             Else
                                 If oClientPc.ProprietaGenerali.GetProprieta("STAMPASCONTRINO_QTA_PREZZO_UNITARIO", "ABILITATO") = "ABILITATO" Then
                                     If oRiga.SubRiga = 0 Then
-                                        If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                                        If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                                             bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla, IPrinterFiscale.TypeFont.Normal)
                                         Else
                                             oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla)
                                         End If
                                     Else
                                         If oRiga.ImportoScontato = 0 Then
-                                            If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                                            If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                                                 bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla & " X", IPrinterFiscale.TypeFont.Normal)
                                             Else
                                                 oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, " " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla & " X")
                                             End If
 
                                         Else
-                                            If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                                            If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                                                 bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, " " & Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla, IPrinterFiscale.TypeFont.Normal)
                                             Else
                                                 oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, " " & Format(oRiga.PrezzoLordo, "#,##0.00") & " " & oDoc.Valuta.Descr.Trim & " al " & oRiga.ScalaUdm.Sigla & " X " & oRiga.Qta.ToString & " " & oRiga.ScalaUdm.Sigla)
@@ -374,7 +374,7 @@ Partial Public Class frmRicevutaFattura
                                 If oPrinter.Modello = "CUSTOM KUBE F" OrElse _
                                     oPrinter.Modello = "CUSTOM KUBE F WIN7GREATER" OrElse _
                                     oPrinter.Modello = "CUSTOM KUBE F ROMANIA" Then
-                                    If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                                    If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                                         oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, oRiga.IdVend, oRiga.Articolo.Descr, oRiga.ImportoScontato, IPrinterFiscale.TypeFont.Normal)
                                         oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "  (Sconto " & oRiga.Importo & " - " & Format(oRiga.ValSconto, "#,##0.00") & ")", IPrinterFiscale.TypeFont.Normal)
                                     Else
@@ -382,7 +382,7 @@ Partial Public Class frmRicevutaFattura
                                         oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, oRiga.IdVend, "  (Sconto " & oRiga.Importo & " - " & Format(oRiga.ValSconto, "#,##0.00") & ")")
                                     End If
                                 Else
-                                    If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                                    If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                                         oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, oRiga.IdVend, oRiga.Articolo.Descr, oRiga.ImportoScontato, IPrinterFiscale.TypeFont.Normal)
                                         oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "  (Sconto " & oRiga.Importo & " - " & Format(oRiga.ValSconto, "#,##0.00") & ")", IPrinterFiscale.TypeFont.Normal)
                                     Else
@@ -396,13 +396,13 @@ Partial Public Class frmRicevutaFattura
                                 ' description is indented by one space to set them under their
                                 ' main row.
                                 If oRiga.ImportoScontato = 0 Then
-                                    If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                                    If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                                         oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, oRiga.IdVend, oRiga.Articolo.Descr, oRiga.ImportoScontato, IPrinterFiscale.TypeFont.Normal)
                                     Else
                                         oPrinter.RigaVenditaRepartoFiscale(oDoc.IdDoc, oRiga.IdVend, oRiga.Iva.Reparto, " " & oRiga.Articolo.Descr, oRiga.ImportoScontato, oRiga.Qta)
                                     End If
                                 Else
-                                    If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                                    If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                                         oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, oRiga.IdVend, oRiga.Articolo.Descr, oRiga.ImportoScontato, IPrinterFiscale.TypeFont.Normal)
                                         oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "  (Sconto " & oRiga.Importo & " - " & Format(oRiga.ValSconto, "#,##0.00") & ")", IPrinterFiscale.TypeFont.Normal)
                                     Else
@@ -412,7 +412,7 @@ Partial Public Class frmRicevutaFattura
                                 End If
                             End If
                         Else
-                            If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                            If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                                 oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, oRiga.IdVend, oRiga.Articolo.Descr, oRiga.ImportoScontato, IPrinterFiscale.TypeFont.Normal)
                             Else
                                 oPrinter.RigaVenditaRepartoFiscale(oDoc.IdDoc, oRiga.IdVend, oRiga.Iva.Reparto, oRiga.Articolo.Descr, oRiga.Importo, oRiga.Qta)
@@ -457,7 +457,7 @@ Partial Public Class frmRicevutaFattura
                         Try
                             oTotIVA = CType(oRigaIva.Value, ClassiArticolo.ClassiArticoli.clsRigaRiepilogoIvaDocumento)
 
-                            If oDoc.TipoDocumento.IdTipoDocumento <> 2 Then
+                            If oDoc.TipoDocumento.IdTipoDocumento <> clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                                 If oDoc.ValSconto > 0 Then
                                     oPrinter.RigaScontoRepartoFiscale(oDoc.IdDoc, 0, oTotIVA.Iva.Reparto, "Sconto " & oTotIVA.ValSconto.ToString("#,##0.00") & " su " & Format(oTotIVA.TotaleImportoPerAliquota, "#,##0.00"), oTotIVA.ValScontoImporto)
                                 Else
@@ -481,14 +481,14 @@ Partial Public Class frmRicevutaFattura
 
                         ' Type 10 writes the VAT summary as additional sale lines. Every other
                         ' type, including receipts of other types, uses non-fiscal lines.
-                        If oDoc.TipoDocumento.IdTipoDocumento = 10 Then
+                        If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE Then
                             oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, 0, "")
                         Else
                             oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, "", IPrinterFiscale.TypeFont.Normal)
                         End If
 
                         strProspettoIva = "ALIQ.     IMPONIBILE         IVA"
-                        If oDoc.TipoDocumento.IdTipoDocumento = 10 Then
+                        If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE Then
                             oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, 0, strProspettoIva)
                         Else
                             oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, strProspettoIva, IPrinterFiscale.TypeFont.Normal)
@@ -517,7 +517,7 @@ Partial Public Class frmRicevutaFattura
                                 strProspettoIva = (oTotIVA.Iva.Perc.ToString.Trim & "%").PadRight(6) & "    " & oTotIVA.TotaleImponibileScontatoPerAliquota.ToString("#,##0.00").Trim.PadLeft(10) & "  " & (oTotIVA.TotaleImportoScontatoPerAliquota - oTotIVA.TotaleImponibileScontatoPerAliquota).ToString("#,##0.00").PadLeft(10)
                             End If
 
-                            If oDoc.TipoDocumento.IdTipoDocumento = 10 Then
+                            If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE Then
                                 bRet = oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, 0, strProspettoIva)
                             Else
                                 bRet = oPrinter.DocNonFiscaleRIGA(oDoc.IdDoc, 0, strProspettoIva, IPrinterFiscale.TypeFont.Normal)
@@ -527,7 +527,7 @@ Partial Public Class frmRicevutaFattura
                         ' "TOT.      " is 10 characters, so the totals fall in the same columns as
                         ' the rate rows. The dash rule takes its length from this string.
                         Dim strTot As String = "TOT.      " & nTotImponibile.ToString("#,##0.00").Trim.PadLeft(10) & "  " & nTotImposta.ToString("#,##0.00").Trim.PadLeft(10)
-                        If oDoc.TipoDocumento.IdTipoDocumento = 10 Then
+                        If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE Then
                             oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, 0, "-".PadRight(strTot.Length, "-"))
 
                             oPrinter.RigaVenditaAggiuntiva(oDoc.IdDoc, 0, strTot)
@@ -564,7 +564,7 @@ Partial Public Class frmRicevutaFattura
             ' step succeeded, whenever a credit customer id is set. A
             ' failure loading the customer or printing is swallowed, so the receipt continues
             ' without it. The notice prints VAT number, then tax code.
-            If bRet = True AndAlso oDoc.TipoDocumento.IdTipoDocumento <> 2 AndAlso nIdAnagraficaACredito > 0 Then
+            If bRet = True AndAlso oDoc.TipoDocumento.IdTipoDocumento <> clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA AndAlso nIdAnagraficaACredito > 0 Then
                 Try
                     Dim oAnaACredito As New ClassiArticolo.ClassiArticoli.clsAnagrafica(nIdAnagraficaACredito, Me.Connection)
 
@@ -581,7 +581,7 @@ Partial Public Class frmRicevutaFattura
             End If
 
             If bRet = True Then
-                If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                     ' Only invoices print an explicit total line.
                     oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, 0, "Totale", oDoc.ImportoScontato, IPrinterFiscale.TypeFont.Large)
                 End If
@@ -592,7 +592,7 @@ Partial Public Class frmRicevutaFattura
                     For Each oPag As clsPagamento In oScadenza.Pagamenti
                         ' On receipts, a payment whose mode matches none of these flags is not
                         ' sent to the printer, though it is still checked for change below.
-                        If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                        If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                             oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, 0, oPag.ModPag.Descr, oPag.ImportoPagato, IPrinterFiscale.TypeFont.Large)
                         Else
                             If oPag.ModPag.IsCash Then
@@ -637,7 +637,7 @@ Partial Public Class frmRicevutaFattura
                 Next
 
                 ' RESTO is printed only on invoices and only when positive.
-                If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                     If nResto > 0 Then
                         oPrinter.DocNonFiscaleRIGA_VALORIZZATA(oDoc.IdDoc, 0, "RESTO", nResto, IPrinterFiscale.TypeFont.Normal)
                     End If
@@ -647,7 +647,7 @@ Partial Public Class frmRicevutaFattura
             ' The document is closed only if every checked step succeeded, and the paper is cut
             ' only after a successful close.
             If bRet = True Then
-                If oDoc.TipoDocumento.IdTipoDocumento = 2 Then
+                If oDoc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                     bRet = oPrinter.ChiudiFattura(oDoc.IdDoc)
                 Else
                     bRet = oPrinter.ChiudiScontrino(oDoc.IdDoc)

@@ -83,14 +83,14 @@ Partial Public Class frmStorni
                 ' An export record is created only when the original document is type 2 and the
                 ' generated note is type 12. Its id is kept for the delivered-state update after
                 ' printing.
-                If bRet AndAlso nIdTipDoc = 2 AndAlso oNtc.TipoDocumento.IdTipoDocumento = 12 Then
+                If bRet AndAlso nIdTipDoc = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA AndAlso oNtc.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoScontrinoSTORNO Then
                     IdExpEF_Documento = clsCheckAnagrafica.ExpEFDocumento(oConnection, oNtc.IdDoc)
                     nIdDocNotaCredito = oNtc.IdDoc
                 End If
 
                 ' Sending needs both export and send actions enabled on the provider, and it
                 ' applies only to type 2 originals.
-                If bRet AndAlso nIdTipDoc = 2 AndAlso _
+                If bRet AndAlso nIdTipDoc = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA AndAlso _
                     FatturaElettronicaProvider IsNot Nothing AndAlso _
                     FatturaElettronicaProvider.ActionsEnabled(Connection).Contains(defCheckAnagraficaActions.ExpEFDocumento) AndAlso _
                     FatturaElettronicaProvider.ActionsEnabled(Connection).Contains(defCheckAnagraficaActions.SendEFDocuments) Then
@@ -263,7 +263,7 @@ Partial Public Class frmStorni
                             ' when goods returns are enabled and the original is type 2. Any other
                             ' case falls through to the non-fiscal slip further down.
                             If oClientPc.GetProprieta("STORNO_EMETTI_NOTADICREDITO", "DISABILITATO") = "ABILITATO" OrElse _
-                               (oClientPc.GetProprieta("STORNO_EMETTI_RESOMERCE", "DISABILITATO") = "ABILITATO" AndAlso nIdTipDoc = 2) Then
+                               (oClientPc.GetProprieta("STORNO_EMETTI_RESOMERCE", "DISABILITATO") = "ABILITATO" AndAlso nIdTipDoc = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA) Then
 
                                 bRet = oPrinterFiscale.NotaDiCredito(0, 0, NC_FISC_Descr)
                                 If bRet Then
@@ -416,7 +416,7 @@ Partial Public Class frmStorni
                             ' A non-fiscal slip is printed when the original is type 10 or goods
                             ' returns are enabled. If neither holds, nothing is printed and bRet
                             ' stays True.
-                            If nIdTipDoc = 10 OrElse oClientPc.GetProprieta("STORNO_EMETTI_RESOMERCE", "DISABILITATO") = "ABILITATO" Then
+                            If nIdTipDoc = clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE OrElse oClientPc.GetProprieta("STORNO_EMETTI_RESOMERCE", "DISABILITATO") = "ABILITATO" Then
 
                                 ' 18/1/2012
                                 '    Perciò ti chiedo un documento non fiscale, dove fai la stampa della riga storno, poi la stampa dei prodotti, e poi fai la stampa della riga di sconto nel caso nella tuo storno venga riprodotto lo sconto, e infine la stampa del totale, il tutto in no fiscale.
@@ -516,7 +516,7 @@ Partial Public Class frmStorni
                     'STAMPA SU A4 LASSER
                     nValoreStornato = oNtc.ImportoScontato
                     If oNtc.SplitPayment Then nValoreStornato = oNtc.TotaleImponibileScontato
-                    If nIdTipDoc = 2 Then
+                    If nIdTipDoc = clsDocumento.DefTipiDocumento.DocumentoFATTURA_IMMEDIATA Then
                         ' For a type 2 original, the printed title is replaced before rendering.
                         oNtc.TipoDocumento.SetDescrTipoDocumento("NOTA DI ACCREDITO")
                     End If

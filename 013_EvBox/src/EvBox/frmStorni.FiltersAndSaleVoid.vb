@@ -255,7 +255,7 @@ Partial Public Class frmStorni
                     nIdTipDocOriginale = CLng(oRS.Fields("idtip_doc").Value)
                 End If
                 oRS.Close()
-                If nIdTipDocOriginale = 10 Then
+                If nIdTipDocOriginale = ClassiArticolo.ClassiArticoli.clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE Then
                     nIdClientePerStorno = GetClientePerStorno(True)
                     lCheckDocOk = (nIdClientePerStorno > 0)
                 End If

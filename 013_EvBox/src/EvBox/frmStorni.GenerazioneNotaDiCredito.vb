@@ -66,7 +66,7 @@ Partial Public Class frmStorni
                 oNewDoc = New clsDocumento(0, Connection)
                 ' The note always gets this fixed type. The original type kept in lIdTipoDoc is
                 ' used only when the note is numbered.
-                oNewDoc.TipoDocumento = New clsTipoDocumento(12, Connection)
+                oNewDoc.TipoDocumento = New clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoScontrinoSTORNO, Connection)
 
                 ' Only a nonzero header discount is copied. A null or zero value leaves the note's
                 ' discount at 0.

@@ -224,7 +224,7 @@ Partial Public Class frmStorni
                     Try
                         Dim oDoc As New clsDocumento(nIdDocCorrente, Connection)
                         Dim oDoc_Sospeso As New clsDocumento(0, Connection)
-                        oDoc_Sospeso.TipoDocumento = New clsTipoDocumento(42, Connection)
+                        oDoc_Sospeso.TipoDocumento = New clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoSospesoScontrino, Connection)
                         oDoc_Sospeso.Mittente = New clsAnagrafica(1, Connection) 'Mittente predefinito
                         oDoc_Sospeso.Destinatario = New clsAnagrafica(2, Connection)
                         oDoc_Sospeso.DestinatarioMerce = New clsAnagrafica(oDoc_Sospeso.Destinatario.IdAnagrafica, Connection)

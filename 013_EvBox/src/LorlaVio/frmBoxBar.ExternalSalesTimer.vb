@@ -274,14 +274,14 @@ Partial Public Class frmBoxBar
                                 oForm.Refresh()
                                 My.Application.DoEvents()
                                 'INIZIO: Creazione del documento
-                                lOk = CreaDocumento(10)
+                                lOk = CreaDocumento(clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE)
                                 If lOk Then
                                     'INIZIO: Verifica dello stato della stampante fiscale
                                     Try
                                         ' The printer is checked only with a fiscal printer flag,
                                         ' a printer object and document type 10; in any other case
                                         ' lOk stays as CreaDocumento left it.
-                                        If Me.lPrinterFiscale AndAlso Me.Documento.TipoDocumento.IdTipoDocumento = 10 AndAlso Not Me.Printer Is Nothing Then
+                                        If Me.lPrinterFiscale AndAlso Me.Documento.TipoDocumento.IdTipoDocumento = clsDocumento.DefTipiDocumento.DocumentoScontrinoNORMALE AndAlso Not Me.Printer Is Nothing Then
                                             lOk = CheckStampanteFiscale(False)
                                             If Not lOk Then
                                                 BackGroundMessagePrinterError(lOk, "")

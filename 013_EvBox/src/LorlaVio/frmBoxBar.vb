@@ -364,7 +364,7 @@ Partial Public Class frmBoxBar
             Documento.Destinatario = New ClassiArticolo.ClassiArticoli.clsAnagrafica(2, Connection)
             Me.Documento.DestinatarioMerce = New ClassiArticolo.ClassiArticoli.clsAnagrafica(2, Connection)
 
-            Me.Documento.TipoDocumento = New ClassiArticolo.ClassiArticoli.clsTipoDocumento(42, Connection) 'Scontrino Post e sospeso
+            Me.Documento.TipoDocumento = New ClassiArticolo.ClassiArticoli.clsTipoDocumento(clsDocumento.DefTipiDocumento.DocumentoSospesoScontrino, Connection) 'Scontrino Post e sospeso
             Documento.SaveDocumento(False, False)
             ' CreaDocumento(0) runs only if the save returned without an exception. On failure the
             ' receipt is not replaced and the message below is shown.
