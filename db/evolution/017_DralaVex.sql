@@ -7,7 +7,7 @@ CREATE TABLE TASTIERE_FILIALI (
 );
 
 -- Stock categories (warehouses) the general settings list for the sale and customer-return
--- warehouse (frmImpostazioni.4.vb); 2 is the normal stock the code preselects.
+-- warehouse (frmImpostazioni.InitForm.vb); 2 is the normal stock the code preselects.
 CREATE TABLE IF NOT EXISTS CATEGORIE_GIACENZA (
   IDCATEGORIA NUMBER NOT NULL PRIMARY KEY,
   DESCR VARCHAR2(100)
@@ -44,7 +44,7 @@ END;
 /
 DELIMITER ;
 
--- Receipt header/footer texts per document type (frmImpostazioni.13.vb); IDINFO comes back
+-- Receipt header/footer texts per document type (frmImpostazioni.ReceiptTexts.vb); IDINFO comes back
 -- from the insert.
 CREATE SEQUENCE SEQ_TEXT_INFO_SCONTRINO START WITH 1;
 CREATE TABLE TEXT_INFO_SCONTRINO (
@@ -65,7 +65,7 @@ END;
 /
 DELIMITER ;
 
--- Order time slots (frmImpostazioni.6/.9): only the time of day of INIZIO/FINE counts.
+-- Order time slots (frmImpostazioni.TerminalAndShifts/.SaveProprietaGenerali): only the time of day of INIZIO/FINE counts.
 CREATE TABLE TURNI_OCCUPAZIONE (
   WEEK_DAY NUMBER,
   INIZIO DATE,

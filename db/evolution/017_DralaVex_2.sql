@@ -53,7 +53,7 @@ CREATE TABLE IF NOT EXISTS FUNZIONI_GENERICHE (
   DATA_INS DATE DEFAULT SYSDATE
 );
 
--- VAT rates given to articles: the settings refuse to delete a rate found here (frmImpostazioni.11.vb).
+-- VAT rates given to articles: the settings refuse to delete a rate found here (frmImpostazioni.PaymentTypesAndOrders.vb).
 CREATE TABLE IF NOT EXISTS IVA_ARTICOLI (
   IDIVA NUMBER NOT NULL
 );
