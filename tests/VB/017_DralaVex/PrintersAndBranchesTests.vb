@@ -66,7 +66,7 @@ Public Class PrintersAndBranchesTests
     End Sub
 
     ''' <summary>A printer picked, the pick cleared by a click on empty list space, then Copy: the copy targets chosen there are
-    ''' saved with the printer (Mend frmStampanti.vb).</summary>
+    ''' saved with the printer.</summary>
     <Fact> Public Sub CopyTargetsChosenAfterListSelectionCleared()
         Dim oConn = Db009.OpenChecked()
         Dim aClean = {"delete from STAMPANTI_COPY where IDPRINT in (9733, 9734)", "delete from STAMPANTI where IDPRINT in (9733, 9734)"}

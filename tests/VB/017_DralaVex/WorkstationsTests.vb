@@ -60,7 +60,7 @@ Public Class WorkstationsTests
     End Sub
 
     ''' <summary>A till with no zone whose stored payment list is '97311': picking it loads its settings, and of the methods
-    ''' 9731 and 97311 only 97311 is ticked (Mend frmPostazioni.6.vb).</summary>
+    ''' 9731 and 97311 only 97311 is ticked.</summary>
     <Fact> Public Sub TillWithoutZoneLoadsOnlyItsPaymentMethods()
         Dim oSeed = Db009.OpenChecked()
         Dim aClean = {"delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = 9732", "delete from POSTAZIONI where IDPOSTAZIONE = 9732",
