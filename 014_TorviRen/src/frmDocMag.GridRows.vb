@@ -162,13 +162,13 @@ Partial Public Class frmDocMag
             ' already in the grid are skipped without asking, except rows carried from a previous
             ' document.
             If Not oFrmRicercaArticolo Is Nothing AndAlso Not oFrmRicercaArticolo.IdArtsSelected Is Nothing AndAlso oFrmRicercaArticolo.IdArtsSelected.Count > 1 Then
-                Dim ds As System.Collections.IDictionaryEnumerator = oFrmRicercaArticolo.IdArtsSelected.GetEnumerator()
-                While ds.MoveNext()
-                    Dim [single] As DictionaryEntry = ds.Current
+                Dim oEnum As System.Collections.IDictionaryEnumerator = oFrmRicercaArticolo.IdArtsSelected.GetEnumerator()
+                While oEnum.MoveNext()
+                    Dim oEntry As DictionaryEntry = oEnum.Current
                     Dim nIdArticolo As Long = 0
                     ' A failure on one article is swallowed and the loop moves on to the next.
                     Try
-                        nIdArticolo = CType([single].Value, Long)
+                        nIdArticolo = CType(oEntry.Value, Long)
                         If GetRowIndexArticoloInGrid(oCurrentGridEdit, nIdArticolo, True) < 0 Then
                             Dim oArticolo As New clsArticolo(New clsArticolo(nIdArticolo, Connection), False)
                             oArticolo.LoadListiniArticolo(True)
@@ -504,10 +504,10 @@ Partial Public Class frmDocMag
 
             Dim oListArticoli As SortedList = GetArticolo("", nIdCosto, nPrcSconto1, nPrcSconto2)
             If Not oListArticoli Is Nothing AndAlso oListArticoli.Count > 0 Then
-                Dim ds2 As System.Collections.IDictionaryEnumerator = oListArticoli.GetEnumerator()
-                While ds2.MoveNext()
-                    Dim [single] As DictionaryEntry = ds2.Current
-                    Dim oItem As clsItemGetArticolo = [single].Value
+                Dim oEnum As System.Collections.IDictionaryEnumerator = oListArticoli.GetEnumerator()
+                While oEnum.MoveNext()
+                    Dim oEntry As DictionaryEntry = oEnum.Current
+                    Dim oItem As clsItemGetArticolo = oEntry.Value
                     Dim lProcessSelected As Boolean = True
 
                     Dim oArticolo As clsArticolo = oItem.Articolo

@@ -144,11 +144,11 @@ Partial Public Class frmEditDocmagazzino
             ' SortedList enumerates them.
             dgvTotali.Rows.Add("Totali", "", "", "", TotDoc)
             If arrIVA.Count > 0 Then
-                Dim x As IDictionaryEnumerator = arrIVA.GetEnumerator()
-                While x.MoveNext()
-                    Dim y As DictionaryEntry = x.Current
-                    Dim ivaTot As New clsIVA(CLng(y.Key), Me.Connection, False)
-                    Dim ImportoLordo As Decimal = CDec(y.Value)
+                Dim oEnum As IDictionaryEnumerator = arrIVA.GetEnumerator()
+                While oEnum.MoveNext()
+                    Dim oEntry As DictionaryEntry = oEnum.Current
+                    Dim ivaTot As New clsIVA(CLng(oEntry.Key), Me.Connection, False)
+                    Dim ImportoLordo As Decimal = CDec(oEntry.Value)
                     ' Summed amounts are treated as gross. For example, a gross of 122 with an
                     ' imponibile of 100 gives an imposta of 22.
                     Dim ImponibileCalc As Decimal = ivaTot.CalcImponibile(ImportoLordo, -1D)
