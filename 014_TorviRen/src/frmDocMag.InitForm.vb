@@ -15,18 +15,18 @@ Partial Public Class frmDocMag
     ''' For any other id none of this runs, and those members keep their earlier values.
     ''' </summary>
     Private Sub InitForm()
-        ' Default stock category ids preselected on new documents. They are 6 (lL6) and 4 (lL1)
-        ' when FLG_EDIT_CATGIACENZA is ABILITATO, otherwise 2. A missing property counts as
-        ' DISABILITATO, so both become 2.
-        Dim lL6 As Long = 2
-        Dim lL1 As Long = 2
+        ' Default stock category ids preselected on new documents. They are 6 (nIdCategoriaDefault)
+        ' and 4 (nIdCategoriaDefaultEntrataCF) when FLG_EDIT_CATGIACENZA is ABILITATO, otherwise 2.
+        ' A missing property counts as DISABILITATO, so both become 2.
+        Dim nIdCategoriaDefault As Long = 2
+        Dim nIdCategoriaDefaultEntrataCF As Long = 2
         Dim lCanChanhePacking As Boolean = (ClientPc.ProprietaGenerali.GetProprieta("FLG_EDIT_CATGIACENZA", "DISABILITATO") = "ABILITATO")
         If lCanChanhePacking Then
-            lL6 = 6
-            lL1 = 4
+            nIdCategoriaDefault = 6
+            nIdCategoriaDefaultEntrataCF = 4
         Else
-            lL6 = 2
-            lL1 = 2
+            nIdCategoriaDefault = 2
+            nIdCategoriaDefaultEntrataCF = 2
         End If
 
         '-- Reset Tipo a DateTimePicker -->
@@ -220,7 +220,7 @@ Partial Public Class frmDocMag
             For Each xx As clsItemComboStandard In cmbCatDestinatario.Items
                 ' IIf evaluates both arguments, so IdCategoriaDestinatarioMerce is read even for
                 ' new documents. If no item has the id, nothing is selected.
-                If xx.Id = IIf(Documento.IdDoc = 0, lL6, Documento.IdCategoriaDestinatarioMerce) Then
+                If xx.Id = IIf(Documento.IdDoc = 0, nIdCategoriaDefault, Documento.IdCategoriaDestinatarioMerce) Then
                     cmbCatDestinatario.SelectedItem = xx
                     Exit For
                 End If
@@ -275,8 +275,8 @@ Partial Public Class frmDocMag
             pnlCatGiacenzaDestinatario.Visible = True
 
             For Each xx As clsItemComboStandard In cmbCatDestinatario.Items
-                ' Entry C/F defaults to lL1 (4 or 2), not lL6.
-                If xx.Id = IIf(Documento.IdDoc = 0, lL1, Documento.IdCategoriaDestinatarioMerce) Then
+                ' Entry C/F defaults to nIdCategoriaDefaultEntrataCF (4 or 2), not nIdCategoriaDefault.
+                If xx.Id = IIf(Documento.IdDoc = 0, nIdCategoriaDefaultEntrataCF, Documento.IdCategoriaDestinatarioMerce) Then
                     cmbCatDestinatario.SelectedItem = xx
                     Exit For
                 End If
@@ -339,7 +339,7 @@ Partial Public Class frmDocMag
 
             For Each xx As clsItemComboStandard In cmbCatMittente.Items
 
-                If xx.Id = IIf(Documento.IdDoc = 0, lL6, Documento.IdCategoriaMittente) Then
+                If xx.Id = IIf(Documento.IdDoc = 0, nIdCategoriaDefault, Documento.IdCategoriaMittente) Then
                     cmbCatMittente.SelectedItem = xx
                     Exit For
                 End If
@@ -408,7 +408,7 @@ Partial Public Class frmDocMag
 
 
             For Each xx As clsItemComboStandard In cmbCatMittente.Items
-                If xx.Id = IIf(Documento.IdDoc = 0, lL6, Documento.IdCategoriaMittente) Then
+                If xx.Id = IIf(Documento.IdDoc = 0, nIdCategoriaDefault, Documento.IdCategoriaMittente) Then
                     cmbCatMittente.SelectedItem = xx
                     Exit For
                 End If
@@ -455,7 +455,7 @@ Partial Public Class frmDocMag
 
             '-- Potrebbe essere troppo specifico...Vediamo se il cliente lo vuole...
             For Each xx As clsItemComboStandard In cmbCatMittente.Items
-                If xx.Id = IIf(Documento.IdDoc = 0, lL6, Documento.IdCategoriaMittente) Then
+                If xx.Id = IIf(Documento.IdDoc = 0, nIdCategoriaDefault, Documento.IdCategoriaMittente) Then
                     cmbCatMittente.SelectedItem = xx
                     Exit For
                 End If
@@ -469,7 +469,7 @@ Partial Public Class frmDocMag
         ElseIf (Documento.TipoDocumento.IdTipoDocumento = 40) Then
 
             ' Transfer: both source and destination category are editable on new documents, and
-            ' both default to lL6.
+            ' both default to nIdCategoriaDefault.
             cTipoMovimento = "X"
             CategoriaAnagrafica = clsCategoriaAnagrafica.GetCategoriaPerTipoAnagrafica("CF", Connection)
 
@@ -501,14 +501,14 @@ Partial Public Class frmDocMag
 
             '-- Potrebbe essere troppo specifico...Vediamo se il cliente lo vuole...
             For Each xx As clsItemComboStandard In cmbCatMittente.Items
-                If xx.Id = IIf(Documento.IdDoc = 0, lL6, Documento.IdCategoriaMittente) Then
+                If xx.Id = IIf(Documento.IdDoc = 0, nIdCategoriaDefault, Documento.IdCategoriaMittente) Then
                     cmbCatMittente.SelectedItem = xx
                     Exit For
                 End If
             Next
             '-- Potrebbe essere troppo specifico...Vediamo se il cliente lo vuole...
             For Each xx As clsItemComboStandard In cmbCatDestinatario.Items
-                If xx.Id = IIf(Documento.IdDoc = 0, lL6, Documento.IdCategoriaDestinatarioMerce) Then
+                If xx.Id = IIf(Documento.IdDoc = 0, nIdCategoriaDefault, Documento.IdCategoriaDestinatarioMerce) Then
                     cmbCatDestinatario.SelectedItem = xx
                     Exit For
                 End If
