@@ -158,7 +158,7 @@ REOPEN:
 
                             Dim oDocument As New clsDocumento(0, Connection)
                             oDocument.TipoDocumento = New clsTipoDocumento(DefTipiDocumento.OrdV_PAGATO_IN_NEGOZIO, Connection)
-                            oDocument.IdTipoListinoDefault = 1
+                            oDocument.IdTipoListinoDefault = clsTipoListino.DefTipiListino.Listino_Acquisto
                             ' Here the sender is anagrafica 1 and there is no recipient, the
                             ' reverse of OrdineFornitore. CheckCreateListinoNew reads
                             ' Documento.Mittente, so it needs a sender.
@@ -252,7 +252,7 @@ REOPEN:
 
                     Dim oDocument As New clsDocumento(0, Connection)
                     oDocument.TipoDocumento = New clsTipoDocumento(DefTipiDocumento.OrdV_PAGATO_IN_NEGOZIO, Connection)
-                    oDocument.IdTipoListinoDefault = 1
+                    oDocument.IdTipoListinoDefault = clsTipoListino.DefTipiListino.Listino_Acquisto
                     oDocument.Mittente = Nothing
                     oDocument.Destinatario = New clsAnagrafica(1, Connection)
                     oDocument.DestinatarioMerce = New clsAnagrafica(1, Connection)

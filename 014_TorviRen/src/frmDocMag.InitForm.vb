@@ -523,7 +523,7 @@ Partial Public Class frmDocMag
 
         ' Purchase price-list permission when the list type is 1, sale otherwise. All these
         ' properties default to ABILITATO, so a missing property grants editing.
-        If GetIdTipoListinoDocumento = 1 Then
+        If GetIdTipoListinoDocumento = clsTipoListino.DefTipiListino.Listino_Acquisto Then
             lCanEditListino = (ClientPc.ProprietaGenerali.GetProprieta("FLG_EDIT_LISTINO_ACQUISTO", "ABILITATO") = "ABILITATO")
         Else
             lCanEditListino = (ClientPc.ProprietaGenerali.GetProprieta("FLG_EDIT_LISTINO_VENDITA", "ABILITATO") = "ABILITATO")
