@@ -147,9 +147,9 @@ Partial Public Class frmImpostazioni
                     End If
                 End If
 
-                ' Document type 10 gets a 32-character line limit in the text editors; 0 means
+                ' The receipt type (10) gets a 32-character line limit in the text editors; 0 means
                 ' multiline with no limit, while -1 (the description) gives a single-line box.
-                Dim nMaxLen As Integer = If(tip.IdTipDoc = 10, 32, 0)
+                Dim nMaxLen As Integer = If(tip.IdTipDoc = clsDocumento.DefTipiDocumento.Scontrino, 32, 0)
                 If lInsert Then
                     If BoxMsgBox.Message(If(nIdinfo2used = 0, "Inserire", "Modificare") + " testo prima dei prodotti ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, ContentAlignment.MiddleCenter) = MsgBoxResult.Yes Then
                         lInsert = False
