@@ -55,14 +55,14 @@ Partial Public Class frmDocMagazzino
             ' For document type 38 the articles coded for the recipient are used, and the movement
             ' is forced to incoming. For every other type the sender and the document's own
             ' movement type are used. The same rule is repeated in InitArticoli and must match it.
-            If CType(Me.Documento.TipoDocumento, clsTipoDocumento).IdTipoDocumento = 38 Then
+            If Me.Documento.TipoDocumento.IdTipoDocumento = 38 Then
                 oParameters.Add(":pIDANAGRAFICA", usrDestinatario.Anagrafica.IdAnagrafica)
                 ' :pTIPO_MOVIMENTO is added once but appears twice in the query, on ATC and TC, so
                 ' both tables are filtered by the same movement type.
                 oParameters.Add(":pTIPO_MOVIMENTO", "E") ' forzo gli articoli in entrata
             Else
                 oParameters.Add(":pIDANAGRAFICA", usrMittente.Anagrafica.IdAnagrafica)
-                oParameters.Add(":pTIPO_MOVIMENTO", CType(Me.Documento.TipoDocumento, clsTipoDocumento).TipoCausale.TipoMovimento.Tipo)
+                oParameters.Add(":pTIPO_MOVIMENTO", Me.Documento.TipoDocumento.TipoCausale.TipoMovimento.Tipo)
             End If
             Dim oIdCategoria As Int64 = -1
             oRs = Connection.ExecuteQuery(sSQL, oParameters)
@@ -159,7 +159,7 @@ Partial Public Class frmDocMagazzino
             ' add its join below. Keep the two tests in step: if the table is listed but not
             ' joined, every article is repeated once per row of that table; if it is joined but
             ' not listed, the AA alias is undefined.
-            If (CType(Me.Documento.TipoDocumento, clsTipoDocumento).IdTipoDocumento <> 38 AndAlso chkArticoliMittente.Checked AndAlso usrMittente.AnagraficaIsValid(False)) OrElse (CType(Me.Documento.TipoDocumento, clsTipoDocumento).IdTipoDocumento = 38 AndAlso chkArticoliMittente.Checked AndAlso usrDestinatario.AnagraficaIsValid(False)) Then
+            If (Me.Documento.TipoDocumento.IdTipoDocumento <> 38 AndAlso chkArticoliMittente.Checked AndAlso usrMittente.AnagraficaIsValid(False)) OrElse (Me.Documento.TipoDocumento.IdTipoDocumento = 38 AndAlso chkArticoliMittente.Checked AndAlso usrDestinatario.AnagraficaIsValid(False)) Then
                 sSQL += ", ARTICOLI_ANAGRAFICA AA"
             End If
             sSQL += " where "
@@ -174,18 +174,18 @@ Partial Public Class frmDocMagazzino
             sSQL += " ATC.IDTIPO_CAUSALE = TC.IDTIPO_CAUSALE"
             sSQL += " and"
             sSQL += " A.IDARTICOLO = ATC.IDARTICOLO"
-            If CType(Me.Documento.TipoDocumento, clsTipoDocumento).IdTipoDocumento = 38 Then
+            If Me.Documento.TipoDocumento.IdTipoDocumento = 38 Then
                 oParameters.Add(":pTIPO_MOVIMENTO", "E") ' forzo gli articoli in entrata
             Else
-                oParameters.Add(":pTIPO_MOVIMENTO", CType(Me.Documento.TipoDocumento, clsTipoDocumento).TipoCausale.TipoMovimento.Tipo)
+                oParameters.Add(":pTIPO_MOVIMENTO", Me.Documento.TipoDocumento.TipoCausale.TipoMovimento.Tipo)
             End If
-            If CType(Me.Documento.TipoDocumento, clsTipoDocumento).IdTipoDocumento = 38 AndAlso chkArticoliMittente.Checked AndAlso usrDestinatario.AnagraficaIsValid(False) Then
+            If Me.Documento.TipoDocumento.IdTipoDocumento = 38 AndAlso chkArticoliMittente.Checked AndAlso usrDestinatario.AnagraficaIsValid(False) Then
                 sSQL += " and "
                 sSQL += " A.IDARTICOLO = AA.IDARTICOLO"
                 sSQL += " and"
                 sSQL += " AA.IDANAGRAFICA = :pIDANAGRAFICA"
                 oParameters.Add(":pIDANAGRAFICA", usrDestinatario.Anagrafica.IdAnagrafica)
-            ElseIf CType(Me.Documento.TipoDocumento, clsTipoDocumento).IdTipoDocumento <> 38 AndAlso chkArticoliMittente.Checked AndAlso usrMittente.AnagraficaIsValid(False) Then
+            ElseIf Me.Documento.TipoDocumento.IdTipoDocumento <> 38 AndAlso chkArticoliMittente.Checked AndAlso usrMittente.AnagraficaIsValid(False) Then
                 sSQL += " and "
                 sSQL += " A.IDARTICOLO = AA.IDARTICOLO"
                 sSQL += " and"
@@ -363,7 +363,7 @@ Partial Public Class frmDocMagazzino
         oListino = Articolo.GetCurrentListino(Documento.IdTipoListinoDefault, Me.Documento.Valuta.IdValuta, oAnagrafica, Documento.DataIns)
         If oListino Is Nothing Then
             ' cerco la logica inversa (storno merce)
-            If Not Articolo Is Nothing AndAlso Not Articolo.TipoCausaleUsc Is Nothing AndAlso Not Articolo.TipoCausaleUsc.Carico Is Nothing AndAlso Articolo.TipoCausaleUsc.Carico.Tipo = "N" AndAlso Not Articolo.TipoCausaleUsc.Scarico Is Nothing AndAlso Articolo.TipoCausaleUsc.Scarico.Tipo = "C" AndAlso CType(Documento.TipoDocumento, clsTipoDocumento).IdTipoDocumento = 30 Then
+            If Not Articolo Is Nothing AndAlso Not Articolo.TipoCausaleUsc Is Nothing AndAlso Not Articolo.TipoCausaleUsc.Carico Is Nothing AndAlso Articolo.TipoCausaleUsc.Carico.Tipo = "N" AndAlso Not Articolo.TipoCausaleUsc.Scarico Is Nothing AndAlso Articolo.TipoCausaleUsc.Scarico.Tipo = "C" AndAlso Documento.TipoDocumento.IdTipoDocumento = 30 Then
                 ' caricamento del destinatario generico
                 oListino = Articolo.GetCurrentListino(0, Me.Documento.Valuta.IdValuta, 0, Documento.DataIns)
             End If
@@ -401,7 +401,7 @@ Partial Public Class frmDocMagazzino
             If oMenu.Count > 0 Then
                 ' Only document type 22 lets the user choose, and only when there is more than one
                 ' entry. Every other case takes the first current list in ListiniArticolo order.
-                If CType(Documento.TipoDocumento, clsTipoDocumento).IdTipoDocumento = 22 Then
+                If Documento.TipoDocumento.IdTipoDocumento = 22 Then
                     ' faccio scegliere
                     If oMenu.Count > 1 Then
                         ' Choosing "Abbandona" leaves oListino as Nothing, so the article gets no
