@@ -46,8 +46,7 @@ Public Partial Class frmStampanti
             Me.Tipo = Tipo
         End Sub
         Public Overrides Function ToString() As String
-            Dim strTipo As String = Printers.mdlPrintDef.TipoStampanteDescrizione(Tipo)
-            Return strTipo
+            Return Printers.mdlPrintDef.TipoStampanteDescrizione(Tipo)
         End Function
     End Class
 
