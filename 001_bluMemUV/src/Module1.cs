@@ -62,17 +62,17 @@ internal partial class Module1
 	[DllImport("", CallingConvention = CallingConvention.StdCall, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern void Sleep(uint p0);
+	public static extern void Sleep(uint dwMilliseconds);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern void ThrowModuleLoadException(string p0, System.Exception p1);
+	public static extern void ThrowModuleLoadException(string errorMessage, System.Exception innerException);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern void ThrowModuleLoadException(string p0);
+	public static extern void ThrowModuleLoadException(string errorMessage);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
@@ -82,12 +82,12 @@ internal partial class Module1
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern void ThrowNestedModuleLoadException(System.Exception p0, System.Exception p1);
+	public static extern void ThrowNestedModuleLoadException(System.Exception innerException, System.Exception nestedException);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern void RegisterModuleUninitializer(System.EventHandler p0);
+	public static extern void RegisterModuleUninitializer(System.EventHandler handler);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
@@ -97,12 +97,12 @@ internal partial class Module1
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe void* _encode_pointer(void* p0);
+	public static extern unsafe void* _encode_pointer(void* ptr);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe void* _decode_pointer(void* p0);
+	public static extern unsafe void* _decode_pointer(void* ptr);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
@@ -122,184 +122,184 @@ internal partial class Module1
 	[DllImport("", CallingConvention = CallingConvention.StdCall, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe uint GetSystemDirectoryA(sbyte* p0, uint p1);
+	public static extern unsafe uint GetSystemDirectoryA(sbyte* lpBuffer, uint uSize);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern int isdigit(int p0);
+	public static extern int isdigit(int c);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern int isxdigit(int p0);
+	public static extern int isxdigit(int c);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern int toupper(int p0);
+	public static extern int toupper(int c);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int wcstombs_s(uint* p0, sbyte* p1, uint p2, char* p3, uint p4);
+	public static extern unsafe int wcstombs_s(uint* pReturnValue, sbyte* mbstr, uint sizeInBytes, char* wcstr, uint count);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe uint strlen(sbyte* p0);
+	public static extern unsafe uint strlen(sbyte* str);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe void* AllocateMemory(uint p0);
+	public static extern unsafe void* AllocateMemory(uint size);
 
 	[DllImport("", CallingConvention = CallingConvention.StdCall, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int VariantCopy(NativeVariant* p0, NativeVariant* p1);
+	public static extern unsafe int VariantCopy(NativeVariant* pvargDest, NativeVariant* pvargSrc);
 
 	[DllImport("", CallingConvention = CallingConvention.StdCall, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe char* SysAllocStringByteLen(sbyte* p0, uint p1);
+	public static extern unsafe char* SysAllocStringByteLen(sbyte* psz, uint len);
 
 	[DllImport("", CallingConvention = CallingConvention.StdCall, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe uint SysStringByteLen(char* p0);
+	public static extern unsafe uint SysStringByteLen(char* bstr);
 
 	[DllImport("", CallingConvention = CallingConvention.StdCall, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe void DeleteCriticalSection(CriticalSection* p0);
+	public static extern unsafe void DeleteCriticalSection(CriticalSection* lpCriticalSection);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int strcat_s(sbyte* p0, uint p1, sbyte* p2);
+	public static extern unsafe int strcat_s(sbyte* strDestination, uint numberOfElements, sbyte* strSource);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int strcpy_s(sbyte* p0, uint p1, sbyte* p2);
+	public static extern unsafe int strcpy_s(sbyte* strDestination, uint numberOfElements, sbyte* strSource);
 
 	[DllImport("", CallingConvention = CallingConvention.StdCall, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe void _CxxThrowException(void* p0, ThrowInfo* p1);
+	public static extern unsafe void _CxxThrowException(void* pExceptionObject, ThrowInfo* pThrowInfo);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe void* malloc(uint p0);
+	public static extern unsafe void* malloc(uint size);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe void ReleaseMemory(void* p0);
+	public static extern unsafe void ReleaseMemory(void* memory);
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int sbluMemChangePin(uint p0, byte* p1, byte* p2, uint* p3);
+	public static extern unsafe int sbluMemChangePin(uint hCard, byte* pin, byte* newPin, uint* retry);
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern int sbluMemCardReset(uint p0);
+	public static extern int sbluMemCardReset(uint hCard);
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int sbluMemWrite(uint p0, int p1, byte* p2, int p3);
+	public static extern unsafe int sbluMemWrite(uint hCard, int offset, byte* buffer, int length);
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int sbluMemVerifyPin(uint p0, byte* p1, uint* p2);
+	public static extern unsafe int sbluMemVerifyPin(uint hCard, byte* pin, uint* retry);
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int sbluMemRead(uint p0, int p1, int p2, byte* p3, int* p4);
+	public static extern unsafe int sbluMemRead(uint hCard, int offset, int length, byte* buffer, int* readLength);
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int sbluMemFinalize(uint* p0);
+	public static extern unsafe int sbluMemFinalize(uint* hCard);
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int sbluMemInizialize(uint p0, uint* p1, sbyte* p2, byte* p3, int* p4);
+	public static extern unsafe int sbluMemInizialize(uint hContext, uint* hCard, sbyte* readerName, byte* atr, int* atrLength);
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int sbluMemGetActiveReaders(sbyte* p0, int* p1);
+	public static extern unsafe int sbluMemGetActiveReaders(sbyte* readers, int* length);
 
 	[DllImport("", CallingConvention = CallingConvention.StdCall, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int InterlockedDecrement(int* p0);
+	public static extern unsafe int InterlockedDecrement(int* addend);
 
 	[DllImport("", CallingConvention = CallingConvention.StdCall, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe void* LocalFree(void* p0);
+	public static extern unsafe void* LocalFree(void* hMem);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe void free(void* p0);
+	public static extern unsafe void free(void* memblock);
 
 	[DllImport("", CallingConvention = CallingConvention.StdCall, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe uint FormatMessageA(uint p0, void* p1, uint p2, uint p3, sbyte* p4, uint p5, sbyte** p6);
+	public static extern unsafe uint FormatMessageA(uint dwFlags, void* lpSource, uint dwMessageId, uint dwLanguageId, sbyte* lpBuffer, uint nSize, sbyte** Arguments);
 
 	[DllImport("", CallingConvention = CallingConvention.StdCall, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe uint VerLanguageNameA(uint p0, sbyte* p1, uint p2);
+	public static extern unsafe uint VerLanguageNameA(uint wLang, sbyte* szLang, uint cchLang);
 
 	[DllImport("", CallingConvention = CallingConvention.StdCall, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe sbyte* lstrcpynA(sbyte* p0, sbyte* p1, int p2);
+	public static extern unsafe sbyte* lstrcpynA(sbyte* lpString1, sbyte* lpString2, int iMaxLength);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe void* memcpy(void* p0, void* p1, uint p2);
+	public static extern unsafe void* memcpy(void* dest, void* src, uint count);
 
 	[DllImport("", CallingConvention = CallingConvention.StdCall, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int VerQueryValueA(void* p0, sbyte* p1, void** p2, uint* p3);
+	public static extern unsafe int VerQueryValueA(void* pBlock, sbyte* lpSubBlock, void** lplpBuffer, uint* puLen);
 
 	[DllImport("", CallingConvention = CallingConvention.StdCall, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int GetFileVersionInfoA(sbyte* p0, uint p1, uint p2, void* p3);
+	public static extern unsafe int GetFileVersionInfoA(sbyte* lptstrFilename, uint dwHandle, uint dwLen, void* lpData);
 
 	[DllImport("", CallingConvention = CallingConvention.StdCall, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe uint GetFileVersionInfoSizeA(sbyte* p0, uint* p1);
+	public static extern unsafe uint GetFileVersionInfoSizeA(sbyte* lptstrFilename, uint* lpdwHandle);
 
 	[DllImport("", CallingConvention = CallingConvention.StdCall, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int IsBadWritePtr(void* p0, uint p1);
+	public static extern unsafe int IsBadWritePtr(void* lp, uint ucb);
 
 	[DllImport("", CallingConvention = CallingConvention.StdCall, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe int IsBadReadPtr(void* p0, uint p1);
+	public static extern unsafe int IsBadReadPtr(void* lp, uint ucb);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe void @delete(void* p0);
+	public static extern unsafe void @delete(void* ptr);
 
 	[DllImport("", CallingConvention = CallingConvention.Cdecl, EntryPoint = "", SetLastError = true)]
 	[MethodImpl(MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public static extern unsafe void* memset(void* p0, int p1, uint p2);
+	public static extern unsafe void* memset(void* dest, int c, uint count);
 
 	[return: MarshalAs(UnmanagedType.U1)]
 	internal static bool IsInDllMain()
@@ -467,9 +467,9 @@ internal partial class Module1
 		{
 			// The decrement is read before the app-domain exit callbacks run, so that exactly one
 			// domain sees the count hit zero.
-			bool flag = Interlocked.Decrement(ref domainCount) == 0;
+			bool lastDomain = Interlocked.Decrement(ref domainCount) == 0;
 			_app_exit_callback();
-			if (flag)
+			if (lastDomain)
 			{
 				UninitializeDefaultDomain();
 			}
@@ -482,9 +482,9 @@ internal partial class Module1
 	{
 		try
 		{
-			bool flag = Interlocked.Decrement(ref domainCount) == 0;
+			bool lastDomain = Interlocked.Decrement(ref domainCount) == 0;
 			UninitializeAppDomain();
-			if (flag)
+			if (lastDomain)
 			{
 				UninitializeDefaultDomain();
 			}
@@ -505,7 +505,7 @@ internal partial class Module1
 	{
 		// The flag records whether domainCount was incremented, so Cleanup only undoes an
 		// increment that actually happened.
-		bool flag = false;
+		bool domainCounted = false;
 		RuntimeHelpers.PrepareConstrainedRegions();
 		try
 		{
@@ -519,13 +519,13 @@ internal partial class Module1
 			finally
 			{
 				Interlocked.Increment(ref domainCount);
-				flag = true;
+				domainCounted = true;
 			}
 			InitializeCore(h);
 		}
 		catch (System.Exception ex)
 		{
-			if (flag)
+			if (domainCounted)
 			{
 				Cleanup(h, ex);
 			}
@@ -535,7 +535,7 @@ internal partial class Module1
 		}
 		catch
 		{
-			if (flag)
+			if (domainCounted)
 			{
 				Cleanup(h, null);
 			}
@@ -710,8 +710,8 @@ internal partial class Module1
 		{
 			// The 128 bytes hold 32 four-byte entries, which matches the list size of 32. The
 			// begin and end pointers start out equal, meaning the list is empty.
-			IntPtr intPtr = Marshal.AllocHGlobal(128);
-			__onexitbegin_m = (delegate*<void>*)_encode_pointer((void*)(void*)intPtr);
+			IntPtr exitList = Marshal.AllocHGlobal(128);
+			__onexitbegin_m = (delegate*<void>*)_encode_pointer((void*)exitList);
 			__onexitend_m = __onexitbegin_m;
 			__exit_list_size_m = 32u;
 			result = 1;
@@ -725,8 +725,8 @@ internal partial class Module1
 		bool flag = true;
 		if (InitializeLock() == flag)
 		{
-			IntPtr intPtr = Marshal.AllocHGlobal(128);
-			__onexitbegin_app_domain = (delegate*<void>*)_encode_pointer((void*)(void*)intPtr);
+			IntPtr exitList = Marshal.AllocHGlobal(128);
+			__onexitbegin_app_domain = (delegate*<void>*)_encode_pointer((void*)exitList);
 			__onexitend_app_domain = __onexitbegin_app_domain;
 			__exit_list_size_app_domain = 32u;
 		}
@@ -819,17 +819,16 @@ internal partial class Module1
 	[return: MarshalAs(UnmanagedType.U1)]
 	internal unsafe static bool IsNullBstr(BstrData* h)
 	{
-		int num;
+		int isNull;
 		if (*(int*)h == 0)
 		{
-			num = 1;
+			isNull = 1;
 		}
 		else
 		{
-			num = 0;
+			isNull = 0;
 		}
-		int num2 = num;
-		return num2 != 0;
+		return isNull != 0;
 	}
 
 	/// <summary>
@@ -846,20 +845,19 @@ internal partial class Module1
 
 	internal unsafe static int VariantCopyInto(Variant* h, NativeVariant* pSrc)
 	{
-		int result = VariantCopy((NativeVariant*)(void*)h, pSrc);
-		return result;
+		return VariantCopy((NativeVariant*)(void*)h, pSrc);
 	}
 
 	internal unsafe static void CopyVariantOrThrow(Variant* h, NativeVariant* pSrc)
 	{
-		int num = VariantCopyInto(h, pSrc);
+		int hr = VariantCopyInto(h, pSrc);
 		// On failure the target is left marked as an error variant (type 10) holding the HRESULT,
 		// and then the error is thrown.
-		if (num < 0)
+		if (hr < 0)
 		{
 			*(short*)h = 10;
-			*((int*)h + 2) = num;
-			ThrowComError(num);
+			*((int*)h + 2) = hr;
+			ThrowComError(hr);
 		}
 	}
 
@@ -883,9 +881,9 @@ internal partial class Module1
 	internal unsafe static void* DetachPointer(OwnedPointer* h)
 	{
 		void* result;
-		void* ptr = (void*)*(int*)h;
+		void* pointer = (void*)*(int*)h;
 		*(int*)h = 0;
-		result = ptr;
+		result = pointer;
 		return result;
 	}
 
@@ -902,19 +900,19 @@ internal partial class Module1
 	internal unsafe static ArrayHolder* MoveArrayHolder(ArrayHolder* h, ArrayHolder* s)
 	{
 		*(int*)h = 0;
-		int num = *((int*)s + 1);
+		int secondField = *((int*)s + 1);
 		AttachArray(h, DetachArray(s));
-		*((int*)h + 1) = num;
+		*((int*)h + 1) = secondField;
 		return h;
 	}
 
 	internal unsafe static ArrayItem* DetachArray(ArrayHolder* h)
 	{
 		ArrayItem* result;
-		ArrayItem* ptr = (ArrayItem*)*(int*)h;
+		ArrayItem* array = (ArrayItem*)*(int*)h;
 		*(int*)h = 0;
 		*((int*)h + 1) = 0;
-		result = ptr;
+		result = array;
 		return result;
 	}
 
@@ -933,15 +931,14 @@ internal partial class Module1
 	/// </summary>
 	internal unsafe static int StringCbCopy(sbyte* pszDest, uint cbDest, sbyte* pszSrc)
 	{
-		int num = 0;
-		uint num2 = cbDest;
-		num = StringValidateDest(pszDest, num2, null, 2147483647u);
-		if (num >= 0)
+		int hr = 0;
+		uint cchDest = cbDest;
+		hr = StringValidateDest(pszDest, cchDest, null, 2147483647u);
+		if (hr >= 0)
 		{
-			num = StringCopyWorker(pszDest, num2, null, pszSrc, 2147483646u);
+			hr = StringCopyWorker(pszDest, cchDest, null, pszSrc, 2147483646u);
 		}
-		int result = num;
-		return result;
+		return hr;
 	}
 
 	/// <summary>
@@ -950,8 +947,8 @@ internal partial class Module1
 	/// </summary>
 	internal unsafe static int StringLengthWorker(sbyte* psz, uint cchMax, uint* pcchLength)
 	{
-		int num = 0;
-		uint num2 = cchMax;
+		int hr = 0;
+		uint cchOriginalMax = cchMax;
 		while (cchMax != 0 && *psz != 0)
 		{
 			psz = (sbyte*)((nint)psz + 1);
@@ -959,21 +956,21 @@ internal partial class Module1
 		}
 		if (cchMax == 0)
 		{
-			num = -2147024809;
+			hr = -2147024809;
 		}
 		int result;
 		if (pcchLength != null)
 		{
-			if (num >= 0)
+			if (hr >= 0)
 			{
-				*(int*)pcchLength = (int)(num2 - cchMax);
+				*(int*)pcchLength = (int)(cchOriginalMax - cchMax);
 			}
 			else
 			{
 				*(int*)pcchLength = 0;
 			}
 		}
-		result = num;
+		result = hr;
 		return result;
 	}
 
@@ -983,24 +980,23 @@ internal partial class Module1
 	/// </summary>
 	internal unsafe static int StringValidateDest(sbyte* pszDest, uint cchDest, uint* pcchDestLength, uint cchMax)
 	{
-		int num = 0;
+		int hr = 0;
 		if (cchDest == 0 || cchDest > cchMax)
 		{
-			num = -2147024809;
+			hr = -2147024809;
 		}
 		if (pcchDestLength != null)
 		{
-			if (num >= 0)
+			if (hr >= 0)
 			{
-				num = StringLengthWorker(pszDest, cchDest, pcchDestLength);
+				hr = StringLengthWorker(pszDest, cchDest, pcchDestLength);
 			}
 			else
 			{
 				*(int*)pcchDestLength = 0;
 			}
 		}
-		int result = num;
-		return result;
+		return hr;
 	}
 
 	/// <summary>
@@ -1011,8 +1007,8 @@ internal partial class Module1
 	/// </summary>
 	internal unsafe static int StringCopyWorker(sbyte* pszDest, uint cchDest, uint* pcchNewDestLength, sbyte* pszSrc, uint cchToCopy)
 	{
-		int num = 0;
-		uint num2 = 0u;
+		int hr = 0;
+		uint cchNewDestLength = 0u;
 		while (cchDest != 0 && cchToCopy != 0 && *pszSrc != 0)
 		{
 			*pszDest = *pszSrc;
@@ -1020,112 +1016,105 @@ internal partial class Module1
 			pszSrc = (sbyte*)((nint)pszSrc + 1);
 			cchDest--;
 			cchToCopy--;
-			num2++;
+			cchNewDestLength++;
 		}
 		if (cchDest == 0)
 		{
 			pszDest = (sbyte*)((nint)pszDest - 1);
-			num2--;
-			num = -2147024774;
+			cchNewDestLength--;
+			hr = -2147024774;
 		}
 		*pszDest = 0;
 		if (pcchNewDestLength != null)
 		{
-			*(int*)pcchNewDestLength = (int)num2;
+			*(int*)pcchNewDestLength = (int)cchNewDestLength;
 		}
-		int result = num;
-		return result;
+		return hr;
 	}
 
 	internal unsafe static ushort GetFileVersionMajor(FileVersion* h)
 	{
 		// The major version is the high 16 bits of the most-significant word, and the minor
 		// version is the low 16 bits. Example: 0x00020005 gives 2.5.
-		ushort result = (ushort)((uint)(ushort)(*((int*)h + 3) >> 16) & 0xFFFFu);
-		return result;
+		return (ushort)((uint)(ushort)(*((int*)h + 3) >> 16) & 0xFFFFu);
 	}
 
 	internal unsafe static ushort GetFileVersionMinor(FileVersion* h)
 	{
-		ushort result = (ushort)((uint)(ushort)((uint)(ushort)(*((int*)h + 3))) & 0xFFFFu);
-		return result;
+		return (ushort)((uint)(ushort)((uint)(ushort)(*((int*)h + 3))) & 0xFFFFu);
 	}
 
 	internal unsafe static ushort GetFileVersionBuild(FileVersion* h)
 	{
-		ushort result = (ushort)((uint)(ushort)(*((int*)h + 4) >> 16) & 0xFFFFu);
-		return result;
+		return (ushort)((uint)(ushort)(*((int*)h + 4) >> 16) & 0xFFFFu);
 	}
 
 	internal unsafe static ushort GetFileVersionRevision(FileVersion* h)
 	{
-		ushort result = (ushort)((uint)(ushort)((uint)(ushort)(*((int*)h + 4))) & 0xFFFFu);
-		return result;
+		return (ushort)((uint)(ushort)((uint)(ushort)(*((int*)h + 4))) & 0xFFFFu);
 	}
 
 	/// <summary>
-	/// Formats fLen bytes as uppercase hex, two characters per byte, into *GetFileVersionQFE.
+	/// Formats fLen bytes as uppercase hex, two characters per byte, into *fHexText.
 	/// Always returns 0. Example: {0x0A, 0xFF} gives "0AFF". When fLen is zero or negative the
 	/// result is the empty string.
 	/// </summary>
-	internal unsafe static int QFE(sbyte* ersionQFE, int fLen, string* GetFileVersionQFE)
+	internal unsafe static int intBytesToHex(sbyte* fData, int fLen, string* fHexText)
 	{
-		string text = null;
-		int num = 0;
-		string text2 = null;
+		string hexPair = null;
+		int i = 0;
+		string hexText = null;
 		byte b = 0;
-		text = "";
-		text2 = "";
-		num = 0;
-		while (num < fLen)
+		hexPair = "";
+		hexText = "";
+		i = 0;
+		while (i < fLen)
 		{
-			b = *(byte*)((nint)ersionQFE + num);
-			text = Convert.ToString(unchecked((int)b), 16);
+			b = *(byte*)((nint)fData + i);
+			hexPair = Convert.ToString(unchecked((int)b), 16);
 			// Convert.ToString with base 16 drops the leading zero, so 0x0A would come out as "a"
 			// without this padding.
-			if (text.Length < 2)
+			if (hexPair.Length < 2)
 			{
-				text = string.Concat("0", text);
+				hexPair = string.Concat("0", hexPair);
 			}
-			text2 = string.Concat(text2, text);
-			num++;
+			hexText = string.Concat(hexText, hexPair);
+			i++;
 		}
-		*GetFileVersionQFE = text2.ToUpper(CultureInfo.CurrentCulture);
-		int result = 0;
-		return result;
+		*fHexText = hexText.ToUpper(CultureInfo.CurrentCulture);
+		return 0;
 	}
 
 	/// <summary>
-	/// Converts hex text to bytes. GetFileVersionQFE is ASCII-encoded into a NUL-terminated native
+	/// Converts hex text to bytes. fHexText is ASCII-encoded into a NUL-terminated native
 	/// buffer, intTextToBinary decodes it into a buffer of byteCount / 2 + 1 bytes, and the result
-	/// is copied into a fresh malloc block stored in *ersionQFE, which the caller then owns.
+	/// is copied into a fresh malloc block stored in *fOutput, which the caller then owns.
 	/// Example: "0A1B" gives 4 ASCII bytes, 2 decoded bytes and a 3-byte output block.
 	/// </summary>
-	internal unsafe static int intAsciiToHex(string GetFileVersionQFE, sbyte** ersionQFE)
+	internal unsafe static int intAsciiToHex(string fHexText, sbyte** fOutput)
 	{
-		ASCIIEncoding aSCIIEncoding = null;
-		byte[] array = null;
-		aSCIIEncoding = new ASCIIEncoding();
-		int byteCount = aSCIIEncoding.GetByteCount(GetFileVersionQFE.ToCharArray(), 0, GetFileVersionQFE.Length);
-		array = new byte[byteCount + 1];
-		aSCIIEncoding.GetBytes(GetFileVersionQFE, 0, GetFileVersionQFE.Length, array, 0);
-		sbyte* ptr = (sbyte*)AllocateMemory((uint)(byteCount + 1));
+		ASCIIEncoding asciiEncoding = null;
+		byte[] asciiBytes = null;
+		asciiEncoding = new ASCIIEncoding();
+		int byteCount = asciiEncoding.GetByteCount(fHexText.ToCharArray(), 0, fHexText.Length);
+		asciiBytes = new byte[byteCount + 1];
+		asciiEncoding.GetBytes(fHexText, 0, fHexText.Length, asciiBytes, 0);
+		sbyte* asciiText = (sbyte*)AllocateMemory((uint)(byteCount + 1));
 		for (int i = 0; i < byteCount; i++)
 		{
-			ptr[i] = (sbyte)array[i];
+			asciiText[i] = (sbyte)asciiBytes[i];
 		}
-		ptr[byteCount] = 0;
-		sbyte* ptr2 = (sbyte*)AllocateMemory((uint)(byteCount / 2 + 1));
-		intTextToBinary((byte*)ptr, (byte*)ptr2);
+		asciiText[byteCount] = 0;
+		sbyte* binary = (sbyte*)AllocateMemory((uint)(byteCount / 2 + 1));
+		intTextToBinary((byte*)asciiText, (byte*)binary);
 		// The output holds half as many bytes as there are hex characters, plus one for the
 		// terminator. With an odd length the last lone character gets no full byte of its own.
-		int num = byteCount / 2 + 1;
-		*ersionQFE = (sbyte*)malloc((uint)num);
+		int outputSize = byteCount / 2 + 1;
+		*fOutput = (sbyte*)malloc((uint)outputSize);
 		// StringCbCopy stops at the first zero byte, so decoded data holding a 0x00 is cut short
 		// at that point in the copy.
-		StringCbCopy(*ersionQFE, (uint)num, ptr2);
-		int result = 0;
-		return result;
+		StringCbCopy(*fOutput, (uint)outputSize, binary);
+		return 0;
 	}
 
 	/// <summary>
@@ -1135,61 +1124,59 @@ internal partial class Module1
 	/// </summary>
 	internal static string intFillString(string fBuffer, string fFillChar, int fFillSize)
 	{
-		string text = null;
-		text = fBuffer;
-		int num = text.Length;
-		int num2 = 0;
-		while (num2 < fFillSize - num)
+		string filled = null;
+		filled = fBuffer;
+		int length = filled.Length;
+		int i = 0;
+		while (i < fFillSize - length)
 		{
-			text = string.Concat(text, fFillChar);
-			num2++;
+			filled = string.Concat(filled, fFillChar);
+			i++;
 		}
-		string result = text;
-		return result;
+		return filled;
 	}
 
 	/// <summary>
-	/// Writes two uppercase hex characters per input byte, high nibble first, then a terminating
+	/// Writes two uppercase hex characters per input byte, high hexDigit first, then a terminating
 	/// zero. outstr must hold len * 2 + 1 bytes, and that count is returned. Example: {0x3F, 0xA0}
 	/// becomes "3FA0" and the call returns 5.
 	/// </summary>
 	internal unsafe static int convBinaryToText(byte* str, int len, byte* outstr)
 	{
-		byte b = 0;
-		int num = 0;
-		byte b2 = 0;
-		while (num < len)
+		byte hexDigit = 0;
+		int i = 0;
+		byte value = 0;
+		while (i < len)
 		{
-			b2 = *(byte*)((nint)str + num);
-			b = b2;
-			b = (byte)((uint)b >> 4);
-			if (b > 9)
+			value = *(byte*)((nint)str + i);
+			hexDigit = value;
+			hexDigit = (byte)((uint)hexDigit >> 4);
+			if (hexDigit > 9)
 			{
 				// Adding 55 maps 10..15 onto 'A'..'F', since 'A' is 65.
-				b += 55;
+				hexDigit += 55;
 			}
 			else
 			{
 				// Adding 48 maps 0..9 onto '0'..'9'.
-				b += 48;
+				hexDigit += 48;
 			}
-			*(byte*)((nint)outstr + num * 2) = b;
-			b = b2;
-			b = (byte)(b & 0xF);
-			if (b > 9)
+			*(byte*)((nint)outstr + i * 2) = hexDigit;
+			hexDigit = value;
+			hexDigit = (byte)(hexDigit & 0xF);
+			if (hexDigit > 9)
 			{
-				b += 55;
+				hexDigit += 55;
 			}
 			else
 			{
-				b += 48;
+				hexDigit += 48;
 			}
-			*(byte*)((nint)outstr + (num * 2 + 1)) = b;
-			num++;
+			*(byte*)((nint)outstr + (i * 2 + 1)) = hexDigit;
+			i++;
 		}
-		*(sbyte*)((nint)outstr + num * 2) = 0;
-		int result = len * 2 + 1;
-		return result;
+		*(sbyte*)((nint)outstr + i * 2) = 0;
+		return len * 2 + 1;
 	}
 
 	internal unsafe static ComPointerCore* AssignInterface(ComPointerCore* h, ComInterface* lp)
@@ -1200,8 +1187,7 @@ internal partial class Module1
 
 	internal unsafe static uint FormatMessage(uint dwFlags, void* lpSource, uint dwMessageId, uint dwLanguageId, sbyte* lpBuffer, uint nSize, sbyte** Arguments)
 	{
-		uint result = FormatMessageA(dwFlags, lpSource, dwMessageId, dwLanguageId, lpBuffer, nSize, Arguments);
-		return result;
+		return FormatMessageA(dwFlags, lpSource, dwMessageId, dwLanguageId, lpBuffer, nSize, Arguments);
 	}
 
 	internal unsafe static void* GetStringBuffer(StringData* h)
@@ -1250,32 +1236,27 @@ internal partial class Module1
 
 	internal unsafe static uint GetTranslationIndex(FileVersion* h)
 	{
-		uint result = *((uint*)h + 16);
-		return result;
+		return *((uint*)h + 16);
 	}
 
 	internal unsafe static ushort GetLanguageId(FileVersion* h, uint s)
 	{
-		ushort result = (ushort)((uint)(ushort)GetTranslation(h, s) & 0xFFFFu);
-		return result;
+		return (ushort)((uint)(ushort)GetTranslation(h, s) & 0xFFFFu);
 	}
 
 	internal unsafe static ushort GetCodePage(FileVersion* h, uint s)
 	{
-		ushort result = (ushort)((uint)(ushort)(GetTranslation(h, s) >> 16) & 0xFFFFu);
-		return result;
+		return (ushort)((uint)(ushort)(GetTranslation(h, s) >> 16) & 0xFFFFu);
 	}
 
 	internal unsafe static ushort GetCurrentLanguageId(FileVersion* h)
 	{
-		ushort result = GetLanguageId(h, GetTranslationIndex(h));
-		return result;
+		return GetLanguageId(h, GetTranslationIndex(h));
 	}
 
 	internal unsafe static ushort GetCurrentCodePage(FileVersion* h)
 	{
-		ushort result = GetCodePage(h, GetTranslationIndex(h));
-		return result;
+		return GetCodePage(h, GetTranslationIndex(h));
 	}
 
 	/// <summary>
@@ -1332,21 +1313,21 @@ internal partial class Module1
 		{
 			// If the pair is not found, the index stays as it was. The result is then 1 only when
 			// the old index happens to equal -1, which it cannot.
-			int num = FindTranslation(h, s, t);
-			if (num != -1)
+			int index = FindTranslation(h, s, t);
+			if (index != -1)
 			{
-				*((int*)h + 16) = num;
+				*((int*)h + 16) = index;
 			}
-			int num2;
-			if (*((int*)h + 16) == num)
+			int selected;
+			if (*((int*)h + 16) == index)
 			{
-				num2 = 1;
+				selected = 1;
 			}
 			else
 			{
-				num2 = 0;
+				selected = 0;
 			}
-			result = num2;
+			result = selected;
 		}
 		return result;
 	}
@@ -1369,16 +1350,16 @@ internal partial class Module1
 			{
 				*((int*)h + 16) = (int)s;
 			}
-			int num;
+			int selected;
 			if (*((uint*)h + 16) == s)
 			{
-				num = 1;
+				selected = 1;
 			}
 			else
 			{
-				num = 0;
+				selected = 0;
 			}
-			result = num;
+			result = selected;
 		}
 		return result;
 	}

@@ -226,7 +226,7 @@ Public Class clsUpdatePackeg
                 If ok Then
                     ' nvl(max(STATO),0) gives 0 when no row has a package, a package name and a
                     ' DATA_MIN_UPDATE already passed, so 0 means there is nothing to install.
-                    ok = Not (stato = 0)
+                    ok = Not (stato = clsUpdateRow.DefStatoRigaUpdate.Disabilitato)
                 End If
                 If ok Then
                     OldUpdate.Load()
@@ -587,8 +587,8 @@ Public Class clsUpdatePackeg
                             If oDict.Count > 0 Then
                                 Dim iEnumSetup As IDictionaryEnumerator = oDict.GetEnumerator
                                 Do While iEnumSetup.MoveNext
-                                    Dim cItemKey As DictionaryEntry = iEnumSetup.Current
-                                    Dim cItem As String = cItemKey.Value.ToString
+                                    Dim curItem As DictionaryEntry = iEnumSetup.Current
+                                    Dim cItem As String = curItem.Value.ToString
                                     If cItem.Contains(",") Then
                                         ' Splits the "[MODE],NAME" entry and prefixes the name
                                         ' with ApplicationPath. For example, this gives
@@ -612,11 +612,11 @@ Public Class clsUpdatePackeg
                             End If
                             Dim iEnum As IDictionaryEnumerator = Me.Rows.GetEnumerator
                             Do While iEnum.MoveNext
-                                Dim cItemKey As DictionaryEntry = iEnum.Current
-                                Dim cRow As clsUpdateRow = CType(cItemKey.Value, clsUpdateRow)
+                                Dim curItem As DictionaryEntry = iEnum.Current
+                                Dim currentRow As clsUpdateRow = CType(curItem.Value, clsUpdateRow)
                                 ' There is one ZIP line per application package, in ORDINE order.
                                 ' The paths match the Data folder the packages were downloaded to.
-                                File.AppendAllText(cFileNameMake, "ZIP:" & currentLetter & "\evolution\EvInstaller\Data\" & cRow.PackegName & vbNewLine)
+                                File.AppendAllText(cFileNameMake, "ZIP:" & currentLetter & "\evolution\EvInstaller\Data\" & currentRow.PackegName & vbNewLine)
                             Loop
                             If File.Exists(currentLetter & "\evolution\EvZipperCleaner.bat") Then
                                 File.Delete(currentLetter & "\evolution\EvZipperCleaner.bat")
@@ -844,27 +844,27 @@ Public Class clsUpdatePackeg
             result = _Connection.State = ConnectionState.Open
             If result Then
                 CheckTableUpdates(_Connection)
-                Dim Sql2 As String = ""
-                Sql2 = "select * from VERSIONE_POSTAZIONI " & _
+                Dim cSql As String = ""
+                cSql = "select * from VERSIONE_POSTAZIONI " & _
                     "where" & _
                     " IDPOSTAZIONE = " & nIdPostazione.ToString & " and " & _
                     "NOME_APPLICAZIONE = '" & cNomeApplicazione.Replace("'", "''") & "'"
-                Dim RecordSet As IRecordSet = _Connection.ExecuteQuery(Sql2)
+                Dim RecordSet As IRecordSet = _Connection.ExecuteQuery(cSql)
                 ' The insert happens only if no row exists, so each workstation and application
                 ' has at most one row.
                 If RecordSet.EOF Then
-                    Sql2 = "insert into VERSIONE_POSTAZIONI " & _
+                    cSql = "insert into VERSIONE_POSTAZIONI " & _
                         "(IDPOSTAZIONE, NOME_APPLICAZIONE, DATA_UPDATE_POSTAZIONE) " & _
                         "values " & _
                         "(" & nIdPostazione.ToString & ",'" & cNomeApplicazione.Replace("'", "''") & "',sysdate)"
-                    _Connection.ExecuteNonQuery(Sql2, False)
+                    _Connection.ExecuteNonQuery(cSql, False)
                     _Connection.ExecuteNonQuery("COMMIT", False)
                 End If
                 RecordSet.Close()
                 ' The row is deleted and then re-inserted, so this code keeps at most one version
                 ' row per application. If reading the file below fails, the row stays deleted.
-                Sql2 = "DELETE from VERSIONE_APPLICAZIONI_ID where NOME_APPLICAZIONE = '" & cNomeApplicazione.Replace("'", "''") & "'"
-                _Connection.ExecuteNonQuery(Sql2, True)
+                cSql = "DELETE from VERSIONE_APPLICAZIONI_ID where NOME_APPLICAZIONE = '" & cNomeApplicazione.Replace("'", "''") & "'"
+                _Connection.ExecuteNonQuery(cSql, True)
                 Try
                     ' cDestinationPath must end with "\", because the file name is appended
                     ' directly.
@@ -872,8 +872,8 @@ Public Class clsUpdatePackeg
                     ' The SHA-1 hash is 20 bytes, which becomes 40 lowercase hex characters once
                     ' the dashes are removed. That fits in CHECKSUM VARCHAR2(50).
                     Dim CheckSum As String = BitConverter.ToString(New System.Security.Cryptography.SHA1Managed().ComputeHash(IO.File.ReadAllBytes(cDestinationPath & cNomeApplicazione))).Replace("-", String.Empty).ToLower
-                    Sql2 = "INSERT INTO VERSIONE_APPLICAZIONI_ID (NOME_APPLICAZIONE, VERSIONE, CHECKSUM) VALUES ('" & cNomeApplicazione.Replace("'", "''") & "', '" & Versione & "', '" & CheckSum & "')"
-                    _Connection.ExecuteNonQuery(Sql2, True)
+                    cSql = "INSERT INTO VERSIONE_APPLICAZIONI_ID (NOME_APPLICAZIONE, VERSIONE, CHECKSUM) VALUES ('" & cNomeApplicazione.Replace("'", "''") & "', '" & Versione & "', '" & CheckSum & "')"
+                    _Connection.ExecuteNonQuery(cSql, True)
                 Catch ex As Exception
 
                 End Try

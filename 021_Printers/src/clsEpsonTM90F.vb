@@ -754,15 +754,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR 
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -790,15 +790,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -827,15 +827,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -863,11 +863,11 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         Exit Do
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         Exit Do
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
@@ -917,15 +917,15 @@ Partial Public Class clsEpsonTM90F
                     End If
                     errCode = retCodeManagement(vRetOcx, Retry)
                     Select Case errCode
-                        Case 1 'OP_RETRY
+                        Case OP_RETRY
                             vEsito = False
                             If Retry > 0 Then
                                 Retry = Retry - 1
                             End If
-                        Case 2 'OP_NO_RETRY
+                        Case OP_NO_RETRY
                             vEsito = False
                             Exit Do
-                        Case 0 'NO_ERROR
+                        Case NO_ERROR
                             vEsito = True
                             Exit Do
                         Case Else
@@ -975,15 +975,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1045,15 +1045,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1083,15 +1083,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1123,15 +1123,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1163,15 +1163,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1187,10 +1187,8 @@ Partial Public Class clsEpsonTM90F
 
     'OK. Il check in stato prestampa è accettato.
     Private Function finalCheck(ByVal IdDoc As Long) As Boolean
-        Dim vRet As Boolean
         ' Runs the status check without automatic reset.
-        vRet = printerStatusCheck(IdDoc, False)
-        Return vRet
+        Return printerStatusCheck(IdDoc, False)
     End Function
 
     ''' <summary>
@@ -1267,15 +1265,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1383,15 +1381,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1424,15 +1422,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1460,14 +1458,12 @@ Partial Public Class clsEpsonTM90F
 
 
     Public Function TaglioParziale(ByVal IdDoc As Long) As Boolean Implements IPrinterFiscale.TaglioParziale
-        Dim vRet As Boolean = True
-        Return vRet
+        Return True
     End Function
 
 
     Public Function TaglioTotale(ByVal IdDoc As Long) As Boolean Implements IPrinterFiscale.TaglioTotale
-        Dim vRet As Boolean = True
-        Return vRet
+        Return True
     End Function
 
     Public Function ApriCassetto(ByVal IdDoc As Long) As Boolean Implements IPrinterFiscale.ApriCassetto
@@ -1483,15 +1479,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1521,15 +1517,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1571,15 +1567,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRetOK = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRetOK = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRetOK = True
                         Exit Do
                     Case Else
@@ -1622,15 +1618,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1660,15 +1656,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1683,8 +1679,7 @@ Partial Public Class clsEpsonTM90F
     End Function
 
     Public Function AzzeraReparti() As Boolean Implements IPrinterFiscale.AzzeraReparti
-        Dim vRet As Boolean = True
-        Return vRet
+        Return True
     End Function
 
     'OPEN
@@ -1703,15 +1698,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1740,15 +1735,15 @@ Partial Public Class clsEpsonTM90F
             End If
             errCode = retCodeManagement(vRetOcx, Retry)
             Select Case errCode
-                Case 1 'OP_RETRY
+                Case OP_RETRY
                     vRet = False
                     If Retry > 0 Then
                         Retry = Retry - 1
                     End If
-                Case 2 'OP_NO_RETRY
+                Case OP_NO_RETRY
                     vRet = False
                     Exit Do
-                Case 0 'NO_ERROR
+                Case NO_ERROR
                     vRet = True
                     Exit Do
                 Case Else
@@ -1760,8 +1755,7 @@ Partial Public Class clsEpsonTM90F
     End Function
 
     Public Function DocNonFiscaleINTESTAZIONE(ByVal IdDoc As Long) As Boolean Implements IPrinterFiscale.DocNonFiscaleINTESTAZIONE
-        Dim vRet As Boolean = True
-        Return vRet
+        Return True
     End Function
 
     ''' <summary>
@@ -1783,15 +1777,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1834,15 +1828,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1874,15 +1868,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -1926,15 +1920,15 @@ Partial Public Class clsEpsonTM90F
                         ' line is requested with False.
                         PrimoGiro = False
                         Select Case retCodeManagement(vRetOcx, nNumeroScontrino)
-                            Case 1 'OP_RETRY
+                            Case OP_RETRY
                                 vRetOk = False
                                 If nNumeroScontrino > 0 Then
                                     nNumeroScontrino -= 1
                                 End If
-                            Case 2 'OP_NO_RETRY
+                            Case OP_NO_RETRY
                                 vRetOk = False
                                 Exit Do
-                            Case 0 'NO_ERROR
+                            Case NO_ERROR
                                 vRetOk = True
                                 Exit Do
                             Case Else
@@ -1979,15 +1973,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -2039,15 +2033,15 @@ Partial Public Class clsEpsonTM90F
                     PrimoGiro = False
                     errCode = retCodeManagement(vRetOcx, Retry)
                     Select Case errCode
-                        Case 1 'OP_RETRY
+                        Case OP_RETRY
                             vRet = False
                             If Retry > 0 Then
                                 Retry = Retry - 1
                             End If
-                        Case 2 'OP_NO_RETRY
+                        Case OP_NO_RETRY
                             vRet = False
                             Exit Do
-                        Case 0 'NO_ERROR
+                        Case NO_ERROR
                             vRet = True
                             Exit Do
                         Case Else
@@ -2110,15 +2104,15 @@ Partial Public Class clsEpsonTM90F
                     bFlag = False
                     errCode = retCodeManagement(vRetOcx, Retry)
                     Select Case errCode
-                        Case 1 'OP_RETRY
+                        Case OP_RETRY
                             vRetOk = False
                             If Retry > 0 Then
                                 Retry = Retry - 1
                             End If
-                        Case 2 'OP_NO_RETRY
+                        Case OP_NO_RETRY
                             vRetOk = False
                             Exit Do
-                        Case 0 'NO_ERROR
+                        Case NO_ERROR
                             vRetOk = True
                             Exit Do
                         Case Else
@@ -2213,26 +2207,26 @@ Partial Public Class clsEpsonTM90F
                     Dim gg As Short = Short.Parse(fDGFE.Substring(0, 2))
                     Dim mm As Short = Short.Parse(fDGFE.Substring(3, 2))
                     Dim aa As Short = 2000 + Short.Parse(fDGFE.Substring(6, 2))
-                    Dim nSF_Countdown As Short = Short.Parse(fDGFE.Substring(fDGFE.LastIndexOf("SF.")).Replace("SF.", ""))
+                    Dim nSF As Short = Short.Parse(fDGFE.Substring(fDGFE.LastIndexOf("SF.")).Replace("SF.", ""))
                     Dim Retry As Integer = MAX_NUM_RETRY
                     Dim vRetOcx As MelreRa.enumEPS_OP_RETVALUE
                     Dim errCode As Integer
                     Do
                         vRetOcx = WaitForOcx()
                         If vRetOcx = MelreRa.enumEPS_OP_RETVALUE.EPS_OK Then
-                            vRetOcx = EpsonPrinter.opZDGFENumPro(1, gg, mm, aa, nSF_Countdown, nSF_Countdown)  'operazione da fare
+                            vRetOcx = EpsonPrinter.opZDGFENumPro(1, gg, mm, aa, nSF, nSF)  'operazione da fare
                         End If
                         errCode = retCodeManagement(vRetOcx, Retry)
                         Select Case errCode
-                            Case 1 'OP_RETRY
+                            Case OP_RETRY
                                 vRet = False
                                 If Retry > 0 Then
                                     Retry = Retry - 1
                                 End If
-                            Case 2 'OP_NO_RETRY
+                            Case OP_NO_RETRY
                                 vRet = False
                                 Exit Do
-                            Case 0 'NO_ERROR
+                            Case NO_ERROR
                                 vRet = True
                                 Exit Do
                             Case Else
@@ -2270,15 +2264,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -2308,15 +2302,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -2361,15 +2355,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -2404,15 +2398,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -2505,15 +2499,15 @@ Partial Public Class clsEpsonTM90F
                     vRetOcx = EpsonPrinter.opReadReparto(Short.Parse(cReparto))
                 End If
                 Select Case retCodeManagement(vRetOcx, nReparti)
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vretOK = False
                         If nReparti > 0 Then
                             nReparti -= 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vretOK = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vretOK = True
                         DescrizioneReparto = EpsonPrinter.LastDescReparto
                         NTassaRep = EpsonPrinter.LastNTassaRep
@@ -2540,15 +2534,15 @@ Partial Public Class clsEpsonTM90F
                         vRetOcx = EpsonPrinter.opReadTassa(NTassaRep)
                     End If
                     Select Case retCodeManagement(vRetOcx, nReparti)
-                        Case 1 'OP_RETRY
+                        Case OP_RETRY
                             vretOK = False
                             If nReparti > 0 Then
                                 nReparti -= 1
                             End If
-                        Case 2 'OP_NO_RETRY
+                        Case OP_NO_RETRY
                             vretOK = False
                             Exit Do
-                        Case 0 'NO_ERROR
+                        Case NO_ERROR
                             vretOK = True
                             Aliquota = EpsonPrinter.LastAliquota
                             Exit Do
@@ -2584,15 +2578,15 @@ Partial Public Class clsEpsonTM90F
                 End If
                 errCode = retCodeManagement(vRetOcx, Retry)
                 Select Case errCode
-                    Case 1 'OP_RETRY
+                    Case OP_RETRY
                         vRet = False
                         If Retry > 0 Then
                             Retry = Retry - 1
                         End If
-                    Case 2 'OP_NO_RETRY
+                    Case OP_NO_RETRY
                         vRet = False
                         Exit Do
-                    Case 0 'NO_ERROR
+                    Case NO_ERROR
                         vRet = True
                         Exit Do
                     Case Else
@@ -2607,7 +2601,6 @@ Partial Public Class clsEpsonTM90F
     End Function
 
     Public Function RigaImage(ByVal IdDoc As Long, ByVal Image As System.Drawing.Image) As Boolean Implements IPrinterFiscale.RigaImage
-        Dim vRet As Boolean = True
-        Return vRet
+        Return True
     End Function
 End Class

@@ -192,10 +192,10 @@ Public Class MdlWinsock
 
             If Res = True Then
 
-                Res = WinsockSendReceive(_Login & _Password & "003" & WINSOCKREPLYMSG_OK & StrNum, True)
+                Res = WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSYSGBIGLTEX & WINSOCKREPLYMSG_OK & StrNum, True)
             Else
 
-                Call WinsockSendReceive(_Login & _Password & "003" & WINSOCKREPLYMSG_ERR & StrNum, True)
+                Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSYSGBIGLTEX & WINSOCKREPLYMSG_ERR & StrNum, True)
 
             End If
 
@@ -273,10 +273,10 @@ Public Class MdlWinsock
 
             If Res = True Then
 
-                Res = WinsockSendReceive(_Login & _Password & "003" & WINSOCKREPLYMSG_OK & StrNum, True)
+                Res = WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSYSGBIGLTEX & WINSOCKREPLYMSG_OK & StrNum, True)
             Else
 
-                Call WinsockSendReceive(_Login & _Password & "003" & WINSOCKREPLYMSG_ERR & StrNum, True)
+                Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSYSGBIGLTEX & WINSOCKREPLYMSG_ERR & StrNum, True)
 
             End If
 
@@ -343,11 +343,11 @@ Public Class MdlWinsock
 
         If Res = True Then
 
-            Res = WinsockSendReceive(_Login & _Password & "005" & WINSOCKREPLYMSG_OK & StrNum, True)
+            Res = WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOTEX & WINSOCKREPLYMSG_OK & StrNum, True)
 
         Else
 
-            Call WinsockSendReceive(_Login & _Password & "005" & WINSOCKREPLYMSG_ERR & StrNum, True)
+            Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOTEX & WINSOCKREPLYMSG_ERR & StrNum, True)
 
         End If
 
@@ -403,11 +403,11 @@ Public Class MdlWinsock
 
         If Res = True Then
 
-            Call WinsockSendReceive(_Login & _Password & "007" & WINSOCKREPLYMSG_OK & StrNum, True)
+            Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOTEXFATTURA & WINSOCKREPLYMSG_OK & StrNum, True)
 
         Else
 
-            Call WinsockSendReceive(_Login & _Password & "007" & WINSOCKREPLYMSG_ERR & StrNum, True)
+            Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOTEXFATTURA & WINSOCKREPLYMSG_ERR & StrNum, True)
 
         End If
         Return Res
@@ -473,10 +473,10 @@ Public Class MdlWinsock
 
             If Res = True Then
 
-                Call WinsockSendReceive(_Login & _Password & "001" & WINSOCKREPLYMSG_OK & StrNum, True)
+                Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLO & WINSOCKREPLYMSG_OK & StrNum, True)
             Else
 
-                Call WinsockSendReceive(_Login & _Password & "001" & WINSOCKREPLYMSG_ERR & StrNum, True)
+                Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLO & WINSOCKREPLYMSG_ERR & StrNum, True)
 
 
             End If
@@ -548,9 +548,9 @@ Public Class MdlWinsock
             End If
 
             If Res = True Then
-                Call WinsockSendReceive(_Login & _Password & "001" & WINSOCKREPLYMSG_OK & StrNum, True)
+                Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLO & WINSOCKREPLYMSG_OK & StrNum, True)
             Else
-                Call WinsockSendReceive(_Login & _Password & "001" & WINSOCKREPLYMSG_ERR & StrNum, True)
+                Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLO & WINSOCKREPLYMSG_ERR & StrNum, True)
             End If
 
 
@@ -641,8 +641,7 @@ Public Class MdlWinsock
         Dim StartTimeOut As Integer = GetTickCount
         Do While Not WinSockObj.GetState = LibVelmevex.WinsockStates.Connected And Not WinsockTimeOut(StartTimeOut)
         Loop
-        Dim res = WinSockObj.GetState = LibVelmevex.WinsockStates.Connected
-        Return res
+        Return WinSockObj.GetState = LibVelmevex.WinsockStates.Connected
     End Function
 
     Private Function WinsockTimeOut(ByVal StartTime As Integer) As Boolean
@@ -1001,11 +1000,11 @@ Public Class MdlWinsock
 
         If Res = True Then
 
-            Res = WinsockSendReceive(_Login & _Password & "002" & WINSOCKREPLYMSG_OK & StrNum, True)
+            Res = WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOANNULLA & WINSOCKREPLYMSG_OK & StrNum, True)
 
         Else
 
-            Call WinsockSendReceive(_Login & _Password & "002" & WINSOCKREPLYMSG_ERR & StrNum, True)
+            Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOANNULLA & WINSOCKREPLYMSG_ERR & StrNum, True)
 
             Call DeleteAnnullati(nIdvend, codiceAnnullo)
 
@@ -1062,11 +1061,11 @@ Public Class MdlWinsock
 
         If Res = True Then
 
-            Res = WinsockSendReceive(_Login & _Password & "002" & WINSOCKREPLYMSG_OK & StrNum, True)
+            Res = WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOANNULLA & WINSOCKREPLYMSG_OK & StrNum, True)
 
         Else
 
-            Call WinsockSendReceive(_Login & _Password & "002" & WINSOCKREPLYMSG_ERR & StrNum, True)
+            Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOANNULLA & WINSOCKREPLYMSG_ERR & StrNum, True)
 
             Call DeleteAnnullati(nIdVend, codiceAnnullo)
 
@@ -1082,13 +1081,13 @@ Public Class MdlWinsock
         WinSockResetVarSigillo()
 
         Dim StrNum As String = ""
-        Dim StrNum2 As String = ""
+        Dim StrTex As String = ""
 
         Dim Res As Boolean = (nIdvend > 0)
 
         If Res = True Then
             StrNum = Format(nIdvend, "00000000")
-            StrNum2 = Trim(CidTex).PadLeft(6, "0"c)
+            StrTex = Trim(CidTex).PadLeft(6, "0"c)
             cDotazionef = cDotazionef.PadRight(8)
         End If
 
@@ -1102,7 +1101,7 @@ Public Class MdlWinsock
 
         If Res = True Then
 
-            Dim Msg As String = _Login & _Password & (WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX) & StrNum & StrNum2 & cDotazionef
+            Dim Msg As String = _Login & _Password & (WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX) & StrNum & StrTex & cDotazionef
 
             Res = WinsockSendReceive(Msg)
 
@@ -1127,11 +1126,11 @@ Public Class MdlWinsock
 
         If Res = True Then
 
-            Res = WinsockSendReceive(_Login & _Password & "004" & WINSOCKREPLYMSG_OK & StrNum, True)
+            Res = WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX & WINSOCKREPLYMSG_OK & StrNum, True)
 
         Else
 
-            Call WinsockSendReceive(_Login & _Password & "004" & WINSOCKREPLYMSG_ERR & StrNum, True)
+            Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX & WINSOCKREPLYMSG_ERR & StrNum, True)
 
             Call DeleteAnnullati(nIdvend, codiceAnnullo)
 
@@ -1145,7 +1144,7 @@ Public Class MdlWinsock
 
         WinSockResetVarSigillo()
         Dim StrNum As String = ""
-        Dim StrNum2 As String = ""
+        Dim StrTex As String = ""
         Dim nIdvend As Double
 
         nIdvend = RecuperaIdVend(cIdPosto, cIdCalend)
@@ -1155,7 +1154,7 @@ Public Class MdlWinsock
 
         If Res = True Then
             StrNum = Format(nIdvend, "00000000")
-            StrNum2 = Trim(CidTex).PadLeft(6, "0"c)
+            StrTex = Trim(CidTex).PadLeft(6, "0"c)
             cDotazionef = cDotazionef.PadRight(8)
         End If
 
@@ -1169,7 +1168,7 @@ Public Class MdlWinsock
 
         If Res = True Then
 
-            Dim Msg As String = _Login & _Password & (WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX) & StrNum & StrNum2 & cDotazionef
+            Dim Msg As String = _Login & _Password & (WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX) & StrNum & StrTex & cDotazionef
 
             Res = WinsockSendReceive(Msg)
 
@@ -1194,11 +1193,11 @@ Public Class MdlWinsock
 
         If Res = True Then
 
-            Res = WinsockSendReceive(_Login & _Password & "004" & WINSOCKREPLYMSG_OK & StrNum, True)
+            Res = WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX & WINSOCKREPLYMSG_OK & StrNum, True)
 
         Else
 
-            Call WinsockSendReceive(_Login & _Password & "004" & WINSOCKREPLYMSG_ERR & StrNum, True)
+            Call WinsockSendReceive(_Login & _Password & WINSOCKSENDMSG_GETSIGILLOANNULLABIGLTEX & WINSOCKREPLYMSG_ERR & StrNum, True)
 
             Call DeleteAnnullati(nIdvend, codiceAnnullo)
 

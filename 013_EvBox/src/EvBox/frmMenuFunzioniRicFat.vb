@@ -82,8 +82,7 @@ Public Class frmMenuFunzioniRicFat
         If aTipi.Count > 0 Then
             If aTipi.Count = 1 Then
                 For Each oCur0 As DictionaryEntry In aTipi
-                    Dim oPrinter As clsPrinter = New clsPrinter(oCur0.Value, Me.oConnection)
-                    oStampante = oPrinter
+                    oStampante = New clsPrinter(oCur0.Value, Me.oConnection)
                     Exit For
                 Next
             Else
@@ -417,10 +416,10 @@ Public Class frmMenuFunzioniRicFat
                 For Each sCur In sTmp
                     If sCur.Contains("=") Then
 
-                        Dim sTmp0() As String = sCur.Split("=")
+                        Dim sVarVal() As String = sCur.Split("=")
 
-                        sVar = sTmp0(0)
-                        sVal = sTmp0(1)
+                        sVar = sVarVal(0)
+                        sVal = sVarVal(1)
 
                         If sVar = "IP" Then
                             If sVal.Contains(":") Then
@@ -468,10 +467,10 @@ Public Class frmMenuFunzioniRicFat
                 For Each sCur In sTmp
                     If sCur.Contains("=") Then
 
-                        Dim sTmp0() As String = sCur.Split("=")
+                        Dim sVarVal() As String = sCur.Split("=")
 
-                        sVar = sTmp0(0)
-                        sVal = sTmp0(1)
+                        sVar = sVarVal(0)
+                        sVal = sVarVal(1)
 
                         Select Case sVar
                             Case "COM"
@@ -1427,10 +1426,10 @@ Public Class frmMenuFunzioniRicFat
                 For Each sCur In sTmp
                     If sCur.Contains("=") Then
 
-                        Dim sTmp0() As String = sCur.Split("=")
+                        Dim sVarVal() As String = sCur.Split("=")
 
-                        sVar = sTmp0(0)
-                        sVal = sTmp0(1)
+                        sVar = sVarVal(0)
+                        sVal = sVarVal(1)
 
                         Select Case sVar
                             Case "COM"
