@@ -383,10 +383,10 @@ Partial Public Class frmImpostazioni
 
     End Sub
 
-    Private Sub ImpostaGrigliaNazione(ByVal Visibkle As Boolean)
+    Private Sub ImpostaGrigliaNazione(ByVal Visible As Boolean)
         If lAssign Then Exit Sub
 
-        If Visibkle Then
+        If Visible Then
             dgvNazione.Size = dgvLocalita.MaximumSize
             dgvNazione.Visible = True
             dgvNazione.BringToFront()
