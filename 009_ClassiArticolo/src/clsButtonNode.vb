@@ -310,7 +310,7 @@ Public Class clsButtonNode
         Me.MyPushButtonState = PushButtonState.Hot
     End Sub
 
-    Private Sub MyMouseLeave(ByVal sneder As Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
+    Private Sub MyMouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
         Me.MyPushButtonState = PushButtonState.Normal
     End Sub
 

@@ -85,7 +85,7 @@ Public Class clsButtonUbicazione : Inherits System.Windows.Forms.Button
         End Set
     End Property
 
-    Private Sub MyMouseLeave(ByVal sneder As Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
+    Private Sub MyMouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
         Me.MyPushButtonState = VisualStyles.PushButtonState.Normal
     End Sub
 

@@ -83,7 +83,7 @@ Public Class clsButtonTipoUbicazione
         MyPushButtonState = PushButtonState.Hot
     End Sub
 
-    Private Sub MyMouseLeave(sneder As Object, e As EventArgs) Handles Me.MouseLeave
+    Private Sub MyMouseLeave(sender As Object, e As EventArgs) Handles Me.MouseLeave
         MyPushButtonState = PushButtonState.Normal
     End Sub
 

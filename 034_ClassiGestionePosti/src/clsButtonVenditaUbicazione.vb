@@ -172,7 +172,7 @@ Public Class clsButtonVenditaUbicazione
          Selected = Not Selected
       End If
    End Sub
-   Private Sub MyMouseLeave(ByVal sneder As Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
+   Private Sub MyMouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
    End Sub
    ''' <summary>
    ''' The first click of a double-click has already toggled the selection through MouseClick. This
