@@ -1,6 +1,0 @@
-Imports ClassiInterfaccia
-Imports ClassiArticolo
-Partial Class usrTastiera
-    Inherits System.Windows.Forms.UserControl
-
-End Class
