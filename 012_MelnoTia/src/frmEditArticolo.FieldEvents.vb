@@ -149,7 +149,7 @@ Partial Public Class frmEditArticolo
             End If
             cmbSCALA_UDM.Items.Clear()
             Do Until Rs.EOF
-                cmbSCALA_UDM.Items.Add(New clsScalaUDM(CType(Rs.Fields("idudm").Value.ToString, Long), CType(Rs.Fields("scala_udm").Value.ToString, Long), CType(Rs.Fields("descr").Value.ToString, String), CType(Rs.Fields("sigla").Value.ToString, String)))
+                cmbSCALA_UDM.Items.Add(New clsScalaUDM(CType(Rs.Fields("idudm").Value.ToString, Long), CType(Rs.Fields("scala_udm").Value.ToString, Long), Rs.Fields("descr").Value.ToString, Rs.Fields("sigla").Value.ToString))
                 Rs.MoveNext()
             Loop
             Rs.Close()

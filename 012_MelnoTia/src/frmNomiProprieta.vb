@@ -318,11 +318,11 @@ Public Class frmNomiProprieta
                 ' Any read here can throw on a missing cell or unparsable text; the Catch then
                 ' leaves the editor partly filled.
                 Me.nIdProprietaEdit = Long.Parse(Me.dgvNomi.CurrentRow.Cells(Me.GetColIndexNomi("IDPROPRIETA")).Value.ToString)
-                Me.txtDescr.Text = CType(Me.dgvNomi.CurrentRow.Cells(Me.GetColIndexNomi("DESCR")).Value.ToString, String)
+                Me.txtDescr.Text = Me.dgvNomi.CurrentRow.Cells(Me.GetColIndexNomi("DESCR")).Value.ToString
                 ' Assigned after txtDescr on purpose. lAppendNome can still be True here from an
                 ' earlier append, so setting txtDescr fires its TextChanged handler and writes a
                 ' computed column name. This line then replaces it with the stored one.
-                Me.txtColonna.Text = CType(Me.dgvNomi.CurrentRow.Cells(Me.GetColIndexNomi("NOME_COLONNA")).Value.ToString, String)
+                Me.txtColonna.Text = Me.dgvNomi.CurrentRow.Cells(Me.GetColIndexNomi("NOME_COLONNA")).Value.ToString
 
                 For Each itmStdCombo As ClassiInterfaccia.clsItemComboStandard In Me.cmbTipoDato.Items
                     If itmStdCombo.Id = Long.Parse(Me.dgvNomi.CurrentRow.Cells(Me.GetColIndexNomi("IDTIPO_DATO")).Value.ToString) Then
@@ -332,9 +332,9 @@ Public Class frmNomiProprieta
                 Next
 
                 ' Flags are stored as 1 and 0; any other text reads as unchecked.
-                Me.chkIntervallo.Checked = (CType(Me.dgvNomi.CurrentRow.Cells(Me.GetColIndexNomi("INTERVALLO")).Value.ToString, String) = "1")
-                Me.chkPrintable.Checked = (CType(Me.dgvNomi.CurrentRow.Cells(Me.GetColIndexNomi("PRINTABLE")).Value.ToString, String) = "1")
-                Me.chkRiProponi.Checked = (CType(Me.dgvNomi.CurrentRow.Cells(Me.GetColIndexNomi("FLAG_RIPROPONI")).Value.ToString, String) = "1")
+                Me.chkIntervallo.Checked = (Me.dgvNomi.CurrentRow.Cells(Me.GetColIndexNomi("INTERVALLO")).Value.ToString = "1")
+                Me.chkPrintable.Checked = (Me.dgvNomi.CurrentRow.Cells(Me.GetColIndexNomi("PRINTABLE")).Value.ToString = "1")
+                Me.chkRiProponi.Checked = (Me.dgvNomi.CurrentRow.Cells(Me.GetColIndexNomi("FLAG_RIPROPONI")).Value.ToString = "1")
 
                 Me.btnCANC.Enabled = False
                 Me.btnSAVE.Enabled = True
@@ -765,7 +765,7 @@ Public Class frmNomiProprieta
         Me.lAppendValore = False
         ' This is the text shown in the grid, which for ARTICOLI and VARIANTI can be the converted
         ' value from LoadGridValori.
-        Me.cOriginalValue = CType(Me.dgvValori.CurrentRow.Cells(Me.GetColIndexValori("VALORE")).Value.ToString, String)
+        Me.cOriginalValue = Me.dgvValori.CurrentRow.Cells(Me.GetColIndexValori("VALORE")).Value.ToString
         Me.UsrEditValoreProprieta.Visible = True
         Me.UsrEditValoreProprieta.Enabled = True
 
@@ -837,9 +837,9 @@ Public Class frmNomiProprieta
             cQuery += " DATA_AGG = sysdate"
             cQuery += " where "
             ' The keys come from the grid row, not from nIdProprietaEdit.
-            cQuery += " idproprieta = " & CType(Me.dgvValori.CurrentRow.Cells(Me.GetColIndexValori("IDPROPRIETA")).Value.ToString, String)
+            cQuery += " idproprieta = " & Me.dgvValori.CurrentRow.Cells(Me.GetColIndexValori("IDPROPRIETA")).Value.ToString
             cQuery += " and "
-            cQuery += " idvalore = " & CType(Me.dgvValori.CurrentRow.Cells(Me.GetColIndexValori("IDVALORE")).Value.ToString, String)
+            cQuery += " idvalore = " & Me.dgvValori.CurrentRow.Cells(Me.GetColIndexValori("IDVALORE")).Value.ToString
 
             Me.oConnection.ExecuteNonQuery(cQuery, False)
             Me.oConnection.ExecuteNonQuery("COMMIT", False)

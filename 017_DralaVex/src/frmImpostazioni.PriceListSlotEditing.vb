@@ -308,36 +308,36 @@ Partial Public Class frmImpostazioni
             BoxMsgBox.Message("Turni sovrapposti.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
         End If
         If Ris Then
-            Ris = Not CStr(txtMiaAzienda.Text.Trim) = ""
+            Ris = Not txtMiaAzienda.Text.Trim = ""
             If Not (Ris) Then BoxMsgBox.Message("Inserire la Ragione sociale Mia azienda.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
         End If
         If Ris Then
             ' Either the VAT number or the fiscal code is enough; both empty blocks saving.
-            Ris = Not CStr(txtPIazienda.Text.Trim) = "" Or Not CStr(txtCFazienda.Text.Trim) = ""
+            Ris = Not txtPIazienda.Text.Trim = "" Or Not txtCFazienda.Text.Trim = ""
             If Not (Ris) Then BoxMsgBox.Message("Inserire la Partita IVA e/o il Codice Fiscale.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
         End If
         If Ris Then
-            Ris = Not CStr(txtIndirizzo.Text.Trim) = ""
+            Ris = Not txtIndirizzo.Text.Trim = ""
             If Not (Ris) Then BoxMsgBox.Message("Inserire l'indirizzo.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
         End If
         If Ris Then
-            Ris = Not CStr(txtCivico.Text.Trim) = ""
+            Ris = Not txtCivico.Text.Trim = ""
             If Not (Ris) Then BoxMsgBox.Message("Inserire il numero civico.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
         End If
         If Ris Then
-            Ris = Not CStr(txtLocalita.Text.Trim) = ""
+            Ris = Not txtLocalita.Text.Trim = ""
             If Not (Ris) Then BoxMsgBox.Message("Inserire la località.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
         End If
         If Ris Then
-            Ris = Not CStr(txtCap.Text.Trim) = ""
+            Ris = Not txtCap.Text.Trim = ""
             If Not (Ris) Then BoxMsgBox.Message("Inserire il CAP.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
         End If
         If Ris Then
-            Ris = Not CStr(txtProvincia.Text.Trim) = ""
+            Ris = Not txtProvincia.Text.Trim = ""
             If Not (Ris) Then BoxMsgBox.Message("Inserire la provincia.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
         End If
         If Ris Then
-            Ris = Not CStr(txtNazione.Text.Trim) = ""
+            Ris = Not txtNazione.Text.Trim = ""
             If Not (Ris) Then BoxMsgBox.Message("Inserire la nazione.", MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
         End If
         If Ris Then
