@@ -429,7 +429,7 @@ Partial Public Class frmBoxBar
                                         cSql &= " where "
                                         cSql &= " V.IDSTATO_AVANZAMENTO = " & clsStatoAvanzamentoRigaDocumento.DefStatiAvanzamentoRigaOrdine.IN_CONSEGNA
                                         cSql &= " and "
-                                        cSql &= " V.IDDOC = " & nIdDoc.ToString
+                                        cSql &= " V.IDDOC = " & CLng(nIdDoc).ToString
                                         cSql &= " and "
                                         cSql &= " V.IDSTATO = 0 "
                                         cSql &= " and "
@@ -437,7 +437,7 @@ Partial Public Class frmBoxBar
                                         cSql &= " (select D.IDDOC FROM DOCUMENTI D"
                                         cSql &= "  where D.IDTIP_DOC = 16"
                                         cSql &= "  and "
-                                        cSql &= "  D.IDDOC = " & nIdDoc.ToString
+                                        cSql &= "  D.IDDOC = " & CLng(nIdDoc).ToString
                                         cSql &= "  and "
                                         cSql &= "  D.IDSTATO = 0)"
                                         Me.Connection.ExecuteNonQuery(cSql, False)
