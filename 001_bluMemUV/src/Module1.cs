@@ -503,7 +503,7 @@ internal partial class Module1
 	[DebuggerStepThrough]
 	internal unsafe static void Initialize(LanguageSupport* h)
 	{
-		// The flag records whether domainCount was incremented, so Cleanup only undoes an
+		// domainCounted records whether domainCount was incremented, so Cleanup only undoes an
 		// increment that actually happened.
 		bool domainCounted = false;
 		RuntimeHelpers.PrepareConstrainedRegions();
@@ -1137,7 +1137,7 @@ internal partial class Module1
 	}
 
 	/// <summary>
-	/// Writes two uppercase hex characters per input byte, high hexDigit first, then a terminating
+	/// Writes two uppercase hex characters per input byte, high nibble first, then a terminating
 	/// zero. outstr must hold len * 2 + 1 bytes, and that count is returned. Example: {0x3F, 0xA0}
 	/// becomes "3FA0" and the call returns 5.
 	/// </summary>
