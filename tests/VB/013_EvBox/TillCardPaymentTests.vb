@@ -41,8 +41,13 @@ Public Class TillCardPaymentTests
         Return Till013.NewPc(oConn)
     End Function
 
+    ''' <summary>The journal as it stands, read while the printer may be writing to it: shared for writing, as under Mono a
+    ''' plain read (File.ReadAllText) refuses the printer's appends meanwhile and the receipt loses lines.</summary>
     Private Shared Function Journal(cJournal As String) As String
-        Return If(IO.File.Exists(cJournal), IO.File.ReadAllText(cJournal), "")
+        If Not IO.File.Exists(cJournal) Then Return ""
+        Using r As New IO.StreamReader(New IO.FileStream(cJournal, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite))
+            Return r.ReadToEnd()
+        End Using
     End Function
 
     ''' <summary>A new card number of the shop's length (LENGTH_IDTESSERA, 6), after the prefix.</summary>
