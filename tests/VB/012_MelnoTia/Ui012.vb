@@ -21,6 +21,17 @@ Public Module Ui012
 
     Private tmrLast As Timer
 
+    ''' <summary>The open forms as they stand: another thread's window (the wallet's) opening or closing meanwhile changes
+    ''' Application.OpenForms under an enumeration, which then throws; it is taken again.</summary>
+    Public Function OpenFormsNow() As List(Of Form)
+        Do
+            Try
+                Return Application.OpenForms.Cast(Of Form).ToList
+            Catch ex As InvalidOperationException
+            End Try
+        Loop
+    End Function
+
     ''' <summary>Answers every message box the job raises with the button giving answer; their texts go to messages.
     ''' The answerer of an earlier test, left running when that test failed, stops here.</summary>
     Public Function AnswerBoxes(answer As DialogResult, Optional messages As List(Of String) = Nothing) As Timer
@@ -33,7 +44,7 @@ Public Module Ui012
         Dim tmr As New Timer With {.Interval = 100}
         tmrLast = tmr
         AddHandler tmr.Tick, Sub()
-                                 For Each f In Application.OpenForms.OfType(Of ClassiInterfaccia.frmMsgBoxInternal).Where(Function(x) x.Visible).ToList
+                                 For Each f In OpenFormsNow().OfType(Of ClassiInterfaccia.frmMsgBoxInternal).Where(Function(x) x.Visible).ToList
                                      Dim cMsg = Find(Of Label)(f, Function(l) l.Name = "lblMessage").Text
                                      If messages IsNot Nothing Then messages.Add(cMsg)
                                      Dim answer = answerFor(cMsg)

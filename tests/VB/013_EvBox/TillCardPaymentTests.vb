@@ -85,7 +85,7 @@ Public Class TillCardPaymentTests
     Private Shared Function WalletWindow(isRead As Func(Of Borsellino.clsTessera, Boolean)) As Form
         Dim oWin As Form = Nothing
         TillMenu013.Attendi(Function()
-                                oWin = Application.OpenForms.OfType(Of Borsellino.frmSingolaTessera).FirstOrDefault()
+                                oWin = Ui012.OpenFormsNow().OfType(Of Borsellino.frmSingolaTessera).FirstOrDefault()
                                 Return oWin IsNot Nothing AndAlso oWin.IsHandleCreated AndAlso Ui012.Field(oWin, "oTessereChangehandler") IsNot Nothing AndAlso
                                        Borsellino.clsDriverTessera.Tessera IsNot Nothing AndAlso isRead(Borsellino.clsDriverTessera.Tessera)
                             End Function, 30)

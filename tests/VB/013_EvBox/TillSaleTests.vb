@@ -101,7 +101,7 @@ Public Module Till013
     Public Function CloseSystemBoxes(messages As List(Of String)) As Timer
         Dim tmr As New Timer With {.Interval = 150}
         AddHandler tmr.Tick, Sub()
-                                 For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.GetType.Name = "MessageBoxForm").ToList
+                                 For Each f In Ui012.OpenFormsNow().Where(Function(x) x.Visible AndAlso x.GetType.Name = "MessageBoxForm").ToList
                                      messages.Add(f.Text & ": " & String.Join(" ", Texts(f)))
                                      f.Close()
                                  Next

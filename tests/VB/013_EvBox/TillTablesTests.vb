@@ -59,7 +59,7 @@ Public Class TillTablesTests
         Dim oDone As New HashSet(Of Form)
         Dim tmr As New Timer With {.Interval = 150}
         AddHandler tmr.Tick, Sub()
-                                 For Each oForm In Application.OpenForms.OfType(Of F).Where(Function(x) x.Visible AndAlso Not oDone.Contains(x) AndAlso (ready Is Nothing OrElse ready(x))).ToList
+                                 For Each oForm In Ui012.OpenFormsNow().OfType(Of F).Where(Function(x) x.Visible AndAlso Not oDone.Contains(x) AndAlso (ready Is Nothing OrElse ready(x))).ToList
                                      oDone.Add(oForm)
                                      act(oForm)
                                  Next
