@@ -116,7 +116,16 @@ namespace AxMelreRa
         {
             if (!File.Exists(cJournal))
                 return new List<string[]>();
-            return File.ReadAllLines(cJournal).Select(l => l.Split(new[] { '|' }, 4)).Where(r => r.Length == 4).ToList();
+            // Read shared for writing: another instance on the same port (the till's and the wallet's) may be appending,
+            // and under Mono a plain read (File.ReadAllLines) refuses its appends meanwhile.
+            List<string> cLines = new List<string>();
+            using (StreamReader oReader = new StreamReader(new FileStream(cJournal, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)))
+            {
+                string cLine;
+                while ((cLine = oReader.ReadLine()) != null)
+                    cLines.Add(cLine);
+            }
+            return cLines.Select(l => l.Split(new[] { '|' }, 4)).Where(r => r.Length == 4).ToList();
         }
 
         private static DateTime When(string[] r) { return DateTime.ParseExact(r[0], "yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture); }
