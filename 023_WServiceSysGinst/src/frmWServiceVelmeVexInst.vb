@@ -298,11 +298,11 @@ Public Class frmWServiceVelmeVexInst
                         oRS.Close()
                     End If
 
-                    'verifica e eventuale inserimento operatore specifico con login e password il nome del server dove gira il proxy
+                    'verifica e eventuale inserimento operatore specifico con login il nome del server dove gira il proxy
                     DisplayMessage("Ricerca operatore...")
                     ' The operator is identified by login equal to the machine name. The insert
-                    ' uses that name as login, password, first and last name, with '.' for phone
-                    ' and email.
+                    ' uses that name as login, first and last name, with '.' for phone and email;
+                    ' its password is random, as the service looks the operator up by login alone.
                     cSQL = "select idoperatore FROM OPERATORI where login = '" & cNomeServer & "'"
                     oRS = oConnCine.ExecuteQuery(cSQL)
                     If oRS.EOF Then
@@ -322,7 +322,7 @@ Public Class frmWServiceVelmeVexInst
                         cSQL &= " values "
                         cSQL &= " ("
                         cSQL &= " '" & cNomeServer & "',"
-                        cSQL &= " '" & cNomeServer & "',"
+                        cSQL &= " '" & Guid.NewGuid.ToString("N") & "',"
                         cSQL &= " null,"
                         cSQL &= " null,"
                         cSQL &= " '" & cNomeServer & "',"

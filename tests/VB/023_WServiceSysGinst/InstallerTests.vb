@@ -37,4 +37,27 @@ Public Class InstallerTests
         Next
         Assert.False(IO.File.Exists(cRegistration))
     End Sub
+
+    ''' <summary>"-S" on a cinema with no operator named after this machine adds one (committed before its summary shows) whose password is not that name.</summary>
+    <Fact>
+    Public Sub CheckAddsTheMachineOperatorWithAPasswordOtherThanItsName()
+        Dim cMachine As String = Environment.MachineName.ToUpper.Trim
+        Dim oConn = TestDb.Open("cinema")
+        oConn.ExecuteNonQuery("delete from operatori where login = '" & cMachine & "'", True)
+        Dim cExe As String = IO.Directory.GetFiles(IO.Path.Combine(Root(), "023_WServiceSysGinst/src/bin"), "WServiceSysGinst.exe", IO.SearchOption.AllDirectories).First()
+        Dim oStart As New ProcessStartInfo("mono", """" & cExe & """ -S") With {.UseShellExecute = False, .WorkingDirectory = Root()}
+        oStart.EnvironmentVariables("EV_SERVICES_DIR") = IO.Path.Combine(IO.Path.GetTempPath(), "ev-services-" & Guid.NewGuid.ToString("N"))
+        Dim oRows As DataTable = Nothing
+        Using oProcess = Process.Start(oStart)
+            For i As Integer = 1 To 120
+                oRows = oConn.ExecuteQuery("select password from operatori where login = '" & cMachine & "'")
+                If oRows.Rows.Count > 0 Then Exit For
+                Threading.Thread.Sleep(500)
+            Next
+            oProcess.Kill()
+        End Using
+        oConn.Close()
+        Assert.Equal(1, oRows.Rows.Count)
+        Assert.NotEqual(cMachine, oRows.Rows(0)("password").ToString)
+    End Sub
 End Class
