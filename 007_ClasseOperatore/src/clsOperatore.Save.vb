@@ -218,7 +218,7 @@ Partial Public Class clsOperatore
             'inserisco l'operatore in evolution se:
             ' 1) l'utenza attuale è CINEMA ed è abilitata la propagazione su EVOLUTION
             ' 2) l'utenza attuale è EVOLUTION
-            If clsSaverGestioneOperatori.CurrentUser(oConnection) = "EVOLUTION" OrElse clsSaverGestioneOperatori.EvolutionEnabled(oConnection) = True Then
+            If lRit = True AndAlso (clsSaverGestioneOperatori.CurrentUser(oConnection) = "EVOLUTION" OrElse clsSaverGestioneOperatori.EvolutionEnabled(oConnection) = True) Then
               cSQL = "insert into EVOLUTION.operatori"
               cSQL &= " ("
               If IdOperatore > 0 Then
@@ -286,7 +286,7 @@ Partial Public Class clsOperatore
             'modifica dell'operatore in EVOLUTION se:
             ' 1) l'utenza attuale è CINEMA ed è abilitata la propagazione su EVOLUTION
             ' 2) l'utenza attuale è EVOLUTION
-            If clsSaverGestioneOperatori.CurrentUser(oConnection) = "EVOLUTION" OrElse clsSaverGestioneOperatori.EvolutionEnabled(oConnection) = True Then
+            If lRit = True AndAlso (clsSaverGestioneOperatori.CurrentUser(oConnection) = "EVOLUTION" OrElse clsSaverGestioneOperatori.EvolutionEnabled(oConnection) = True) Then
               cSQL = "update EVOLUTION.operatori set"
               cSQL &= " login = '" & ReturnNULLifEmpty(Login.Replace("'", "''")) & "',"
               If PolicyEnabled = False Then

@@ -108,6 +108,23 @@ Public Class OperatoriTests
     End Sub
 
     <Fact>
+    Public Sub NewOperatorWhosePasswordCinemaRefusesIsSavedNowhereThoughEvolutionTakesIt()
+        SetParametro("CECHK_AND_CAMBIO_PASSWORD", "ABILITATO")
+        oConn.ExecuteNonQuery("create or replace trigger T007_PWD_RIFIUTATA before insert on cinema.pwd_operatori for each row begin raise_application_error(-20001, 'rifiutata'); end;")
+        Try
+            oNew = New clsOperatore(oConn, 0)
+            oNew.Login = cLogin
+            oNew.Password = "Segreta1"
+            Assert.False(oNew.SaveOperatore(False))
+        Finally
+            oConn.ExecuteNonQuery("drop trigger cinema.T007_PWD_RIFIUTATA")
+        End Try
+        For Each cTab As String In {"operatori", "evolution.operatori"}
+            Assert.True(oConn.ExecuteQuery("select idoperatore from " & cTab & " where login = :pL", New clsParameters(":pL", cLogin)).Rows.Count = 0, cTab)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub PasswordPolicyChecksConfirmationLengthAndComplexity()
         Dim nId As Long = NewOperatore("Segreta1").IdOperatore
         Dim cError As String = ""
