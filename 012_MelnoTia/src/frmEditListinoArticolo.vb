@@ -380,11 +380,11 @@ Public Class frmEditListinoArticolo
         For Each itm As usrEditRigaIdPrezzo In pnlRows.Controls
             itm.ViewDetails = lViewDetails
             '=============================================
-            If itm.Stato = usrEditRigaIdPrezzo.DefStatoIdPrezzo.Modificabile Then
+            If itm.Stato = usrEditRigaIdPrezzo.DefStatoIdPrezzo.Storico Then
                 ' And binds tighter than Or, so the currency is compared only when a specific type
                 ' matches. With type -1 or -2 selected, rows of every currency pass. Or does not
                 ' short-circuit, so itm.TipoListino and itm.Listino.Valuta must be non-null for
-                ' every row. Modificabile rows show only while the archive view is on.
+                ' every row. Storico rows show only while the archive view is on.
                 ShowStorage = lViewStorage And (
                     cmbTipoListino.SelectedItem.IdTipoListino = -1 Or
                     cmbTipoListino.SelectedItem.IdTipoListino = -2 Or

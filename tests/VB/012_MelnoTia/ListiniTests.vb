@@ -65,6 +65,41 @@ Public Class ListiniTests
         oConn.Close()
     End Sub
 
+    ''' <summary>Price detail (frmEditListinoArticolo, from the article editor's button): with the archive view off, as it
+    ''' starts, the current price is listed and a closed one is not; "Visualizza Storico" adds the closed one.</summary>
+    <Fact>
+    Public Sub PriceDetailShowsClosedPricesOnlyWithTheArchiveView()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        oConn.ExecuteNonQuery("delete from POSTAZIONI_PROPRIETA_VOLATILI where PROPRIETA like 'EDIT_LISTINO_%'")
+        oConn.ExecuteNonQuery("insert into LISTINO (IDPREZZO, IDLISTINO, IDSTATO, IDIVA, IMPORTO, IMPONIBILE, VAL_IVA, ARROTONDAMENTO, PREZZO_VARIABILE, QTA_MIN, QTA_MAX, QTA_UNI, INIZIO_IDPREZZO, FINE_IDPREZZO) values (9108, 9102, 0, 1, 2.2, 1.8, 0.4, 2, 0, 0, 0, 1, TO_DATE('01-01-2019','DD-MM-YYYY'), TO_DATE('31-12-2019','DD-MM-YYYY'))")
+        Dim cShown As New List(Of String)
+        Dim Shown = Function(d As Form) String.Join("|", Ui012.Find(Of Panel)(d, Function(p) p.Name = "pnlRows").Controls.OfType(Of usrEditRigaIdPrezzo).Where(Function(r) r.Visible).Select(Function(r) r.Stato.ToString).OrderBy(Function(s) s))
+        Dim lArchive = clsLoadArticoloListinoArchive.LoadArticoloListinoArchive
+        clsLoadArticoloListinoArchive.LoadArticoloListinoArchive = True ' as the manager's start sets it
+        Try
+            Using f As New frmEditArticolo(9101, oConn)
+                f.Show()
+                Application.DoEvents()
+                Ui012.Drive(New Dictionary(Of String, Func(Of Form, Boolean)) From {
+                    {"frmEditListinoArticolo", Function(d)
+                                                   cShown.Add(Shown(d))
+                                                   Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(d, Function(b) b.Name = "btnViewStorage").PerformClick()
+                                                   cShown.Add(Shown(d))
+                                                   d.Close()
+                                                   Return True
+                                               End Function}},
+                    Sub() Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) b.Name = "btnDettagliPrezzo").PerformClick(), DialogResult.No)
+            End Using
+        Finally
+            clsLoadArticoloListinoArchive.LoadArticoloListinoArchive = lArchive
+            oConn.ExecuteNonQuery("delete from POSTAZIONI_PROPRIETA_VOLATILI where PROPRIETA like 'EDIT_LISTINO_%'")
+            oConn.ExecuteNonQuery("delete from LISTINO where IDPREZZO = 9108")
+        End Try
+        Assert.Equal({"Modificabile", "Modificabile|Storico"}, cShown)
+        oConn.Close()
+    End Sub
+
     ''' <summary>The price-list types are listed, sale (0) and purchase (1) first.</summary>
     <Fact>
     Public Sub PriceListTypesAreListedBaseTypesFirst()
