@@ -130,7 +130,6 @@ namespace Borsellino
                                 if (!OtherServers.ContainsKey(nPorta))
                                 {
                                     OtherServers.Add(nPorta, nPorta);
-                                    nPortScan += 1;
                                 }
                             }
                             catch
@@ -139,7 +138,7 @@ namespace Borsellino
                             }
 
                         }
-
+                        nPortScan += 1;
                     }
                 }
             }

@@ -189,6 +189,37 @@ namespace Tests.Borsellino
             }
         }
 
+        [Fact]
+        public void ScanPassesAPortThatAnswersWithoutAFreeDesk()
+        {
+            // a port taken by something that answers, but not with a desk's port: it answers
+            // three probes, then goes away (refused: a scan stuck on it ends there)
+            System.Net.Sockets.TcpListener oBusy = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0);
+            oBusy.Start();
+            int nBusy = ((System.Net.IPEndPoint)oBusy.LocalEndpoint).Port;
+            System.Threading.Thread oAnswer = new System.Threading.Thread(() =>
+            {
+                for (int i = 0; i < 3; i++)
+                {
+                    using (System.Net.Sockets.TcpClient oClient = oBusy.AcceptTcpClient())
+                    {
+                        oClient.GetStream().Read(new byte[1024], 0, 1024);
+                        byte[] oReply = ClasseConverter.ComposePackegToSend("BUSY");
+                        oClient.GetStream().Write(oReply, 0, oReply.Length);
+                    }
+                }
+                oBusy.Stop();
+            });
+            oAnswer.IsBackground = true;
+            oAnswer.Start();
+
+            ClasseListenerBorsellino oListener = new ClasseListenerBorsellino(null);
+            oListener.InitListener(nBusy);
+            oListener.Close();
+            oBusy.Stop();
+            Assert.Equal(nBusy + 1, oListener.Port);
+        }
+
         /// <summary>A new card, sold and topped up with the given amount.</summary>
         private static clsTessera NewCard(IConnection oConn, string cPrefix, decimal nRicarica)
         {
