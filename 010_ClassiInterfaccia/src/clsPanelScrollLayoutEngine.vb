@@ -191,7 +191,7 @@ Public Class clsPanelScrollLayoutEngine
 										oControl.Size=New Size(oParent.Width-oControl.Margin.Horizontal, oControl.GetPreferredSize(oRectParentInside.Size).Height)
 
 									Case FlowDirection.TopDown, FlowDirection.BottomUp 
-										oControl.Size=New Size(oControl.GetPreferredSize(oRectParentInside.Size).Height, oParent.Height-oControl.Margin.Vertical)
+										oControl.Size=New Size(oControl.GetPreferredSize(oRectParentInside.Size).Width, oParent.Height-oControl.Margin.Vertical)
 
 									Case Else
 										oControl.Size=oControl.GetPreferredSize(oRectParentInside.Size)
@@ -210,7 +210,7 @@ Public Class clsPanelScrollLayoutEngine
 										oControl.Size=New Size(oParent.Width-oControl.Margin.Horizontal, oControl.GetPreferredSize(oRectParentInside.Size).Height)
 
 									Case FlowDirection.TopDown, FlowDirection.BottomUp 
-										oControl.Size=New Size(oControl.GetPreferredSize(oRectParentInside.Size).Height, oParent.Height-oControl.Margin.Vertical)
+										oControl.Size=New Size(oControl.GetPreferredSize(oRectParentInside.Size).Width, oParent.Height-oControl.Margin.Vertical)
 
 									Case Else
 										oControl.Size=oControl.GetPreferredSize(oRectParentInside.Size)

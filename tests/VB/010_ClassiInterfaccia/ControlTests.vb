@@ -103,6 +103,25 @@ Public Class ControlTests
     End Sub
 
     <Fact>
+    Public Sub ColumnFlowStretchesAChildDownAndKeepsItsPreferredWidth()
+        Using f As New Form With {.ClientSize = New Size(300, 300)},
+              parent As New Panel With {.Size = New Size(300, 200)},
+              pnl As New clsPanelScroll With {.IsFlow = True, .FlowDirection = FlowDirection.TopDown, .ExtendControlInside = True},
+              lbl As New Label With {.AutoSize = True, .Text = "Prezzo unitario"},
+              btn As New Button With {.Text = "Conferma"}
+            pnl.Controls.Add(lbl)
+            pnl.Controls.Add(btn)
+            parent.Controls.Add(pnl)
+            f.Controls.Add(parent)
+            f.Show()
+            pnl.PerformLayout()
+            For Each c As Control In {lbl, btn}
+                Assert.Equal(New Size(c.GetPreferredSize(parent.DisplayRectangle.Size).Width, 200 - c.Margin.Vertical), c.Size)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PauseButtonRepaintsWhileItsTimeRunsDown()
         Using f As New Form With {.ClientSize = New Size(200, 200)},
               btn As New clsTimeSpanBoxButton With {.Size = New Size(100, 60), .TypeAnimation = clsTimeSpanBoxButton.DefTypeAnimation.Bar, .TypeAnimationSize = New Size(80, 10)}
