@@ -255,16 +255,16 @@ Public Class frmMsgBoxInternal
         ' nothing here.
         Select Case nButtonDefault
             Case 1
-                If Button1.Visible Then
-                    Button1.Focus()
+                If nContaButton >= 1 Then
+                    Me.ActiveControl = Button1
                 End If
             Case 2
-                If Button2.Visible Then
-                    Button2.Focus()
+                If nContaButton >= 2 Then
+                    Me.ActiveControl = Button2
                 End If
             Case 3
-                If Button3.Visible Then
-                    Button3.Focus()
+                If nContaButton >= 3 Then
+                    Me.ActiveControl = Button3
                 End If
         End Select
 

@@ -50,6 +50,18 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub MessageFocusesTheDefaultButton()
+        ' The focused button answers, as Enter would.
+        Dim press = Sub(f As frmMsgBoxInternal)
+                        If TypeOf f.ActiveControl Is clsBoxButton Then DirectCast(f.ActiveControl, clsBoxButton).PerformClick() Else f.Close()
+                    End Sub
+        Db008.WhenShown(Of frmMsgBoxInternal)(press)
+        Assert.Equal(MsgBoxResult.No, BoxMsgBox.Message("Eliminare la riga?", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2))
+        Db008.WhenShown(Of frmMsgBoxInternal)(press)
+        Assert.Equal(MsgBoxResult.Cancel, BoxMsgBox.Message("Salvare?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.DefaultButton3))
+    End Sub
+
+    <Fact>
     Public Sub MenuReturnsTheChosenOptionResult()
         Dim options As New Collection From {New frmBoxMenu.BoxMsgBoxOptionMenu("Prima", "A"), New frmBoxMenu.BoxMsgBoxOptionMenu("Seconda", "B")}
         Db008.WhenShown(Of frmBoxMenu)(Sub(f) Ui012.Find(Of clsBoxButton)(f, Function(b) b.Text = "Seconda").PerformClick())
