@@ -180,7 +180,7 @@ Public Class usrStandardKeyboard
                         RaiseEvent ButtonPressed(ev)
                         Exit Select
                     Case "DELETE"
-                        ev = New System.Windows.Forms.KeyEventArgs(System.Windows.Forms.Keys.Cancel)
+                        ev = New System.Windows.Forms.KeyEventArgs(System.Windows.Forms.Keys.Delete)
                         MySendKey("{" & oTasto.Value & "}")
                         RaiseEvent ButtonPressed(ev)
                         Exit Select
@@ -205,7 +205,7 @@ Public Class usrStandardKeyboard
                         RaiseEvent ButtonPressed(ev)
                         Exit Select
                     Case "BACKSPACE"
-                        ev = New System.Windows.Forms.KeyEventArgs(System.Windows.Forms.Keys.Delete)
+                        ev = New System.Windows.Forms.KeyEventArgs(System.Windows.Forms.Keys.Back)
                         MySendKey("{" & oTasto.Value & "}")
                         System.Windows.Forms.SendKeys.Flush()
                         RaiseEvent ButtonPressed(ev)

@@ -125,6 +125,23 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub KeyboardReportsTheDeleteAndBackspaceKeysAsThemselves()
+        Using f As New Form, kb As New usrStandardKeyboard, txt As New TextBox
+            f.Controls.Add(kb)
+            f.Controls.Add(txt)
+            f.Show()
+            ActivateWithoutWindowManager(f)
+            txt.Focus()
+            Dim nPressed As New List(Of Keys)
+            AddHandler kb.ButtonPressed, Sub(e) nPressed.Add(e.KeyCode)
+            For Each cName In {"btnCANC", "btnBACKSPACE"}
+                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ui012.Find(Of clsTastoStandard)(kb, Function(k) k.Name = cName), {EventArgs.Empty})
+            Next
+            Assert.Equal({Keys.Delete, Keys.Back}, nPressed.ToArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GridMergesAndSplitsSelectedCells()
         Using grid As New clsGrid
             For nRow = 1 To 2
