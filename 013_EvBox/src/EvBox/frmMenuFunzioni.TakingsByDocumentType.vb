@@ -70,11 +70,10 @@ Partial Public Class frmMenuFunzioni
             End If
             SQL += " and"
             SQL += " d.idtip_doc = t.idtip_doc"
-            ' This document-type list and the idstato filter are repeated in
-            ' IncassoTipoDocumentoIVA. Change both together or the two reports cover different
-            ' documents.
+            ' This document-type list is repeated in IncassoTipoDocumentoIVA. Change both together
+            ' or the two reports cover different documents.
             SQL += " and d.idtip_doc in (2, 4, 10, 18, 16, 28)"
-            SQL += " and d.idstato = 0"
+            SQL += " and d.idstato in (0, 1)"
             SQL += " group by"
             SQL += " t.descr,"
             SQL += " d.idstato"
@@ -313,7 +312,7 @@ Partial Public Class frmMenuFunzioni
             SQL += " v.idprezzo = l.idprezzo"
             SQL += " and"
             SQL += " d.idtip_doc = t.idtip_doc"
-            ' Keep this list and the idstato filter the same as in IncassoTipoDocumento.
+            ' Keep this list the same as in IncassoTipoDocumento.
             SQL += " and d.idtip_doc in (2, 4, 10, 18, 16, 28)"
             SQL += " and d.idstato = 0"
             SQL += " group by"

@@ -63,7 +63,7 @@ Partial Public Class frmMenuFunzioni
             ' Only these document type ids count as takings. IncassoMODPAG repeats the same list,
             ' so change both together.
             sSQL &= " and d.idtip_doc in (2, 4, 10, 18, 16, 28)"
-            sSQL &= " and d.idstato = 0"
+            sSQL &= " and d.idstato in (0, 1)"
             sSQL &= " and"
             sSQL &= " p.idmod_pag = m.idmod_pag"
             sSQL &= " and"
@@ -221,10 +221,10 @@ Partial Public Class frmMenuFunzioni
                         If oTable.Fields("idstato").Value = 0 Then decIncassoTot += oTable.Fields("importo").Value Else decIncassoAnnTot += oTable.Fields("importo").Value
 
 
-                        ' Control break: a document type heading is printed only when the value
-                        ' changes from the previous row. This relies on the ORDER BY above.
-                        If sTipoDocLetto <> oTable.Fields("tipo_documento").Value.ToString() Then
-                            sTipoDocLetto = oTable.Fields("tipo_documento").Value.ToString()
+                        ' Control break: a document type heading is printed only when the type or
+                        ' its state changes from the previous row. This relies on the ORDER BY above.
+                        If sTipoDocLetto <> oTable.Fields("tipo_documento").Value.ToString() & "|" & oTable.Fields("idstato").Value.ToString() Then
+                            sTipoDocLetto = oTable.Fields("tipo_documento").Value.ToString() & "|" & oTable.Fields("idstato").Value.ToString()
 
                             If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                                 If oTable.Fields("idstato").Value = 0 Then
@@ -386,7 +386,7 @@ Partial Public Class frmMenuFunzioni
             ' This is the same document type list as in IncassoTipoDocumentoMODPAG. Keep the two
             ' in step.
             sSQL &= " and d.idtip_doc in (2, 4, 10, 18, 16, 28)"
-            sSQL &= " and d.idstato = 0"
+            sSQL &= " and d.idstato in (0, 1)"
             sSQL &= " and"
             sSQL &= " s.iddoc = d.iddoc"
             sSQL &= " and"

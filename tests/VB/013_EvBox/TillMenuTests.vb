@@ -21,8 +21,9 @@ Public Module TillMenu013
     End Function
 
     ''' <summary>Drives the dialogs a job opens: the on-screen printer's paper is read (lines) and torn off,
-    ''' the number pad gets cNumero and Enter, the reason dialog gets cNota and OK.</summary>
-    Public Function Dialoghi(lines As List(Of String), Optional cNumero As String = "", Optional cNota As String = "") As Timer
+    ''' the number pad gets cNumero and Enter, the reason dialog gets cNota and OK, the takings dialog gets the reports
+    ''' cIncassi names (its check boxes, comma-separated).</summary>
+    Public Function Dialoghi(lines As List(Of String), Optional cNumero As String = "", Optional cNota As String = "", Optional cIncassi As String = "chkTipDoc") As Timer
         Dim tmr As New Timer With {.Interval = 150}
         AddHandler tmr.Tick, Sub()
                                  For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible).ToList
@@ -50,7 +51,9 @@ Public Module TillMenu013
                                          End If
                                          Ui012.Invoke(f, "btnNEXT_Click", f, EventArgs.Empty)
                                      ElseIf TypeOf f Is frmTipoIncassoOperatoreDaStampare Then
-                                         Ui012.Invoke(f, "chkTipDoc_Click", f, EventArgs.Empty)
+                                         For Each cChk In cIncassi.Split(","c)
+                                             Ui012.Invoke(f, cChk & "_Click", f, EventArgs.Empty)
+                                         Next
                                          f.DialogResult = DialogResult.OK
                                      End If
                                  Next
@@ -215,6 +218,38 @@ Public Class TillMenuTests
                 Assert.Contains(lines, Function(l) l.Contains("Incasso Tipo Documento"))
                 Assert.Contains(oPc.Descr.Trim, lines)
                 Assert.Contains(lines, Function(l) l.StartsWith(cTipo))
+                f.Close()
+            End Using
+        Finally
+            tmr.Stop()
+            oConn.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Operator takings over two receipts paid 5.00 in cash, the second then voided: the reports by document type,
+    ''' by type and payment method and by payment method each mark the voided group and count it in Tot.Ann.</summary>
+    <Fact>
+    Public Sub OperatorTakingsMarkAndTotalTheVoidedReceipts()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim oPc = TillMenu013.Postazione(oConn)
+        For Each lVoided In {False, True}
+            Dim nIdDoc = TillReturnsTests.Scontrino(oConn, oPc)
+            Dim nIdScad = CLng(Db009.Scalar(oConn, "select IDSCAD from SCADENZE where IDDOC = :pIDDOC", New clsParameters(":pIDDOC", nIdDoc)))
+            Dim oPag As New clsPagamento(nIdScad, New clsModPag(1, "CONTANTI", "C"), "E", Now, 5D, oConn, 5D)
+            If lVoided Then Assert.True(New clsDocumento(nIdDoc, oConn).AnnullaDocumento())
+        Next
+        Dim nIdPrint = TillMenu013.Stampante(oConn, "DEMO FISCALE", TipoStampante.FiscaleSeriale)
+        Dim lines As New List(Of String)
+        Dim tmr = TillMenu013.Dialoghi(lines, cIncassi:="chkTipDoc,chkTipDocModPag,chkModPag")
+        Try
+            Using f = TillMenu013.Menu(oConn, oPc, New SortedList From {{"FISCALE", nIdPrint}}, "FUNZ_SERVIZIO_INCASSO_OPERATORE")
+                For Each cReport In {"Incasso Tipo Documento", "Tipo Doc./Mod.Pag.", "Mod.Pagamento"}
+                    Dim i = lines.IndexOf(cReport)
+                    Assert.True(i >= 0, cReport & " not printed: " & String.Join("|", lines))
+                    Dim j = lines.FindIndex(i, Function(l) l.StartsWith("Tot.Ann."))
+                    Assert.Contains(lines.GetRange(i, j - i), Function(l) l.Contains("(annullato)"))
+                    Assert.True(Decimal.Parse(lines(j).Substring(8)) >= 5D, String.Join("|", lines.GetRange(i, j - i + 1)))
+                Next
                 f.Close()
             End Using
         Finally
