@@ -342,7 +342,7 @@ Partial Public Class frmBoxBar
             ' True only when no component is short. An empty slGiacenze also gives True.
             bReturn = (nNumProdottiScarseDisponibilita = 0)
             If Not bReturn Then
-                oForm = New frmViewCheckGiacenzaLorlaVio(oArticoloPassed.Nome, IIf(oArticoloPassed.ScalaUdm IsNot Nothing, oArticoloPassed.ScalaUdm.Sigla & vbCrLf, "") & nQtaUnitariaArticolo.ToString)
+                oForm = New frmViewCheckGiacenzaLorlaVio(oArticoloPassed.Nome, If(oArticoloPassed.ScalaUdm IsNot Nothing, oArticoloPassed.ScalaUdm.Sigla & vbCrLf, "") & nQtaUnitariaArticolo.ToString)
                 If slGiacenze.Count > 0 Then
                     For Each oItem As DictionaryEntry In slGiacenze
                         Dim oItemGiacenza As clsBoxGiacenzaComponente = oItem.Value

@@ -341,4 +341,36 @@ Public Class TillSaleExtrasTests
         oConn.Close()
     End Sub
 
+    ''' <summary>The till's stock check (CheckGiacenzaXXX) of a stock article with no unit scale, asked for more than it
+    ''' holds: the shortage window shows the article, then the cashier is asked whether to go on, and Yes lets it through.</summary>
+    <Fact>
+    Public Sub ShortageOfAnArticleWithoutUnitScaleIsShownAndAsked()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        Dim msgs As New List(Of String), cShown As String = Nothing
+        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.Yes, msgs)
+        Dim tmr = OnForm("frmViewCheckGiacenzaLorlaVio", Sub(d)
+                                                             cShown = Ui012.Find(Of Label)(d, Function(l) l.Name = "lblTitle").Text
+                                                             d.DialogResult = DialogResult.Abort
+                                                         End Sub)
+        Try
+            Dim f = Till013.Open(oConn, pc)
+            Try
+                Till013.PressArticleKey(f)
+                Dim oArt As New clsArticolo(9101, oConn)
+                oArt.ScalaUdm = Nothing
+                oArt.TipoGiacenza = New clsTipoGiacenza(clsTipoGiacenza.DefTipiGiacenza.STOCK)
+                oArt.TipoCausaleUsc = New clsTipoCausale(2, "VENDITA", "U", "N", "A")
+                Assert.True(CBool(Ui012.Invoke(f, "CheckGiacenzaXXX", oArt, 100000D, Nothing)))
+                Assert.Equal(oArt.Nome, cShown)
+                Assert.Contains(msgs, Function(m) m.Contains("Procedere comunque"))
+            Finally
+                Till013.CloseTill(f)
+            End Try
+        Finally
+            tmr.Stop() : tmrBox.Stop()
+        End Try
+        oConn.Close()
+    End Sub
+
 End Class
