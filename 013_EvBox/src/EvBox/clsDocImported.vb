@@ -133,8 +133,7 @@ Public Class clsDocImported
     Try
       ' The row is picked by IDIMPORT; a connection that is not a CConnectionOracle makes the cast
       ' throw, which returns False.
-      CType(Connection, Priradex.Data.oracle.CConnectionOracle).SaveStream("DOC_IMPORTED_DATA", "CONTENS", "IDIMPORT = " & Idimport.ToString, Contens)
-      SaveContens = True
+      SaveContens = CType(Connection, Priradex.Data.oracle.CConnectionOracle).SaveStream("DOC_IMPORTED_DATA", "CONTENS", "IDIMPORT = " & Idimport.ToString, Contens)
     Catch ex As Exception
       SaveContens = False
     End Try
@@ -150,8 +149,7 @@ Public Class clsDocImported
       oContens.SetLength(fs.Length)
       fs.Read(oContens.GetBuffer, 0, fs.Length)
       End Using
-      CType(Connection, Priradex.Data.oracle.CConnectionOracle).SaveStream("DOC_IMPORTED_DATA", "CONTENS", "IDIMPORT = " & Idimport.ToString, oContens)
-      SaveContens = True
+      SaveContens = CType(Connection, Priradex.Data.oracle.CConnectionOracle).SaveStream("DOC_IMPORTED_DATA", "CONTENS", "IDIMPORT = " & Idimport.ToString, oContens)
     Catch ex As Exception
       SaveContens = False
     End Try
