@@ -10,7 +10,7 @@ Public Class clsEvWorking
     Public Shared IdPostazione As Int64 = 0
     Public Shared IdOperatore As Int64 = 0
     Public Shared IdOperazione As String = ""
-    Private Shared Operazioni As New Queue()
+    Private Shared Operazioni As New Stack()
 
     Public Shared Function OpenWork(Connection As IConnection, IdPostazione As Int64, IdOperatore As Int64) As Boolean
         Dim bRet As Boolean = False
@@ -91,7 +91,7 @@ Public Class clsEvWorking
     Public Shared Function OpenOperation(Connection As IConnection, IdOperazione As String) As Boolean
         Dim bRet As Boolean = False
         If clsEvWorking.IdOperazione.Trim <> "" Then
-            Operazioni.Enqueue(clsEvWorking.IdOperazione)
+            Operazioni.Push(clsEvWorking.IdOperazione)
         End If
         clsEvWorking.IdOperazione = IdOperazione
         If IdWork > 0 Then
@@ -142,7 +142,7 @@ Public Class clsEvWorking
             bRet = True
         End If
         If Operazioni.Count > 0 Then
-            IdOperazione = Operazioni.Dequeue()
+            IdOperazione = Operazioni.Pop()
         End If
         Return bRet
     End Function

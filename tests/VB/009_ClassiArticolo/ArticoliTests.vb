@@ -124,4 +124,26 @@ Public Class ArticoliTests
         End Try
     End Sub
 
+    ''' <summary>The till's work log (clsEvWorking): three screens opened one inside the other and the innermost two
+    ''' closed leave the outermost open.</summary>
+    <Fact>
+    Public Sub NestedOperationsCloseFromTheInnermostOut()
+        Dim oConn = Db009.OpenChecked()
+        clsEvWorking.ResetWork()
+        Assert.True(clsEvWorking.OpenWork(oConn, 0, 0))
+        Try
+            For Each cOp In {"EVBOX", "EVBOX_VENDITE", "EVBOX_FATTURAZIONE"}
+                clsEvWorking.OpenOperation(oConn, cOp)
+            Next
+            clsEvWorking.CloseOperation(oConn)
+            clsEvWorking.CloseOperation(oConn)
+            Assert.Equal("EVBOX", Db009.Scalar(oConn, "select IDOPERAZIONE from EV_WORKING_DETAIL where IDWORK = :pW and FINE is null", New clsParameters(":pW", clsEvWorking.IdWork)))
+            clsEvWorking.CloseOperation(oConn)
+        Finally
+            clsEvWorking.CloseWork(oConn)
+            clsEvWorking.ResetWork()
+            oConn.Close()
+        End Try
+    End Sub
+
 End Class
