@@ -402,13 +402,13 @@ Public Class clsListinoArticolo
                     DataOra = Me.GetSysdate()
                 End If
                 For Each oList As clsListino In Me.Listini
-                    If oList.FineIdPrezzo = Nothing And DataOra >= oList.InizioIdPrezzo AndAlso oList.Lordo = nNetto Then
+                    If oList.FineIdPrezzo = Nothing And DataOra >= oList.InizioIdPrezzo AndAlso oList.Netto = nNetto Then
                         If oList.Iva Is Nothing OrElse oList.Iva.IdIva <> nIdIva Then
                             Continue For
                         End If
                         oCurList = oList
                         Exit For
-                    ElseIf DataOra >= oList.InizioIdPrezzo And DataOra <= oList.FineIdPrezzo AndAlso oList.Lordo = nNetto AndAlso oList.Iva IsNot Nothing AndAlso oList.Iva.IdIva = nIdIva Then
+                    ElseIf DataOra >= oList.InizioIdPrezzo And DataOra <= oList.FineIdPrezzo AndAlso oList.Netto = nNetto AndAlso oList.Iva IsNot Nothing AndAlso oList.Iva.IdIva = nIdIva Then
                         oCurList = oList
                         Exit For
                     End If

@@ -23,6 +23,17 @@ Public Class ArticoliTests
         oConn.Close()
     End Sub
 
+    ''' <summary>The warehouse's price by VAT and net (frmDocMag.GetListinoDaNetto): 2.05 net at VAT 1 is the 2.50 price.</summary>
+    <Fact>
+    Public Sub PriceIsFoundByItsVatAndNet()
+        Dim oConn = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        Dim oListino As New clsListinoArticolo(0, 9101, 0, "EUR", oConn)
+        Assert.Equal(9103L, oListino.GetCurrentListinoIVAeNetto(1, 2.05D).IdPrezzo)
+        Assert.Null(oListino.GetCurrentListinoIVAeNetto(1, 2.5D))
+        oConn.Close()
+    End Sub
+
     <Fact>
     Public Sub UnknownArticleLoadsEmpty()
         Dim oConn = Db009.OpenChecked()
