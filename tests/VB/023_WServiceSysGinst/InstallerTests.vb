@@ -11,11 +11,15 @@ Public Class InstallerTests
         Return cDir
     End Function
 
-    Friend Shared Sub RunInstaller(cCommand As String, cServices As String)
+    Private Shared Function StartInstaller(cCommand As String, cServices As String) As Process
         Dim cExe As String = IO.Directory.GetFiles(IO.Path.Combine(Root(), "023_WServiceSysGinst/src/bin"), "WServiceSysGinst.exe", IO.SearchOption.AllDirectories).First()
         Dim oStart As New ProcessStartInfo("mono", """" & cExe & """ " & cCommand) With {.UseShellExecute = False, .WorkingDirectory = Root()}
         oStart.EnvironmentVariables("EV_SERVICES_DIR") = cServices
-        Using oProcess = Process.Start(oStart)
+        Return Process.Start(oStart)
+    End Function
+
+    Friend Shared Sub RunInstaller(cCommand As String, cServices As String)
+        Using oProcess = StartInstaller(cCommand, cServices)
             Assert.True(oProcess.WaitForExit(60000))
         End Using
     End Sub
@@ -44,11 +48,8 @@ Public Class InstallerTests
         Dim cMachine As String = Environment.MachineName.ToUpper.Trim
         Dim oConn = TestDb.Open("cinema")
         oConn.ExecuteNonQuery("delete from operatori where login = '" & cMachine & "'", True)
-        Dim cExe As String = IO.Directory.GetFiles(IO.Path.Combine(Root(), "023_WServiceSysGinst/src/bin"), "WServiceSysGinst.exe", IO.SearchOption.AllDirectories).First()
-        Dim oStart As New ProcessStartInfo("mono", """" & cExe & """ -S") With {.UseShellExecute = False, .WorkingDirectory = Root()}
-        oStart.EnvironmentVariables("EV_SERVICES_DIR") = IO.Path.Combine(IO.Path.GetTempPath(), "ev-services-" & Guid.NewGuid.ToString("N"))
         Dim oRows As DataTable = Nothing
-        Using oProcess = Process.Start(oStart)
+        Using oProcess = StartInstaller("-S", IO.Path.Combine(IO.Path.GetTempPath(), "ev-services-" & Guid.NewGuid.ToString("N")))
             For i As Integer = 1 To 120
                 oRows = oConn.ExecuteQuery("select password from operatori where login = '" & cMachine & "'")
                 If oRows.Rows.Count > 0 Then Exit For
