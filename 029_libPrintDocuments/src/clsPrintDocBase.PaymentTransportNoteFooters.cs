@@ -62,13 +62,13 @@ namespace libPrintDocuments
                 int totScadenze = 0;
                 foreach (clsScadenza oScad in oDocumento.Scadenze)
                 {
+                    totScadenze++;
                     if (oScad.Pagamenti != null)
                     {
                         // The due date is shown only on the first payment row of each schedule
                         // entry; later rows of the same entry blank it, so the date reads as a
                         // group label.
                         CellDate = ShowTotals == false ? EmptyChar : oScad.DataScadenza.Day.ToString("00") + "-" + oScad.DataScadenza.Month.ToString("00") + "-" + oScad.DataScadenza.Year.ToString("0000");
-                        totScadenze++;
                         bool FisrtPag = true;
                         int totPagamenti = 0;
                         foreach (clsPagamento oPag in oScad.Pagamenti)
@@ -196,6 +196,7 @@ namespace libPrintDocuments
                     oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
                     oTable.AddCell(oCell);
 
+                    totScadenze++;
                     if (oScad.Pagamenti != null)
                     {
                         oCell = GetDeafultCell(true, GetTranslatePrintDocument("Pagamenti"), oFArticoli, clsItemConfigCell.GetPdfAlign(ContentAlignment.MiddleLeft));
@@ -211,11 +212,6 @@ namespace libPrintDocuments
                         oCell.VerticalAlignment = PdfPCell.ALIGN_TOP;
                         oTable.AddCell(oCell);
 
-                        // totScadenze is incremented only when Pagamenti is not null, unlike the
-                        // full-page layout, which counts every entry. If any entry lacks payments,
-                        // the counter never reaches Scadenze.Count and no payment is labelled
-                        // "Saldo".
-                        totScadenze++;
                         bool FisrtPag = true;
                         int totPagamenti = 0;
                         foreach (clsPagamento oPag in oScad.Pagamenti)

@@ -70,6 +70,18 @@ namespace Tests.PrintDocuments
             Assert.Contains("(CAFFE MACINATO 250G)Tj", text);
             Assert.Contains("(" + 10.98m.ToString("#,##0.00") + ")Tj", text);
             Assert.Contains(" Do", text);
+
+            // a schedule entry with no payment list ahead of the last one: the last one's payment is still the balance
+            var printed = new clsDocumento(doc.IdDoc, conn);
+            var first = new clsScadenza(0, conn) { Pagamenti = null };
+            var last = new clsScadenza(0, conn);
+            last.Pagamenti.Add(new clsPagamento(new clsModPag(1, "CONTANTI", "C"), "C", DateTime.Today, 10.98m));
+            printed.Scadenze = new Microsoft.VisualBasic.Collection { first, last };
+            file = TempPdf("DOC");
+            new clsPrintDocBase(printed).PrintToFile(file, "", "", true);
+            Assert.Contains("(Saldo)Tj", PdfText(file, out _));
+            new clsPrintDocBase(printed).PrintToFile_ModelloScontrino(file, "", "", true);
+            Assert.Contains("(Saldo)Tj", PdfText(file, out _));
             conn.ExecuteNonQuery("delete from IMMAGINI_TIPO_DOCUMENTO where IDTIP_DOC = 2");
             conn.Close();
         }
