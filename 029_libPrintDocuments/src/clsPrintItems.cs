@@ -624,7 +624,7 @@ namespace libPrintDocuments
                         // catch.
                         oTableInRow = new iTextSharp.text.pdf.PdfPTable(oItemSizes);
                         if (nCountWidthItem > 0)
-                            oTableInRow.SetTotalWidth(oItemSizes);
+                            oTableInRow.TotalWidth = nCountWidthItem;
                         else
                         {
                             oTableInRow.WidthPercentage = 100;

@@ -143,6 +143,24 @@ namespace Tests.PrintDocuments
             Assert.Contains("(RIGA 46)Tj", page2);
         }
 
+        /// <summary>A free layout row with a bordered text box 400 points wide (as 012 prints a sector): the box is drawn 400 wide.</summary>
+        [Fact]
+        public void ItemsRowKeepsTheBoxWidth()
+        {
+            var row = new clsPrintAtomRow();
+            row.AddItem(new clsPrintAtomItem(new System.Drawing.Size(0, 0), "COMMAND", "TRUE", "BORDER", 0, System.Drawing.FontStyle.Regular));
+            row.AddItem(new clsPrintAtomItem(new System.Drawing.Size(400, 60), "MAGAZZINO A", 14, System.Drawing.FontStyle.Bold));
+            var print = new clsPrintItems();
+            print.Pages.Add(1, new clsPrintAtomPage());
+            print.Pages[1].Rows.Add(1, row);
+
+            string file = TempPdf("ITEMS");
+            print.PrintToFile(file, false);
+            string text = PdfText(file, out _);
+            Assert.Contains("(MAGAZZINO A)Tj", text);
+            Assert.Matches(@"\b10 [\d.]+ 400 -?60 re", text);
+        }
+
         /// <summary>The A4 / landscape dialog: true only for the landscape button.</summary>
         [Theory]
         [InlineData("A4 Landscape", true)]
