@@ -976,7 +976,7 @@ namespace ImportazioneGenerica
                                         // Closing the previous price one second before SYSDATE
                                         // (1/86400 of a day) keeps the old and new validity ranges
                                         // from overlapping at the moment of insertion.
-                                        SQL.Append("UPDATE LISTINO SET FINE_IDPREZZO = SYSDATE - (1/86400) WHERE IDLISTINO = :pIDLISTINO AND IDSTATO = 0 AND FINE_IDPREZZO IS NOT NULL");
+                                        SQL.Append("UPDATE LISTINO SET FINE_IDPREZZO = SYSDATE - (1/86400) WHERE IDLISTINO = :pIDLISTINO AND IDSTATO = 0 AND FINE_IDPREZZO IS NULL");
                                         P = new clsParameters();
                                         P.Add(":pIDLISTINO", IdListinoArticolo);
                                         if (long.Parse(Connection.ExecuteNonQuery(SQL.ToString(), P, false).ToString()) > 0)

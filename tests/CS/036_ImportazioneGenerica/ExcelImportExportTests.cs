@@ -110,6 +110,45 @@ namespace Tests.ImportazioneGenerica
             File.Delete(file);
         }
 
+        /// <summary>Importing a new sales price for an article that has one open: the old one is closed, one price stays open.</summary>
+        [Fact]
+        public void Import_ANewSalesPriceClosesTheOpenOne()
+        {
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("it-IT");
+            var conn = new Priradex.Data.oracle.CConnectionOracle();
+            conn.Open("user=evolution;password=evolution;data source=evolution");
+            foreach (string table in new[] { "LISTINO", "LISTINI_ARTICOLI" })
+                conn.ExecuteNonQuery("delete from " + table + " where IDLISTINO in (select IDLISTINO from LISTINI_ARTICOLI where IDARTICOLO in (select IDARTICOLO from ARTICOLI where BAR_CODE = '5603901'))");
+            conn.ExecuteNonQuery("delete from ARTICOLI where BAR_CODE = '5603901'");
+            clsImportazione.SetConnection(conn);
+            var modello = new clsModello();
+            string[] codici = { "CATEGORIA_DESCR", "ARTICOLO_DESCR", "PERC_IVA", "ARTICOLO_BAR_CODE", "ARTICOLO_PREZZO_VEN" };
+            for (int c = 0; c < codici.Length; c++)
+                modello.Items.Add(new clsItemModello { CodiceInformazione = codici[c], NomeInformazione = codici[c], Colonna = c + 1, Chiave = c == 3 });
+            foreach (string prezzo in new[] { "1,5", "1,8" })
+            {
+                string file = TempFile(".xlsx");
+                var book = new XSSFWorkbook();
+                ISheet sheet = book.CreateSheet("Articoli");
+                string[][] rows = { codici, new[] { "BEVANDE", "ACQUA 56", "22", "5603901", prezzo } };
+                for (int r = 0; r < 2; r++)
+                    for (int c = 0; c < codici.Length; c++)
+                        (sheet.GetRow(r) ?? sheet.CreateRow(r)).CreateCell(c).SetCellValue(rows[r][c]);
+                using (var fs = File.Create(file))
+                    book.Write(fs);
+                var reader = new clsExcelReader(file, modello, null);
+                Assert.True(reader.Init() && reader.OpenFile(file) && reader.ReadFile());
+                reader.Dispose();
+                File.Delete(file);
+                Assert.True(clsImportazione.SaveData(reader.Table), clsImportazione.GetErrorMessage());
+            }
+            Assert.Equal(1, clsImportazione.CountListiniVenUpd);
+            DataTable open = conn.ExecuteQuery("select LISTINO.IMPORTO from LISTINO, LISTINI_ARTICOLI, ARTICOLI where LISTINO.IDLISTINO = LISTINI_ARTICOLI.IDLISTINO and LISTINI_ARTICOLI.IDARTICOLO = ARTICOLI.IDARTICOLO and ARTICOLI.BAR_CODE = '5603901' and LISTINO.FINE_IDPREZZO is null");
+            Assert.Single(open.Rows);
+            Assert.Equal(1.8m, Convert.ToDecimal(open.Rows[0]["IMPORTO"]));
+            conn.Close();
+        }
+
         /// <summary>A template that maps the first column alone reads that cell of each row.</summary>
         [Fact]
         public void Import_ReadsATemplateOfTheFirstColumnAlone()
