@@ -151,8 +151,8 @@ Public Module mdlVenditori
                                 IdVenditrice = 0
                             End Try
 
-                            ' IDVENDITORE is not in the INSERT column list, and the grid's ID cell
-                            ' stays empty after the insert.
+                            ' IDVENDITORE is not in the INSERT column list; the id the insert gives
+                            ' the row goes back into the grid's ID cell, so a later save pass updates it.
                             If IdVenditrice = 0 Then
                                 StrSql.Append("INSERT INTO VENDITORI (COGNOME, NOME, CODICE, ENABLED, CODICE_ESTESO) VALUES (:pCOGNOME, :pNOME, :pCODICE, :pENABLED, :pCODICE_ESTESO)")
 
@@ -163,7 +163,7 @@ Public Module mdlVenditori
                                 Param.Add(":pCODICE", Riga.Cells("CODICE").Value)
                                 Param.Add(":pCODICE_ESTESO", Riga.Cells("CODICE_ESTESO").Value)
 
-                                Connection.ExecuteNonQuery(StrSql.ToString, Param, True)
+                                Riga.Cells("IDVENDITORE").Value = Connection.ExecuteNonQuery(StrSql.ToString, "IDVENDITORE", Param, True).ToString
 
                             Else
                                 StrSql.Append("UPDATE VENDITORI SET COGNOME = :pCOGNOME, NOME = :PNOME, CODICE = :pCODICE, ENABLED = :pENABLED, CODICE_ESTESO = :pCODICE_ESTESO WHERE IDVENDITORE = :pIDVENDITORE")

@@ -43,4 +43,35 @@ Public Class SellersTests
             oConn.Close()
         End Try
     End Sub
+
+    ''' <summary>Two new sellers, one whose surname is longer than its column: the other is saved, the dialog comes back, the
+    ''' surname is shortened and OK pressed again; the seller saved first is not inserted a second time.</summary>
+    <Fact> Public Sub SellerSavedBeforeAFailedRowIsNotInsertedAgain()
+        Dim oConn = Db009.OpenChecked()
+        oConn.ExecuteNonQuery("delete from VENDITORI where CODICE in ('V017A', 'V017B')")
+        ' Oracle refuses a value longer than its column (ORA-12899); strict mode makes the stand-in do the same.
+        oConn.ExecuteNonQuery("set session sql_mode = concat(@@sql_mode, ',STRICT_ALL_TABLES')")
+        Dim h As New Dictionary(Of String, Action(Of Form)) From {
+            {"frmEditTable", Sub(f)
+                                 Dim g = SettingsTests.Ctl(Of DataGridView)(f, "dgvEdit")
+                                 g.Rows.Add(Nothing, "ROSSI017", "MARIO", 1, "V017A", "")
+                                 Dim rLong = g.Rows(g.Rows.Add(Nothing, New String("X"c, 120), "LUIGI", 1, "V017B", ""))
+                                 AddHandler f.VisibleChanged, Sub()
+                                                                  If f.Visible Then f.BeginInvoke(Sub()
+                                                                                                      rLong.Cells("COGNOME").Value = "VERDI017"
+                                                                                                      Ui017.Click(f, "btnOK")
+                                                                                                  End Sub)
+                                                              End Sub
+                                 Ui017.Click(f, "btnOK")
+                             End Sub}}
+        Try
+            Dim msgs = Ui017.Dialogs(DialogResult.OK, h, Sub() DralaVex.mdlVenditori.GestioneVenditori(oConn))
+            Assert.Equal({"Errore nel salvataggio."}, msgs.ToArray)
+            Assert.Equal(1D, Db009.Scalar(oConn, "select count(*) from VENDITORI where CODICE = 'V017A'"))
+            Assert.Equal("VERDI017", Db009.Scalar(oConn, "select COGNOME from VENDITORI where CODICE = 'V017B'"))
+            oConn.ExecuteNonQuery("delete from VENDITORI where CODICE in ('V017A', 'V017B')")
+        Finally
+            oConn.Close()
+        End Try
+    End Sub
 End Class
