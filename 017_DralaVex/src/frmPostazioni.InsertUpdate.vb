@@ -24,8 +24,8 @@ Partial Public Class frmPostazioni
 
         Dim rs As Priradex.Data.IRecordSet = Nothing
 
-        ' Any exception ends the method without notice to the caller, and statements already
-        ' committed stay committed.
+        ' Any exception goes on to the caller: the save in btnSaveCassa_Click shows it and stops
+        ' there. Statements already committed stay committed.
         Try
 
             ' A printer id of zero means no printer, so the row is deleted rather than stored with
@@ -152,7 +152,7 @@ Partial Public Class frmPostazioni
             End If
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub

@@ -59,6 +59,44 @@ Public Class WorkstationsTests
         Assert.Equal({"Inserire la descrizione della cassa", "Selezionare una stampante per gli Scontrini fiscali."}, msgs.ToArray)
     End Sub
 
+    ''' <summary>The receipt printer chosen for a new till is deleted (from the printers screen) before Salva: the printer
+    ''' can't be stored, and the save says so.</summary>
+    <Fact> Public Sub TillSaveWhosePrinterCannotBeStoredReportsTheError()
+        Dim oSeed = Db009.OpenChecked()
+        Dim aClean = {"delete from POSTAZIONI_TIPDOC_STAMPANTI where IDPOSTAZIONE in (select IDPOSTAZIONE from POSTAZIONI where DESCR = 'CASSA 017 P')",
+                      "delete from TASTIERE_POSTAZIONI where IDPOSTAZIONE in (select IDPOSTAZIONE from POSTAZIONI where DESCR = 'CASSA 017 P')",
+                      "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE in (select IDPOSTAZIONE from POSTAZIONI where DESCR = 'CASSA 017 P')",
+                      "delete from POSTAZIONI where DESCR = 'CASSA 017 P'",
+                      "delete from STAMPANTI where IDPRINT = 9175", "delete from TASTIERE where IDTASTIERA = 9177", "delete from ZONE_LOCALE where IDZONA = 9176"}
+        For Each cSql In aClean.Concat({"insert into STAMPANTI (IDPRINT, NOME, TIPO, MODELLO, PARAMETRI) values (9175, 'STAMPANTE 017 P', 'FS', 'DEMO FISCALE', '')",
+                          "insert into TASTIERE (IDTASTIERA, DESCR, TIPO) values (9177, 'PROVA017 CASSA P', 0)",
+                          "insert into ZONE_LOCALE (IDZONA, DESCR) values (9176, 'ZONA 017 P')"})
+            oSeed.ExecuteNonQuery(cSql)
+        Next
+        oSeed.Close()
+        Dim msgs = SettingsTests.Drive(Function(c) New DralaVex.frmPostazioni(c),
+            Sub(f, c)
+                Ui017.Click(f, "btnNew")
+                SettingsTests.Ctl(Of TextBox)(f, "txtDESCR").Text = "CASSA 017 P"
+                SettingsTests.Ctl(Of ComboBox)(f, "cmbTipoIdentificativo").SelectedIndex = 0
+                SettingsTests.Ctl(Of TextBox)(f, "txtIDSecurity").Text = "PC017P"
+                Dim cmbZona = SettingsTests.Ctl(Of ComboBox)(f, "cmbZona")
+                cmbZona.SelectedItem = cmbZona.Items.Cast(Of ClassiInterfaccia.clsItemComboStandard).First(Function(i) i.Id.ToString = "9176")
+                Dim cmbTas = SettingsTests.Ctl(Of ComboBox)(f, "cmbTastiere")
+                cmbTas.SelectedItem = cmbTas.Items.Cast(Of Object).First(Function(i) CLng(i.ID) = 9177)
+                SettingsTests.Ctl(Of CheckBox)(f, "chkTipDocSCONTRINO").Checked = True
+                Dim cmbPrn = SettingsTests.Ctl(Of ComboBox)(f, "cmbPrinterSCONTRINO")
+                cmbPrn.SelectedItem = cmbPrn.Items.Cast(Of Printers.mdlPrintDef.clsPrinter).First(Function(p) p.IdPrint = 9175)
+                c.ExecuteNonQuery("delete from STAMPANTI where IDPRINT = 9175")
+                Ui017.Click(f, "btnSaveCassa")
+                For Each cSql In aClean
+                    c.ExecuteNonQuery(cSql)
+                Next
+            End Sub)
+        Assert.Single(msgs)
+        Assert.StartsWith("Errore durante il salvataggio della cassa", msgs(0))
+    End Sub
+
     ''' <summary>A till with no zone whose stored payment list is '97311': picking it loads its settings, and of the methods
     ''' 9731 and 97311 only 97311 is ticked.</summary>
     <Fact> Public Sub TillWithoutZoneLoadsOnlyItsPaymentMethods()
