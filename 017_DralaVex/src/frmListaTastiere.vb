@@ -194,6 +194,7 @@ Public Class frmListaTastiere
                 Call CloseWaitMessage()
             Catch ex As Exception
                 Call CloseWaitMessage()
+                BoxMsgBox.Message("Errore durante l'apertura della tastiera.", MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
             End Try
         End If
         ' The wait cursor is cleared here too, as a safeguard on every path.

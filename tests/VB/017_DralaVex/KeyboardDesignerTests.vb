@@ -80,4 +80,32 @@ Public Class KeyboardDesignerTests
             oConn.Close()
         End Try
     End Sub
+
+    ''' <summary>The database drops the program's session before Apri: the keyboard can't be loaded, and opening it says so.</summary>
+    <Fact> Public Sub KeyboardThatCannotBeLoadedReportsTheError()
+        Dim oSeed = Db009.OpenChecked()
+        oSeed.ExecuteNonQuery("delete from TASTIERE where IDTASTIERA = 9178")
+        oSeed.ExecuteNonQuery("insert into TASTIERE (IDTASTIERA, DESCR, TIPO) values (9178, 'PROVA017 APRI', 0)")
+        Dim oConn = Db009.OpenChecked()
+        Try
+            Dim msgs = Ui017.Dialogs(DialogResult.OK, New Dictionary(Of String, Action(Of Form)),
+                Sub()
+                    Using f As New DralaVex.frmListaTastiere(oConn)
+                        f.Show()
+                        Application.DoEvents()
+                        Dim lista = Ui012.Find(Of DralaVex.usrListaTastiere)(f)
+                        lista.IdTastiera = 9178
+                        oSeed.ExecuteNonQuery("kill " & Db009.Scalar(oConn, "select connection_id() from dual").ToString)
+                        Ui017.Click(lista, "btnOpen")
+                        f.Close()
+                    End Using
+                End Sub)
+            Assert.Single(msgs)
+            Assert.StartsWith("Errore durante l'apertura della tastiera", msgs(0))
+        Finally
+            oConn.Close()
+            oSeed.ExecuteNonQuery("delete from TASTIERE where IDTASTIERA = 9178")
+            oSeed.Close()
+        End Try
+    End Sub
 End Class
