@@ -31,6 +31,11 @@ Public Class clsNcrPrinter
 
     Dim cErrorMessage As String = ""
 
+    ''' <summary>
+    ''' Seconds CheckStatus waits for the printer's reply.
+    ''' </summary>
+    Const TIMEOUT_PORTA_COM As Integer = 2
+
     Sub New(ByVal Connection As Priradex.Data.IConnection, _
             ByVal IdPrinter As Long)
 
@@ -194,8 +199,8 @@ Public Class clsNcrPrinter
 
     ''' <summary>
     ''' Sends the single byte 0x0B and then blocks the caller until a DataReceived or ErrorReceived
-    ''' handler sets the flag. There is no timeout, so if the printer never replies, this call never
-    ''' returns. No value is assigned, so the result is the Boolean default.
+    ''' handler sets the flag, or TIMEOUT_PORTA_COM seconds pass when the printer does not reply.
+    ''' No value is assigned, so the result is the Boolean default.
     ''' </summary>
     Public Function CheckStatus(ByVal AutoReset As Boolean) As Boolean Implements IPrinterFiscale.CheckStatus
 
@@ -208,7 +213,8 @@ Public Class clsNcrPrinter
 
         ' The flag is set on the SerialPort event thread, not on this one; polling every 10 ms is
         ' what hands the reply over.
-        Do While (Not DataReceived)
+        Dim StartTime As Date = Now
+        Do While (Not DataReceived) AndAlso Now <= StartTime.AddSeconds(TIMEOUT_PORTA_COM)
             System.Threading.Thread.Sleep(10)
         Loop
 
