@@ -29,9 +29,9 @@ Public Class clsORAtoMDBcasting
                     End If
                 Case System.TypeCode.DateTime
                     If Value Is Nothing Then
-                        cValue = "#" & Format(Row(ColumnName), "dd-MM-yyyy HH.mm.ss") & "#"
+                        cValue = "#" & Format(Row(ColumnName), "yyyy-MM-dd HH\:mm\:ss") & "#"
                     Else
-                        cValue = "#" & Format(CDate(Value), "dd-MM-yyyy HH.mm.ss") & "#"
+                        cValue = "#" & Format(CDate(Value), "yyyy-MM-dd HH\:mm\:ss") & "#"
                     End If
                 Case System.TypeCode.SByte, System.TypeCode.Byte, System.TypeCode.Int16, System.TypeCode.UInt16, System.TypeCode.Int32, _
                      System.TypeCode.UInt32, System.TypeCode.Int64, System.TypeCode.UInt64, System.TypeCode.Single, System.TypeCode.Double, System.TypeCode.Decimal

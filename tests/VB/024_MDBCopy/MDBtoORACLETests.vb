@@ -67,6 +67,18 @@ Public Class MDBtoORACLETests
         Assert.Equal({"901|11", "902|33"}, MdbSql("select CODICE, PASSWORD from UTENTI order by CODICE"))
     End Sub
 
+    ''' <summary>An Oracle date goes into the Access SQL as a literal that Jet reads one way only, year first and
+    ''' with colons, whatever the desktop's culture: 2 January at 15:30 is not read as 1 February.</summary>
+    <Fact>
+    Public Sub ADateGoesToTheMdbAsAnUnambiguousLiteral()
+        Dim oTab As New DataTable
+        oTab.Columns.Add("ULTIMOACCESSO", GetType(Date))
+        Dim oRow As DataRow = oTab.Rows.Add(New Date(2026, 1, 2, 15, 30, 0))
+        Dim oCasting As New clsORAtoMDBcasting
+        Assert.Equal("#2026-01-02 15:30:00#", oCasting.GetStringToInsert(oRow, oTab, "ULTIMOACCESSO"))
+        Assert.Equal("#2026-01-02 15:30:00#", oCasting.GetStringToInsert(oRow, oTab, "ULTIMOACCESSO", oRow(0)))
+    End Sub
+
     <Fact>
     Public Sub AMissingMdbIsNotOpened()
         Dim oCopy As New clsMDBtoORACLE(cMdb & ".manca", OraConcession)
