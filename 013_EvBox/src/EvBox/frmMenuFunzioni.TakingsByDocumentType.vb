@@ -351,6 +351,7 @@ Partial Public Class frmMenuFunzioni
                 Else
                     bRes = oPrinterNF.Open
                 End If
+                Dim bAperto As Boolean = bRes
 
                 If bRes = True Then
                     If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
@@ -361,8 +362,8 @@ Partial Public Class frmMenuFunzioni
                     End If
                 End If
 
-                ' The body and the close of the document both run only when Open and the header
-                ' setup succeeded.
+                ' The body runs only when Open and the header setup succeeded; the close of the
+                ' document runs whenever Open succeeded, as in IncassoTipoDocumento.
                 If bRes = True Then
                     If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                         oPrinter.DocNonFiscaleRIGA(0, 0, PadCenter(Translate("Tipo Documento/Aliquota"), 30), Printers.IPrinterFiscale.TypeFont.NORMAL)
@@ -479,7 +480,9 @@ Partial Public Class frmMenuFunzioni
                         oPrinterNF.PrintLine(Translate("Tot.Ann.") & Format(TOTA, "#,##0.00").PadLeft(26))
                         oPrinterNF.PrintLine(" ")
                     End If
+                End If
 
+                If bAperto = True Then
                     If oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = mdlPrintDef.TipoStampante.FiscaleRete Then
                         ' The fiscal document is closed before CloseFiscalPrinter, with the same 4
                         ' s pause as after opening.

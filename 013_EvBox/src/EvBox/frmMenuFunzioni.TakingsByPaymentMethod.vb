@@ -116,6 +116,7 @@ Partial Public Class frmMenuFunzioni
                 ' stampanti non fiscali
                 bret = oPrnNonFiscal.Open()
             End If
+            Dim bAperto As Boolean = bret
 
             If bret Then
                 If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
@@ -305,9 +306,11 @@ Partial Public Class frmMenuFunzioni
                     End If
 
                 End If
+            End If
 
-                ' This close step is reached only when the header steps above succeeded. Otherwise
-                ' the method returns False without closing the document.
+            ' The close step runs whenever the document was opened, also when a header step
+            ' failed and the method returns False.
+            If bAperto Then
                 If oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleSeriale OrElse oStdPrinter.Tipo = Printers.mdlPrintDef.TipoStampante.FiscaleRete Then
                     ' CHIUDE IL DOCUMENTO NON FISCALE
                     oPrinter.DocNonFiscaleCLOSE(0)
