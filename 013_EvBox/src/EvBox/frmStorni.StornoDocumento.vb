@@ -217,7 +217,8 @@ Partial Public Class frmStorni
                     End If
                 End If
                 ' The lines not selected go into a new type-42 document for the same station and
-                ' operator. A failure here is swallowed and leaves nIdDocSospeso unchanged.
+                ' operator. A failure here is reported, stops the void and leaves nIdDocSospeso
+                ' unchanged.
                 If lStornaDoc AndAlso lParzialeConTaxFree Then
                     'Tento la CREAZIONE DI UN DOCUMENTO DI VENDITA con le righe Selezionate
                     'Devo rimuovere le righe già selezionate dall'ordine de Recordset
@@ -262,16 +263,18 @@ Partial Public Class frmStorni
                         Next
                         oDoc_Sospeso.Destinatario = New clsAnagrafica(2, Connection)
                         oDoc_Sospeso.DestinatarioMerce = New clsAnagrafica(2, Connection)
-                        oDoc_Sospeso.SaveDocumento(False, False)
-                        nIdDocSospeso = oDoc_Sospeso.IdDoc
+                        lStornaDoc = oDoc_Sospeso.SaveDocumento(False, False)
+                        If lStornaDoc Then nIdDocSospeso = oDoc_Sospeso.IdDoc
                     Catch ex As Exception
-
+                        lStornaDoc = False
                     Finally
                         ' The selection is cleared whether or not the suspended document was
                         ' saved.
                         oListIdVendSelected.Clear()
                     End Try
-
+                    If Not lStornaDoc Then
+                        BoxMsgBox.Message("Impossibile salvare gli articoli non stornati in un nuovo documento." & vbCrLf & "Documento non annullato.", MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+                    End If
                 End If
                 If lStornaDoc Then
                     ' The non-virtual paid amount is taken before the document is voided.

@@ -25,9 +25,9 @@ Public Class TillReturnsTests
     End Function
 
     ''' <summary>Opens the returns screen and finds the document by number, as typed on its number panel.</summary>
-    Private Function Storni(oConn As IConnection, oPc As ClassiInterfaccia.ClientPC, nIdDoc As Long) As frmStorni
+    Private Function Storni(oConn As IConnection, oPc As ClassiInterfaccia.ClientPC, nIdDoc As Long, Optional oTaxFree As ITaxFreeProvider = Nothing) As frmStorni
         Dim oOp As New clsOperatoreBox(1, oConn)
-        Dim f As New frmStorni(oConn, oPc, oOp, New Printers.clsPrinterFiscaleVideo(oConn, 0), oOp, Nothing)
+        Dim f As New frmStorni(oConn, oPc, oOp, New Printers.clsPrinterFiscaleVideo(oConn, 0), oOp, oTaxFree)
         f.Show()
         TillMenu013.Attendi(Function() False, 1)
         Ui012.Invoke(f, "ShowNumeroDoc")
@@ -130,6 +130,85 @@ Public Class TillReturnsTests
         Finally
             tmr.Stop()
             tmrBox.Stop()
+            oConn.Close()
+        End Try
+    End Sub
+
+    ''' <summary>The till's tax-free provider: every receipt was issued tax-free until its form is voided.</summary>
+    Private Class TaxFree
+        Implements ITaxFreeProvider
+        Private lVoided As Boolean
+        Public Function ProviderCode() As String Implements ITaxFreeProvider.ProviderCode
+            Return "TF"
+        End Function
+        Public Function ProviderDesc() As String Implements ITaxFreeProvider.ProviderDesc
+            Return "TF"
+        End Function
+        Public Function ProviderImage() As Drawing.Image Implements ITaxFreeProvider.ProviderImage
+            Return Nothing
+        End Function
+        Public Function ProviderError() As Exception Implements ITaxFreeProvider.ProviderError
+            Return Nothing
+        End Function
+        Public Function Init(c As IConnection) As Boolean Implements ITaxFreeProvider.Init
+            Return True
+        End Function
+        Public Function Issue(d As clsDocumento) As Boolean Implements ITaxFreeProvider.Issue
+            Return True
+        End Function
+        Public Function ReIssue(n As Long) As Boolean Implements ITaxFreeProvider.ReIssue
+            Return True
+        End Function
+        Public Function RePrint(n As Long) As Boolean Implements ITaxFreeProvider.RePrint
+            Return True
+        End Function
+        Public Function Void(n As Long) As Boolean Implements ITaxFreeProvider.Void
+            lVoided = True
+            Return True
+        End Function
+        Public Function Elegible(d As clsDocumento, v As Boolean) As Boolean Implements ITaxFreeProvider.Elegible
+            Return True
+        End Function
+        Public Function CheckDocumentoIsTaxFree(n As Long) As Boolean Implements ITaxFreeProvider.CheckDocumentoIsTaxFree
+            Return Not lVoided
+        End Function
+        Public Function CheckDocumentoIsTaxFreeAnnullato(n As Long) As Boolean Implements ITaxFreeProvider.CheckDocumentoIsTaxFreeAnnullato
+            Return lVoided
+        End Function
+        Public Function CheckRifDocumentoIsTaxFree(c As String) As Long Implements ITaxFreeProvider.CheckRifDocumentoIsTaxFree
+            Return 0
+        End Function
+        Public Function ReIssueSearch() As Boolean Implements ITaxFreeProvider.ReIssueSearch
+            Return False
+        End Function
+        Public Function ProviderRefID() As String Implements ITaxFreeProvider.ProviderRefID
+            Return ""
+        End Function
+    End Class
+
+    ''' <summary>A line of a tax-free receipt voided (the receipt voided whole, its other line kept as a suspended sale) while
+    ''' the database refuses that suspended sale: the receipt is left as it was and the operator is told.</summary>
+    <Fact>
+    Public Sub APartialTaxFreeVoidWhoseOtherLineCannotBeKeptVoidsNothing()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim oPc = TillMenu013.Postazione(oConn)
+        Dim nIdDoc = Scontrino(oConn, oPc)
+        Dim oPar As New clsParameters(":pIDDOC", nIdDoc)
+        oConn.ExecuteNonQuery("create or replace trigger T013_SOSPESO before insert on DOCUMENTI for each row begin if NEW.IDTIP_DOC = 42 then signal sqlstate '45000' set message_text = 'disco pieno'; end if; end")
+        Dim messages As New List(Of String)
+        Dim tmrBox = Ui012.AnswerBoxes(DialogResult.Yes, messages), tmrSys = Till013.CloseSystemBoxes(messages)
+        Dim tmr = TillMenu013.Dialoghi(New List(Of String), cNota:="Reso")
+        Try
+            Using f = Storni(oConn, oPc, nIdDoc, New TaxFree)
+                CType(Ui012.Field(f, "oListIdVendSelected"), SortedList).Add(CLng(Db009.Scalar(oConn, "select min(IDVEND) from VENDITE where IDDOC = :pIDDOC", oPar)), True)
+                Ui012.Invoke(f, "btnStornoVendita_Click", f, EventArgs.Empty)
+                Assert.Equal("0/0", Stato(oConn, nIdDoc))
+                Assert.Contains(messages, Function(m) m.Contains("non annullato"))
+                Assert.Equal(0L, f.IdDocSospeso)
+            End Using
+        Finally
+            tmr.Stop() : tmrBox.Stop() : tmrSys.Stop()
+            oConn.ExecuteNonQuery("drop trigger if exists T013_SOSPESO")
             oConn.Close()
         End Try
     End Sub
