@@ -137,7 +137,7 @@ Public Class usrProposizioneMenu
 
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
