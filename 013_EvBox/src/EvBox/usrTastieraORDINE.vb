@@ -353,7 +353,11 @@ Public Class usrTastieraORDINE
         ' StopThreads is shared, so this also stops the child-node loop.
         clsStopThreadTastiera.StopThreads = True
 
-        oThreadImagesTastiera.Join()
+        ' The image thread may be waiting in its Invoke on this thread, so messages are pumped
+        ' while it winds down.
+        While Not oThreadImagesTastiera.Join(50)
+            Application.DoEvents()
+        End While
     End Sub
 
     ''' <summary>

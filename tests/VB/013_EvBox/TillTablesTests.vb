@@ -258,6 +258,54 @@ Public Class TillTablesTests
         Assert.Equal(3D, Db009.Scalar(oConn, "select sum(QTA) from OCCUPAZIONE where IDUBICAZIONE in (9134, 9135) and IDSTATO = 300"))
     End Sub
 
+    ''' <summary>Keyboard 9321: ten categories (11..20) under the root, each with a key of article 9136 (21..30) that
+    ''' has an image.</summary>
+    Private Shared Function TastieraConImmagine(oConn As IConnection) As Long
+        Articolo(oConn)
+        Dim oPng As New IO.MemoryStream
+        Using oBmp As New Drawing.Bitmap(8, 8)
+            oBmp.Save(oPng, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim cNodo = "insert into NODI_TASTIERA (IDTASTIERA, IDNODO, IDNODO_PADRE, DESCR, TIPO, IDARTICOLO, AUTOSIZE, BACKCOLOR, FORECOLOR, FONT_NAME, FONT_SIZE, FONT_BOLD, FONT_UNDERLINE, FONT_ITALIC, TEXT_ALIGN, IMAGE_ALIGN, TEXT_IMAGE_RELATION, TOP, LEFT, WIDTH, HEIGHT, BACKGROUND_IMAGE_LAYOUT, GRID_WIDTH, IMAGE_ENABLED, SMALL_IMAGE) values (9321, :pN, :pP, 'TASTO', :pT, :pA, 0, -1250856, -16777216, 'DejaVu Sans', 9, 1, 0, 0, 32, 32, 0, 0, :pN, 75, 40, 1, 0, 1, :pI)"
+        oConn.ExecuteNonQuery("delete from NODI_TASTIERA where IDTASTIERA = 9321")
+        oConn.ExecuteNonQuery("delete from TASTIERE where IDTASTIERA = 9321")
+        oConn.ExecuteNonQuery("insert into TASTIERE (IDTASTIERA, DESCR, TIPO, SCREEN_WIDTH, SCREEN_HEIGHT, SCREEN_MODE) values (9321, 'Tastiera immagini 013', 0, 0, 0, 0)")
+        For n = 1 To 30
+            Dim p As New clsParameters(":pN", n)
+            p.Add(":pP", If(n = 1, 0, If(n <= 20, 1, n - 10))) : p.Add(":pT", If(n = 1, 0, If(n <= 20, 1, 3))) : p.Add(":pA", If(n <= 20, 0, 9136))
+            p.Add(":pI", If(n > 20, CObj(oPng.ToArray), DBNull.Value))
+            oConn.ExecuteNonQuery(cNodo, p)
+        Next
+        oConn.ExecuteNonQuery("commit")
+        Return 9321
+    End Function
+
+    ''' <summary>The order screen closed while its keyboard's image loader waits to put an image on a key (an order has
+    ''' shown the keyboard; the screen's thread is busy meanwhile): the loader ends and the screen closes, no hang.</summary>
+    <Fact>
+    Public Sub ClosingTheOrderScreenWhileKeyImagesLoadDoesNotHang()
+        Dim oConn = Db009.OpenChecked()
+        Dim oPc = Postazione(oConn)
+        Dim nIdTastiera = TastieraConImmagine(oConn)
+        Using oVendita = Vendita(oConn, oPc)
+            oVendita.Show()
+            oVendita.IdTastiera = nIdTastiera
+            Dim oFrmTastiera As Form = Till013.TillCtl(oVendita, "oFrmTastieraOrdine")
+            oFrmTastiera.Show() ' as an order shows it, while the keys still load
+            oFrmTastiera.Hide()
+            Threading.Thread.Sleep(2000) ' the screen's thread busy: the loader waits in its Invoke
+            Dim oLoader As Threading.Thread = Field(Till013.TillCtl(oFrmTastiera, "UsrTastieraORDINE"), "oThreadImagesTastiera")
+            ' a hang is broken after 10 seconds, so that the test fails instead of waiting
+            Dim oWatch As New Threading.Thread(Sub()
+                                                   If Not oLoader.Join(10000) Then oLoader.Interrupt()
+                                               End Sub)
+            oWatch.Start()
+            Dim t0 = Now
+            oVendita.Close()
+            Assert.True((Now - t0).TotalSeconds < 8)
+        End Using
+    End Sub
+
     ''' <summary>An order holding courses 2, 5 and 9: "Invia altre Portate" of its reprint menu lists all three.</summary>
     <Fact>
     Public Sub EveryHeldCourseIsListedForSending()
