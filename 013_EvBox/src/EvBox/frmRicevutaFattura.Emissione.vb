@@ -307,6 +307,14 @@ Partial Public Class frmRicevutaFattura
                     ' so they must follow the save.
                     Emissione = oNewDoc.SaveDocumento(False, False)
 
+                    ' Without a saved document, its order rows go back to the order in state 20, as
+                    ' Abbandona puts them back, so they can be billed again.
+                    If Emissione = False Then
+                        For Each oRiga As clsRigaDocumento In oNewDoc.Righe
+                            If oRiga.IdVendPrec > 0 Then Connection.ExecuteNonQuery("update vendite set idstato_avanzamento = 20 where idvend = :pIDVEND", New Priradex.Data.clsParameters(":pIDVEND", oRiga.IdVendPrec), False)
+                        Next
+                    End If
+
 
                     If Emissione = True Then
 

@@ -183,6 +183,31 @@ Public Class TillFatturazioneTests
         oConn.Close()
     End Sub
 
+    ''' <summary>An invoice to a customer with no currency fails to save: the order's rows stay delivered (20), to be
+    ''' billed again, rather than issued with no document.</summary>
+    <Fact>
+    Public Sub AnInvoiceThatFailsToSaveLeavesTheRowsToBill()
+        Dim oConn = Db009.OpenChecked()
+        Dim oPc = Postazione(oConn)
+        Dim nIdOrdine = Ordine(oConn, 1)
+        ClienteFattura(oConn)
+        oConn.ExecuteNonQuery("update ANAGRAFICA set IDVALUTA = null where IDANAGRAFICA = 9370")
+        oConn.ExecuteNonQuery("commit")
+        Dim receipts As New List(Of String), msgs As New List(Of String), errs As New List(Of String)
+        Dim tmrErr = Till013.CloseSystemBoxes(errs)
+        Try
+            Conto(oConn, oPc, Sub(f)
+                                  Find(Of EvBox.clsBtnRicevutaFattura)(f, Function(b) b.Name = "btnAnagrafica").PerformClick()
+                                  TillTablesTests.Btn(f, "btnEMETTI").PerformClick()
+                              End Sub, receipts, msgs)
+        Finally
+            tmrErr.Stop()
+        End Try
+        Assert.Empty(receipts)
+        Assert.Equal(20D, Db009.Scalar(oConn, "select max(IDSTATO_AVANZAMENTO) from VENDITE where IDDOC = :pID", New clsParameters(":pID", nIdOrdine)))
+        oConn.Close()
+    End Sub
+
     ''' <summary>The documents issued after nIdDocDa (the order): type and amount of each row, in order.</summary>
     Private Shared Function Quote(oConn As IConnection, nIdDocDa As Long) As String
         Dim rs As IRecordSet = oConn.ExecuteQuery("select D.IDTIP_DOC, V.IMPORTO from DOCUMENTI D, VENDITE V where D.IDDOC > :pID and D.IDTIP_DOC in (2, 10, 18) and V.IDDOC = D.IDDOC order by D.IDDOC", New clsParameters(":pID", nIdDocDa))
