@@ -298,7 +298,8 @@ Public Class frmProposizioneMenu
 
     Private Sub CaptureClearSelected()
 
-        For Each oUsrPropMenu As usrPropMenu In pnlItems.Controls
+        ' pnlItems also holds the separator panels between the product blocks.
+        For Each oUsrPropMenu As usrPropMenu In pnlItems.Controls.OfType(Of usrPropMenu)()
 
             oUsrPropMenu.ClearSelection()
 

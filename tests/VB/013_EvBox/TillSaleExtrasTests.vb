@@ -341,6 +341,42 @@ Public Class TillSaleExtrasTests
         oConn.Close()
     End Sub
 
+    ''' <summary>The menu proposal (frmProposizioneMenu, as the till shows it) for two products: touching a component of
+    ''' the second product's menu chooses that menu.</summary>
+    <Fact>
+    Public Sub AMenuProposedForTwoProductsIsChosenByTouch()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim oMenus As New Collection
+        For Each n In {9411L, 9412L}
+            Dim m As New EvBox.usrTastieraBox.clsItemMenuProposto(n, 1, "MENU " & n, "M")
+            m.Items.Add(New EvBox.usrTastieraBox.clsItemMenuProposto(n + 10, "PANINO " & n, "P"))
+            oMenus.Add(m)
+        Next
+        Dim oErr As Exception = Nothing, nTicks As Integer = 0
+        Dim tmr = OnForm("frmProposizioneMenu", Sub(d)
+                                                    nTicks += 1
+                                                    If nTicks > 60 Then d.DialogResult = DialogResult.Abort
+                                                    Dim l = Ui012.Find(Of Label)(d, Function(x) x.Text = "MENU 9412")
+                                                    If l Is Nothing OrElse Ui012.InsideDoEvents() Then Exit Sub
+                                                    Dim b = Ui012.Find(Of ClassiArticolo.clsButtonNode)(l.Parent.Parent)
+                                                    Try
+                                                        Ui012.Invoke(b, "OnClick", EventArgs.Empty)
+                                                    Catch ex As Exception
+                                                        oErr = ex : d.DialogResult = DialogResult.Abort
+                                                    End Try
+                                                End Sub)
+        Using f As New EvBox.frmProposizioneMenu(oMenus, New clsDocumento(oConn), oConn)
+            Try
+                f.ShowDialog()
+            Finally
+                tmr.Stop()
+            End Try
+            Assert.Null(oErr)
+            Assert.Equal(9412L, f.MenuSelected.IdProdotto)
+        End Using
+        oConn.Close()
+    End Sub
+
     ''' <summary>The till's stock check (CheckGiacenzaXXX) of a stock article with no unit scale, asked for more than it
     ''' holds: the shortage window shows the article, then the cashier is asked whether to go on, and Yes lets it through.</summary>
     <Fact>
