@@ -388,12 +388,18 @@ Public Class frmVariantiRigaOrdine
     Private Sub InitScrollVariantiSourceTarget()
         VScrollADD_SOURCE.Contaniner = Me.pnlADD_SOURCE_MAIN
         VScrollADD_TARGET.Contaniner = Me.pnlADD_TARGET_MAIN
+        VScrolDEL_SOURCE.Contaniner = Me.pnlDEL_SOURCE_MAIN
+        VScrollDEL_TARGET.Contaniner = Me.pnlDEL_TARGET_MAIN
 
         AddHandler VScrollADD_SOURCE.ValueChanged, AddressOf CaptureScrollBarADDSOURCE
         AddHandler VScrollADD_TARGET.ValueChanged, AddressOf CaptureScrollBarADDTARGET
+        AddHandler VScrolDEL_SOURCE.ValueChanged, AddressOf CaptureScrollBarDELSOURCE
+        AddHandler VScrollDEL_TARGET.ValueChanged, AddressOf CaptureScrollBarDELTARGET
 
         VScrollADD_SOURCE.RefreshBar()
         VScrollADD_TARGET.RefreshBar()
+        VScrolDEL_SOURCE.RefreshBar()
+        VScrollDEL_TARGET.RefreshBar()
     End Sub
 
     Private Sub CaptureScrollBarADDSOURCE(ByVal Value As Single)
@@ -404,6 +410,14 @@ Public Class frmVariantiRigaOrdine
 
     Private Sub CaptureScrollBarADDTARGET(ByVal Value As Single)
         pnlADD_TARGET.Top = -Value
+    End Sub
+
+    Private Sub CaptureScrollBarDELSOURCE(ByVal Value As Single)
+        pnlDEL_SOURCE.Top = -Value
+    End Sub
+
+    Private Sub CaptureScrollBarDELTARGET(ByVal Value As Single)
+        pnlDEL_TARGET.Top = -Value
     End Sub
 
     ''' <summary>
