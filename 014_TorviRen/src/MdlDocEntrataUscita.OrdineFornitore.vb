@@ -498,7 +498,7 @@ REOPEN:
                 Connection.EndTransaction()
             End If
         Catch ex As Exception
-
+            If Not Connection.GetOtransaction() Is Nothing Then Connection.RollBack()
         End Try
     End Sub
     ''' <summary>
@@ -549,7 +549,7 @@ REOPEN:
                 lEliminato = True
             End If
         Catch ex As Exception
-
+            If Not Connection.GetOtransaction() Is Nothing Then Connection.RollBack()
         End Try
         Return lEliminato
     End Function

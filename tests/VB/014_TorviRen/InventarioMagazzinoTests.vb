@@ -219,4 +219,27 @@ Public Class InventarioMagazzinoTests
         End Try
     End Sub
 
+    ''' <summary>Deleting the open provisional inventory while another session holds its document: nothing of it goes,
+    ''' and its rows are still there for the same connection.</summary>
+    <Fact>
+    Public Sub AProvisionalInventoryThatCannotBeDeletedStaysWhole()
+        Dim oConn As IConnection = Db009.OpenChecked(), oOther As IConnection = TestDb.Open()
+        Try
+            For Each cSql In {"update DOCUMENTI set IDSTATO = 1 where IDTIP_DOC = 34 and IDSTATO = 0", "delete from VENDITE where IDDOC = 9740",
+                              "delete from DOCUMENTI where IDDOC = 9740", "insert into DOCUMENTI (IDDOC, IDTIP_DOC, IDSTATO, DATA_INS) values (9740, 34, 0, SYSDATE)",
+                              "insert into VENDITE (IDVEND, IDDOC, IDARTICOLO, QTA) values (9740, 9740, 9101, 1)", "set session innodb_lock_wait_timeout = 1"}
+                oConn.ExecuteNonQuery(cSql)
+            Next
+            oOther.BeginTransaction()
+            oOther.ExecuteNonQuery("update DOCUMENTI set IDSTATO = 0 where IDDOC = 9740")
+            Assert.False(MdlDocEntrataUscita.EliminaInventarioProvvisorioAperto(oConn))
+            oOther.RollBack()
+            Assert.Equal(1D, Db009.Scalar(oConn, "select count(*) from VENDITE where IDDOC = 9740"))
+        Finally
+            oConn.ExecuteNonQuery("delete from VENDITE where IDDOC = 9740")
+            oConn.ExecuteNonQuery("delete from DOCUMENTI where IDDOC = 9740")
+            oConn.Close() : oOther.Close()
+        End Try
+    End Sub
+
 End Class
