@@ -38,17 +38,16 @@ Public Class clsTipoDato
         End Try
 
         If oTmp Is Nothing Then
-            InitTipoDato()
-            ' Only the first instance of each type queries the database and registers itself;
+            ' Only the first instance of each type that reads the database registers itself;
             ' later instances copy its description and format.
-            clsSingletonCollection.Objects("TIPO_DATO", nIdTipoDato.ToString()) = Me
+            If InitTipoDato() Then clsSingletonCollection.Objects("TIPO_DATO", nIdTipoDato.ToString()) = Me
         Else
             cDescr = oTmp.Descrizione
             cFormat = oTmp.Format
         End If
     End Sub
 
-    Private Sub InitTipoDato()
+    Private Function InitTipoDato() As Boolean
         Try
             ' Concatenating the enum puts its numeric code in the query (e.g. 21 for Valuta),
             ' unlike the cache key, which uses the name.
@@ -62,10 +61,11 @@ Public Class clsTipoDato
             End If
 
             rec.Close()
+            Return True
         Catch ex As Exception
-
+            Return False
         End Try
-    End Sub
+    End Function
     Public Property Connection As Priradex.Data.IConnection
         Get
             Return oConnection

@@ -135,6 +135,17 @@ Public Class ArticoliTests
         End Try
     End Sub
 
+    ''' <summary>A data type first made without a connection (a copy, or an editor's blank one) doesn't hide the
+    ''' description and format that later ones of its type read from TIPO_DATO.</summary>
+    <Fact>
+    Public Sub ADataTypeMadeWithoutConnectionDoesNotHideWhatTheDatabaseHolds()
+        Dim oConn = Db009.OpenChecked()
+        Dim oCopia = New clsTipoDato(clsTipoDato.DefTipoDato.Valuta, Nothing).Clone()
+        Assert.Equal("0.00", New clsTipoDato(clsTipoDato.DefTipoDato.Valuta, oConn).Format)
+        Assert.Equal("TESTO", New clsTipoDato(clsTipoDato.DefTipoDato.Testo, oConn).Descrizione)
+        oConn.Close()
+    End Sub
+
     ''' <summary>The till's work log (clsEvWorking): three screens opened one inside the other and the innermost two
     ''' closed leave the outermost open.</summary>
     <Fact>
