@@ -13,8 +13,8 @@ Partial Public Module mdlPropagazione
             ' Sends to the branch IdFiliale the keyboards assigned to it, plus every keyboard used
             ' by variant functions. It inserts missing keyboards, updates those with an older
             ' branch stamp, links zones, rebuilds nodes, and saves node images after the commit.
-            ' It returns False only after a node failed; every other error is logged or rolled
-            ' back and leaves the result unchanged.
+            ' It returns False after a node or any other step failed; an image that fails to save
+            ' is logged and leaves the result unchanged.
             Dim mResult As Boolean = True
             Dim mSQL As System.Text.StringBuilder = Nothing
             Dim isZoneFilialiAbilitata As Boolean = False
@@ -691,11 +691,12 @@ Partial Public Module mdlPropagazione
                     mTransazioneOk = True
 
                 Catch ex As Exception
+                    Optimizer.SendOutput("Errore propagazione tastiere", ex, clsOptiomizer_Prp.DefLevelMessage.Info, True)
                     mTransazioneOk = False
+                    mResult = False
                 End Try
 
-                ' A rollback leaves mResult as it was. The function can therefore return True
-                ' after the branch changes were discarded, and the queued images are not written.
+                ' After a rollback the function returns False, and the queued images are not written.
                 If mTransazioneOk Then
                     TargetConnection.EndTransaction()
                 Else
@@ -797,6 +798,7 @@ Partial Public Module mdlPropagazione
 
             Catch ex As Exception
                 Optimizer.SendOutput("Errore propagazione tastiere", ex, clsOptiomizer_Prp.DefLevelMessage.Info, True)
+                mResult = False
             End Try
 
             Return mResult

@@ -94,6 +94,26 @@ Public Class PropagazioneTests
         src.Close() : tgt.Close()
     End Sub
 
+    ''' <summary>A keyboard the branch can't take (the id its sequence gives next is taken there already) fails the
+    ''' keyboards' step, which leaves nothing of it at the branch.</summary>
+    <Fact>
+    Public Sub AKeyboardTheBranchCannotTakeFailsTheKeyboardsStep()
+        Dim src = TestDb.Open(), tgt = TestDb.Open("filiale")
+        For Each cSql In {"delete from FILIALI where IDANAGRAFICA = 9042", "delete from TASTIERE_UPDATES_REQUEST where IDTASTIERA = 9042", "delete from TASTIERE where IDTASTIERA = 9042",
+                          "insert into TASTIERE (IDTASTIERA, DESCR, TIPO, SCREEN_WIDTH, SCREEN_HEIGHT, SCREEN_MODE) values (9042, 'TASTIERA BAR', 0, 800, 600, 0)",
+                          "insert into FILIALI (IDANAGRAFICA, ENABLED, IDTASTIERA) values (9042, 1, 9042)"}
+            src.ExecuteNonQuery(cSql)
+        Next
+        tgt.ExecuteNonQuery("delete from DECODE_FILIALE where TABLE_NAME = 'TASTIERE' and IDSOURCE = 9042")
+        Dim nNext = CLng(Scalar(tgt, "select SEQ_TASTIERE.NEXTVAL from DUAL")) + 1
+        tgt.ExecuteNonQuery("insert into TASTIERE (IDTASTIERA, DESCR) values (:pId, 'TASTIERA DELLA FILIALE')", New clsParameters(":pId", nNext))
+        Assert.False(New clsPropagazione(src, 9042) With {.TargetConnection = tgt}.PropagazioneTastiere())
+        Assert.Equal(-1L, clsTable_Prp.GetDecodeFiliale(tgt, "TASTIERE", "IDTASTIERA", 9042))
+        tgt.ExecuteNonQuery("delete from TASTIERE where IDTASTIERA = :pId", New clsParameters(":pId", nNext))
+        src.ExecuteNonQuery("delete from FILIALI where IDANAGRAFICA = 9042")
+        src.Close() : tgt.Close()
+    End Sub
+
     ''' <summary>A run ends with its end time, also when its branch can't be reached (here: no FILIALI row).</summary>
     <Fact>
     Public Sub ARunGetsItsEndTime()
