@@ -401,9 +401,9 @@ Partial Public Module mdlPropagazione
                                 Optimizer.Counter = 0
                                 Optimizer.Length = r_noditastiera.RecordCount
                                 ' mResult is never set back to True. After one node fails, every
-                                ' later keyboard in this run still has its nodes deleted above,
-                                ' this loop inserts none for it, the transaction still commits,
-                                ' and the function returns False.
+                                ' later keyboard in this run still has its nodes deleted above and
+                                ' this loop inserts none for it; the transaction is then rolled
+                                ' back, and the function returns False.
                                 While Not r_noditastiera.EOF AndAlso mResult <> False
                                     Try
                                         Optimizer.Counter += 1
@@ -671,7 +671,7 @@ Partial Public Module mdlPropagazione
 
                                     Catch ex As Exception
                                         ' A node error is logged and ends this keyboard's node
-                                        ' loop, but it does not roll the transaction back.
+                                        ' loop; the transaction is rolled back at the end.
                                         Optimizer.SendOutput("Errore propagazione tastiera", ex, clsOptiomizer_Prp.DefLevelMessage.Info, True)
                                         mResult = False
                                     End Try
@@ -688,7 +688,7 @@ Partial Public Module mdlPropagazione
                     End While
                     r_tastiere.Close()
 
-                    mTransazioneOk = True
+                    mTransazioneOk = mResult
 
                 Catch ex As Exception
                     Optimizer.SendOutput("Errore propagazione tastiere", ex, clsOptiomizer_Prp.DefLevelMessage.Info, True)

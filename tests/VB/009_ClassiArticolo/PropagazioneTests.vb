@@ -114,6 +114,25 @@ Public Class PropagazioneTests
         src.Close() : tgt.Close()
     End Sub
 
+    ''' <summary>A keyboard with a button for an article the branch doesn't have yet fails the keyboards' step, and
+    ''' leaves nothing of it at the branch (no half-made keyboard that a later run takes as sent).</summary>
+    <Fact>
+    Public Sub AKeyboardWithAnArticleTheBranchLacksIsNotSentInPart()
+        Dim src = TestDb.Open(), tgt = TestDb.Open("filiale")
+        For Each cSql In {"delete from FILIALI where IDANAGRAFICA = 9044", "delete from NODI_TASTIERA where IDTASTIERA = 9044", "delete from TASTIERE where IDTASTIERA = 9044",
+                          "insert into TASTIERE (IDTASTIERA, DESCR, TIPO, SCREEN_WIDTH, SCREEN_HEIGHT, SCREEN_MODE) values (9044, 'TASTIERA CASSA', 0, 800, 600, 0)",
+                          "insert into NODI_TASTIERA (IDTASTIERA, IDNODO, IDNODO_PADRE, DESCR, TIPO) values (9044, 1, 0, 'BEVANDE', 0)",
+                          "insert into NODI_TASTIERA (IDTASTIERA, IDNODO, IDNODO_PADRE, DESCR, TIPO, IDARTICOLO) values (9044, 2, 1, 'ACQUA', 1, 9101)",
+                          "insert into FILIALI (IDANAGRAFICA, ENABLED, IDTASTIERA) values (9044, 1, 9044)"}
+            src.ExecuteNonQuery(cSql)
+        Next
+        tgt.ExecuteNonQuery("delete from DECODE_FILIALE where (TABLE_NAME = 'TASTIERE' and IDSOURCE = 9044) or (TABLE_NAME = 'ARTICOLI' and IDSOURCE = 9101)")
+        Assert.False(New clsPropagazione(src, 9044) With {.TargetConnection = tgt}.PropagazioneTastiere())
+        Assert.Equal(-1L, clsTable_Prp.GetDecodeFiliale(tgt, "TASTIERE", "IDTASTIERA", 9044))
+        src.ExecuteNonQuery("delete from FILIALI where IDANAGRAFICA = 9044")
+        src.Close() : tgt.Close()
+    End Sub
+
     ''' <summary>A run ends with its end time, also when its branch can't be reached (here: no FILIALI row).</summary>
     <Fact>
     Public Sub ARunGetsItsEndTime()
