@@ -633,6 +633,10 @@ Public Class frmTipoUbicazione
             ' same object.
             Dim TipoUbicazioneListaArticoli As clsTipoUbicazioneListaArticoli =
                     clsTipoUbicazioneListaArticoli.GetTipoUbicazioneListaArticoli(Me.Connection, Me.TipoUbicazione.IdTipoUbicazione)
+            If TipoUbicazioneListaArticoli Is Nothing Then
+                BoxMsgBox.Message("Attenzione. Lettura articoli non effettuata.", MsgBoxStyle.Exclamation, ContentAlignment.MiddleCenter)
+                Exit Sub
+            End If
             Dim Ok As Boolean
             Dim Annullato As Boolean
             ' The loop ends when the dialog is cancelled, when the save succeeds, or when the user

@@ -142,8 +142,8 @@ Public Class clsTipoUbicazioneListaArticoli
 
     ''' <summary>
     ''' The inner join with ARTICOLI drops rows whose article no longer exists. Rows are keyed by
-    ''' ORDINE, so a duplicate ORDINE makes Add throw, and that ends the read with the rows loaded
-    ''' so far.
+    ''' ORDINE, so a duplicate ORDINE makes Add throw; that, or any other failure while reading the
+    ''' rows, returns Nothing rather than a partial list.
     ''' </summary>
     Public Shared Function GetTipoUbicazioneListaArticoli(ByVal Connection As IConnection, ByVal IdTipoUbicazione As Long) As clsTipoUbicazioneListaArticoli
 
@@ -195,7 +195,7 @@ Public Class clsTipoUbicazioneListaArticoli
             End While
             rs.Close()
         Catch ex As Exception
-
+            oReturn = Nothing
         End Try
 
         Return oReturn

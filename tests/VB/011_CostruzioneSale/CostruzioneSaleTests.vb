@@ -129,6 +129,29 @@ Public Class CostruzioneSaleTests
         oConn.Close()
     End Sub
 
+    ''' <summary>Articles of a type that can't all be read (one has no maximum) are not offered for editing in part, so
+    ''' confirming can't drop the others.</summary>
+    <Fact>
+    Public Sub ArticlesThatCannotAllBeReadAreKept()
+        Dim oConn = Seed()
+        Db009.ArticoloDiProva(oConn)
+        oConn.ExecuteNonQuery("insert into TIPO_UBICAZIONE (DESCR, POSTI, CAPACITA, FONT_NAME, FONT_SIZE, FONT_BOLD, FONT_ITALIC, FONT_UNDERLINE, FORE_COLOR, WIDTH, HEIGHT) values ('T011 TAVOLO', 0, 4, 'Tahoma', 10, 0, 0, 0, 0, 80, 60)")
+        Dim nId = IdTipo(oConn, "T011 TAVOLO")
+        oConn.ExecuteNonQuery("insert into TIPO_UBICAZIONE_ARTICOLI (IDTIPO_UBICAZIONE, DSC_UBICAZIONE, IDARTICOLO, DSC_ARTICOLO, MIN, MAX, SHARED, ORDINE) values (" & nId & ", 'T011 TAVOLO', 9101, 'COPERTO', 1, 1, 1, 1)")
+        oConn.ExecuteNonQuery("insert into TIPO_UBICAZIONE_ARTICOLI (IDTIPO_UBICAZIONE, DSC_UBICAZIONE, IDARTICOLO, DSC_ARTICOLO, MIN, MAX, SHARED, ORDINE) values (" & nId & ", 'T011 TAVOLO', 9104, 'LIMONE', 0, null, 2, 2)")
+        Dim oFrm As New frmTipoUbicazione(oConn)
+        oFrm.Show()
+        SelectTipo(Db008.Ctl(Of ListView)(oFrm, "ListViewTipiUbicazione"), "T011 TAVOLO")
+        Dim oMsg As New List(Of String)
+        Dim tmr = OnShown(Of frmTipoUbicazioneArticoli)(Sub(f) Ui012.Invoke(f, "btnOK_Click", Nothing, EventArgs.Empty), DialogResult.OK, oMsg)
+        Ui012.Invoke(oFrm, "btnARTICOLI_Click", Nothing, EventArgs.Empty)
+        tmr.Stop()
+        Assert.Equal(2D, Db009.Scalar(oConn, "select count(*) from TIPO_UBICAZIONE_ARTICOLI where IDTIPO_UBICAZIONE = " & nId))
+        Assert.Single(oMsg)
+        oFrm.Dispose()
+        oConn.Close()
+    End Sub
+
     <Fact>
     Public Sub ChildrenNamedByTheWizardAreSavedUnderTheRoot()
         Dim oConn = Seed()
