@@ -39,8 +39,8 @@ Public Module mdlMainEvolution
 
         oFrmStart.SetMessage("Connessione...")
 
+        Dim oConnectionOracle As New Priradex.Data.oracle.CConnectionOracle
         Try
-            Dim oConnectionOracle As New Priradex.Data.oracle.CConnectionOracle
             Dim sTnsName As String
             Dim oRes As DialogResult = DialogResult.Abort
 
@@ -367,6 +367,8 @@ Public Module mdlMainEvolution
 
         Catch ex As Exception
             BoxMsgBox.Message("Errore durante l'avvio:" & vbCrLf & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
+            ' A work session opened before the failure is closed, as the normal end does.
+            If clsEvWorking.IdWork > 0 Then clsEvWorking.CloseWork(oConnectionOracle)
         End Try
 
     End Sub
