@@ -47,6 +47,15 @@ Public Class CostruzioneSaleTests
         Return Db009.Scalar(oConn, "select IDTIPO_UBICAZIONE from TIPO_UBICAZIONE where DESCR = :p", New clsParameters(":p", cDescr))
     End Function
 
+    ''' <summary>The type T011 TAVOLO with its cover article (9101, COPERTO) in its list; returns its id.</summary>
+    Private Shared Function TipoTavolo(oConn As IConnection) As Object
+        Db009.ArticoloDiProva(oConn)
+        oConn.ExecuteNonQuery("insert into TIPO_UBICAZIONE (DESCR, POSTI, CAPACITA, FONT_NAME, FONT_SIZE, FONT_BOLD, FONT_ITALIC, FONT_UNDERLINE, FORE_COLOR, WIDTH, HEIGHT) values ('T011 TAVOLO', 0, 4, 'Tahoma', 10, 0, 0, 0, 0, 80, 60)")
+        Dim nId = IdTipo(oConn, "T011 TAVOLO")
+        oConn.ExecuteNonQuery("insert into TIPO_UBICAZIONE_ARTICOLI (IDTIPO_UBICAZIONE, DSC_UBICAZIONE, IDARTICOLO, DSC_ARTICOLO, MIN, MAX, SHARED, ORDINE) values (" & nId & ", 'T011 TAVOLO', 9101, 'COPERTO', 1, 1, 1, 1)")
+        Return nId
+    End Function
+
     Private Shared Sub SelectTipo(oList As ListView, cDescr As String)
         oList.Items.Cast(Of ListViewItem).First(Function(i) i.Text = cDescr).Selected = True
     End Sub
@@ -102,10 +111,7 @@ Public Class CostruzioneSaleTests
     <Fact>
     Public Sub TheArticlesOfATypeAreShownByGroupAndSaved()
         Dim oConn = Seed()
-        Db009.ArticoloDiProva(oConn)
-        oConn.ExecuteNonQuery("insert into TIPO_UBICAZIONE (DESCR, POSTI, CAPACITA, FONT_NAME, FONT_SIZE, FONT_BOLD, FONT_ITALIC, FONT_UNDERLINE, FORE_COLOR, WIDTH, HEIGHT) values ('T011 TAVOLO', 0, 4, 'Tahoma', 10, 0, 0, 0, 0, 80, 60)")
-        Dim nId = IdTipo(oConn, "T011 TAVOLO")
-        oConn.ExecuteNonQuery("insert into TIPO_UBICAZIONE_ARTICOLI (IDTIPO_UBICAZIONE, DSC_UBICAZIONE, IDARTICOLO, DSC_ARTICOLO, MIN, MAX, SHARED, ORDINE) values (" & nId & ", 'T011 TAVOLO', 9101, 'COPERTO', 1, 1, 1, 1)")
+        Dim nId = TipoTavolo(oConn)
         Dim oFrm As New frmTipoUbicazione(oConn)
         oFrm.Show()
         SelectTipo(Db008.Ctl(Of ListView)(oFrm, "ListViewTipiUbicazione"), "T011 TAVOLO")
@@ -134,10 +140,7 @@ Public Class CostruzioneSaleTests
     <Fact>
     Public Sub ArticlesThatCannotAllBeReadAreKept()
         Dim oConn = Seed()
-        Db009.ArticoloDiProva(oConn)
-        oConn.ExecuteNonQuery("insert into TIPO_UBICAZIONE (DESCR, POSTI, CAPACITA, FONT_NAME, FONT_SIZE, FONT_BOLD, FONT_ITALIC, FONT_UNDERLINE, FORE_COLOR, WIDTH, HEIGHT) values ('T011 TAVOLO', 0, 4, 'Tahoma', 10, 0, 0, 0, 0, 80, 60)")
-        Dim nId = IdTipo(oConn, "T011 TAVOLO")
-        oConn.ExecuteNonQuery("insert into TIPO_UBICAZIONE_ARTICOLI (IDTIPO_UBICAZIONE, DSC_UBICAZIONE, IDARTICOLO, DSC_ARTICOLO, MIN, MAX, SHARED, ORDINE) values (" & nId & ", 'T011 TAVOLO', 9101, 'COPERTO', 1, 1, 1, 1)")
+        Dim nId = TipoTavolo(oConn)
         oConn.ExecuteNonQuery("insert into TIPO_UBICAZIONE_ARTICOLI (IDTIPO_UBICAZIONE, DSC_UBICAZIONE, IDARTICOLO, DSC_ARTICOLO, MIN, MAX, SHARED, ORDINE) values (" & nId & ", 'T011 TAVOLO', 9104, 'LIMONE', 0, null, 2, 2)")
         Dim oFrm As New frmTipoUbicazione(oConn)
         oFrm.Show()
