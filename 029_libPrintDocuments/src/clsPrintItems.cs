@@ -620,9 +620,9 @@ namespace libPrintDocuments
                         }
 
                         // A row made only of COMMAND items gives an empty width array, which
-                        // PdfPTable rejects; the exception ends the whole print through the empty
-                        // catch.
-                        oTableInRow = new iTextSharp.text.pdf.PdfPTable(oItemSizes);
+                        // PdfPTable rejects, so it gets a table of one column and no cells that
+                        // writes nothing and takes no height.
+                        oTableInRow = new iTextSharp.text.pdf.PdfPTable(nTotalItems > 0 ? oItemSizes : new float[] { 100 });
                         if (nCountWidthItem > 0)
                             oTableInRow.TotalWidth = nCountWidthItem;
                         else

@@ -161,6 +161,25 @@ namespace Tests.PrintDocuments
             Assert.Matches(@"\b10 [\d.]+ 400 -?60 re", text);
         }
 
+        /// <summary>A row of settings only (font size and border, no box) ahead of a text row: the document is written with the text.</summary>
+        [Fact]
+        public void ItemsRowOfCommandsOnly()
+        {
+            var settings = new clsPrintAtomRow();
+            settings.AddItem(new clsPrintAtomItem(new System.Drawing.Size(0, 0), "COMMAND", "14", "FONTSIZE", 0, System.Drawing.FontStyle.Regular));
+            settings.AddItem(new clsPrintAtomItem(new System.Drawing.Size(0, 0), "COMMAND", "FALSE", "BORDER", 0, System.Drawing.FontStyle.Regular));
+            var row = new clsPrintAtomRow();
+            row.AddItem(new clsPrintAtomItem(new System.Drawing.Size(400, 60), "MAGAZZINO B", 14, System.Drawing.FontStyle.Bold));
+            var print = new clsPrintItems();
+            print.Pages.Add(1, new clsPrintAtomPage());
+            print.Pages[1].Rows.Add(1, settings);
+            print.Pages[1].Rows.Add(2, row);
+
+            string file = TempPdf("ITEMS");
+            print.PrintToFile(file, false);
+            Assert.Contains("(MAGAZZINO B)Tj", PdfText(file, out _));
+        }
+
         /// <summary>The A4 / landscape dialog: true only for the landscape button.</summary>
         [Theory]
         [InlineData("A4 Landscape", true)]
