@@ -270,13 +270,13 @@ namespace HardwareInterfaces
 
             // With an end sentinel, text is emitted only when the gathered text ends with it.
             // Every occurrence of both sentinels anywhere in the text is removed. string.Replace
-            // throws on an empty old value, so a start sentinel must also be set.
+            // throws on an empty old value, so an unset start sentinel is not replaced.
             if (this.cEndSentinel.Trim() != "")
             {
                 // With no subscriber, nothing is emitted and the text keeps growing.
                 if ((Text.EndsWith(this.cEndSentinel)) && (DataReceived != null))
                 {
-                    string cClear = Text.Replace(cStartSentinel, "").Replace(cEndSentinel, "");
+                    string cClear = (cStartSentinel == "" ? Text : Text.Replace(cStartSentinel, "")).Replace(cEndSentinel, "");
                     Text = "";
 
                     WriteLog("oPort_DataReceived EVENT1 " + cClear);

@@ -49,6 +49,29 @@ namespace Tests.HardwareInterfaces
             Assert.False(reader.IsOpen);
         }
 
+        /// <summary>A reader set with an end sentinel and no start sentinel still raises the badge.</summary>
+        [Fact]
+        public void BadgeReader_WithOnlyAnEndSentinelRaisesTheBadge()
+        {
+            var listener = Device("COM95");
+            var reader = new clsBadgeReaderCom { PortSettings = "COM=95;END_SENTINEL=?" };
+            string badge = null;
+            var got = new ManualResetEventSlim();
+            reader.DataReceived += text => { badge = text; got.Set(); };
+
+            reader.OpenPort();
+            using (var device = listener.AcceptTcpClient())
+            {
+                Thread.Sleep(300);
+                device.GetStream().Write(Encoding.ASCII.GetBytes("12345678?"), 0, 9);
+                Assert.True(got.Wait(5000));
+            }
+            reader.ClosePort();
+            listener.Stop();
+
+            Assert.Equal("12345678", badge);
+        }
+
         /// <summary>Answers the price frame with ACK and a poll with a weight frame (or NAK).</summary>
         static void Scale(TcpListener listener, bool nak, StringBuilder received)
         {
