@@ -120,11 +120,12 @@ Public Class clsPanelProgressBarLikeVista
             e.Graphics.DrawLine(New Pen(Color.FromArgb(255, 234, 234, 234)), rct.Left + 1, rct.Bottom - 1, rct.Right - 1, rct.Bottom - 1)
             e.Graphics.DrawLine(New Pen(Color.FromArgb(255, 141, 141, 141)), rct.Left + 1, rct.Bottom, rct.Right - 1, rct.Bottom)
 
-            ' Fill only when MaxValue is positive, so there is no division by zero. The fill width
+            ' Fill only when MaxValue is positive, so there is no division by zero, and the fill is
+            ' at least 1 px wide, as the gradient brush takes no empty rectangle. The fill width
             ' is rct.Width * Value / MaxValue, a Double that is narrowed to Integer with rounding.
             ' For example, a 200 px wide clip gives a 196 px track, and Value 30 of MaxValue 200
             ' gives 196 * 30 / 200 = 29.4, so 29 px. Value is not clamped to 0..MaxValue here.
-            If MaxValue > 0 Then
+            If MaxValue > 0 AndAlso CInt(rct.Width * Value / MaxValue) > 0 Then
 
                 '// make the rectangle smaller for the glass part
                 rct = New Rectangle(rct.Left, rct.Top, rct.Width * Value / MaxValue, rct.Height)
@@ -158,8 +159,7 @@ Public Class clsPanelProgressBarLikeVista
             clsCulturMessages.DrawTranslateDebug(e.Graphics, MyBase.Text, False)
         Catch ex As Exception
             ' Any exception in the drawing above ends here, and only the base panel paint runs;
-            ' whatever was already drawn stays. When Value is 0 the fill rectangle has zero width
-            ' and the gradient brush constructor throws, so that case also ends here.
+            ' whatever was already drawn stays.
             MyBase.OnPaint(e)
 
         End Try
@@ -292,7 +292,7 @@ Public Class clsPanelProgressBarLikeVistaText
             e.Graphics.DrawLine(New Pen(Color.FromArgb(255, 234, 234, 234)), rct.Left + 1, rct.Bottom - 1, rct.Right - 1, rct.Bottom - 1)
             e.Graphics.DrawLine(New Pen(Color.FromArgb(255, 141, 141, 141)), rct.Left + 1, rct.Bottom, rct.Right - 1, rct.Bottom)
 
-            If MaxValue > 0 Then
+            If MaxValue > 0 AndAlso CInt(rct.Width * Value / MaxValue) > 0 Then
 
                 '// make the rectangle smaller for the glass part
                 rct = New Rectangle(rct.Left, rct.Top, rct.Width * Value / MaxValue, rct.Height)

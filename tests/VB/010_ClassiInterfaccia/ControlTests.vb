@@ -144,6 +144,21 @@ Public Class ControlTests
     End Sub
 
     <Fact>
+    Public Sub AnEmptyBarStillShowsItsCaption()
+        Using f As New Form With {.ClientSize = New Size(300, 100)},
+              bar As New clsPanelProgressBarLikeVistaText With {.Size = New Size(200, 30), .ForeColor = Color.Blue, .Font = New Font("Tahoma", 12.0!, FontStyle.Bold)},
+              bmp As New Bitmap(200, 30)
+            f.Controls.Add(bar)
+            f.Show()
+            bar.MaxValue = 100
+            bar.Value = 0
+            bar.TextBar = "Caricamento"
+            bar.DrawToBitmap(bmp, New Rectangle(0, 0, 200, 30))
+            Assert.Contains(Enumerable.Range(0, 200 * 30).Select(Function(i) bmp.GetPixel(i Mod 200, i \ 200)), Function(c) c.B > 150 AndAlso c.R < 100 AndAlso c.G < 100)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FirstCapUpperCapitalisesEachWordOnce()
         Assert.Equal("Di Diana", FirstCapUpper("DI DIANA"))
     End Sub
