@@ -732,7 +732,7 @@ Public Class frmEditListinoArticolo
             oNewListino.Valuta = New ClassiArticolo.ClassiArticoli.clsValuta(oItemStart.Valuta)
             '==================================================
             If oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
-                oNewListino.InizioIdPrezzo = oItemStart.Listino.InizioIdPrezzo.AddSeconds(1)
+                oNewListino.InizioIdPrezzo = oItemStart.Listino.FineIdPrezzo.AddSeconds(1)
                 oNewListino.FineIdPrezzo = MaxDate()
             ElseIf oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito Then
                 oNewListino.InizioIdPrezzo = Me.GetNow.AddSeconds(1)
@@ -784,7 +784,7 @@ Public Class frmEditListinoArticolo
                         oNewListino.Valuta = New ClassiArticolo.ClassiArticoli.clsValuta(oItemStart.Valuta)
                         '==================================================
                         If oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.EditData Then
-                            oNewListino.InizioIdPrezzo = oItemStart.Listino.InizioIdPrezzo.AddSeconds(1)
+                            oNewListino.InizioIdPrezzo = oItemStart.Listino.FineIdPrezzo.AddSeconds(1)
                             oNewListino.FineIdPrezzo = MaxDate()
                         ElseIf oItemStart.dtFINE.TipoValore = ClassiArticolo.ClassiArticoli.TipoValoreData.Indefinito Then
                             oNewListino.InizioIdPrezzo = Me.GetNow.AddSeconds(1)

@@ -100,6 +100,36 @@ Public Class ListiniTests
         oConn.Close()
     End Sub
 
+    ''' <summary>Price detail's "Rinnovo" of a price that ends on a date, for all rows (nothing selected) and then for the
+    ''' selected row only: each successor starts the second after that end.</summary>
+    <Fact>
+    Public Sub RenewedPriceStartsAfterTheEndOfTheRenewedOne()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        oConn.ExecuteNonQuery("delete from POSTAZIONI_PROPRIETA_VOLATILI where PROPRIETA like 'EDIT_LISTINO_%'")
+        oConn.ExecuteNonQuery("update LISTINO set FINE_IDPREZZO = TO_DATE('31-12-2030','DD-MM-YYYY') where IDPREZZO = 9103")
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.Yes) ' "Rinnovare solo la riga selezionata ?"
+        Dim cStarts As New List(Of Date)
+        Try
+            Using f As New frmEditListinoArticolo(oConn, New clsArticolo(9101, oConn), Now)
+                f.Show()
+                Application.DoEvents()
+                Dim oRows = Function() Ui012.Find(Of Panel)(f, Function(p) p.Name = "pnlRows").Controls.OfType(Of usrEditRigaIdPrezzo).ToList
+                Dim oSource = oRows().Single(Function(r) r.Listino.IdPrezzo = 9103)
+                f.ItemListinoSelected = Nothing
+                Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) b.Name = "btnRINNOVO").PerformClick()
+                f.ItemListinoSelected = oSource
+                Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(f, Function(b) b.Name = "btnRINNOVO").PerformClick()
+                cStarts = oRows().Where(Function(r) r.Stato = usrEditRigaIdPrezzo.DefStatoIdPrezzo.Proposto).Select(Function(r) r.Listino.InizioIdPrezzo).ToList
+            End Using
+        Finally
+            tmr.Stop()
+            oConn.ExecuteNonQuery("delete from POSTAZIONI_PROPRIETA_VOLATILI where PROPRIETA like 'EDIT_LISTINO_%'")
+        End Try
+        Assert.Equal({#12/31/2030 12:00:01 AM#, #12/31/2030 12:00:01 AM#}, cStarts)
+        oConn.Close()
+    End Sub
+
     ''' <summary>The price-list types are listed, sale (0) and purchase (1) first.</summary>
     <Fact>
     Public Sub PriceListTypesAreListedBaseTypesFirst()
