@@ -529,7 +529,7 @@ Public Class frmEditTipoListino
                     " la.idvariante = x.idvariante" & _
                     " and" & _
                     " la.idvaluta = x.idvaluta" & _
-                    " );"
+                    " )"
 
         Return strRet.Replace("#IDTIPO_LISTINO_PADRE#", IdTipoListinoParent.ToString).Replace("#IDTIPO_LISTINO_FIGLIO#", IdTipoListinoChild.ToString)
 
