@@ -1193,9 +1193,9 @@ Public Class frmPromozioni
                                             If Not lOk Then BoxMsgBox.Message("Indicare la modalità corretta di applicazione dello sconto per il gruppo " & oItemGruppo.Value.GruppoPromo.ToString, MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
                                         End If
                                     Else
-                                        lOk = (oItemGruppo.Value.ModalitaApplicazioneSconto <> clsGruppoPromo.DefApplicazioneSconto.None OrElse _
-                                        oItemGruppo.Value.ModalitaApplicazioneSconto <> clsGruppoPromo.DefApplicazioneSconto.ScontoInQuantitaSuRigaPiuCostosa OrElse _
-                                        Not oItemGruppo.Value.ModalitaApplicazioneSconto = clsGruppoPromo.DefApplicazioneSconto.ScontoInQuantitaSuRigaPiuEconomica)
+                                        ' A percentage discount needs a mode as well, one of those the
+                                        ' mode combo offers (the most or least expensive line).
+                                        lOk = (oItemGruppo.Value.ModalitaApplicazioneSconto <> clsGruppoPromo.DefApplicazioneSconto.None)
                                         If Not lOk Then BoxMsgBox.Message("Indicare la modalità corretta di applicazione dello sconto per il gruppo " & oItemGruppo.Value.GruppoPromo.ToString, MsgBoxStyle.Information, ContentAlignment.MiddleCenter)
                                     End If
                                 End If

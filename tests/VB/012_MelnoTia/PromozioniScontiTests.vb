@@ -51,6 +51,41 @@ Public Class PromozioniScontiTests
         oConn.Close()
     End Sub
 
+    ''' <summary>A group with a percentage discount whose application mode is set to "Nessuno" is refused, and nothing is saved.</summary>
+    <Fact>
+    Public Sub PercentageDiscountWithoutAModeIsRefused()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        For Each cSql In {"delete from PROMO_GRUPPI where IDPROMO in (select IDPROMO from PROMO_NOMI where DESCR = 'PROMO SENZA MODO')",
+                          "delete from PROMO_DETTAGLI where IDPROMO in (select IDPROMO from PROMO_NOMI where DESCR = 'PROMO SENZA MODO')",
+                          "delete from PROMO_NOMI where DESCR = 'PROMO SENZA MODO'", "delete from CODICI_SCONTO where IDSCONTO = 9111",
+                          "insert into CODICI_SCONTO (IDSCONTO, DESCR, PERC, FLAG_RIGHE, QTA_MIN, QTA_SCONTATA) values (9111, 'SCONTO SENZA MODO', 10, 0, 0, 0)"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Dim msgs As New List(Of String)
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs)
+        Using f As New frmPromozioni(oConn)
+            f.Show()
+            Application.DoEvents()
+            Press(f, "btnAdd")
+            Ui012.Find(Of TextBox)(f, Function(t) t.Name = "txtDESCR").Text = "PROMO SENZA MODO"
+            Press(f, "btnAddGRUPPO")
+            Dim oGruppo = CType(Ui012.Field(f, "oCurrentPromo"), clsPromo).Gruppi(1)
+            oGruppo.Categorie.Add(9100)
+            oGruppo.DescCategorie.Add(9100, "BEVANDE")
+            Ui012.Find(Of NumericUpDown)(f).Value = 2
+            Ui012.Find(Of ComboBox)(f, Function(c) c.Items.Count = 3 AndAlso c.Items(0).ToString = "Nessuna").SelectedIndex = 1
+            Dim cmbSconto = Ui012.Find(Of ComboBox)(f, Function(c) c.Items.Count > 1 AndAlso c.Items(0).ToString = "Nessuno")
+            cmbSconto.SelectedItem = cmbSconto.Items.Cast(Of ClassiInterfaccia.clsItemComboStandard).First(Function(i) i.Text = "SCONTO SENZA MODO")
+            CType(cmbSconto.Tag, ComboBox).SelectedIndex = 0 ' the mode: "Nessuno"
+            Press(f, "btnSave")
+        End Using
+        tmr.Stop()
+        Assert.Contains("Indicare la modalità corretta di applicazione dello sconto per il gruppo 1", msgs)
+        Assert.Null(Db009.Scalar(oConn, "select IDPROMO from PROMO_NOMI where DESCR = 'PROMO SENZA MODO'"))
+        oConn.Close()
+    End Sub
+
     ''' <summary>A new discount code is saved and the discounted-prices view gets its column.</summary>
     <Fact>
     Public Sub NewDiscountCodeIsSavedWithItsViewColumn()
