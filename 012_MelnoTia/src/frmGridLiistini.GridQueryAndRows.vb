@@ -548,26 +548,17 @@ Partial Public Class frmGridLiistini
     End Sub
 
     ''' <summary>
-    ''' Undoes the key bookkeeping of CaptureRowAdded for the row at e.RowIndex.
+    ''' Undoes the key bookkeeping of CaptureRowAdded for the removed rows. The grid raises this
+    ''' once they are gone, when e.RowIndex already holds the row after them, so the keys whose
+    ''' stored row has left the grid are the ones dropped.
     ''' </summary>
     Private Sub CaptureRowRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs)
 
-        Dim cRowKey As String = ""
-
-        If e.RowIndex >= 0 And e.RowIndex <= dgvRow.RowCount - 1 Then
-            Dim oRow As DataGridViewRow = dgvRow.Rows(e.RowIndex)
-
-            If oRow.Cells("IDPREZZO").Value = -1 Then
-                cRowKey = oRow.Cells("IDANAGRAFICA").Value.ToString() & "_" & oRow.Cells("IDARTICOLO").Value.ToString()
-                If oKeys.ContainsKey(cRowKey) Then
-                    oKeys.Remove(cRowKey)
-                End If
-            ElseIf oRow.Cells("IDANAGRAFICA").Value = 0 Then
-                'non aggiunge niente alle chiavi da pulire
-                cRowKey = GetRowKey(oRow)
-                If oKeysDefault.ContainsKey(cRowKey) Then oKeysDefault.Remove(cRowKey)
-            End If
-        End If
+        For Each oList As SortedList In New SortedList() {oKeys, oKeysDefault}
+            For i As Integer = oList.Count - 1 To 0 Step -1
+                If CType(oList.GetByIndex(i), DataGridViewRow).DataGridView Is Nothing Then oList.RemoveAt(i)
+            Next
+        Next
 
     End Sub
 

@@ -228,6 +228,27 @@ Public Class ListiniTests
         oConn.Close()
     End Sub
 
+    ''' <summary>The price grid keeps the key of each row waiting for a price and of each head-office price; removing a row
+    ''' drops that row's key, not the key of the row that moves up into its place.</summary>
+    <Fact>
+    Public Sub RemovingARowDropsItsOwnKey()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        Using f As New frmGridLiistini(oConn, 0, -1, -1, 9101)
+            f.Show()
+            Application.DoEvents()
+            Dim oGrid = Ui012.Find(Of DataGridView)(f, Function(g) g.Name = "dgvRow")
+            Dim oPrezzo = Rows(f).Single(Function(r) r.Cells("IDPREZZO").Value = 9103)
+            Dim oAttesa = Rows(f).Single(Function(r) r.Cells("IDPREZZO").Value = -1 AndAlso r.Index = oPrezzo.Index + 1) ' a branch's, with no price
+            Dim cKeyAttesa = oAttesa.Cells("IDANAGRAFICA").Value.ToString & "_9101"
+            Assert.True(CType(Ui012.Field(f, "oKeys"), SortedList).ContainsKey(cKeyAttesa))
+            oGrid.Rows.Remove(oPrezzo)
+            Assert.True(CType(Ui012.Field(f, "oKeys"), SortedList).ContainsKey(cKeyAttesa))
+            Assert.False(CType(Ui012.Field(f, "oKeysDefault"), SortedList).ContainsKey("0_9101"))
+        End Using
+        oConn.Close()
+    End Sub
+
     ''' <summary>The price grid shows an active price (state 0) with its "Abilitato" box ticked.</summary>
     <Fact>
     Public Sub AnActivePriceShowsEnabled()
