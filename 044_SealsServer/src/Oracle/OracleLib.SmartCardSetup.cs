@@ -655,6 +655,11 @@ namespace SealsServer.Oracle
         // Metodo che effettua il update della smartClientCasse
         public bool updateSmartClientCasse(CConnectionOracle conn, System.Collections.Generic.List<cSmartClientCasse> listSmartClientCasse, bool commit, ref string errorMessage, ref int errorCode)
         {
+            // With commit true the delete and the inserts run in one transaction, committed at
+            // the end or rolled back on the first failure.
+            if (commit)
+                conn.BeginTransaction();
+
             try
             {
                 StringBuilder sb = new StringBuilder();
@@ -666,12 +671,12 @@ namespace SealsServer.Oracle
 
                 string SqlStr = sb.ToString();
 
-                // With commit true the delete is committed on its own. A later failed insert then
-                // leaves only the rows inserted before it.
-                int nUpdRecord = conn.ExecuteNonQuery(SqlStr, commit);
+                int nUpdRecord = conn.ExecuteNonQuery(SqlStr, false);
             }
             catch (Exception)
             {
+                if (commit)
+                    conn.RollBack();
                 return false;
             }
 
@@ -699,13 +704,17 @@ namespace SealsServer.Oracle
 
                     // The inserted row count is not checked. Only an exception makes the method
                     // return false.
-                    int nRowIns = conn.ExecuteNonQuery(SqlInsert, prms, commit);
+                    int nRowIns = conn.ExecuteNonQuery(SqlInsert, prms, false);
                 }
 
+                if (commit)
+                    conn.EndTransaction();
                 return true;
             }
             catch (Exception)
             {
+                if (commit)
+                    conn.RollBack();
                 return false;
             }
         }

@@ -243,5 +243,21 @@ namespace Tests.Seals
                 db.connWtic.ExecuteNonQuery("delete from smart_client where client_id = '009'", true);
             }
         }
+
+        [Fact]
+        public void AdminGrid_KeepsTheTillAssignmentsWhenTheirSaveFails()
+        {
+            // the first assignment fails to insert (a missing row): the delete is undone with it
+            OracleLib db = Db();
+            string errorMessage = "";
+            int errorCode = 0;
+            Func<string> table = () => string.Join(",", db.connWtic.ExecuteQuery("select idcassa, idclient from cinema.smart_client_casse order by idcassa, idclient").Select().Select(r => r["idcassa"] + "/" + r["idclient"]));
+            string stored = table();
+            var list = db.getDataFromSmartClientCasse().Cast<cSmartClientCasse>().ToList();
+            Assert.False(db.updateSmartClientCasse(db.connWtic, new[] { (cSmartClientCasse)null }.Concat(list).ToList(), true, ref errorMessage, ref errorCode));
+            Assert.Equal(stored, table());
+            Assert.True(db.updateSmartClientCasse(db.connWtic, list, true, ref errorMessage, ref errorCode));
+            Assert.Equal(stored, table());
+        }
     }
 }
