@@ -421,6 +421,11 @@ namespace SealsServer.Oracle
 						{
 							return false;
 						}
+						double ImpostaSugliIntrattenimenti = 0;
+						if (!GetImpostaIntrattenimenti(conn, value => ImpostaSugliIntrattenimenti = value, ticket.TipoEvento, IvaIntrattenimento, ref errorMessage, ref errorCode))
+						{
+							return false;
+						}
 						// A rate of 0 from the calendar is taken as "not set", and the default for
 						// the event type is used instead.
 						if (IvaIntrattenimento == 0)
@@ -430,6 +435,12 @@ namespace SealsServer.Oracle
 								return false;
 							}
 						}
+						ticket.CorrispettivoPrevendita = int.Parse(rs.Fields("supplemento").Value.ToString());
+						double x = Math.Round(ticket.CorrispettivoPerTitoloAbbonamento / ImpostaSugliIntrattenimenti);
+						double y = Math.Round(ticket.CorrispettivoPrevendita / ImpostaSugliIntrattenimenti);
+						ticket.ImponibilePerImpostaIntrattenimenti = (int)x + (int)y;
+						ticket.IVARelativaImportoTitolo = (int)Math.Round(x * IvaIntrattenimento / 100);
+						ticket.IVARelativaPrevendita = (int)Math.Round(y * IvaIntrattenimento / 100);
 					}
 
 					ticket.CodiceCartaOriginaleAnnullato = new string(' ', 8);

@@ -103,6 +103,27 @@ namespace Tests.Seals
         }
 
         [Fact]
+        public void LtaTicketData_OfAnEntertainmentEventHasTheVatOfItsSale()
+        {
+            // a sale on a copy of event 1 that is entertainment (SI = I) at 10% VAT: 7.50 holds 0.68 VAT
+            OracleLib db = Db();
+            string sold = NewSale(db);
+            long idcalend = Convert.ToInt64(db.connCinema.ExecuteQuery("select max(idcalend) + 1 as id from calendario").Rows[0]["id"]);
+            db.connCinema.ExecuteNonQuery("insert into calendario (idcalend, data_ora, idpacchetto, idsala, te, si, organizzatore, modifica) select :c, data_ora, idpacchetto, idsala, te, 'I', organizzatore, modifica from calendario where idcalend = 1", new clsParameters(":c", idcalend), true);
+            db.connCinema.ExecuteNonQuery("insert into iva_intrattenimento (idcalend, iva) values (:c, 10)", new clsParameters(":c", idcalend), true);
+            db.connCinema.ExecuteNonQuery("update vendite set idcalend = :c where idvend = :id", new clsParameters(":c", idcalend) { new clsParameter(":id", long.Parse(sold)) }, true);
+            string errorMessage = "";
+            int errorCode = 0;
+            var sale = new SealsServer.Models.cTicket();
+            var lta = new SealsServer.Models.cTicket();
+            Assert.True(db.getTicketSellData(db.connCinema, long.Parse(sold), sale, ref errorMessage, ref errorCode), errorMessage);
+            Assert.True(db.getLtaTicketData(db.connCinema, long.Parse(sold), lta, ref errorMessage, ref errorCode), errorMessage);
+            Assert.Equal(68, sale.IVARelativaImportoTitolo);
+            Assert.Equal(new[] { sale.ImponibilePerImpostaIntrattenimenti, sale.IVARelativaImportoTitolo, sale.CorrispettivoPrevendita, sale.IVARelativaPrevendita },
+                         new[] { lta.ImponibilePerImpostaIntrattenimenti, lta.IVARelativaImportoTitolo, lta.CorrispettivoPrevendita, lta.IVARelativaPrevendita });
+        }
+
+        [Fact]
         public void InvoiceTicket_IsSealedOnceAndVoided()
         {
             OracleLib db = Db();
