@@ -452,12 +452,11 @@ Public Class frmVariantiRigaVendita
                         If Not oButtonVariantiRigaVendita.MaxQtaIsTrue Then
                             'aggiungo
                             If lCatGiacenza_SCARICO_VENDITE_VARIANTI Then
-                                ' A successful stock check closes the dialog at once, even in the
-                                ' multi-pick range.
+                                ' The pick is counted only when the stock check passes.
                                 Dim lOK As Boolean = CheckGiacenzaVarianti(oButtonVariantiRigaVendita.Articolo, 1)
                                 If lOK Then
+                                    oButtonVariantiRigaVendita.Qta += 1
                                     VariantiSelected.Add(oArticolo)
-                                    Me.DialogResult = DialogResult.OK
                                 End If
                             Else
                                 oButtonVariantiRigaVendita.Qta += 1
@@ -569,10 +568,10 @@ Public Class frmVariantiRigaVendita
     Private Sub btnAbort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAbort.Click
         If lCatGiacenza_SCARICO_VENDITE_VARIANTI Then
             ' With stock tracking on, CheckGiacenzaVarianti is called once per button with a
-            ' quantity, using that Qta, and the result is not used.
+            ' quantity, handing that Qta back, and the result is not used.
             For Each oButtonVariantiRigaVendita0 As clsButtonVariantiRigaVendita In pnlMenuVarianti.Controls
                 If oButtonVariantiRigaVendita0.Qta > 0 Then
-                    CheckGiacenzaVarianti(oButtonVariantiRigaVendita0.Articolo, oButtonVariantiRigaVendita0.Qta)
+                    CheckGiacenzaVarianti(oButtonVariantiRigaVendita0.Articolo, -oButtonVariantiRigaVendita0.Qta)
                 End If
             Next
             Me.DialogResult = Windows.Forms.DialogResult.Abort

@@ -26,12 +26,8 @@ Public Class TillSaleExtrasTests
         Next
     End Sub
 
-    ''' <summary>Article 9401 (2.00) with its variant 9402 (sellable, priced 0.50) on a key of keyboard 9130: the key opens
-    ''' the variant dialog, and the variant chosen there is added as the sub-row of the article.</summary>
-    <Fact>
-    Public Sub VariantChosenInDialogIsAddedAsSubRow()
-        Dim oConn As IConnection = Db009.OpenChecked()
-        Dim pc = Till013.Setup(oConn)
+    ''' <summary>Article 9401 (2.00) with its variant 9402 (sellable, priced 0.50) on a key of keyboard 9130.</summary>
+    Private Shared Sub TeConLimone(oConn As IConnection, pc As ClassiInterfaccia.ClientPC)
         Dim cArt As String = "insert into ARTICOLI (IDARTICOLO, DESCR, NOME, CODICE, IDUDM, SCALA_UDM, IDCATEGORIA, IDTIPO_GIACENZA, IDSTATO, VENDIBILE, DECIMALI, IDMODELLO_ARTICOLO, IDMODELLO_LISTINO) values "
         Dim cLis As String = "insert into LISTINO (IDPREZZO, IDLISTINO, IDSTATO, IDIVA, IMPORTO, IMPONIBILE, VAL_IVA, ARROTONDAMENTO, PREZZO_VARIABILE, QTA_MIN, QTA_MAX, QTA_UNI, INIZIO_IDPREZZO) values "
         Exec(oConn, pc, "delete from LISTINO where IDLISTINO in (9403, 9405)", "delete from LISTINI_ARTICOLI where IDARTICOLO in (9401, 9402)",
@@ -46,6 +42,15 @@ Public Class TillSaleExtrasTests
              cLis & "(9404, 9403, 0, 1, 0.5, 0.41, 0.09, 2, 0, 0, 0, 1, TO_DATE('01-01-2020','DD-MM-YYYY'))",
              "insert into ARTICOLI_VARIANTI (IDCATEGORIA, IDARTICOLO, IDVARIANTE, TIPO, DATA_INS) values (0, 9401, 9402, 0, SYSDATE)",
              "insert into NODI_TASTIERA (IDTASTIERA, IDNODO, IDNODO_PADRE, DESCR, TIPO, IDARTICOLO, AUTOSIZE, BACKCOLOR, FORECOLOR, FONT_NAME, FONT_SIZE, FONT_BOLD, FONT_UNDERLINE, FONT_ITALIC, TEXT_ALIGN, IMAGE_ALIGN, TEXT_IMAGE_RELATION, TOP, LEFT, WIDTH, HEIGHT, BACKGROUND_IMAGE_LAYOUT, GRID_WIDTH, IMAGE_ENABLED) values (9130, 9401, 1, 'TE', 3, 9401, 0, -1250856, -16777216, 'DejaVu Sans', 9, 1, 0, 0, 32, 32, 0, 0, 80, 75, 40, 1, 0, 0)")
+    End Sub
+
+    ''' <summary>Article 9401 (2.00) with its variant 9402 (sellable, priced 0.50) on a key of keyboard 9130: the key opens
+    ''' the variant dialog, and the variant chosen there is added as the sub-row of the article.</summary>
+    <Fact>
+    Public Sub VariantChosenInDialogIsAddedAsSubRow()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        TeConLimone(oConn, pc)
         Dim msgs As New List(Of String)
         Dim lShown As Boolean = False
         Dim tmr = Ui012.AnswerBoxes(DialogResult.OK, msgs)
@@ -204,6 +209,69 @@ Public Class TillSaleExtrasTests
             Exec(oConn, pc, "delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = :pID and PROPRIETA = 'TOLLERANZA_TOUCH'")
             oConn.Close()
         End Try
+    End Sub
+
+    ''' <summary>The variant dialog as the till opens it for article 9401 asking for two variants (QtaMin 2, QtaMax 2), with
+    ''' stock tracking on (sales stock category 2), shown and loaded.</summary>
+    Private Shared Function TwoVariantsDialog(oConn As IConnection, f As EvBox.frmBoxBar) As EvBox.frmVariantiRigaVendita
+        Dim oArt As New clsArticolo(9401, oConn) With {.QtaMinVariantiInVendita = 2, .QtaMaxVariantiInVendita = 2}
+        Dim d As New EvBox.frmVariantiRigaVendita(oConn, oArt, f.Documento, 10, False, True, "", 2)
+        d.Show()
+        Ui012.Invoke(d, "OnActivated", EventArgs.Empty)
+        Return d
+    End Function
+
+    ''' <summary>Two variants asked for, with stock tracking on: the first touch of variant 9402 counts one on its button and
+    ''' leaves the dialog open; the second closes it with both picks.</summary>
+    <Fact>
+    Public Sub TwoVariantsAskedWithStockTrackingTakeTwoPicks()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        TeConLimone(oConn, pc)
+        Dim f = Till013.Open(oConn, pc)
+        Try
+            Using d = TwoVariantsDialog(oConn, f)
+                Dim b = Ui012.Find(Of EvBox.clsButtonVariantiRigaVendita)(d, Function(x) x.Articolo IsNot Nothing AndAlso x.Articolo.IdArticolo = 9402)
+                Ui012.Invoke(b, "OnClick", EventArgs.Empty)
+                Assert.Equal(DialogResult.None, d.DialogResult)
+                Assert.Equal(1D, b.Qta)
+                Ui012.Invoke(b, "OnClick", EventArgs.Empty)
+                Assert.Equal(DialogResult.OK, d.DialogResult)
+                Assert.Equal(2, d.VariantiSelected.Count)
+            End Using
+        Finally
+            Till013.CloseTill(f)
+        End Try
+        oConn.Close()
+    End Sub
+
+    ''' <summary>The same dialog with variant 9402 kept in stock (5 in warehouse 1, category 2): its pick books one piece for
+    ''' the sale, and abandoning the dialog hands it back.</summary>
+    <Fact>
+    Public Sub AbandonedVariantPickHandsItsStockBack()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Dim pc = Till013.Setup(oConn)
+        TeConLimone(oConn, pc)
+        Exec(oConn, pc, "delete from GIACENZE_IMPEGNATE where IDARTICOLO = 9402", "delete from GIACENZE where IDARTICOLO = 9402",
+             "insert into GIACENZE (IDGIACENZA, IDARTICOLO, IDSERIALE, IDANAGRAFICA, IDCAT_GIACENZA, QTA, IDMOV_ENT, IDMOV_USC, IDSTATO) values (9407, 9402, 0, 1, 2, 5, 0, 0, 1)")
+        Dim cBooked As String = "select NVL(SUM(QTA), 0) from GIACENZE_IMPEGNATE where IDARTICOLO = 9402"
+        Dim f = Till013.Open(oConn, pc)
+        Try
+            Using d = TwoVariantsDialog(oConn, f)
+                Dim b = Ui012.Find(Of EvBox.clsButtonVariantiRigaVendita)(d, Function(x) x.Articolo IsNot Nothing AndAlso x.Articolo.IdArticolo = 9402)
+                b.Articolo.TipoGiacenza = New clsTipoGiacenza(clsTipoGiacenza.DefTipiGiacenza.STOCK)
+                b.Articolo.TipoCausaleUsc = New clsTipoCausale(2, "VENDITA", "U", "N", "A")
+                Ui012.Invoke(b, "OnClick", EventArgs.Empty)
+                Assert.Equal(1D, CDec(Db009.Scalar(oConn, cBooked)))
+                Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(d, Function(x) x.Name = "btnAbort").PerformClick()
+                Assert.Equal(DialogResult.Abort, d.DialogResult)
+                Assert.Equal(0D, CDec(Db009.Scalar(oConn, cBooked)))
+            End Using
+        Finally
+            Till013.CloseTill(f)
+            Exec(oConn, pc, "delete from GIACENZE_IMPEGNATE where IDARTICOLO = 9402", "delete from GIACENZE where IDARTICOLO = 9402")
+        End Try
+        oConn.Close()
     End Sub
 
     ''' <summary>An employee discount left blank in the general properties (PERC_SCONTO_DIPENDENTI with no value) counts
