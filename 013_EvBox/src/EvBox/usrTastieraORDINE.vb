@@ -519,11 +519,11 @@ Public Class usrTastieraORDINE
 
             Dim lhasVariante As Boolean = False
             If Not usrVarianti.Articolo Is Nothing Then
-                If Not usrVarianti.Articolo.VariantiArticolo Is Nothing OrElse usrVarianti.Articolo.VariantiArticolo.Count > 0 Then
+                If Not usrVarianti.Articolo.VariantiArticolo Is Nothing AndAlso usrVarianti.Articolo.VariantiArticolo.Count > 0 Then
                     lhasVariante = True
                 End If
 
-                If Not usrVarianti.Articolo.VariantiCategoria Is Nothing OrElse usrVarianti.Articolo.VariantiCategoria.Count > 0 Then
+                If Not usrVarianti.Articolo.VariantiCategoria Is Nothing AndAlso usrVarianti.Articolo.VariantiCategoria.Count > 0 Then
                     lhasVariante = True
                 End If
             End If

@@ -148,6 +148,45 @@ Public Class TillTablesTests
         Assert.True(lPrinted)
     End Sub
 
+    ''' <summary>On a new table order, the keypad's key of article 9136, which has no variants: the line it adds is selected
+    ''' on the keypad's receipt and the variants area stays disabled.</summary>
+    <Fact>
+    Public Sub AnArticleWithoutVariantsLeavesTheVariantsAreaDisabled()
+        Dim oConn = Db009.OpenChecked()
+        Dim oPc = Postazione(oConn)
+        Dim lEnabled As Boolean? = Nothing
+        Using oVendita = Vendita(oConn, oPc)
+            oVendita.IdTastiera = TastieraEStampante(oConn)
+            oVendita.Show()
+            Application.DoEvents()
+            Dim tmrBoxes = AnswerBoxes(DialogResult.OK)
+            Try
+                WhenShown(Of EvBox.frmCoperti)(Sub(f)
+                                                   f.NumeroCoperti = 2
+                                                   Btn(f, "btnOK").PerformClick()
+                                               End Sub)
+                WhenShown(Of EvBox.frmTastieraOrdine)(Sub(f)
+                                                          Invoke(f, "OnActivated", EventArgs.Empty)
+                                                          Dim u = Till013.TillCtl(f, "UsrTastieraORDINE")
+                                                          Invoke(u, "CaptureArticoloPressed", New ClassiArticolo.ClassiArticoli.clsArticolo(9136, oConn), Nothing)
+                                                          lEnabled = Btn(Till013.TillCtl(u, "usrVarianti"), "btnTitleVarianti").Enabled
+                                                          Btn(u, "btnOK").PerformClick()
+                                                      End Sub)
+                WhenShown(Of EvBox.frmOrdine)(Sub(f)
+                                                  Btn(f, "btnAdd").PerformClick()
+                                                  Btn(f, "btnExit").PerformClick()
+                                              End Sub)
+                Tavolo(oVendita, ID_T1).Selected = True
+                Btn(oVendita, "btnOccupa").PerformClick()
+            Finally
+                tmrBoxes.Stop()
+                StopDrivers()
+            End Try
+            oVendita.Close()
+        End Using
+        Assert.Equal(New Boolean?(False), lEnabled)
+    End Sub
+
     ''' <summary>The table occupied with an order is listed under Occupati, the free one is not.</summary>
     <Fact>
     Public Sub AnOccupiedTableShowsUnderOccupati()
