@@ -98,8 +98,8 @@ Public Class clsAnagrafica
             Else
                 oRS = Connection.ExecuteQuery(cSQL)
             End If
-            ' On EOF, or if any read below throws, every field keeps its default: empty strings,
-            ' 0, Nothing, and Date.MinValue for the dates.
+            ' On EOF every field keeps its default: empty strings, 0, Nothing, and Date.MinValue
+            ' for the dates. A read below that throws goes on to the caller.
             If Not oRS.EOF Then
 
                 If Not oRS.Fields("idanagrafica_superiore").IsNull Then
@@ -214,6 +214,7 @@ Public Class clsAnagrafica
             ' opened here is closed.
             If oRSParam Is Nothing Then oRS.Close()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

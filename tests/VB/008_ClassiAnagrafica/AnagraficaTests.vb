@@ -245,6 +245,17 @@ Public Class AnagraficaPickerTests
         End Using
     End Sub
 
+    ''' <summary>A record read over a dropped connection is not handed on blank with its id, which a save would write over
+    ''' the stored one.</summary>
+    <Fact>
+    Public Sub RecordThatCannotBeReadIsNotHandedOnBlank()
+        Dim oConn = Open008()
+        Dim oLost = TestDb.Open()
+        oConn.ExecuteNonQuery("kill connection " & Db009.Scalar(oLost, "select connection_id() from dual").ToString)
+        Assert.ThrowsAny(Of Exception)(Function() New ClassiArticolo.ClassiArticoli.clsAnagrafica(9801, oLost))
+        Assert.Equal("T008 ROSSI SRL", New ClassiArticolo.ClassiArticoli.clsAnagrafica(9801, oConn).RagSoc)
+    End Sub
+
     <Fact>
     Public Sub EveryScreenOpens()
         Dim oConn = Open008()
