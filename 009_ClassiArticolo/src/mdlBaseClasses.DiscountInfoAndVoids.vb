@@ -255,7 +255,7 @@ Partial Public Module mdlBaseClasses
                     oRs5.Close()
 
                     ' If the source table is absent, strColumns stays empty and this CREATE fails,
-                    ' which ends the loop through the catch.
+                    ' which ends the loop and goes on to the caller.
                     sSQL = "create table " & "ATC_" & destTableName & "(" & strColumns & ")"
                     oConnection.ExecuteNonQuery(sSQL, False)
                 Else
@@ -297,7 +297,7 @@ Partial Public Module mdlBaseClasses
                 End If
             End While
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 End Module

@@ -59,4 +59,25 @@ Public Class SchemaCheckTests
         oConn.Close()
     End Sub
 
+    ''' <summary>A void mirror that can't be made (its name taken by a view) fails the check, so it runs again at the next
+    ''' start and, once the name is free, makes that mirror and the ones after it.</summary>
+    <Fact>
+    Public Sub MirrorThatCannotBeMadeLeavesTheCheckToRunAgain()
+        Dim oConn = Db009.OpenChecked()
+        oConn.ExecuteNonQuery("drop table ATC_CARDS_DOCUMENTI")
+        oConn.ExecuteNonQuery("drop table ATC_DOCUMENTI")
+        oConn.ExecuteNonQuery("create view ATC_CARDS_DOCUMENTI as select 1 as X from dual")
+        oConn.ExecuteNonQuery("drop table VERSIONE_DATABASE")
+        Try
+            Assert.True(mdlBaseClasses.Evolution_CheckDatabaseTables(oConn))
+            Assert.Equal(0L, mdlBaseClasses.GetDatabaseEvolutionVersion(oConn))
+        Finally
+            oConn.ExecuteNonQuery("drop view ATC_CARDS_DOCUMENTI")
+        End Try
+        Assert.True(mdlBaseClasses.Evolution_CheckDatabaseTables(oConn))
+        Assert.Equal(206L, mdlBaseClasses.GetDatabaseEvolutionVersion(oConn))
+        Assert.True(Exists(oConn, "ATC_CARDS_DOCUMENTI") AndAlso Exists(oConn, "ATC_DOCUMENTI"))
+        oConn.Close()
+    End Sub
+
 End Class
