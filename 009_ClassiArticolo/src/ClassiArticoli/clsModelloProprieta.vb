@@ -181,8 +181,7 @@ Public Class clsModelloProprieta
                 Do While Not oRs.EOF
 
                     ' The property id is the Collection key, so a repeated idproprieta makes Add
-                    ' throw; the Catch then keeps the rows read so far and leaves the layout type
-                    ' unchanged.
+                    ' throw, and the error goes on to the caller.
                     NomiProprieta.Add(New clsNomeProprietaBase("NOMI_PROPRIETA_" & Table, oRs.Fields("idproprieta").Value, Connection), oRs.Fields("idproprieta").Value.ToString)
                     TabsProprieta.Add(New clsCellProprieta(oRs.Fields("fila").Value, oRs.Fields("colonna").Value, oRs.Fields("num_file").Value, oRs.Fields("num_colonne").Value, oRs.Fields("idproprieta").Value, oRs.Fields("flow_direction").Value))
 
@@ -204,7 +203,7 @@ Public Class clsModelloProprieta
                 oRs.Close()
 
             Catch ex As Exception
-                'Gestione dell'errore
+                Throw
             End Try
         End If
     End Sub

@@ -146,6 +146,25 @@ Public Class ArticoliTests
         oConn.Close()
     End Sub
 
+    ''' <summary>A property template with a cell that can't be read (a row stored without its position) is not handed on,
+    ''' nor kept for later, in part: the load fails, and once the row is whole the template loads with both properties.</summary>
+    <Fact>
+    Public Sub TemplateThatCannotBeReadIsNotKeptInPart()
+        Dim oConn = Db009.OpenChecked()
+        For Each cSql In {"delete from MODELLI_ARTICOLI where IDMODELLO = 9630", "delete from NOMI_MODELLI_ARTICOLI where IDMODELLO = 9630",
+                          "insert into NOMI_MODELLI_ARTICOLI (IDMODELLO, DESCR) values (9630, 'T009 BEVANDE')",
+                          "insert into MODELLI_ARTICOLI (IDMODELLO, IDPROPRIETA, FILA, COLONNA, NUM_FILE, NUM_COLONNE, FLOW_DIRECTION) values (9630, 9631, 1, 1, 1, 1, 0)",
+                          "insert into MODELLI_ARTICOLI (IDMODELLO, IDPROPRIETA, FILA, COLONNA, NUM_FILE, NUM_COLONNE, FLOW_DIRECTION) values (9630, 9632, null, 1, 1, 1, 0)"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Assert.ThrowsAny(Of Exception)(Function() New clsModelloProprieta("ARTICOLI", 9630, oConn))
+        oConn.ExecuteNonQuery("update MODELLI_ARTICOLI set FILA = 2 where IDMODELLO = 9630 and IDPROPRIETA = 9632")
+        Assert.Equal(2, New clsModelloProprieta("ARTICOLI", 9630, oConn).NomiProprieta.Count)
+        oConn.ExecuteNonQuery("delete from MODELLI_ARTICOLI where IDMODELLO = 9630")
+        oConn.ExecuteNonQuery("delete from NOMI_MODELLI_ARTICOLI where IDMODELLO = 9630")
+        oConn.Close()
+    End Sub
+
     ''' <summary>The till's work log (clsEvWorking): three screens opened one inside the other and the innermost two
     ''' closed leave the outermost open.</summary>
     <Fact>
