@@ -41,9 +41,9 @@ Public Class clsAnagraficaZZZZ
     Private oAnagraficaSuperiore As ClassiArticolo.ClassiArticoli.clsAnagrafica = Nothing
 
     ''' <summary>
-    ''' Fills the properties from the row whose idanagrafica equals IdAnagrafica. Any exception is
-    ''' caught here. If a step fails part way, the properties set before it keep their new values
-    ''' and the rest keep their defaults.
+    ''' Fills the properties from the row whose idanagrafica equals IdAnagrafica. An exception goes
+    ''' on to the caller; if a step fails part way, the properties set before it keep their new
+    ''' values and the rest keep their defaults.
     ''' </summary>
     Private Sub InitAnagrafica()
         Dim Cmd As String = ""
@@ -113,7 +113,7 @@ Public Class clsAnagraficaZZZZ
             End If
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
