@@ -102,11 +102,10 @@ Public Class TillTablesTests
         Return CLng(Db009.Scalar(oConn, "select max(IDTASTIERA) from TASTIERE where DESCR = 'Tastiera ordini 013'"))
     End Function
 
-    ''' <summary>On the order screen: occupy table T1 for 2 covers, order the article, send it (its state button) and
-    ''' confirm. Returns the order (OCCUPAZIONE.IDPRENOTA of T1); lPrinted tells whether the order printer printed.</summary>
-    Friend Shared Function OrdinaSulTavolo(oConn As IConnection, oPc As ClassiInterfaccia.ClientPC, ByRef lPrinted As Boolean) As Object
+    ''' <summary>On the till with the table keyboard, occupy table T1 for 2 covers; lHandlers sets what answers the
+    ''' screens that follow the covers.</summary>
+    Private Shared Sub OccupaT1(oConn As IConnection, oPc As ClassiInterfaccia.ClientPC, lHandlers As Action)
         Dim nIdTastiera = TastieraEStampante(oConn)
-        Dim lDone As Boolean = False
         Using oVendita = Vendita(oConn, oPc)
             oVendita.IdTastiera = nIdTastiera
             oVendita.Show()
@@ -117,15 +116,7 @@ Public Class TillTablesTests
                                                    f.NumeroCoperti = 2
                                                    Btn(f, "btnOK").PerformClick()
                                                End Sub)
-                WhenShown(Of EvBox.frmOrdine)(Sub(f)
-                                                  Invoke(f, "CaptureArticoloClicked", New ClassiArticolo.ClassiArticoli.clsArticolo(9136, oConn))
-                                                  Btn(Find(Of EvBox.usrRigaOrdine)(f), "btnStato").PerformClick()
-                                                  Btn(f, "btnSAVE").PerformClick()
-                                              End Sub)
-                WhenShown(Of Printers.frmDemoPrinter)(Sub(f)
-                                                          lDone = True
-                                                          f.DialogResult = DialogResult.OK
-                                                      End Sub)
+                lHandlers()
                 Tavolo(oVendita, ID_T1).Selected = True
                 Btn(oVendita, "btnOccupa").PerformClick()
             Finally
@@ -134,6 +125,23 @@ Public Class TillTablesTests
             End Try
             oVendita.Close()
         End Using
+    End Sub
+
+    ''' <summary>On the order screen: occupy table T1 for 2 covers, order the article, send it (its state button) and
+    ''' confirm. Returns the order (OCCUPAZIONE.IDPRENOTA of T1); lPrinted tells whether the order printer printed.</summary>
+    Friend Shared Function OrdinaSulTavolo(oConn As IConnection, oPc As ClassiInterfaccia.ClientPC, ByRef lPrinted As Boolean) As Object
+        Dim lDone As Boolean = False
+        OccupaT1(oConn, oPc, Sub()
+                             WhenShown(Of EvBox.frmOrdine)(Sub(f)
+                                                               Invoke(f, "CaptureArticoloClicked", New ClassiArticolo.ClassiArticoli.clsArticolo(9136, oConn))
+                                                               Btn(Find(Of EvBox.usrRigaOrdine)(f), "btnStato").PerformClick()
+                                                               Btn(f, "btnSAVE").PerformClick()
+                                                           End Sub)
+                             WhenShown(Of Printers.frmDemoPrinter)(Sub(f)
+                                                                       lDone = True
+                                                                       f.DialogResult = DialogResult.OK
+                                                                   End Sub)
+                             End Sub)
         lPrinted = lDone
         Return Db009.Scalar(oConn, "select IDPRENOTA from OCCUPAZIONE where IDUBICAZIONE = 9134 and IDSTATO = 300")
     End Function
@@ -155,35 +163,19 @@ Public Class TillTablesTests
         Dim oConn = Db009.OpenChecked()
         Dim oPc = Postazione(oConn)
         Dim lEnabled As Boolean? = Nothing
-        Using oVendita = Vendita(oConn, oPc)
-            oVendita.IdTastiera = TastieraEStampante(oConn)
-            oVendita.Show()
-            Application.DoEvents()
-            Dim tmrBoxes = AnswerBoxes(DialogResult.OK)
-            Try
-                WhenShown(Of EvBox.frmCoperti)(Sub(f)
-                                                   f.NumeroCoperti = 2
-                                                   Btn(f, "btnOK").PerformClick()
-                                               End Sub)
-                WhenShown(Of EvBox.frmTastieraOrdine)(Sub(f)
-                                                          Invoke(f, "OnActivated", EventArgs.Empty)
-                                                          Dim u = Till013.TillCtl(f, "UsrTastieraORDINE")
-                                                          Invoke(u, "CaptureArticoloPressed", New ClassiArticolo.ClassiArticoli.clsArticolo(9136, oConn), Nothing)
-                                                          lEnabled = Btn(Till013.TillCtl(u, "usrVarianti"), "btnTitleVarianti").Enabled
-                                                          Btn(u, "btnOK").PerformClick()
-                                                      End Sub)
-                WhenShown(Of EvBox.frmOrdine)(Sub(f)
-                                                  Btn(f, "btnAdd").PerformClick()
-                                                  Btn(f, "btnExit").PerformClick()
-                                              End Sub)
-                Tavolo(oVendita, ID_T1).Selected = True
-                Btn(oVendita, "btnOccupa").PerformClick()
-            Finally
-                tmrBoxes.Stop()
-                StopDrivers()
-            End Try
-            oVendita.Close()
-        End Using
+        OccupaT1(oConn, oPc, Sub()
+                             WhenShown(Of EvBox.frmTastieraOrdine)(Sub(f)
+                                                                       Invoke(f, "OnActivated", EventArgs.Empty)
+                                                                       Dim u = Till013.TillCtl(f, "UsrTastieraORDINE")
+                                                                       Invoke(u, "CaptureArticoloPressed", New ClassiArticolo.ClassiArticoli.clsArticolo(9136, oConn), Nothing)
+                                                                       lEnabled = Btn(Till013.TillCtl(u, "usrVarianti"), "btnTitleVarianti").Enabled
+                                                                       Btn(u, "btnOK").PerformClick()
+                                                                   End Sub)
+                             WhenShown(Of EvBox.frmOrdine)(Sub(f)
+                                                               Btn(f, "btnAdd").PerformClick()
+                                                               Btn(f, "btnExit").PerformClick()
+                                                           End Sub)
+                             End Sub)
         Assert.Equal(New Boolean?(False), lEnabled)
     End Sub
 
