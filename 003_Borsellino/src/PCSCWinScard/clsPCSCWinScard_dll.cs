@@ -604,9 +604,10 @@ namespace PCSCWinScard
 
 
         //Retrieves the list of smart card readers that are currently present on the Context connection.
+        //The names come back in the caller's preallocated string, each ended by a NUL.
 
         [DllImport("WinScard.dll", EntryPoint = "SCardListReadersA")]
-        public static extern int SCardListReaders(int hContext, string mzGroup, string ReaderList, out int pcchReaders);
+        public static extern int SCardListReaders(int hContext, string mzGroup, [MarshalAs(UnmanagedType.VBByRefStr)] ref string ReaderList, out int pcchReaders);
 
 
 

@@ -135,6 +135,24 @@ namespace Tests.Borsellino
         }
 
         [Fact]
+        public void PcscListsTheReaderInTheBufferGiven()
+        {
+            int hContext = 0;
+            Assert.Equal(0, PCSCWinScard.clsPCSCWinScard_dll.SCardEstablishContext(PCSCWinScard.clsPCSCWinScard_dll.SCARD_SCOPE_USER, 0, 0, ref hContext));
+            try
+            {
+                string cReaders = new string(' ', 256);
+                int nLen = cReaders.Length;
+                Assert.Equal(0, PCSCWinScard.clsPCSCWinScard_dll.SCardListReaders(hContext, null, ref cReaders, out nLen));
+                Assert.Equal("BLUTRONICS BLUDRIVE II 0", cReaders.Split('\0')[0]);
+            }
+            finally
+            {
+                PCSCWinScard.clsPCSCWinScard_dll.SCardReleaseContext(hContext);
+            }
+        }
+
+        [Fact]
         public void CardSearchAndAdminScreensOpenOnTheCardDatabase()
         {
             IConnection oConn = Open("borsellino");
