@@ -1,6 +1,6 @@
 /*
  * Stand-in for the PC/SC library winscard.dll (see the README), for the calls 003 Borsellino makes:
- * contexts, the reader list, connecting to the card and its status. One reader,
+ * contexts, the reader list, connecting to the card, its status and the reader's attributes. One reader,
  * "BLUTRONICS BLUDRIVE II 0", the same the BluDrive stand-in (stubs/sbluMem) shows; a card is in it
  * while its file $BLUMEM_CARD (default ./bludrive.card) exists. Handles are 32-bit, as the callers
  * declare them.
@@ -15,6 +15,8 @@
 #define SCARD_E_INVALID_HANDLE 0x80100003
 #define SCARD_E_INSUFFICIENT_BUFFER 0x80100008
 #define SCARD_E_UNKNOWN_READER 0x80100009
+#define SCARD_E_INVALID_PARAMETER 0x80100004
+#define SCARD_E_UNSUPPORTED_FEATURE 0x80100022
 #define SCARD_E_NO_SMARTCARD 0x8010000C
 #define SCARD_ABSENT 1
 #define SCARD_PRESENT 2
@@ -64,5 +66,31 @@ int32_t SCardStatusA(int32_t hcard, char *reader, int32_t *readerlen, int32_t *s
     *state = card_in() ? SCARD_PRESENT : SCARD_ABSENT;
     *protocol = SCARD_PROTOCOL_T0;
     *atrlen = 0;
+    return SCARD_S_SUCCESS;
+}
+
+/* one attribute kept as the caller set it (up to 64 bytes); another id is not supported */
+static uint32_t attr_id;
+static uint8_t attr[64];
+static uint32_t attr_len;
+
+int32_t SCardSetAttrib(int32_t hcard, uint32_t id, const uint8_t *value, uint32_t len)
+{
+    if (hcard == 0 || hcard != card) return SCARD_E_INVALID_HANDLE;
+    if (len > sizeof attr) return SCARD_E_INVALID_PARAMETER;
+    memcpy(attr, value, len);
+    attr_id = id;
+    attr_len = len;
+    return SCARD_S_SUCCESS;
+}
+
+int32_t SCardGetAttrib(int32_t hcard, uint32_t id, uint8_t *value, uint32_t *len)
+{
+    if (hcard == 0 || hcard != card) return SCARD_E_INVALID_HANDLE;
+    if (attr_len == 0 || id != attr_id) return SCARD_E_UNSUPPORTED_FEATURE;
+    if (value == NULL) { *len = attr_len; return SCARD_S_SUCCESS; }
+    if (*len < attr_len) { *len = attr_len; return SCARD_E_INSUFFICIENT_BUFFER; }
+    memcpy(value, attr, attr_len);
+    *len = attr_len;
     return SCARD_S_SUCCESS;
 }

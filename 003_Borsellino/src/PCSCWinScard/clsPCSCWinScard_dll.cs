@@ -625,7 +625,7 @@ namespace PCSCWinScard
         //Sets an attribute to card reader.
 
         [DllImport("WinScard.dll", EntryPoint = "SCardSetAttrib")]
-        public static extern int SCardSetAttrib(int hCard, int dwAttrId, BytArray pbAttr, int lAttrLen);
+        public static extern int SCardSetAttrib(int hCard, int dwAttrId, ref BytArray pbAttr, int lAttrLen);
 
 
 

@@ -153,6 +153,33 @@ namespace Tests.Borsellino
         }
 
         [Fact]
+        public void PcscSetsAReaderAttributeFromItsBytes()
+        {
+            string cCard = System.IO.Path.GetTempFileName();
+            Environment.SetEnvironmentVariable("BLUMEM_CARD", cCard);
+            int hContext = 0, hCard = 0;
+            try
+            {
+                Assert.Equal(0, PCSCWinScard.clsPCSCWinScard_dll.SCardEstablishContext(PCSCWinScard.clsPCSCWinScard_dll.SCARD_SCOPE_USER, 0, 0, ref hContext));
+                Assert.Equal(0, PCSCWinScard.clsPCSCWinScard.SCardConnect(hContext, "BLUTRONICS BLUDRIVE II 0", ref hCard));
+                PCSCWinScard.clsPCSCWinScard_dll.BytArray oAttr = PCSCWinScard.clsPCSCWinScard_dll.GetStruct_BytArray();
+                oAttr.byBytes[0] = 1;
+                oAttr.byBytes[1] = 2;
+                Assert.Equal(0, PCSCWinScard.clsPCSCWinScard_dll.SCardSetAttrib(hCard, PCSCWinScard.clsPCSCWinScard_dll.SCARD_ATTR_SUPRESS_T1_IFS_REQUEST, ref oAttr, 4));
+                int nValue = 0, nLen = 4;
+                Assert.Equal(0, PCSCWinScard.clsPCSCWinScard_dll.SCardGetAttrib(hCard, PCSCWinScard.clsPCSCWinScard_dll.SCARD_ATTR_SUPRESS_T1_IFS_REQUEST, ref nValue, ref nLen));
+                Assert.Equal(0x0201, nValue);
+            }
+            finally
+            {
+                PCSCWinScard.clsPCSCWinScard.SCardDisconnect(hCard, 0);
+                PCSCWinScard.clsPCSCWinScard_dll.SCardReleaseContext(hContext);
+                Environment.SetEnvironmentVariable("BLUMEM_CARD", null);
+                System.IO.File.Delete(cCard);
+            }
+        }
+
+        [Fact]
         public void CardSearchAndAdminScreensOpenOnTheCardDatabase()
         {
             IConnection oConn = Open("borsellino");
