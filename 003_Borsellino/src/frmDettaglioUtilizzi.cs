@@ -404,7 +404,7 @@ namespace Borsellino
                 }
 
                 // If RecordCount were smaller than the rows actually read, this increment would
-                // exceed Maximum and throw. The catch below would then drop that row.
+                // exceed Maximum and throw, and the search would stop there with the error shown.
                 progressBarLoad.Value ++;
 
                 DataGridViewRow     dgvRow = new DataGridViewRow();
@@ -424,7 +424,7 @@ namespace Borsellino
                             // A non-empty column Tag is used as a numeric format string. Such a
                             // column must hold a decimal value: for example, 1234.5 with "#,##0.00
                             // €" displays as 1.234,50 € under an Italian culture. Any parse
-                            // failure skips the whole row through the catch.
+                            // failure stops the search with the error shown.
                             if (dgvColumn.Tag != null && dgvColumn.Tag.ToString() != "")
                             {
                                 dgvTBC.Value = decimal.Parse(oRS.Fields(dgvColumn.DataPropertyName).Value.ToString()).ToString(dgvColumn.Tag.ToString());
@@ -510,7 +510,8 @@ namespace Borsellino
             }
             catch (System.Exception)
             {
-
+                // The search shows the error and stops; the row is not left out unseen.
+                throw;
             }
         }
 
@@ -691,7 +692,7 @@ namespace Borsellino
             {
                 if (this.IsHandleCreated && !this.IsDisposed)
                 {
-                    this.BeginInvoke(new MethodInvoker(delegate { frmMessage.ShowDialog(ex.Message, "Dettaglio Utilizzi", MessageBoxButtons.OK, MessageBoxIcon.Error); }));
+                    this.BeginInvoke(new MethodInvoker(delegate { frmMessage.ShowDialog(ex.GetBaseException().Message, "Dettaglio Utilizzi", MessageBoxButtons.OK, MessageBoxIcon.Error); }));
                 }
             }
             finally

@@ -539,6 +539,42 @@ namespace Tests.Borsellino
         }
 
         [Fact]
+        public void UsesListShowsTheErrorOfAUseItCannotRead()
+        {
+            clsDriverTessera.LocalOracleUser = "CINEMA";
+            Assert.True(clsDriverTessera.InitDriver(null, 0), clsDriverTessera.ErrorBorsellino);
+            IConnection oConn = clsDriverTessera.Connection;
+            clsTessera oTessera = NewCard(oConn, "N", 10m);
+            // a use whose amounts were never written
+            oConn.ExecuteNonQuery("insert into B_UTILIZZI_DET (IDUTILIZZO, IDTESSERA, IDTIPO, IDNEGOZIO, TIPO_USO, OPERAZIONE) values (0, :pId, 1, :pNeg, 'B', 'T')", new clsParameters(":pId", oTessera.IdTessera) { new clsParameter(":pNeg", clsDriverTessera.IdNegozio) }, true);
+            string cMessaggio = null;
+            frmDettaglioUtilizzi oUsi = new frmDettaglioUtilizzi(oConn, oTessera, true, true, 0);
+            EventHandler oIdle = (s, e) =>
+            {
+                frmMessage oBox = Application.OpenForms.OfType<frmMessage>().FirstOrDefault();
+                if (oBox == null) return;
+                cMessaggio = Field<Label>(oBox, "lblText").Text;
+                oBox.DialogResult = DialogResult.OK;
+                oUsi.DialogResult = DialogResult.Abort;
+            };
+            Timer oGuard = new Timer() { Interval = 10000 };
+            oGuard.Tick += (s, e) => oUsi.Close();
+            try
+            {
+                Application.Idle += oIdle;
+                oGuard.Start();
+                oUsi.ShowDialog();
+                Assert.Equal(Assert.Throws<FormatException>(() => decimal.Parse("")).Message, cMessaggio);
+            }
+            finally
+            {
+                oGuard.Dispose();
+                Application.Idle -= oIdle;
+                oUsi.Dispose();
+            }
+        }
+
+        [Fact]
         public void CircuitIsAddedOnceAndDeletedFromItsAdminScreen()
         {
             IConnection oConn = Open("borsellino");
