@@ -476,8 +476,9 @@ REOPEN:
     End Function
 
     ''' <summary>
-    ''' Replaces the whole backup table with the QTA values of the open provisional inventory, so it
-    ''' only ever holds one inventory. Does nothing when none is open; any error is swallowed.
+    ''' Replaces the whole backup table with the QTA_CONTATA values of the open provisional inventory,
+    ''' so it only ever holds one inventory. Does nothing when none is open; an error rolls back and
+    ''' reaches the caller.
     ''' </summary>
     Public Sub BackupQtaContateInventarioProvvisorio(ByVal Connection As IConnection)
         Try
@@ -492,17 +493,18 @@ REOPEN:
                 Connection.ExecuteNonQuery(cSQL, False)
 
                 ' The select must return exactly the backup table's columns in this order.
-                cSQL = "insert into BACK_INVENTARIO_PROVVISORIO select IDARTICOLO, QTA, IDCAT_GIACENZA from INVENTARIO_PROVVISORIO where IDINVENTARIO = :pIDDOC"
+                cSQL = "insert into BACK_INVENTARIO_PROVVISORIO select IDARTICOLO, QTA_CONTATA, IDCAT_GIACENZA from INVENTARIO_PROVVISORIO where IDINVENTARIO = :pIDDOC"
                 Connection.ExecuteNonQuery(cSQL, New clsParameters(":pIDDOC", lIdDocInventatioProv), False)
 
                 Connection.EndTransaction()
             End If
         Catch ex As Exception
             If Not Connection.GetOtransaction() Is Nothing Then Connection.RollBack()
+            Throw
         End Try
     End Sub
     ''' <summary>
-    ''' Backs up QTA_CONTATA, not QTA, then deletes the open provisional inventory and its linked
+    ''' Backs up QTA_CONTATA, then deletes the open provisional inventory and its linked
     ''' rows in one transaction. Returns True only when an inventory was open and every statement
     ''' ran without an exception.
     ''' </summary>

@@ -242,4 +242,24 @@ Public Class InventarioMagazzinoTests
         End Try
     End Sub
 
+    ''' <summary>The counts of the open provisional inventory are backed up: the backup holds the counted quantity.</summary>
+    <Fact>
+    Public Sub TheOpenProvisionalInventoryCountsAreBackedUp()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Try
+            For Each cSql In {"update DOCUMENTI set IDSTATO = 1 where IDTIP_DOC = 34 and IDSTATO = 0", "delete from INVENTARIO_PROVVISORIO where IDINVENTARIO = 9740",
+                              "delete from DOCUMENTI where IDDOC = 9740", "insert into DOCUMENTI (IDDOC, IDTIP_DOC, IDSTATO, DATA_INS) values (9740, 34, 0, SYSDATE)",
+                              "insert into INVENTARIO_PROVVISORIO (IDINVENTARIO, IDARTICOLO, QTA_CONTATA) values (9740, 9101, 7)"}
+                oConn.ExecuteNonQuery(cSql)
+            Next
+            MdlDocEntrataUscita.BackupQtaContateInventarioProvvisorio(oConn)
+            Assert.Equal(7D, Db009.Scalar(oConn, "select nvl(sum(QTA_CONTATA), 0) from BACK_INVENTARIO_PROVVISORIO where IDARTICOLO = 9101"))
+        Finally
+            oConn.ExecuteNonQuery("delete from BACK_INVENTARIO_PROVVISORIO")
+            oConn.ExecuteNonQuery("delete from INVENTARIO_PROVVISORIO where IDINVENTARIO = 9740")
+            oConn.ExecuteNonQuery("delete from DOCUMENTI where IDDOC = 9740")
+            oConn.Close()
+        End Try
+    End Sub
+
 End Class
