@@ -14,8 +14,8 @@ Partial Public Class frmPostazioni
     ''' <summary>
     ''' Fills the form from the workstation chosen in cmbCASSE. With LoadDefault it reads the
     ''' default tables instead. Nothing happens while cmbCASSE is disabled. With no selection, only
-    ''' InitControlProperties runs. Any exception outside the inner Try blocks ends the load
-    ''' silently. Controls keep whatever was set up to that point, and btnUndo and btnDelete are not
+    ''' InitControlProperties runs. Any exception outside the inner Try blocks ends the load with a
+    ''' message. Controls keep whatever was set up to that point, and btnUndo and btnDelete are not
     ''' enabled.
     ''' </summary>
     Private Sub LoadPostazioniProprieta(Optional ByVal LoadDefault As Boolean = False)
@@ -608,7 +608,7 @@ Partial Public Class frmPostazioni
                     Me.btnUndo.Enabled = True
                     Me.btnDelete.Enabled = True
                 Catch ex As Exception
-
+                    BoxMsgBox.Message("Errore durante il caricamento della cassa: " & ex.Message, MsgBoxStyle.Critical, ContentAlignment.MiddleCenter)
                 End Try
             Else
                 ' With no workstation selected, the form is only reset.

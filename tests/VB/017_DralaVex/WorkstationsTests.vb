@@ -126,4 +126,25 @@ Public Class WorkstationsTests
             End Sub)
         Assert.Empty(msgs)
     End Sub
+
+    ''' <summary>A till whose stored opacity is not a number: picking it says that its settings could not be loaded.</summary>
+    <Fact> Public Sub TillWhoseSettingsCannotBeLoadedSaysSo()
+        Dim oSeed = Db009.OpenChecked()
+        Dim aClean = {"delete from POSTAZIONI_PROPRIETA where IDPOSTAZIONE = 9733", "delete from POSTAZIONI where IDPOSTAZIONE = 9733"}
+        For Each cSql In aClean.Concat({"insert into POSTAZIONI (IDPOSTAZIONE, DESCR, STRINGID, TIPO, IDZONA) values (9733, 'CASSA 017 OPACITA', 'PC017O', 1, NULL)",
+                          "insert into POSTAZIONI_PROPRIETA (IDPOSTAZIONE, PROPRIETA, VALORE) values (9733, 'OPACITY_EVBOX', 'ALTA')"})
+            oSeed.ExecuteNonQuery(cSql)
+        Next
+        oSeed.Close()
+        Dim msgs = SettingsTests.Drive(Function(c) New DralaVex.frmPostazioni(c),
+            Sub(f, c)
+                Dim cmbCasse = SettingsTests.Ctl(Of ComboBox)(f, "cmbCASSE")
+                cmbCasse.SelectedItem = cmbCasse.Items.Cast(Of ClassiInterfaccia.ClientPC).First(Function(p) p.ClientID = 9733)
+                For Each cSql In aClean
+                    c.ExecuteNonQuery(cSql)
+                Next
+            End Sub)
+        Assert.Single(msgs)
+        Assert.StartsWith("Errore durante il caricamento della cassa", msgs(0))
+    End Sub
 End Class
