@@ -235,8 +235,9 @@ Public Class frmPriradexRunning
     End Sub
 
     ''' <summary>
-    ''' Settings file lines: "command|name|ABILITATO" or another third field for programs,
-    ''' "TNS:name" for a checked connection, and "DLL:name#id" for a plug-in task's schedule id.
+    ''' Settings file lines: "command|name|ABILITATO|id" (another third field, an optional schedule
+    ''' id) for programs, "TNS:name" for a checked connection, and "DLL:name#id" for a plug-in task's
+    ''' schedule id.
     ''' Blank lines are skipped.
     ''' </summary>
     Private Sub LoadRunners()
@@ -272,6 +273,11 @@ Public Class frmPriradexRunning
                     ' Only the exact text ABILITATO turns on restart when the process goes down. A
                     ' line with fewer than three fields fails here.
                     oRunner = New clsRunner(MyRunnerItems(0), MyRunnerItems(1), MyRunnerItems(2) = "ABILITATO")
+                    ' A fourth field is the program's schedule id, as SaveRunners writes it.
+                    If MyRunnerItems.Length > 3 Then
+                        oRunner.IdPianifica = CLng(MyRunnerItems(3))
+                        oRunner.Pianifica = GetPianificazione(oRunner.IdPianifica)
+                    End If
                     Runners.Add(oRunner)
 
                     ' The icon file is named after the process name in the program folder, as
@@ -423,7 +429,7 @@ Public Class frmPriradexRunning
                 MyRunnerItems(oItem.Index) = MyRunner
             Else
                 MyRunner = ""
-                MyRunner = oItem.Runner.Command & "|" & oItem.Runner.Name & "|" & IIf(oItem.Runner.RestartWhenProcessDown, "ABILITATO", "DISABILITATO")
+                MyRunner = oItem.Runner.Command & "|" & oItem.Runner.Name & "|" & IIf(oItem.Runner.RestartWhenProcessDown, "ABILITATO", "DISABILITATO") & "|" & oItem.Runner.IdPianifica.ToString
                 MyRunnerItems(oItem.Index) = MyRunner
             End If
         Next

@@ -179,4 +179,26 @@ Public Class RunnerTests
             End Try
         End Using
     End Sub
+
+    ''' <summary>
+    ''' A program given a schedule, as Pianifica sets it and then saves and reloads the list, keeps its schedule.
+    ''' </summary>
+    <Fact>
+    Public Sub ProgramKeepsItsSchedule()
+        Using oRunning As New frmPriradexRunning(True)
+            Dim cIni As String = oRunning.ConfigFile
+            Dim cOld As String() = If(IO.File.Exists(cIni), IO.File.ReadAllLines(cIni), Nothing)
+            Try
+                IO.File.WriteAllLines(cIni, {"prog.exe|PROG|DISABILITATO"})
+                Ui012.Invoke(oRunning, "LoadRunners")
+                Dim oRunners As Collection = Ui012.Field(oRunning, "Runners")
+                oRunners.Cast(Of clsRunner)().Single(Function(r) r.Name = "PROG").IdPianifica = 5
+                Ui012.Invoke(oRunning, "SaveRunners")
+                Ui012.Invoke(oRunning, "LoadRunners")
+                Assert.Equal(5L, oRunners.Cast(Of clsRunner)().Single(Function(r) r.Name = "PROG").IdPianifica)
+            Finally
+                If cOld Is Nothing Then IO.File.Delete(cIni) Else IO.File.WriteAllLines(cIni, cOld)
+            End Try
+        End Using
+    End Sub
 End Class
