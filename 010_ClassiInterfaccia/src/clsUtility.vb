@@ -63,9 +63,8 @@ Public Class clsPanelProgressBarLikeVista
             ' Kept paired with ResumeLayout below.
             Me.SuspendLayout()
             e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.Default
-            ' The layout comes from the clip rectangle. The MaxValue and Value setters paint with
-            ' ClientRectangle, so their repaints lay the bar out over the whole client area.
-            Dim rct As Rectangle = e.ClipRectangle
+            ' The layout comes from the whole client area, also when only part of it is repainted.
+            Dim rct As Rectangle = Me.ClientRectangle
 
             Dim clrTL As Color = Color.GreenYellow
             Dim clrBR As Color = Color.Green
@@ -74,7 +73,7 @@ Public Class clsPanelProgressBarLikeVista
             '// "slightly" modify area
             rct.Inflate(-2, -2)
             ' Shrinking by 2 on each side and then shifting by 1 keeps the frame inside the client
-            ' area. A clip of 0,0,200,20 becomes 3,3,196,16, whose Right of 199 and Bottom of 19
+            ' area. A client of 0,0,200,20 becomes 3,3,196,16, whose Right of 199 and Bottom of 19
             ' are the last pixel column and row.
             rct.Offset(1, 1)
 
@@ -123,7 +122,7 @@ Public Class clsPanelProgressBarLikeVista
             ' Fill only when MaxValue is positive, so there is no division by zero, and the fill is
             ' at least 1 px wide, as the gradient brush takes no empty rectangle. The fill width
             ' is rct.Width * Value / MaxValue, a Double that is narrowed to Integer with rounding.
-            ' For example, a 200 px wide clip gives a 196 px track, and Value 30 of MaxValue 200
+            ' For example, a 200 px wide client gives a 196 px track, and Value 30 of MaxValue 200
             ' gives 196 * 30 / 200 = 29.4, so 29 px. Value is not clamped to 0..MaxValue here.
             If MaxValue > 0 AndAlso CInt(rct.Width * Value / MaxValue) > 0 Then
 
@@ -246,7 +245,7 @@ Public Class clsPanelProgressBarLikeVistaText
             Me.SuspendLayout()
 
             e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.Default
-            Dim rct As Rectangle = e.ClipRectangle
+            Dim rct As Rectangle = Me.ClientRectangle
 
             Dim clrTL As Color = Color.GreenYellow
             Dim clrBR As Color = Color.Green
@@ -317,8 +316,8 @@ Public Class clsPanelProgressBarLikeVistaText
             ' throw, and the paint then falls to the Catch below.
             If cTextValue.Trim <> "" Then
                 ' rct was narrowed to the fill, so it is reset here. The text is centred over the
-                ' whole clip area, not over the filled part.
-                rct = e.ClipRectangle
+                ' whole client area, not over the filled part.
+                rct = Me.ClientRectangle
 
                 Dim oFile As New StringFormat
                 oFile.LineAlignment = StringAlignment.Center

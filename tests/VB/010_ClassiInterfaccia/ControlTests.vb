@@ -159,6 +159,26 @@ Public Class ControlTests
     End Sub
 
     <Fact>
+    Public Sub APartlyUncoveredBarRepaintsItsStripAsPartOfTheWholeBar()
+        For Each bar As Object In {New clsPanelProgressBarLikeVista, New clsPanelProgressBarLikeVistaText With {.TextBar = "Caricamento"}}
+            Using bmpAll As New Bitmap(200, 30), bmpStrip As New Bitmap(200, 30), gAll = Graphics.FromImage(bmpAll), gStrip = Graphics.FromImage(bmpStrip)
+                bar.Size = New Size(200, 30)
+                bar.MaxValue = 100
+                bar.Value = 50
+                ' another window uncovers only x 60 to 79: the paint message's graphics are clipped to it
+                Dim strip As New Rectangle(60, 0, 20, 30)
+                gStrip.SetClip(strip)
+                Ui012.Invoke(bar, "OnPaint", New PaintEventArgs(gAll, bar.ClientRectangle))
+                Ui012.Invoke(bar, "OnPaint", New PaintEventArgs(gStrip, strip))
+                For i = 0 To 20 * 30 - 1
+                    Assert.Equal(bmpAll.GetPixel(60 + i Mod 20, i \ 20).ToArgb, bmpStrip.GetPixel(60 + i Mod 20, i \ 20).ToArgb)
+                Next
+            End Using
+            bar.Dispose()
+        Next
+    End Sub
+
+    <Fact>
     Public Sub FirstCapUpperCapitalisesEachWordOnce()
         Assert.Equal("Di Diana", FirstCapUpper("DI DIANA"))
     End Sub
