@@ -384,12 +384,7 @@ Public Class clsLabel
 
     Overrides Property Font As System.Drawing.Font
         Get
-            ' When ScaleFactor is not Nothing, each read builds a new Font at the base size times
-            ' ScaleFactor.Width.
-            If Not ScaleFactor = Nothing Then
-                Return New Font(MyBase.Font.FontFamily, MyBase.Font.Size * ScaleFactor.Width, MyBase.Font.Style)
-            End If
-
+            ' The ScaleFactor setter has already stored the scaled size in the base font.
             Return MyBase.Font
         End Get
 

@@ -179,6 +179,15 @@ Public Class ControlTests
     End Sub
 
     <Fact>
+    Public Sub AScaledLabelGrowsItsFontByTheFactorOnce()
+        Using f As New Form, lbl As New clsLabel With {.Font = New Font("Tahoma", 10.0!)}
+            f.Controls.Add(lbl)
+            f.Scale(New SizeF(1.5!, 1.5!))
+            Assert.Equal(15.0!, lbl.Font.Size)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FirstCapUpperCapitalisesEachWordOnce()
         Assert.Equal("Di Diana", FirstCapUpper("DI DIANA"))
     End Sub
