@@ -152,6 +152,7 @@ Public Class usrStandardKeyboard
                         ' not from the click.
                         TimerCAPSLOCK.Stop()
                         btnAltGr.Checked = False
+                        ImpostaAltGr(btnAltGr.Checked)
                         If oTasto.Checked Then
                             ToggleCapsLock(True)
                         Else

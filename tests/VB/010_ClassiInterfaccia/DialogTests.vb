@@ -121,6 +121,11 @@ Public Class DialogTests
             Assert.Equal("]", key("btnPLUS").Value)
             press(key("btnAltGr"))
             Assert.Equal("+", key("btnPLUS").Value)
+            ' AltGr on, then Caps, which takes AltGr off
+            press(key("btnAltGr"))
+            press(key("btnUPPER"))
+            Assert.False(key("btnAltGr").Checked)
+            Assert.NotEqual("]", key("btnPLUS").Value)
         End Using
     End Sub
 
