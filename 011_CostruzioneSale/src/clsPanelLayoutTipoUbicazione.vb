@@ -108,7 +108,9 @@ Public Class clsPanelLayoutTipoUbicazione
         ' when a background image is also set.
         If oImageBack Is Nothing Then Return
 
-        Dim area As Rectangle = MyBase.ClientRectangle
+        ' The images are fitted against the client as it was before MyScale enlarged it, and the
+        ' factor below then brings the fitted size up to the enlarged client.
+        Dim area As New Rectangle(0, 0, MyBase.ClientRectangle.Width / oScaleFactor.Width, MyBase.ClientRectangle.Height / oScaleFactor.Height)
 
         If Not oImageBack Is Nothing Then
             Dim small As Single = oImageBack.Width
@@ -169,7 +171,7 @@ Public Class clsPanelLayoutTipoUbicazione
 
             Dim Posizione = New Point((area.Width - small) / 2 + 1, (area.Height - altezza) / 2)
             Posizione = New Point((area.Width - small) / 2 + nMargin, (area.Height - altezza) / 2 + nMargin)
-            Posizione = New Point((area.Width - small) / 2, (area.Height - altezza) / 2)
+            Posizione = New Point((MyBase.ClientRectangle.Width - small) / 2, (MyBase.ClientRectangle.Height - altezza) / 2)
             ' The position is rounded to whole pixels, but the size stays a Single.
             e.Graphics.DrawImage(oImageBack, Posizione.x, Posizione.y, small, altezza)
 
@@ -226,7 +228,7 @@ Public Class clsPanelLayoutTipoUbicazione
 
             Dim Posizione = New Point((area.Width - small) / 2 + 1, (area.Height - altezza) / 2)
             Posizione = New Point((area.Width - small) / 2 + nMargin, (area.Height - altezza) / 2 + nMargin)
-            Posizione = New Point((area.Width - small) / 2, (area.Height - altezza) / 2)
+            Posizione = New Point((MyBase.ClientRectangle.Width - small) / 2, (MyBase.ClientRectangle.Height - altezza) / 2)
             e.Graphics.DrawImage(oImageFront, Posizione.x, Posizione.y, small, altezza)
 
         End If

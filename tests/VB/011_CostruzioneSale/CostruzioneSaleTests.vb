@@ -294,6 +294,20 @@ Public Class CostruzioneSaleTests
     End Sub
 
     <Fact>
+    Public Sub AZoomedPlaceTypeDrawsItsFittedImageInsideThePanel()
+        Using oImg As New Drawing.Bitmap(300, 300), gImg = Drawing.Graphics.FromImage(oImg),
+              oPnl As New clsPanelLayoutTipoUbicazione With {.Size = New Drawing.Size(100, 100), .MyBackGroundImage = oImg},
+              oBmp As New Drawing.Bitmap(200, 200), g = Drawing.Graphics.FromImage(oBmp)
+            gImg.Clear(Drawing.Color.Red)
+            ' zoom 2, as the layout designer's zoom in sets it on a type smaller than its image
+            oPnl.MyScale(New Drawing.SizeF(2, 2))
+            Ui012.Invoke(oPnl, "OnPaint", New PaintEventArgs(g, oPnl.ClientRectangle))
+            Assert.Equal(Drawing.Color.Red.ToArgb, oBmp.GetPixel(100, 100).ToArgb)
+            Assert.NotEqual(Drawing.Color.Red.ToArgb, oBmp.GetPixel(0, 0).ToArgb)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ASingleStateOffersItsOwnImageFieldsAndNoBorder()
         Dim oConn = Seed()
         oConn.ExecuteNonQuery("insert into TIPO_UBICAZIONE (DESCR, POSTI, CAPACITA, FONT_NAME, FONT_SIZE, FONT_BOLD, FONT_ITALIC, FONT_UNDERLINE, FORE_COLOR, WIDTH, HEIGHT) values ('T011 TAVOLO', 0, 4, 'Tahoma', 10, 0, 0, 0, 0, 80, 60)")
