@@ -1093,6 +1093,10 @@ Public Class clsUbicazione
         ' not re-key it.
         Childs.Add(oUbicazioneChild, oUbicazioneChild.Ordine.ToString)
 
+        ' A child made without a parent joins this node, so the tree walks can climb back from it
+        ' and Save writes this node as its idparent.
+        If oUbicazioneChild.Parent Is Nothing Then oUbicazioneChild.Parent = Me
+
     End Sub
 
     Public Sub RemoveUbicazioneChild(oUbicazioneChild As clsUbicazione)

@@ -143,6 +143,18 @@ Public Class GestionePostiTests
     End Sub
 
     <Fact>
+    Public Sub ATableMadeWithoutItsRoomIsSavedUnderTheRoomItIsAddedTo()
+        Dim oConn = Seed()
+        Dim oSala As New clsUbicazione(3410, oConn)
+        oSala.LoadChild(True)
+        oSala.AddUbicazioneChild(New clsUbicazione(3401, "T3", oSala.GetNewChildOrder(), oConn))
+        Dim oSave = Threading.Tasks.Task.Run(Function() oSala.SaveTree())
+        Assert.True(oSave.Wait(30000) AndAlso oSave.Result)
+        Assert.Equal(1D, Scalar(oConn, "select count(*) from UBICAZIONE where IDPARENT = 3410 and NOME = 'T3'"))
+        oConn.Close()
+    End Sub
+
+    <Fact>
     Public Sub ChoosingTheLayoutARoomHasKeepsItsPendingEdits()
         Dim oConn = Seed()
         Dim oSala As New clsUbicazione(3410, oConn)
