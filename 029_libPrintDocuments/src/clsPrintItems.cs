@@ -182,9 +182,8 @@ namespace libPrintDocuments
         #region PrintMethods
 
         /// <summary>
-        /// Builds the PDF in FilePdf while a progress window is shown. Any exception is swallowed
-        /// and the window is always closed, so the caller gets no sign that the file is missing or
-        /// incomplete.
+        /// Builds the PDF in FilePdf while a progress window is shown. Any exception goes on to the
+        /// caller, and the window is always closed.
         /// </summary>
         public void PrintToFile(string FilePdf, bool Landscape)
         {
@@ -753,7 +752,7 @@ namespace libPrintDocuments
             }
             catch
             {
-
+                throw;
             }
             finally
             {

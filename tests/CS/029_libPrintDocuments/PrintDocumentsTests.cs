@@ -180,6 +180,19 @@ namespace Tests.PrintDocuments
             Assert.Contains("(MAGAZZINO B)Tj", PdfText(file, out _));
         }
 
+        /// <summary>A sector layout to a file that can't be written (its folder is missing): the failure reaches the caller.</summary>
+        [Fact]
+        public void ItemsToAFileThatCantBeWrittenFails()
+        {
+            var row = new clsPrintAtomRow();
+            row.AddItem(new clsPrintAtomItem(new System.Drawing.Size(400, 60), "MAGAZZINO C", 14, System.Drawing.FontStyle.Bold));
+            var print = new clsPrintItems();
+            print.Pages.Add(1, new clsPrintAtomPage());
+            print.Pages[1].Rows.Add(1, row);
+
+            Assert.ThrowsAny<Exception>(() => print.PrintToFile(Path.Combine(TempPdf("MISSING"), "ITEMS.pdf"), false));
+        }
+
         /// <summary>The A4 / landscape dialog: true only for the landscape button.</summary>
         [Theory]
         [InlineData("A4 Landscape", true)]
