@@ -1343,7 +1343,8 @@ namespace ImportazioneGenerica
             }
 
             // Commit only when every processed row succeeded. Otherwise nothing from this import
-            // is kept, including new categories and suppliers.
+            // is kept, including new categories and suppliers, and the caches that may hold them
+            // are emptied so that the next import reads them again.
             if (bRet)
             {
                 Connection.EndTransaction();
@@ -1351,6 +1352,8 @@ namespace ImportazioneGenerica
             else
             {
                 Connection.RollBack();
+                ListBufferCategoria.Clear();
+                ListBufferAnagrafica.Clear();
             }            
             return bRet;
         }

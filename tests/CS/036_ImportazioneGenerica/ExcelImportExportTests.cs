@@ -110,6 +110,33 @@ namespace Tests.ImportazioneGenerica
             File.Delete(file);
         }
 
+        /// <summary>
+        /// The article rows as a workbook under the headers category, description, VAT, barcode (the key) and sales
+        /// price, read back through that template as the import form reads it.
+        /// </summary>
+        private static DataTable ReadSheet(params string[][] articoli)
+        {
+            string[] codici = { "CATEGORIA_DESCR", "ARTICOLO_DESCR", "PERC_IVA", "ARTICOLO_BAR_CODE", "ARTICOLO_PREZZO_VEN" };
+            var modello = new clsModello();
+            for (int c = 0; c < codici.Length; c++)
+                modello.Items.Add(new clsItemModello { CodiceInformazione = codici[c], NomeInformazione = codici[c], Colonna = c + 1, Chiave = c == 3 });
+            string file = TempFile(".xlsx");
+            var book = new XSSFWorkbook();
+            ISheet sheet = book.CreateSheet("Articoli");
+            for (int c = 0; c < codici.Length; c++)
+                (sheet.GetRow(0) ?? sheet.CreateRow(0)).CreateCell(c).SetCellValue(codici[c]);
+            for (int r = 0; r < articoli.Length; r++)
+                for (int c = 0; c < codici.Length; c++)
+                    (sheet.GetRow(r + 1) ?? sheet.CreateRow(r + 1)).CreateCell(c).SetCellValue(articoli[r][c]);
+            using (var fs = File.Create(file))
+                book.Write(fs);
+            var reader = new clsExcelReader(file, modello, null);
+            Assert.True(reader.Init() && reader.OpenFile(file) && reader.ReadFile());
+            reader.Dispose();
+            File.Delete(file);
+            return reader.Table;
+        }
+
         /// <summary>Importing a new sales price for an article that has one open: the old one is closed, one price stays open.</summary>
         [Fact]
         public void Import_ANewSalesPriceClosesTheOpenOne()
@@ -121,31 +148,33 @@ namespace Tests.ImportazioneGenerica
                 conn.ExecuteNonQuery("delete from " + table + " where IDLISTINO in (select IDLISTINO from LISTINI_ARTICOLI where IDARTICOLO in (select IDARTICOLO from ARTICOLI where BAR_CODE = '5603901'))");
             conn.ExecuteNonQuery("delete from ARTICOLI where BAR_CODE = '5603901'");
             clsImportazione.SetConnection(conn);
-            var modello = new clsModello();
-            string[] codici = { "CATEGORIA_DESCR", "ARTICOLO_DESCR", "PERC_IVA", "ARTICOLO_BAR_CODE", "ARTICOLO_PREZZO_VEN" };
-            for (int c = 0; c < codici.Length; c++)
-                modello.Items.Add(new clsItemModello { CodiceInformazione = codici[c], NomeInformazione = codici[c], Colonna = c + 1, Chiave = c == 3 });
             foreach (string prezzo in new[] { "1,5", "1,8" })
-            {
-                string file = TempFile(".xlsx");
-                var book = new XSSFWorkbook();
-                ISheet sheet = book.CreateSheet("Articoli");
-                string[][] rows = { codici, new[] { "BEVANDE", "ACQUA 56", "22", "5603901", prezzo } };
-                for (int r = 0; r < 2; r++)
-                    for (int c = 0; c < codici.Length; c++)
-                        (sheet.GetRow(r) ?? sheet.CreateRow(r)).CreateCell(c).SetCellValue(rows[r][c]);
-                using (var fs = File.Create(file))
-                    book.Write(fs);
-                var reader = new clsExcelReader(file, modello, null);
-                Assert.True(reader.Init() && reader.OpenFile(file) && reader.ReadFile());
-                reader.Dispose();
-                File.Delete(file);
-                Assert.True(clsImportazione.SaveData(reader.Table), clsImportazione.GetErrorMessage());
-            }
+                Assert.True(clsImportazione.SaveData(ReadSheet(new[] { "BEVANDE", "ACQUA 56", "22", "5603901", prezzo })), clsImportazione.GetErrorMessage());
             Assert.Equal(1, clsImportazione.CountListiniVenUpd);
             DataTable open = conn.ExecuteQuery("select LISTINO.IMPORTO from LISTINO, LISTINI_ARTICOLI, ARTICOLI where LISTINO.IDLISTINO = LISTINI_ARTICOLI.IDLISTINO and LISTINI_ARTICOLI.IDARTICOLO = ARTICOLI.IDARTICOLO and ARTICOLI.BAR_CODE = '5603901' and LISTINO.FINE_IDPREZZO is null");
             Assert.Single(open.Rows);
             Assert.Equal(1.8m, Convert.ToDecimal(open.Rows[0]["IMPORTO"]));
+            conn.Close();
+        }
+
+        /// <summary>
+        /// An import that makes a new category and then fails on a later row (a VAT written "22%") is rolled back; the
+        /// next import of that category makes it again and files the article under it.
+        /// </summary>
+        [Fact]
+        public void Import_AfterARolledBackImportFilesTheArticleUnderAnExistingCategory()
+        {
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("it-IT");
+            var conn = new Priradex.Data.oracle.CConnectionOracle();
+            conn.Open("user=evolution;password=evolution;data source=evolution");
+            conn.ExecuteNonQuery("delete from ARTICOLI where BAR_CODE in ('5603902', '5603903')");
+            clsImportazione.SetConnection(conn);
+            string categoria = "CAT " + Guid.NewGuid().ToString("N").Substring(0, 8).ToUpper();
+
+            Assert.False(clsImportazione.SaveData(ReadSheet(new[] { categoria, "ACQUA 57", "22", "5603902", "1,5" }, new[] { categoria, "ACQUA 58", "22%", "5603903", "1,5" })));
+            Assert.True(clsImportazione.SaveData(ReadSheet(new[] { categoria, "ACQUA 57", "22", "5603902", "1,5" })), clsImportazione.GetErrorMessage());
+            DataTable filed = conn.ExecuteQuery("select CATEGORIA_ARTICOLI.DESCR from ARTICOLI, CATEGORIA_ARTICOLI where ARTICOLI.IDCATEGORIA = CATEGORIA_ARTICOLI.IDCATEGORIA and ARTICOLI.BAR_CODE = '5603902'");
+            Assert.Equal(categoria, Assert.Single(filed.Select())["DESCR"]);
             conn.Close();
         }
 
