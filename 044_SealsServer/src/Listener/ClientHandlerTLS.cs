@@ -743,10 +743,10 @@ namespace SealsServer.Listener
                             // second and are swallowed. Any other IO failure is logged and
                             // rethrown to the outer catch, which logs it again and rethrows it out
                             // of the thread.
-                            sw.Stop();
                             SocketException inner = e.InnerException as SocketException;
                             if (inner == null || inner.ErrorCode != 10060)
                             {
+                                sw.Stop();
                                 RaiseMsg(Color.Black, string.Format("Socket IOExeption : {0}", inner != null ? inner.ErrorCode.ToString() : e.Message), 0);
                                 throw e;
                             }
@@ -1033,10 +1033,10 @@ namespace SealsServer.Listener
                         }
                         catch (System.IO.IOException e)
                         {
-                            sw.Stop();
                             SocketException inner = e.InnerException as SocketException;
                             if (inner == null || inner.ErrorCode != 10060)
                             {
+                                sw.Stop();
                                 RaiseMsg(Color.Black, string.Format("Socket IOExeption : {0}", inner != null ? inner.ErrorCode.ToString() : e.Message), 0);
                                 throw e;
                             }
@@ -1313,10 +1313,10 @@ namespace SealsServer.Listener
                         }
                         catch (System.IO.IOException e)
                         {
-                            sw.Stop();
                             SocketException inner = e.InnerException as SocketException;
                             if (inner == null || inner.ErrorCode != 10060)
                             {
+                                sw.Stop();
                                 RaiseMsg(Color.Black, string.Format("Socket IOExeption : {0}", inner != null ? inner.ErrorCode.ToString() : e.Message), 0);
                                 throw e;
                             }
@@ -1505,10 +1505,10 @@ namespace SealsServer.Listener
                         }
                         catch (System.IO.IOException e)
                         {
-                            sw.Stop();
                             SocketException inner = e.InnerException as SocketException;
                             if (inner == null || inner.ErrorCode != 10060)
                             {
+                                sw.Stop();
                                 RaiseMsg(Color.Black, string.Format("Socket IOExeption : {0}", inner != null ? inner.ErrorCode.ToString() : e.Message), 0);
                                 throw e;
                             }
@@ -1762,10 +1762,10 @@ namespace SealsServer.Listener
                         }
                         catch (System.IO.IOException e)
                         {
-                            sw.Stop();
                             SocketException inner = e.InnerException as SocketException;
                             if (inner == null || inner.ErrorCode != 10060)
                             {
+                                sw.Stop();
                                 RaiseMsg(Color.Black, string.Format("Socket IOExeption : {0}", inner != null ? inner.ErrorCode.ToString() : e.Message), 0);
                                 throw e;
                             }
@@ -1950,10 +1950,10 @@ namespace SealsServer.Listener
                         }
                         catch (System.IO.IOException e)
                         {
-                            sw.Stop();
                             SocketException inner = e.InnerException as SocketException;
                             if (inner == null || inner.ErrorCode != 10060)
                             {
+                                sw.Stop();
                                 RaiseMsg(Color.Black, string.Format("Socket IOExeption : {0}", inner != null ? inner.ErrorCode.ToString() : e.Message), 0);
                                 throw e;
                             }
@@ -2214,10 +2214,10 @@ namespace SealsServer.Listener
                         }
                         catch (System.IO.IOException e)
                         {
-                            sw.Stop();
                             SocketException inner = e.InnerException as SocketException;
                             if (inner == null || inner.ErrorCode != 10060)
                             {
+                                sw.Stop();
                                 RaiseMsg(Color.Black, string.Format("Socket IOExeption : {0}", inner != null ? inner.ErrorCode.ToString() : e.Message), 0);
                                 throw e;
                             }
@@ -2403,10 +2403,10 @@ namespace SealsServer.Listener
                         }
                         catch (System.IO.IOException e)
                         {
-                            sw.Stop();
                             SocketException inner = e.InnerException as SocketException;
                             if (inner == null || inner.ErrorCode != 10060)
                             {
+                                sw.Stop();
                                 RaiseMsg(Color.Black, string.Format("Socket IOExeption : {0}", inner != null ? inner.ErrorCode.ToString() : e.Message), 0);
                                 throw e;
                             }
@@ -2661,10 +2661,10 @@ namespace SealsServer.Listener
                         }
                         catch (System.IO.IOException e)
                         {
-                            sw.Stop();
                             SocketException inner = e.InnerException as SocketException;
                             if (inner == null || inner.ErrorCode != 10060)
                             {
+                                sw.Stop();
                                 RaiseMsg(Color.Black, string.Format("Socket IOExeption : {0}", inner != null ? inner.ErrorCode.ToString() : e.Message), 0);
                                 throw e;
                             }
@@ -2850,10 +2850,10 @@ namespace SealsServer.Listener
                         }
                         catch (System.IO.IOException e)
                         {
-                            sw.Stop();
                             SocketException inner = e.InnerException as SocketException;
                             if (inner == null || inner.ErrorCode != 10060)
                             {
+                                sw.Stop();
                                 RaiseMsg(Color.Black, string.Format("Socket IOExeption : {0}", inner != null ? inner.ErrorCode.ToString() : e.Message), 0);
                                 throw e;
                             }
@@ -3111,10 +3111,10 @@ namespace SealsServer.Listener
                         }
                         catch (System.IO.IOException e)
                         {
-                            sw.Stop();
                             SocketException inner = e.InnerException as SocketException;
                             if (inner == null || inner.ErrorCode != 10060)
                             {
+                                sw.Stop();
                                 RaiseMsg(Color.Black, string.Format("Socket IOExeption : {0}", inner != null ? inner.ErrorCode.ToString() : e.Message), 0);
                                 throw e;
                             }
@@ -3257,10 +3257,10 @@ namespace SealsServer.Listener
                         }
                         catch (System.IO.IOException e)
                         {
-                            sw.Stop();
                             SocketException inner = e.InnerException as SocketException;
                             if (inner == null || inner.ErrorCode != 10060)
                             {
+                                sw.Stop();
                                 RaiseMsg(Color.Black, string.Format("Socket IOExeption : {0}", inner != null ? inner.ErrorCode.ToString() : e.Message), 0);
                                 throw e;
                             }
@@ -3358,10 +3358,10 @@ namespace SealsServer.Listener
                         }
                         catch (System.IO.IOException e)
                         {
-                            sw.Stop();
                             SocketException inner = e.InnerException as SocketException;
                             if (inner == null || inner.ErrorCode != 10060)
                             {
+                                sw.Stop();
                                 RaiseMsg(Color.Black, string.Format("Socket IOExeption : {0}", inner != null ? inner.ErrorCode.ToString() : e.Message), 0);
                                 throw e;
                             }
