@@ -470,15 +470,15 @@ namespace SealsServer.Oracle
                         double IvaIntrattenimento = 0;
                         if (!getIvaIntrattenimento(conn, value => IvaIntrattenimento = value, ticket.IdCalend, ref errorMessage, ref errorCode)) return false;
 
-                        double ImpostaSugliIntrattenimenti = 0;
-                        if (!GetImpostaIntrattenimenti(conn, value => ImpostaSugliIntrattenimenti = value, ticket.TipoEvento, IvaIntrattenimento, ref errorMessage, ref errorCode)) return false;
-                        // GetImpostaIntrattenimenti has already received the IVA rate as read. The
-                        // default rate applied here only affects the two IVA amounts computed
-                        // below.
+                        // A zero IVA rate takes the event type's default before
+                        // GetImpostaIntrattenimenti, so the tax factor and the two IVA amounts
+                        // computed below use the same rate.
                         if (IvaIntrattenimento == 0)
                         {
                             if (!GetIvaDefault(conn, value => IvaIntrattenimento = value, ticket.TipoEvento, ref errorMessage, ref errorCode)) return false;
                         }
+                        double ImpostaSugliIntrattenimenti = 0;
+                        if (!GetImpostaIntrattenimenti(conn, value => ImpostaSugliIntrattenimenti = value, ticket.TipoEvento, IvaIntrattenimento, ref errorMessage, ref errorCode)) return false;
 
                         double rateoImpIntrattenimenti = 0;
                         double prevenditaImpIntrattenimenti = 0;

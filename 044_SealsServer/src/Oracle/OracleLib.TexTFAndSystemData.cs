@@ -421,11 +421,6 @@ namespace SealsServer.Oracle
 						{
 							return false;
 						}
-						double ImpostaSugliIntrattenimenti = 0;
-						if (!GetImpostaIntrattenimenti(conn, value => ImpostaSugliIntrattenimenti = value, ticket.TipoEvento, IvaIntrattenimento, ref errorMessage, ref errorCode))
-						{
-							return false;
-						}
 						// A rate of 0 from the calendar is taken as "not set", and the default for
 						// the event type is used instead.
 						if (IvaIntrattenimento == 0)
@@ -434,6 +429,11 @@ namespace SealsServer.Oracle
 							{
 								return false;
 							}
+						}
+						double ImpostaSugliIntrattenimenti = 0;
+						if (!GetImpostaIntrattenimenti(conn, value => ImpostaSugliIntrattenimenti = value, ticket.TipoEvento, IvaIntrattenimento, ref errorMessage, ref errorCode))
+						{
+							return false;
 						}
 						ticket.CorrispettivoPrevendita = int.Parse(rs.Fields("supplemento").Value.ToString());
 						double x = Math.Round(ticket.CorrispettivoPerTitoloAbbonamento / ImpostaSugliIntrattenimenti);

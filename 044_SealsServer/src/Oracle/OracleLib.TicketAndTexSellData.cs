@@ -232,16 +232,16 @@ namespace SealsServer.Oracle
                         if (!getIvaIntrattenimento(conn, value => IvaIntrattenimento = value, ticket.IdCalend, ref errorMessage, ref errorCode))
                             return false;
 
-                        if (!GetImpostaIntrattenimenti(conn, value => ImpostaSugliIntrattenimenti = value, ticket.TipoEvento, IvaIntrattenimento, ref errorMessage, ref errorCode))
-                            return false;
-
                         // A VAT rate of 0 from the event falls back to the default rate for the
-                        // event type. The tax divisor above was already computed with the 0 rate.
+                        // event type, and the tax divisor below is computed with the rate used.
                         if (IvaIntrattenimento == 0)
                         {
                             if (!GetIvaDefault(conn, value => IvaIntrattenimento = value, ticket.TipoEvento, ref errorMessage, ref errorCode))
                                 return false;
                         }
+
+                        if (!GetImpostaIntrattenimenti(conn, value => ImpostaSugliIntrattenimenti = value, ticket.TipoEvento, IvaIntrattenimento, ref errorMessage, ref errorCode))
+                            return false;
 
                         // Zero-price (complimentary) ticket: the figurative amount is fetched only
                         // so that VAT can be computed, and the price and taxable base are reset to

@@ -147,14 +147,13 @@ namespace SealsServer.Oracle {
                         // ticket.IdCalend is never read from the query in this method, so it keeps
                         // whatever value the caller left in it.
                         if (!getIvaIntrattenimento(conn, value => IvaIntrattenimento = value, ticket.IdCalend, ref errorMessage, ref errorCode)) return false;
-                        double ImpostaSugliIntrattenimenti = 0;
-                        if (!GetImpostaIntrattenimenti(conn, value => ImpostaSugliIntrattenimenti = value, ticket.TipoEvento, IvaIntrattenimento, ref errorMessage, ref errorCode)) return false;
-                        // The rate is replaced by the event-type default only after
-                        // GetImpostaIntrattenimenti has already run with the zero rate; moving the
-                        // default earlier would change the tax factor it returns.
+                        // A zero rate is replaced by the event-type default before
+                        // GetImpostaIntrattenimenti, so the tax factor and the VAT use one rate.
                         if (IvaIntrattenimento == 0) {
                             if (!GetIvaDefault(conn, value => IvaIntrattenimento = value, ticket.TipoEvento, ref errorMessage, ref errorCode)) return false;
                         }
+                        double ImpostaSugliIntrattenimenti = 0;
+                        if (!GetImpostaIntrattenimenti(conn, value => ImpostaSugliIntrattenimenti = value, ticket.TipoEvento, IvaIntrattenimento, ref errorMessage, ref errorCode)) return false;
                         double tmp = 0;
                         // CorrispettivoPerTitoloAbbonamento was set to 0 a few lines above, so
                         // here tmp is always 0 and both the taxable base and the VAT come out as
@@ -424,13 +423,13 @@ namespace SealsServer.Oracle {
                         ticket.IdBiglietto = int.Parse(rs.Fields("idbiglietto").Value.ToString());
                         double IvaIntrattenimento = 0;
                         if (!getIvaIntrattenimento(conn, value => IvaIntrattenimento = value, ticket.IdCalend, ref errorMessage, ref errorCode)) return false;
-                        double ImpostaSugliIntrattenimenti = 0;
-                        if (!GetImpostaIntrattenimenti(conn, value => ImpostaSugliIntrattenimenti = value, ticket.TipoEvento, IvaIntrattenimento, ref errorMessage, ref errorCode)) return false;
-                        // Same order as in the subscription path: the tax factor is obtained with
-                        // the rate as read, and only the VAT step below uses the default rate.
+                        // Same order as in the subscription path: a zero rate takes the default
+                        // first, and the tax factor and the VAT below use that rate.
                         if (IvaIntrattenimento == 0) {
                             if (!GetIvaDefault(conn, value => IvaIntrattenimento = value, ticket.TipoEvento, ref errorMessage, ref errorCode)) return false;
                         }
+                        double ImpostaSugliIntrattenimenti = 0;
+                        if (!GetImpostaIntrattenimenti(conn, value => ImpostaSugliIntrattenimenti = value, ticket.TipoEvento, IvaIntrattenimento, ref errorMessage, ref errorCode)) return false;
                         // A zero price means a complimentary ticket, and its figurative amount is
                         // taken from the ticket configuration for the title type.
                         if (ticket.CorrispettivoFigurativoTitoloAbbonamento == 0) {

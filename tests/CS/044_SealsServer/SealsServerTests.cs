@@ -102,15 +102,17 @@ namespace Tests.Seals
             }
         }
 
-        [Fact]
-        public void LtaTicketData_OfAnEntertainmentEventHasTheVatOfItsSale()
+        [Theory]
+        [InlineData(10)]
+        [InlineData(0)]
+        public void LtaTicketData_OfAnEntertainmentEventHasTheVatOfItsSale(int iva)
         {
-            // a sale on a copy of event 1 that is entertainment (SI = I) at 10% VAT: 7.50 holds 0.68 VAT
+            // a sale on a copy of event 1 that is entertainment (SI = I) at 10% VAT (0 takes its event type's 10%): 7.50 holds 0.68 VAT
             OracleLib db = Db();
             string sold = NewSale(db);
             long idcalend = Convert.ToInt64(db.connCinema.ExecuteQuery("select max(idcalend) + 1 as id from calendario").Rows[0]["id"]);
             db.connCinema.ExecuteNonQuery("insert into calendario (idcalend, data_ora, idpacchetto, idsala, te, si, organizzatore, modifica) select :c, data_ora, idpacchetto, idsala, te, 'I', organizzatore, modifica from calendario where idcalend = 1", new clsParameters(":c", idcalend), true);
-            db.connCinema.ExecuteNonQuery("insert into iva_intrattenimento (idcalend, iva) values (:c, 10)", new clsParameters(":c", idcalend), true);
+            db.connCinema.ExecuteNonQuery("insert into iva_intrattenimento (idcalend, iva) values (:c, :iva)", new clsParameters(":c", idcalend) { new clsParameter(":iva", iva) }, true);
             db.connCinema.ExecuteNonQuery("update vendite set idcalend = :c where idvend = :id", new clsParameters(":c", idcalend) { new clsParameter(":id", long.Parse(sold)) }, true);
             string errorMessage = "";
             int errorCode = 0;
