@@ -561,7 +561,7 @@ Partial Public Class clsOperatore
               cSQL &= " " & IdOperatore.ToString & ","
               cSQL &= " '" & PIN.Replace("'", "''") & "',"
               cSQL &= " sysdate,"
-              cSQL &= " '" & PIN.Replace("'", "''") & "'"
+              cSQL &= " '" & clsLoggerUser.MakeSHA1(PIN).Replace("'", "''") & "'"
               cSQL &= " )"
               oConnection.ExecuteNonQuery(cSQL, False)
             End If

@@ -35,8 +35,8 @@ Public Class OperatoriTests
     End Function
 
     ''' <summary>The CINEMA tables and their EVOLUTION copies that hold an operator's rows.</summary>
-    Friend Shared ReadOnly aTabelleOperatore As String() = {"gruppi_operatori_link", "pwd_operatori", "storico_pwd_operatori", "codici_operatori", "operatori_concession", "mm_sessioni", "log_user_admin", "operatori",
-        "evolution.gruppi_operatori_link", "evolution.pwd_operatori", "evolution.codici_operatori", "evolution.operatori"}
+    Friend Shared ReadOnly aTabelleOperatore As String() = {"gruppi_operatori_link", "pwd_operatori", "storico_pwd_operatori", "codici_operatori", "operatori_concession", "mm_sessioni", "log_user_admin", "pin_operatori", "operatori",
+        "evolution.gruppi_operatori_link", "evolution.pwd_operatori", "evolution.codici_operatori", "evolution.pin_operatori", "evolution.operatori"}
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If oNew IsNot Nothing AndAlso oNew.IdOperatore > 0 Then
@@ -121,6 +121,18 @@ Public Class OperatoriTests
         End Try
         For Each cTab As String In {"operatori", "evolution.operatori"}
             Assert.True(oConn.ExecuteQuery("select idoperatore from " & cTab & " where login = :pL", New clsParameters(":pL", cLogin)).Rows.Count = 0, cTab)
+        Next
+    End Sub
+
+    ''' <summary>The PIN's SHA1 column holds its hash here as at the shop, not the PIN itself.</summary>
+    <Fact>
+    Public Sub PinIsStoredWithItsHashAsAtTheShop()
+        Dim oOp As clsOperatore = NewOperatore("Segreta1")
+        oOp.PIN = "4711"
+        Assert.True(oOp.SaveOperatore(False), oOp.LastErrorSave)
+        For Each cTab As String In {"pin_operatori", "evolution.pin_operatori"}
+            Dim rs As IRecordSet = oConn.ExecuteQuery("select pin_sha1 from " & cTab & " where idoperatore = :pID", New clsParameters(":pID", oOp.IdOperatore))
+            Assert.Equal(clsLoggerUser.MakeSHA1("4711"), rs.Fields("pin_sha1").Value.ToString)
         Next
     End Sub
 
