@@ -12,10 +12,9 @@ Partial Public Module mdlBaseClasses
         Dim myQuery As String = ""
         'TRIGGER VENDITE
         myQuery = "CREATE OR REPLACE TRIGGER TRG_VENDITE BEFORE"
-        ' In Oracle, UPDATE OF fires on update only when the statement's SET list names
-        ' IDTIPO_GIACENZA. Updates that leave it out skip the field lock, the DATA_AGG refresh and
-        ' the defaults below. Inserts always fire.
-        myQuery += vbCrLf + " INSERT OR UPDATE OF IDTIPO_GIACENZA"
+        ' It fires on every insert and update, so the field lock, the DATA_AGG refresh and the
+        ' defaults below apply whatever columns an update's SET list names.
+        myQuery += vbCrLf + " INSERT OR UPDATE"
         myQuery += vbCrLf + " ON VENDITE FOR EACH ROW"
         myQuery += vbCrLf + " DECLARE"
         ' %TYPE and %ROWTYPE anchor the variables to the column types, so they follow schema

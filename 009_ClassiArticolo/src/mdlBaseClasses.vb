@@ -5,7 +5,7 @@ Imports ClassiInterfaccia
 
 Partial Public Module mdlBaseClasses
 
-    Private Const VersioneDatabaseEvo As Integer = 206
+    Private Const VersioneDatabaseEvo As Integer = 207
 
     ''' <summary>
     ''' Brings the EVOLUTION schema up to VersioneDatabaseEvo at program start. Nothing is done when

@@ -77,4 +77,21 @@ Public Class GiacenzaTests
         oConn.Close()
     End Sub
 
+    ''' <summary>A stock-bearing sale row keeps the quantity its stock was booked on (TRG_VENDITE), also when the update
+    ''' doesn't name the stock type.</summary>
+    <Fact>
+    Public Sub AStockBearingRowRefusesANewQuantity()
+        Dim oConn = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        oConn.ExecuteNonQuery("delete from VENDITE where IDVEND = 9485")
+        oConn.ExecuteNonQuery("insert into VENDITE (IDVEND, IDSTATO, IDDOC, NUM_RIGA, IDARTICOLO, QTA, IDUDM, SCALA_UDM, IDTIPO_GIACENZA, IDCAUSALE_MAG, IDMITT, IDDEST) values (9485, 0, 9485, 1, 9101, 2, 1, 0, 1, 8, 1, 1)")
+        Try
+            Assert.ThrowsAny(Of Exception)(Sub() oConn.ExecuteNonQuery("update VENDITE set QTA = 5 where IDVEND = 9485"))
+            Assert.Equal(2D, CDec(Db009.Scalar(oConn, "select QTA from VENDITE where IDVEND = 9485")))
+        Finally
+            oConn.ExecuteNonQuery("delete from VENDITE where IDVEND = 9485")
+            oConn.Close()
+        End Try
+    End Sub
+
 End Class

@@ -21,7 +21,7 @@ Public Class SchemaCheckTests
         Next
 
         Assert.True(mdlBaseClasses.Evolution_CheckDatabaseTables(oConn))
-        Assert.Equal(206L, mdlBaseClasses.GetDatabaseEvolutionVersion(oConn))
+        Assert.Equal(207L, mdlBaseClasses.GetDatabaseEvolutionVersion(oConn))
         Assert.True(Exists(oConn, "OFFLINE_TABLES") AndAlso Exists(oConn, "WEB_REPORTS_QUERIES") AndAlso Exists(oConn, "INV_ARTICOLI"))
         Dim rs As IRecordSet = oConn.ExecuteQuery("select WRITE_ONLY from OFFLINE_TABLES where NAME = 'VENDITE'")
         Assert.Equal(1D, rs.Fields("write_only").Value)
@@ -40,7 +40,7 @@ Public Class SchemaCheckTests
         If Exists(oConn, "VERSIONE_DATABASE") Then oConn.ExecuteNonQuery("drop table VERSIONE_DATABASE")
 
         Assert.True(mdlBaseClasses.Evolution_CheckDatabaseTables(oConn))
-        Assert.Equal(206L, mdlBaseClasses.GetDatabaseEvolutionVersion(oConn))
+        Assert.Equal(207L, mdlBaseClasses.GetDatabaseEvolutionVersion(oConn))
         Assert.True(Exists(oConn, "INV_ARTICOLI"))
         oConn.Close()
     End Sub
@@ -54,7 +54,7 @@ Public Class SchemaCheckTests
         oConn.ExecuteNonQuery("drop table VERSIONE_DATABASE")
 
         Assert.True(mdlBaseClasses.Evolution_CheckDatabaseTables(oConn))
-        Assert.Equal(206L, mdlBaseClasses.GetDatabaseEvolutionVersion(oConn))
+        Assert.Equal(207L, mdlBaseClasses.GetDatabaseEvolutionVersion(oConn))
         oConn.ExecuteNonQuery("delete from ARTICOLI_VARIANTI where IDARTICOLO = 9485")
         oConn.Close()
     End Sub
@@ -75,7 +75,7 @@ Public Class SchemaCheckTests
             oConn.ExecuteNonQuery("drop view ATC_CARDS_DOCUMENTI")
         End Try
         Assert.True(mdlBaseClasses.Evolution_CheckDatabaseTables(oConn))
-        Assert.Equal(206L, mdlBaseClasses.GetDatabaseEvolutionVersion(oConn))
+        Assert.Equal(207L, mdlBaseClasses.GetDatabaseEvolutionVersion(oConn))
         Assert.True(Exists(oConn, "ATC_CARDS_DOCUMENTI") AndAlso Exists(oConn, "ATC_DOCUMENTI"))
         oConn.Close()
     End Sub
