@@ -574,7 +574,7 @@ Partial Public Class frmInventario
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
         ' Disabled first so a second click cannot start another save; it is re-enabled only if
-        ' creating the document fails.
+        ' creating the document or its snapshot fails.
         btnOK.Enabled = False
 
         ' Totals calculation is stopped before the document is built.

@@ -7,7 +7,7 @@ Partial Public Class frmInventario
     ''' <summary>
     ''' Builds and saves the inventory document from the grid, writes its stock movements, then
     ''' rebuilds the stored inventory snapshot. Returns False if later documents exist, the user
-    ''' declines, a cost cannot be resolved, or preparing or saving fails.
+    ''' declines, a cost cannot be resolved, or preparing, saving or rebuilding the snapshot fails.
     ''' </summary>
     Private Function CreaDocumentoInventario() As Boolean
         Dim bRit As Boolean = False
@@ -642,7 +642,7 @@ Partial Public Class frmInventario
                     ' The snapshot is rebuilt in a second, separate transaction, and only after
                     ' the first one has been committed. If this step fails, only the snapshot
                     ' changes are rolled back. The saved document and its movements stay
-                    ' committed, and the returned value stays True.
+                    ' committed; the error is shown and the returned value is False.
                     If bRit Then
                         oFrm.InfoText = "Consolidamento..."
                         Dim sSqlInv As String = ""
@@ -680,6 +680,8 @@ Partial Public Class frmInventario
                             Connection.EndTransaction()
                         Catch ex As Exception
                             Connection.RollBack()
+                            bRit = False
+                            ClassiInterfaccia.BoxMsgBox.Message("Errore consolidamento inventario." & ControlChars.CrLf & ex.ToString, MsgBoxStyle.OkOnly, ContentAlignment.MiddleCenter)
                         End Try
                     End If
 

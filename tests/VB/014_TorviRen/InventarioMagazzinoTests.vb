@@ -219,6 +219,31 @@ Public Class InventarioMagazzinoTests
         End Try
     End Sub
 
+    ''' <summary>A count whose inventory snapshot cannot be written (another session holds a snapshot row of the document
+    ''' id it takes, past the lock wait) is not given as done: the error is shown and the count screen stays open.</summary>
+    <Fact>
+    Public Sub ACountWhoseSnapshotFailsIsNotGivenAsDone()
+        Dim oConn As IConnection = Db009.OpenChecked(), oOther As IConnection = TestDb.Open()
+        Try
+            Dim dData = Articoli(oConn)
+            oConn.ExecuteNonQuery("update DOCUMENTI set IDSTATO = 1 where IDTIP_DOC = 34 and IDSTATO = 0")
+            oConn.ExecuteNonQuery("set session innodb_lock_wait_timeout = 1")
+            oOther.BeginTransaction()
+            oOther.ExecuteNonQuery("insert into INVENTARIO (IDINVENTARIO, IDARTICOLO, IDPREZZO, PRC_SCONTO1, PRC_SCONTO2) values (:pI, 9701, 0, 0, 0)",
+                                   New clsParameters(":pI", CLng(Db009.Scalar(oOther, "select SEQ_IDDOC.NEXTVAL from DUAL")) + 1))
+            Using f As New frmInventario(oConn, clsDocumento.DefTipiDocumento.DocumentoINVENTARIO, 0, dData)
+                f.Show()
+                Application.DoEvents()
+                Dim msgs = Esegui(Sub() Conta(f, New Dictionary(Of Long, Decimal) From {{9701, 26D}}))
+                Assert.NotEqual(DialogResult.OK, f.DialogResult)
+                Assert.Contains(msgs, Function(m) m.StartsWith("Errore consolidamento inventario."))
+            End Using
+        Finally
+            oOther.RollBack()
+            oConn.Close() : oOther.Close()
+        End Try
+    End Sub
+
     ''' <summary>Deleting the open provisional inventory while another session holds its document: nothing of it goes,
     ''' and its rows are still there for the same connection.</summary>
     <Fact>
