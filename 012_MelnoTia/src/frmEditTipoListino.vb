@@ -406,10 +406,10 @@ Public Class frmEditTipoListino
             End If
 
             If nIdTipoListinoParent <> -1 Then
-                ' This block runs only when the edit path counted open prices on this type.
-                ' nNumModificati is set only at the count query, so it stays 0 for a new type and
-                ' when the parent and percentage are unchanged.
-                If nNumModificati > 0 Then
+                ' This block runs when the confirmation counted open prices to close on this
+                ' type or to insert from the parent. Both counts stay 0 when the parent and
+                ' percentage are unchanged.
+                If nNumModificati > 0 OrElse nNumInseriti > 0 Then
 
                     'acquisizione transazione
                     Me.oConnection.BeginTransaction()

@@ -141,6 +141,37 @@ Public Class ListiniTests
         oConn.Close()
     End Sub
 
+    ''' <summary>Price-list types (frmEditTipoListino): a new type derived from the sale type (0) at 10% off, confirmed when
+    ''' the screen says the parent's prices will be inserted, gets them: 9101's 2.50 as 2.25, 1.84 net of its 22% VAT.</summary>
+    <Fact>
+    Public Sub NewDerivedTypeGetsItsParentsPrices()
+        Dim oConn As IConnection = Db009.OpenChecked()
+        Db009.ArticoloDiProva(oConn)
+        Dim cTipi = "select IDTIPO_LISTINO from TIPO_LISTINO where DESCR = 'SOCI'"
+        For Each cSql In {"delete from LISTINO where IDLISTINO in (select IDLISTINO from LISTINI_ARTICOLI where IDTIPO_LISTINO in (" & cTipi & "))",
+                          "delete from LISTINI_ARTICOLI where IDTIPO_LISTINO in (" & cTipi & ")", "delete from TIPO_LISTINO where DESCR = 'SOCI'"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        Dim msgs As New List(Of String)
+        Dim tmr = Ui012.AnswerBoxes(DialogResult.Yes, msgs)
+        Try
+            Using f As New frmEditTipoListino(oConn)
+                Ui012.Invoke(f, "btnNEW_Click", f, EventArgs.Empty)
+                Ui012.Find(Of TextBox)(f, Function(t) t.Name = "txtDescr").Text = "SOCI"
+                Dim cmb = Ui012.Find(Of ComboBox)(f, Function(c) c.Name = "cmbParent")
+                cmb.SelectedItem = cmb.Items.Cast(Of ClassiInterfaccia.clsItemComboStandard).First(Function(i) i.Id = 0)
+                Ui012.Find(Of NumericUpDown)(f, Function(n) n.Name = "numPerc").Value = 10
+                Ui012.Invoke(f, "btnSAVE_Click", f, EventArgs.Empty)
+            End Using
+        Finally
+            tmr.Stop()
+        End Try
+        Assert.Contains(msgs, Function(m) m.Contains("Verranno Inseriti"))
+        Dim Prezzo = Function(c As String) Db009.Scalar(oConn, "select l." & c & " from LISTINO l, LISTINI_ARTICOLI la where la.IDLISTINO = l.IDLISTINO and la.IDARTICOLO = 9101 and la.IDTIPO_LISTINO in (" & cTipi & ")")
+        Assert.Equal({2.25D, 1.84D}, {CDec(Prezzo("IMPORTO")), CDec(Prezzo("IMPONIBILE"))})
+        oConn.Close()
+    End Sub
+
     <Fact>
     Public Sub UsualSupplierOfABranchIsSaved()
         Dim oConn As IConnection = Db009.OpenChecked()
