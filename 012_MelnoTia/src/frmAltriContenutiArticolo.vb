@@ -857,13 +857,16 @@ Public Class frmAltriContenutiArticolo
                 End Try
             End If
 
-            ' Both branches use ItemCategoriaCorrente, so files dropped on any tile go into the
-            ' open category, never into the tile under the cursor. At the category level
-            ' ItemCategoriaCorrente is Nothing and drops are ignored.
+            ' Inside a category, files dropped on any tile go into the open category. At the
+            ' category level ItemCategoriaCorrente is Nothing, and the files go into the category
+            ' tile they are dropped on (the list receives the drop at the tile's point); a drop
+            ' beside the tiles is ignored.
             If Not FlowSender Is Nothing Then
                 ItemContenutoCategoria = Me.ItemCategoriaCorrente
+                If ItemContenutoCategoria Is Nothing Then ItemContenutoCategoria = TryCast(FlowSender.GetChildAtPoint(FlowSender.PointToClient(New Point(e.X, e.Y))), clsItemContenuto)
             ElseIf Not ItemContenutoSender Is Nothing Then
                 ItemContenutoCategoria = Me.ItemCategoriaCorrente
+                If ItemContenutoCategoria Is Nothing Then ItemContenutoCategoria = ItemContenutoSender
             End If
             If Not ItemContenutoCategoria Is Nothing Then
                 If e.Data.GetDataPresent(GetType(System.String)) Then

@@ -290,6 +290,41 @@ Public Class ArticoliJobsBTests
         oConn.Close()
     End Sub
 
+    ''' <summary>Other contents: a file dropped on a category's tile in the category list, as the empty list's hint says, is
+    ''' stored in that category.</summary>
+    <Fact>
+    Public Sub ContentFileDroppedOnACategoryTileIsStoredInIt()
+        Dim oConn = Articolo(False)
+        oConn.ExecuteNonQuery("delete from CATCONT_ARTICOLI where IDCAT_CONTENUTO = 9506")
+        oConn.ExecuteNonQuery("delete from TIPCONT_ARTICOLI where IDTIP_CONTENUTO = 9507")
+        oConn.ExecuteNonQuery("insert into CATCONT_ARTICOLI (IDCAT_CONTENUTO, DESCR) values (9506, 'SCHEDE')")
+        oConn.ExecuteNonQuery("insert into TIPCONT_ARTICOLI (IDTIP_CONTENUTO, DESCR) values (9507, 'SCHEDA TECNICA')")
+        Dim cFile = IO.Path.Combine(IO.Path.GetTempPath, "scheda9502.txt")
+        IO.File.WriteAllText(cFile, "sale, olio")
+        Dim tmr = WhenShown(New Dictionary(Of String, Action(Of Form)) From {
+            {"frmBoxMenu", Sub(m) Ui012.Find(Of ClassiInterfaccia.clsBoxButton)(m, Function(b) "9507".Equals(b.Tag)).PerformClick()}})
+        Try
+            Using f As New frmAltriContenutiArticolo(oConn, 9502)
+                f.Show()
+                Application.DoEvents()
+                Dim pnl = Ui012.Find(Of FlowLayoutPanel)(f, Function(p) p.Name = "pnlCategorie")
+                Dim oCat = pnl.Controls.OfType(Of frmAltriContenutiArticolo.clsItemContenuto).Single(Function(c) c.Categoria.IdCategoriaContenuto = 9506)
+                ' the tile takes no drop of its own: the list under it receives it at the tile's point
+                Dim pt = oCat.PointToScreen(New Drawing.Point(oCat.Width \ 2, oCat.Height \ 2))
+                Ui012.Invoke(f, "CaptureDragDrop", pnl, New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {cFile}), 0, pt.X, pt.Y, DragDropEffects.Copy, DragDropEffects.Copy))
+            End Using
+        Finally
+            tmr.Stop()
+            IO.File.Delete(cFile)
+        End Try
+        Assert.Equal("9506 9507", String.Join("|", clsContenutoArticolo.LoadContenutiArticolo(9502, oConn).Select(Function(c) c.CategoriaContenuto.IdCategoriaContenuto & " " & c.TipoContenuto.IdTipoContenuto)))
+        For Each cSql In {"delete from CONTENUTI_ARTICOLI where IDARTICOLO = 9502", "delete from CONTENUTI_ARTCAT_ORDINE where IDARTICOLO = 9502",
+                          "delete from CATCONT_ARTICOLI where IDCAT_CONTENUTO = 9506", "delete from TIPCONT_ARTICOLI where IDTIP_CONTENUTO = 9507"}
+            oConn.ExecuteNonQuery(cSql)
+        Next
+        oConn.Close()
+    End Sub
+
     ''' <summary>Gallery: with the middle one of three images deleted, the last one moved up with "Su" takes the first place.</summary>
     <Fact>
     Public Sub GalleryImageMovedUpAfterADeleteTakesTheFreedPlace()
